@@ -1,0 +1,124 @@
+using System;
+using System.Data;
+using System.Xml.Linq;
+using Foundation.Core.DataType;
+using NHibernate;
+using NHibernate.SqlTypes;
+using NHibernate.UserTypes;
+
+namespace Foundation.Persistence.NHibernate.CustomDataTypes
+{
+    /// <summary>
+    /// Maps XmlContent to an XML column, handing its Document to NHibernate's XDoc type.
+    /// </summary>
+    public class XmlContentUserType : IUserType
+	{
+        public object Assemble(object cached, object owner)
+        {
+            // Assemble, DeepCopy and Disassemble only check the type and return the same instance,
+            // so cache entries and snapshots point at the live object.
+            return this.GetObjectType(cached);
+        }
+
+        public object DeepCopy(object value)
+        {
+            return this.GetObjectType(value);
+        }
+
+        public object Disassemble(object value)
+        {
+            return this.GetObjectType(value);
+        }
+
+        public new bool Equals(object x, object y)
+        {
+            var contentObjX = this.GetObjectType(x);
+            var contentObjY = this.GetObjectType(y);
+
+            // Two nulls compare unequal here, so a null value never counts as unchanged.
+            if (contentObjX == null || contentObjY == null)
+            {
+                return false;
+            }
+
+            if (ReferenceEquals(contentObjX, contentObjY))
+            {
+                return true;
+            }
+
+            // Values are compared by their Content text, so two instances with the same text are
+            // equal.
+            return contentObjX.Content == contentObjY.Content;
+        }
+
+        public int GetHashCode(object x)
+        {
+            var contentObj = this.GetObjectType(x);
+
+            // The hash comes from the object itself rather than Content, so equal values may hash
+            // differently.
+            return contentObj != null ? contentObj.GetHashCode() : 0;
+        }
+
+        public bool IsMutable
+        {
+            get { return true; }
+        }
+
+        public object NullSafeGet(IDataReader rs, string[] names, object owner)
+        {
+            var doc = (XDocument)NHibernateUtil.XDoc.NullSafeGet(rs, names[0]);
+            if (doc == null)
+            {
+                return null;
+            }
+
+            // DisableFormatting keeps Content on one line, with no indentation added on read.
+            var content = new XmlContent { Content = doc.ToString(SaveOptions.DisableFormatting) };
+            return content;
+        }
+
+        public void NullSafeSet(IDbCommand cmd, object value, int index)
+        {
+            var contentObj = this.GetObjectType(value);
+
+            // A null value goes through XDoc with null, which writes SQL NULL.
+            var xdoc = contentObj != null ? contentObj.Document : null;
+            NHibernateUtil.XDoc.NullSafeSet(cmd, xdoc, index);
+        }
+
+        public object Replace(object original, object target, object owner)
+        {
+            return original;
+        }
+
+        public Type ReturnedType
+        {
+            get { return typeof(XmlContent); }
+        }
+
+        public SqlType[] SqlTypes
+        {
+            get { return new[] { NHibernateUtil.XDoc.SqlType }; }
+        }
+
+        private XmlContent GetObjectType(object obj)
+        {
+            if (obj == null)
+            {
+                return null;
+            }
+
+            var contentObj = obj as XmlContent;
+            if (contentObj == null)
+            {
+                // Anything not XmlContent is rejected, which in turn makes every member above
+                // reject it.
+                throw new InvalidCastException("O objeto informado deveria ser do tipo XmlContent");
+            }
+
+            return contentObj;
+        }
+    
+    }
+}

@@ -1,0 +1,23 @@
+namespace Foundation.Persistence.NHibernate.DatabaseConfiguration
+{
+	/// <summary>
+	/// The type of the database.
+	/// </summary>
+	public enum DatabaseType
+	{
+		/// <summary>
+		/// Microsoft SQL Server
+		/// </summary>
+		MsSql,
+
+		/// <summary>
+		/// Sqlite
+		/// </summary>
+		SqlLite,
+
+		/// <summary>
+		/// Postgresql
+		/// </summary>
+		PostgreSql
+	}
+}

@@ -1,0 +1,11 @@
+using Foundation.Core;
+
+namespace IXRORA.Dominio
+{
+    /// <summary>
+    /// Entidade representando uma propriedade no município.
+    /// </summary>
+    public class Cadastro : EntityBase
+    {
+    }
+}

@@ -1,0 +1,27 @@
+Namespace IXRORA.Dominio
+''' <summary>
+''' SituacaoCDAAR reuses the Normal and Cancelada values, so renumbering them here changes it too.
+''' </summary>
+Public Enum CertidaoDividaAtivaSituacao
+    ''' <summary>
+    ''' Situação Normal.
+    ''' </summary>
+    Normal = 0
+    ''' <summary>
+    ''' Situação Cancelda.
+    ''' </summary>
+    Cancelada = 1
+    ''' <summary>
+    ''' Situação Ajuizada.
+    ''' </summary>
+    Ajuizada = 2
+    ''' <summary>
+    ''' Situação Quitada.
+    ''' </summary>
+    Quitada = 3
+    ''' <summary>
+    ''' Situação Suspensa.
+    ''' </summary>
+    Suspensa = 4
+End Enum
+End Namespace

@@ -1,0 +1,19 @@
+Namespace IXRORA.Dominio
+''' <summary>
+''' Opção de consultar um processo no TJ.
+''' </summary>
+Public Enum ConsultarProcessoOpcao
+    ''' <summary>
+    ''' Consulta dados do documento.
+    ''' </summary>
+    documento = 0
+    ''' <summary>
+    ''' Consulta Cabeçalhos e os cabeçalhos dos documentos do processo.
+    ''' </summary>
+    incluirCabecalho = 1
+    ''' <summary>
+    ''' Consulta Cabeçalhos e o conteúdo dos documentos do processo.
+    ''' </summary>
+    incluirDocumentos = 2
+End Enum
+End Namespace

@@ -1,0 +1,16 @@
+Imports System.Xml.Serialization
+
+Namespace IXRORA.Dominio
+Public Class CpfCnpj
+    ''' <summary>
+    ''' TipoDocumento decides whether the value is written as Cpf or Cnpj, so set it before
+    ''' serializing.
+    ''' </summary>
+    <XmlChoiceIdentifierAttribute("TipoDocumento"), XmlElement("Cpf"), XmlElement("Cnpj")>
+    Public Property a As String
+
+    <XmlIgnore>
+    Public TipoDocumento As TipoDocumentoCpfCnpj
+
+End Class
+End Namespace

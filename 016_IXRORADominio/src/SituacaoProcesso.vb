@@ -1,0 +1,15 @@
+Namespace IXRORA.Dominio
+''' <summary>
+''' Ativo is 0, so an unassigned value reads as active.
+''' </summary>
+Public Enum SituacaoProcesso
+    ''' <summary>
+    ''' Processo Ativo.
+    ''' </summary>
+    Ativo = 0
+    ''' <summary>
+    ''' Processo Baixado.
+    ''' </summary>
+    Baixado = 1
+End Enum
+End Namespace

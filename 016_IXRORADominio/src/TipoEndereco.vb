@@ -1,0 +1,19 @@
+Namespace IXRORA.Dominio
+''' <summary>
+''' Tipos de Endereços.
+''' </summary>
+Public Enum TipoEndereco
+    ''' <summary>
+    ''' Correspondência.
+    ''' </summary>
+    Correspondencia = 1
+    ''' <summary>
+    ''' Residencial.
+    ''' </summary>
+    Residencial = 2
+    ''' <summary>
+    ''' Comercial.
+    ''' </summary>
+    Comercial = 3
+End Enum
+End Namespace

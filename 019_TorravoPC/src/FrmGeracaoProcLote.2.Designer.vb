@@ -1,0 +1,53 @@
+Partial Class frmGeracaoProcLote
+    Inherits PrilaLio.SUForm
+
+    Public WithEvents PicTabs As PrilaLio.SUTab
+    Public WithEvents PicTabs_TabPage0 As System.Windows.Forms.TabPage
+    Public WithEvents picArgumentos As PrilaLio.SUPictureBox
+    Public WithEvents Frame1 As PrilaLio.SUFrame
+    Public WithEvents optAgrupaCertidoes_000 As PrilaLio.SUOptionButton
+    Public WithEvents optAgrupaCertidoes_001 As PrilaLio.SUOptionButton
+    Public WithEvents optAgrupaCertidoes_002 As PrilaLio.SUOptionButton
+    Public WithEvents optOrigem_001 As PrilaLio.SUOptionButton
+    Public WithEvents optOrigem_002 As PrilaLio.SUOptionButton
+    Public WithEvents optOrigem_000 As PrilaLio.SUOptionButton
+    Public WithEvents mskDtEmissaoIni As PrilaLio.BravoVex
+    Public WithEvents mskNrCertidaoFin As PrilaLio.BravoVex
+    Public WithEvents mskvlCertidaoIni As PrilaLio.BravoVex
+    Public WithEvents mskvlCertidaoFin As PrilaLio.BravoVex
+    Public WithEvents mskDtEmissaoFin As PrilaLio.BravoVex
+    Public WithEvents mskNrCertidaoIni As PrilaLio.BravoVex
+    Public WithEvents mskAnoCertidao As PrilaLio.BravoVex
+    Public WithEvents mskCdPessoa As PrilaLio.BravoVex
+    Public WithEvents mskContrGlobal As PrilaLio.BravoVex
+    Public WithEvents lblNmContrGlobal As PrilaLio.SULabel
+    Public WithEvents Label17 As PrilaLio.SULabel
+    Public WithEvents lblNmPessoa As PrilaLio.SULabel
+    Public WithEvents PicTabs_TabPage1 As System.Windows.Forms.TabPage
+    Public WithEvents picCertidoes As PrilaLio.SUPictureBox
+    Public WithEvents cmdMarcaDesmarca As PrilaLio.SUCommandButton
+    Public WithEvents trgCertidao As PrilaLio.SUGrid
+    Public WithEvents lblAgrupamento_000 As PrilaLio.SULabel
+    Public WithEvents Label1 As PrilaLio.SULabel
+    Public WithEvents PicTabs_TabPage2 As System.Windows.Forms.TabPage
+    Public WithEvents picGeracao As PrilaLio.SUPictureBox
+    Public WithEvents prgBarra As PrilaLio.SUProgressBar
+    Public WithEvents cmdGrava As PrilaLio.SUCommandButton
+    Public WithEvents cmbInNatureza As PrilaLio.SUComboBox
+    Public WithEvents cmbTipoProcedimento As PrilaLio.SUComboBox
+    Public WithEvents mskAssunto As PrilaLio.BravoVex
+    Public WithEvents mskTipoAcao As PrilaLio.BravoVex
+    Public WithEvents mskArea As PrilaLio.BravoVex
+    Public WithEvents mskdsObservacao As PrilaLio.BravoVex
+    Public WithEvents trgPessoaOutras As PrilaLio.SUGrid
+    Public WithEvents mskcdOrgao As PrilaLio.BravoVex
+    Public WithEvents lblOrgao As PrilaLio.SULabel
+    Public WithEvents Label11 As PrilaLio.SULabel
+    Public WithEvents lblAgrupamento_001 As PrilaLio.SULabel
+    Public WithEvents Label6 As PrilaLio.SULabel
+    Public WithEvents lblTipoAcao As PrilaLio.SULabel
+    Public WithEvents lblArea As PrilaLio.SULabel
+    Public WithEvents lblAssunto As PrilaLio.SULabel
+    Public WithEvents Label16 As PrilaLio.SULabel
+    Public WithEvents Label19 As PrilaLio.SULabel
+End Class

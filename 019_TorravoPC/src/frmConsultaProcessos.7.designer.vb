@@ -1,0 +1,55 @@
+Partial Class frmConsultaProcessos
+    Inherits PrilaLio.SUForm
+
+    Public WithEvents mskCdArea As PrilaLio.BravoVex
+    Public WithEvents mskcdVara As PrilaLio.BravoVex
+    Public WithEvents mskcdOrgao As PrilaLio.BravoVex
+    Public WithEvents mskcdProcessoFinal As PrilaLio.BravoVex
+    Public WithEvents mskcdProcessoInicial As PrilaLio.BravoVex
+    Public WithEvents mskNrDistribuicao As PrilaLio.BravoVex
+    Public WithEvents msknrEnvio As PrilaLio.BravoVex
+    Public WithEvents mskCdPessoa As PrilaLio.BravoVex
+    Public WithEvents chTodos As PrilaLio.SUCheckBox
+    Public WithEvents Label69 As PrilaLio.SULabel
+    Public WithEvents Label50 As PrilaLio.SULabel
+    Public WithEvents Label15 As PrilaLio.SULabel
+    Public WithEvents Label12 As PrilaLio.SULabel
+    Public WithEvents Line1 As PrilaLio.SULine
+    Public WithEvents Label2_001 As PrilaLio.SULabel
+    Public WithEvents Label9 As PrilaLio.SULabel
+    Public WithEvents lblNmPessoa As PrilaLio.SULabel
+    Public WithEvents Line2 As PrilaLio.SULine
+    Public WithEvents Label24 As PrilaLio.SULabel
+    Public WithEvents Label23 As PrilaLio.SULabel
+    Public WithEvents Label22 As PrilaLio.SULabel
+    Public WithEvents lblVara As PrilaLio.SULabel
+    Public WithEvents lblOrgao As PrilaLio.SULabel
+    Public WithEvents Label21 As PrilaLio.SULabel
+    Public WithEvents lblTipoAcao As PrilaLio.SULabel
+    Public WithEvents lblArea As PrilaLio.SULabel
+    Public WithEvents Label4 As PrilaLio.SULabel
+    Public WithEvents lblAssunto As PrilaLio.SULabel
+    Public WithEvents Label60 As PrilaLio.SULabel
+    Public WithEvents Label61 As PrilaLio.SULabel
+    Public WithEvents Label62 As PrilaLio.SULabel
+    Public WithEvents Label14 As PrilaLio.SULabel
+    Public WithEvents Label5 As PrilaLio.SULabel
+    Public WithEvents Label3 As PrilaLio.SULabel
+    Public WithEvents Label20 As PrilaLio.SULabel
+    Public WithEvents cmdA As PrilaLio.SUCommandButton
+    Public WithEvents cmdS As PrilaLio.SUCommandButton
+    Public WithEvents cmdN As PrilaLio.SUCommandButton
+    Public WithEvents cmdU As PrilaLio.SUCommandButton
+    Public WithEvents cmdO As PrilaLio.SUCommandButton
+    Public WithEvents cmdT As PrilaLio.SUCommandButton
+    Public WithEvents cmdP As PrilaLio.SUCommandButton
+    Public WithEvents cmdD As PrilaLio.SUCommandButton
+    Public WithEvents cmdC As PrilaLio.SUCommandButton
+    Public WithEvents cmdR As PrilaLio.SUCommandButton
+    Public WithEvents sbbButtonBar As PrilaLio.SUButtonBar
+    Public WithEvents sbbButtonBar_B01 As PrilaLio.SUButtonBarButton
+    Public WithEvents sbbButtonBar_B02 As PrilaLio.SUButtonBarButton
+    Public WithEvents sbbButtonBar_B03 As PrilaLio.SUButtonBarButton
+    Public WithEvents cmdG As PrilaLio.SUCommandButton
+    Public WithEvents cmdE As PrilaLio.SUCommandButton
+End Class

@@ -1,0 +1,51 @@
+Partial Class mdiPrincipal
+    Inherits PrilaLio.SUMdiForm
+
+    Public WithEvents imlIcone16 As PrilaLio.SUImageList
+    Public WithEvents stbMDI As PrilaLio.SUStatusBar
+    Public WithEvents sbbButtonBar As PrilaLio.SUButtonBar
+    Public WithEvents sbbButtonBar_B01 As PrilaLio.SUButtonBarButton
+    Public WithEvents sbbButtonBar_B02 As PrilaLio.SUButtonBarButton
+    Public WithEvents sbbButtonBar_B03 As PrilaLio.SUButtonBarButton
+    Public WithEvents sbbButtonBar_B04 As PrilaLio.SUButtonBarButton
+    Public WithEvents sbbButtonBar_B05 As PrilaLio.SUButtonBarButton
+    Public WithEvents sbbButtonBar_B06 As PrilaLio.SUButtonBarButton
+    Public WithEvents sbbButtonBar_B07 As PrilaLio.SUButtonBarButton
+    Public WithEvents sbbButtonBar_B08 As PrilaLio.SUButtonBarButton
+    Public WithEvents sbbButtonBar_B09 As PrilaLio.SUButtonBarButton
+    Public WithEvents sbbButtonBar_B10 As PrilaLio.SUButtonBarButton
+    Public WithEvents sbbButtonBar_B11 As PrilaLio.SUButtonBarButton
+    Public WithEvents sbbButtonBar_B12 As PrilaLio.SUButtonBarButton
+    Public WithEvents sbbButtonBar_B13 As PrilaLio.SUButtonBarButton
+    Public WithEvents sbbButtonBar_B14 As PrilaLio.SUButtonBarButton
+    Public WithEvents sbbButtonBar_B15 As PrilaLio.SUButtonBarButton
+    Public WithEvents MenuStrip1 As PrilaLio.SUMainMenu
+    Public WithEvents mnuArqTabelas As PrilaLio.SUMenu
+    Public WithEvents mnuArqTabArea As PrilaLio.SUMenu
+    Public WithEvents mnuArqTabTipo As PrilaLio.SUMenu
+    Public WithEvents mnuArqTabAssunto As PrilaLio.SUMenu
+    Public WithEvents mnuhifen7 As ToolStripSeparator
+    Public WithEvents mnuArqTabOrgao As PrilaLio.SUMenu
+    Public WithEvents mnuArqTabVara As PrilaLio.SUMenu
+    Public WithEvents mnuArqTabNivelSigilo As PrilaLio.SUMenu
+    Public WithEvents mnuhifen8 As ToolStripSeparator
+    Public WithEvents mnuArqTabFases As PrilaLio.SUMenu
+    Public WithEvents mnuArqTabCustas As PrilaLio.SUMenu
+    Public WithEvents mnuTipoPessoa As PrilaLio.SUMenu
+    Public WithEvents mnuTipoArquivo As PrilaLio.SUMenu
+    Public WithEvents mnuTipoCompromisso As PrilaLio.SUMenu
+    Public WithEvents mnuTipoPrefixoPasta As PrilaLio.SUMenu
+    Public WithEvents mnuhifenFundamentoLegal As ToolStripSeparator
+    Public WithEvents mnuArqTabLocUF As PrilaLio.SUMenu
+    Public WithEvents mnuArqTabLocMunicipio As PrilaLio.SUMenu
+    Public WithEvents mnuArqTabLocTPLograd As PrilaLio.SUMenu
+    Public WithEvents mnuArqTabLocBairro As PrilaLio.SUMenu
+    Public WithEvents mnuArqTabLocLogradouro As PrilaLio.SUMenu
+    Public WithEvents mnuArqTraço As ToolStripSeparator
+    Public WithEvents mnuArqSaida As PrilaLio.SUMenu
+    Public WithEvents mnuManutencao As PrilaLio.SUMenu
+    Public WithEvents mnuManProcessos As PrilaLio.SUMenu
+    Public WithEvents mnuManCustasProcesso As PrilaLio.SUMenu
+    Public WithEvents mnuManAndamento As PrilaLio.SUMenu
+    Public WithEvents mnuManJulgamento As PrilaLio.SUMenu
+End Class

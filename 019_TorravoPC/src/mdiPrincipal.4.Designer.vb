@@ -1,0 +1,51 @@
+Friend Partial Class mdiPrincipal
+    Inherits PrilaLio.SUMdiForm
+
+    Public WithEvents mnuIntegAtualizaAndamento As PrilaLio.SUMenu
+    Public WithEvents mnuhifenTJ As ToolStripSeparator
+    Public WithEvents mnuGeraCustaTaxaTJ As PrilaLio.SUMenu
+    Public WithEvents mnuhifenTJ2 As ToolStripSeparator
+    Public WithEvents mnuIntegraProcessosSAJ As PrilaLio.SUMenu
+    Public WithEvents mnuConsultaErrosIntegracao As PrilaLio.SUMenu
+    Public WithEvents mnuTpDiversaPetIntermediaria As PrilaLio.SUMenu
+    Public WithEvents mnuhifen3 As ToolStripSeparator
+    Public WithEvents mnuIntegEmiteDoctos As PrilaLio.SUMenu
+    Public WithEvents mnuSuporte As PrilaLio.SUMenu
+    Public WithEvents mnuGruposUsuarios As PrilaLio.SUMenu
+    Public WithEvents mnuAutTemporaria As PrilaLio.SUMenu
+    Public WithEvents mnuTrocaUsuario As PrilaLio.SUMenu
+    Public WithEvents mnuEventos As PrilaLio.SUMenu
+    Public WithEvents mnuHifenEventos As ToolStripSeparator
+    Public WithEvents mnuLicencaUso As PrilaLio.SUMenu
+    Public WithEvents mnuSupTraco As ToolStripSeparator
+    Public WithEvents mnuDefinicaoRelatorio As PrilaLio.SUMenu
+    Public WithEvents mnuEquivalenciaFontes As PrilaLio.SUMenu
+    Public WithEvents mnuVisualizacaoRelatorio As PrilaLio.SUMenu
+    Public WithEvents mnuVisualizacaoRelatorioXLS As PrilaLio.SUMenu
+    Public WithEvents mnuRelatoriosCustomizados As PrilaLio.SUMenu
+    Public WithEvents hifen9 As ToolStripSeparator
+    Public WithEvents mnuArqForCadastramento As PrilaLio.SUMenu
+    Public WithEvents mnuArqForImpressao As PrilaLio.SUMenu
+    Public WithEvents hifen8 As ToolStripSeparator
+    Public WithEvents mnuProgramasExternos As PrilaLio.SUMenu
+    Public WithEvents mnuProgramaExterno_000 As PrilaLio.SUMenu
+    Public WithEvents mnuProgramaExterno_001 As ToolStripSeparator
+    Public WithEvents mnuProgramaExterno_002 As PrilaLio.SUMenu
+    Public WithEvents mnuProgramaExterno_003 As PrilaLio.SUMenu
+    Public WithEvents mnuProgramaExterno_004 As PrilaLio.SUMenu
+    Public WithEvents mnuProgramaExterno_005 As PrilaLio.SUMenu
+    Public WithEvents mnuProgramaExterno_006 As PrilaLio.SUMenu
+    Public WithEvents mnuProgramaExterno_007 As PrilaLio.SUMenu
+    Public WithEvents mnuProgramaExterno_008 As PrilaLio.SUMenu
+    Public WithEvents mnuProgramaExterno_009 As PrilaLio.SUMenu
+    Public WithEvents mnuProgramaExterno_010 As PrilaLio.SUMenu
+    Public WithEvents mnuProgramaExterno_011 As PrilaLio.SUMenu
+    Public WithEvents mnuHifenProgramasExternos As ToolStripSeparator
+    Public WithEvents mnuConexaoServidorDados As PrilaLio.SUMenu
+    Public WithEvents mnuHifenSuporte05 As ToolStripSeparator
+    Public WithEvents mnuParametros As PrilaLio.SUMenu
+    Public WithEvents mnuParametrosPC As PrilaLio.SUMenu
+    Public WithEvents mnuArqParCustomizacao As PrilaLio.SUMenu
+    Public WithEvents mnuArqParCustomizacaoAgenda As PrilaLio.SUMenu
+    Public WithEvents mnuArqParPessoaUsuario As PrilaLio.SUMenu
+End Class

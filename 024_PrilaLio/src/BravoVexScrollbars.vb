@@ -1,0 +1,13 @@
+Imports VBLibrary
+
+''' <summary>
+''' Values are explicit and None is 4, so an unset value means Horizontal.
+''' </summary>
+<VB6Object("bravoVex.Scrollbars")>
+Public Enum BravoVexScrollbars
+    <VB6Name("suHorizontal")> Horizontal = 0
+    <VB6Name("suVertical")> Vertical = 1
+    <VB6Name("suAutomatic")> Automatic = 2
+    <VB6Name("suBoth")> Both = 3
+    <VB6Name("suNone")> None = 4
+End Enum

@@ -1,0 +1,40 @@
+Imports System.ComponentModel
+Imports VBLibrary
+
+''' <summary>
+''' Exposes the VB6 command button through ISUCommandButton. Only Name, Tag and Visible are
+''' implemented here, each forwarding to the base control.
+''' </summary>
+<ToolboxBitmap(GetType(Button)), ToolboxItem(True)>
+Public Class SUCommandButton
+    Inherits VB6CommandButton
+    Implements ISUCommandButton
+
+
+    Private Property ISUControl_Name As String Implements ISUControl.Name
+        Get
+            Return Name
+        End Get
+        Set(value As String)
+            Name = value
+        End Set
+    End Property
+
+    Private Property ISUControl_Tag As String Implements ISUControl.Tag
+        Get
+            Return CStr(MyBase.Tag)
+        End Get
+        Set(value As String)
+            MyBase.Tag = value
+        End Set
+    End Property
+
+    Private Property ISUControl_Visible As Boolean Implements ISUControl.Visible
+        Get
+            Return MyBase.Visible
+        End Get
+        Set(value As Boolean)
+            MyBase.Visible = value
+        End Set
+    End Property
+End Class

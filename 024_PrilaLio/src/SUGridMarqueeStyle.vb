@@ -1,0 +1,14 @@
+Imports VBLibrary
+
+''' <summary>
+''' None is last (5), not 0, so an unset value means Dashed.
+''' </summary>
+<VB6Object("TrGrid.tpMarqueeStyle")>
+Public Enum SUGridMarqueeStyle
+    <VB6Name("BordaTracejada")> Dashed
+    <VB6Name("BordaDupla")> Border
+    <VB6Name("CelulaIluminada")> Cell
+    <VB6Name("LinhaIluminada")> Row
+    <VB6Name("LinCelIluminadas")> RowAndCell
+    <VB6Name("Nenhum")> None
+End Enum

@@ -1,0 +1,13 @@
+Imports VBLibrary
+
+''' <summary>
+''' None is 0, so an unset value means None. Values run up to 4.
+''' </summary>
+<VB6Object("TrGrid.EnumToolTipType")>
+Public Enum SUGridToolTipType
+    <VB6Name("TTT_Nenhum")> None
+    <VB6Name("TTT_TextoFixo")> Text
+    <VB6Name("TTT_ColunaGrid")> Column
+    <VB6Name("TTT_ColunaRecorset")> Recordset
+    <VB6Name("TTT_FetchToolTipEvent")> FetchEvent
+End Enum

@@ -1,0 +1,87 @@
+Imports System.Drawing
+Imports System.ComponentModel
+Imports System.ComponentModel.Design
+
+Imports VBLibrary
+
+''' <summary>
+''' Rich text box on VB6RichTextBox. ISURichTextBox adds Rtf and Html.
+''' </summary>
+<ToolboxBitmap(GetType(System.Windows.Forms.RichTextBox))>
+<ToolboxItem(True)>
+Public Class SURichTextBox
+    Inherits VB6RichTextBox
+    Implements ISURichTextBox
+
+#Region "Métodos e Propriedades Duplicados"
+
+
+    ''' <summary>
+    ''' Auto-implemented: it stores whatever is assigned. It is neither derived from nor written to
+    ''' Rtf or Text here.
+    ''' </summary>
+    Public Property Html As String Implements ISURichTextBox.Html
+
+#End Region
+
+    Private Property ISUControl_Enabled As Boolean Implements ISUControl.Enabled
+        Get
+            Return MyBase.Enabled
+        End Get
+        Set(value As Boolean)
+            MyBase.Enabled = value
+        End Set
+    End Property
+
+    Private Property ISUControl_Name As String Implements ISUControl.Name
+        Get
+            Return Me.Name
+        End Get
+        Set(value As String)
+            Me.Name = value
+        End Set
+    End Property
+
+    Private Property ISUControl_Tag As String Implements ISUControl.Tag
+        Get
+            Return CStr(MyBase.Tag)
+        End Get
+        Set(value As String)
+            MyBase.Tag = value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' Me.Text resolves to the control Text, not to this private member, so there is no recursion.
+    ''' </summary>
+    Private Property ISUControl_Text As String Implements ISUControl.Text
+        Get
+            Return Me.Text
+        End Get
+        Set(value As String)
+            Me.Text = value
+        End Set
+    End Property
+
+    Private Property ISUControl_Visible As Boolean Implements ISUControl.Visible
+        Get
+            Return MyBase.Visible
+        End Get
+        Set(value As Boolean)
+            MyBase.Visible = value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' Rtf passes straight to the base with no check here.
+    ''' </summary>
+    Private Property ISURichTextBox_Rtf As String Implements ISURichTextBox.Rtf
+        Get
+            Return MyBase.Rtf
+        End Get
+        Set(value As String)
+            MyBase.Rtf = value
+        End Set
+    End Property
+
+End Class

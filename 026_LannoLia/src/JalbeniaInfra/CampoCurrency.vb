@@ -1,0 +1,86 @@
+Imports System.Runtime.InteropServices
+Imports VBLibrary
+
+Namespace JalbeniaInfra
+<VB6Object("JalbeniaInfra.CampoCurrency")>
+Public Class CampoCurrency
+    Inherits CampoBase(Of Decimal)
+
+
+    ''' <summary>
+    ''' The defaults cover the whole Decimal range, so only bounds set explicitly restrict the
+    ''' value.
+    ''' </summary>
+    Public Property Maximo As Decimal = Decimal.MaxValue
+    Public Property Minimo As Decimal = Decimal.MinValue
+
+    Private glfValor As Decimal
+    <DispId(0)>
+    Public Overrides Property Texto As String
+        Get
+            If Me.Saida = enuSaidaCampo.eBanco Then
+                ' For SQL the number goes through supConverteNumeroFormatoAmericano; display
+                ' output uses the implicit conversion of the current culture.
+                Return supConverteNumeroFormatoAmericano(Me.glfValor)
+            Else
+                Return Me.glfValor
+            End If
+        End Get
+        Set(value As String)
+            value = Trim(value)
+            ' Non-numeric or empty text becomes 0 and is marked informed, not null.
+            If IsNumeric6((value)) Then
+                Me.Valor = value
+            Else
+                Me.Valor = 0
+            End If
+        End Set
+    End Property
+
+    Public Overrides Property Valor As Decimal
+        Get
+            Return Me.glfValor
+        End Get
+        Set(value As Decimal)
+            Me.glfValor = value
+            Me.Estado = enuEstado.eInformado
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' Each check runs only if the previous one passed, so MensagemErro holds the first failure;
+    ''' the null check is skipped in queries.
+    ''' </summary>
+    Public Overrides Function Valida(Optional parEmConsulta As Boolean = False) As Boolean
+        Dim glvValidacao As New Validacao
+
+        'Inicializa atributo
+        Me.MensagemErro = ""
+
+        'Valida Nulos
+        If parEmConsulta = False Then
+            Me.MensagemErro = glvValidacao.ValidaNulo(Me)
+        End If
+
+        'Valida Minimo
+        If Me.MensagemErro = "" Then
+            Me.MensagemErro = glvValidacao.ValidaMinimo(Me)
+        End If
+
+        'Valida Maximo
+        If Me.MensagemErro = "" Then
+            Me.MensagemErro = glvValidacao.ValidaMaximo(Me)
+        End If
+
+        'Valida Intervalo
+        If Me.MensagemErro = "" Then
+            Me.MensagemErro = glvValidacao.ValidaIntervalo(Me)
+        End If
+
+        'Retornos
+        Return (Me.MensagemErro = "")
+    End Function
+
+End Class
+
+End Namespace

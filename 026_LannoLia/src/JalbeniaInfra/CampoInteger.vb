@@ -1,0 +1,70 @@
+Option Strict Off
+Option Explicit On
+
+Imports VBLibrary
+Imports VBLibrary.VB6Methods
+Namespace JalbeniaInfra
+''' <summary>
+''' 16-bit Short field. Minimo and Maximo start at -32768 and 32767.
+''' </summary>
+<VB6ObjectAttribute("JalbeniaInfra.CampoInteger")>
+Public Class CampoInteger
+    Inherits CampoBase(Of Short)
+
+    Private glfValor As Short
+    Public Property Maximo As Short
+    Public Property Minimo As Short
+
+    Public Sub New()
+        MyBase.New()
+        Me.Maximo = Short.MaxValue
+        Me.Minimo = Short.MinValue
+    End Sub
+
+    <System.Runtime.InteropServices.DispId(0)>
+    Public Overrides Property Texto As String
+        Get
+            Dim objLocal As String
+            ' The text is the same for every Saida, so this field has no database-specific form.
+            objLocal = CStr(glfValor)
+            Return objLocal
+        End Get
+        Set(ByVal sValor As String)
+            sValor = Trim(sValor)
+            ' Non-numeric text stores 0 and marks the field informed. CShort rounds to even ("2.5"
+            ' gives 2), and "40000" raises an overflow error.
+            If IsNumeric6(sValor) Then
+                Valor = CShort(sValor)
+            Else
+                Valor = 0
+            End If
+        End Set
+    End Property
+
+    ''uso interno
+    Public Overrides Property Valor() As Short
+        Set(ByVal X As Short)
+            glfValor = X
+            Estado = enuEstado.eInformado
+        End Set
+        Get
+            Valor = glfValor
+        End Get
+    End Property
+
+    Public Overrides Function Valida(Optional parEmConsulta As Boolean = False) As Boolean
+        Dim objLocal As Validacao
+        objLocal = New Validacao
+        'libera a última mensagem
+        MensagemErro = ""
+        ' In query mode the null check is skipped. Later checks run only while no message is set.
+        If Not parEmConsulta Then
+            MensagemErro = objLocal.ValidaNulo(Me)
+        End If
+        If MensagemErro = "" Then MensagemErro = objLocal.ValidaMinimo(Me)
+        If MensagemErro = "" Then MensagemErro = objLocal.ValidaMaximo(Me)
+        If MensagemErro = "" Then MensagemErro = objLocal.ValidaIntervalo(Me)
+        Valida = (MensagemErro = "")
+    End Function
+End Class
+End Namespace

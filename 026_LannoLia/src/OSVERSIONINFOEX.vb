@@ -1,0 +1,45 @@
+''' <summary>
+''' Field names and order follow the Win32 OSVERSIONINFOEX record.
+''' </summary>
+Public Structure OSVERSIONINFOEX
+    Implements ICloneable
+
+    Public dwOSVersionInfoSize As Integer
+    Public dwMajorVersion As Integer
+    Public dwMinorVersion As Integer
+    Public dwBuildNumber As Integer
+    Public dwPlatformId As Integer
+    Public szCSDVersion As VBLibrary.VB6FixedString
+    Public wServicePackMajor As Short
+    Public wServicePackMinor As Short
+    Public wSuiteMask As Short
+    Public wProductType As Byte
+    Public wReserved As Byte
+
+    ''' <summary>
+    ''' A structure cannot declare a parameterless constructor, so the Boolean only selects this
+    ''' overload and its value is ignored. A default instance keeps szCSDVersion as Nothing until
+    ''' InitializeUDT runs.
+    ''' </summary>
+    Public Sub New(ByVal dummyArg As Boolean)
+        InitializeUDT()
+    End Sub
+
+    Public Sub InitializeUDT()
+        ' 128 characters, the length of the Win32 szCSDVersion field.
+        szCSDVersion = New VBLibrary.VB6FixedString(128)
+    End Sub
+
+    Public Function Clone() As OSVERSIONINFOEX
+        ' Assigning Me copies every field. szCSDVersion is then replaced by its own Clone so the
+        ' copy and the source do not hold the same instance. Calling this before InitializeUDT
+        ' throws, because szCSDVersion is still Nothing.
+        Dim copia As OSVERSIONINFOEX = Me
+        copia.szCSDVersion = szCSDVersion.Clone()
+        Return copia
+    End Function
+
+    Private Function ICloneable_Clone() As Object Implements ICloneable.Clone
+        Return Clone()
+    End Function
+End Structure

@@ -1,0 +1,55 @@
+Partial Class frmDefinicaoRelatorio
+    Inherits PrilaLio.SUForm
+
+    Public WithEvents panMacros As PrilaLio.SUPictureBox
+    Public WithEvents cmdFecha As PrilaLio.SUCommandButton
+    Public WithEvents lstMacros As PrilaLio.SUListBox
+    Public WithEvents Label33 As PrilaLio.SULabel
+    Public WithEvents mskDescricao As PrilaLio.BravoVex
+    Public WithEvents mskCodigo As PrilaLio.BravoVex
+    Public WithEvents tabDefinicao As PrilaLio.SUTab
+    Public WithEvents tabDefinicao_TabPage0 As System.Windows.Forms.TabPage
+    Public WithEvents ocxContainer1_000 As PrilaLio.SUFrameNoBorder
+    Public WithEvents cboAlinhamento3 As PrilaLio.SUComboBox
+    Public WithEvents cboAlinhamento2 As PrilaLio.SUComboBox
+    Public WithEvents cboAlinhamento1 As PrilaLio.SUComboBox
+    Public WithEvents mskPular3 As PrilaLio.BravoVex
+    Public WithEvents mskTamFonte3 As PrilaLio.BravoVex
+    Public WithEvents mskFonte3 As PrilaLio.BravoVex
+    Public WithEvents mskPos3 As PrilaLio.BravoVex
+    Public WithEvents mskTitulo3 As PrilaLio.BravoVex
+    Public WithEvents mskPos2 As PrilaLio.BravoVex
+    Public WithEvents mskTitulo2 As PrilaLio.BravoVex
+    Public WithEvents mskPular2 As PrilaLio.BravoVex
+    Public WithEvents mskTamFonte2 As PrilaLio.BravoVex
+    Public WithEvents mskFonte2 As PrilaLio.BravoVex
+    Public WithEvents mskPular1 As PrilaLio.BravoVex
+    Public WithEvents mskTamFonte1 As PrilaLio.BravoVex
+    Public WithEvents mskFonte1 As PrilaLio.BravoVex
+    Public WithEvents mskPos1 As PrilaLio.BravoVex
+    Public WithEvents mskTitulo1 As PrilaLio.BravoVex
+    Public WithEvents Label37 As PrilaLio.SULabel
+    Public WithEvents Label36 As PrilaLio.SULabel
+    Public WithEvents Label35 As PrilaLio.SULabel
+    Public WithEvents Label14 As PrilaLio.SULabel
+    Public WithEvents Label11 As PrilaLio.SULabel
+    Public WithEvents Label13 As PrilaLio.SULabel
+    Public WithEvents Label5 As PrilaLio.SULabel
+    Public WithEvents Label12 As PrilaLio.SULabel
+    Public WithEvents Label10 As PrilaLio.SULabel
+    Public WithEvents Label9 As PrilaLio.SULabel
+    Public WithEvents Label8 As PrilaLio.SULabel
+    Public WithEvents Label7 As PrilaLio.SULabel
+    Public WithEvents Label6 As PrilaLio.SULabel
+    Public WithEvents Label4 As PrilaLio.SULabel
+    Public WithEvents Label3 As PrilaLio.SULabel
+    Public WithEvents Label30 As PrilaLio.SULabel
+    Public WithEvents Label31 As PrilaLio.SULabel
+    Public WithEvents Label32 As PrilaLio.SULabel
+    Public WithEvents tabDefinicao_TabPage1 As System.Windows.Forms.TabPage
+    Public WithEvents ocxContainer1_001 As PrilaLio.SUFrameNoBorder
+    Public WithEvents fraTrueGrid As PrilaLio.SUFrame
+    Public WithEvents chkUsaTrueGrid As PrilaLio.SUCheckBox
+    Public WithEvents chkImprimeGrade As PrilaLio.SUCheckBox
+    Public WithEvents fraConfiguracoesAdicionais As PrilaLio.SUFrame
+End Class

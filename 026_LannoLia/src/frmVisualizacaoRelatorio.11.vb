@@ -1,0 +1,451 @@
+Partial Friend Class frmVisualizacaoRelatorio
+    Inherits PrilaLio.SUForm
+
+    Private Function zzzBuscaImagemNoArquivo(ByVal parArquivo As Integer, ByVal parLinha As String,
+                                             ByVal parID As String, ByVal parPagina As Short) As String
+
+        Try
+
+            ' Returns the path of a temporary file holding the decoded image bytes, "" when no
+            ' bytes were written, or Nothing if an error is caught. A positive parArquivo is an
+            ' already open channel positioned inside an image block; otherwise the report file is
+            ' opened and scanned from the start of page parPagina.
+            Dim locΊArquivoBin As Integer
+            Dim locΊID_Inicial As String = ""
+            Dim locΊLinhaTexto As String = ""
+            Dim locΊBytes As String = ""
+            Dim locΊAbriuImagem As Short
+            Dim locΊPaginaAtual, locΊContador As Integer
+            Dim locΊArquivoTemp As String = ""
+
+            If parArquivo > 0 Then
+                locΊArquivoBin = parArquivo
+                ' parID and parPagina are reset to match the initial empty ID and page 0, so data
+                ' lines are written from the current position until a new block header changes
+                ' them.
+                locΊAbriuImagem = True
+                parID = ""
+                parPagina = 0
+            Else
+                locΊArquivoBin = VBLibrary.VB6FileMethods.FreeFile6(0)
+                VBLibrary.VB6FileMethods.FileOpen6(locΊArquivoBin, glfNomeArquivo, OpenMode.Input, OpenAccess.Read, OpenShare.Default, -1)
+                VBLibrary.VB6FileMethods.FileSeek6(locΊArquivoBin, 1)
+                locΊContador = 1
+                locΊAbriuImagem = False
+                ' Lines from an image's opening marker up to, but not including, its closing
+                ' marker are not counted, so NrLinhaInicial is measured in lines outside image
+                ' blocks.
+                Do While locΊContador <= glfMatrizPaginas(parPagina).NrLinhaInicial
+                    locΊLinhaTexto = VBLibrary.VB6FileMethods.FileLineInput6(locΊArquivoBin)
+                    If InStr(1, locΊLinhaTexto, ChrW(14) & "<BYTESIMAGEM", vbTextCompare) > 0 Then
+                        locΊAbriuImagem = True
+                    Else
+                        If InStr(1, locΊLinhaTexto, ChrW(14) & "<\BYTESIMAGEM>", vbTextCompare) > 0 Then
+                            locΊAbriuImagem = False
+                        End If
+                    End If
+                    If locΊAbriuImagem = False Then locΊContador = locΊContador + 1
+                Loop
+                ' Nothing is written while skipping ahead to a block header whose ID and page
+                ' match.
+                locΊAbriuImagem = False
+            End If
+
+            Dim locΊCanalBytes As Integer = VBLibrary.VB6FileMethods.FreeFile6(0)
+            Dim locΊArquivoOK As Boolean = False
+
+            locΊArquivoTemp = supGetTempFileName(supGetTempPath(), Nothing, 0)
+            VBLibrary.VB6FileMethods.FileOpen6(locΊCanalBytes, locΊArquivoTemp, OpenMode.Binary, OpenAccess.Default, OpenShare.Default, -1)
+
+            ' parLinha carries bytes already read by the caller; they are written first, ahead of
+            ' the lines that follow in the file.
+            If parLinha = "" Then GoTo zzzContinuaBusca
+
+            locΊBytes = ""
+            ' Each pair of hex digits becomes one byte, e.g. "4A0F" gives the bytes 0x4A and 0x0F.
+            For locΊContador = 1 To VBLibrary.VB6Methods.Len6(parLinha) Step 2
+                locΊBytes = locΊBytes & VBLibrary.VB6VariantMethods.Chr6(Val("&H" & Mid(parLinha, locΊContador, 2)))
+            Next locΊContador
+            'Grava os bytes no arquivo temporário;
+            VBLibrary.VB6FileMethods.FilePut6(locΊCanalBytes, locΊBytes, -1, Nothing)
+            locΊArquivoOK = True
+
+zzzContinuaBusca:
+
+            Do While Not VBLibrary.VB6FileMethods.EOF6(locΊArquivoBin)
+
+                locΊLinhaTexto = VBLibrary.VB6FileMethods.FileLineInput6(locΊArquivoBin)
+                locΊLinhaTexto = supDesembString(locΊLinhaTexto)
+
+                ' Only lines without "<" are hex data; marker lines are never written as bytes.
+                If locΊAbriuImagem And (locΊID_Inicial = parID) And (locΊPaginaAtual = parPagina) And (InStr(locΊLinhaTexto, "<", vbBinaryCompare) <= 0) Then
+                    locΊBytes = ""
+                    For locΊContador = 1 To VBLibrary.VB6Methods.Len6(locΊLinhaTexto) Step 2
+                        locΊBytes = locΊBytes & VBLibrary.VB6VariantMethods.Chr6(Val("&H" & Mid(locΊLinhaTexto, locΊContador, 2)))
+                    Next locΊContador
+                    'Grava os bytes no arquivo temporário;
+                    VBLibrary.VB6FileMethods.FilePut6(locΊCanalBytes, locΊBytes, -1, Nothing)
+                    locΊArquivoOK = True
+                End If
+
+                If InStr(1, locΊLinhaTexto, ChrW(14) & "<BYTESIMAGEM", vbTextCompare) > 0 Then
+                    locΊAbriuImagem = True
+                    ' The ID value ends at the next space, or at ">" when it is the last
+                    ' attribute.
+                    If InStr(locΊLinhaTexto, "ID=", vbBinaryCompare) > 0 Then
+                        If InStr(InStr(locΊLinhaTexto, "ID=", vbBinaryCompare), locΊLinhaTexto, " ", vbBinaryCompare) > 0 Then
+                            locΊID_Inicial = Mid(locΊLinhaTexto, InStr(locΊLinhaTexto, "ID=", vbBinaryCompare) + 3, InStr(InStr(locΊLinhaTexto, "ID=", vbBinaryCompare), locΊLinhaTexto, " ", vbBinaryCompare) - InStr(locΊLinhaTexto, "ID=", vbBinaryCompare) - 3)
+                        Else
+                            locΊID_Inicial = Mid(locΊLinhaTexto, InStr(locΊLinhaTexto, "ID=", vbBinaryCompare) + 3, InStr(InStr(locΊLinhaTexto, "ID=", vbBinaryCompare), locΊLinhaTexto, ">", vbBinaryCompare) - InStr(locΊLinhaTexto, "ID=", vbBinaryCompare) - 3)
+                        End If
+                    End If
+                    If InStr(locΊLinhaTexto, "PAGINADEFINICAO=", vbBinaryCompare) > 0 Then
+                        If InStr(InStr(locΊLinhaTexto, "PAGINADEFINICAO=", vbBinaryCompare), locΊLinhaTexto, " ", vbBinaryCompare) > 0 Then
+                            ' The text is converted implicitly to Integer; a non-numeric value
+                            ' raises and ends in the Catch.
+                            locΊPaginaAtual = Mid(locΊLinhaTexto, InStr(locΊLinhaTexto, "PAGINADEFINICAO=", vbBinaryCompare) + VBLibrary.VB6Methods.Len6("PAGINADEFINICAO="), InStr(InStr(locΊLinhaTexto, "PAGINADEFINICAO=", vbBinaryCompare), locΊLinhaTexto, " ", vbBinaryCompare) - InStr(locΊLinhaTexto, "PAGINADEFINICAO=", vbBinaryCompare) - VBLibrary.VB6Methods.Len6("PAGINADEFINICAO="))
+                        Else
+                            locΊPaginaAtual = Mid(locΊLinhaTexto, InStr(locΊLinhaTexto, "PAGINADEFINICAO=", vbBinaryCompare) + VBLibrary.VB6Methods.Len6("PAGINADEFINICAO="), InStr(InStr(locΊLinhaTexto, "PAGINADEFINICAO=", vbBinaryCompare), locΊLinhaTexto, ">", vbBinaryCompare) - InStr(locΊLinhaTexto, "PAGINADEFINICAO=", vbBinaryCompare) - VBLibrary.VB6Methods.Len6("PAGINADEFINICAO="))
+                        End If
+                    End If
+                ElseIf InStr(1, locΊLinhaTexto, ChrW(14) & "<\BYTESIMAGEM>", vbTextCompare) > 0 Then
+                    locΊAbriuImagem = False
+                    ' With a caller's channel only the first block is read, leaving the channel
+                    ' just past its closing marker.
+                    If parArquivo > 0 Then
+                        Exit Do
+                    End If
+                End If
+
+            Loop
+
+            ' glfArquivo belongs to the form and stays open for further reads.
+            If Not locΊArquivoBin = glfArquivo Then
+                VBLibrary.VB6FileMethods.FileClose6(locΊArquivoBin)
+            End If
+            VBLibrary.VB6FileMethods.FileClose6(locΊCanalBytes)
+
+            If locΊArquivoOK Then
+                zzzBuscaImagemNoArquivo = locΊArquivoTemp
+            Else
+                zzzBuscaImagemNoArquivo = ""
+            End If
+
+            Exit Function
+
+        Catch ex As Exception
+
+            If supTrataErro(Err(), "") Then Stop
+            Exit Function
+
+        End Try
+
+    End Function
+
+    Private Sub zzzDisponibilizaCampos(ByVal parAtivo As Boolean, Optional ByVal parCampos As Short = 0)
+
+        Try
+
+            ' 0 or 1 toggles all navigation controls, 2 only the horizontal scroll bar; other
+            ' values change nothing.
+            If parCampos = 0 Or parCampos = 1 Then
+                cmdAnterior.Enabled = parAtivo
+                cmdFinal.Enabled = parAtivo
+                cmdInicial.Enabled = parAtivo
+                cmdProxima.Enabled = parAtivo
+                mskPaginaAtual.Enabled = parAtivo
+                zzzEnabledScroll(parAtivo)
+                hsbHorizontal.Enabled = parAtivo
+            ElseIf parCampos = 2 Then
+                hsbHorizontal.Enabled = parAtivo
+            End If
+
+        Catch ex As Exception
+
+            If supTrataErro(Err(), "") Then Stop
+
+        End Try
+
+    End Sub
+
+    Private Sub zzzEnabledScroll(ByVal parEnable As Boolean)
+
+        glfPropriedadesScroll.Enabled = parEnable
+        picPosicao.Visible = parEnable
+        cmdMove(1).Enabled = parEnable
+        cmdMove(0).Enabled = parEnable
+        picVertical.Enabled = parEnable
+
+    End Sub
+
+    Private Function zzzExportaTextoSemFormatacao(ByVal parNomeArquivo As String) As Boolean
+
+        Dim locΊArquivoTexto As Short
+
+        Try
+
+            locΊArquivoTexto = VBLibrary.VB6FileMethods.FreeFile6(0)
+            ' The last three characters are replaced, e.g. "REL001.SUR" becomes "REL001.TXT"; a
+            ' name shorter than three characters raises.
+            VBLibrary.VB6FileMethods.FileOpen6(locΊArquivoTexto, Microsoft.VisualBasic.Left(parNomeArquivo, VBLibrary.VB6Methods.Len6(parNomeArquivo) - 3) & "TXT", OpenMode.Output, OpenAccess.Default, OpenShare.Default, -1)
+
+            ' The export always rereads the shared report channel from its first line.
+            VBLibrary.VB6FileMethods.FileSeek6(glfArquivo, 1)
+            Dim locΊPagina As Integer = 1
+            Dim locΊEstaEmItalico As Boolean = False
+            Dim locΊLinha As String = ""
+            Dim locΊAbriuImagem As Boolean
+            Dim locΊPrimeiroRegistro As Boolean
+            Dim locΊContador As Short
+            Dim locΊTamanhoLinha1 As Short
+            Dim locΊNovaLinha As String = ""
+
+            Do Until VBLibrary.VB6FileMethods.EOF6(glfArquivo)
+
+                lblProgresso.Caption = "Página " & locΊPagina & " de " & VBLibrary.VB6ArrayMethods.UBound6(glfMatrizPaginas, 1)
+
+                ' Lets the cancel action set glfCancelaExportacao while the loop runs; the flag is
+                ' cleared so the next export starts uncancelled.
+                VBLibrary.VB6Methods.DoEvents6()
+                If glfCancelaExportacao Then
+                    glfCancelaExportacao = False
+                    VBLibrary.VB6FileMethods.FileClose6(locΊArquivoTexto)
+                    Call supExcluiArquivo(lblNomeArquivo.Caption)
+                    'Para excluir o arquivo que está por trás da impressão que ficou pela metade;
+                    zzzExportaTextoSemFormatacao = False
+                    Exit Function
+                End If
+
+                locΊLinha = VBLibrary.VB6FileMethods.FileLineInput6(glfArquivo)
+                locΊLinha = supDesembString(locΊLinha)
+                ' Lines with the <N> marker are dropped and never reach the output.
+                Do While InStr(locΊLinha, ChrW(14) & "<N>", vbBinaryCompare) > 0
+                    locΊLinha = VBLibrary.VB6FileMethods.FileLineInput6(glfArquivo)
+                    locΊLinha = supDesembString(locΊLinha)
+                Loop
+
+                ' After a <CR> line, the next line is overlaid on the held one: each space in the
+                ' held line takes the character at the same position, and extra characters are
+                ' appended. Held "AB  E" with "  CD" gives "ABCDE".
+                If locΊPrimeiroRegistro Then
+                    'Para não considerar varredura no texto todo;
+                    'Para imprimir o texto com justificação;
+                    locΊPrimeiroRegistro = False
+                    If VBLibrary.VB6Methods.Len6(locΊNovaLinha) > VBLibrary.VB6Methods.Len6(locΊLinha) Then
+                        locΊTamanhoLinha1 = VBLibrary.VB6Methods.Len6(locΊNovaLinha)
+                    Else
+                        locΊTamanhoLinha1 = VBLibrary.VB6Methods.Len6(locΊLinha)
+                    End If
+                    For locΊContador = 1 To locΊTamanhoLinha1
+                        If Mid(locΊNovaLinha, locΊContador, 1) = " " Then
+                            Mid(locΊNovaLinha, locΊContador, 1) = Mid(locΊLinha, locΊContador, 1)
+                        ElseIf Mid(locΊNovaLinha, locΊContador, 1) = "" Then
+                            locΊNovaLinha = locΊNovaLinha & Mid(locΊLinha, locΊContador, 1)
+                        End If
+                    Next locΊContador
+                    ' The merged line is held, not written, until the next line is read.
+                    GoTo zzzLeLinha
+                End If
+
+                ' The marker is compared in lower case, so "<I>" and "<i>" both set italic.
+                If Microsoft.VisualBasic.Left(LCase(locΊLinha), 4) = ChrW(14) & LCase("<I>") Then
+                    locΊEstaEmItalico = True
+                ElseIf Microsoft.VisualBasic.Left(LCase(locΊLinha), 4) = ChrW(14) & LCase("<F>") Then
+                    locΊEstaEmItalico = False
+                ElseIf InStr(locΊLinha, ChrW(14), vbBinaryCompare) > 0 And InStr(locΊLinha, "<BYTESIMAGEM", vbBinaryCompare) > 0 Then
+                    locΊAbriuImagem = True
+                ElseIf InStr(locΊLinha, ChrW(14), vbBinaryCompare) > 0 And InStr(locΊLinha, "<\BYTESIMAGEM>", vbBinaryCompare) > 0 Then
+                    locΊAbriuImagem = False
+                ElseIf InStr(locΊLinha, ChrW(14), vbBinaryCompare) > 0 And InStr(locΊLinha, "<CR>", vbBinaryCompare) > 0 Then
+                    ' The <CR> line itself is never written; it only arms the merge of the
+                    ' following line.
+                    locΊPrimeiroRegistro = True
+                    GoTo zzzLeLinha
+                End If
+
+                'Substitui todo o espaço vazio da primeira linha do parágrafo para imprimir a linha justificada, quando tiver;
+                If Not locΊNovaLinha = "" Then
+                    'Para imprimir linha completa;
+                    If VBLibrary.VB6Methods.Len6(locΊNovaLinha) > VBLibrary.VB6Methods.Len6(locΊLinha) Then
+                        locΊTamanhoLinha1 = VBLibrary.VB6Methods.Len6(locΊNovaLinha)
+                    Else
+                        locΊTamanhoLinha1 = VBLibrary.VB6Methods.Len6(locΊLinha)
+                    End If
+                    For locΊContador = 1 To locΊTamanhoLinha1
+                        If Mid(locΊNovaLinha, locΊContador, 1) = " " Then
+                            Mid(locΊNovaLinha, locΊContador, 1) = Mid(locΊLinha, locΊContador, 1)
+                        ElseIf Mid(locΊNovaLinha, locΊContador, 1) = "" Then
+                            locΊNovaLinha = locΊNovaLinha & Mid(locΊLinha, locΊContador, 1)
+                        End If
+                    Next locΊContador
+                    locΊLinha = locΊNovaLinha
+                    locΊNovaLinha = ""
+                End If
+
+                ' Italic lines are written only when the header and footer option is checked;
+                ' blank lines only when the blank-lines option is checked.
+                If chkExportarCabecalhoRodape.Value And chkExportarLinhasBranco.Value Then
+                    'Imprime para o arquivo;
+                    '10/06/2014
+                    'chkExportarCabecalhoRodape = Cabeçalho paginação;
+                    'chkExportarLinhasBranco = Linhas em branco;
+                    '1 - Quando selecionar as duas opções, imprimi normalmente as linhas em branco;
+                    Call zzzExportaTextoSemFormatacao_ImprimeLinha(locΊLinha, locΊAbriuImagem, locΊArquivoTexto)
+                ElseIf chkExportarCabecalhoRodape.Value And Not chkExportarLinhasBranco.Value Then
+                    '2 - Quando marcar apenas cabecalho e rodape, então não imprime as linhas totalmente em branco apenas cabecalho e rodape e as outras linhas que não forem espaço em branco, conteudo do texto;
+                    If Trim(locΊLinha) <> "" Then
+                        Call zzzExportaTextoSemFormatacao_ImprimeLinha(locΊLinha, locΊAbriuImagem, locΊArquivoTexto)
+                    End If
+                ElseIf Not chkExportarCabecalhoRodape.Value And chkExportarLinhasBranco.Value Then
+                    If locΊEstaEmItalico = False Then
+                        Call zzzExportaTextoSemFormatacao_ImprimeLinha(locΊLinha, locΊAbriuImagem, locΊArquivoTexto)
+                    End If
+                ElseIf Not locΊEstaEmItalico And Trim(locΊLinha) <> "" Then
+                    Call zzzExportaTextoSemFormatacao_ImprimeLinha(locΊLinha, locΊAbriuImagem, locΊArquivoTexto)
+                End If
+
+                ' The page number feeds only the progress label; lines skipped by GoTo never
+                ' advance it.
+                If InStr(locΊLinha, vbFormFeed, vbBinaryCompare) <> 0 Then locΊPagina = locΊPagina + 1    'Quebra de página;
+
+zzzLeLinha:
+
+            Loop
+
+            VBLibrary.VB6FileMethods.FileClose6(locΊArquivoTexto)
+            ' After a completed export the view returns to the first page with navigation
+            ' disabled.
+            Call zzzMostraOcultaBotoesBarraBotoes(False)
+            'Para posicionar a folha;
+            hsbHorizontal.Value = 0
+            Call zzzPosicaoScroll(0)
+            Call zzzDisponibilizaCampos(False)
+            Call zzzMostraFolha(0, glfLinhasPolegada, 1, 0)
+            zzzExportaTextoSemFormatacao = True
+
+        Catch ex As Exception
+
+            VBLibrary.VB6FileMethods.FileClose6(locΊArquivoTexto)
+            If supTrataErro(Err(), "") Then Stop
+            zzzExportaTextoSemFormatacao = False
+
+        End Try
+
+    End Function
+
+    Private Sub zzzExportaTextoSemFormatacao_ImprimeLinha(ByVal locLinha As String, ByVal locAbriuImagem As Boolean, ByVal locArquivoTexto As Short)
+
+        ' Lines carrying the ChrW(14) marker, and every line inside an image block, are left out
+        ' of the text file.
+        If (InStr(1, locLinha, ChrW(14), vbTextCompare) = 0) And locAbriuImagem = False Then
+
+            VBLibrary.VB6FileMethods.FilePrintLine6(locArquivoTexto, locLinha)
+
+        End If
+
+    End Sub
+
+    Private Sub zzzImprimeArquivo(ByVal parArquivo As String, ByVal parImpressora As String, ByVal parInicio As Integer, ByVal parFim As Integer, ByVal parCopias As Short, ByVal parOrientacao As Short)
+
+        ' A separate instance opens and prints the file, so this form's open report and state are
+        ' untouched.
+        Dim locΊFrmLocal As New frmVisualizacaoRelatorio
+
+        Try
+
+            Dim locΊBuscouImpressora As Boolean
+            Dim locΊContador As Short
+            Dim locΊExibeMensagem As Boolean
+            Dim locΊImpressoraPadrao, locΊPrinter As VBLibrary.VB6Printer
+
+            parImpressora = Trim(parImpressora)
+            ' A blank printer name means the current printer.
+            If parImpressora = "" Then
+                parImpressora = Impressora.DeviceName
+            End If
+
+            ' Either bound at 0 selects the whole range 1 to 32000.
+            If parInicio = 0 Or parFim = 0 Then
+                parInicio = 1
+                parFim = 32000
+            End If
+
+            'Busca a impressora padrão;
+            For Each locΊPrinter In VisualBasic6_Support.Printers6
+                ' The current default printer is kept so it can be restored after printing.
+                If StrComp(Impressora.DeviceName, locΊPrinter.DeviceName, CompareMethod.Text) = 0 Then
+                    locΊImpressoraPadrao = locΊPrinter
+                End If
+            Next
+
+            Call VBLibrary.VB6Methods.Load6(locΊFrmLocal)
+            Call locΊFrmLocal.AbreArquivo(parArquivo, locΊExibeMensagem)
+
+            If locΊExibeMensagem Then
+                If StrComp(locΊFrmLocal.NomeImpressora, parImpressora, CompareMethod.Text) <> 0 Then
+                    If supFMsgBox("A impressora selecionada não é igual à impressora especificada no arquivo. A impressão poderá resultar diferente do que é esperado. Deseja continuar?", 36, 6) = vbNo Then GoTo zzzSair
+                End If
+            End If
+
+            ' The chosen printer is made the default because printing goes through the default
+            ' printer.
+            For Each locΊPrinter In VisualBasic6_Support.Printers6
+                If StrComp(locΊPrinter.DeviceName, parImpressora, CompareMethod.Text) = 0 Then
+                    Impressora.DefaultPrinter = locΊPrinter
+                    locΊBuscouImpressora = True
+                    Exit For
+                End If
+            Next
+
+            ' A name not found among the installed printers prints nothing.
+            If locΊBuscouImpressora = False Then GoTo zzzImpressoraDeFax
+
+            'Adicionada opção para imprimir X cópias do relatório;
+            For locΊContador = 1 To parCopias
+
+                ' The copy number is passed as text for each pass.
+                Call locΊFrmLocal.ImprimeRelatorio(parInicio, parFim, CStr(locΊContador), parArquivo, parOrientacao)
+
+                ' A cancel during any copy stops the remaining copies.
+                If locΊFrmLocal.ImpressaoCancelada Then Exit For
+
+            Next locΊContador
+
+            Impressora.DefaultPrinter = locΊImpressoraPadrao
+            locΊImpressoraPadrao = Impressora.DefaultPrinter
+
+zzzSair:
+
+            ' The local form is unloaded on every exit path, including errors.
+            If locΊFrmLocal IsNot Nothing Then
+                Call VBLibrary.VB6Methods.Unload6(locΊFrmLocal) : locΊFrmLocal = Nothing
+            End If
+
+            Exit Sub
+
+zzzImpressoraDeFax:
+
+            Call supMsgBox("A impressora informada não é uma impressora válida.", vbExclamation, "")
+
+            If locΊFrmLocal IsNot Nothing Then
+                Call VBLibrary.VB6Methods.Unload6(locΊFrmLocal) : locΊFrmLocal = Nothing
+            End If
+
+            Exit Sub
+
+
+        Catch ex As Exception
+
+            If locΊFrmLocal IsNot Nothing Then
+                Call VBLibrary.VB6Methods.Unload6(locΊFrmLocal) : locΊFrmLocal = Nothing
+            End If
+
+            ' Any failure, including a cancel that raises, shows this one message.
+            Call supSMsgBox("Não foi possível efetuar a impressão. A operação foi cancelada pelo usuário ou ocorreu algum problema técnico na impressora.", 48)
+            Exit Sub
+
+        End Try
+
+    End Sub
+
+End Class

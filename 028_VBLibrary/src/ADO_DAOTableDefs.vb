@@ -1,0 +1,17 @@
+Friend NotInheritable Class ADO_DAOTableDefs
+    Inherits ADO_DAODynCollection(Of DAOTableDef)
+
+    Public Sub New()
+    End Sub
+
+    ''' <summary>
+    ''' Keyed by obj.Name as read at append time.
+    ''' </summary>
+    Public Overrides Sub Append(ByVal obj As DAOTableDef)
+        Add(obj.Name, obj)
+    End Sub
+
+    Public Overrides Sub Delete(ByVal name As String)
+        Throw New NotImplementedException()
+    End Sub
+End Class
