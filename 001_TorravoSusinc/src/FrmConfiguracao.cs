@@ -117,11 +117,9 @@ namespace Torravo.Susinc {
                 txtExecutavel.Focus();
                 return;
             }
-            // Creates the shell COM object from its CLSID and uses it late-bound through dynamic,
-            // so no interop assembly is referenced. CreateShortcut and Save are resolved only at
-            // run time.
-            Type shellType = Type.GetTypeFromCLSID(new Guid("72C24DD5-D70A-438B-8A42-98424B88AFB8"));
-            dynamic shell = Activator.CreateInstance(shellType);
+            // Creates the shell object (IWshRuntimeLibrary, as Program.CriaAtalho does) and uses it
+            // late-bound through dynamic. CreateShortcut and Save are resolved only at run time.
+            dynamic shell = new IWshRuntimeLibrary.WshShell();
             // The try/finally blocks are nested so the shell object is released even when creating
             // or saving the shortcut throws.
             try {
@@ -141,11 +139,11 @@ namespace Torravo.Susinc {
                 finally {
                     // Releases the COM wrapper right away instead of waiting for garbage
                     // collection.
-                    System.Runtime.InteropServices.Marshal.FinalReleaseComObject(shortcut);
+                    if (System.Runtime.InteropServices.Marshal.IsComObject(shortcut)) System.Runtime.InteropServices.Marshal.FinalReleaseComObject(shortcut);
                 }
             }
             finally {
-                System.Runtime.InteropServices.Marshal.FinalReleaseComObject(shell);
+                if (System.Runtime.InteropServices.Marshal.IsComObject(shell)) System.Runtime.InteropServices.Marshal.FinalReleaseComObject(shell);
             }
             MessageBox.Show("Criado com sucesso", "Informação", MessageBoxButtons.OK, MessageBoxIcon.Information);
             txtTitulo.Text = string.Empty;

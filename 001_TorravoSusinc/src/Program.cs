@@ -307,12 +307,12 @@ namespace Torravo.Susinc
                 }
                 finally
                 {
-                    Marshal.FinalReleaseComObject(lnk);
+                    if (Marshal.IsComObject(lnk)) Marshal.FinalReleaseComObject(lnk);
                 }
             }
             finally
             {
-                Marshal.FinalReleaseComObject(shell);
+                if (Marshal.IsComObject(shell)) Marshal.FinalReleaseComObject(shell);
             }
             Log.Print("    {0} - {1}", exe, titulo);
         }

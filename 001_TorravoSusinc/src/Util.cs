@@ -88,7 +88,7 @@ namespace Torravo.Susinc
                 "TORRAVO", "Atualizador", "atualizador.exe");
 
             Uri uriLocal = new Uri(local);
-            Uri uriLocalPadrao = new Uri(filePath);
+            Uri uriLocalPadrao = new Uri(filePath, UriKind.RelativeOrAbsolute);
 
             return uriLocal == uriLocalPadrao;
         }
@@ -105,6 +105,7 @@ namespace Torravo.Susinc
 
         public static void SetSecurity()
         {
+            if (Environment.OSVersion.Platform != PlatformID.Win32NT) return; // ACLs do NTFS só existem no Windows
             DirectorySecurity dirSec = Directory.GetAccessControl(ProgramDataDir);
             FileSystemAccessRule dirRule = new FileSystemAccessRule(
                                     new System.Security.Principal.SecurityIdentifier(System.Security.Principal.WellKnownSidType.WorldSid, null),
