@@ -1,5 +1,6 @@
 using Foundation.Core;
 using Foundation.Specification.Interfaces;
+using Foundation.Specification.Summaries;
 
 namespace Foundation.Metadata.Specification
 {
@@ -16,6 +17,16 @@ namespace Foundation.Metadata.Specification
 		public BoundedContextSpecification(ISummarySpecification<TEntity> internalSpecification)
 		{
 			_internalSpecification = internalSpecification;
+		}
+
+		public IEntityValidationSummary IsSatisfiedBy(TBoundedContext objectToValidate)
+		{
+			return _internalSpecification.IsSatisfiedBy((TEntity)objectToValidate);
+		}
+
+		public IEntityValidationSummary Validate(TBoundedContext objectToValidate)
+		{
+			return _internalSpecification.Validate((TEntity)objectToValidate);
 		}
 	}
 }

@@ -41,8 +41,8 @@ namespace Foundation.Metadata.Specification
 			// entity-side enum; a value missing from this table throws KeyNotFoundException.
 			var dateTimePrecisionRelation = new Dictionary<Foundation.Specification.Metadata.DateTimePrecision, Entities.Specification.DateTimePrecision>()
 			{
-				{Foundation.Specification.Metadata.DateTimePrecision.Date, Entities.Specification.DateTimePrecision.Date},
-				{Foundation.Specification.Metadata.DateTimePrecision.Datetime, Entities.Specification.DateTimePrecision.Datetime}
+				{Foundation.Specification.Metadata.DateTimePrecision.Days, Entities.Specification.DateTimePrecision.Days},
+				{Foundation.Specification.Metadata.DateTimePrecision.Miliseconds, Entities.Specification.DateTimePrecision.Miliseconds}
 			};
 
 			var providersGroupedByAttributeType = providersList.GroupBy(x => x.GetAttributeType());

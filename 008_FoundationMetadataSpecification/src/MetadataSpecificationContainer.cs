@@ -3,6 +3,7 @@ using Foundation.Metadata.Entities;
 using Foundation.Specification;
 using Foundation.Specification.Interfaces;
 using Foundation.Specification.Metadata;
+using Foundation.Specification.Summaries;
 
 namespace Foundation.Metadata.Specification
 {
@@ -29,6 +30,16 @@ namespace Foundation.Metadata.Specification
 			// If the inner specification is not an ISummarySpecification, the cast gives null and
 			// the wrapper holds null.
 			return new BoundedContextSpecification<TBoundedContext, TEntity>(_internalContainer.GetSpecificationForAction(actionName) as ISummarySpecification<TEntity>);
+		}
+
+		public IEntityValidationSummary IsSatisfiedBy(string actionName, TBoundedContext objectToValidate)
+		{
+			return _internalContainer.IsSatisfiedBy(actionName, (TEntity)objectToValidate);
+		}
+
+		public IEntityValidationSummary Validate(string actionName, TBoundedContext objectToValidate)
+		{
+			return _internalContainer.Validate(actionName, (TEntity)objectToValidate);
 		}
 
 		public bool IsSpecified(string actionName)

@@ -48,7 +48,6 @@ namespace Foundation.Metadata.Specification
                 // The result is rewrapped under T so callers see the summary for the type they
                 // asked about, not the context type.
                 return new EntityValidationSummary(
-                    typeof(T),
                     temporarySummary.Passed,
                     temporarySummary.PropertySummaries,
                     temporarySummary.ClassSummaries);
@@ -71,7 +70,6 @@ namespace Foundation.Metadata.Specification
                 dynamic summary = method.Invoke(null, new Object[] { actionName, specifiedObject });
 
                 return new EntityValidationSummary(
-                typeof(T),
                     summary.Passed,
                     summary.PropertySummaries,
                     summary.ClassSummaries);

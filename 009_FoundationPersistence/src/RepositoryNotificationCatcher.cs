@@ -121,7 +121,7 @@ namespace Foundation.Persistence
         /// The data takes the form entityName: "Order",entityId: 42; Convert parses exactly this
         /// layout back.
         /// </summary>
-        internal static ExtensibleContext.Notification MakeNotification(Operation operation, string entityName, long? id)
+        internal static ExtensibleContext.Notification MakeNotification(Operation operation, string entityName = null, long? id = null)
         {
             var notification = new ExtensibleContext.Notification
             {

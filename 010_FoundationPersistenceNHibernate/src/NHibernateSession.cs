@@ -43,7 +43,7 @@ namespace Foundation.Persistence.NHibernate
         public IQueryable<TEntity> CreateQuery<TEntity>()
         {
             return
-                global::NHibernate.Linq.LinqExtensionMethods.Query<TEntity>(this.NativeSession);
+                this.NativeSession.Query<TEntity>();
         }
 
         public ITransaction CurrentTransaction { get; set; }

@@ -8,6 +8,7 @@ using NHibernate;
 using NHibernate.Criterion;
 using NHibernate.Criterion.Lambda;
 using NHibernate.Transform;
+using Expression = System.Linq.Expressions.Expression;
 
 namespace Foundation.Persistence.NHibernate
 {

@@ -5,6 +5,8 @@ using Foundation.Core.DataType;
 using NHibernate;
 using NHibernate.SqlTypes;
 using NHibernate.UserTypes;
+using NHibernate.Engine;
+using System.Data.Common;
 
 namespace Foundation.Persistence.NHibernate.CustomDataTypes
 {
@@ -35,11 +37,11 @@ namespace Foundation.Persistence.NHibernate.CustomDataTypes
 			get { return new[] { NHibernateUtil.Int32.SqlType }; }
 		}
 
-		public object NullSafeGet(IDataReader rs, string[] names, object owner)
+		public object NullSafeGet(DbDataReader rs, string[] names, ISessionImplementor session, object owner)
 		{
 			// The column is read as a string and then converted, so text holding digits is also
 			// accepted.
-			var value = NHibernateUtil.String.NullSafeGet(rs, names[0]);
+			var value = NHibernateUtil.String.NullSafeGet(rs, names[0], session);
 			if (value == null)
 				return null;
 
@@ -59,7 +61,7 @@ namespace Foundation.Persistence.NHibernate.CustomDataTypes
 			throw new NotSupportedException(string.Format("Foi encontrado o valor \"{0}\", este não é suportado pela enumeração \"{1}\". Os valores suportados são: [{2}].", converted, typeof(TEnum).FullName, valuesDefined));
 		}
 
-		public void NullSafeSet(IDbCommand cmd, object value, int index)
+		public void NullSafeSet(DbCommand cmd, object value, int index, ISessionImplementor session)
 		{
 			// Null is written as DBNull so the column is stored as SQL NULL.
 			if (value == null)

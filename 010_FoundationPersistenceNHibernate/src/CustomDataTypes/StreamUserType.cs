@@ -5,6 +5,8 @@ using System.IO;
 using NHibernate;
 using NHibernate.SqlTypes;
 using NHibernate.UserTypes;
+using NHibernate.Engine;
+using System.Data.Common;
 
 namespace Foundation.Persistence.NHibernate.CustomDataTypes
 {
@@ -63,7 +65,7 @@ namespace Foundation.Persistence.NHibernate.CustomDataTypes
             get { return false; }
         }
 
-        public object NullSafeGet(IDataReader rs, string[] names, object owner)
+        public object NullSafeGet(DbDataReader rs, string[] names, ISessionImplementor session, object owner)
         {
             object streamReference = rs[names[0]];
 
@@ -79,7 +81,7 @@ namespace Foundation.Persistence.NHibernate.CustomDataTypes
             return stream;
         }
 
-        public void NullSafeSet(IDbCommand cmd, object value, int index)
+        public void NullSafeSet(DbCommand cmd, object value, int index, ISessionImplementor session)
         {
             Stream stream = value as Stream;
 

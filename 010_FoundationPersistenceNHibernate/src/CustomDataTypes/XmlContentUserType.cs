@@ -5,6 +5,8 @@ using Foundation.Core.DataType;
 using NHibernate;
 using NHibernate.SqlTypes;
 using NHibernate.UserTypes;
+using NHibernate.Engine;
+using System.Data.Common;
 
 namespace Foundation.Persistence.NHibernate.CustomDataTypes
 {
@@ -65,9 +67,9 @@ namespace Foundation.Persistence.NHibernate.CustomDataTypes
             get { return true; }
         }
 
-        public object NullSafeGet(IDataReader rs, string[] names, object owner)
+        public object NullSafeGet(DbDataReader rs, string[] names, ISessionImplementor session, object owner)
         {
-            var doc = (XDocument)NHibernateUtil.XDoc.NullSafeGet(rs, names[0]);
+            var doc = (XDocument)NHibernateUtil.XDoc.NullSafeGet(rs, names[0], session);
             if (doc == null)
             {
                 return null;
@@ -78,13 +80,13 @@ namespace Foundation.Persistence.NHibernate.CustomDataTypes
             return content;
         }
 
-        public void NullSafeSet(IDbCommand cmd, object value, int index)
+        public void NullSafeSet(DbCommand cmd, object value, int index, ISessionImplementor session)
         {
             var contentObj = this.GetObjectType(value);
 
             // A null value goes through XDoc with null, which writes SQL NULL.
             var xdoc = contentObj != null ? contentObj.Document : null;
-            NHibernateUtil.XDoc.NullSafeSet(cmd, xdoc, index);
+            NHibernateUtil.XDoc.NullSafeSet(cmd, xdoc, index, session);
         }
 
         public object Replace(object original, object target, object owner)

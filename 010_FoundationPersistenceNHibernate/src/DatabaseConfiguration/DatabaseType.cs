@@ -18,6 +18,11 @@ namespace Foundation.Persistence.NHibernate.DatabaseConfiguration
 		/// <summary>
 		/// Postgresql
 		/// </summary>
-		PostgreSql
+		PostgreSql,
+
+		/// <summary>
+		/// Microsoft SQL Server, by the name the applications use (the same value as MsSql)
+		/// </summary>
+		SqlServer = MsSql
 	}
 }

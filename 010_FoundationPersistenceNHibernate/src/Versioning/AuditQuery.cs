@@ -17,12 +17,12 @@ namespace Foundation.Persistence.NHibernate.Versioning
         internal const string RevisionAlias = "Revision";
         internal const string UserAlias = "User";
         
-        internal readonly ISession Session;
+        internal readonly global::NHibernate.ISession Session;
         internal readonly string TypeName;
         internal readonly string UserAssociationPath;
         internal readonly string RevisionAssociationPath;
 
-        public AuditQuery(ISession session)
+        public AuditQuery(global::NHibernate.ISession session)
         {
             Session = session;
             TypeName = string.Format("{0}_AUD", typeof(T).FullName);

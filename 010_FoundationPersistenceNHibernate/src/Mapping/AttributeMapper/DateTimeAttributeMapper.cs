@@ -24,10 +24,10 @@ namespace Foundation.Persistence.NHibernate.Mapping.AttributeMapper
                 // mapping with an exception instead of being ignored.
                 switch (specification.Precision)
                 {
-                    case (DateTimePrecision.Date):
+                    case (DateTimePrecision.Days):
                         propertyPart.CustomType<DateTimeUserType>();
                         break;
-                    case (DateTimePrecision.DateTime):
+                    case (DateTimePrecision.Miliseconds):
                         propertyPart.CustomType<DateTimeUserType>();
                         break;
                     default:

@@ -1,0 +1,7 @@
+namespace Foundation.Core.Security
+{
+    public interface ISystemUserService
+    {
+        ISystemUser GetCurrentUser();
+    }
+}
