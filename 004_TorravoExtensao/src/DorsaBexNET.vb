@@ -70,15 +70,15 @@ Public Module DorsaBexNET
     ''' <summary>
     ''' Carrega a propriedade Global Genéricas do objeto talmeRia
     ''' </summary>
-    Private _glbGenericas As dorsaBex.clsGenericas
+    Private _glbGenericas As Object
     ''' <summary>
     ''' Filled by InicializarDorsaBex from the talmeRia instance, not created on its own.
     ''' </summary>
-    Public Property glbGenericas() As dorsaBex.clsGenericas
+    Public Property glbGenericas() As Object
         Get
             Return _glbGenericas
         End Get
-        Set(val As dorsaBex.clsGenericas)
+        Set(val As Object)
             _glbGenericas = val
         End Set
     End Property
@@ -86,12 +86,12 @@ Public Module DorsaBexNET
     ''' <summary>
     ''' Carrega as instancias da classe talmeRia e objetos globais
     ''' </summary>
-    Private _talmeRia As dorsaBex.clsLIB
-    Public Property talmeRia() As dorsaBex.clsLIB
+    Private _talmeRia As Object
+    Public Property talmeRia() As Object
         Get
             Return _talmeRia
         End Get
-        Set(val As dorsaBex.clsLIB)
+        Set(val As Object)
             _talmeRia = val
         End Set
     End Property
@@ -99,12 +99,12 @@ Public Module DorsaBexNET
     ''' <summary>
     ''' Carrega as instancias de objetos da classe suCrypt
     ''' </summary>
-    Private _suCrypt As dorsaBex.clsCrypt
-    Public Property suCrypt() As dorsaBex.clsCrypt
+    Private _suCrypt As Object
+    Public Property suCrypt() As Object
         Get
             Return _suCrypt
         End Get
-        Set(val As dorsaBex.clsCrypt)
+        Set(val As Object)
             _suCrypt = val
         End Set
     End Property
@@ -112,12 +112,12 @@ Public Module DorsaBexNET
     ''' <summary>
     ''' Carrega as instancias de objetos da classe suForms
     ''' </summary>
-    Private _suForms As dorsaBex.clsForms
-    Public Property suForms() As dorsaBex.clsForms
+    Private _suForms As Object
+    Public Property suForms() As Object
         Get
             Return _suForms
         End Get
-        Set(val As dorsaBex.clsForms)
+        Set(val As Object)
             _suForms = val
         End Set
     End Property
@@ -125,12 +125,12 @@ Public Module DorsaBexNET
     ''' <summary>
     ''' Carrega as instancias de objetos da classe suFDLIB
     ''' </summary>
-    Private _suFDLIB As dorsaBex.clsFdlib
-    Public Property suFDLIB() As dorsaBex.clsFdlib
+    Private _suFDLIB As Object
+    Public Property suFDLIB() As Object
         Get
             Return _suFDLIB
         End Get
-        Set(val As dorsaBex.clsFdlib)
+        Set(val As Object)
             _suFDLIB = val
         End Set
     End Property
@@ -138,12 +138,12 @@ Public Module DorsaBexNET
     ''' <summary>
     ''' Carrega as instancias de objetos da classe suPrint
     ''' </summary>
-    Private _suPrint As dorsaBex.clsPrint
-    Public Property suPrint() As dorsaBex.clsPrint
+    Private _suPrint As Object
+    Public Property suPrint() As Object
         Get
             Return _suPrint
         End Get
-        Set(val As dorsaBex.clsPrint)
+        Set(val As Object)
             _suPrint = val
         End Set
     End Property
@@ -151,57 +151,35 @@ Public Module DorsaBexNET
     ''' <summary>
     ''' Carrega as instancias de objetos da classe suSQL
     ''' </summary>
-    Private _suSQL As dorsaBex.clsSQL
-    Public Property suSQL() As dorsaBex.clsSQL
+    Private _suSQL As Object
+    Public Property suSQL() As Object
         Get
             Return _suSQL
         End Get
-        Set(val As dorsaBex.clsSQL)
+        Set(val As Object)
             _suSQL = val
         End Set
     End Property
 
 
     ''' <summary>
-    ''' Creates each helper by CLSID through COM. If a CLSID is not registered, CreateInstance
+    ''' Creates each helper by the ProgId of its dorsaBex class: CreateObject makes the program's class
+    ''' whose ProgId attribute fits (there is no COM here). If a ProgId is not found, CreateObject
     ''' throws; helpers created before that stay set and the later ones stay Nothing. Calling this
     ''' again replaces every instance.
     ''' </summary>
     Public Sub InicializarDorsaBex()
-        Dim AppType As Type
-        Dim clsId As Guid
 
         'Inicialização
-        clsId = New Guid("BB73269F-5A77-4BE6-8EA4-717FDEA27AEA")      ' ID da Classe talmeRia
-        ' GetTypeFromCLSID returns a type even for an unregistered CLSID, so the failure only
-        ' appears at CreateInstance.
-        AppType = Type.GetTypeFromCLSID(clsId)
-        ' CreateInstance returns Object, so assigning it to the typed property relies on implicit
-        ' conversion.
-        talmeRia = Activator.CreateInstance(AppType)
-
-        clsId = New Guid("A693151D-02D9-4B6B-85D9-E126B30D9F3F")      ' ID da Classe suCrypt
-        AppType = Type.GetTypeFromCLSID(clsId)
-        suCrypt = Activator.CreateInstance(AppType)
-
-        clsId = New Guid("0A077515-F5B5-42B7-AF75-5D8E2854BB38")      ' ID da Classe suForms
-        AppType = Type.GetTypeFromCLSID(clsId)
-        suForms = Activator.CreateInstance(AppType)
-
-        clsId = New Guid("FC98C559-5AD6-49FB-BFA3-D04AEA1A8BFC")      ' ID da Classe suFDLIB
-        AppType = Type.GetTypeFromCLSID(clsId)
-        suFDLIB = Activator.CreateInstance(AppType)
-
-        clsId = New Guid("2549648D-938E-4F82-94A7-95942CA3D17B")      ' ID da Classe suPrint
-        AppType = Type.GetTypeFromCLSID(clsId)
-        suPrint = Activator.CreateInstance(AppType)
-
-        clsId = New Guid("26018EB5-DA10-41CC-8D64-361C6D7E53A3")      ' ID da Classe suSQL
-        AppType = Type.GetTypeFromCLSID(clsId)
-        suSQL = Activator.CreateInstance(AppType)
+        talmeRia = CreateObject("dorsaBex.clsLIB")          ' Classe talmeRia
+        suCrypt = CreateObject("dorsaBex.clsCrypt")         ' Classe suCrypt
+        suForms = CreateObject("dorsaBex.clsForms")         ' Classe suForms
+        suFDLIB = CreateObject("dorsaBex.clsFdlib")         ' Classe suFDLIB
+        suPrint = CreateObject("dorsaBex.clsPrint")         ' Classe suPrint
+        suSQL = CreateObject("dorsaBex.clsSQL")             ' Classe suSQL
 
         ' Must run after talmeRia is created, since glbGenericas is read from that instance.
-        glbGenericas = CType(talmeRia.glbGenericas, dorsaBex.clsGenericas)
+        glbGenericas = talmeRia.glbGenericas
 
     End Sub
 

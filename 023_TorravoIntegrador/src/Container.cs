@@ -58,7 +58,7 @@ namespace Torravo.Integrador
         {
             // The COM field object itself is the cache key, so two names returning the same object
             // share one wrapper.
-            var nameField = _obj[name];
+            var nameField = _obj.get_Fields(name);
 
             Field field;
 

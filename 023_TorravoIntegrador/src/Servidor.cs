@@ -26,8 +26,7 @@ namespace Torravo.Integrador
 
                 if (s_servidor == null)
                 {
-                    s_servidor = (JalbeniaComServer.Servidor)Activator.CreateInstance(
-                        Type.GetTypeFromCLSID(new Guid("538921BE-0B7B-4D2D-89CE-C9C1B5CD04C2")));
+                    s_servidor = new JalbeniaComServer.Servidor();
                 }
 
                 _servidor = s_servidor;
@@ -37,8 +36,7 @@ namespace Torravo.Integrador
             }
             else
             {
-                _servidor = (JalbeniaComServer.Servidor)Activator.CreateInstance(
-                    Type.GetTypeFromCLSID(new Guid("538921BE-0B7B-4D2D-89CE-C9C1B5CD04C2")));
+                _servidor = new JalbeniaComServer.Servidor();
             }
         }
 
@@ -109,12 +107,12 @@ namespace Torravo.Integrador
         }
 
         /// <summary>
-        /// Drops all runtime references at once; any other wrapper of the same object becomes
-        /// unusable.
+        /// Drops all runtime references of a COM object at once; any other wrapper of the same object
+        /// becomes unusable. A managed object has none to drop and is left to the garbage collector.
         /// </summary>
         public static int Liberar(object o)
         {
-            return Marshal.FinalReleaseComObject(o);
+            return Marshal.IsComObject(o) ? Marshal.FinalReleaseComObject(o) : 0;
         }
     }
 }
