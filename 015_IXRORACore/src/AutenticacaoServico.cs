@@ -2,6 +2,7 @@ using Foundation.Services;
 using IXRORA.Core.ServicoSAJ;
 using IXRORA.Dominio;
 using IXRORA.Dominio.SAJ.Webservice;
+using IXRORA.Negocio;
 using System;
 using System.IO;
 using System.Linq;

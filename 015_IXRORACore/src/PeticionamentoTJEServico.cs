@@ -476,7 +476,7 @@ namespace IXRORA.Core
                     nomeGenitor = pessoa.Pessoa.NomePai,
                     nomeGenitora = pessoa.Pessoa.NomeMae,
                     numeroDocumentoPrincipal = ConverteCpfCnpj(pessoa.Pessoa),
-                    tipoPessoa1 = pessoa.Pessoa.NaturezaJuridica.Equals('F') ? tipoQualificacaoPessoa.F : tipoQualificacaoPessoa.J,
+                    tipoPessoa1 = pessoa.Pessoa.NaturezaJuridica.Equals('F') ? tipoQualificacaoPessoa.fisica : tipoQualificacaoPessoa.juridica,
                     estadoNatural = pessoa.Pessoa.SiglaEstadoNatal,
                     nacionalidade = pessoa.Pessoa.Nacionalidade.Equals(1) ? "BR" : null,
                     documento = documentos.Any() ? documentos.ToArray() : null,

@@ -18,7 +18,7 @@ namespace IXRORA.Dominio
 			Map(x => x.EhProcurador).Column("inProcurador").Not.Nullable();
 
 			// Shares sgUf with the key, so UnidadeFederacao must match SiglaUF.
-			References(x => x.UnidadeFederacao).Column("sgUf");
+			References(x => x.UnidadeFederacao).Column("sgUf").SomenteLeitura();
 			References(x => x.Pessoa).Column("cdPessoa");
 		}
 	}

@@ -18,7 +18,7 @@ namespace IXRORA.Dominio
 
 			// Reads the same cdMunicipio column as the key, so Municipio and CodigoMunicipio must
 			// always name the same row.
-			References(x => x.Municipio).Column("cdMunicipio");
+			References(x => x.Municipio).Column("cdMunicipio").SomenteLeitura();
 			Map(x => x.Nome).Column("nmBairro").Not.Nullable();
 		}
 	}

@@ -22,6 +22,10 @@ namespace IXRORA.Dominio
         public virtual TipoDocumento TipoDocumento { get; set; }
         public virtual TipoDocumentoSAJ TipoDocumentoSAJ { get; set; }
         public virtual NivelSigilo NivelSigilo { get; set; }
+        /// <summary>
+        /// Not mapped: the DocumentoProcesso table holds no folder (018's ObterPelaPasta reads it).
+        /// </summary>
+        public virtual string Pasta { get; set; }
 
         /// <summary>
         /// Builds the file name from the same two keys, so process 15 and sequence 3 give

@@ -33,12 +33,12 @@ namespace IXRORA.Dominio
 			Map(x => x.CEP).Column("cdCep");
 			Map(x => x.NumeroSegmento).Column("nrSegmento");
 
-			References(x => x.Municipio).Column("cdMunicipio");
+			References(x => x.Municipio).Column("cdMunicipio").SomenteLeitura();
 			// The column order must follow the key of the referenced position: municipality,
 			// street, segment.
-			References(x => x.PosicaoLogradouro).Columns("cdMunicipio","cdLogradouro","nrSegmento");
+			References(x => x.PosicaoLogradouro).Columns("cdMunicipio","cdLogradouro","nrSegmento").SomenteLeitura();
 			// Logradouro's key is municipality and street code, in that order.
-			References(x => x.Logradouro).Columns("cdMunicipio", "cdLogradouro");
+			References(x => x.Logradouro).Columns("cdMunicipio", "cdLogradouro").SomenteLeitura();
 		}
 	}
 }

@@ -19,7 +19,7 @@ namespace IXRORA.Dominio
 			Map(x => x.NomeAbreviado).Column("naLogradouro").Not.Nullable();
 
 			// Shares cdMunicipio with the key, so Municipio must match CodigoMunicipio.
-			References(x => x.Municipio).Column("cdMunicipio");
+			References(x => x.Municipio).Column("cdMunicipio").SomenteLeitura();
 		}
 	}
 }

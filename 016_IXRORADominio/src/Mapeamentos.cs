@@ -88,8 +88,8 @@ namespace IXRORA.Dominio
             // also maps cdBairro, so several properties point at the same columns. NHibernate
             // rejects a mapping where two writable properties own one column, so any change to
             // these references must keep that overlap workable.
-            References(x => x.Bairro).Columns("cdBairro", "cdMunicipio");
-            References(x => x.Logradouro).Columns("cdLogradouro", "cdMunicipio");
+            References(x => x.Bairro).Columns("cdBairro", "cdMunicipio").SomenteLeitura();
+            References(x => x.Logradouro).Columns("cdLogradouro", "cdMunicipio").SomenteLeitura();
             References(x => x.TipoLogradouro).Column("cdTpLogradouro");
         }
     }
@@ -370,7 +370,7 @@ namespace IXRORA.Dominio
 
             // cdPessoa is both a key part and the Pessoa reference. The person code and the loaded
             // Pessoa must agree.
-            References(x => x.Pessoa).Column("cdPessoa");
+            References(x => x.Pessoa).Column("cdPessoa").SomenteLeitura();
 
         }
 
@@ -436,8 +436,8 @@ namespace IXRORA.Dominio
             // Each key column is mapped twice, once as a key property and once through a
             // reference. Code that builds a ProcessosJuntados should set the codes and the
             // referenced Processo objects to agree.
-            References(x => x.ProcessoPrincipal).Column("cdProcessoPrincipal");
-            References(x => x.ProcessoJuntado).Column("cdProcessoJuntado");
+            References(x => x.ProcessoPrincipal).Column("cdProcessoPrincipal").SomenteLeitura();
+            References(x => x.ProcessoJuntado).Column("cdProcessoJuntado").SomenteLeitura();
 
             Map(x => x.TipoJuntada).Column("IdTipoJuntada");
             Map(x => x.DataJuntada).Column("DtJuntada");

@@ -16,7 +16,7 @@ namespace IXRORA.Dominio
             // The same column is mapped as a raw code and as a reference, so both must stay in
             // step.
             Map(x => x.CodigoMunicipioPadrao).Column("cdMunicipioPadrao");
-            References(x => x.MunicipioPadrao).Column("cdMunicipioPadrao");
+            References(x => x.MunicipioPadrao).Column("cdMunicipioPadrao").SomenteLeitura();
         }
     }
 }

@@ -21,7 +21,7 @@ namespace IXRORA.Dominio
 
             // Shares cdTipoCadastro with the key, so TipoCadastro.ID must equal
             // CodigoTipoCadastro.
-            References(x => x.TipoCadastro).Column("cdTipoCadastro");
+            References(x => x.TipoCadastro).Column("cdTipoCadastro").SomenteLeitura();
             References(x => x.TipoTributo).Column("cdTipoTributo");
         }
     }

@@ -2,6 +2,7 @@ using Foundation.Core.Security;
 using Foundation.Persistence;
 using Foundation.Persistence.NHibernate;
 using Foundation.Configuration;
+using DatabaseConfiguration = Foundation.Persistence.NHibernate.DatabaseConfiguration;
 
 namespace IXRORA.Negocio
 {

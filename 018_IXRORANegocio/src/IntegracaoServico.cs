@@ -43,7 +43,7 @@ namespace IXRORA.Negocio
                 // For Erro, look for an intermediate petition of this case not in Ausente; for any
                 // other status, look for one still in Ausente. If one is found, Ausente is stored
                 // instead of the given status.
-                var petIntermediaria = repository.Query<PetIntermediariaSAJ>().Fetch(x => x.DocumentoProcesso).FirstOrDefault(x => x.DocumentoProcesso.CodigoProcesso == processo.Codigo && ((status == StatusIntegracao.Erro && x.Status != StatusIntegracao.Ausente) || (status != StatusIntegracao.Erro && x.Status == StatusIntegracao.Ausente)));
+                var petIntermediaria = repository.Query<PetIntermediariaSAJ>().Fetch(x => x.DocumentoProcesso).FirstOrDefault(x => x.DocumentoProcesso.CodigoProcesso == processo.Codigo && ((status == StatusIntegracao.Erro && x.Status != (short)StatusIntegracao.Ausente) || (status != StatusIntegracao.Erro && x.Status == (short)StatusIntegracao.Ausente)));
                 integracao.StatusPetIntermediaria = petIntermediaria != null ? StatusIntegracao.Ausente : status;
             }
 

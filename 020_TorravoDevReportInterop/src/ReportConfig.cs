@@ -5,6 +5,7 @@ namespace Torravo.DevReport.Interop
 {
     [ComVisible(true)]
     [ClassInterface(ClassInterfaceType.AutoDual)]
+    [ProgId("Torravo.DevReport.Interop.ReportConfig")]
     [Guid("6C063358-370D-42FB-9D3F-07A5B37B00F2")]
     public class ReportConfig : IReportConfiguration
     {

@@ -11,6 +11,7 @@ namespace Torravo.DevReport.Interop
 {
     [ComVisible(true)]
     [ClassInterface(ClassInterfaceType.AutoDual)]
+    [ProgId("Torravo.DevReport.Interop.ReportService")]
     [Guid("373E67DF-CCDA-4668-9FC5-EA2E2D4F3F19")]
     public class ReportService
     {

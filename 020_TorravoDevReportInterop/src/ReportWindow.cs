@@ -11,6 +11,7 @@ namespace Torravo.DevReport.Interop
     /// </summary>
     [ComVisible(true)]
     [ClassInterface(ClassInterfaceType.AutoDual)]
+    [ProgId("Torravo.DevReport.Interop.ReportWindow")]
     [Guid("7338E62C-8811-4B01-8C83-42F1115B561E")]
     public class ReportWindow
     {
@@ -58,6 +59,17 @@ namespace Torravo.DevReport.Interop
         /// Número de série para uso do Stimulsoft
         /// </summary>
         public string SerialNumber { get; set; }
+
+        /// <summary>
+        /// Define o sistema e a string de conexão principal (usado antes de GetReportList)
+        /// </summary>
+        /// <param name="system">sistema</param>
+        /// <param name="connection">string de conexão</param>
+        public void SetMainConnection(string system, string connection)
+        {
+            System = system;
+            Connection = connection;
+        }
 
         /// <summary>
         /// Metodo que adiciona dicionario de conexoes para passar como variaveis ao report

@@ -285,7 +285,7 @@ namespace Torravo.DevReport.Manager
         /// Cria um novo relatório no banco de dados.
         /// </summary>
         /// <param name="report">Objeto dono do modelo de relatório.</param>
-        public void NewReport(Report.Report report)
+        public void NewReport(Manager.Report report)
         {
             var sql = string.Format("INSERT INTO {0} (idRelatorio, nmRelatorio, dsRelatorio, xmlRelatorio, dtCriacaoRelatorio, dtAlteracaoRelatorio, idCategoria, nrVersao) VALUES (@2, '{1}', '{2}', @1, '{3}', '{4}', @3, @4)",
                 DatabaseDefinition.Tables["reports"].Name,
@@ -303,7 +303,7 @@ namespace Torravo.DevReport.Manager
         /// </summary>
         /// <param name="id">Identificação do relatório (GUID).</param>
         /// <param name="report">Objeto dono do modelo de relatório.</param>
-        public void UpdateReport(string id, Report.Report report)
+        public void UpdateReport(string id, Manager.Report report)
         {
             var sql = string.Format("UPDATE {0} SET xmlRelatorio = @1, dtAlteracaoRelatorio = '{3}', nmRelatorio = '{1}', idCategoria = @3, dsRelatorio = '{2}', nrVersao = @4 WHERE idRelatorio = @2",
                    DatabaseDefinition.Tables["reports"].Name,
@@ -320,7 +320,7 @@ namespace Torravo.DevReport.Manager
         /// </summary>
         /// <param name="id">Identificação do relatório (GUID).</param>
         /// <returns>Objeto instância.</returns>
-        public Report.Report GetReport(string id)
+        public Manager.Report GetReport(string id)
         {
             var sql = string.Format("SELECT r.xmlRelatorio FROM {0} r WHERE r.idRelatorio = @1", DatabaseDefinition.Tables["reports"].Name);
             using (var reader = ExecuteQuery(sql, id))
@@ -328,7 +328,7 @@ namespace Torravo.DevReport.Manager
                 if (reader.Read())
                 {
                     var xml = (byte[])reader["xmlRelatorio"];
-                    return new Report.Report(System.Text.Encoding.UTF8.GetString(xml));
+                    return new Manager.Report(System.Text.Encoding.UTF8.GetString(xml));
                 }
             }
 

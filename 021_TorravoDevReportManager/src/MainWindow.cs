@@ -655,7 +655,7 @@ namespace Torravo.DevReport.Manager
             //File drop
             if (e.Data.GetDataPresent(DataFormats.FileDrop, false))
             {
-                if (MessageBoxUtil.Question("Deseja realizar a importação dos arquivos arrastados?", defaultAnswer: true))
+                if (MessageBoxUtil.Question("Deseja realizar a importação dos arquivos arrastados?", yesDefault: true))
                 {
                     var reportsImported = DoImport((string[]) e.Data.GetData(DataFormats.FileDrop));
                     if (reportsImported > 0)

@@ -100,7 +100,10 @@ namespace Torravo.DevReport.Executor
 
         private static Object CreateObject(String progId)
         {
-            return Activator.CreateInstance(Type.GetTypeFromProgID(progId, true));
+            // No COM registry under Mono: the class is the one of Torravo.DevReport.Interop.dll (beside this program) marked with the ProgId.
+            var interop = System.Reflection.Assembly.LoadFrom(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Torravo.DevReport.Interop.dll"));
+            return Activator.CreateInstance(interop.GetExportedTypes().First(t => t.GetCustomAttributes(typeof(System.Runtime.InteropServices.ProgIdAttribute), false)
+                .Cast<System.Runtime.InteropServices.ProgIdAttribute>().Any(a => a.Value == progId)));
         }
 
         private static String Descriptografar(String texto, Boolean encapsulado)
