@@ -64,7 +64,7 @@ Friend MustInherit Class ADO_DAOCollection(Of T)
     End Get
   End Property
 
-  Default Public ReadOnly Property Item(ByVal indexOrName As Object) As T
+  Default Public ReadOnly Property Item(ByVal indexOrName As Object) As T Implements IDAOCollection(Of T).Item
     Get
       Dim name As String = TryCast(indexOrName, String)
       If name IsNot Nothing Then

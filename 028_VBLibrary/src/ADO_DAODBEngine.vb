@@ -21,11 +21,11 @@ Friend NotInheritable Class ADO_DAODBEngine
 #Region "    Public Methods    "
 
   Public Sub BeginTrans() Implements IDAODBEngine.BeginTrans
-    Throw New NotImplementedException
+    DefaultWorkspace.BeginTrans()
   End Sub
 
   Public Sub CommitTrans(Optional ByVal [option] As Integer = 0) Implements IDAODBEngine.CommitTrans
-    Throw New NotImplementedException
+    DefaultWorkspace.CommitTrans([option])
   End Sub
 
   Public Sub CompactDatabase(ByVal srcName As String, ByVal dstName As String, Optional ByVal dstLocale As Object = Nothing, Optional ByVal options As Object = Nothing, Optional ByVal srcLocale As Object = Nothing) Implements IDAODBEngine.CompactDatabase
@@ -54,7 +54,8 @@ Friend NotInheritable Class ADO_DAODBEngine
   End Function
 
   Public Sub Idle(Optional ByVal action As Object = Nothing) Implements IDAODBEngine.Idle
-    Throw New NotImplementedException
+    ' Jet's idle work (freeing read locks, refreshing its cache) has no counterpart here: every
+    ' statement goes to the server as it is run.
   End Sub
 
   Public Function ISAMStats(ByVal statNum As Integer, Optional ByVal reset As Object = Nothing) As Integer Implements IDAODBEngine.ISAMStats
@@ -66,7 +67,8 @@ Friend NotInheritable Class ADO_DAODBEngine
   End Function
 
   Public Function OpenDatabase(ByVal name As String, Optional ByVal options As Object = Nothing, Optional ByVal [readOnly] As Object = Nothing, Optional ByVal connect As String = Nothing) As DAODatabase Implements IDAODBEngine.OpenDatabase
-    Throw New NotImplementedException
+    ' As DAO, the engine opens it in its default workspace, Workspaces(0).
+    Return DefaultWorkspace.OpenDatabase(name, options, [readOnly], connect)
   End Function
 
   Public Sub RegisterDatabase(ByVal dsn As String, ByVal driver As String, ByVal silent As Boolean, ByVal sttributes As String) Implements IDAODBEngine.RegisterDatabase
@@ -78,8 +80,22 @@ Friend NotInheritable Class ADO_DAODBEngine
   End Sub
 
   Public Sub Rollback() Implements IDAODBEngine.Rollback
-    Throw New NotImplementedException
+    DefaultWorkspace.Rollback()
   End Sub
+
+  ''' <summary>
+  ''' DAO's default workspace, Workspaces(0): made on first use and kept in Workspaces.
+  ''' </summary>
+  Private ReadOnly Property DefaultWorkspace As DAOWorkspace
+    Get
+      If Workspaces.Count = 0 Then
+        Dim ws As New DAOWorkspace(New ADO_DAOWorkspace)
+        ws.Name = "#Default Workspace#"
+        Workspaces.Append(ws)
+      End If
+      Return Workspaces(0)
+    End Get
+  End Property
 
   Public Sub SetDataAccessOption(ByVal [option] As Integer, ByVal value As Object) Implements IDAODBEngine.SetDataAccessOption
     Throw New NotImplementedException

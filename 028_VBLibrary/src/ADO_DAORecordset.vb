@@ -19,6 +19,22 @@ Friend NotInheritable Class ADO_DAORecordset
     Private ReadOnly _name As String
     Private _schemaLoaded As Boolean
     Private _session As Integer
+    Private _noMatch As Boolean
+    Private _sort As String = String.Empty
+    Private _filter As String = String.Empty
+    Private _editMode As DAOEnums.EditModeEnum
+
+    ''' <summary>
+    ''' A recordset over rows that another recordset already holds (Clone shares them, OpenRecordset
+    ''' of a sorted or filtered recordset gets a copy); updates go through the same adapter.
+    ''' </summary>
+    Private Sub New(ByVal source As ADO_DAORecordset, ByVal table As DataTable)
+        _db = source._db
+        _key = System.Guid.NewGuid().ToString()
+        _name = source._name
+        _da = source._da
+        _dt = table
+    End Sub
 
     ''' <summary>
     ''' _index starts at 0, so a non-empty recordset opens on its first row and an empty one is both
@@ -45,18 +61,36 @@ Friend NotInheritable Class ADO_DAORecordset
         ' the cursor on it.
         _dt.Rows.Add(_dt.NewRow())
         MoveLast()
+        _editMode = DAOEnums.EditModeEnum.dbEditAdd
     End Sub
 
     Public Sub Cancel() Implements IDAORecordset.Cancel
         Throw New NotImplementedException()
     End Sub
 
+    ''' <summary>Drops what AddNew or Edit began: the new row goes, the edited row gets its values back.</summary>
     Public Sub CancelUpdate(Optional ByVal updateType As Integer = 1) Implements IDAORecordset.CancelUpdate
-        Throw New NotImplementedException()
+        If _editMode <> DAOEnums.EditModeEnum.dbEditNone AndAlso Not BOF AndAlso Not EOF Then
+            Dim row As DataRow = _dt.Rows(_index)
+            If row.RowState = DataRowState.Added Then
+                _dt.Rows.Remove(row)
+                _index = Math.Min(_index, _dt.Rows.Count - 1)
+            Else
+                row.RejectChanges()
+            End If
+        End If
+        _editMode = DAOEnums.EditModeEnum.dbEditNone
     End Sub
 
+    ''' <summary>A second recordset over the same rows, with its own current record.</summary>
     Public Function Clone() As DAORecordset Implements IDAORecordset.Clone
-        Throw New NotImplementedException()
+        Return Register(New ADO_DAORecordset(Me, _dt))
+    End Function
+
+    Private Function Register(ByVal rs As ADO_DAORecordset) As DAORecordset
+        Dim wrapper As New DAORecordset(rs)
+        _db.Recordsets.Add(rs._key, wrapper)
+        Return wrapper
     End Function
 
     Public Sub Close() Implements IDAORecordset.Close
@@ -76,33 +110,92 @@ Friend NotInheritable Class ADO_DAORecordset
         Throw New NotImplementedException()
     End Function
 
+    ''' <summary>
+    ''' Deletes the current record from the database at once, as DAO does; MoveNext then goes to the
+    ''' record that followed it.
+    ''' </summary>
     Public Sub Delete() Implements IDAORecordset.Delete
-        Throw New NotImplementedException()
+        Dim row As DataRow = DataRow
+        row.Delete()
+        If row.RowState = DataRowState.Deleted Then _da.Update(New DataRow() {row})
+        If row.RowState = DataRowState.Detached Then _index -= 1
     End Sub
 
     Public Sub Edit() Implements IDAORecordset.Edit
         _session += 1
+        _editMode = DAOEnums.EditModeEnum.dbEditInProgress
     End Sub
 
     Public Sub FillCache(Optional ByVal rows As Object = Nothing, Optional ByVal startBookmark As Object = Nothing) Implements IDAORecordset.FillCache
         Throw New NotImplementedException()
     End Sub
 
+    ''' <summary>The first record that meets the criteria (a WHERE clause) becomes the current one; NoMatch tells when none does.</summary>
     Public Sub FindFirst(ByVal criteria As String) Implements IDAORecordset.FindFirst
-        Throw New NotImplementedException()
+        Find(criteria, 0, 1)
     End Sub
 
     Public Sub FindLast(ByVal criteria As String) Implements IDAORecordset.FindLast
-        Throw New NotImplementedException()
+        Find(criteria, _dt.Rows.Count - 1, -1)
     End Sub
 
     Public Sub FindNext(ByVal criteria As String) Implements IDAORecordset.FindNext
-        Throw New NotImplementedException()
+        Find(criteria, Math.Max(_index + 1, 0), 1)
     End Sub
 
     Public Sub FindPrevious(ByVal criteria As String) Implements IDAORecordset.FindPrevious
-        Throw New NotImplementedException()
+        Find(criteria, Math.Min(_index - 1, _dt.Rows.Count - 1), -1)
     End Sub
+
+    ''' <summary>
+    ''' Looks for a record from start in direction step. The criteria are Jet's: texts in double or
+    ''' single quotes, * as the wildcard of LIKE; they are read as a DataTable filter. The current
+    ''' record stays where it was when nothing matches.
+    ''' </summary>
+    Private Sub Find(ByVal criteria As String, ByVal start As Integer, ByVal [step] As Integer)
+        Dim matches As New HashSet(Of DataRow)(_dt.Select(ToTableFilter(criteria)))
+        Dim i As Integer = start
+        Do While i >= 0 AndAlso i < _dt.Rows.Count
+            If matches.Contains(_dt.Rows(i)) Then
+                _index = i
+                _noMatch = False
+                Return
+            End If
+            i += [step]
+        Loop
+        _noMatch = True
+    End Sub
+
+    ''' <summary>Jet criteria as a DataTable filter: texts in double quotes are written in single quotes.</summary>
+    Friend Shared Function ToTableFilter(ByVal criteria As String) As String
+        Dim sb As New System.Text.StringBuilder(criteria.Length)
+        Dim i As Integer = 0
+        Do While i < criteria.Length
+            Dim c As Char = criteria(i)
+            If c = """"c OrElse c = "'"c Then
+                Dim quote As Char = c
+                Dim text As New System.Text.StringBuilder()
+                i += 1
+                Do While i < criteria.Length
+                    If criteria(i) = quote Then
+                        If i + 1 < criteria.Length AndAlso criteria(i + 1) = quote Then
+                            text.Append(quote)
+                            i += 2
+                            Continue Do
+                        End If
+                        Exit Do
+                    End If
+                    text.Append(criteria(i))
+                    i += 1
+                Loop
+                sb.Append("'"c).Append(text.ToString().Replace("'", "''")).Append("'"c)
+            Else
+                sb.Append(c)
+            End If
+            i += 1
+        Loop
+        Return sb.ToString()
+    End Function
 
     Public Function GetObject() As Object Implements IDAORecordset.GetObject
         Return Nothing
@@ -153,15 +246,27 @@ Friend NotInheritable Class ADO_DAORecordset
         Throw New NotImplementedException()
     End Function
 
+    ''' <summary>A new recordset with this one's records, in the order of Sort and kept to those of Filter.</summary>
     Public Function OpenRecordset(Optional ByVal type As Object = Nothing, Optional ByVal options As Object = Nothing) As DAORecordset Implements IDAORecordset.OpenRecordset
-        Throw New NotImplementedException()
+        Dim view As New DataView(_dt)
+        If _sort.Length > 0 Then view.Sort = _sort
+        If _filter.Length > 0 Then view.RowFilter = ToTableFilter(_filter)
+        Dim table As DataTable = _dt.Clone()
+        For Each rowView As DataRowView In view
+            table.ImportRow(rowView.Row)
+        Next
+        Return Register(New ADO_DAORecordset(Me, table))
     End Function
 
     Public Sub Release() Implements IDAORecordset.Release
     End Sub
 
+    ''' <summary>Reads the records again from the database; the first one becomes the current one.</summary>
     Public Sub Requery(Optional ByVal newQueryDef As Object = Nothing) Implements IDAORecordset.Requery
-        Throw New NotImplementedException()
+        _dt.Clear()
+        _da.Fill(_dt)
+        _index = 0
+        _editMode = DAOEnums.EditModeEnum.dbEditNone
     End Sub
 
     Public Sub Seek(ByVal comparison As String, ByVal key1 As Object, Optional ByVal key2 As Object = Nothing, Optional ByVal key3 As Object = Nothing, Optional ByVal key4 As Object = Nothing, Optional ByVal key5 As Object = Nothing, Optional ByVal key6 As Object = Nothing, Optional ByVal key7 As Object = Nothing, Optional ByVal key8 As Object = Nothing, Optional ByVal key9 As Object = Nothing, Optional ByVal key10 As Object = Nothing, Optional ByVal key11 As Object = Nothing, Optional ByVal key12 As Object = Nothing, Optional ByVal key13 As Object = Nothing) Implements IDAORecordset.Seek
@@ -173,13 +278,18 @@ Friend NotInheritable Class ADO_DAORecordset
         ' the current one. The adapter needs matching insert, update or delete commands for those
         ' rows.
         _da.Update(_dt)
+        _editMode = DAOEnums.EditModeEnum.dbEditNone
     End Sub
 
+    ''' <summary>The current record's position from 0; -1 at BOF or EOF.</summary>
     Public Property AbsolutePosition As Integer Implements IDAORecordset.AbsolutePosition
         Get
-            Return 0
+            If BOF OrElse EOF Then Return -1
+            Return _index
         End Get
         Set(ByVal value As Integer)
+            If value < 0 OrElse value >= _dt.Rows.Count Then Err.Raise(3001, , "Invalid argument.")
+            _index = value
         End Set
     End Property
 
@@ -306,7 +416,7 @@ Friend NotInheritable Class ADO_DAORecordset
 
     Public ReadOnly Property EditMode As Integer Implements IDAORecordset.EditMode
         Get
-            Return 0
+            Return _editMode
         End Get
     End Property
 
@@ -327,12 +437,14 @@ Friend NotInheritable Class ADO_DAORecordset
         End Get
     End Property
 
+    ''' <summary>The criteria that OpenRecordset keeps the records to.</summary>
     <DebuggerBrowsable(DebuggerBrowsableState.Never)>
     Public Property Filter As String Implements IDAORecordset.Filter
         Get
-            Return String.Empty
+            Return _filter
         End Get
         Set(ByVal value As String)
+            _filter = If(value, String.Empty)
         End Set
     End Property
 
@@ -386,7 +498,7 @@ Friend NotInheritable Class ADO_DAORecordset
     <DebuggerBrowsable(DebuggerBrowsableState.Never)>
     Public ReadOnly Property NoMatch As Boolean Implements IDAORecordset.NoMatch
         Get
-            Return False
+            Return _noMatch
         End Get
     End Property
 
@@ -427,12 +539,14 @@ Friend NotInheritable Class ADO_DAORecordset
         End Get
     End Property
 
+    ''' <summary>The order (fields, each optionally DESC) that OpenRecordset gives the records.</summary>
     <DebuggerBrowsable(DebuggerBrowsableState.Never)>
     Public Property Sort As String Implements IDAORecordset.Sort
         Get
-            Return String.Empty
+            Return _sort
         End Get
         Set(ByVal value As String)
+            _sort = If(value, String.Empty)
         End Set
     End Property
 

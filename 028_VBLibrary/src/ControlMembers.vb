@@ -1,16 +1,37 @@
 Public Enum VB6AppearanceConstants
     Flat = 0
     ThreeD = 1
+    ' The names that the forms and controls use.
+    vbFlat = 0
+    vb6Flat = 0
+    vbAppearFlat = 0
 End Enum
 
 Public Enum VB6BackStyleConstants
     Transparent = 0
     Opaque = 1
+    ' The names that the forms and controls use.
+    vbTransparent = 0
+    VB6Transparent = 0
+    VB6TransparentBackStyle = 0
+    VB6_OPAQUE = 1
 End Enum
 
 Public Enum VB6BorderStyleConstants
     None = 0
     FixedSingle = 1
+    ' The names that the forms and controls use.
+    vbBSNone = 0
+    NoBorder = 0
+    None1 = 0
+    VB6None = 0
+    VB6_NONE = 0
+    VB6NoBorderStyle = 0
+    vbFixedSingle = 1
+    vbBSSolid = 1
+    VB6FixedSingle = 1
+    VB6_FIXED_SINGLE = 1
+    veFixedSingle = 1
 End Enum
 
 ''' <summary>

@@ -5,7 +5,7 @@ Imports System.Runtime.InteropServices
 ''' Represents the Microsoft Jet database engine.
 ''' </summary>
 ''' <seealso href="https://docs.microsoft.com/en-us/office/client-developer/access/desktop-database-reference/dbengine-object-dao" />
-<DefaultProperty(NameOf(Item))>
+<DefaultProperty(NameOf(DAODBEngine.Item))>
 <VB6Object("DAO.DBEngine")>
 Public NotInheritable Class DAODBEngine
     Inherits DAOObject

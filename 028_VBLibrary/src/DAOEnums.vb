@@ -97,6 +97,24 @@ Public Class DAOEnums
         ''' Size: 8 Bytes
         ''' </summary>
         dbTimeStamp = 23
+        ' The names of the Access types that the program's containers use for the same values.
+        AC_BOOLEAN = 1
+        AC_BYTE = 2
+        AC_INTEGER = 3
+        AC_LONG = 4
+        AC_COUNTER = 4
+        AC_CURRENCY = 5
+        AC_SINGLE = 6
+        AC_DOUBLE = 7
+        AC_DATE = 8
+        AC_TEXT = 10
+        AC_MEMO = 12
+        AC_BIGBINARY = 16
+        AC_BIGBIT = 16
+        AC_CHAR = 18
+        AC_NUMERIC = 19
+        AC_TIME = 22
+        AC_DATETIME = 23
     End Enum
 
     ''' <summary>
@@ -129,6 +147,15 @@ Public Class DAOEnums
         dbDriverNoPrompt = 1
         dbDriverPrompt = 2
         dbDriverCompleteRequired = 3
+        NoPrompt = 1
+    End Enum
+
+    ''' <summary>The types of a field, as DataTypeEnum, under the name that the program uses.</summary>
+    Public Enum FieldTypeEnum
+        dbCurrency = DataTypeEnum.dbCurrency
+        dbDate = DataTypeEnum.dbDate
+        dbDecimal = DataTypeEnum.dbDecimal
+        dbTimeStamp = DataTypeEnum.dbTimeStamp
     End Enum
 
     <VB6Object("DAO.WorkspaceTypeEnum")>

@@ -4,7 +4,7 @@ Imports System.Runtime.InteropServices
 ''' <summary>
 ''' Read-only error wrapper. It does not derive from DAOObject, so it has no GetObject.
 ''' </summary>
-<DefaultProperty(NameOf(Description))>
+<DefaultProperty(NameOf(DAOError.Description))>
 <VB6Object("DAO.Error")>
 Public NotInheritable Class DAOError
     Inherits InfiniteLifetimeMarshalByRefObject

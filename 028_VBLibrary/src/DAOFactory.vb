@@ -29,12 +29,11 @@ Public NotInheritable Class DAOFactory
     End Property
 
     ''' <summary>
-    ''' The list is indexed by the enum value, so the order must match: ADO = 0 and DAO = 1. A value
-    ''' outside 0 to 1 throws ArgumentOutOfRangeException.
+    ''' The list is indexed by the enum value, so the order must match: ADO = 0. The DAO backend (Jet's
+    ''' COM library) is not built on this platform, so DAO = 1 throws ArgumentOutOfRangeException.
     ''' </summary>
     Private Shared ReadOnly s_factories As List(Of IDAOFactory) = New List(Of IDAOFactory) From {
-        New ADO_DAOFactory(),
-        New DAO_DAOFactory()
+        New ADO_DAOFactory()
     }
 
     Friend Shared Function CreateDBEngine() As IDAODBEngine

@@ -7,7 +7,7 @@ Imports System.Runtime.InteropServices
 ''' </summary>
 ''' <seealso href="https://docs.microsoft.com/en-us/office/client-developer/access/desktop-database-reference/field-object-dao" />
 <DebuggerDisplay("Name={Name}")>
-<DefaultProperty(NameOf(Value))>
+<DefaultProperty(NameOf(DAOField.Value))>
 <VB6Object("DAO.Field")>
 Public NotInheritable Class DAOField
     Inherits DAOObject

@@ -19,6 +19,7 @@ Friend Interface IDAOCollection(Of T)
     Sub Add(key As Object, value As T)
     Sub Refresh()
     Sub Remove(key As Object)
+    Default ReadOnly Property Item(indexOrName As Object) As T
 End Interface
 ''' <summary>
 ''' Adds two operations that take no key: Append, and Delete by a String name. The keyed Add and

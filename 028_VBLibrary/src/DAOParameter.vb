@@ -1,7 +1,7 @@
 Imports System.ComponentModel
 Imports System.Runtime.InteropServices
 
-<DefaultProperty(NameOf(Value))>
+<DefaultProperty(NameOf(DAOParameter.Value))>
 <VB6Object("DAO.Parameter")>
 Public NotInheritable Class DAOParameter
     Inherits DAOObject

@@ -5,7 +5,7 @@ Imports System.Runtime.InteropServices
 ''' Represents a stored query in a database.
 ''' </summary>
 ''' <seealso href="https://docs.microsoft.com/en-us/office/client-developer/access/desktop-database-reference/querydef-object-dao" />
-<DefaultProperty(NameOf(Item))>
+<DefaultProperty(NameOf(DAOQueryDef.Item))>
 <VB6Object("DAO.QueryDef")>
 Public NotInheritable Class DAOQueryDef
     Inherits DAOObject

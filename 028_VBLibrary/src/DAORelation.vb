@@ -5,7 +5,7 @@ Imports System.Runtime.InteropServices
 ''' Represents a relationship between fields in tables or queries.
 ''' </summary>
 ''' <seealso href="https://docs.microsoft.com/en-us/office/client-developer/access/desktop-database-reference/relation-object-dao" />
-<DefaultProperty(NameOf(Item))>
+<DefaultProperty(NameOf(DAORelation.Item))>
 <VB6Object("DAO.Relation")>
 Public NotInheritable Class DAORelation
     Inherits DAOObject

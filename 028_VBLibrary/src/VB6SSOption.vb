@@ -324,7 +324,7 @@ Imports VBLibrary.Interfaces
     End Property
 
 
-    <CategoryAttribute("Appearance")> <Localizable(True)> <VB6BinaryProperty(VBLibrary.Compatibility.VB6BinaryFormat.ByteArray1, -1, -1)> <DefaultValueAttribute(GetType(System.Drawing.Image), CStr(Nothing))> Public Overloads Property Picture() As System.Drawing.Image
+    <CategoryAttribute("Appearance")> <Localizable(True)> <VB6BinaryProperty(VBLibrary.VB6BinaryFormat.ByteArray1, -1, -1)> <DefaultValueAttribute(GetType(System.Drawing.Image), CStr(Nothing))> Public Overloads Property Picture() As System.Drawing.Image
         Get
             Return MyBase.Picture
         End Get
