@@ -180,7 +180,7 @@ CREATE TABLE IF NOT EXISTS __tsql_objects (name TEXT COLLATE NOCASE PRIMARY KEY,
         View("sysforeignkeys", "constid INT, fkeyid INT, rkeyid INT, fkey SMALLINT, rkey SMALLINT, keyno SMALLINT", "SELECT NULL AS constid, NULL AS fkeyid, NULL AS rkeyid, NULL AS fkey, NULL AS rkey, NULL AS keyno WHERE 0");
         View("syslockinfo", "rsc_objid INT, req_spid INT", "SELECT NULL AS rsc_objid, NULL AS req_spid WHERE 0");
         View("sysprocesses", "spid SMALLINT, kpid SMALLINT, blocked SMALLINT, dbid SMALLINT, uid SMALLINT, login_time DATETIME, last_batch DATETIME, status NCHAR(30), hostname NCHAR(128), program_name NCHAR(128), hostprocess NCHAR(10), cmd NCHAR(16), nt_domain NCHAR(128), nt_username NCHAR(128), net_address NCHAR(12), loginame NCHAR(128)", null, true);
-        View("sysdatabases", "name NVARCHAR(128), dbid SMALLINT, crdate DATETIME, filename NVARCHAR(260)", null, true);
-        View("sys_databases", "name NVARCHAR(128), database_id INT, create_date DATETIME, state_desc NVARCHAR(60)", "SELECT name, dbid AS database_id, crdate AS create_date, 'ONLINE' AS state_desc FROM temp.sysdatabases");
+        View("sysdatabases", "name NVARCHAR(128), dbid SMALLINT, crdate DATETIME, filename NVARCHAR(260), cmptlevel TINYINT", null, true);
+        View("sys_databases", "name NVARCHAR(128), database_id INT, create_date DATETIME, compatibility_level TINYINT, state_desc NVARCHAR(60)", "SELECT name, dbid AS database_id, crdate AS create_date, cmptlevel AS compatibility_level, 'ONLINE' AS state_desc FROM temp.sysdatabases");
     }
 }

@@ -224,7 +224,7 @@ static class Ddl
                 {
                     var (tsql, t) = tr.Table(ci.OnName);
                     string n = IndexName(t.Name, ci.Name.Value);
-                    if (s.Value("SELECT count(*) FROM sqlite_master WHERE type = 'index' AND name = " + Lit(n)) is long c && c > 0)
+                    if (s.Value("SELECT count(*) FROM sqlite_master WHERE type = 'index' AND name = " + Lit(n) + " COLLATE NOCASE") is long c && c > 0)
                         throw new SqlError(1913, "The operation failed because an index or statistics with name '" + ci.Name.Value + "' already exists on table '" + t.Name + "'.");
                     s.Run("CREATE " + (ci.Unique ? "UNIQUE " : "") + "INDEX " + Q(n) + " ON " + tsql + " (" + string.Join(", ", ci.Columns.Select(x => Q(x.Column.MultiPartIdentifier.Identifiers.Last().Value) + (x.SortOrder == SortOrder.Descending ? " DESC" : ""))) + ")");
                     break;
@@ -237,7 +237,7 @@ static class Ddl
                     else if (clause is BackwardsCompatibleDropIndexClause bc) { table = bc.Index.BaseIdentifier.Value; index = bc.Index.ChildIdentifier.Value; }
                     else throw Translator.NotServed(clause);
                     string n = IndexName(tr.Table(new SchemaObjectName { Identifiers = { new Identifier { Value = table } } }).Info.Name, index);
-                    if (s.Value("SELECT count(*) FROM sqlite_master WHERE type = 'index' AND name = " + Lit(n)) is long c && c == 0)
+                    if (s.Value("SELECT count(*) FROM sqlite_master WHERE type = 'index' AND name = " + Lit(n) + " COLLATE NOCASE") is long c && c == 0)
                     {
                         if (di.IsIfExists) continue;
                         throw new SqlError(3701, "Cannot drop the index '" + table + "." + index + "', because it does not exist or you do not have permission.");

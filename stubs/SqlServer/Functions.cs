@@ -34,6 +34,9 @@ static class Functions
         c.CreateFunction("t_datepart", (string part, object d) => d == null ? (long?)null : DatePart(part, Values.ToDate(d, s.DayFirst)), false);
         c.CreateFunction("t_datename", (string part, object d) => d == null ? null : DateName(part, Values.ToDate(d, s.DayFirst)), false);
         c.CreateFunction("t_convert", (string type, object v, object style, string from) => Functions.Convert(SqlType.Parse(type), v, style == null ? 0 : System.Convert.ToInt32(style), from, s.DayFirst), false);
+        c.CreateFunction("t_tryconvert", (string type, object v, object style, string from) => { try { return Functions.Convert(SqlType.Parse(type), v, style == null ? 0 : System.Convert.ToInt32(style), from, s.DayFirst); } catch (SqlError) { return null; } }, false);
+        c.CreateFunction("t_format", (object v, string fmt, string culture, long date) => Format(v, fmt, culture, date != 0, s.DayFirst), false);
+        c.CreateFunction("t_hashbytes", (string alg, object v, long unicode) => HashBytes(alg, v, unicode != 0), true);
         c.CreateFunction("t_store", (string type, object v) => Store(SqlType.Parse(type), v, s.DayFirst), false);
         c.CreateFunction("t_len", (object v) => v == null ? (long?)null : Text(v).TrimEnd(' ').Length, true);
         c.CreateFunction("t_datalength", (object v) => v == null ? (long?)null : v is byte[] b ? b.Length : Text(v).Length, true);
@@ -62,7 +65,7 @@ static class Functions
         c.CreateFunction("t_typeid", (string decl) => (long)TypeId(SqlType.Parse(decl)), true);
         c.CreateFunction("t_typename", (string decl) => SqlType.Parse(decl).Kind.ToString().ToLowerInvariant(), true);
         c.CreateFunction("t_typelen", (string decl) => (long)TypeLength(SqlType.Parse(decl)), true);
-        c.CreateFunction("t_charlen", (string decl) => { var t = SqlType.Parse(decl); return t.IsString ? t.Length : (long?)null; }, true);
+        c.CreateFunction("t_charlen", (string decl) => { var t = SqlType.Parse(decl); return t.IsString ? (t.Kind == SqlKind.Xml ? -1 : t.Length) : (long?)null; }, true);
         c.CreateFunction("t_prec", (string decl) => (long)SqlType.Parse(decl).Precision, true);
         c.CreateFunction("t_scale", (string decl) => (long)SqlType.Parse(decl).Scale, true);
         c.CreateFunction("t_bitand", (long a, long b) => a & b, true);
@@ -190,6 +193,36 @@ static class Functions
         return end <= from ? "" : s.Substring((int)from - 1, (int)(end - from));
     }
 
+    /// <summary>FORMAT(value, format[, culture]): .NET's formatting of a number or date, in the session language's culture (us_english) when none is given.</summary>
+    static string Format(object v, string fmt, string culture, bool date, bool dayFirst)
+    {
+        if (v == null || fmt == null) return null;
+        CultureInfo ci;
+        try { ci = culture == null ? CultureInfo.GetCultureInfo("en-US") : CultureInfo.GetCultureInfo(culture); }
+        catch (CultureNotFoundException) { throw new SqlError(9818, "The culture parameter '" + culture + "' provided in the function call is not supported."); }
+        try
+        {
+            if (date) return Values.ToDate(v, dayFirst).ToString(fmt, ci);
+            return Number(v) switch { long l => l.ToString(fmt, ci), double d => d.ToString(fmt, ci), var n => System.Convert.ToDecimal(n, Inv).ToString(fmt, ci) };
+        }
+        catch (FormatException) { return null; }
+    }
+
+    /// <summary>HASHBYTES: the hash of the value's bytes (varchar as code page 1252, nvarchar as UTF-16).</summary>
+    static byte[] HashBytes(string alg, object v, bool unicode)
+    {
+        if (v == null) return null;
+        byte[] data = v as byte[] ?? (unicode ? Encoding.Unicode.GetBytes(Text(v)) : Values.Ansi.GetBytes(Text(v)));
+        return alg?.ToUpperInvariant() switch
+        {
+            "SHA" or "SHA1" => System.Security.Cryptography.SHA1.HashData(data),
+            "MD5" => System.Security.Cryptography.MD5.HashData(data),
+            "SHA2_256" => System.Security.Cryptography.SHA256.HashData(data),
+            "SHA2_512" => System.Security.Cryptography.SHA512.HashData(data),
+            _ => null,
+        };
+    }
+
     static string Right(string s, long n) => n < 0 ? throw new SqlError(536, "Invalid length parameter passed to the RIGHT function.") : n >= s.Length ? s : s[^(int)n..];
 
     static object Stuff(object v, long start, long len, object with)
@@ -231,17 +264,17 @@ static class Functions
     static int TypeId(SqlType t) => t.Kind switch
     {
         SqlKind.Int => 56, SqlKind.BigInt => 127, SqlKind.SmallInt => 52, SqlKind.TinyInt => 48, SqlKind.Bit => 104, SqlKind.Float => 62, SqlKind.Real => 59,
-        SqlKind.Decimal => 106, SqlKind.Money => 60, SqlKind.SmallMoney => 122, SqlKind.DateTime => 61, SqlKind.SmallDateTime => 58, SqlKind.Char => 175,
+        SqlKind.Decimal => 106, SqlKind.Money => 60, SqlKind.SmallMoney => 122, SqlKind.DateTime => 61, SqlKind.SmallDateTime => 58, SqlKind.Date => 40, SqlKind.Char => 175,
         SqlKind.VarChar => 167, SqlKind.NChar => 239, SqlKind.NVarChar => 231, SqlKind.Text => 35, SqlKind.NText => 99, SqlKind.Binary => 173,
-        SqlKind.VarBinary => 165, SqlKind.Image => 34, SqlKind.Guid => 36, _ => 0,
+        SqlKind.VarBinary => 165, SqlKind.Image => 34, SqlKind.Guid => 36, SqlKind.Xml => 241, _ => 0,
     };
 
     static int TypeLength(SqlType t) => t.Kind switch
     {
         SqlKind.Int => 4, SqlKind.BigInt => 8, SqlKind.SmallInt => 2, SqlKind.TinyInt => 1, SqlKind.Bit => 1, SqlKind.Float => 8, SqlKind.Real => 4,
         SqlKind.Decimal => t.Precision <= 9 ? 5 : t.Precision <= 19 ? 9 : t.Precision <= 28 ? 13 : 17, SqlKind.Money => 8, SqlKind.SmallMoney => 4,
-        SqlKind.DateTime => 8, SqlKind.SmallDateTime => 4, SqlKind.Guid => 16, SqlKind.Text or SqlKind.NText or SqlKind.Image => 16,
-        SqlKind.NChar or SqlKind.NVarChar => t.Length == -1 ? -1 : t.Length * 2, _ => t.Length,
+        SqlKind.DateTime => 8, SqlKind.SmallDateTime => 4, SqlKind.Date => 3, SqlKind.Guid => 16, SqlKind.Text or SqlKind.NText or SqlKind.Image => 16,
+        SqlKind.NChar or SqlKind.NVarChar => t.Length == -1 ? -1 : t.Length * 2, SqlKind.Xml => -1, _ => t.Length,
     };
 
     /// <summary>A value assigned to a column: converted to the column's type and checked against its length.</summary>
@@ -249,6 +282,7 @@ static class Functions
     {
         if (v == null) return null;
         if (t.Kind == SqlKind.Unknown) return v;
+        if (t.Kind == SqlKind.Xml) return Xml.Store(Text(v));
         object r = Values.ToSqlite(v is string s && t.IsNumber && !t.IsInteger ? Number(s) : v, t, dayFirst);
         if (r is string str && t.IsString && t.Length > 0 && str.TrimEnd(' ').Length > t.Length)
             throw new SqlError(8152, "String or binary data would be truncated.");
@@ -260,6 +294,7 @@ static class Functions
     {
         if (v == null) return null;
         var src = SqlType.Parse(from);
+        if (t.Kind == SqlKind.Xml) return Xml.Store(Text(v));
         if (t.IsString)
         {
             string s;
@@ -271,17 +306,19 @@ static class Functions
                 s = System.Convert.ToDecimal(Number(v), Inv).ToString("F" + src.Scale, Inv);
             else if (src.Kind is SqlKind.Float or SqlKind.Real || v is double)
                 s = FloatText(System.Convert.ToDouble(Number(v), Inv));
+            else if (v is byte[] bin && style is 1 or 2)
+                s = (style == 1 ? "0x" : "") + System.Convert.ToHexString(bin);
             else if (src.Kind == SqlKind.Bit)
                 s = System.Convert.ToInt64(Number(v)) != 0 ? "1" : "0";
             else s = Text(v);
-            int len = t.Length == 0 ? 30 : t.Length;
+            int len = t.IsLegacyLob ? -1 : t.Length == 0 ? 30 : t.Length;
             if (len > 0 && s.Length > len) s = s[..len];
             return s;
         }
         if (t.IsDate)
         {
-            if (v is string str && style != 0) return Values.DateText(ParseStyle(str, style, dayFirst));
-            return Values.DateText(Values.ToDate(v, dayFirst));
+            var d = v is string str && style != 0 ? ParseStyle(str, style, dayFirst) : Values.ToDate(v, dayFirst);
+            return Values.DateText(t.Kind == SqlKind.Date ? d.Date : d);
         }
         if (t.IsNumber && v is string)
         {

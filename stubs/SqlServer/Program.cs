@@ -6,7 +6,8 @@ namespace SqlServerStub;
 
 sealed class Server
 {
-    public const string Version = "Microsoft SQL Server 2012 - 11.0.7001.0 (X64) (stand-in over SQLite)";
+    public const string ProductVersion = "11.0.7001.0"; // SQL Server 2012, as the pre-login answer says
+    public const string Version = "Microsoft SQL Server 2012 - " + ProductVersion + " (X64) (stand-in over SQLite)";
     public string Name = "127.0.0.1", DefaultDatabase = "master";
     readonly string _dataDir;
     readonly List<Session> _sessions = new();
@@ -44,6 +45,42 @@ sealed class Server
         Directory.EnumerateFiles(_dataDir, "*.sqlite").OrderBy(f => f).Select(f => (Path.GetFileNameWithoutExtension(f), File.GetCreationTime(f), f));
 
     public int DatabaseId(string name) => Databases().Select((d, i) => (d.name, i)).FirstOrDefault(d => string.Equals(d.name, name, StringComparison.OrdinalIgnoreCase)).i + 1;
+
+    /// <summary>A database's compatibility level (ALTER DATABASE ... SET COMPATIBILITY_LEVEL), kept in its file's user_version; 110 until set.</summary>
+    public int CompatibilityLevel(string name, int? set = null)
+    {
+        string path = DatabasePath(name) ?? throw new SqlError(911, "Database '" + name + "' does not exist. Make sure that the name is entered correctly.");
+        using var db = new Microsoft.Data.Sqlite.SqliteConnection("Data Source=" + path + ";Pooling=False;Default Timeout=30");
+        db.Open();
+        using var cmd = db.CreateCommand();
+        cmd.CommandText = set is int level ? "PRAGMA user_version = " + level : "PRAGMA user_version";
+        if (set != null) { cmd.ExecuteNonQuery(); return set.Value; }
+        return cmd.ExecuteScalar() is long v && v != 0 ? (int)v : 110;
+    }
+
+    readonly HashSet<string> _singleUser = new(StringComparer.OrdinalIgnoreCase);
+
+    /// <summary>ALTER DATABASE ... SET SINGLE_USER / MULTI_USER: in single-user mode one session at a time may use the database.</summary>
+    public void SetSingleUser(string name, bool single, Session caller, bool rollbackImmediate)
+    {
+        if (!Exists(name)) throw new SqlError(911, "Database '" + name + "' does not exist. Make sure that the name is entered correctly.");
+        lock (_sessions)
+        {
+            if (!single) { _singleUser.Remove(name); return; }
+            var others = _sessions.Where(s => s != caller && string.Equals(s.Database, name, StringComparison.OrdinalIgnoreCase)).ToList();
+            if (others.Count > 0 && !rollbackImmediate) throw new SqlError(5061, "ALTER DATABASE failed because a lock could not be placed on database '" + name + "'. Try again later.");
+            foreach (var s in others) { _sessions.Remove(s); s.Kill?.Invoke(); } // WITH ROLLBACK IMMEDIATE: their connections end, their transactions roll back
+            _singleUser.Add(name);
+        }
+    }
+
+    /// <summary>Error 924 when a session would enter a single-user database that another session is in.</summary>
+    public void CheckSingleUser(string name, Session entering)
+    {
+        lock (_sessions)
+            if (_singleUser.Contains(name) && _sessions.Any(s => s != entering && string.Equals(s.Database, name, StringComparison.OrdinalIgnoreCase)))
+                throw new SqlError(924, "Database '" + name + "' is already open and can only have one user at a time.", 14);
+    }
 
     public void Register(Session s) { lock (_sessions) _sessions.Add(s); }
     public void Unregister(Session s) { lock (_sessions) _sessions.Remove(s); }

@@ -64,6 +64,7 @@ sealed class Session : IDisposable
     object _return; bool _returned;
     public readonly DateTime LoginTime = DateTime.Now;
     public string Command = "AWAITING COMMAND";
+    public Action Kill; // ends the session's connection (ALTER DATABASE ... WITH ROLLBACK IMMEDIATE)
 
     public Session(Server server, string database, string login, int spid)
     {
@@ -82,6 +83,7 @@ sealed class Session : IDisposable
     void Open(string database)
     {
         string path = _server.DatabasePath(database) ?? throw new SqlError(4060, "Cannot open database \"" + database + "\" requested by the login. The login failed.", 11);
+        _server.CheckSingleUser(Path.GetFileNameWithoutExtension(path), this);
         var db = new SqliteConnection(new SqliteConnectionStringBuilder { DataSource = path, Pooling = false, DefaultTimeout = 30 }.ToString());
         db.Open();
         _db?.Dispose();
@@ -89,6 +91,7 @@ sealed class Session : IDisposable
         Database = Path.GetFileNameWithoutExtension(path);
         _attached.Clear();
         Functions.Register(_db, this);
+        Xml.Register(_db, this);
         _db.CreateFunction("t_db_name", () => Database, false);
         Run("PRAGMA journal_mode = WAL; PRAGMA busy_timeout = 30000; PRAGMA recursive_triggers = OFF;" + Catalog.Setup);
         Catalog = new Catalog(_db);
@@ -122,7 +125,7 @@ sealed class Session : IDisposable
         Run("CREATE TEMP TABLE IF NOT EXISTS " + Translator.Q(name.ToLowerInvariant()) + " (" + string.Join(", ", v.Info.Cols.Select(c => Translator.Q(c.Name) + " " + c.Type.ToDecl())) + "); DELETE FROM " + q);
         var rows = name.Equals("sysprocesses", StringComparison.OrdinalIgnoreCase)
             ? _server.Sessions().Select(s => new object[] { (long)s.Spid, 0L, 0L, (long)(_server.DatabaseId(s.Database)), 1L, Values.DateText(s.LoginTime), Values.DateText(DateTime.Now), s == this ? "runnable" : "sleeping", Environment.MachineName, ".Net SqlClient Data Provider", "", s.Command, "", s.Login, "", s.Login })
-            : _server.Databases().Select((d, i) => new object[] { d.name, (long)(i + 1), Values.DateText(d.created), d.path });
+            : _server.Databases().Select((d, i) => new object[] { d.name, (long)(i + 1), Values.DateText(d.created), d.path, (long)_server.CompatibilityLevel(d.name) });
         foreach (var r in rows)
         {
             using var cmd = _db.CreateCommand();
@@ -367,7 +370,7 @@ sealed class Session : IDisposable
         var parts = name.Split('.').Select(p => p.Trim().Trim('[', ']', '"')).ToArray();
         string obj = parts.Last();
         string db = parts.Length >= 3 ? parts[^3] : null;
-        if (db != null && db.Equals("tempdb", StringComparison.OrdinalIgnoreCase) && !obj.StartsWith('#')) return null;
+        // tempdb.dbo.x (not #x) lives in the session's own database, where Translator.Table puts it
         if (db != null && !db.Equals(Database, StringComparison.OrdinalIgnoreCase) && !db.Equals("tempdb", StringComparison.OrdinalIgnoreCase)) return null;
         string t = type?.Trim().ToUpperInvariant();
         bool found = false;
@@ -508,6 +511,29 @@ sealed class Session : IDisposable
                 foreach (var d in dd.Databases)
                     if (!_server.DropDatabase(d.Value) && !dd.IsIfExists) throw new SqlError(3701, "Cannot drop the database '" + d.Value + "', because it does not exist or you do not have permission.");
                 break;
+            case AlterDatabaseSetStatement ad:
+                {
+                    string db = ad.UseCurrent ? Database : ad.DatabaseName.Value;
+                    if (TranCount > 0) throw new SqlError(226, "ALTER DATABASE statement not allowed within multi-statement transaction.");
+                    foreach (var opt in ad.Options)
+                        switch (opt.OptionKind)
+                        {
+                            case DatabaseOptionKind.CompatibilityLevel when opt is LiteralDatabaseOption { Value: IntegerLiteral lv }:
+                                int level = int.Parse(lv.Value);
+                                if (level is not (90 or 100 or 110)) throw new SqlError(15048, "Valid values of the database compatibility level are 90, 100, or 110.");
+                                _server.CompatibilityLevel(db, level);
+                                break;
+                            case DatabaseOptionKind.SingleUser: case DatabaseOptionKind.MultiUser:
+                                _server.SetSingleUser(db, opt.OptionKind == DatabaseOptionKind.SingleUser, this, ad.Termination?.ImmediateRollback == true);
+                                break;
+                            case DatabaseOptionKind.ReadCommittedSnapshot when opt is OnOffDatabaseOption { OptionState: OptionState.On }:
+                                if (!_server.Exists(db)) throw new SqlError(5011, "User does not have permission to alter database '" + db + "', the database does not exist, or the database is not in a state that allows access checks.");
+                                break; // SQLite's WAL journal already gives readers the last committed rows without waiting for writers
+                            default: throw new SqlError(40000, "This SQL Server stand-in does not serve ALTER DATABASE SET " + opt.OptionKind + ".");
+                        }
+                    o?.Done(0, null);
+                    break;
+                }
             case CreateFunctionStatement or CreateProcedureStatement:
                 {
                     string text = Text(st);

@@ -141,6 +141,7 @@ sealed class TdsConnection
         try
         {
             _session = new Session(_server, database, string.IsNullOrEmpty(user) ? "sa" : user, _spid);
+            _session.Kill = () => _net.Dispose();
         }
         catch (SqlError e)
         {

@@ -19,9 +19,10 @@ sealed class Source
     public List<OutCol> Cols;
     public string RowPrefix; // "NEW" inside a trigger: columns are NEW."c"
     public string RowTable;  // the trigger's table: an identity is read back from the row, being set after the insert
+    public bool Nodes;       // xml.nodes() AS x(c): a json_each over the nodes' XML, c being its "value" column
     public bool Matches(string q) => string.Equals(Alias, q, StringComparison.OrdinalIgnoreCase) || (Table != null && string.Equals(Table.Name, q, StringComparison.OrdinalIgnoreCase));
     public OutCol Col(string name) => Cols.FirstOrDefault(c => string.Equals(c.Name, name, StringComparison.OrdinalIgnoreCase) && c.Name != "");
-    public string Ref(OutCol c) => RowPrefix != null && c.Identity
+    public string Ref(OutCol c) => Nodes ? Translator.Q(Alias) + ".value" : RowPrefix != null && c.Identity
         ? "(SELECT " + Translator.Q(c.Name) + " FROM " + Translator.Q(RowTable) + " WHERE rowid = " + RowPrefix + ".rowid)"
         : (RowPrefix ?? Translator.Q(Alias)) + "." + Translator.Q(c.Name);
 }
@@ -110,6 +111,18 @@ sealed class Translator
                 }
             case UnqualifiedJoin uj when uj.UnqualifiedJoinType == UnqualifiedJoinType.CrossJoin:
                 return From(uj.FirstTableReference, sc) + " CROSS JOIN " + From(uj.SecondTableReference, sc);
+            case UnqualifiedJoin uj when uj.UnqualifiedJoinType == UnqualifiedJoinType.CrossApply && uj.SecondTableReference is SchemaObjectFunctionTableReference
+                { SchemaObject.BaseIdentifier.Value: "nodes", Parameters.Count: 1, Parameters: [StringLiteral path], Alias: not null, Columns.Count: 1 } fn:
+                {
+                    // CROSS APPLY t.xmlcol.nodes('xpath') AS x(c): one row for each node, its XML in x.c.
+                    string first = From(uj.FirstTableReference, sc);
+                    var ids = fn.SchemaObject.Identifiers.Take(fn.SchemaObject.Identifiers.Count - 1).ToList();
+                    var col = new ColumnReferenceExpression { MultiPartIdentifier = new MultiPartIdentifier() };
+                    foreach (var id in ids) col.MultiPartIdentifier.Identifiers.Add(id);
+                    var xml = Column(col, sc);
+                    sc.Sources.Add(new Source { Alias = fn.Alias.Value, Nodes = true, Cols = new List<OutCol> { new() { Name = fn.Columns[0].Value, Type = new SqlType(SqlKind.Xml) } } });
+                    return first + " JOIN json_each(t_xml_nodes(" + xml.Sql + ", " + Lit(path.Value) + ")) AS " + Q(fn.Alias.Value);
+                }
             case JoinParenthesisTableReference jp:
                 return "(" + From(jp.Join, sc) + ")";
             default: throw NotServed(r);
@@ -208,7 +221,9 @@ sealed class Translator
                 case SelectScalarExpression se:
                     {
                         var x = Expr(se.Expression, sc);
-                        OutCol oc = se.Expression is ColumnReferenceExpression cr && Resolve(cr, sc) is (Source src, OutCol col) ? Copy(col, x.Sql) : new OutCol { Name = "", Sql = x.Sql, Type = x.T };
+                        var inner = se.Expression;
+                        while (inner is ParenthesisExpression pe) inner = pe.Expression; // SELECT DISTINCT(hostname): the column keeps its name
+                        OutCol oc = inner is ColumnReferenceExpression cr && Resolve(cr, sc) is (Source src, OutCol col) ? Copy(col, x.Sql) : new OutCol { Name = "", Sql = x.Sql, Type = x.T };
                         if (se.ColumnName != null) { oc.Name = se.ColumnName.Value; }
                         cols.Add(oc);
                         break;
@@ -283,15 +298,15 @@ sealed class Translator
 
     static int Rank(SqlType t) => t.Kind switch
     {
-        SqlKind.DateTime or SqlKind.SmallDateTime => 100, SqlKind.Float => 90, SqlKind.Real => 89, SqlKind.Decimal => 80, SqlKind.Money => 79, SqlKind.SmallMoney => 78,
+        SqlKind.DateTime or SqlKind.SmallDateTime or SqlKind.Date => 100, SqlKind.Float => 90, SqlKind.Real => 89, SqlKind.Decimal => 80, SqlKind.Money => 79, SqlKind.SmallMoney => 78,
         SqlKind.BigInt => 70, SqlKind.Int => 69, SqlKind.SmallInt => 68, SqlKind.TinyInt => 67, SqlKind.Bit => 66, SqlKind.Guid => 50,
-        SqlKind.NText => 40, SqlKind.Text => 39, SqlKind.Image => 38, SqlKind.NVarChar => 30, SqlKind.NChar => 29, SqlKind.VarChar => 28, SqlKind.Char => 27,
+        SqlKind.Xml => 41, SqlKind.NText => 40, SqlKind.Text => 39, SqlKind.Image => 38, SqlKind.NVarChar => 30, SqlKind.NChar => 29, SqlKind.VarChar => 28, SqlKind.Char => 27,
         SqlKind.VarBinary => 20, SqlKind.Binary => 19, _ => 0,
     };
 
     static SqlType Wider(SqlType a, SqlType b) => Rank(b) > Rank(a) ? b : a;
 
-    static SqlType StrType(SqlType t) => t.IsString ? new SqlType(t.Kind is SqlKind.Text ? SqlKind.VarChar : t.Kind is SqlKind.NText ? SqlKind.NVarChar : t.Kind, t.Kind is SqlKind.Text or SqlKind.NText ? -1 : t.Length) : SqlType.VarChar;
+    static SqlType StrType(SqlType t) => t.IsString ? new SqlType(t.Kind is SqlKind.Text ? SqlKind.VarChar : t.Kind is SqlKind.NText or SqlKind.Xml ? SqlKind.NVarChar : t.Kind, t.Kind is SqlKind.Text or SqlKind.NText or SqlKind.Xml ? -1 : t.Length) : SqlType.VarChar;
 
     public X Expr(ScalarExpression e, Scope sc)
     {
@@ -327,8 +342,8 @@ sealed class Translator
             case RightFunctionCall rf: { var a = Expr(rf.Parameters[0], sc); return new X("t_right(" + a.Sql + ", " + Expr(rf.Parameters[1], sc).Sql + ")", StrType(a.T)); }
             case CastCall cc: return Convert(cc.DataType, cc.Parameter, null, sc);
             case ConvertCall cv: return Convert(cv.DataType, cv.Parameter, cv.Style, sc);
-            case TryCastCall tc: return Convert(tc.DataType, tc.Parameter, null, sc);
-            case TryConvertCall tv: return Convert(tv.DataType, tv.Parameter, tv.Style, sc);
+            case TryCastCall tc: return Convert(tc.DataType, tc.Parameter, null, sc, tryOnly: true);
+            case TryConvertCall tv: return Convert(tv.DataType, tv.Parameter, tv.Style, sc, tryOnly: true);
             case CoalesceExpression ce:
                 {
                     var xs = ce.Expressions.Select(x => Expr(x, sc)).ToList();
@@ -429,12 +444,13 @@ sealed class Translator
 
     static string Num(X x) => x.T.IsString ? "t_num(" + x.Sql + ")" : x.Sql;
 
-    X Convert(DataTypeReference dt, ScalarExpression arg, ScalarExpression style, Scope sc)
+    /// <summary>CAST and CONVERT; TRY_CAST and TRY_CONVERT (tryOnly) give NULL where the conversion fails.</summary>
+    X Convert(DataTypeReference dt, ScalarExpression arg, ScalarExpression style, Scope sc, bool tryOnly = false)
     {
         var t = TypeOf(dt, forConvert: true);
         var x = Expr(arg, sc);
         string st = style == null ? "0" : Expr(style, sc).Sql;
-        return new X("t_convert(" + Lit(t.ToDecl()) + ", " + x.Sql + ", " + st + ", " + Lit(x.T.ToDecl()) + ")", t);
+        return new X((tryOnly ? "t_tryconvert(" : "t_convert(") + Lit(t.ToDecl()) + ", " + x.Sql + ", " + st + ", " + Lit(x.T.ToDecl()) + ")", t);
     }
 
     /// <summary>A T-SQL data type reference as a SqlType; CONVERT(VARCHAR, x) has length 30.</summary>
@@ -466,6 +482,13 @@ sealed class Translator
         string Args(int from = 0) => string.Join(", ", ps.Skip(from).Select(p => Expr(p, sc).Sql));
         void N(int min, int max) { if (ps.Count < min || ps.Count > max) throw new SqlError(174, "The " + f.FunctionName.Value.ToLowerInvariant() + " function requires " + min + " argument(s)."); }
         var str = new SqlType(SqlKind.VarChar, 8000);
+        if (f.FunctionName.Value == "value" && ps.Count == 2 && ps[0] is StringLiteral xpath && ps[1] is StringLiteral type && XmlTarget(f.CallTarget, sc) is var (xml, node))
+        {
+            // xml.value('xpath', 'type')
+            var t = SqlType.Parse(type.Value);
+            if (t.Kind == SqlKind.Unknown) throw new SqlError(2715, "Column, parameter, or variable: Cannot find data type " + type.Value + ".");
+            return new X("t_xml_value(" + xml + ", " + Lit(xpath.Value) + ", " + Lit(t.ToDecl()) + ", " + (node ? 1 : 0) + ")", t);
+        }
         if (f.CallTarget == null || f.CallTarget is MultiPartIdentifierCallTarget)
         {
             switch (name)
@@ -502,12 +525,20 @@ sealed class Translator
                 case "NCHAR": N(1, 1); return new X("char(" + Args() + ")", new SqlType(SqlKind.NChar, 1));
                 case "ASCII": N(1, 1); return new X("t_ascii(" + Args() + ")", SqlType.Int);
                 case "UNICODE": N(1, 1); return new X("unicode(" + Args() + ")", SqlType.Int);
+                case "FORMAT": { N(2, 3); var v = P(0); return new X("t_format(" + v.Sql + ", " + P(1).Sql + ", " + (ps.Count > 2 ? P(2).Sql : "NULL") + ", " + (v.T.IsDate ? 1 : 0) + ")", new SqlType(SqlKind.NVarChar, 4000)); }
+                case "HASHBYTES": { N(2, 2); var v = P(1); return new X("t_hashbytes(" + P(0).Sql + ", " + v.Sql + ", " + (v.T.IsUnicode ? 1 : 0) + ")", new SqlType(SqlKind.VarBinary, 8000)); }
                 case "NEWID": N(0, 0); return new X("t_newid()", SqlType.Guid);
                 case "ISNUMERIC": N(1, 1); return new X("t_isnumeric(" + Args() + ")", SqlType.Int);
                 case "ISDATE": N(1, 1); return new X("t_isdate(" + Args() + ")", SqlType.Int);
                 case "OBJECT_ID": N(1, 2); return new X("t_object_id(" + Args() + ")", SqlType.Int);
                 case "DB_NAME": N(0, 1); return new X("t_db_name()", new SqlType(SqlKind.NVarChar, 128));
                 case "DB_ID": N(0, 1); return new X("1", SqlType.Int);
+                case "SERVERPROPERTY":
+                    {
+                        N(1, 1);
+                        string prop = (ps[0] as StringLiteral)?.Value ?? throw new SqlError(40000, "This SQL Server stand-in serves SERVERPROPERTY with a literal name only.");
+                        return new X(prop.Equals("ProductVersion", StringComparison.OrdinalIgnoreCase) ? Lit(Server.ProductVersion) : "NULL", new SqlType(SqlKind.NVarChar, 128));
+                    }
                 case "OBJECT_NAME": N(1, 2); S.EnsureSystemView("sysobjects"); return new X("(SELECT name FROM temp.sysobjects WHERE id = " + P(0).Sql + ")", new SqlType(SqlKind.NVarChar, 128));
                 case "COL_NAME": N(2, 2); S.EnsureSystemView("syscolumns"); return new X("(SELECT name FROM temp.syscolumns WHERE id = " + P(0).Sql + " AND colid = " + P(1).Sql + ")", new SqlType(SqlKind.NVarChar, 128));
                 case "ROW_NUMBER": case "RANK": case "DENSE_RANK": N(0, 0); return new X(name.ToLowerInvariant() + "()" + Over(f.OverClause, sc), SqlType.BigInt);
@@ -538,6 +569,22 @@ sealed class Translator
                 return new X(Q(fn.Name) + "(" + Args() + ")", fn.Returns);
         }
         throw new SqlError(195, "'" + f.FunctionName.Value + "' is not a recognized built-in function name.");
+    }
+
+    /// <summary>What an xml method is called on: a column (or the column of a nodes() row) or an expression such as CAST(... AS xml).</summary>
+    (string Sql, bool Node)? XmlTarget(CallTarget target, Scope sc)
+    {
+        switch (target)
+        {
+            case ExpressionCallTarget et: return (Expr(et.Expression, sc).Sql, false);
+            case MultiPartIdentifierCallTarget mt:
+                {
+                    var col = new ColumnReferenceExpression { MultiPartIdentifier = mt.MultiPartIdentifier };
+                    if (Resolve(col, sc) is not (Source src, OutCol oc)) return null;
+                    return (src.Ref(oc), src.Nodes);
+                }
+            default: return null;
+        }
     }
 
     string Over(OverClause oc, Scope sc)

@@ -5,7 +5,7 @@ using System.Text;
 
 namespace SqlServerStub;
 
-enum SqlKind { Unknown, Int, BigInt, SmallInt, TinyInt, Bit, Float, Real, Decimal, Money, SmallMoney, DateTime, SmallDateTime, Char, VarChar, NChar, NVarChar, Text, NText, Binary, VarBinary, Image, Guid }
+enum SqlKind { Unknown, Int, BigInt, SmallInt, TinyInt, Bit, Float, Real, Decimal, Money, SmallMoney, DateTime, SmallDateTime, Char, VarChar, NChar, NVarChar, Text, NText, Binary, VarBinary, Image, Guid, Xml, Date }
 
 /// <summary>A SQL Server type: kind, length in characters or bytes (-1 for max), precision and scale.</summary>
 sealed class SqlType
@@ -18,11 +18,11 @@ sealed class SqlType
         Float = new(SqlKind.Float), DateTime = new(SqlKind.DateTime), Money = new(SqlKind.Money), Guid = new(SqlKind.Guid),
         VarChar = new(SqlKind.VarChar, 8000), NVarChar = new(SqlKind.NVarChar, 4000), Image = new(SqlKind.Image);
 
-    public bool IsString => Kind is SqlKind.Char or SqlKind.VarChar or SqlKind.NChar or SqlKind.NVarChar or SqlKind.Text or SqlKind.NText;
-    public bool IsUnicode => Kind is SqlKind.NChar or SqlKind.NVarChar or SqlKind.NText;
+    public bool IsString => Kind is SqlKind.Char or SqlKind.VarChar or SqlKind.NChar or SqlKind.NVarChar or SqlKind.Text or SqlKind.NText or SqlKind.Xml;
+    public bool IsUnicode => Kind is SqlKind.NChar or SqlKind.NVarChar or SqlKind.NText or SqlKind.Xml;
     public bool IsInteger => Kind is SqlKind.Int or SqlKind.BigInt or SqlKind.SmallInt or SqlKind.TinyInt or SqlKind.Bit;
     public bool IsNumber => IsInteger || Kind is SqlKind.Float or SqlKind.Real or SqlKind.Decimal or SqlKind.Money or SqlKind.SmallMoney;
-    public bool IsDate => Kind is SqlKind.DateTime or SqlKind.SmallDateTime;
+    public bool IsDate => Kind is SqlKind.DateTime or SqlKind.SmallDateTime or SqlKind.Date;
     public bool IsBinary => Kind is SqlKind.Binary or SqlKind.VarBinary or SqlKind.Image;
     public bool IsLegacyLob => Kind is SqlKind.Text or SqlKind.NText or SqlKind.Image;
     public bool IsLong => IsLegacyLob || Length == -1;
@@ -32,10 +32,10 @@ sealed class SqlType
         ["INT"] = SqlKind.Int, ["INTEGER"] = SqlKind.Int, ["BIGINT"] = SqlKind.BigInt, ["SMALLINT"] = SqlKind.SmallInt, ["TINYINT"] = SqlKind.TinyInt,
         ["BIT"] = SqlKind.Bit, ["FLOAT"] = SqlKind.Float, ["REAL"] = SqlKind.Real, ["DECIMAL"] = SqlKind.Decimal, ["NUMERIC"] = SqlKind.Decimal,
         ["MONEY"] = SqlKind.Money, ["SMALLMONEY"] = SqlKind.SmallMoney, ["DATETIME"] = SqlKind.DateTime, ["DATETIME2"] = SqlKind.DateTime,
-        ["DATE"] = SqlKind.DateTime, ["TIME"] = SqlKind.DateTime, ["SMALLDATETIME"] = SqlKind.SmallDateTime, ["CHAR"] = SqlKind.Char,
+        ["DATE"] = SqlKind.Date, ["TIME"] = SqlKind.DateTime, ["SMALLDATETIME"] = SqlKind.SmallDateTime, ["CHAR"] = SqlKind.Char,
         ["VARCHAR"] = SqlKind.VarChar, ["NCHAR"] = SqlKind.NChar, ["NVARCHAR"] = SqlKind.NVarChar, ["SYSNAME"] = SqlKind.NVarChar,
         ["TEXT"] = SqlKind.Text, ["NTEXT"] = SqlKind.NText, ["BINARY"] = SqlKind.Binary, ["VARBINARY"] = SqlKind.VarBinary,
-        ["IMAGE"] = SqlKind.Image, ["UNIQUEIDENTIFIER"] = SqlKind.Guid, ["XML"] = SqlKind.NText, ["TIMESTAMP"] = SqlKind.Binary, ["ROWVERSION"] = SqlKind.Binary,
+        ["IMAGE"] = SqlKind.Image, ["UNIQUEIDENTIFIER"] = SqlKind.Guid, ["XML"] = SqlKind.Xml, ["TIMESTAMP"] = SqlKind.Binary, ["ROWVERSION"] = SqlKind.Binary,
     };
 
     /// <summary>Reads a declared type: "VARCHAR(50)", "DECIMAL FLOAT(18,2)" (the first word is the SQL Server type).</summary>
@@ -76,10 +76,10 @@ sealed class SqlType
         {
             SqlKind.Int => "INT", SqlKind.BigInt => "BIGINT", SqlKind.SmallInt => "SMALLINT", SqlKind.TinyInt => "TINYINT", SqlKind.Bit => "BIT",
             SqlKind.Float => "FLOAT", SqlKind.Real => "REAL", SqlKind.Decimal => "DECIMAL FLOAT(" + Precision + "," + Scale + ")",
-            SqlKind.Money => "MONEY FLOAT", SqlKind.SmallMoney => "SMALLMONEY FLOAT", SqlKind.DateTime => "DATETIME", SqlKind.SmallDateTime => "SMALLDATETIME",
+            SqlKind.Money => "MONEY FLOAT", SqlKind.SmallMoney => "SMALLMONEY FLOAT", SqlKind.DateTime => "DATETIME", SqlKind.SmallDateTime => "SMALLDATETIME", SqlKind.Date => "DATE",
             SqlKind.Char => "CHAR" + Len(Length), SqlKind.VarChar => "VARCHAR" + Len(Length), SqlKind.NChar => "NCHAR" + Len(Length),
             SqlKind.NVarChar => "NVARCHAR" + Len(Length), SqlKind.Text => "TEXT", SqlKind.NText => "NTEXT", SqlKind.Binary => "BINARY BLOB" + Len(Length),
-            SqlKind.VarBinary => "VARBINARY BLOB" + Len(Length), SqlKind.Image => "IMAGE BLOB", SqlKind.Guid => "UNIQUEIDENTIFIER", _ => "",
+            SqlKind.VarBinary => "VARBINARY BLOB" + Len(Length), SqlKind.Image => "IMAGE BLOB", SqlKind.Guid => "UNIQUEIDENTIFIER", SqlKind.Xml => "XML TEXT", _ => "",
         };
     }
 
@@ -185,6 +185,7 @@ static class Values
                         return Math.Round(m, scale, MidpointRounding.AwayFromZero);
                     }
                 case SqlKind.DateTime: case SqlKind.SmallDateTime: return Round(ToDate(v, dayFirst));
+                case SqlKind.Date: return ToDate(v, dayFirst).Date;
                 case SqlKind.Guid: return v switch { Guid g => g, byte[] b when b.Length == 16 => new Guid(b), _ => System.Guid.Parse(v.ToString()) };
                 case SqlKind.Binary: case SqlKind.VarBinary: case SqlKind.Image:
                     return v switch { byte[] b => b, string s => Ansi.GetBytes(s), long l => BitConverter.GetBytes(l).Reverse().ToArray(), Guid g => g.ToByteArray(), _ => throw new InvalidCastException() };
@@ -240,7 +241,7 @@ static class Values
             case SqlKind.Decimal: w.Byte(0x6A).Byte(DecimalLength(t.Precision)).Byte(t.Precision).Byte(t.Scale); break;
             case SqlKind.Money: w.Byte(0x6E).Byte(8); break;
             case SqlKind.SmallMoney: w.Byte(0x6E).Byte(4); break;
-            case SqlKind.DateTime: w.Byte(0x6F).Byte(8); break;
+            case SqlKind.DateTime: case SqlKind.Date: w.Byte(0x6F).Byte(8); break;
             case SqlKind.SmallDateTime: w.Byte(0x6F).Byte(4); break;
             case SqlKind.Guid: w.Byte(0x24).Byte(16); break;
             case SqlKind.Char: case SqlKind.VarChar:
@@ -250,7 +251,7 @@ static class Values
                 if (t.Length is -1 or > 4000) goto case SqlKind.NText;
                 w.Byte(t.Kind == SqlKind.NChar ? 0xEF : 0xE7).UShort(Math.Max(1, t.Length) * 2).Raw(TokenWriter.Collation); break;
             case SqlKind.Text: w.Byte(0x23).Int(int.MaxValue).Raw(TokenWriter.Collation); break;
-            case SqlKind.NText: w.Byte(0x63).Int(int.MaxValue - 1).Raw(TokenWriter.Collation); break;
+            case SqlKind.NText: case SqlKind.Xml: w.Byte(0x63).Int(int.MaxValue - 1).Raw(TokenWriter.Collation); break;
             case SqlKind.Binary: case SqlKind.VarBinary:
                 if (t.Length is -1 or > 8000) goto case SqlKind.Image;
                 w.Byte(t.Kind == SqlKind.Binary ? 0xAD : 0xA5).UShort(Math.Max(1, t.Length)); break;
@@ -266,6 +267,8 @@ static class Values
     {
         SqlKind.Char or SqlKind.VarChar when t.Length is -1 or > 8000 => new SqlType(SqlKind.Text),
         SqlKind.NChar or SqlKind.NVarChar when t.Length is -1 or > 4000 => new SqlType(SqlKind.NText),
+        SqlKind.Xml => new SqlType(SqlKind.NText),
+        SqlKind.Date => SqlType.DateTime, // SqlClient reads date and datetime alike, as a DateTime // SqlClient reads ntext and xml alike, as a string
         SqlKind.Binary or SqlKind.VarBinary when t.Length is -1 or > 8000 => SqlType.Image,
         _ => t,
     };

@@ -101,6 +101,41 @@ namespace Tests.CS
                     Assert.Equal("Maria Silva", Scalar(c, "SELECT nmParte FROM Processo WHERE cdProcesso = 1"));
                     Assert.Equal(false, Scalar(c, "SELECT inAtivo FROM Processo WHERE cdProcesso = 4"));
 
+                    // CONVERT to DATE drops the time; TRY_CONVERT gives NULL where CONVERT fails.
+                    Assert.Equal(new DateTime(2023, 12, 31), Scalar(c, "SELECT CONVERT(DATE, dtInclusao) FROM Processo WHERE cdProcesso = 1"));
+                    Assert.Equal(DBNull.Value, Scalar(c, "SELECT TRY_CONVERT(DATETIME, 'xx/yy/zzzz', 103)"));
+
+                    // An xml column: CROSS APPLY nodes() gives a row per node, value() reads XPath as the CDA queries do; the declaration is not kept.
+                    new SqlCommand("CREATE TABLE Cda (id INT NOT NULL, xml XML NOT NULL)", c).ExecuteNonQuery();
+                    new SqlCommand("INSERT INTO Cda VALUES (1, '<?xml version=\"1.0\" encoding=\"utf-16\"?><CDAe><Versao><Nome>Velho</Nome></Versao>" +
+                        "<Versao><Nome>Ana</Nome><L><Ano>2020</Ano><V>1.234,50</V></L><L><Ano>2021</Ano><V>10,00</V></L></Versao></CDAe>')", c).ExecuteNonQuery();
+                    using (var r = new SqlCommand(
+                        "SELECT x.l.value('Ano[1]', 'smallint') AS ano, CAST(REPLACE(REPLACE(x.l.value('(V)[1]', 'nvarchar(15)'), '.', ''), ',', '.') AS FLOAT) AS v," +
+                        " d.xml.value('(/CDAe/Versao[last()]/Nome)[1]', 'varchar(max)') AS nome FROM Cda d CROSS APPLY d.xml.nodes('/CDAe/Versao[last()]/L') AS x(l) ORDER BY 1", c).ExecuteReader())
+                    {
+                        Assert.True(r.Read());
+                        Assert.Equal((short)2020, r.GetInt16(0));
+                        Assert.Equal(1234.5, r.GetDouble(1));
+                        Assert.Equal("Ana", r.GetString(2));
+                        Assert.True(r.Read());
+                        Assert.Equal(10.0, r.GetDouble(1));
+                        Assert.False(r.Read());
+                    }
+                    Assert.Equal(4041.0, Scalar(c, "SELECT CAST(CAST(xml AS NVARCHAR(MAX)) AS XML).value('sum(/CDAe/Versao/L/Ano)', 'float') FROM Cda"));
+                    Assert.StartsWith("<CDAe>", (string)Scalar(c, "SELECT CAST(xml AS NVARCHAR(MAX)) FROM Cda"));
+
+                    // 026's login: the product version and the compatibility level it sets; DISTINCT(hostname) keeps the column's name.
+                    using (var r = new SqlCommand("SELECT CONVERT(VARCHAR(20), SERVERPROPERTY('productversion')) Versao, COMPATIBILITY_LEVEL Nivel FROM sys.databases WHERE name = '" + db + "'", c).ExecuteReader())
+                    {
+                        Assert.True(r.Read());
+                        Assert.StartsWith("11.", r.GetString(0));
+                        Assert.Equal((byte)110, r.GetByte(1));
+                    }
+                    new SqlCommand("ALTER DATABASE " + db + " SET COMPATIBILITY_LEVEL = 100", c).ExecuteNonQuery();
+                    Assert.Equal((byte)100, Scalar(c, "SELECT COMPATIBILITY_LEVEL FROM sys.databases WHERE name = '" + db + "'"));
+                    using (var r = new SqlCommand("SELECT DISTINCT(hostname) FROM master.dbo.sysprocesses WHERE spid = @@spid", c).ExecuteReader())
+                        Assert.Equal("hostname", r.GetName(0));
+
                     // Errors come back as SqlException with SQL Server's numbers.
                     var bad = Assert.Throws<SqlException>(() => new SqlCommand("SELECT * FROM Inexistente", c).ExecuteReader());
                     Assert.Equal(208, bad.Number);
