@@ -1829,3 +1829,19 @@ INSERT INTO TipoPessoa (inTipoPessoa, dsTipoPessoa) VALUES (14, 'Apelante')
 GO
 INSERT INTO TipoPessoa (inTipoPessoa, dsTipoPessoa) VALUES (15, 'Apelado')
 GO
+
+-- The sample processo that the IXRORA platform start (stubs/IXRORAHost, "IXRORAHost.exe 1") prints: processo 1
+-- at órgão 1, its document 1 (a one-line PDF, document kind 3, intermediate petition) and the pending (status 1,
+-- not yet sent) intermediate petition 1 on that document, with the petition kind its foreign key asks for.
+INSERT INTO Orgao (cdOrgao, dsOrgao, nrInstancia) VALUES (1, 'Foro Central', 1)
+GO
+INSERT INTO Processo (cdProcesso, cdOrgao, nrDistribuicao, dtInclusao, dtDistribuicao, vlCausa)
+VALUES (1, 1, '0000001-23.2024.8.26.0100', '2024-01-02 00:00:00', '2024-01-02 00:00:00', 1500.00)
+GO
+INSERT INTO SAJ_TipoDiversa (cdTipoDiversa, nmTipoDiversa) VALUES (1, 'Petição intermediária diversa')
+GO
+INSERT INTO DocumentoProcesso (cdProcesso, nrSequencia, dsDocumento, sbDocumento, dtGravaDoc, cdTipoDocumento, cdPetIntermediariaSAJ)
+VALUES (1, 1, 'Petição intermediária', 0x255044462D312E340A, '2024-01-02 10:00:00', 3, 1)
+GO
+INSERT INTO SAJ_PetIntermediaria (cdProcesso, nrSequenciaDoc, cdStatus, cdTipoDiversa) VALUES (1, 1, 1, 1)
+GO

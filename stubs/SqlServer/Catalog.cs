@@ -178,6 +178,13 @@ CREATE TABLE IF NOT EXISTS __tsql_objects (name TEXT COLLATE NOCASE PRIMARY KEY,
             "SELECT t_objid(tbl) AS object_id, indid AS stats_id, ii.seqno + 1 AS stats_column_id, ii.cid + 1 AS column_id FROM (" + indexes + "), pragma_index_info(xname) ii");
         View("sysconstraints", "constid INT, id INT, colid SMALLINT, status INT", "SELECT NULL AS constid, NULL AS id, NULL AS colid, NULL AS status WHERE 0");
         View("sysforeignkeys", "constid INT, fkeyid INT, rkeyid INT, fkey SMALLINT, rkey SMALLINT, keyno SMALLINT", "SELECT NULL AS constid, NULL AS fkeyid, NULL AS rkeyid, NULL AS fkey, NULL AS rkey, NULL AS keyno WHERE 0");
+        string types = string.Join(", ", "int bigint smallint tinyint bit float real decimal(38,0) numeric(38,0) money smallmoney datetime smalldatetime date char(8000) varchar(8000) nchar(4000) nvarchar(4000) text ntext binary(8000) varbinary(8000) image uniqueidentifier xml sysname"
+            .Split(' ').Select(d => "('" + d + "')"));
+        View("sys_types", "name NVARCHAR(128), system_type_id TINYINT, user_type_id INT, max_length SMALLINT, is_nullable BIT, is_user_defined BIT, is_table_type BIT",
+            "SELECT CASE instr(column1, '(') WHEN 0 THEN column1 ELSE substr(column1, 1, instr(column1, '(') - 1) END AS name, t_typeid(column1) AS system_type_id, t_typeid(column1) AS user_type_id, t_typelen(column1) AS max_length, 1 AS is_nullable, 0 AS is_user_defined, 0 AS is_table_type FROM (VALUES " + types + ")");
+        View("sys_assemblies", "name NVARCHAR(128), assembly_id INT", "SELECT NULL AS name, NULL AS assembly_id WHERE 0");
+        View("sys_assembly_types", "name NVARCHAR(128), assembly_id INT, assembly_class NVARCHAR(128), is_nullable BIT, is_fixed_length BIT, max_length SMALLINT",
+            "SELECT NULL AS name, NULL AS assembly_id, NULL AS assembly_class, NULL AS is_nullable, NULL AS is_fixed_length, NULL AS max_length WHERE 0");
         View("syslockinfo", "rsc_objid INT, req_spid INT", "SELECT NULL AS rsc_objid, NULL AS req_spid WHERE 0");
         View("sysprocesses", "spid SMALLINT, kpid SMALLINT, blocked SMALLINT, dbid SMALLINT, uid SMALLINT, login_time DATETIME, last_batch DATETIME, status NCHAR(30), hostname NCHAR(128), program_name NCHAR(128), hostprocess NCHAR(10), cmd NCHAR(16), nt_domain NCHAR(128), nt_username NCHAR(128), net_address NCHAR(12), loginame NCHAR(128)", null, true);
         View("sysdatabases", "name NVARCHAR(128), dbid SMALLINT, crdate DATETIME, filename NVARCHAR(260), cmptlevel TINYINT", null, true);

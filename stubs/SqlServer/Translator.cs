@@ -532,6 +532,7 @@ sealed class Translator
                 case "ISDATE": N(1, 1); return new X("t_isdate(" + Args() + ")", SqlType.Int);
                 case "OBJECT_ID": N(1, 2); return new X("t_object_id(" + Args() + ")", SqlType.Int);
                 case "DB_NAME": N(0, 1); return new X("t_db_name()", new SqlType(SqlKind.NVarChar, 128));
+                case "ASSEMBLYPROPERTY": N(2, 2); return new X("NULL", new SqlType(SqlKind.NVarChar, 128)); // no CLR assemblies are kept
                 case "DB_ID": N(0, 1); return new X("1", SqlType.Int);
                 case "SERVERPROPERTY":
                     {

@@ -122,7 +122,7 @@ static class Values
     static readonly string[] s_isoFormats = { DateFormat, "yyyy-MM-dd HH:mm:ss.ff", "yyyy-MM-dd HH:mm:ss.f", "yyyy-MM-dd HH:mm:ss", "yyyy-MM-dd HH:mm", "yyyy-MM-dd",
         "yyyy-MM-ddTHH:mm:ss.FFFFFFF", "yyyy-MM-ddTHH:mm:ss", "yyyyMMdd", "yyyyMMdd HH:mm:ss", "yyyyMMdd HH:mm:ss.fff", "yyyy/MM/dd", "yyyy/MM/dd HH:mm:ss", "yyyy.MM.dd", "HH:mm:ss", "HH:mm" };
     static readonly string[] s_dayFirst = { "d/M/yyyy", "d/M/yyyy H:mm:ss", "d/M/yyyy H:mm", "d/M/yyyy H:mm:ss.fff", "d-M-yyyy", "d.M.yyyy", "d-M-yyyy H:mm:ss", "d/M/yy", "d-M-yy", "d.M.yy" };
-    static readonly string[] s_monthFirst = { "M/d/yyyy", "M/d/yyyy H:mm:ss", "M/d/yyyy H:mm", "M/d/yyyy H:mm:ss.fff", "M-d-yyyy", "M.d.yyyy", "M-d-yyyy H:mm:ss", "M/d/yy", "M-d-yy", "M.d.yy",
+    static readonly string[] s_monthFirst = { "M/d/yyyy", "M/d/yyyy H:mm:ss", "M/d/yyyy H:mm", "M/d/yyyy H:mm:ss.fff", "M/d/yyyy h:mm:ss tt", "M-d-yyyy", "M.d.yyyy", "M-d-yyyy H:mm:ss", "M/d/yy", "M-d-yy", "M.d.yy",
         "MMM d yyyy", "MMM d yyyy h:mmtt", "MMM d yyyy h:mm:ss:ffftt", "MMM  d yyyy h:mmtt", "d MMM yyyy", "MMMM d, yyyy" };
 
     /// <summary>Reads a date string as SQL Server does under a DATEFORMAT (mdy for us_english, dmy ...).</summary>
@@ -132,7 +132,7 @@ static class Values
         var inv = CultureInfo.InvariantCulture;
         if (DateTime.TryParseExact(s, s_isoFormats, inv, DateTimeStyles.AllowWhiteSpaces, out d)) return true;
         if (DateTime.TryParseExact(s, dayFirst ? s_dayFirst : s_monthFirst, inv, DateTimeStyles.AllowWhiteSpaces, out d)) return true;
-        if (dayFirst && DateTime.TryParseExact(s, s_monthFirst.Skip(10).ToArray(), inv, DateTimeStyles.AllowWhiteSpaces, out d)) return true;
+        if (dayFirst && DateTime.TryParseExact(s, s_monthFirst.Skip(11).ToArray(), inv, DateTimeStyles.AllowWhiteSpaces, out d)) return true;
         return false;
     }
 

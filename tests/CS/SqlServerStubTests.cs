@@ -76,6 +76,7 @@ namespace Tests.CS
                         Assert.False(r.Read());
                     }
                     Assert.Equal(1, Scalar(c, "SELECT COUNT(*) FROM Processo p INNER JOIN Area a ON a.cdArea = p.cdArea WHERE a.dsArea = 'fiscal' AND p.dtInclusao < '01/01/2024'"));
+                    Assert.Equal(new DateTime(2026, 12, 14, 15, 6, 12), Scalar(c, "SELECT CONVERT(DATETIME, '12/14/2026 3:06:12 PM')"));
 
                     // An update in a transaction that is rolled back leaves the rows as they were.
                     using (var tx = c.BeginTransaction())
@@ -106,8 +107,8 @@ namespace Tests.CS
                     Assert.Equal(DBNull.Value, Scalar(c, "SELECT TRY_CONVERT(DATETIME, 'xx/yy/zzzz', 103)"));
 
                     // An xml column: CROSS APPLY nodes() gives a row per node, value() reads XPath as the CDA queries do; the declaration is not kept.
-                    new SqlCommand("CREATE TABLE Cda (id INT NOT NULL, xml XML NOT NULL)", c).ExecuteNonQuery();
-                    new SqlCommand("INSERT INTO Cda VALUES (1, '<?xml version=\"1.0\" encoding=\"utf-16\"?><CDAe><Versao><Nome>Velho</Nome></Versao>" +
+                    new SqlCommand("CREATE TABLE Cda (id INT NOT NULL, xml XML NOT NULL, bin VARBINARY(MAX) NULL)", c).ExecuteNonQuery();
+                    new SqlCommand("INSERT INTO Cda (id, xml) VALUES (1, '<?xml version=\"1.0\" encoding=\"utf-16\"?><CDAe><Versao><Nome>Velho</Nome></Versao>" +
                         "<Versao><Nome>Ana</Nome><L><Ano>2020</Ano><V>1.234,50</V></L><L><Ano>2021</Ano><V>10,00</V></L></Versao></CDAe>')", c).ExecuteNonQuery();
                     using (var r = new SqlCommand(
                         "SELECT x.l.value('Ano[1]', 'smallint') AS ano, CAST(REPLACE(REPLACE(x.l.value('(V)[1]', 'nvarchar(15)'), '.', ''), ',', '.') AS FLOAT) AS v," +
@@ -123,6 +124,8 @@ namespace Tests.CS
                     }
                     Assert.Equal(4041.0, Scalar(c, "SELECT CAST(CAST(xml AS NVARCHAR(MAX)) AS XML).value('sum(/CDAe/Versao/L/Ano)', 'float') FROM Cda"));
                     Assert.StartsWith("<CDAe>", (string)Scalar(c, "SELECT CAST(xml AS NVARCHAR(MAX)) FROM Cda"));
+                    using (var r = new SqlCommand("SELECT TOP 0 bin FROM Cda", c).ExecuteReader()) // varbinary(max) goes as image, with its table's name
+                        Assert.Equal(typeof(byte[]), r.GetFieldType(0));
 
                     // 026's login: the product version and the compatibility level it sets; DISTINCT(hostname) keeps the column's name.
                     using (var r = new SqlCommand("SELECT CONVERT(VARCHAR(20), SERVERPROPERTY('productversion')) Versao, COMPATIBILITY_LEVEL Nivel FROM sys.databases WHERE name = '" + db + "'", c).ExecuteReader())
