@@ -605,6 +605,22 @@ Public Class CertidaoDividaAtivaControlador
     ''' Executa a operacao de obter a lista de CDAs ligadas a processos.
     ''' </summary>
     ''' <returns>A lista obtida</returns>
+    ''' <summary>
+    ''' The certidão of that year and number, as ObterPeloAnoENumero gives it, when it is linked to the process
+    ''' pCodigoProcesso; a pCodigoProcesso of 0 takes it whatever process it is linked to. Nothing when it is not
+    ''' linked to that process.
+    ''' </summary>
+    Public Function ObterCDAProcesso(pAno As Short, pNumero As Integer, pCodigoProcesso As Integer) As DTOCertidaoDividaAtiva
+        If pCodigoProcesso <> 0 Then
+            Dim detalhesProcesso = Servico.ObterDadosProcesso(pAno, pNumero)
+            If detalhesProcesso Is Nothing OrElse detalhesProcesso.Codigo <> pCodigoProcesso Then
+                Return Nothing
+            End If
+        End If
+
+        Return ObterPeloAnoENumero(pAno, pNumero)
+    End Function
+
     Public Function ObterListaCDAProcessos() As IEnumerable(Of DTOCertidaoDividaAtiva) Implements ICertidaoDividaAtivaControlador.ObterListaCDAProcessos
         Dim ret As New List(Of DTOCertidaoDividaAtiva)
         ' ToList reads the whole service result before mapping, and only these five fields are

@@ -10,12 +10,14 @@ End Enum
 Public Enum PrioridadeProcesso As Integer
     ReuPreso = 0
     AntecipacaoTutela = 1
+    Normal = -1
 End Enum
 
 Public Enum ProbabilidadePerdaProcesso As Integer
     Provavel = 0
     Possivel = 1
     Remota = 2
+    NaoConfigurado = -1
 End Enum
 
 ''' <summary>
@@ -27,6 +29,7 @@ Public Enum SituacaoCertidaoDividaAtiva As Integer
     Cancelada = 1
     Ajuizada = 2
     Baixada = 3
+    Quitada = Baixada
 End Enum
 
 Public Enum SituacaoProcesso As Integer
@@ -38,6 +41,9 @@ Public Enum TipoAgrupamento As Integer
     SemAgrupamento = 0
     PorPessoa = 1
     PorPessoaECadastro = 2
+    NaoAgrupa = SemAgrupamento
+    AgrupaCertidoesPessoa = PorPessoa
+    AgrupaCertidoesMesmoCadastroOuPessoa = PorPessoaECadastro
 End Enum
 
 Public Enum TipoProcedimentoProcesso As Integer
@@ -45,4 +51,6 @@ Public Enum TipoProcedimentoProcesso As Integer
     Especial = 1
     Ordinario = 2
     RitoSumario = 3
+    Sumario = RitoSumario
+    Juizado = 4
 End Enum

@@ -8,11 +8,11 @@ Public Interface IProcessoControlador
     ''' the argument pass True. Changing it here reaches a caller only after that caller is
     ''' rebuilt.
     ''' </summary>
-    Function Adicionar(ByVal pProcesso As Negocio.DTOProcesso, Optional pPossuiIntegracaoSAJ As Boolean = True) As Integer
+    Function Adicionar(ByVal pProcesso As DTOProcesso, Optional pPossuiIntegracaoSAJ As Boolean = True) As Integer
 
-    Sub Excluir(ByVal pDTOProcesso As Negocio.DTOProcesso)
+    Sub Excluir(ByVal pDTOProcesso As DTOProcesso)
 
-    Sub ExcluirDoAR(ByVal pDTOProcesso As Negocio.DTOProcesso)
+    Sub ExcluirDoAR(ByVal pDTOProcesso As DTOProcesso)
 
     ''' <summary>
     ''' This looks up by the internal Integer code. ObterPeloNumeroDeDistribuicao looks up by
@@ -26,13 +26,13 @@ Public Interface IProcessoControlador
     ''' </summary>
     ''' <param name="pCodigoProcesso">Codigo do Processo</param>
     ''' <returns> lista de certidoes vinculadas ao processon</returns>
-    Function ObterCertidoesVinculadasAoProcesso(pCodigoProcesso As Integer) As System.Collections.Generic.IEnumerable(Of Negocio.DTOCertidaoDividaAtiva)
+    Function ObterCertidoesVinculadasAoProcesso(pCodigoProcesso As Integer) As System.Collections.Generic.IEnumerable(Of DTOCertidaoDividaAtiva)
 
-    Function ObterDadosPessoaPeloCodigo(pCodigoPessoa As Integer) As IXRORA.Negocio.DTOPessoaProcesso
+    Function ObterDadosPessoaPeloCodigo(pCodigoPessoa As Integer) As DTOPessoaProcesso
     ''' <summary>
     ''' CPF and CNPJ are passed as a String, so leading zeros are kept.
     ''' </summary>
-    Function ObterDadosPessoaPeloCPFCNPJ(pCPFCNPJ As String) As IXRORA.Negocio.DTOPessoaProcesso
+    Function ObterDadosPessoaPeloCPFCNPJ(pCPFCNPJ As String) As DTOPessoaProcesso
 
 
     ''' <summary>
@@ -59,7 +59,7 @@ Public Interface IProcessoControlador
     ''' <summary>
     ''' Obtém os parâmetros físicos pré determinados da execução fiscal
     ''' </summary>
-    Function ObterParametrosExecucaoFiscal() As Negocio.DTOParametrosExecucaoFiscal
+    Function ObterParametrosExecucaoFiscal() As DTOParametrosExecucaoFiscal
 
     ''' <summary>
     ''' Método para Alterar um processo
@@ -83,7 +83,7 @@ Public Interface IProcessoControlador
     ''' <summary>
     ''' Retorna o autor padrão, se já não existir retorna nulo
     ''' </summary>
-    Function ObterAutorPadrao() As Negocio.DTOPessoaProcesso
+    Function ObterAutorPadrao() As DTOPessoaProcesso
 
     Function VerificaSeProcessoUsaNovoConceito(pCodigoProcesso As Integer) As Boolean
 

@@ -122,7 +122,7 @@ Public Class ProcessoControlador
     ''' <param name="pDTOProcesso">Processo a ser adicionado ao sistema.</param>
     ''' <param name="pPossuiIntegracaoSAJ">Identifica que o sistema possui integração com o SAJ.</param>
     ''' <returns>Retorna o código do processo adicionado ao sistema</returns>
-    Public Function Adicionar(pDTOProcesso As DTOProcesso, pPossuiIntegracaoSAJ As Boolean) As Integer Implements IProcessoControlador.Adicionar
+    Public Function Adicionar(pDTOProcesso As DTOProcesso, Optional pPossuiIntegracaoSAJ As Boolean = True) As Integer Implements IProcessoControlador.Adicionar
         Dim processoDominio As IXRORA.Dominio.Processo = PreencherProcesso(pDTOProcesso)
         ' The code returned by the service is written back into pDTOProcesso, so the caller's DTO
         ' is changed as well as returned.
@@ -135,7 +135,7 @@ Public Class ProcessoControlador
     ''' </summary>
     ''' <param name="pDTOProcesso">Informações do processo a ser atualizado.</param>
     ''' <param name="pPossuiIntegracaoSAJ">Identifica que há integração com o SAJ.</param>
-    Public Function Atualizar(pDTOProcesso As DTOProcesso, pPossuiIntegracaoSAJ As Boolean) As Integer Implements IProcessoControlador.Atualizar
+    Public Function Atualizar(pDTOProcesso As DTOProcesso, Optional pPossuiIntegracaoSAJ As Boolean = True) As Integer Implements IProcessoControlador.Atualizar
         Dim processoDominio As IXRORA.Dominio.Processo = PreencherProcesso(pDTOProcesso)
         ' The returned code is written back into the caller's DTO, as in Adicionar.
         pDTOProcesso.Codigo = Me.Servico.Atualizar(processoDominio, pPossuiIntegracaoSAJ)
@@ -148,7 +148,7 @@ Public Class ProcessoControlador
     ''' <param name="pDTOProcesso">DTOProcesso a ser atualizado.</param>
     ''' <param name="pPossuiIntegracaoSAJ">Informa que o sistema possui integração com SAJ.</param>
     ''' <returns>Retorna o código do processo atualizado no sistema.</returns>
-    Public Function AtualizarDadosProcesso(pDTOProcesso As DTOProcesso, pPossuiIntegracaoSAJ As Boolean) As Integer Implements IProcessoControlador.AtualizarDadosProcesso
+    Public Function AtualizarDadosProcesso(pDTOProcesso As DTOProcesso, Optional pPossuiIntegracaoSAJ As Boolean = True) As Integer Implements IProcessoControlador.AtualizarDadosProcesso
         Dim processoDominio As IXRORA.Dominio.Processo = PreencherProcesso(pDTOProcesso)
         pDTOProcesso.Codigo = Servico.AtualizarDadosProcesso(processoDominio, pPossuiIntegracaoSAJ, True)
         Return pDTOProcesso.Codigo
@@ -457,7 +457,7 @@ Public Class ProcessoControlador
     ''' <param name="pNumeroCertidao">Número da certidão.</param>
     ''' <returns>Retorna a situação da certidão.</returns>
     Public Function ObterSituacaoCertidao(pAnoCertidao As Short, pNumeroCertidao As Integer) As SituacaoCertidaoDividaAtiva Implements IProcessoControlador.ObterSituacaoCertidao
-        Dim situacaoCertidao As Dominio.SituacaoCertidaoDividaAtiva = CertidaoDividaAtivaServico.ObterSituacao(pAnoCertidao, pNumeroCertidao)
+        Dim situacaoCertidao As Dominio.CertidaoDividaAtivaSituacao = CertidaoDividaAtivaServico.ObterSituacao(pAnoCertidao, pNumeroCertidao)
         ' The domain situation is mapped to this layer's enum by its numeric value, so both enums
         ' must keep the same underlying values.
         Return TORRAVO.Utils.EnumHelper.GetByValue(Of SituacaoCertidaoDividaAtiva)(situacaoCertidao)

@@ -23,5 +23,10 @@ Public Enum CertidaoDividaAtivaSituacao
     ''' Situação Suspensa.
     ''' </summary>
     Suspensa = 4
+    SemInformacao = Normal
+    Ativa = Normal
+    Ajuizado = Ajuizada
+    VigenteEmExecucao = Ajuizada
+    Suspenso = Suspensa
 End Enum
 End Namespace

@@ -15,5 +15,13 @@ Public Enum ConsultarProcessoOpcao
     ''' Consulta Cabeçalhos e o conteúdo dos documentos do processo.
     ''' </summary>
     incluirDocumentos = 2
+    DocumentoASerConsultado = documento
+    DadosBasico = incluirCabecalho
+    Movimentacoes = incluirCabecalho
+    Documentos = incluirDocumentos
+    TodosDocumentos = incluirDocumentos
+    IntegracaoTgalnovioDocumento = documento
+    IntegracaoTgalnovioBasico = incluirCabecalho
+    IntegracaoTgalnovioDocumentos = incluirDocumentos
 End Enum
 End Namespace

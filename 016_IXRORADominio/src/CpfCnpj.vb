@@ -7,7 +7,7 @@ Public Class CpfCnpj
     ''' serializing.
     ''' </summary>
     <XmlChoiceIdentifierAttribute("TipoDocumento"), XmlElement("Cpf"), XmlElement("Cnpj")>
-    Public Property a As String
+    Public Property CpfCnpj As String
 
     <XmlIgnore>
     Public TipoDocumento As TipoDocumentoCpfCnpj

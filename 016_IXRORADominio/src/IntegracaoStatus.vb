@@ -15,5 +15,7 @@ Public Enum IntegracaoStatus
     ''' Não foi possível inserir as cidades do arquivo.
     ''' </summary>
     Erro = 3
+    Enviado = SucessoParcial
+    Rejeitado = Erro
 End Enum
 End Namespace

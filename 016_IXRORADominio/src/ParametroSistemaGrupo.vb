@@ -11,5 +11,10 @@ Public Enum ParametroSistemaGrupo
     ''' Parâmetros do módulo de integração AR.
     ''' </summary>
     IntegracaoAR = 1
+    Geral = Processo
+    ProcessoInicial = Processo
+    TarefaAgendada = Processo
+    Integracao = IntegracaoAR
+    GRUPO_ARRECADACAO = IntegracaoAR
 End Enum
 End Namespace

@@ -1,7 +1,6 @@
 Namespace IXRORA.Dominio
 ''' <summary>
-''' Values start at 1, so a default-initialized variable holding 0 matches no priority, and
-''' Enum.IsDefined returns False for it.
+''' The priorities start at 1; 0 is Nenhuma, the value of a process without priority.
 ''' </summary>
 Public Enum PrioridadeProcesso
     ''' <summary>
@@ -20,5 +19,6 @@ Public Enum PrioridadeProcesso
     ''' Prioridade de Processo para tramitação preferencial de acordo Antecipação de tutela, art. 273 CPC.
     ''' </summary>
     AntecipacaoTutela = 4
+    Nenhuma = 0
 End Enum
 End Namespace

@@ -15,5 +15,6 @@ Public Enum ProbabilidadePerdaProcesso
     ''' Probabilidade Remota.
     ''' </summary>
     Remota = 2
+    Nenhuma = -1
 End Enum
 End Namespace

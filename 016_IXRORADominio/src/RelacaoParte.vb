@@ -12,5 +12,7 @@ Public Enum RelacaoParte
     ''' Relação das partes no processo, Réu(Parte B).
     ''' </summary>
     Reu = 2
+    Ativo = Autor
+    Passivo = Reu
 End Enum
 End Namespace

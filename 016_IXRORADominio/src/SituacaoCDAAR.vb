@@ -1,6 +1,6 @@
 Namespace IXRORA.Dominio
 ''' <summary>
-''' Normal and Cancelada equal CertidaoDividaAtivaSituacao values; the other members start at 1000
+''' Normal (Ativa) and Cancelada equal CertidaoDividaAtivaSituacao values; the other members start at 1000
 ''' so they never collide with its codes.
 ''' </summary>
 Public Enum SituacaoCDAAR
@@ -12,6 +12,7 @@ Public Enum SituacaoCDAAR
     ''' Situação Cancelda.
     ''' </summary>
     Cancelada = CertidaoDividaAtivaSituacao.Cancelada
+    Ativa = Normal
     ''' <summary>
     ''' Todas Situações.
     ''' </summary>

@@ -11,5 +11,7 @@ Public Enum SituacaoProcesso
     ''' Processo Baixado.
     ''' </summary>
     Baixado = 1
+    Ativa = Ativo
+    BaixaManual = Baixado
 End Enum
 End Namespace

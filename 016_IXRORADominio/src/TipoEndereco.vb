@@ -15,5 +15,6 @@ Public Enum TipoEndereco
     ''' Comercial.
     ''' </summary>
     Comercial = 3
+    PessoaFisicaJuridica = Correspondencia
 End Enum
 End Namespace

@@ -528,6 +528,72 @@ Public Class CertidaoDividaAtivaServico : Implements ICertidaoDividaAtivaServico
         Return CertidaoDividaAtivaProxy.ObterCertidaoDividaAtiva(pFiltroCDAContract)
     End Function
 
+    ''' <summary>
+    ''' Brings each certidão up to the last version the AR holds, its PDF included. One contract comes back per
+    ''' certidão, with Excecao telling why it was not updated.
+    ''' </summary>
+    Public Function AtualizarCDA(pListaIdsCDA As IEnumerable(Of Integer), pControleProgresso As TORRAVO.Utils.ControleProgresso) As IEnumerable(Of DRAVIREL.Integracao.Contracts.CertidaoDividaAtivaContract) Implements ICertidaoDividaAtivaServico.AtualizarCDA
+        Dim listaCertidoes As New List(Of DRAVIREL.Integracao.Contracts.CertidaoDividaAtivaContract)
+
+        For Each idCDA As Integer In pListaIdsCDA
+            If pControleProgresso IsNot Nothing Then
+                pControleProgresso.Informacao = "Atualizando Certidões de Dívida Ativa..."
+            End If
+            listaCertidoes.AddRange(AtualizarCDA(idCDA, True))
+        Next
+
+        Return listaCertidoes
+    End Function
+
+    ''' <summary>
+    ''' Replaces the data of the certidão (XML, values, version, cadastro, situation, and the PDF when pCarregaPDF) and
+    ''' its persons by those of its last version in the AR, in one transaction. Returns the AR's contract, with Excecao
+    ''' set when the update failed.
+    ''' </summary>
+    Public Function AtualizarCDA(pIdsCDA As Integer, pCarregaPDF As Boolean) As IEnumerable(Of DRAVIREL.Integracao.Contracts.CertidaoDividaAtivaContract) Implements ICertidaoDividaAtivaServico.AtualizarCDA
+        Dim cda As Dominio.CertidaoDividaAtiva = ObterPeloId(pIdsCDA)
+        Dim certidaoDividaAtivaContract As DRAVIREL.Integracao.Contracts.CertidaoDividaAtivaContract =
+            CertidaoDividaAtivaProxy.ObterCertidaoDividaAtivaPorAnoENumero(cda.Ano, cda.Numero, True, pCarregaPDF)
+
+        If certidaoDividaAtivaContract Is Nothing Then
+            certidaoDividaAtivaContract = New DRAVIREL.Integracao.Contracts.CertidaoDividaAtivaContract() With {
+                .Ano = cda.Ano, .Numero = cda.Numero, .Valor = cda.ValorTotal, .Situacao = cda.Situacao,
+                .Excecao = $"A Certidão de Dívida Ativa {cda.Ano}/{cda.Numero} não foi encontrada no GARMETIX AR."}
+        ElseIf String.IsNullOrWhiteSpace(certidaoDividaAtivaContract.Excecao) Then
+            Try
+                cda.XML = certidaoDividaAtivaContract.XML.DeserializeXml(Of Dominio.CertidaoDividaAtivaXML)()
+                cda.TextXML = certidaoDividaAtivaContract.XML
+                cda.ValorTotal = certidaoDividaAtivaContract.Valor
+                cda.ValorUfir = certidaoDividaAtivaContract.ValorUfir
+                cda.DataAtualizacao = certidaoDividaAtivaContract.DataAtualizacao
+                cda.NumeroVersao = certidaoDividaAtivaContract.NumeroVersao
+                cda.TipoCadastro = certidaoDividaAtivaContract.TipoCadastro
+                cda.NumeroCadastro = certidaoDividaAtivaContract.NumeroCadastro
+                cda.Situacao = MapearSituacaoDoAR(certidaoDividaAtivaContract.Situacao, certidaoDividaAtivaContract.FaseCobranca)
+                cda.ArquivoPDF = certidaoDividaAtivaContract.PDF
+
+                supBeginTrans()
+
+                AtualizaDadosCDA(cda, pCarregaPDF)
+
+                ExcluirPessoasCDA(cda)
+
+                For Each pessoa As Dominio.Pessoa In ObterOuImportarPessoasCDA(certidaoDividaAtivaContract)
+                    AdicionarPessoaCDA(cda.ID, pessoa.Codigo)
+                Next
+
+                supCommitTrans()
+            Catch ex As Exception
+                supRollback()
+                certidaoDividaAtivaContract.Excecao += String.Format("{0}{1}", Environment.NewLine, ex.Message)
+            End Try
+        End If
+
+        certidaoDividaAtivaContract.ID = cda.ID
+
+        Return New List(Of DRAVIREL.Integracao.Contracts.CertidaoDividaAtivaContract) From {certidaoDividaAtivaContract}
+    End Function
+
     Private Function MapearSituacaoDoAR(pSituacao As Short, pFase As Short) As Dominio.CertidaoDividaAtivaSituacao
         Dim pSituacaoCDA As Dominio.CertidaoDividaAtivaSituacao
 

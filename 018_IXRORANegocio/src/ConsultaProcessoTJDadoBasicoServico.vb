@@ -94,9 +94,9 @@ Public Class ConsultaProcessoTJDadoBasicoServico
 
                 objConsultaProcessoTJDadoBasico =
                     New ConsultaProcessoTJDadoBasico() With {
-                        .Numero = recBusca.Field("Numero").Value,
-                        .DataUltimaConsulta = recBusca.Field("DataUltimaConsulta").Value,
-                        .TextoXML = recBusca.Field("TextoXML").Value
+                        .Numero = recBusca.Fields("Numero").Value,
+                        .DataUltimaConsulta = recBusca.Fields("DataUltimaConsulta").Value,
+                        .TextoXML = recBusca.Fields("TextoXML").Value
                     }
 
             End If

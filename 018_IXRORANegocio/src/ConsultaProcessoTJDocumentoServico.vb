@@ -109,10 +109,10 @@ Public Class ConsultaProcessoTJDocumentoServico
 
                     lstConsultaProcessoTJDocumento.Add(
                         New ConsultaProcessoTJDocumento() With {
-                            .Numero = recBusca.Field("Numero").Value,
-                            .Documento = recBusca.Field("Documento").Value,
-                            .DataUltimaConsulta = recBusca.Field("DataUltimaConsulta").Value,
-                            .TextoXML = recBusca.Field("TextoXML").Value
+                            .Numero = recBusca.Fields("Numero").Value,
+                            .Documento = recBusca.Fields("Documento").Value,
+                            .DataUltimaConsulta = recBusca.Fields("DataUltimaConsulta").Value,
+                            .TextoXML = recBusca.Fields("TextoXML").Value
                             }
                     )
 
@@ -160,10 +160,10 @@ Public Class ConsultaProcessoTJDocumentoServico
 
                 objConsultaProcessoTJDocumento =
                     New ConsultaProcessoTJDocumento() With {
-                        .Numero = recBusca.Field("Numero").Value,
-                        .Documento = recBusca.Field("Documento").Value,
-                        .DataUltimaConsulta = recBusca.Field("DataUltimaConsulta").Value,
-                        .TextoXML = recBusca.Field("TextoXML").Value
+                        .Numero = recBusca.Fields("Numero").Value,
+                        .Documento = recBusca.Fields("Documento").Value,
+                        .DataUltimaConsulta = recBusca.Fields("DataUltimaConsulta").Value,
+                        .TextoXML = recBusca.Fields("TextoXML").Value
                     }
 
             End If

@@ -395,7 +395,7 @@ Namespace IXRORA.Negocio
             End Select
         End Sub
 
-        Private Function MontarEstruturaPessoa(ByVal pessoa As Pessoa) As tipoPessoa
+        Private Function MontarEstruturaPessoa(ByVal pessoa As Pessoa) As WebServiceTJE.tipoPessoa
             Dim ListaDocumento As New List(Of tipoDocumentoIdentificacao)
 
             ' An identity document is added only when its number is non-empty, and in that case
@@ -407,7 +407,7 @@ Namespace IXRORA.Negocio
                                    .tipoDocumento = modalidadeDocumentoIdentificador.CI})
             End If
 
-            Return New tipoPessoa With {
+            Return New WebServiceTJE.tipoPessoa With {
                 .nome = pessoa.NomeCompleto,
                 .sexo = DefineModalidadeGeneroPessoa(pessoa.Sexo),
                 .nomeGenitor = pessoa.NomePai,
@@ -437,15 +437,15 @@ Namespace IXRORA.Negocio
             End Select
         End Function
 
-        Private Function MontarEstruturaEndereco(ByVal pessoa As Pessoa) As tipoEndereco()
-            Dim ListaEndereco As New List(Of tipoEndereco)
+        Private Function MontarEstruturaEndereco(ByVal pessoa As Pessoa) As WebServiceTJE.tipoEndereco()
+            Dim ListaEndereco As New List(Of WebServiceTJE.tipoEndereco)
 
             ' An address taken from the CDA XML wins. The registered addresses are used only when
             ' it is missing, and then all of them are sent.
             Dim oEndereco As EnderecoCDAe = CarregarEnderecoXML(pessoa)
 
             If Not oEndereco Is Nothing Then
-                ListaEndereco.Add(New tipoEndereco With {
+                ListaEndereco.Add(New WebServiceTJE.tipoEndereco With {
                                   .logradouro = oEndereco.Logradouro,
                                   .numero = oEndereco.Numero,
                                   .complemento = oEndereco.Complemento,
@@ -457,7 +457,7 @@ Namespace IXRORA.Negocio
                                   )
             Else
                 For Each oEndereco2 As Endereco In EnderecoServico.CarregarEnderecos(pessoa.Codigo)
-                    ListaEndereco.Add(New tipoEndereco With {
+                    ListaEndereco.Add(New WebServiceTJE.tipoEndereco With {
                                         .logradouro = oEndereco2.Logradouro,
                                         .numero = oEndereco2.NumeroImovel,
                                         .complemento = oEndereco2.Complemento,
@@ -532,12 +532,12 @@ Namespace IXRORA.Negocio
             End Select
         End Sub
 
-        Private Function MontarEstruturaDocumentos() As tipoDocumento()
-            Dim Documentos As New List(Of tipoDocumento)
+        Private Function MontarEstruturaDocumentos() As WebServiceTJE.tipoDocumento()
+            Dim Documentos As New List(Of WebServiceTJE.tipoDocumento)
             Dim oMunicipio As String = ParametrosSistemaLegadoServico.ObterMunicipioPadrao.Nome
 
             For Each Documento In CarregarDocumentos()
-                Dim oDocumento As New tipoDocumento With {
+                Dim oDocumento As New WebServiceTJE.tipoDocumento With {
                                 .idDocumento = Documento.Sequencia.ToString,
                                 .tipoDocumento1 = If(Documento.TipoDocumentoSAJ IsNot Nothing, Documento.TipoDocumentoSAJ.CodigoCNJ.ToString, "58"),
                                 .nivelSigilo = If(Documento.NivelSigilo Is Nothing, 0, Documento.NivelSigilo.NivelSigiloTJE.Codigo),
@@ -577,12 +577,12 @@ Namespace IXRORA.Negocio
             Return If(Documentos.Count > 0, Documentos.ToArray, Nothing)
         End Function
 
-        Private Function MontarEstruturaDocumentosPeticaoIntercorrente() As tipoDocumento()
-            Dim Documentos As New List(Of tipoDocumento)
+        Private Function MontarEstruturaDocumentosPeticaoIntercorrente() As WebServiceTJE.tipoDocumento()
+            Dim Documentos As New List(Of WebServiceTJE.tipoDocumento)
             Dim oMunicipio As String = ParametrosSistemaLegadoServico.ObterMunicipioPadrao.Nome
 
             For Each Documento In CarregarDocumentosPeticaoIntercorrente()
-                Dim oDocumento As New tipoDocumento With {
+                Dim oDocumento As New WebServiceTJE.tipoDocumento With {
                                 .idDocumento = Documento.Sequencia.ToString,
                                 .tipoDocumento1 = If(Documento.TipoDocumentoSAJ Is Nothing, "57", Documento.TipoDocumentoSAJ.CodigoCNJ.ToString),
                                 .nivelSigilo = If(Documento.NivelSigilo Is Nothing, 0, Documento.NivelSigilo.NivelSigiloTJE.Codigo),
@@ -606,7 +606,7 @@ Namespace IXRORA.Negocio
                 oDocumento.conteudo = IO.File.ReadAllBytes(oCaminhoDocumentoAssinado)
 
                 'Adição de documentos vinculados
-                Dim ListaDocumentoVinculado As New List(Of tipoDocumento)
+                Dim ListaDocumentoVinculado As New List(Of WebServiceTJE.tipoDocumento)
                 Dim oContadorVinculado As Integer = 0
 
                 ' This is called once per main document and takes no arguments, so every main
@@ -616,7 +616,7 @@ Namespace IXRORA.Negocio
                 For Each DocumentoVinculado In CarregarDocumentosVinculadosPeticaoIntercorrente()
                     oContadorVinculado += 1
 
-                    Dim oDocumentoVinculado As New tipoDocumento With {
+                    Dim oDocumentoVinculado As New WebServiceTJE.tipoDocumento With {
                                                 .idDocumento = DocumentoVinculado.Sequencia.ToString,
                                                 .tipoDocumento1 = If(DocumentoVinculado.TipoDocumentoSAJ Is Nothing, "80",
                                                                      DocumentoVinculado.TipoDocumentoSAJ.CodigoCNJ.ToString),
@@ -660,7 +660,7 @@ Namespace IXRORA.Negocio
         Private Function MontarAssinatura(ByVal xml As String) As tipoAssinatura()
             ' The certificate for TipoDocumento.Outro signs every document XML, whatever the
             ' document's own type.
-            Dim cert As System.Security.Cryptography.X509Certificates.X509Certificate2 = ParametroSAJServico.ObterCertificado(TipoDocumento.Outro)
+            Dim cert As System.Security.Cryptography.X509Certificates.X509Certificate2 = ParametroSAJServico.ObterCertificado(Dominio.TipoDocumento.Outro)
             Dim xml_assinado As System.Security.Cryptography.Xml.SignedXml = CertificateHelper.XMLSignature(xml, cert)
 
             Dim ListaAssinatura As New List(Of tipoAssinatura)

@@ -33,7 +33,7 @@ Namespace IXRORA.Negocio
                     Do Until .EOF
                         competenciaList.Add(New Dominio.TJECompetencia() With {
                             .Codigo = CInt(rs("cdCompetenciaTJE").Value),
-                            .Nome = CStr(.Item("nmCompetenciaTJE").Value)
+                            .Nome = CStr(rs.Item("nmCompetenciaTJE").Value)
                         })
                         .MoveNext()
                     Loop
