@@ -31,6 +31,35 @@ namespace Stimulsoft.Report.Dictionary
         public StiDatabaseCollection Databases { get; private set; }
         public StiRestrictions Restrictions { get; private set; }
         internal List<StiDataSource> DataSources { get; private set; }
+
+        /// <summary>The stand-in keeps no state of the data between renderings: nothing to clear.</summary>
+        public void ClearAllStates()
+        {
+        }
+
+        /// <summary>Registered data are read as they are at each rendering: there is no schema to synchronise.</summary>
+        public void SynchronizeBusinessObjects()
+        {
+        }
+
+        public void Synchronize()
+        {
+        }
+    }
+
+    public class StiDataSourcesCollection
+    {
+        private readonly List<StiDataSource> _items;
+
+        internal StiDataSourcesCollection(List<StiDataSource> items)
+        {
+            _items = items;
+        }
+
+        public void Clear()
+        {
+            _items.Clear();
+        }
     }
 
     public class StiRestrictions
@@ -180,6 +209,17 @@ namespace Stimulsoft.Report.Dictionary
         }
 
         public string ConnectionString { get; set; }
+    }
+
+    /// <summary>An ODBC connection of the report: its sources are read through SqlClient, which takes the program's
+    /// SERVER/DATABASE/UID/PWD connect strings.</summary>
+    public class StiOdbcDatabase : StiSqlDatabase
+    {
+        public StiOdbcDatabase(string name, string alias, string connectionString, bool promptUserNameAndPassword)
+            : base(name, connectionString)
+        {
+            Alias = alias;
+        }
     }
 
     public class StiXmlDatabase : StiDatabase

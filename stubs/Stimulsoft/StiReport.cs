@@ -18,7 +18,7 @@ using Stimulsoft.Report.Export;
 
 namespace Stimulsoft.Report
 {
-    public enum StiExportFormat { None, Pdf, Csv }
+    public enum StiExportFormat { None, Pdf, Csv, Word2007, Excel2007 }
 
     public class StiReport : IDisposable
     {
@@ -70,6 +70,44 @@ namespace Stimulsoft.Report
         public void RegData(string name, DataSet data)
         {
             _registeredData[name] = data;
+        }
+
+        /// <summary>
+        /// Business objects: a table, or an object or list of objects that become the rows of a table named name
+        /// (a column for each public property).
+        /// </summary>
+        public void RegData(string name, object data)
+        {
+            var dataSet = data as DataSet;
+            if (dataSet == null)
+            {
+                var table = data as DataTable;
+                table = table == null ? TableOf(name, data) : table.Copy();
+                dataSet = new DataSet(name);
+                dataSet.Tables.Add(table);
+            }
+            _registeredData[name] = dataSet;
+        }
+
+        private static DataTable TableOf(string name, object data)
+        {
+            var items = data is System.Collections.IEnumerable && !(data is string)
+                ? ((System.Collections.IEnumerable)data).Cast<object>().ToList() : new List<object> { data };
+            var table = new DataTable(name);
+            var first = items.FirstOrDefault(i => i != null);
+            if (first == null) return table;
+            var properties = first.GetType().GetProperties().Where(p => p.CanRead && p.GetIndexParameters().Length == 0).ToList();
+            foreach (var property in properties)
+                table.Columns.Add(property.Name, Nullable.GetUnderlyingType(property.PropertyType) ?? property.PropertyType);
+            foreach (var item in items.Where(i => i != null))
+                table.Rows.Add(properties.Select(p => p.GetValue(item, null) ?? DBNull.Value).ToArray());
+            return table;
+        }
+
+        /// <summary>The data sources of the report's dictionary.</summary>
+        public StiDataSourcesCollection DataSources
+        {
+            get { return new StiDataSourcesCollection(Dictionary.DataSources); }
         }
 
         #region Load and save
@@ -479,18 +517,29 @@ namespace Stimulsoft.Report
                 Render(false);
 
             using (var stream = File.Create(fileName))
+                Write(format, stream);
+        }
+
+        /// <summary>Writes into the stream, leaving it open (a CSV export closes it).</summary>
+        public void ExportDocument(StiExportFormat format, Stream stream)
+        {
+            if (RenderedPages == null)
+                Render(false);
+            Write(format, stream);
+        }
+
+        private void Write(StiExportFormat format, Stream stream)
+        {
+            switch (format)
             {
-                switch (format)
-                {
-                    case StiExportFormat.Pdf:
-                        PdfWriter.Write(RenderedPages, stream);
-                        break;
-                    case StiExportFormat.Csv:
-                        CsvWriter.Write(RenderedPages, stream);
-                        break;
-                    default:
-                        throw new NotSupportedException("Formato de exportação não suportado: " + format);
-                }
+                case StiExportFormat.Pdf:
+                    PdfWriter.Write(RenderedPages, stream);
+                    break;
+                case StiExportFormat.Csv:
+                    CsvWriter.Write(RenderedPages, stream);
+                    break;
+                default:
+                    throw new NotSupportedException("Formato de exportação não suportado: " + format);
             }
         }
 

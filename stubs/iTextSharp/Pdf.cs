@@ -1,12 +1,12 @@
 // Stand-in for iTextSharp 5 (not served): the PdfReader, PdfStamper.CreateSignature, PdfSignatureAppearance and
-// Rectangle members that IXRORA.Core's CertificateHelper.AssinarPdf calls. The stamper keeps the document bytes;
-// MakeSignature (pdf.security) writes them out.
+// Rectangle members that the CertificateHelpers (015's AssinarPdf, 002's PDFSignature) call. The stamper keeps the
+// document bytes; MakeSignature (pdf.security) writes them out. Merge.cs has the page-merging members.
 using System;
 using System.IO;
 
 namespace iTextSharp.text
 {
-    public class Rectangle
+    public partial class Rectangle
     {
         public Rectangle(float llx, float lly, float urx, float ury)
         {
@@ -25,7 +25,7 @@ namespace iTextSharp.text
 
 namespace iTextSharp.text.pdf
 {
-    public class PdfReader
+    public partial class PdfReader
     {
         /// <summary>
         /// Takes a copy of the document; like iText, refuses bytes that are not a PDF.
