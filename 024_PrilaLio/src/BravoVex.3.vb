@@ -17,7 +17,7 @@ Partial Public Class BravoVex
             ' blank.
             If Val(zzzCompleteDateMask) = 0 AndAlso Not String.IsNullOrWhiteSpace(zzzCompleteDateMask) Then
                 'nessuna data inserita
-                zzzCompleteDateMask = CStr(Switch(Mask = "DD", Day(locToday),
+                zzzCompleteDateMask = CStr(VB.Switch(Mask = "DD", VB.Day(locToday),
                                                   Mask = "MM", Month(locToday),
                                                   Mask = "YYYY", Year(locToday)))
             End If
@@ -33,7 +33,7 @@ Partial Public Class BravoVex
                     ' A missing day takes today's day only when the entered month is the current
                     ' month. Otherwise it becomes 01.
                     If CShort(Microsoft.VisualBasic.Right(zzzCompleteDateMask, 2)) = Month(locToday) Then
-                        Mid(locCompletedDate, 1, 2) = Format6(Day(locToday), "00")
+                        Mid(locCompletedDate, 1, 2) = Format6(VB.Day(locToday), "00")
                     Else
                         Mid(locCompletedDate, 1, 2) = "01"
                     End If
@@ -107,8 +107,8 @@ Partial Public Class BravoVex
                 If Microsoft.VisualBasic.Left(zzzCompleteDateMask, 2) = "00" Then
                     locCompletedDate = zzzCompleteDateMask
 
-                    If IsDate6(Format6(Day(locToday), "00") & Microsoft.VisualBasic.Right(zzzCompleteDateMask, 6)) AndAlso Format6(locToday, "MM/YY") = Microsoft.VisualBasic.Right(zzzCompleteDateMask, 5) Then
-                        Mid(locCompletedDate, 1, 2) = Format6(Day(locToday), "00")
+                    If IsDate6(Format6(VB.Day(locToday), "00") & Microsoft.VisualBasic.Right(zzzCompleteDateMask, 6)) AndAlso Format6(locToday, "MM/YY") = Microsoft.VisualBasic.Right(zzzCompleteDateMask, 5) Then
+                        Mid(locCompletedDate, 1, 2) = Format6(VB.Day(locToday), "00")
                     Else
                         Mid(locCompletedDate, 1, 2) = "01"
                     End If
@@ -117,7 +117,7 @@ Partial Public Class BravoVex
                 If Mid(zzzCompleteDateMask, 4, 2) = "00" Then
                     locCompletedDate = zzzCompleteDateMask
 
-                    If IsDate6(Microsoft.VisualBasic.Left(zzzCompleteDateMask, 3) & Format6(Month(locToday), "00") & "/19" & Microsoft.VisualBasic.Right(zzzCompleteDateMask, 2)) AndAlso CShort(Microsoft.VisualBasic.Left(zzzCompleteDateMask, 2)) = Day(locToday) AndAlso CShort(Microsoft.VisualBasic.Right(zzzCompleteDateMask, 2)) + 1900 = Year(locToday) Then
+                    If IsDate6(Microsoft.VisualBasic.Left(zzzCompleteDateMask, 3) & Format6(Month(locToday), "00") & "/19" & Microsoft.VisualBasic.Right(zzzCompleteDateMask, 2)) AndAlso CShort(Microsoft.VisualBasic.Left(zzzCompleteDateMask, 2)) = VB.Day(locToday) AndAlso CShort(Microsoft.VisualBasic.Right(zzzCompleteDateMask, 2)) + 1900 = Year(locToday) Then
                         Mid(locCompletedDate, 4, 2) = Format6(Month(locToday), "00")
                     Else
                         Mid(locCompletedDate, 4, 2) = "01"
@@ -165,7 +165,7 @@ Partial Public Class BravoVex
                 If Microsoft.VisualBasic.Left(zzzCompleteDateMask, 2) = "00" AndAlso Microsoft.VisualBasic.Right(parText, 4) = "0000" Then 'senza anno non posso fare niente se non metterci l'anno corrente.
 
                     locCompletedDate = zzzCompleteDateMask
-                    If IsDate6(Format6(Day(locToday), "00") & Mid(zzzCompleteDateMask, 3, 4) & Format6(Year(locToday), "0000")) AndAlso Month(locToday) = CShort(Mid(zzzCompleteDateMask, 4, 2)) Then
+                    If IsDate6(Format6(VB.Day(locToday), "00") & Mid(zzzCompleteDateMask, 3, 4) & Format6(Year(locToday), "0000")) AndAlso Month(locToday) = CShort(Mid(zzzCompleteDateMask, 4, 2)) Then
                         locCompletedDate = Format6(locToday, "DD/MM/YYYY")
                     Else
                         Mid(locCompletedDate, 1, 2) = "01"
@@ -193,7 +193,7 @@ Partial Public Class BravoVex
 
                 If Microsoft.VisualBasic.Mid(zzzCompleteDateMask, 4, 2) = "00" Then
                     locCompletedDate = zzzCompleteDateMask
-                    If IsDate6(Microsoft.VisualBasic.Left(zzzCompleteDateMask, 3) & Format6(Month(locToday), "00") & "/" & Microsoft.VisualBasic.Right(zzzCompleteDateMask, 4)) AndAlso CShort(Microsoft.VisualBasic.Left(zzzCompleteDateMask, 2)) = Day(locToday) AndAlso CShort(Microsoft.VisualBasic.Right(zzzCompleteDateMask, 4)) = Year(locToday) Then
+                    If IsDate6(Microsoft.VisualBasic.Left(zzzCompleteDateMask, 3) & Format6(Month(locToday), "00") & "/" & Microsoft.VisualBasic.Right(zzzCompleteDateMask, 4)) AndAlso CShort(Microsoft.VisualBasic.Left(zzzCompleteDateMask, 2)) = VB.Day(locToday) AndAlso CShort(Microsoft.VisualBasic.Right(zzzCompleteDateMask, 4)) = Year(locToday) Then
                         Mid(locCompletedDate, 4, 2) = Format6(Month(locToday), "00")
                     Else
                         Mid(locCompletedDate, 4, 2) = "01"
@@ -203,8 +203,8 @@ Partial Public Class BravoVex
 
                 If Microsoft.VisualBasic.Left(zzzCompleteDateMask, 2) = "00" Then
                     locCompletedDate = zzzCompleteDateMask
-                    If IsDate6(Format6(Day(locToday), "00") & Microsoft.VisualBasic.Right(zzzCompleteDateMask, 8)) AndAlso Format6(locToday, "MM/YYYY") = Microsoft.VisualBasic.Right(zzzCompleteDateMask, 7) Then
-                        Mid(locCompletedDate, 1, 2) = Format6(Day(locToday), "00")
+                    If IsDate6(Format6(VB.Day(locToday), "00") & Microsoft.VisualBasic.Right(zzzCompleteDateMask, 8)) AndAlso Format6(locToday, "MM/YYYY") = Microsoft.VisualBasic.Right(zzzCompleteDateMask, 7) Then
+                        Mid(locCompletedDate, 1, 2) = Format6(VB.Day(locToday), "00")
                     Else
                         Mid(locCompletedDate, 1, 2) = "01"
                     End If
@@ -416,7 +416,7 @@ Partial Public Class BravoVex
         Dim locSubString As String
         Dim locMaskEditorMask As Boolean = False
 
-        If DataType = BravoVexDataType.Text Then
+        If DataType = BravoVexDataType.Alphanumeric Then
             ' Each "&" is wrapped in quotes, except that no quote is added before one at the start
             ' or after one at the end. The search restarts at locI + 2, which skips the "&" just
             ' quoted.

@@ -148,38 +148,6 @@ Partial Public Class BravoVex
         End Set
     End Property
 
-    Private Property ISUMask_Description() As String Implements ISUMask.Description
-        Get
-            Return Description
-        End Get
-        Set(ByVal value As String)
-            Description = value
-        End Set
-    End Property
-
-    Private ReadOnly Property ISUMask_FormattedText() As String Implements ISUMask.FormattedText
-        Get
-            Return FormattedText
-        End Get
-    End Property
-
-    Private Property ISUMask_Mask() As String Implements ISUMask.Mask
-        Get
-            Return Mask
-        End Get
-        Set(ByVal value As String)
-            Mask = value
-        End Set
-    End Property
-
-    Private Property ISUMask_Required() As Boolean Implements ISUMask.Required
-        Get
-            Return Required
-        End Get
-        Set(ByVal value As Boolean)
-            Required = value
-        End Set
-    End Property
 #End Region
 End Class
 

@@ -42,7 +42,7 @@ Partial Public Class BravoVex
     ''' <summary>
     ''' Obtém ou define um valor que indica a aparência da borda da máscara.
     ''' </summary>
-    <ComponentModel.DefaultValue(BravoVexAppearance.ThreeD)>
+    <ComponentModel.DefaultValue(BravoVexAppearance.[Default])>
     Public Property Appearance As BravoVexAppearance
         Get
             Return txtNormal.Appearance
@@ -329,7 +329,7 @@ Partial Public Class BravoVex
     ''' Obtém ou define um valor que determina se o controle e os componentes Caption, Description e HelpButton serão habilitados.
     ''' </summary>
     <ComponentModel.DefaultValue(True)>
-    Public Shadows Property Enabled As Boolean
+    Public Shadows Property Enabled As Boolean Implements ISUControl.Enabled
         Get
             Return MyBase.Enabled
         End Get
@@ -532,7 +532,7 @@ Partial Public Class BravoVex
                             value = Replace(value, Chr(0), String.Empty)
                         End If
                         While InStr(InStr(value, ",") + 1, value, ",") > 0
-                            value = Strings.Left(m_mask, InStr(InStr(value, ",") + 1, value, ",") - 1) & Strings.Right(value, Len6(value) - InStr(InStr(value, ",") + 1, value, ","))
+                            value = Strings.Left(value, InStr(InStr(value, ",") + 1, value, ",") - 1) & Strings.Right(value, Len6(value) - InStr(InStr(value, ",") + 1, value, ","))
                         End While
                         ' This guarantees a digit placeholder before the comma, so ",00"
                         ' becomes "0,00".
@@ -698,7 +698,7 @@ Partial Public Class BravoVex
     ''' <summary>
     ''' Obtém ou define um valor que indica se, durante a digitação no controle, irá manter o valor selecionado ou terá o valor digitado.
     ''' </summary>
-    <ComponentModel.DefaultValue(BravoVexSelectionMode.Selected)>
+    <ComponentModel.DefaultValue(BravoVexSelectionMode.Never)>
     Public Property SelectionMode As BravoVexSelectionMode
         Get
             Return _SelectionMode
@@ -729,7 +729,7 @@ Partial Public Class BravoVex
     ''' <summary>
     ''' Obtém ou define um valor que converte o texto inserido para maiúsculo ou minúsculo.
     ''' </summary>
-    <ComponentModel.DefaultValue(BravoVexStringCase.Normal)>
+    <ComponentModel.DefaultValue(BravoVexStringCase.None)>
     Public Property StringCase As BravoVexStringCase
         Get
             Return m_stringCase

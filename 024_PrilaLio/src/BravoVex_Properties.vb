@@ -21,7 +21,7 @@ Partial Public Class BravoVex
     <Browsable(True)>
     <DesignerSerializationVisibility(DesignerSerializationVisibility.Visible)>
     <VB6AnnotationAttribute(ScalarParams:="UseNumericComparison")>
-    Public Overloads Property Text As String
+    Public Overloads Property Text As String Implements ISUControl.Text
         Get
             Return m_text
         End Get
@@ -449,7 +449,7 @@ Partial Public Class BravoVex
         End Set
     End Property
 
-    <DefaultValue(BravoVexButton.TwoBox)>
+    <DefaultValue(BravoVexButton.LookUp)>
     Public Property Version() As BravoVexButton
         Get
             Return m_version

@@ -6,5 +6,12 @@ Public Interface ISURichTextBox
     ''' </summary>
     Property Html As String
     Property Rtf As String
+    Property SelBold As Boolean
+    Property SelLength As Integer
+    Property SelStart As Integer
+    Property SelText As String
+    Property SelUnderline As Boolean
+
+    Sub AppendText(ByVal text As String)
 
 End Interface

@@ -63,7 +63,7 @@ Public Class SUButtonBarButton
     <DefaultValue(False)>
     Public Property [Default]() As Boolean
 
-    Public Property Enabled() As Boolean
+    Public Property Enabled() As Boolean Implements ISUControl.Enabled
         Get
             Return Me.m_enabled
         End Get
@@ -157,7 +157,7 @@ Public Class SUButtonBarButton
         End Set
     End Property
 
-    Public Property Text() As String
+    Public Property Text() As String Implements ISUControl.Text
         Get
             Return Me.m_text
         End Get
@@ -278,7 +278,7 @@ Public Class SUButtonBarButtons
             Me.Add(button)
         Next
     End Sub
-    Public Overloads ReadOnly Property Item(ByVal index As Integer) As SUButtonBarButton
+    Default Public Overloads ReadOnly Property Item(ByVal index As Integer) As SUButtonBarButton
         Get
             Try
                 ' Indexes start at 1. An index out of range, or any other failure, returns Nothing
@@ -289,7 +289,7 @@ Public Class SUButtonBarButtons
             End Try
         End Get
     End Property
-    Public Overloads ReadOnly Property Item(ByVal key As String) As SUButtonBarButton
+    Default Public Overloads ReadOnly Property Item(ByVal key As String) As SUButtonBarButton
         Get
             ' This returns the first button whose Text matches ignoring case, not a unique key.
             Return Me.Find(Function(b) String.Equals(b.Text, key, System.StringComparison.OrdinalIgnoreCase))

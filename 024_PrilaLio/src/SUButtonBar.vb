@@ -690,7 +690,7 @@ Partial Public Class SUButtonBar
 		End Get
 	End Property
 
-	Private Property IButtonControl_Enabled As Boolean
+	Private Property IButtonControl_Enabled As Boolean Implements ISUControl.Enabled
 		Get
 			Return Enabled
 		End Get
@@ -717,7 +717,7 @@ Partial Public Class SUButtonBar
 		End Set
 	End Property
 
-	Private Property IButtonControl_Text As String
+	Private Property IButtonControl_Text As String Implements ISUControl.Text
 		Get
 			Return DirectCast(Me, UserControl).Text
 		End Get

@@ -47,6 +47,15 @@ Public Class SUCheckBox
         End Set
     End Property
 
+    Private Property ISUControl_Enabled As Boolean Implements ISUControl.Enabled
+        Get
+            Return MyBase.Enabled
+        End Get
+        Set(value As Boolean)
+            MyBase.Enabled = value
+        End Set
+    End Property
+
     Private Property ISUControl_Name As String Implements ISUControl.Name
         Get
             Return Name
@@ -62,6 +71,15 @@ Public Class SUCheckBox
         End Get
         Set(value As String)
             MyBase.Tag = value
+        End Set
+    End Property
+
+    Private Property ISUControl_Text As String Implements ISUControl.Text
+        Get
+            Return MyBase.Text
+        End Get
+        Set(value As String)
+            MyBase.Text = value
         End Set
     End Property
 

@@ -25,7 +25,7 @@ Public Class SUComboBox
     ''' The interface Item reads and writes ItemData, the integer kept per entry. The entry text
     ''' comes through List instead.
     ''' </summary>
-    Private Property ISUComboBox_Item(index As Integer) As Integer Implements ISUComboBox.Item
+    Private Property ISUComboBox_Item(index As Integer) As Integer Implements ISUComboBox.ItemData
         Get
             Return MyBase.ItemData(index)
         End Get
@@ -57,6 +57,28 @@ Public Class SUComboBox
     End Sub
 
 
+    Private Property ISUControl_Enabled As Boolean Implements ISUControl.Enabled
+        Get
+            Return MyBase.Enabled
+        End Get
+        Set(value As Boolean)
+            MyBase.Enabled = value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' The VB6 Locked under the name that the designer files set, as on BravoVex.
+    ''' </summary>
+    <DefaultValue(False)>
+    Public Property Locked6 As Boolean
+        Get
+            Return MyBase.Locked
+        End Get
+        Set(value As Boolean)
+            MyBase.Locked = value
+        End Set
+    End Property
+
     Private Property ISUControl_Name As String Implements ISUControl.Name
         Get
             Return Name
@@ -73,6 +95,15 @@ Public Class SUComboBox
         End Get
         Set(value As String)
             MyBase.Tag = value
+        End Set
+    End Property
+
+    Private Property ISUControl_Text As String Implements ISUControl.Text
+        Get
+            Return MyBase.Text
+        End Get
+        Set(value As String)
+            MyBase.Text = value
         End Set
     End Property
 

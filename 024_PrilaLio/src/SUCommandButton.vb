@@ -2,14 +2,22 @@ Imports System.ComponentModel
 Imports VBLibrary
 
 ''' <summary>
-''' Exposes the VB6 command button through ISUCommandButton. Only Name, Tag and Visible are
-''' implemented here, each forwarding to the base control.
+''' Exposes the VB6 command button through ISUCommandButton. Each interface member forwards to
+''' the base control.
 ''' </summary>
 <ToolboxBitmap(GetType(Button)), ToolboxItem(True)>
 Public Class SUCommandButton
     Inherits VB6CommandButton
     Implements ISUCommandButton
 
+    Private Property ISUControl_Enabled As Boolean Implements ISUControl.Enabled
+        Get
+            Return MyBase.Enabled
+        End Get
+        Set(value As Boolean)
+            MyBase.Enabled = value
+        End Set
+    End Property
 
     Private Property ISUControl_Name As String Implements ISUControl.Name
         Get
@@ -26,6 +34,15 @@ Public Class SUCommandButton
         End Get
         Set(value As String)
             MyBase.Tag = value
+        End Set
+    End Property
+
+    Private Property ISUControl_Text As String Implements ISUControl.Text
+        Get
+            Return MyBase.Text
+        End Get
+        Set(value As String)
+            MyBase.Text = value
         End Set
     End Property
 

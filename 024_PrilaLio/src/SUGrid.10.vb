@@ -192,7 +192,7 @@ Partial Public Class SUGrid
                 ' view are not written here.
                 m_buffer(zzzVisibleRowIndex(iNextRow), iNextCol) = r_Proposed
 
-                If DataMode = SUGridDataMode.Bound Then
+                If DataMode = SUGridDataMode.Linked Then
                     zzzRefreshBound(iNextRow, iNextCol)
                 Else
                     ' Fora do modo Bound nao ha refresh e redraw automatico,

@@ -8,11 +8,6 @@ Partial Public Class SUGrid
     Inherits SUUserControl
     Implements ISUGrid
 
-    ''' <summary>
-    ''' Its value &amp;H10 is the header-left code that ColumnStyle adds and tests for.
-    ''' </summary>
-    Private Const VK_SHIFT As Integer = &H10
-
 #Region "ISUGrid Members"
 
     <Browsable(False)>
@@ -617,7 +612,7 @@ Partial Public Class SUGrid
 
     <Description("The header text displayed for the column. If the last column the grid will no longer control the width."),
      DefaultValue("")>
-    Public Property ColumnName(Index As Short) As String
+    Public Property ColumnName(Index As Short) As String Implements ISUGrid.ColumnName
         Get
             Return Column(Index).Header
         End Get
@@ -763,7 +758,7 @@ Partial Public Class SUGrid
         End Set
     End Property
 
-    <DefaultValue(SUGridScrollBar.Default)>
+    <DefaultValue(SUGridScrollBar.Never)>
     Public Property ColumnScrollbar(Index As Short) As SUGridScrollBar
         Get
             Return Column(Index).Scrollbar
@@ -975,7 +970,7 @@ Partial Public Class SUGrid
     End Property
 
     <Description("0-None(cell type unknown), 1-Bound, 2-Unbound, 3-Calculated, 4-Special.")>
-    <DefaultValue(SUGridColumnType.None)>
+    <DefaultValue(SUGridColumnType.Unbound)>
     Public Property ColumnType(index As Short) As SUGridColumnType
         Get
             Return Column(index).ColumnType
@@ -1003,7 +998,7 @@ Partial Public Class SUGrid
     <Browsable(False)>
     <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
     <EditorBrowsable(EditorBrowsableState.Never)>
-    <DefaultValue(SUGridScrollBar.Default)>
+    <DefaultValue(SUGridScrollBar.Never)>
     Public Property ColumnVertScroll(index As Short) As SUGridScrollBar
         Get
             Return ColumnScrollbar(index)

@@ -1153,9 +1153,9 @@ Partial Public Class SUGrid
             Return m_rows
         End Get
         Set(value As Integer)
-            ' Without a data mode and without a recordset, the row count cannot be changed and the
-            ' assignment is ignored.
-            If DataMode = SUGridDataMode.None AndAlso m_recordset Is Nothing Then
+            ' Linked to a data source but without a recordset, the row count cannot be changed and
+            ' the assignment is ignored.
+            If DataMode = SUGridDataMode.Linked AndAlso m_recordset Is Nothing Then
                 Return
             End If
 
@@ -1347,7 +1347,7 @@ Partial Public Class SUGrid
     ''' is set to <b>True</b> and the 
     ''' <see cref="SUGrid.ValueChanged">ValueChanged</see> event occurs.</remarks>
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public Overloads Property Text As String
+    Public Overloads Property Text As String Implements ISUControl.Text
         Get
             If mskEdit.Visible Then
                 ' the modified value allows to get the unformatted value

@@ -210,13 +210,13 @@ Partial Public Class SUGrid
 			ElseIf Index = 0 Then
 				Return String.Empty
 			Else
-				Return Me.Column(Me.VListColumn).Item(Index)
+				Return Me.Column(Me.VListColumn).VListData(Index)
 			End If
 		End Get
 		Set(value As String)
 			If Me.VListColumn <> 0 Then
 				If Index <> 0 Then
-					Me.Column(Me.VListColumn).Item(Index) = value
+					Me.Column(Me.VListColumn).VListData(Index) = value
 				End If
 			End If
 		End Set
@@ -299,6 +299,14 @@ Partial Public Class SUGrid
 
 #Region "Interface ISUControl"
 
+	Private Property ISUControl_Enabled() As Boolean Implements ISUControl.Enabled
+		Get
+			Return MyBase.Enabled
+		End Get
+		Set(ByVal value As Boolean)
+			MyBase.Enabled = value
+		End Set
+	End Property
 	Private Property ISUControl_Name() As String Implements ISUControl.Name
 		Get
 			Return (Me.Name)
@@ -404,7 +412,7 @@ Partial Public Class SUGrid
 			If Column.VListTranslate Then
 				value = Column.VListText(Cont)
 			Else
-				value = Column.Item(Cont)
+				value = Column.VListData(Cont)
 			End If
 			If StrComp(parSearch, value, CaseID) = 0 Then
 				ColumnVListItemSelect = CShort(Cont)
@@ -505,7 +513,7 @@ Partial Public Class SUGrid
 	End Sub
 
 	Public Sub Rebind()
-		If Me.DataMode = SUGridDataMode.Bound Then
+		If Me.DataMode = SUGridDataMode.Linked Then
 			zzzRebind()
 		End If
 	End Sub

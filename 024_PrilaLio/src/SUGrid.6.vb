@@ -281,9 +281,9 @@ Partial Public Class SUGrid
                             ' In bound mode the recordset is moved to the hovered row so the
                             ' handler reads that record. It is moved back only when there is a
                             ' current row.
-                            If Me.DataMode = SUGridDataMode.Bound Then zzzSetBookMark(l_index)
+                            If Me.DataMode = SUGridDataMode.Linked Then zzzSetBookMark(l_index)
                             OnFetchToolTip(l_index, l_column, m_buffer(l_line, l_column), l_text)
-                            If Me.DataMode = SUGridDataMode.Bound AndAlso RowIndex <> 0 Then zzzSetBookMark(RowIndex)
+                            If Me.DataMode = SUGridDataMode.Linked AndAlso RowIndex <> 0 Then zzzSetBookMark(RowIndex)
                     End Select
 
                     If l_change AndAlso String.IsNullOrWhiteSpace(l_text) = False Then
@@ -645,10 +645,10 @@ naoFoiEmborro:
         zzzValidateCurrentCell(True, False, False)
 
         Select Case ExitMode
-            Case SUGridSelectionExitMode.Keep
+            Case SUGridSelectionExitMode.Hide
                 Dim save As Integer
                 save = RowIndex
-                ' Row is cleared so the row is drawn without focus. Keep restores the row
+                ' Row is cleared so the row is drawn without focus. Hide restores the row
                 ' afterwards, while Clear also clears the column.
                 Row = 0
 

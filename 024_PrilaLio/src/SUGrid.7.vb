@@ -666,15 +666,15 @@ Partial Public Class SUGrid
             If parRow > Rows Then
                 ' Se for uma linha fantasma, ou uma linha com um buffer virgem
                 'Sai com cores normais e vazia
-                flags += SUGridCellStatusFlags.Phantom - SUGridCellStatusFlags.Undefined
+                flags += SUGridCellStatusFlags.[Empty]
             Else
                 ' Seleciona a cor do background da célula
                 lStyle = 0
                 If parRow = RowIndex Then
                     ' Verifica se é a primeira coluna visível
-                    flags += SUGridCellStatusFlags.CurRow
+                    flags += SUGridCellStatusFlags.SelectedRow
                     If parColumn = ColumnIndex Then
-                        flags += SUGridCellStatusFlags.CurCell
+                        flags += SUGridCellStatusFlags.Current
                         ' The help button is shown only on the current cell, and only when the
                         ' column is not editable.
                         button = .HelpButton AndAlso Not .Editable
@@ -692,7 +692,7 @@ Partial Public Class SUGrid
                         'Se ajustar a cor das células
                         Select Case MarqueeStyle
                             Case SUGridMarqueeStyle.Row
-                                flags += SUGridCellStatusFlags.CurRowFocus
+                                flags += SUGridCellStatusFlags.HighlightedRow
                                 lBackColor = SelectedBackColor
                                 lForeColor = SelectedForeColor
                             Case SUGridMarqueeStyle.Dashed
@@ -747,7 +747,7 @@ Partial Public Class SUGrid
                     i0 = 0
                     For j As Integer = .VListCount To 1 Step -1
                         ' Seja igual ao valor procurado
-                        If .VListValue(j) = cellText Then
+                        If .VListData(j) = cellText Then
                             i0 = j
                             Exit For
                         End If

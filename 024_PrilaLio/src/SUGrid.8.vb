@@ -1118,7 +1118,7 @@ Partial Public Class SUGrid
     ' zzzHandleKeyInsert
     ' ==================
     Private Sub zzzHandleKeyInsert(ByRef KeyCode As Short)
-        If Me.LineInsertType = SUGridLineInsertType.Line Then
+        If Me.LineInsertType = SUGridLineInsertType.[Default] Then
             ' Insert adds a row only after the current cell passes validation. If validation
             ' fails, the key is left unconsumed.
             m_validated = zzzValidateCurrentCell(False, False, False)
@@ -1126,7 +1126,7 @@ Partial Public Class SUGrid
             m_refreshData = True
             OnRowInsert(RowIndex)
         End If
-        ' The key is consumed even when LineInsertType is not Line.
+        ' The key is consumed even when LineInsertType is not Default.
         KeyCode = 0
     End Sub
 
@@ -1180,8 +1180,8 @@ Partial Public Class SUGrid
     '0448            17/07/2009              Tratamento para quando o valor retornado pelo GetvalueLong é maior que o valor máximo do INTEGER
     Private Sub zzzHandleVScroll()
 
-        ' With the None setting the bar is never shown.
-        If VertScrollBar = SUGridScrollBar.None Then
+        ' With the Never setting the bar is never shown.
+        If VertScrollBar = SUGridScrollBar.Never Then
 
             m_vertScrollBarVisible = False
             Exit Sub

@@ -873,7 +873,7 @@ Partial Public Class SUGrid
 
                 zzzDrawRow(RowIndex)
 
-                If LCOldRow <> parRow AndAlso Me.DataMode = SUGridDataMode.Bound Then
+                If LCOldRow <> parRow AndAlso Me.DataMode = SUGridDataMode.Linked Then
                     zzzSetBookMark(parRow)
                 End If
             End If
@@ -1083,7 +1083,7 @@ Partial Public Class SUGrid
 
                 For LCLoop = LCColumn.VListCount To 1 Step -1
                     ' Option Compare Text makes this comparison case-insensitive.
-                    If parText = LCColumn.VList(LCLoop) Then
+                    If parText = LCColumn.VListData(LCLoop) Then
                         LCShowMsg = False
                         Exit For
                     End If

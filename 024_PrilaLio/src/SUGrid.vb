@@ -66,7 +66,7 @@ Partial Public Class SUGrid
     Private m_inactiveForeColor As Color
     Private m_lastVisibleColumn As Short
     Private m_layoutIndex As Integer
-    Private m_layouts As OneIndexedList(Of SUGridLayout)
+    Private m_layouts As New OneIndexedList(Of SUGridLayout)
     Private m_lineSelector As Boolean
     Private m_recordset As DAORecordset
     Private m_recordSource As String
@@ -77,7 +77,7 @@ Partial Public Class SUGrid
     Private m_vertScrollBar As SUGridScrollBar
     Private m_activeLayout As SUGridLayout
     Private m_bookmarks As Object()
-    Private m_buffer As SUGridStringTable
+    Private m_buffer As New SUGridStringTable
     Private m_buildingRecordset As Boolean
     Private m_changingColumn As Boolean
     Private m_clickColumn As Short
@@ -107,13 +107,13 @@ Partial Public Class SUGrid
     ''' <summary>
     ''' ReadOnly fixes only the list reference, so menus can still be added and removed.
     ''' </summary>
-    Private ReadOnly m_menus As List(Of VB6Menu)
+    Private ReadOnly m_menus As New List(Of VB6Menu)
     Private m_modifiedRow As Integer
     Private m_modifiedCol As Short
     Private m_modifiedVal As String
     Private m_mouseButton As Short
     Private m_mouseOnSelector As Boolean
-    Private m_picbuf As SUGridImageTable
+    Private m_picbuf As New SUGridImageTable
     Private m_pictureX As Single
     Private m_pictureY As Single
     Private m_refreshData As Boolean
@@ -122,13 +122,13 @@ Partial Public Class SUGrid
     ''' ReadOnly fixes only the list reference, so entries are still added, removed and changed as
     ''' rows are laid out.
     ''' </summary>
-    Private ReadOnly m_rowTop As OneIndexedList(Of Single)
+    Private ReadOnly m_rowTop As New OneIndexedList(Of Single)
     Private m_selectorWidth As Single
     Private m_showToolTip As Boolean
     Private m_titleHeight As Single
     Private m_validated As Boolean
     Private m_vertScrollBarVisible As Boolean
-    Private m_visibleColumns As OneIndexedList(Of Short)
+    Private m_visibleColumns As New OneIndexedList(Of Short)
     Private m_visibleRows As Short
     Private _UserLayout As Boolean
     Private _VListColumn As Short

@@ -152,7 +152,7 @@ Public Class SUGridColumn
 	End Property
 
 	<Category("Appearance"), _
-	DefaultValue(SUGridFontStyle.Regular)> _
+	DefaultValue(SUGridFontStyle.None)> _
 	Public Property FontStyle() As SUGridFontStyle
 		Get
 			Return m_fontStyle
@@ -196,7 +196,7 @@ Public Class SUGridColumn
 	End Property
 
 	<Category("Appearance"), _
-	DefaultValue(SUGridFontStyle.Regular)> _
+	DefaultValue(SUGridFontStyle.None)> _
 	Public Property HeaderFontStyle() As SUGridFontStyle
 		Get
 			Return m_headerFontStyle
@@ -358,7 +358,7 @@ Public Class SUGridColumn
 	End Property
 
 	<Category("Behavior"), _
-	DefaultValue(SUGridToolTipType.Simple)> _
+	DefaultValue(SUGridToolTipType.None)> _
 	Public Property ToolTipType() As SUGridToolTipType
 		Get
 			Return m_toolTipType

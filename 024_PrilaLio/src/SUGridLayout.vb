@@ -27,7 +27,7 @@ Public Class SUGridLayout
 		End Set
 	End Property
 
-	<DefaultValue(SUGridNumberFormat.Generic)> _
+	<DefaultValue(SUGridNumberFormat.enUS)> _
 	Public Property NumberFormat() As SUGridNumberFormat
 		Get
 			Return m_numberFormat

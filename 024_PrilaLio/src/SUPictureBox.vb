@@ -79,6 +79,37 @@ Public Class SUPictureBox
         End Set
     End Property
 
+    Private Property ISUPictureBox_Left As Single Implements ISUPictureBox.Left
+        Get
+            Return MyBase.Left
+        End Get
+        Set(value As Single)
+            MyBase.Left = value
+        End Set
+    End Property
+
+    Private Property ISUPictureBox_Top As Single Implements ISUPictureBox.Top
+        Get
+            Return MyBase.Top
+        End Get
+        Set(value As Single)
+            MyBase.Top = value
+        End Set
+    End Property
+
+    Private Property ISUPictureBox_Width As Single Implements ISUPictureBox.Width
+        Get
+            Return MyBase.Width
+        End Get
+        Set(value As Single)
+            MyBase.Width = value
+        End Set
+    End Property
+
+    Private Sub ISUPictureBox_Move(Left As Single, Optional Top As Object = Nothing, Optional Width As Object = Nothing, Optional Height As Object = Nothing) Implements ISUPictureBox.Move
+        MyBase.Move(Left, Top, Width, Height)
+    End Sub
+
 #End Region
 
 End Class

@@ -84,4 +84,67 @@ Public Class SURichTextBox
         End Set
     End Property
 
+    Private Sub ISURichTextBox_AppendText(text As String) Implements ISURichTextBox.AppendText
+        MyBase.AppendText(text)
+    End Sub
+
+    Private Property ISURichTextBox_SelLength As Integer Implements ISURichTextBox.SelLength
+        Get
+            Return MyBase.SelLength
+        End Get
+        Set(value As Integer)
+            MyBase.SelLength = value
+        End Set
+    End Property
+
+    Private Property ISURichTextBox_SelStart As Integer Implements ISURichTextBox.SelStart
+        Get
+            Return MyBase.SelStart
+        End Get
+        Set(value As Integer)
+            MyBase.SelStart = value
+        End Set
+    End Property
+
+    Private Property ISURichTextBox_SelText As String Implements ISURichTextBox.SelText
+        Get
+            Return MyBase.SelText
+        End Get
+        Set(value As String)
+            MyBase.SelText = value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' SelBold and SelUnderline read and set that style of the selection's font (the control's font
+    ''' where the selection has none), as the VB6 RichTextBox does.
+    ''' </summary>
+    Private Property ISURichTextBox_SelBold As Boolean Implements ISURichTextBox.SelBold
+        Get
+            Return zzzSelStyle(FontStyle.Bold)
+        End Get
+        Set(value As Boolean)
+            zzzSelStyle(FontStyle.Bold) = value
+        End Set
+    End Property
+
+    Private Property ISURichTextBox_SelUnderline As Boolean Implements ISURichTextBox.SelUnderline
+        Get
+            Return zzzSelStyle(FontStyle.Underline)
+        End Get
+        Set(value As Boolean)
+            zzzSelStyle(FontStyle.Underline) = value
+        End Set
+    End Property
+
+    Private Property zzzSelStyle(style As FontStyle) As Boolean
+        Get
+            Return MyBase.SelectionFont IsNot Nothing AndAlso MyBase.SelectionFont.Style.HasFlag(style)
+        End Get
+        Set(value As Boolean)
+            Dim f As Font = If(MyBase.SelectionFont, MyBase.Font)
+            MyBase.SelectionFont = New Font(f, If(value, f.Style Or style, f.Style And Not style))
+        End Set
+    End Property
+
 End Class

@@ -107,7 +107,7 @@ Public Class SUStatusBarPanel
     ''' <summary>
     ''' With DefaultValue(Nothing), the designer serializes Picture only while an image is set.
     ''' </summary>
-    <DefaultValue(Nothing)>
+    <DefaultValue(CObj(Nothing))>
     Public Property Picture() As System.Drawing.Image
         Get
             Return Me.m_picture

@@ -11,7 +11,7 @@ Public Class SUStatusBarPanels
 
    Public Event DrawPanels()
 
-   Public Function Add(ByVal Name As String, Optional ByVal HasBorder As Boolean = False, Optional ByVal Order As Short = Nothing,
+   Public Overloads Function Add(ByVal Name As String, Optional ByVal HasBorder As Boolean = False, Optional ByVal Order As Short = Nothing,
                        Optional ByVal Alignment As SUStatusBarPanelAlignment = SUStatusBarPanelAlignment.Left, Optional ByVal RightOriented As Boolean = False,
                        Optional ByVal Picture As System.Drawing.Image = Nothing, Optional ByVal Text As String = "", Optional ByVal Width As Short = 500, Optional ByVal AutoSize As Boolean = False, Optional ByVal Enabled As Boolean = True, Optional ByVal Visible As Boolean = True) As SUStatusBarPanel
 

@@ -42,7 +42,7 @@ Partial Public Class SUTabAssist
     EditorBrowsable(EditorBrowsableState.Never), _
     DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden), _
     Obsolete("Utilizar [Tab].[].Index")>
-Public Shadows ReadOnly Property Index() As Short
+Public Shadows ReadOnly Property Index() As Short Implements IVB6Component.Index
         Get
             Return VB6Utils.GetControlIndex(Me)
         End Get

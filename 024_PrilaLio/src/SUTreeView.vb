@@ -93,4 +93,36 @@ Public Class SUTreeView
         End Set
     End Property
 
+    Private Property ISUTreeView_DragIcon As Image Implements ISUTreeView.DragIcon
+        Get
+            Return MyBase.DragIcon
+        End Get
+        Set(value As Image)
+            MyBase.DragIcon = value
+        End Set
+    End Property
+
+    Private Property ISUTreeView_DropHighlight As VB6Node Implements ISUTreeView.DropHighlight
+        Get
+            Return MyBase.DropHighlight
+        End Get
+        Set(value As VB6Node)
+            MyBase.DropHighlight = value
+        End Set
+    End Property
+
+    Private ReadOnly Property ISUTreeView_hWnd As Integer Implements ISUTreeView.hWnd
+        Get
+            Return MyBase.hWnd
+        End Get
+    End Property
+
+    Private Sub ISUTreeView_Drag(Optional action As Integer = 1) Implements ISUTreeView.Drag
+        MyBase.Drag(action)
+    End Sub
+
+    Private Function ISUTreeView_HitTest(x As Single, y As Single) As VB6Node Implements ISUTreeView.HitTest
+        Return MyBase.HitTest(x, y)
+    End Function
+
 End Class

@@ -137,6 +137,10 @@ Friend Class SoldeMexPanel
         parControl.BringToFront()
     End Sub
 
+    Public Function Item(ByVal parNome As String) As Control
+        Return pnlControls.Controls(parNome)
+    End Function
+
     Public Sub RemoveControl(ByVal parNome As String)
         pnlControls.Controls.RemoveByKey(parNome)
     End Sub

@@ -1,0 +1,3 @@
+Public Interface ISUCommandButton
+    Inherits ISUControl
+End Interface

@@ -1,0 +1,3 @@
+Public Interface ISUFrame
+    Inherits ISUControl
+End Interface

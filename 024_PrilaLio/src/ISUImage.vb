@@ -1,0 +1,3 @@
+Public Interface ISUImage
+    Inherits ISUControl
+End Interface

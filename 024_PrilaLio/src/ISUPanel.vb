@@ -1,0 +1,3 @@
+Public Interface ISUPanel
+    Inherits ISUControl
+End Interface
