@@ -110,7 +110,10 @@ Friend NotInheritable Class ADO_DAODatabase
     _connect = sb.ToString()
 
     _cnn = New System.Data.SqlClient.SqlConnection(builder.ToString())
-    _cnn.Open()
+    Try
+      _cnn.Open()
+    Catch ex As System.Data.SqlClient.SqlException When ADO_DAOErrors.Keep(ex)
+    End Try
   End Sub
 
 #End Region 'Constructors
@@ -167,7 +170,10 @@ Friend NotInheritable Class ADO_DAODatabase
       cmd.Transaction = _transaction
       cmd.CommandText = query
       cmd.CommandTimeout = QueryTimeout
-      cmd.ExecuteNonQuery()
+      Try
+        cmd.ExecuteNonQuery()
+      Catch ex As System.Data.SqlClient.SqlException When ADO_DAOErrors.Keep(ex)
+      End Try
     End Using
   End Sub
 
@@ -189,12 +195,14 @@ Friend NotInheritable Class ADO_DAODatabase
 
     ' Only dynaset and dynamic types get a command builder, which generates update commands from
     ' the select. Other types get a read-only adapter.
+    Dim updatable As Boolean = False
     If type IsNot Nothing Then
       Select Case DirectCast(type, DAOEnums.RecordsetTypeEnum)
         Case DAOEnums.RecordsetTypeEnum.dbOpenDynaset, DAOEnums.RecordsetTypeEnum.dbOpenDynamic
           Dim cb As System.Data.Common.DbCommandBuilder = factory.CreateCommandBuilder()
           cb.DataAdapter = da
           da.AcceptChangesDuringUpdate = True
+          updatable = True
       End Select
     End If
 
@@ -206,7 +214,11 @@ Friend NotInheritable Class ADO_DAODatabase
     ' A fresh GUID key lets the same SQL be opened more than once without a duplicate-key error in
     ' Recordsets.
     Dim key As String = System.Guid.NewGuid().ToString()
-    Dim rs As New DAORecordset(New ADO_DAORecordset(Me, key, name, da))
+    Dim rs As DAORecordset = Nothing
+    Try
+      rs = New DAORecordset(New ADO_DAORecordset(Me, key, name, da, updatable))
+    Catch ex As System.Data.SqlClient.SqlException When ADO_DAOErrors.Keep(ex)
+    End Try
     Recordsets.Add(key, rs)
     Return rs
   End Function

@@ -1,14 +1,23 @@
 ''' <summary>
-''' Every member returns a fixed value: empty strings and zero.
+''' An error of the last failed call (ADO_DAOErrors.Keep): its number and text; the help members and
+''' Source are empty.
 ''' </summary>
 Friend NotInheritable Class ADO_DAOError
   Implements IDAOError
+
+  Private ReadOnly _number As Integer
+  Private ReadOnly _description As String
+
+  Public Sub New(ByVal number As Integer, ByVal description As String)
+    _number = number
+    _description = description
+  End Sub
 
 #Region "    Public Methods    "
 
   Public ReadOnly Property Description() As String Implements IDAOError.Description
     Get
-      Return String.Empty
+      Return _description
     End Get
   End Property
 
@@ -26,7 +35,7 @@ Friend NotInheritable Class ADO_DAOError
 
   Public ReadOnly Property Number() As Integer Implements IDAOError.Number
     Get
-      Return 0
+      Return _number
     End Get
   End Property
 

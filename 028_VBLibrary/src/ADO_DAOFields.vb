@@ -4,14 +4,15 @@ Friend NotInheritable Class ADO_DAOFields
 #Region "    Constructors    "
 
   ''' <summary>
-  ''' One field per DataTable column, in column order, each keyed by its column name.
+  ''' One field per DataTable column but hidden ones, in column order, each keyed by its column name.
   ''' </summary>
   Public Sub New(ByVal rs As ADO_DAORecordset)
     MyBase.New()
 
     For Each tc As System.Data.DataColumn In rs.DataTable.Columns
       Dim columnName As String = tc.ColumnName
-      Add(columnName, New DAOField(New ADO_DAOField(rs, columnName)))
+      ' A key that the recordset keeps hidden to update by is no field of it.
+      If tc.ColumnMapping <> System.Data.MappingType.Hidden Then Add(columnName, New DAOField(New ADO_DAOField(rs, columnName)))
     Next
   End Sub
 

@@ -40,7 +40,7 @@ Friend NotInheritable Class ADO_DAORecordset
     ''' _index starts at 0, so a non-empty recordset opens on its first row and an empty one is both
     ''' BOF and EOF.
     ''' </summary>
-    Public Sub New(ByVal db As ADO_DAODatabase, ByVal key As String, ByVal name As String, ByVal da As DbDataAdapter)
+    Public Sub New(ByVal db As ADO_DAODatabase, ByVal key As String, ByVal name As String, ByVal da As DbDataAdapter, Optional ByVal updatable As Boolean = False)
         _db = db
         _key = key
         ' Names longer than 256 characters are cut to the first 256.
@@ -48,9 +48,80 @@ Friend NotInheritable Class ADO_DAORecordset
 
         _da = da
         _dt = New DataTable()
-        ' All rows are loaded here, once, and nothing reloads them. The adapter's select command
+        ' All rows are loaded here, once; only Requery reloads them. The adapter's select command
         ' must be ready before construction.
-        _da.Fill(_dt)
+        If updatable Then KeepKey()
+        Fill()
+    End Sub
+
+    ''' <summary>
+    ''' An updatable recordset over one table whose SELECT leaves out the table's key is updated by
+    ''' that key, as Jet's dynaset over ODBC does: asked for key information, the server adds the
+    ''' key as hidden columns, which the table keeps (out of Fields) and Update and Delete find the
+    ''' record by. Inserts stay with the command builder, which leaves hidden columns out.
+    ''' </summary>
+    Private Sub KeepKey()
+        Dim schema As DataTable
+        Using r As DbDataReader = _da.SelectCommand.ExecuteReader(CommandBehavior.KeyInfo Or CommandBehavior.SchemaOnly)
+            schema = r.GetSchemaTable()
+        End Using
+        If schema Is Nothing OrElse schema.Select("IsHidden = True AND IsKey = True").Length = 0 Then Return
+        Dim hidden As DataRow = schema.Select("IsHidden = True")(0)
+        Dim table As String = If(hidden("BaseSchemaName") Is DBNull.Value, "", "[" & CStr(hidden("BaseSchemaName")) & "].") & "[" & CStr(hidden("BaseTableName")) & "]"
+        _da.UpdateCommand = _da.SelectCommand.Connection.CreateCommand()
+        _da.DeleteCommand = _da.SelectCommand.Connection.CreateCommand()
+        Dim sets As New List(Of String), where As New List(Of String)
+        For Each row As DataRow In schema.Rows
+            ' Named as Fill names them: a name met before gets 1, 2 ...; an empty one becomes Column1 ...
+            Dim name As String = CStr(row("ColumnName")), n As Integer = 0
+            Do While _dt.Columns.Contains(If(n = 0, name, name & n))
+                n += 1
+            Loop
+            Dim column As DataColumn = _dt.Columns.Add(If(n = 0, name, name & n), CType(row("DataType"), Type))
+            If True.Equals(row("IsHidden")) Then
+                column.ColumnMapping = MappingType.Hidden
+            ElseIf Not True.Equals(row("IsReadOnly")) AndAlso Not True.Equals(row("IsAutoIncrement")) AndAlso row("BaseColumnName") IsNot DBNull.Value Then
+                sets.Add("[" & CStr(row("BaseColumnName")) & "] = " & AddParameter(_da.UpdateCommand, column, DataRowVersion.Current))
+            End If
+            If True.Equals(row("IsKey")) Then
+                where.Add("[" & CStr(row("BaseColumnName")) & "] = " & AddParameter(_da.UpdateCommand, column, DataRowVersion.Original))
+                AddParameter(_da.DeleteCommand, column, DataRowVersion.Original)
+            End If
+        Next
+        _da.UpdateCommand.CommandText = "UPDATE " & table & " SET " & String.Join(", ", sets) & " WHERE " & String.Join(" AND ", where)
+        _da.DeleteCommand.CommandText = "DELETE FROM " & table & " WHERE " & String.Join(" AND ", where)
+    End Sub
+
+    ''' <summary>A parameter of the command, named after the column's position and the row version it takes the value from.</summary>
+    Private Function AddParameter(ByVal command As DbCommand, ByVal column As DataColumn, ByVal version As DataRowVersion) As String
+        command.Transaction = _da.SelectCommand.Transaction
+        command.CommandTimeout = _da.SelectCommand.CommandTimeout
+        Dim p As DbParameter = command.CreateParameter()
+        p.ParameterName = If(version = DataRowVersion.Original, "@o", "@p") & column.Ordinal
+        p.SourceColumn = column.ColumnName
+        p.SourceVersion = version
+        ' A null without a type would go as nvarchar, which SQL Server does not turn into binary.
+        If column.DataType Is GetType(Byte()) Then p.DbType = DbType.Binary
+        command.Parameters.Add(p)
+        Return p.ParameterName
+    End Function
+
+    ''' <summary>Reads the records; with a hidden key (KeepKey), through a reader that gives it too.</summary>
+    Private Sub Fill()
+        If _da.DeleteCommand Is Nothing Then
+            _da.Fill(_dt)
+            Return
+        End If
+        Using r As DbDataReader = _da.SelectCommand.ExecuteReader(CommandBehavior.KeyInfo)
+            Dim values(r.FieldCount - 1) As Object
+            Do While r.Read()
+                ' GetValues gives only the visible columns.
+                For i As Integer = 0 To values.Length - 1
+                    values(i) = r.GetValue(i)
+                Next
+                _dt.LoadDataRow(values, True)
+            Loop
+        End Using
     End Sub
 #End Region
 
@@ -264,7 +335,7 @@ Friend NotInheritable Class ADO_DAORecordset
     ''' <summary>Reads the records again from the database; the first one becomes the current one.</summary>
     Public Sub Requery(Optional ByVal newQueryDef As Object = Nothing) Implements IDAORecordset.Requery
         _dt.Clear()
-        _da.Fill(_dt)
+        Fill()
         _index = 0
         _editMode = DAOEnums.EditModeEnum.dbEditNone
     End Sub

@@ -256,3 +256,11 @@ Public Class DAOEnums
         dbRefreshCache = &H8
     End Enum
 End Class
+
+''' <summary>
+''' DAO's UpdateTypeEnum, as the callers name it: DAOUpdate.dbUpdateRegular, or bare where VBLibrary is
+''' imported (a module's members are reached without its name there). Update takes it as a plain Integer.
+''' </summary>
+Public Module DAOUpdate
+    Public Const dbUpdateRegular As Integer = 1
+End Module

@@ -103,6 +103,53 @@ Public Class VBLibraryDAOTests
     End Sub
 
     <Fact>
+    Public Sub ADynasetWithoutItsTablesKeyIsUpdatedByTheKey()
+        Execute(_database, "CREATE TABLE Certidao (ID INT IDENTITY(1,1) NOT NULL PRIMARY KEY, ARQUIVO_PDF VARBINARY(MAX) NULL)")
+        Execute(_database, "INSERT INTO Certidao (ARQUIVO_PDF) VALUES (NULL), (NULL)")
+        Dim db As DAODatabase = VB6Methods.DBEngine6.OpenDatabase("", False, False, "ODBC;SERVER=" & Server & ";UID=sa;PWD=x;DATABASE=" & _database)
+        Try
+            ' As CertidaoDividaAtivaServico keeps a PDF: the SELECT names only the file, the record is found by ID.
+            Dim rs As DAORecordset = db.OpenRecordset("SELECT ARQUIVO_PDF FROM Certidao WHERE ID = 2", DAOEnums.RecordsetTypeEnum.dbOpenDynaset)
+            Assert.Equal(1, rs.Fields.Count)
+            rs.Edit()
+            rs!ARQUIVO_PDF.Value = New Byte() {37, 80, 68, 70}
+            rs.Update(dbUpdateRegular, False)
+            rs.Close()
+            Assert.Equal(New Byte() {37, 80, 68, 70}, Scalar("SELECT ARQUIVO_PDF FROM Certidao WHERE ID = 2"))
+            Assert.Equal(DBNull.Value, Scalar("SELECT ARQUIVO_PDF FROM Certidao WHERE ID = 1"))
+
+            rs = db.OpenRecordset("SELECT ARQUIVO_PDF FROM Certidao WHERE ID = 3", DAOEnums.RecordsetTypeEnum.dbOpenDynaset)
+            Assert.True(rs.EOF)
+            rs.AddNew()
+            rs!ARQUIVO_PDF.Value = New Byte() {1}
+            rs.Update(DAOUpdate.dbUpdateRegular, False)
+            rs.Close()
+            Assert.Equal(New Byte() {1}, Scalar("SELECT ARQUIVO_PDF FROM Certidao WHERE ID = 3"))
+        Finally
+            db.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AFailedCallLeavesTheServersErrorInDBEngineErrors()
+        Dim db As DAODatabase = VB6Methods.DBEngine6.OpenDatabase("", False, False, "ODBC;SERVER=" & Server & ";UID=sa;PWD=x;DATABASE=" & _database)
+        Try
+            ' As modSUSQL reads it: the server's error first (2627 becomes its 3022), DAO's 3146 last.
+            Assert.ThrowsAny(Of Exception)(Sub() db.Execute("INSERT INTO Pessoa (cdPessoa, naPessoa) VALUES (1, 'Outra')"))
+            Assert.Equal(2, VB6Methods.DBEngine6.Errors.Count)
+            Assert.Equal(2627, VB6Methods.DBEngine6.Errors(0).Number)
+            Assert.Equal(3146, VB6Methods.DBEngine6.Errors(1).Number)
+            ' The next failure replaces them.
+            Assert.ThrowsAny(Of Exception)(Sub() db.OpenRecordset("SELECT x FROM NaoExiste", DAOEnums.RecordsetTypeEnum.dbOpenSnapshot))
+            Assert.Equal(2, VB6Methods.DBEngine6.Errors.Count)
+            Assert.Equal(208, VB6Methods.DBEngine6.Errors(0).Number)
+            Assert.Contains("NaoExiste", VB6Methods.DBEngine6.Errors(0).Description)
+        Finally
+            db.Close()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub FindFirstSortAndDeleteWorkOnTheRecordsRead()
         Dim db As DAODatabase = VB6Methods.DBEngine6.OpenDatabase("", False, False, "ODBC;SERVER=" & Server & ";UID=sa;PWD=x;DATABASE=" & _database)
         Try
