@@ -42,7 +42,7 @@ Partial Friend Class frmCustomizacao
         ' The whole table is emptied before the loop, so the rows inserted below become the
         ' complete set of form settings and no earlier row survives.
         glbSQL = "DELETE * FROM ParametroFormulario"
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, dbOpenSnapshot, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             Exit Function
         End If
 
@@ -70,7 +70,7 @@ Partial Friend Class frmCustomizacao
                 glbSQL = glbSQL & ", " & If(Val(locCustomizacaoFormulario(i).nrVias) = 0, 1, Val(locCustomizacaoFormulario(i).nrVias))
                 glbSQL = glbSQL & ")"
 
-                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, dbOpenSnapshot, glbPlataforma) Then
+                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
                     Exit Function
                 End If
             End If
@@ -98,7 +98,7 @@ Trata_Erro:
 
         glbSQL = "SELECT * FROM ParametroSAJ"
         ' Any positive result skips the write entirely and returns False.
-        Select Case supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, dbOpenDynaset, glbPlataforma)
+        Select Case supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma)
             Case Is > 0
             Case Else
 
@@ -229,7 +229,7 @@ Trata_Erro:
                 End If
 
                 ' A positive result counts as failure and leaves the function returning False.
-                If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, dbOpenSnapshot, glbPlataforma) > 0 Then
+                If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) > 0 Then
                 Else
                     funGravaParametrosSAJ = True
                 End If

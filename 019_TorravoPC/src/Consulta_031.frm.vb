@@ -82,7 +82,7 @@ Partial Friend Class frmConsultaProcessos
 		glbSQL = "SELECT * FROM ProcessosFavoritos "
 		glbSQL = glbSQL & " WHERE cdUsuario = " & glbCdUsuario
 		glbSQL = glbSQL & " AND cdProcesso = " & snpProcesso("cdProcesso").Value
-		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.TpRecordSet_Padrao, glbPlataforma, snpProcessosUsuario) Then
+		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpProcessosUsuario) Then
 			Exit Sub
 		End If
 		If Not snpProcessosUsuario.EOF Then
@@ -205,7 +205,7 @@ Partial Friend Class frmConsultaProcessos
 		glbcdProcessoDocAnexo = Val(lblCdProcesso.Caption)
 		
 		glbSQL = "SELECT * FROM DocumentoProcesso WHERE cdProcesso = " & glbcdProcessoDocAnexo
-		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.TpRecordSet_Padrao, glbPlataforma, snpDoctosDocAnexos) Then
+		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpDoctosDocAnexos) Then
 			Exit Sub
 		End If
 		If snpDoctosDocAnexos.EOF Then
@@ -225,7 +225,7 @@ Partial Friend Class frmConsultaProcessos
 		glbSQL = glbSQL & "FROM Andamento INNER JOIN Fase ON Andamento.cdFase = Fase.cdFase "
 		glbSQL = glbSQL & "WHERE Andamento.cdProcesso = " & snpProcesso("cdProcesso").Value
 		glbSQL = glbSQL & " AND Andamento.nrSequencia = " & locUltimaSequencia
-		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.TpRecordSet_Padrao, glbPlataforma, snpAndamentoProcesso) Then
+		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpAndamentoProcesso) Then
 			VisualBasic6_Support.Screen6.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
 			Exit Sub
 		End If
@@ -279,7 +279,7 @@ Partial Friend Class frmConsultaProcessos
 		glbSQL = "SELECT Sum(Custas.vldasCustas) AS SomaDevldasCustas "
 		glbSQL = glbSQL & "From Custas "
 		glbSQL = glbSQL & "WHERE Custas.cdProcesso = " & snpProcesso("cdprocesso").Value
-		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.TpRecordSet_Padrao, glbPlataforma, snpCalculoCorrecao) Then
+		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpCalculoCorrecao) Then
 			VisualBasic6_Support.Screen6.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
 			Exit Sub
 		End If
@@ -297,7 +297,7 @@ Partial Friend Class frmConsultaProcessos
 		
 		glbSQL = "SELECT * from processo "
 		glbSQL = glbSQL & "where cdProcesso = " & snpProcesso("cdProcesso").Value
-		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.TpRecordSet_Padrao, glbPlataforma, snpProcesso2) Then
+		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpProcesso2) Then
 			VisualBasic6_Support.Screen6.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
 			Exit Sub
 		End If
@@ -319,7 +319,7 @@ Partial Friend Class frmConsultaProcessos
 		glbSQL = "Select * FROM ProcessosJuntados WHERE "
 		glbSQL = glbSQL & " (cdProcessoPrincipal = " & snpProcesso("cdProcesso").Value & ")"
 		glbSQL = glbSQL & " OR (cdProcessoJuntado = " & snpProcesso("cdProcesso").Value & ")"
-		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.TpRecordSet_Padrao, glbPlataforma, snpProcessosJuntados) Then
+		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpProcessosJuntados) Then
 			Exit Sub
 		End If
 		

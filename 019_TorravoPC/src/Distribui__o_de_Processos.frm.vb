@@ -5,7 +5,7 @@ Imports LannoLia
 Imports VisualBasic6_Support
 
 Partial Friend Class frmDistribuicaoProcessos
-	Inherits SUForm
+	Inherits PrilaLio.SUForm
 	
 Private Sub cmdSimulacao_Click() Handles cmdSimulacao.Click
     On Error GoTo trata_erro
@@ -50,7 +50,7 @@ Private Sub cmdSimulacao_Click() Handles cmdSimulacao.Click
     If locORDERSimulacao = 0 Then
         glbSQL = "SELECT inUltimoOrder " & _
         "FROM ParametroSistema"
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, RS_OPEN_FORWARD, glbPlataforma, snpParametroSistema) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpParametroSistema) Then
             Screen6.MousePointer = MousePointerConstants.vbDefault
             Exit Sub
         End If
@@ -82,7 +82,7 @@ Private Sub cmdSimulacao_Click() Handles cmdSimulacao.Click
     ElseIf locORDERSimulacao = 6 Then
         glbSQL = glbSQL & "ORDER BY naPessoa DESC"
     End If
-    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, RS_OPEN_FORWARD, glbPlataforma, snpAdvogado) Then
+    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpAdvogado) Then
         Screen6.MousePointer = MousePointerConstants.vbDefault
         Exit Sub
     End If
@@ -109,7 +109,7 @@ Private Sub cmdSimulacao_Click() Handles cmdSimulacao.Click
     ' just applied.
     glbSQL = "UPDATE ParametroSistema " & _
     "SET inUltimoOrder = " & locORDERSimulacao
-    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, RS_EXECUTE, glbPlataforma) Then Exit Sub
+    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then Exit Sub
     ' Wraps from 6 back to 1 to keep the rotation inside the six orderings.
     If locORDERSimulacao = 6 Then
         locORDERSimulacao = 1
@@ -462,7 +462,7 @@ Public Function funMontaSQLArgumentoConsulta() As Boolean
     ' Rows come back by claim value, largest first, and locProcessosSelecionados keeps that order.
     glbSQL = glbSQL & " ORDER BY Processo.vlcausa DESC"
 
-    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, RS_OPEN_FORWARD, glbPlataforma, snpProcesso) Then
+    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpProcesso) Then
         Exit Function
     End If
 

@@ -166,7 +166,7 @@ err_funExisteOrgao:
 			End If
 			
 			' Only a return of -1 from the helper counts as success; any other value leaves False.
-			If LannoLia.modSUSQL.supCreateRecordset(lstrSQL, 512, LannoLia.modTALMERIA.glbDatabase, LannoLia.modSUSQL.glbDataBaseODBC, ENUM_ABRIR_RS_UPDATE, LannoLia.modSUSQL.glbPlataforma) = -1 Then
+			If LannoLia.modSUSQL.supCreateRecordset(lstrSQL, 512, LannoLia.modTALMERIA.glbDatabase, LannoLia.modSUSQL.glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, LannoLia.modSUSQL.glbPlataforma) = -1 Then
 				funAtualiza = True
 			End If
 		End If
@@ -186,7 +186,7 @@ err_funExisteOrgao:
 		' *************************
 		' // Delecao do registro
 		' *************************
-		If LannoLia.modSUSQL.supCreateRecordset("DELETE FROM Orgao WHERE cdOrgao = " & parobjOrgao.cdOrgao, 512, LannoLia.modTALMERIA.glbDatabase, LannoLia.modSUSQL.glbDataBaseODBC, ENUM_ABRIR_RS_UPDATE, LannoLia.modSUSQL.glbPlataforma) <> -1 Then
+		If LannoLia.modSUSQL.supCreateRecordset("DELETE FROM Orgao WHERE cdOrgao = " & parobjOrgao.cdOrgao, 512, LannoLia.modTALMERIA.glbDatabase, LannoLia.modSUSQL.glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, LannoLia.modSUSQL.glbPlataforma) <> -1 Then
 			funExclui = False
 		Else
 			funExclui = True

@@ -41,7 +41,7 @@ Partial Friend Class frmRelacaoProcessos
         glbSQL = glbSQL & " WHERE ADT.cdProcesso = " & Val(snpProcesso("cdProcesso").Value)
 
         glbSQL = glbSQL & "   AND ADT.inTipoAto in (6,7) "
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.SUAbertoSomenteLeitura, glbPlataforma, rsTeste) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, rsTeste) Then
             Exit Sub
         End If
 
@@ -53,20 +53,20 @@ Partial Friend Class frmRelacaoProcessos
 
         While Not rsTeste.EOF
 
-            supXLSPintaCelulas(locLinha, 1, locLinha, 7, enuIndiceCores.SUAZUL, 0)
+            supXLSPintaCelulas(locLinha, 1, locLinha, 7, enuIndiceCores.AZUL, 0)
 
             ' Type 6 fills columns 1, 3, 4 and 7; type 7 fills only columns 1 and 3. Columns 1 to
             ' 7 were already painted so both row kinds share the same band.
             Select Case rsTeste("inTipoAto").Value
                 Case 6
-                    supXLSImprimeCelula("Petição Intermediaria", locLinha, 1, "E", 8, XL_ESTILO.SUNormal, "", enuIndiceCores.SUBrancoClaro, enuIndiceCores.SUAZUL, "", XL_FORMATO.SUBold, "", False, 0)
-                    supXLSImprimeCelula(rsTeste("dtHoraProtocolo"), locLinha, 3, "E", 8, XL_ESTILO.SUNormal, "", enuIndiceCores.SUBrancoClaro, enuIndiceCores.SUAZUL, "", XL_FORMATO.SUDataHora, "", False, 0)
-                    supXLSImprimeCelula(rsTeste("nmTipoDiversa"), locLinha, 4, "E", 8, XL_ESTILO.SUNormal, "", enuIndiceCores.SUBrancoClaro, enuIndiceCores.SUAZUL, "", XL_FORMATO.SUBold, "", False, 0)
-                    supXLSImprimeCelula(rsTeste("dsProtocolo"), locLinha, 7, "E", 8, XL_ESTILO.SUNormal, "", enuIndiceCores.SUBrancoClaro, enuIndiceCores.SUBrancoClaro, "", XL_FORMATO.SUBold, "", False, 0)
+                    supXLSImprimeCelula("Petição Intermediaria", locLinha, 1, "E", 8, 0, "", enuIndiceCores.BRANCO, enuIndiceCores.AZUL, "", 0, "", False, 0)
+                    supXLSImprimeCelula(rsTeste("dtHoraProtocolo"), locLinha, 3, "E", 8, 0, "", enuIndiceCores.BRANCO, enuIndiceCores.AZUL, "", XL_FORMATO.XL_DATA_HORA, "", False, 0)
+                    supXLSImprimeCelula(rsTeste("nmTipoDiversa"), locLinha, 4, "E", 8, 0, "", enuIndiceCores.BRANCO, enuIndiceCores.AZUL, "", 0, "", False, 0)
+                    supXLSImprimeCelula(rsTeste("dsProtocolo"), locLinha, 7, "E", 8, 0, "", enuIndiceCores.BRANCO, enuIndiceCores.BRANCO, "", 0, "", False, 0)
 
                 Case 7
-                    supXLSImprimeCelula("Intimação", locLinha, 1, "E", 8, XL_ESTILO.SUNormal, "", enuIndiceCores.SUBrancoClaro, enuIndiceCores.SUAZUL, "", XL_FORMATO.SUBold, "", False, 0)
-                    supXLSImprimeCelula(rsTeste("dtinicioFase"), locLinha, 3, "E", 8, XL_ESTILO.SUNormal, "", enuIndiceCores.SUBrancoClaro, enuIndiceCores.SUBrancoClaro, "", XL_FORMATO.SUDataHora, "", False, 0)
+                    supXLSImprimeCelula("Intimação", locLinha, 1, "E", 8, 0, "", enuIndiceCores.BRANCO, enuIndiceCores.AZUL, "", 0, "", False, 0)
+                    supXLSImprimeCelula(rsTeste("dtinicioFase"), locLinha, 3, "E", 8, 0, "", enuIndiceCores.BRANCO, enuIndiceCores.BRANCO, "", XL_FORMATO.XL_DATA_HORA, "", False, 0)
 
             End Select
 
@@ -541,7 +541,7 @@ Trata_Erro:
                 ' ------------------------------------------------------------------
                 glbSQL = "SELECT cdPessoa FROM Pessoa WHERE cdPessoa = " & Val(mskCdPessoa.Text)
 
-                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.SUAbertoSomenteLeitura, glbPlataforma, rs) Then
+                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, rs) Then
                     Screen6.MousePointer = MousePointerConstants.vbDefault
                     Exit Sub
                 End If
@@ -607,7 +607,7 @@ Trata_Erro:
 
         glbSQL = "SELECT *" & " FROM TipoPessoa" & " ORDER BY dsTipoPessoa"
 
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.SUAbertoSomenteLeitura, glbPlataforma, rs) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, rs) Then
             Screen6.MousePointer = MousePointerConstants.vbDefault
             Exit Sub
         End If

@@ -184,7 +184,7 @@ err_funExisteParametro:
 		End With
 		
 		' A return of -1 from the helper means the batch succeeded.
-		If LannoLia.modSUSQL.supCreateRecordset(lstrSQL, 512, LannoLia.modTALMERIA.glbDatabase, LannoLia.modSUSQL.glbDataBaseODBC, ENUM_ABRIR_RS_UPDATE, LannoLia.modSUSQL.glbPlataforma) = -1 Then
+		If LannoLia.modSUSQL.supCreateRecordset(lstrSQL, 512, LannoLia.modTALMERIA.glbDatabase, LannoLia.modSUSQL.glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_DYNASET, LannoLia.modSUSQL.glbPlataforma) = -1 Then
 			funAtualiza = True
 		End If
 		

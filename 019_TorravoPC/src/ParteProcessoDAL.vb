@@ -149,7 +149,7 @@ err_funExisteParteProcesso:
 			End If
 			
 			' Only -1 from the helper counts as success.
-			If LannoLia.modSUSQL.supCreateRecordset(lstrSQL, 512, LannoLia.modTALMERIA.glbDatabase, LannoLia.modSUSQL.glbDataBaseODBC, ENUM_ABRIR_RS_UPDATE, LannoLia.modSUSQL.glbPlataforma) = -1 Then
+			If LannoLia.modSUSQL.supCreateRecordset(lstrSQL, 512, LannoLia.modTALMERIA.glbDatabase, LannoLia.modSUSQL.glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, LannoLia.modSUSQL.glbPlataforma) = -1 Then
 				funAtualiza = True
 			End If
 			

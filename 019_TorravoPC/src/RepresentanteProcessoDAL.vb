@@ -94,7 +94,7 @@ trataerro:
                 varSql = varSql & " WHERE idRepresentanteProcesso = " & glfRepresentanteProcesso.FieldByName("idRepresentanteProcesso").AsInteger
             End If
 
-            If (Not supCreateRecordset(varSql, dbSeeChanges, glbDatabase, glbDataBaseODBC, TipoRecordset.rsdkExecuteDirect, glbPlataforma)) = 0 Then
+            If (Not supCreateRecordset(varSql, 512, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma)) = 0 Then
 
                 funAtualiza = True
             End If

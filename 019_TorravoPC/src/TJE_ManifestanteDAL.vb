@@ -84,7 +84,7 @@ trataerro:
                 varSql = varSql & " WHERE idManifestante = " & glfTJE_Manifestante.FieldByName("idManifestante").AsInteger
             End If
 
-            If (Not supCreateRecordset(varSql, dbSeeChanges, glbDatabase, glbDataBaseODBC, TipoRecordset.rsdkExecuteDirect, glbPlataforma)) = 0 Then
+            If (Not supCreateRecordset(varSql, 512, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma)) = 0 Then
 
                 funAtualiza = True
             End If
@@ -101,7 +101,7 @@ trataerro:
         varSql = "DELETE FROM TJE_Manifestante"
         varSql = varSql & " WHERE cdPessoa = " & parobjTJE_Manifestante.cdPessoa
 
-        If (Not supCreateRecordset(varSql, dbSeeChanges, glbDatabase, glbDataBaseODBC, TipoRecordset.rsdkExecuteDirect, glbPlataforma)) = 0 Then
+        If (Not supCreateRecordset(varSql, 512, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma)) = 0 Then
 
             funExclui = True
         End If

@@ -74,7 +74,7 @@ Trata_Erro:
             ' Val makes a non-numeric selection 0, so the query still runs and finds no cases.
             glbSQL = glbSQL & "WHERE PessoaProcesso.cdPessoa = " & Val(glbItemSelect) & " "
 
-            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.DAORecordset, glbPlataforma, snpProcesso) Then
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpProcesso) Then
                 VisualBasic6_Support.Screen6.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
                 Exit Sub
             End If
@@ -148,7 +148,7 @@ Trata_Erro:
             ' end the quoted literal.
             glbSQL = glbSQL & " OR nrDistribuicao = " & Chr(34) & Replace(mskcdProcessoFrame.Text, Chr(34), Chr(34) & Chr(34)) & Chr(34)
 
-            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.DAORecordset, glbPlataforma, snpProcesso) Then
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpProcesso) Then
                 Exit Sub
             End If
 
@@ -326,7 +326,7 @@ Trata_Erro:
         glbSQL = glbSQL & " Where AgendaCustomizacao.cdPessoa = " & locCdPessoaAgenda
         glbSQL = glbSQL & " And Agendaautorizacao.cdPessoaAgenda = " & Val(mskcdPessoa.Text)
 
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.DAORecordset, glbPlataforma, snpAgendaAutorizada) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpAgendaAutorizada) Then
             Exit Sub
         End If
 

@@ -98,7 +98,7 @@ Partial Friend Class frmAgenda
         End If
 
         ' Forward-only, so each row is read once in query order.
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, forward_only, glbPlataforma, snpAgenda) Then Exit Sub
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpAgenda) Then Exit Sub
 
         ' An empty result resets the form and closes the recordset before leaving.
         If snpAgenda.EOF Then
@@ -166,11 +166,11 @@ Partial Friend Class frmAgenda
 
 
                 'Próximas colunas com os dados
-                supXLSImprimeCelula(CStr(VB6Methods.Format6(snpAgenda!dtCompromisso.Value, "dd/mm/yyyy", 0, 0)), locLinha, 1, "E", 8, normal, "", 0, 0, "", XL_FORMATO.XL_DATAHORA)
-                supXLSImprimeCelula(CStr(VB6Methods.Format6(snpAgenda!dtCompromisso.Value, "hh:mm", 0, 0)), locLinha, 2, "E", 8, normal, "", 0, 0, "", XL_FORMATO.XL_HORA)
-                supXLSImprimeCelula(CStr(Replace(snpAgenda!dsCompromisso.Value, vbCrLf, " ")), locLinha, 3, "E", 8, normal, "", 0, 0, "", XL_FORMATO.XL_DIGITACAO, "", False)
+                supXLSImprimeCelula(CStr(VB6Methods.Format6(snpAgenda!dtCompromisso.Value, "dd/mm/yyyy", 0, 0)), locLinha, 1, "E", 8, 0, "", 0, 0, "", XL_FORMATO.XL_DATA_HORA)
+                supXLSImprimeCelula(CStr(VB6Methods.Format6(snpAgenda!dtCompromisso.Value, "hh:mm", 0, 0)), locLinha, 2, "E", 8, 0, "", 0, 0, "", XL_FORMATO.XL_HORA1)
+                supXLSImprimeCelula(CStr(Replace(snpAgenda!dsCompromisso.Value, vbCrLf, " ")), locLinha, 3, "E", 8, 0, "", 0, 0, "", 0, "", False)
                 supXLSPulaLinha(1, locLinha)
-                supXLSImprimeCelula(ProcuraPessoa(snpAgenda!cdPessoa.Value), locLinha, 3, "E", 8, normal, "", 0, 0)
+                supXLSImprimeCelula(ProcuraPessoa(snpAgenda!cdPessoa.Value), locLinha, 3, "E", 8, 0, "", 0, 0)
 
                 'verifica se com o que ainda será impresso haverá quebra de página
                 'se sim, imprime cabeçalho
@@ -184,12 +184,12 @@ Partial Friend Class frmAgenda
                 ' Only type "1" entries print the process block, four lines in all. Other entries
                 ' print just the status line.
                 If snpAgenda!inTipoCompromisso.Value = "1" Then
-                    supXLSImprimeCelula(snpAgenda!cdProcesso, locLinha, 4, "E", 8, normal, "", 0, 0)
+                    supXLSImprimeCelula(snpAgenda!cdProcesso, locLinha, 4, "E", 8, 0, "", 0, 0)
 
                     glbSQL = "SELECT cdPessoa, inTipoPessoa, inCliente from PessoaProcesso "
                     glbSQL = glbSQL & " where cdProcesso = " & snpAgenda!cdProcesso.Value
                     glbSQL = glbSQL & " and PessoaProcesso.inPrincipalPessoa = " & Chr(34) & "S" & Chr(34)
-                    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, forward_only, glbPlataforma, snpPessoaProcesso) Then Exit Sub
+                    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpPessoaProcesso) Then Exit Sub
                     If snpPessoaProcesso.EOF = False Then
                         Do While snpPessoaProcesso.EOF = False
                             ' Types 1 and 14 fill locNmPessoaReu, and 2 and 15 fill
@@ -213,45 +213,45 @@ Partial Friend Class frmAgenda
                         Loop
                     End If
                     snpPessoaProcesso.Close()
-                    supXLSImprimeCelula(locNmFoneEnderecoReu, locLinha, 5, "E", 8, normal, "", 0, 0, "", XL_FORMATO.XL_TEXTO)
+                    supXLSImprimeCelula(locNmFoneEnderecoReu, locLinha, 5, "E", 8, 0, "", 0, 0, "", 0)
                     ' Cleared after printing so the marker does not carry into the next entry.
                     locNmFoneEnderecoReu = ""
-                    supXLSImprimeCelula(locNmPessoaReu, locLinha, 6, "E", 8, normal, "", 0, 0, "", XL_FORMATO.XL_TEXTO)
+                    supXLSImprimeCelula(locNmPessoaReu, locLinha, 6, "E", 8, 0, "", 0, 0, "", 0)
                     supXLSPulaLinha(1, locLinha)
 
-                    supXLSImprimeCelula(If(snpAgenda!inbaixado.Value = "N", "Em aberto", "Baixado"), locLinha, 3, "E", 8, normal, "", 0, 0)
+                    supXLSImprimeCelula(If(snpAgenda!inbaixado.Value = "N", "Em aberto", "Baixado"), locLinha, 3, "E", 8, 0, "", 0, 0)
                     ' nrDistribuicao is printed with a 25-digit zero-filled mask.
-                    supXLSImprimeCelula(snpAgenda!nrDistribuicao, locLinha, 4, "E", 8, normal, "", 0, 0, 99, "0000000000000000000000000")
-                    supXLSImprimeCelula(locNmFoneEnderecoAutor, locLinha, 5, "C", 8, normal, "", 0, 0, "", XL_FORMATO.XL_TEXTO)
+                    supXLSImprimeCelula(snpAgenda!nrDistribuicao, locLinha, 4, "E", 8, 0, "", 0, 0, 99, "0000000000000000000000000")
+                    supXLSImprimeCelula(locNmFoneEnderecoAutor, locLinha, 5, "C", 8, 0, "", 0, 0, "", 0)
                     locNmFoneEnderecoAutor = ""
-                    supXLSImprimeCelula(locNmPessoaAutor, locLinha, 6, "E", 8, normal, "", 0, 0, "", XL_FORMATO.XL_TEXTO)
+                    supXLSImprimeCelula(locNmPessoaAutor, locLinha, 6, "E", 8, 0, "", 0, 0, "", 0)
                     supXLSPulaLinha(1, locLinha)
 
                     If snpAgenda!cdTipoCompromisso.Value = 1 Then
-                        supXLSImprimeCelula("Prazo", locLinha, 3, "E", 8, normal, "", 0, 0)
+                        supXLSImprimeCelula("Prazo", locLinha, 3, "E", 8, 0, "", 0, 0)
                     ElseIf snpAgenda!cdTipoCompromisso.Value = 2 Then
-                        supXLSImprimeCelula("Audiência", locLinha, 3, "E", 8, normal, "", 0, 0)
+                        supXLSImprimeCelula("Audiência", locLinha, 3, "E", 8, 0, "", 0, 0)
                     ElseIf snpAgenda!cdTipoCompromisso.Value = 3 Then
-                        supXLSImprimeCelula("Intimação", locLinha, 3, "E", 8, normal, "", 0, 0)
+                        supXLSImprimeCelula("Intimação", locLinha, 3, "E", 8, 0, "", 0, 0)
                     End If
-                    supXLSImprimeCelula(snpAgenda!dtInclusao, locLinha, 4, "E", 8, normal, "", 0, 0, "", XL_FORMATO.XL_DATAHORA, "", False)
+                    supXLSImprimeCelula(snpAgenda!dtInclusao, locLinha, 4, "E", 8, 0, "", 0, 0, "", XL_FORMATO.XL_DATA_HORA, "", False)
                     ' The court name is looked up only when cdOrgao is present.
                     If IsNull(snpAgenda!cdOrgao) = False Then
-                        supXLSImprimeCelula(ProcuraOrgao(snpAgenda!cdOrgao.Value), locLinha, 6, "E", 8, normal, "", 0, 0, "", XL_FORMATO.XL_TEXTO)
+                        supXLSImprimeCelula(ProcuraOrgao(snpAgenda!cdOrgao.Value), locLinha, 6, "E", 8, 0, "", 0, 0, "", 0)
                     End If
 
                     supXLSPulaLinha(1, locLinha)
-                    supXLSImprimeCelula(ProcuraTipoCompromisso(snpAgenda!cdTipoCompromisso.Value, snpAgenda!cdCompromisso.Value), locLinha, 3, "E", 8, normal, "", 0, 0)
-                    supXLSImprimeCelula(snpAgenda!dtDistribuicao, locLinha, 4, "E", 8, normal, "", 0, 0, "", XL_FORMATO.XL_DATAHORA, "", False)
+                    supXLSImprimeCelula(ProcuraTipoCompromisso(snpAgenda!cdTipoCompromisso.Value, snpAgenda!cdCompromisso.Value), locLinha, 3, "E", 8, 0, "", 0, 0)
+                    supXLSImprimeCelula(snpAgenda!dtDistribuicao, locLinha, 4, "E", 8, 0, "", 0, 0, "", XL_FORMATO.XL_DATA_HORA, "", False)
                     'verifica se existe o orgao do processo
                     If IsNull(snpAgenda!cdOrgao) = False Then
                         ' A missing cdVara is passed as 0.
-                        supXLSImprimeCelula(ProcuraVara(snpAgenda!cdOrgao.Value, If(IsNull(snpAgenda!cdVara) = True, 0, snpAgenda!cdVara.Value)), locLinha, 6, "E", 8, normal, "", 0, 0, "", XL_FORMATO.XL_TEXTO)
+                        supXLSImprimeCelula(ProcuraVara(snpAgenda!cdOrgao.Value, If(IsNull(snpAgenda!cdVara) = True, 0, snpAgenda!cdVara.Value)), locLinha, 6, "E", 8, 0, "", 0, 0, "", 0)
                     End If
 
                 Else
                     supXLSPulaLinha(1, locLinha)
-                    supXLSImprimeCelula(If(snpAgenda!inbaixado.Value = "N", "Em aberto", "Baixado"), locLinha, 3, "E", 8, normal, "", 0, 0)
+                    supXLSImprimeCelula(If(snpAgenda!inbaixado.Value = "N", "Em aberto", "Baixado"), locLinha, 3, "E", 8, 0, "", 0, 0)
                 End If
                 snpAgenda.MoveNext()
                 'total de linhas de uma agenda

@@ -25,7 +25,7 @@ Partial Friend Class frmAgenda
             End If
 
             If locImprimirCabecalho = 1 Then
-                Call supXLSImprimeCelula("Agenda de Compromissos", locLinha, 1, "C", 10, XL_NEGRITO)
+                Call supXLSImprimeCelula("Agenda de Compromissos", locLinha, 1, "C", 10, XL_ESTILO.XL_NEGRITO)
                 Call supXLSAgrupaCelulas(locLinha, 1, locLinha, 8)
                 Call supXLSPulaLinha(2, locLinha)
             End If
@@ -44,52 +44,52 @@ Partial Friend Class frmAgenda
                 ' Rebuilds the date from day, month and year so any time part is dropped
                 ' before formatting. The backslashes keep the d of "de" from being read as a
                 ' day field.
-                Call supXLSImprimeCelula(VBLibrary.VB6Methods.Format6(VBLibrary.VB6Methods.CDate6(Day(snpAgenda.Item("dtCompromisso").Value) & "/" & Month(snpAgenda.Item("dtCompromisso").Value) & "/" & Year(snpAgenda.Item("dtCompromisso").Value)), "d \de mmmm \de yyyy", 0, 0), locLinha, 1, "C", 10, XL_NEGRITO, "", Vermelho)
+                Call supXLSImprimeCelula(VBLibrary.VB6Methods.Format6(VBLibrary.VB6Methods.CDate6(DateAndTime.Day(snpAgenda.Item("dtCompromisso").Value) & "/" & Month(snpAgenda.Item("dtCompromisso").Value) & "/" & Year(snpAgenda.Item("dtCompromisso").Value)), "d \de mmmm \de yyyy", 0, 0), locLinha, 1, "C", 10, XL_ESTILO.XL_NEGRITO, "", enuIndiceCores.VERMELHO)
             Else
-                Call supXLSImprimeCelula(ProcuraPessoa(snpAgenda.Item("cdPessoa").Value), locLinha, 1, "C", 10, XL_NEGRITO, "", Vermelho)
+                Call supXLSImprimeCelula(ProcuraPessoa(snpAgenda.Item("cdPessoa").Value), locLinha, 1, "C", 10, XL_ESTILO.XL_NEGRITO, "", enuIndiceCores.VERMELHO)
             End If
-            Call supXLSPintaCelulas(locLinha, 1, locLinha, 8, Cinza)
+            Call supXLSPintaCelulas(locLinha, 1, locLinha, 8, enuIndiceCores.CINZA_25)
             Call supXLSAgrupaCelulas(locLinha, 1, locLinha, 8)
             Call supXLSPulaLinha(1, locLinha)
 
-            Call supXLSImprimeCelula("Data", locLinha, 1, "E", 10, XL_NEGRITO)
-            Call supXLSImprimeCelula("Hora", locLinha, 2, "E", 10, XL_NEGRITO)
-            Call supXLSImprimeCelula("Desc. do Compromisso", locLinha, 3, "E", 10, XL_NEGRITO)
+            Call supXLSImprimeCelula("Data", locLinha, 1, "E", 10, XL_ESTILO.XL_NEGRITO)
+            Call supXLSImprimeCelula("Hora", locLinha, 2, "E", 10, XL_ESTILO.XL_NEGRITO)
+            Call supXLSImprimeCelula("Desc. do Compromisso", locLinha, 3, "E", 10, XL_ESTILO.XL_NEGRITO)
             Call supXLSAgrupaCelulas(locLinha, 3, locLinha, 6)
             Call supXLSPulaLinha(1, locLinha)
 
-            Call supXLSImprimeCelula("Responsável", locLinha, 3, "E", 10, XL_NEGRITO)
+            Call supXLSImprimeCelula("Responsável", locLinha, 3, "E", 10, XL_ESTILO.XL_NEGRITO)
             ' Type "1" appointments get a five-row column header with the case fields; all
             ' others get three rows.
             If snpAgenda.Item("inTipoCompromisso").Value = "1" Then
 
-                Call supXLSImprimeCelula("Processo", locLinha, 4, "E", 10, XL_NEGRITO)
-                Call supXLSImprimeCelula("Autor/Apelante Principal", locLinha, 6, "E", 10, XL_NEGRITO)
+                Call supXLSImprimeCelula("Processo", locLinha, 4, "E", 10, XL_ESTILO.XL_NEGRITO)
+                Call supXLSImprimeCelula("Autor/Apelante Principal", locLinha, 6, "E", 10, XL_ESTILO.XL_NEGRITO)
                 Call supXLSPulaLinha(1, locLinha)
 
-                Call supXLSImprimeCelula("Situação", locLinha, 3, "E", 10, XL_NEGRITO)
-                Call supXLSImprimeCelula("Distribuição", locLinha, 4, "E", 10, XL_NEGRITO)
-                Call supXLSImprimeCelula("Réu/Apelado Principal", locLinha, 6, "E", 10, XL_NEGRITO)
+                Call supXLSImprimeCelula("Situação", locLinha, 3, "E", 10, XL_ESTILO.XL_NEGRITO)
+                Call supXLSImprimeCelula("Distribuição", locLinha, 4, "E", 10, XL_ESTILO.XL_NEGRITO)
+                Call supXLSImprimeCelula("Réu/Apelado Principal", locLinha, 6, "E", 10, XL_ESTILO.XL_NEGRITO)
                 Call supXLSPulaLinha(1, locLinha)
 
-                Call supXLSImprimeCelula("Tipo de Compromisso", locLinha, 3, "E", 10, XL_NEGRITO)
-                Call supXLSImprimeCelula("Dt. Inclusão", locLinha, 4, "E", 10, XL_NEGRITO)
-                Call supXLSImprimeCelula("Órgão", locLinha, 6, "E", 10, XL_NEGRITO)
+                Call supXLSImprimeCelula("Tipo de Compromisso", locLinha, 3, "E", 10, XL_ESTILO.XL_NEGRITO)
+                Call supXLSImprimeCelula("Dt. Inclusão", locLinha, 4, "E", 10, XL_ESTILO.XL_NEGRITO)
+                Call supXLSImprimeCelula("Órgão", locLinha, 6, "E", 10, XL_ESTILO.XL_NEGRITO)
                 Call supXLSPulaLinha(1, locLinha)
 
-                Call supXLSImprimeCelula("Desc. do Tipo Compromisso", locLinha, 3, "E", 10, XL_NEGRITO)
-                Call supXLSImprimeCelula("Dt. Distribuição", locLinha, 4, "E", 10, XL_NEGRITO)
-                Call supXLSImprimeCelula("Vara", locLinha, 6, "E", 10, XL_NEGRITO)
+                Call supXLSImprimeCelula("Desc. do Tipo Compromisso", locLinha, 3, "E", 10, XL_ESTILO.XL_NEGRITO)
+                Call supXLSImprimeCelula("Dt. Distribuição", locLinha, 4, "E", 10, XL_ESTILO.XL_NEGRITO)
+                Call supXLSImprimeCelula("Vara", locLinha, 6, "E", 10, XL_ESTILO.XL_NEGRITO)
                 ' locLinha is now four rows below the "Data" row, so this paints the whole
                 ' five-row header.
-                Call supXLSPintaCelulas(locLinha - 4, 1, locLinha, 8, Azul)
+                Call supXLSPintaCelulas(locLinha - 4, 1, locLinha, 8, enuIndiceCores.AZUL)
             Else
 
                 Call supXLSPulaLinha(1, locLinha)
-                Call supXLSImprimeCelula("Situação", locLinha, 3, "E", 10, XL_NEGRITO)
+                Call supXLSImprimeCelula("Situação", locLinha, 3, "E", 10, XL_ESTILO.XL_NEGRITO)
 
                 ' Here the header spans three rows, starting two rows above the current one.
-                Call supXLSPintaCelulas(locLinha - 2, 1, locLinha, 8, Azul)
+                Call supXLSPintaCelulas(locLinha - 2, 1, locLinha, 8, enuIndiceCores.AZUL)
             End If
 
             Call supXLSPulaLinha(2, locLinha)
@@ -137,7 +137,7 @@ Trata_Erro:
 
         ' The array and grid are changed only after the DELETE succeeds; on failure the list
         ' is left as it was.
-        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, TSQLPassThrough, glbPlataforma) Then Exit Sub
+        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then Exit Sub
 
         ' Shifts every later entry down one slot over the deleted one, so this must stay in
         ' step with the grid rows. A new field added to typAgenda has to be copied here as
@@ -230,7 +230,7 @@ trata_erro:
             glbSQL &= " INNER JOIN Pessoa ON PessoaUsuario.cdPessoa = Pessoa.cdPessoa"
             glbSQL &= String.Format(" WHERE PessoaUsuario.cdUsuario = {0}", glbCdUsuario)
 
-            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TSnapShot, glbPlataforma, snpPessoaUsuario) Then Exit Sub
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpPessoaUsuario) Then Exit Sub
 
             If snpPessoaUsuario.EOF Then
                 Call supSMsgBox("Para se ter acesso a esta função, é necessário que usuário logado " & Trim(ProcuraUsuario(glbCdUsuario)) & " esteja vinculado a uma pessoa. Este vínculo pode ser feito através da função ""Suporte/Parâmetros PC/Vincula Pessoa x Usuário"".", 48)
@@ -248,7 +248,7 @@ trata_erro:
 
             glbSQL = String.Format("SELECT 1 FROM AgendaCustomizacao WHERE cdPessoa = {0}", snpPessoaUsuario.Item("cdPessoa").Value)
 
-            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TSnapShot, glbPlataforma, snpCustomizacaoAgenda) Then Exit Sub
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpCustomizacaoAgenda) Then Exit Sub
 
             ' The agenda only opens when a customization row exists for the linked person.
             If snpCustomizacaoAgenda.EOF Then
@@ -283,7 +283,7 @@ trata_erro:
                             glbSQL &= " cdTipoAcao, cdAssunto, cdOrgao, cdVara "
                             glbSQL &= " FROM Processo "
                             glbSQL = glbSQL & " WHERE cdProcesso = " & locAgenda(locContador).cdProcesso
-                            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TSnapShot, glbPlataforma, snpProcesso) Then Exit Sub
+                            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpProcesso) Then Exit Sub
                             Call MostraDados()
                             snpProcesso.Close()
                         Else
@@ -383,7 +383,7 @@ trata_erro:
         ' 41, the result is 42.
         ProxSequencia = 1
         ' A result above 0 is turned into error 32000 so the handler below deals with it.
-        If supCreateRecordset("Select Max(cdAgenda) as MaxCdAgenda from Agenda ", 0, glbDatabase, glbDataBaseODBC, TSnapShot, glbPlataforma) > 0 Then Err.Raise(32000)
+        If supCreateRecordset("Select Max(cdAgenda) as MaxCdAgenda from Agenda ", 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) > 0 Then Err.Raise(32000)
 
         If Not IsNull(glbSnapShot.Item("MaxcdAgenda")) Then ProxSequencia = glbSnapShot.Item("MaxcdAgenda").Value + 1
         glbSnapShot.Close()

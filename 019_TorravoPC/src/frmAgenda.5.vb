@@ -3,7 +3,7 @@ Imports LannoLia
 Imports VBLibrary
 Imports VisualBasic6_Support
 Partial Friend Class frmAgenda
-	Inherits SUForm
+	Inherits PrilaLio.SUForm
 	
 	''' <summary>
 	''' Needs snpProcesso open and positioned on a row. When cdOrgao is null, lblOrgao and lblVara
@@ -35,7 +35,7 @@ Partial Friend Class frmAgenda
 		glbSql = glbSql & "FROM Pessoa INNER JOIN PessoaProcesso ON "
 		glbSql = glbSql & "Pessoa.cdPessoa = PessoaProcesso.cdPessoa "
 		glbSql = glbSql & " Where PessoaProcesso.cdProcesso = " & snpProcesso("cdProcesso").value
-		If Not supCreateRecordset(glbSql, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.tpRsForward, glbPlataforma, snpPessoaProcesso) Then Exit Sub
+		If Not supCreateRecordset(glbSql, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpPessoaProcesso) Then Exit Sub
 		
 		While Not snpPessoaProcesso.EOF
 			
@@ -130,7 +130,7 @@ msgErro:
 					glbSql = glbSql & " ON AgendaCustomizacao.cdPessoa = AgendaAutorizacao.cdPessoaAutorizada "
 					glbSql = glbSql & " WHERE AgendaCustomizacao.cdPessoa = " & locCdPessoaAgenda
 					glbSql = glbSql & " AND AGENDAAUTORIZACAO.CDPESSOAagenda = " & Val(mskcdPessoa.Text)
-					If Not supCreateRecordset(glbSql, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.tpRsForward, glbPlataforma, snpAgendaAutorizada) Then Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault : Exit Sub
+					If Not supCreateRecordset(glbSql, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpAgendaAutorizada) Then Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault : Exit Sub
 					If snpAgendaAutorizada.EOF Then
 						supSMsgBox("Você não está autorizado a ver a agenda desta pessoa!", vbExclamation)
 						LimpaForm()
@@ -173,7 +173,7 @@ msgErro:
 			glbSql = "SELECT * FROM Processo INNER JOIN PessoaProcesso "
 			glbSql = glbSql + "ON Processo.cdProcesso = PessoaProcesso.cdProcesso "
 			glbSql = glbSql + "WHERE PessoaProcesso.cdPessoa = " & glbItemSelect & " "
-			If Not supCreateRecordset(glbSql, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.tpRsForward, glbPlataforma, snpProcesso) Then
+			If Not supCreateRecordset(glbSql, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpProcesso) Then
 				Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 				Exit Sub
 			End If
@@ -230,7 +230,7 @@ MsgErro:
 		If mskcdProcesso.Text = "" Then Exit Sub
 		
 		glbSql = "SELECT cdprocesso from processo where cdprocesso = " & Val(mskcdProcesso.Text)
-		If Not supCreateRecordset(glbSql, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.tpRsForward, glbPlataforma, snpProcessoExiste) Then Exit Sub
+		If Not supCreateRecordset(glbSql, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpProcessoExiste) Then Exit Sub
 		
 		If snpProcessoExiste.EOF Then
 			supSMsgBox("Processo nao cadastrado!", vbExclamation)
@@ -278,7 +278,7 @@ msgErro:
 			glbSql = glbSql & " ON PESSOA.CDPESSOA = AGENDAAUTORIZACAO.CDPESSOAAGENDA "
 			glbSql = glbSql & " WHERE AGENDAAUTORIZACAO.CDPESSOAAUTORIZADA = " & Val(locCdPessoaAgenda)
 			' With no authorisation rows, only the user's own agenda is selected.
-			If Not supCreateRecordset(glbSql, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.tpRsForward, glbPlataforma, snpPessoasAutorizadas) Then Exit Function
+			If Not supCreateRecordset(glbSql, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpPessoasAutorizadas) Then Exit Function
 			
 			'Seleciona agenda 'dele'
 			glbSql = "SELECT * from Agenda"
@@ -335,7 +335,7 @@ msgErro:
 		glbSql = glbSql & " ORDER BY dtCompromisso "
 		
 		'Cria snapshot com informações da agenda
-		If Not supCreateRecordset(glbSql, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.tpRsForward, glbPlataforma, snpAgenda) Then Exit Function
+		If Not supCreateRecordset(glbSql, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpAgenda) Then Exit Function
 		'Preenche as informações buscadas no snapshot na trg
 		
 		If Not snpAgenda.EOF Then

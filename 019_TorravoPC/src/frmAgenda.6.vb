@@ -25,7 +25,7 @@ Partial Friend Class frmAgenda
                     End If
                     ' If the update fails, the detail panels and glbLinhaSelecionada keep their
                     ' previous values.
-                    If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpen_Dynaset, glbPlataforma) Then
+                    If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_DYNASET, glbPlataforma) Then
                         Exit Sub
                     End If
                 End If
@@ -42,7 +42,7 @@ Partial Friend Class frmAgenda
             glbSQL &= String.Format(" FROM Processo WHERE cdProcesso = {0}", locAgenda(Row).cdProcesso)
             ' If the query fails, the sub exits before the recordset is opened, so there is
             ' nothing to close.
-            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpen_Snapshot, glbPlataforma, snpProcesso) Then
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpProcesso) Then
                 Exit Sub
             End If
             'MOSTRA OS DADOS DO PROCESSO 

@@ -396,7 +396,7 @@ Partial Class frmAgenda
         Me.mskcdProcesso.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskcdProcesso.AutoRedraw = True
         Me.mskcdProcesso.ConsiderNullAsZero = False
-        Me.mskcdProcesso.DataType = PrilaLio.BravoVexDataType.Long
+        Me.mskcdProcesso.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskcdProcesso.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskcdProcesso.HelpButton = True
         Me.mskcdProcesso.KeyPreview = True
@@ -440,7 +440,7 @@ Partial Class frmAgenda
         Me.mskcdVara.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskcdVara.AutoRedraw = True
         Me.mskcdVara.ConsiderNullAsZero = False
-        Me.mskcdVara.DataType = PrilaLio.BravoVexDataType.Long
+        Me.mskcdVara.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskcdVara.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskcdVara.HelpButton = True
         Me.mskcdVara.KeyPreview = True
@@ -456,7 +456,7 @@ Partial Class frmAgenda
         Me.mskcdOrgao.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskcdOrgao.AutoRedraw = True
         Me.mskcdOrgao.ConsiderNullAsZero = False
-        Me.mskcdOrgao.DataType = PrilaLio.BravoVexDataType.Long
+        Me.mskcdOrgao.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskcdOrgao.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskcdOrgao.HelpButton = True
         Me.mskcdOrgao.KeyPreview = True
@@ -584,7 +584,7 @@ Partial Class frmAgenda
         Me.mskcdPessoa.AutoRedraw = True
         Me.mskcdPessoa.Caption = "Pessoa:"
         Me.mskcdPessoa.ConsiderNullAsZero = False
-        Me.mskcdPessoa.DataType = PrilaLio.BravoVexDataType.Long
+        Me.mskcdPessoa.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskcdPessoa.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskcdPessoa.HelpButton = True
         Me.mskcdPessoa.KeyPreview = True
@@ -640,7 +640,7 @@ Partial Class frmAgenda
         SuGridColumn1.Header = "X"
         SuGridColumn1.LeaveIfEmpty = True
         SuGridColumn1.Length = 3
-        SuGridColumn1.Scrollbar = PrilaLio.SUGridScrollBar.None
+        SuGridColumn1.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridVListItem1.Data = "0"
         SuGridVListItem1.Picture = CType(resources.GetObject("SuGridVListItem1.Picture"), System.Drawing.Image)
         SuGridVListItem1.Text = ""
@@ -659,43 +659,43 @@ Partial Class frmAgenda
         SuGridColumn2.Header = "Data"
         SuGridColumn2.Length = 11
         SuGridColumn2.Mask = "DD/MM/YYYY"
-        SuGridColumn2.Scrollbar = PrilaLio.SUGridScrollBar.None
+        SuGridColumn2.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridColumn2.VListStyle = 0
         SuGridColumn2.Width = 10
         SuGridColumn2.ZeroIsValid = False
-        SuGridColumn3.DataType = PrilaLio.SUGridColumnDataType.Custom
+        SuGridColumn3.DataType = PrilaLio.SUGridColumnDataType.Alphanumeric
         SuGridColumn3.Header = "Hora"
         SuGridColumn3.Mask = "HH:MM"
-        SuGridColumn3.Scrollbar = PrilaLio.SUGridScrollBar.None
+        SuGridColumn3.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridColumn3.VListStyle = 0
         SuGridColumn3.Width = 6
         SuGridColumn3.ZeroIsValid = False
         SuGridColumn4.Header = "Pessoa"
         SuGridColumn4.Mask = "&&&&&"
-        SuGridColumn4.Scrollbar = PrilaLio.SUGridScrollBar.None
-        SuGridColumn4.ToolTipType = PrilaLio.SUGridToolTipType.Show
+        SuGridColumn4.Scrollbar = PrilaLio.SUGridScrollBar.Never
+        SuGridColumn4.ToolTipType = PrilaLio.SUGridToolTipType.Column
         SuGridColumn4.VListStyle = 0
         SuGridColumn4.Width = 6
         SuGridColumn4.ZeroIsValid = False
         SuGridColumn5.Alignment = PrilaLio.SUGridAlignment.Left
         SuGridColumn5.Header = "Tipo Compromisso"
         SuGridColumn5.Mask = "&&&&&"
-        SuGridColumn5.Scrollbar = PrilaLio.SUGridScrollBar.None
-        SuGridColumn5.ToolTipType = PrilaLio.SUGridToolTipType.Show
+        SuGridColumn5.Scrollbar = PrilaLio.SUGridScrollBar.Never
+        SuGridColumn5.ToolTipType = PrilaLio.SUGridToolTipType.Column
         SuGridColumn5.VListStyle = 0
         SuGridColumn5.Width = 16
         SuGridColumn5.ZeroIsValid = False
-        SuGridColumn6.DataType = PrilaLio.SUGridColumnDataType.Long
+        SuGridColumn6.DataType = PrilaLio.SUGridColumnDataType.Numeric
         SuGridColumn6.Header = "Processo"
         SuGridColumn6.Mask = "########"
-        SuGridColumn6.Scrollbar = PrilaLio.SUGridScrollBar.None
+        SuGridColumn6.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridColumn6.VListStyle = 0
         SuGridColumn6.Width = 8
         SuGridColumn6.ZeroIsValid = False
         SuGridColumn7.Alignment = PrilaLio.SUGridAlignment.Left
         SuGridColumn7.Header = "Descrição"
         SuGridColumn7.Mask = "&&&&&"
-        SuGridColumn7.Scrollbar = PrilaLio.SUGridScrollBar.None
+        SuGridColumn7.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridColumn7.VListStyle = 0
         SuGridColumn7.Width = 25
         SuGridColumn7.ZeroIsValid = False
@@ -707,7 +707,7 @@ Partial Class frmAgenda
         SuGridLayout1.Columns.Add(SuGridColumn6)
         SuGridLayout1.Columns.Add(SuGridColumn7)
         Me.trgAgenda.Layouts.Add(SuGridLayout1)
-        Me.trgAgenda.LineInsertType = PrilaLio.SUGridLineInsertType.None
+        Me.trgAgenda.LineInsertType = PrilaLio.SUGridLineInsertType.TabOnly
         Me.trgAgenda.Location = New System.Drawing.Point(235, 87)
         Me.trgAgenda.Name = "trgAgenda"
         Me.trgAgenda.RemoveEmptyRowOnExit = True
@@ -816,7 +816,7 @@ Partial Class frmAgenda
         '
         Me.mskhrAgenda.AutoRedraw = True
         Me.mskhrAgenda.ConsiderNullAsZero = False
-        Me.mskhrAgenda.DataType = PrilaLio.BravoVexDataType.Time
+        Me.mskhrAgenda.DataType = PrilaLio.BravoVexDataType.Hour
         Me.mskhrAgenda.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskhrAgenda.KeyPreview = True
         Me.mskhrAgenda.Location = New System.Drawing.Point(80, 48)

@@ -53,7 +53,7 @@ Partial Friend Class frmAgenda
             glbSQL = "SELECT * from TipoCompromisso "
             glbSQL = glbSQL & " WHERE cdTipoCompromisso = " & CInt(locAgenda(parRow).cdTipoCompromisso)
 
-            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, DOIS, glbPlataforma, snpTipoCompromisso) Then Exit Sub
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpTipoCompromisso) Then Exit Sub
 
             If Not snpTipoCompromisso.EOF Then
                 cboCompromisso.Clear()
@@ -243,7 +243,7 @@ Partial Friend Class frmAgenda
         ' added in the order Prazo, Audiência, Intimação, with ItemData 1, 2, 3.
         glbSQL = glbSQL & " WHERE cdTipoCompromisso = " & CInt(cboTipoCompromisso.ListIndex + 1)
 
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, DOIS, glbPlataforma, snpTipoCompromisso) Then Exit Sub
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpTipoCompromisso) Then Exit Sub
 
         If Not snpTipoCompromisso.EOF Then
             cboCompromisso.Clear()
@@ -335,7 +335,7 @@ Trata_Erro:
         ' This query decides only the log text. It checks whether the person has any agenda rows,
         ' not whether this particular commitment exists.
         glbSQL = "SELECT * FROM AGENDA WHERE CdPessoa = " & Val(mskcdPessoa.Text)
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, DOIS, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) Then
             Call supRollback()
             GoTo Cancela_Gravacao
         End If
@@ -441,7 +441,7 @@ Trata_Erro:
 
         ' A result above zero counts as a failed statement: the transaction is rolled back and the
         ' shared handler runs.
-        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, QUATRO, glbPlataforma) > 0 Then
+        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) > 0 Then
             supRollback()
             GoTo Trata_Erro
         End If

@@ -77,7 +77,7 @@ Partial Friend Class frmAgenda
             glbSQL = "SELECT * from Agenda"
             glbSQL = glbSQL & " LEFT JOIN Processo ON Agenda.cdProcesso = Processo.cdProcesso "
             glbSQL = glbSQL & " WHERE cdAgenda = " & glbCdAgenda
-            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.rdConcurReadOnly, glbPlataforma, snpAgenda) Then Exit Function
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpAgenda) Then Exit Function
 
         Else
 
@@ -93,7 +93,7 @@ Partial Friend Class frmAgenda
                 glbSQL = glbSQL & " INNER JOIN AGENDAAUTORIZACAO "
                 glbSQL = glbSQL & " ON PESSOA.CDPESSOA = AGENDAAUTORIZACAO.CDPESSOAAGENDA "
                 glbSQL = glbSQL & " WHERE AGENDAAUTORIZACAO.CDPESSOAAUTORIZADA = " & Val(locCdPessoaAgenda)
-                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.rdConcurReadOnly, _
+                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, _
                              glbPlataforma, snpPessoasAutorizadas) Then Exit Function
 
                 glbSQL = "SELECT * from Agenda"
@@ -142,7 +142,7 @@ Partial Friend Class frmAgenda
 
             glbSQL = glbSQL & " ORDER BY dtCompromisso "
 
-            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.rdConcurReadOnly, _
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, _
                  glbPlataforma, snpAgenda) Then Exit Function
         End If
 
@@ -242,7 +242,7 @@ funRecuperaAgendaCalendarioErro:
         glbSQL = glbSQL & " Where AgendaCustomizacao.cdPessoa = " & locCdPessoaAgenda
         glbSQL = glbSQL & " And Agendaautorizacao.cdPessoaAgenda = " & Val(mskcdPessoa.Text)
 
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.rdConcurReadOnly, _
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, _
                      glbPlataforma, snpAgendaAutorizada) Then Exit Function
 
         If Not snpAgendaAutorizada.EOF Then

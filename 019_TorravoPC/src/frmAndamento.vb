@@ -37,7 +37,7 @@ Friend Class frmAndamento
         glbSQL = glbSQL & " WHERE cdProcesso = " & parcdProcesso
         glbSQL = glbSQL & " ORDER BY nrsequencia DESC"
 
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, supTIPO_DYNASET, glbPlataforma, snpAndamento) Then Exit Function
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpAndamento) Then Exit Function
 
         glbSQL = "UPDATE Processo SET "
         If Not snpAndamento.EOF Then
@@ -48,7 +48,7 @@ Friend Class frmAndamento
         glbSQL = glbSQL & " WHERE "
         glbSQL = glbSQL & " cdProcesso = " & parcdProcesso
 
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, supTIPO_DYNASTE_UPDATE, glbPlataforma) Then Exit Function
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then Exit Function
 
         snpAndamento.Close()
 
@@ -163,7 +163,7 @@ TrataErro:
         End If
 
         If Not supCreateRecordset(glbSQL, 0, glbDatabase, _
-                             glbDataBaseODBC, supTIPO_DYNASTE_UPDATE, glbPlataforma) Then Exit Function
+                             glbDataBaseODBC, TipoRecordset.RECORDSET_DYNASET, glbPlataforma) Then Exit Function
 
         'Atualiza o ultimo sequencial de andamento do processo.
         If Not funAtualizaFaseProcesso(parcdProcesso) Then
@@ -187,7 +187,7 @@ TrataErro:
         FunProxSqProcesso = 1
         locSQL = "SELECT MAX(nrSequencia) as ProxSq FROM Andamento"
 
-        If (Not supCreateRecordset(locSQL & " WHERE CdProcesso = " & Val(parNrProcesso), 0, glbDatabase, glbDataBaseODBC, supTIPO_DYNASET, glbPlataforma, snp)) = 0 Then
+        If (Not supCreateRecordset(locSQL & " WHERE CdProcesso = " & Val(parNrProcesso), 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snp)) = 0 Then
             If Not snp.EOF Then
                 If Not IsNull(snp("ProxSq")) Then
                     FunProxSqProcesso = snp("ProxSq").Value + 1
@@ -229,6 +229,140 @@ TrataErro:
 
     End Sub
 
+    Private Sub mskProcesso_Leave()
+
+        On Error GoTo TrataErro
+
+        If Not supValidaCampo(mskProcesso) Then
+            Exit Sub
+        End If
+
+        If Not supCampoPreenchido(mskProcesso) Then
+            Exit Sub
+        End If
+
+        ' The process is found by its code or by its distribution number; several matches open
+        ' the list. The field is left with the code, which the rest of the form reads.
+        glbSQL = "Select cdProcesso from Processo where cdProcesso = " & Val(mskProcesso.Text)
+        glbSQL = glbSQL & " OR nrDistribuicao = """ & Replace(mskProcesso.Text, """", """""") & """"
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpAchaCodigo) Then Exit Sub
+
+        If snpAchaCodigo.EOF Then
+            snpAchaCodigo.Close()
+            lblDistribuicao.Caption = ""
+            supSMsgBox("Processo não cadastrado!", vbExclamation + vbOKOnly)
+            supVoltaCampo(mskProcesso)
+            Exit Sub
+        End If
+
+        If snpAchaCodigo.RecordCount > 1 Then
+            snpAchaCodigo.Close()
+            glbItemSelect = mskProcesso.Text
+            funConsultaTabela("Processo_Distribuicao")
+            If String.IsNullOrEmpty(glbItemSelect) Then
+                supVoltaCampo(mskProcesso)
+                Exit Sub
+            End If
+            mskProcesso.Text = Val(CType(glbItemSelect, String))
+        Else
+            mskProcesso.Text = Val(snpAchaCodigo("cdProcesso").Value)
+            snpAchaCodigo.Close()
+        End If
+
+        lblDistribuicao.Caption = funProcuraNrDistribuicao(mskProcesso.Text)
+
+        Exit Sub
+
+TrataErro:
+
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
+        Select Case supVerificaErro(Err)
+            Case 1
+                Resume
+            Case 2
+                supLimpaForm(Me)
+        End Select
+
+    End Sub
+
+    Private Sub sbbButtonBar_Grava()
+
+        Dim loccdProcesso As Integer
+
+        On Error GoTo TrataErro
+
+        If Not supPermiteGravacao(Me, False, True) Then
+            Exit Sub
+        End If
+
+        If Not supCampoPreenchido(mskProcesso) Then Exit Sub
+        If Not supCampoPreenchido(mskNrSequencia) Then Exit Sub
+        If Not supCampoPreenchido(mskcdFase) Then Exit Sub
+
+        'Verifica Permissões de Controle
+        If Not supVerificaAutorizacao(sbbButtonBar.Menu, sbbButtonBar.ActiveButton.Name) Then
+            Exit Sub
+        End If
+
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbHourglass
+
+        loccdProcesso = Val(mskProcesso.Text)
+
+        supBeginTrans()
+
+        If Not FunEfetuaGravacaoAndamento(locNovoRegistro, loccdProcesso, Val(mskNrSequencia.Text)) Then
+            supRollback()
+            Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
+            Exit Sub
+        End If
+
+        ' A new andamento also goes to the processes attached to this one by anexação, each under
+        ' its own next sequence (which is why Exclui refuses a process with anexados).
+        If locNovoRegistro Then
+            glbSQL = "SELECT CdProcessoJuntado FROM ProcessosJuntados"
+            glbSQL = glbSQL & " WHERE CdProcessoPrincipal = " & loccdProcesso
+            glbSQL = glbSQL & " AND idTipoJuntada = " & "'" & "AN" & "'"
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpProcessosJuntados) Then
+                supRollback()
+                Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
+                Exit Sub
+            End If
+
+            Do While Not snpProcessosJuntados.EOF
+                LocSqProcJuntado = FunProxSqProcesso(snpProcessosJuntados("CdProcessoJuntado").Value)
+                If Not FunEfetuaGravacaoAndamento(True, snpProcessosJuntados("CdProcessoJuntado").Value, LocSqProcJuntado) Then
+                    snpProcessosJuntados.Close()
+                    supRollback()
+                    Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
+                    Exit Sub
+                End If
+                snpProcessosJuntados.MoveNext()
+            Loop
+
+            snpProcessosJuntados.Close()
+        End If
+
+        supCommitTrans()
+
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
+
+        Limpa_Form()
+        supVoltaCampo(mskProcesso)
+
+        Exit Sub
+
+TrataErro:
+
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
+        Select Case supVerificaErro(Err)
+            Case 1
+                Resume
+            Case 2
+                supLimpaForm(Me)
+        End Select
+
+    End Sub
+
     Private Sub sbbButtonBar_Exclui() Handles sbbButtonBar.Exclui
 
         On Error GoTo TrataErro
@@ -245,7 +379,7 @@ TrataErro:
         glbSQL = "SELECT CdProcessoJuntado FROM ProcessosJuntados"
         glbSQL = glbSQL & " WHERE CdProcessoPrincipal = " & Val(mskProcesso.Text)
         glbSQL = glbSQL & " AND idTipoJuntada = " & "'" & "AN" & "'"
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, supTIPO_DYNASET, glbPlataforma, snpProcessosJuntados) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpProcessosJuntados) Then
             Exit Sub
         End If
 
@@ -266,7 +400,7 @@ TrataErro:
         glbSQL = "Select cdProcesso, nrSequencia from Andamento where"
         glbSQL = glbSQL & " cdProcesso = " & Val(mskProcesso.Text)
         glbSQL = glbSQL & " and nrSequencia = " & mskNrSequencia.Text
-        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, supTIPO_DYNASET, glbPlataforma) > 0 Then
+        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) > 0 Then
             Err.Raise(32000)
         End If
 
@@ -293,7 +427,7 @@ TrataErro:
         glbSQL = "DELETE FROM Andamento WHERE "
         glbSQL = glbSQL & " cdProcesso = " & Val(mskProcesso.Text)
         glbSQL = glbSQL & " and nrSequencia = " & mskNrSequencia.Text
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, supTIPO_DYNASTE_UPDATE, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             supRollback()
             Exit Sub
         End If
@@ -352,7 +486,7 @@ TrataErro:
         locSQL = "Select Max(nrSequencia) as MaxnrSequencia from Andamento where cdprocesso = " & Val(mskProcesso.Text)
 
         ProxSequencia = 1
-        If supCreateRecordset(locSQL, 0, glbDatabase, glbDataBaseODBC, supTIPO_DYNASET, glbPlataforma) > 0 Then
+        If supCreateRecordset(locSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) > 0 Then
             Err.Raise(32000)
         End If
 
@@ -756,7 +890,7 @@ TrataErro:
         glbSQL = "SELECT * FROM  Andamento WHERE "
         glbSQL = glbSQL & "cdProcesso = " & Val(mskProcesso.Text)
         glbSQL = glbSQL & " and nrSequencia = " & mskNrSequencia.Text
-        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, supTIPO_DYNASET, glbPlataforma, snpAndamento) > 0 Then
+        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpAndamento) > 0 Then
             Err.Raise(32000)
         End If
 

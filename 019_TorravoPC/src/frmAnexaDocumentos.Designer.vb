@@ -218,7 +218,7 @@ Partial Class frmAnexaDocumentos
         Me.msknrpagInicial.Location = New System.Drawing.Point(33, 158)
         Me.msknrpagInicial.Mask = "######"
         Me.msknrpagInicial.Name = "msknrpagInicial"
-        Me.msknrpagInicial.Scrollbars = PrilaLio.BravoVexScrollbars.Natural
+        Me.msknrpagInicial.Scrollbars = PrilaLio.BravoVexScrollbars.None
         Me.msknrpagInicial.Size = New System.Drawing.Size(125, 20)
         Me.msknrpagInicial.TabIndex = 6
         '
@@ -249,7 +249,7 @@ Partial Class frmAnexaDocumentos
         Me.msknrSequencia.Location = New System.Drawing.Point(45, 8)
         Me.msknrSequencia.Mask = "#######"
         Me.msknrSequencia.Name = "msknrSequencia"
-        Me.msknrSequencia.Scrollbars = PrilaLio.BravoVexScrollbars.Natural
+        Me.msknrSequencia.Scrollbars = PrilaLio.BravoVexScrollbars.None
         Me.msknrSequencia.Size = New System.Drawing.Size(137, 20)
         Me.msknrSequencia.TabIndex = 1
         '
@@ -279,7 +279,7 @@ Partial Class frmAnexaDocumentos
         Me.msknrpagFinal.Location = New System.Drawing.Point(231, 158)
         Me.msknrpagFinal.Mask = "######"
         Me.msknrpagFinal.Name = "msknrpagFinal"
-        Me.msknrpagFinal.Scrollbars = PrilaLio.BravoVexScrollbars.Natural
+        Me.msknrpagFinal.Scrollbars = PrilaLio.BravoVexScrollbars.None
         Me.msknrpagFinal.Size = New System.Drawing.Size(121, 20)
         Me.msknrpagFinal.TabIndex = 7
         '
@@ -294,7 +294,7 @@ Partial Class frmAnexaDocumentos
         Me.mskdtDocumento.Location = New System.Drawing.Point(319, 32)
         Me.mskdtDocumento.Mask = "DD/MM/YYYY"
         Me.mskdtDocumento.Name = "mskdtDocumento"
-        Me.mskdtDocumento.Scrollbars = PrilaLio.BravoVexScrollbars.Natural
+        Me.mskdtDocumento.Scrollbars = PrilaLio.BravoVexScrollbars.None
         Me.mskdtDocumento.Size = New System.Drawing.Size(109, 20)
         Me.mskdtDocumento.TabIndex = 3
         '
@@ -312,7 +312,7 @@ Partial Class frmAnexaDocumentos
         Me.mskTJEidNivelSigilo.Location = New System.Drawing.Point(29, 182)
         Me.mskTJEidNivelSigilo.Mask = "####"
         Me.mskTJEidNivelSigilo.Name = "mskTJEidNivelSigilo"
-        Me.mskTJEidNivelSigilo.Scrollbars = PrilaLio.BravoVexScrollbars.Natural
+        Me.mskTJEidNivelSigilo.Scrollbars = PrilaLio.BravoVexScrollbars.None
         Me.mskTJEidNivelSigilo.Size = New System.Drawing.Size(471, 20)
         Me.mskTJEidNivelSigilo.TabIndex = 8
         '
@@ -330,7 +330,7 @@ Partial Class frmAnexaDocumentos
         Me.mskTJEcdTipoDocumentoSAJ.Location = New System.Drawing.Point(1, 205)
         Me.mskTJEcdTipoDocumentoSAJ.Mask = "####"
         Me.mskTJEcdTipoDocumentoSAJ.Name = "mskTJEcdTipoDocumentoSAJ"
-        Me.mskTJEcdTipoDocumentoSAJ.Scrollbars = PrilaLio.BravoVexScrollbars.Natural
+        Me.mskTJEcdTipoDocumentoSAJ.Scrollbars = PrilaLio.BravoVexScrollbars.None
         Me.mskTJEcdTipoDocumentoSAJ.Size = New System.Drawing.Size(499, 20)
         Me.mskTJEcdTipoDocumentoSAJ.TabIndex = 9
         '
@@ -393,30 +393,30 @@ Partial Class frmAnexaDocumentos
         SUGridColumn1.Editable = True
         SUGridColumn1.Header = "Seqüência"
         SUGridColumn1.Mask = "&&&&&"
-        SUGridColumn1.Scrollbar = PrilaLio.SUGridScrollBar.None
-        SUGridColumn1.VListStyle = PrilaLio.SUGridItemComboListType.Standard
+        SUGridColumn1.Scrollbar = PrilaLio.SUGridScrollBar.Never
+        SUGridColumn1.VListStyle = PrilaLio.SUGridVListStyle.Text
         SUGridColumn1.Width = 10
         SUGridColumn1.ZeroIsValid = False
         SUGridColumn2.Alignment = PrilaLio.SUGridAlignment.Left
         SUGridColumn2.Editable = True
         SUGridColumn2.Header = "Formato de Arquivo"
         SUGridColumn2.Mask = "&&&&&"
-        SUGridColumn2.Scrollbar = PrilaLio.SUGridScrollBar.None
-        SUGridColumn2.VListStyle = PrilaLio.SUGridItemComboListType.Standard
+        SUGridColumn2.Scrollbar = PrilaLio.SUGridScrollBar.Never
+        SUGridColumn2.VListStyle = PrilaLio.SUGridVListStyle.Text
         SUGridColumn2.Width = 24
         SUGridColumn2.ZeroIsValid = False
         SUGridColumn3.Alignment = PrilaLio.SUGridAlignment.Left
         SUGridColumn3.Editable = True
         SUGridColumn3.Header = "Descrição"
         SUGridColumn3.Mask = "&&&&&"
-        SUGridColumn3.Scrollbar = PrilaLio.SUGridScrollBar.None
-        SUGridColumn3.VListStyle = PrilaLio.SUGridItemComboListType.Standard
+        SUGridColumn3.Scrollbar = PrilaLio.SUGridScrollBar.Never
+        SUGridColumn3.VListStyle = PrilaLio.SUGridVListStyle.Text
         SUGridColumn3.ZeroIsValid = False
         SUGridLayout1.Columns.Add(SUGridColumn1)
         SUGridLayout1.Columns.Add(SUGridColumn2)
         SUGridLayout1.Columns.Add(SUGridColumn3)
         Me.trgSequencias.Layouts.Add(SUGridLayout1)
-        Me.trgSequencias.LineInsertType = PrilaLio.SUGridLineInsertType.Current
+        Me.trgSequencias.LineInsertType = PrilaLio.SUGridLineInsertType.[Default]
         Me.trgSequencias.Location = New System.Drawing.Point(16, 24)
         Me.trgSequencias.Name = "trgSequencias"
         Me.trgSequencias.RemoveEmptyRowOnExit = True

@@ -237,7 +237,7 @@ ErrorHandler:
 		' code part. Double quotes in the input are doubled so they stay inside the literal.
 		glbSQL = "Select * from Processo where cdProcesso = " & Val(mskProcesso.Text)
 		glbSQL = glbSQL & " OR nrDistribuicao = """ & Replace(mskProcesso.Text, """", """""") & """"
-		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Dynaset, glbPlataforma, snpProcesso) Then Exit Sub
+		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpProcesso) Then Exit Sub
 		If snpProcesso.EOF Then
 			snpProcesso.Close()
 			lblnrDistribuicao.Caption = ""
@@ -273,7 +273,7 @@ ErrorHandler:
             glbSQL = "SELECT * FROM  DocumentoProcesso WHERE cdProcesso = " & Val(mskProcesso.Text)
             ' Here a result greater than zero counts as failure and is raised as error 32000, so
             ' the handler runs.
-            If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Dynaset, glbPlataforma, snpDocumentoProcesso) > 0 Then Err.Raise(32000)
+            If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpDocumentoProcesso) > 0 Then Err.Raise(32000)
             If Not snpDocumentoProcesso.EOF Then
                 Call MostraSequenciasProcessoGrid()
                 snpDocumentoProcesso.Close()
@@ -451,7 +451,7 @@ ErrorHandler:
 			supRollback()
 		Else
 			glbSQL = "DELETE FROM DocumentoProcesso WHERE cdProcesso = " & Val(mskProcesso.Text) & " AND nrSequencia = " & Val(msknrSequencia.Text)
-			If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma) Then
+			If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
 				supRollback()
 			Else
 				supCommitTrans()
@@ -464,6 +464,98 @@ ErrorHandler:
 		
 ErrorHandler: 
 		'---------------------------------------------------------------------------
+		VisualBasic6_Support.Screen6.MousePointer = MousePointerConstants.vbDefault
+		Select Case supVerificaErro(Err)
+			Case 1 : Resume 
+			Case 2 : supLimpaForm(Me)
+		End Select
+	End Sub
+	Private Sub sbbButtonBar_Grava()
+		'--------------------------------------------------------------------------------------
+		' PROPÓSITO     : Grava o documento anexado ao processo. Um documento novo leva o arquivo
+		'                 informado; um já gravado muda só descrição, páginas e dados do TJE.
+		'
+		' PARÂMETROS    : Nenhum
+		'
+		' RETORNOS      : Nenhum
+		'--------------------------------------------------------------------------------------
+	On Error GoTo ErrorHandler
+
+		If Not supPermiteGravacao(Me, False, True) Then Exit Sub
+
+		If Not supCampoPreenchido(mskProcesso) Then Exit Sub
+		If Not supCampoPreenchido(msknrSequencia) Then Exit Sub
+		If Not supCampoPreenchido(mskdsDocumento) Then Exit Sub
+		If locNovoRegistro Then
+			If Not supCampoPreenchido(mskcamArquivo) Then Exit Sub
+			If mskdtDocumento.Text = "" Then mskdtDocumento.Text = VB6Methods.Format6(Now, "dd/mm/yyyy", 0, 0)
+		End If
+		If glfTJEPossuiIntegracao Then
+			If Not supCampoPreenchido(mskTJEidNivelSigilo) Then Exit Sub
+			If Not supCampoPreenchido(mskTJEcdTipoDocumentoSAJ) Then Exit Sub
+		End If
+
+		If Not supVerificaAutorizacao(sbbButtonBar.Menu, sbbButtonBar.ActiveButton.Name) Then Exit Sub
+
+		VisualBasic6_Support.Screen6.MousePointer = MousePointerConstants.vbHourglass
+
+		supBeginTrans()
+
+		glbSQL = "SELECT * FROM DocumentoProcesso WHERE cdProcesso = " & Val(mskProcesso.Text) & " AND nrSequencia = " & Val(msknrSequencia.Text)
+		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_DYNASET, glbPlataforma, snpDocumentoProcesso) Then
+			supRollback()
+			VisualBasic6_Support.Screen6.MousePointer = MousePointerConstants.vbDefault
+			Exit Sub
+		End If
+
+		If snpDocumentoProcesso.EOF Then
+			locInAlteracao = "INC"
+			snpDocumentoProcesso.AddNew()
+			snpDocumentoProcesso("cdProcesso").Value = Val(mskProcesso.Text)
+			snpDocumentoProcesso("nrSequencia").Value = Val(msknrSequencia.Text)
+			snpDocumentoProcesso("dtGravaDoc").Value = CDate(mskdtDocumento.Text)
+			snpDocumentoProcesso("cdArquivo").Value = cmbTpformato.ItemData(cmbTpformato.ListIndex)
+			' The file's bytes go into sbDocumento.
+			If Not supGravaArquivoBanco(mskcamArquivo.Text, snpDocumentoProcesso("sbDocumento")) Then
+				snpDocumentoProcesso.Close()
+				supRollback()
+				VisualBasic6_Support.Screen6.MousePointer = MousePointerConstants.vbDefault
+				supSMsgBox("A Localização indicada é inválida. Tente Novamente!", vbExclamation)
+				supVoltaCampo(mskcamArquivo)
+				Exit Sub
+			End If
+		Else
+			locInAlteracao = "ALT"
+			snpDocumentoProcesso.Edit()
+		End If
+
+		snpDocumentoProcesso("dsDocumento").Value = Trim(mskdsDocumento.Text)
+		snpDocumentoProcesso("nrPaginaInicial").Value = If(msknrpagInicial.Text = "", CObj(DBNull.Value), CObj(Val(msknrpagInicial.Text)))
+		snpDocumentoProcesso("nrPaginaFinal").Value = If(msknrpagFinal.Text = "", CObj(DBNull.Value), CObj(Val(msknrpagFinal.Text)))
+		If glfTJEPossuiIntegracao Then
+			snpDocumentoProcesso("idNivelSigilo").Value = Val(mskTJEidNivelSigilo.Text)
+			snpDocumentoProcesso("cdTipoDocumentoSAJ").Value = Val(mskTJEcdTipoDocumentoSAJ.Text)
+		End If
+		snpDocumentoProcesso.Update()
+		snpDocumentoProcesso.Close()
+
+		'-------------------------------------------------------------------------
+		'Grava o LOG de Atualização
+		'-------------------------------------------------------------------------
+		glbSqlLog = String.Format("{0} DOCUMENTOPROCESSO-cdProcesso:{1}, nrSequencia:{2}", locInAlteracao, mskProcesso.Text, msknrSequencia.Text)
+		If Not supLogAtualizacao(mdiPrincipal.mnuManAnexaDocumentos, glbSqlLog) Then
+			supRollback()
+			VisualBasic6_Support.Screen6.MousePointer = MousePointerConstants.vbDefault
+			Exit Sub
+		End If
+
+		supCommitTrans()
+
+		VisualBasic6_Support.Screen6.MousePointer = MousePointerConstants.vbDefault
+		supLimpaForm(Me)
+		Exit Sub
+
+ErrorHandler: 
 		VisualBasic6_Support.Screen6.MousePointer = MousePointerConstants.vbDefault
 		Select Case supVerificaErro(Err)
 			Case 1 : Resume 
@@ -568,7 +660,7 @@ ErrorHandler:
 
             'Abre um snapshot para carregar e alimentar as variáveis com os tipos de arquivos (True) utilizados
             glbSQL = "Select * from TipoArquivo "
-            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Dynaset, glbPlataforma, snpTipoArquivo) Then Exit Sub
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpTipoArquivo) Then Exit Sub
 
 
             'Preenche o combo com os registros contidos na tabela tipo_arquivo
@@ -633,7 +725,7 @@ ErrorHandler:
 		
 		'Verifica o preenchimento do cdarea
 		glbSQL = "SELECT * FROM Area where cdArea = " & snpProcesso("cdarea").Value
-		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Dynaset, glbPlataforma, snpArea) Then Exit Sub
+		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpArea) Then Exit Sub
         If Not snpArea.EOF Then
             lbldsArea.Caption = snpArea("dsArea").Value
         Else
@@ -645,7 +737,7 @@ ErrorHandler:
 		'Verifica o preenchimento de cdtipoacao
 		glbSQL = "SELECT * FROM TipoAcao where cdArea = " & snpProcesso("cdarea").Value
 		glbSQL = glbSQL & " and cdtipoAcao = " & snpProcesso("cdtipoacao").Value
-		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Dynaset, glbPlataforma, snpTipoAcao) Then Exit Sub
+		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpTipoAcao) Then Exit Sub
         If Not snpTipoAcao.EOF Then
             lbldsTipo.Caption = snpTipoAcao("dsTipoAcao").Value
         Else
@@ -658,7 +750,7 @@ ErrorHandler:
 		glbSQL = "SELECT * FROM Assunto where cdArea = " & snpProcesso("cdarea").Value
 		glbSQL = glbSQL & " and cdtipoAcao = " & snpProcesso("cdtipoacao").Value
 		glbSQL = glbSQL & " and cdAssunto = " & snpProcesso("cdassunto").Value
-		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Dynaset, glbPlataforma, snpAssunto) Then Exit Sub
+		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpAssunto) Then Exit Sub
         If Not snpAssunto.EOF Then
             lbldsAssunto.Caption = snpAssunto("dsAssunto").Value
         Else
@@ -672,7 +764,7 @@ ErrorHandler:
 		glbSQL = glbSQL & "FROM Pessoa INNER JOIN PessoaProcesso ON "
 		glbSQL = glbSQL & "Pessoa.cdPessoa = PessoaProcesso.cdPessoa "
 		glbSQL = glbSQL & " Where PessoaProcesso.cdProcesso = " & snpProcesso("cdProcesso").Value
-		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Dynaset, glbPlataforma, snpPessoa) Then Exit Sub
+		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpPessoa) Then Exit Sub
 		Do While Not snpPessoa.EOF
 			' Codes 1 and 2 always fill author and defendant. Codes 14 and 15 fill them only when
 			' inPrincipalPessoa is "S". When several rows qualify, the last one read stays on the
@@ -767,7 +859,7 @@ ErrorHandler:
 			
 				'Abre um snapshot para carregar e alimentar as variáveis com os tipos de arquivos (True) utilizados
 				glbSQL = "Select * from TipoArquivo "
-				If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Dynaset, glbPlataforma, snpTipoArquivo) Then Exit Sub
+				If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpTipoArquivo) Then Exit Sub
 				
 				
 				'Verifica se a extensão do arquivo está cadastrada na tabela tipo_arquivo
@@ -896,7 +988,7 @@ ErrorHandler:
 		' of 7, the result is 8.
 		ProxSequencia = 1
 		' No recordset argument is passed, so the result is read from glbSnapShot.
-		If supCreateRecordset(sqlSequencial, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Dynaset, glbPlataforma) > 0 Then Err.Raise(32000)
+		If supCreateRecordset(sqlSequencial, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) > 0 Then Err.Raise(32000)
 		
 		If Not IsNull(glbSnapShot("MaxnrSequencia")) Then 
 			ProxSequencia = (glbSnapShot("MaxnrSequencia").Value + 1) 
@@ -922,7 +1014,7 @@ ErrorHandler:
 		glbSQL = "SELECT * FROM  DocumentoProcesso WHERE "
 		glbSQL = glbSQL & "cdProcesso = " & Val(mskProcesso.Text)
 		glbSQL = glbSQL & " and nrSequencia = " & Val(msknrSequencia.Text)
-		If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Dynaset, glbPlataforma, snpDocumentoProcesso) > 0 Then Err.Raise(32000)
+		If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpDocumentoProcesso) > 0 Then Err.Raise(32000)
         ' Both buttons are enabled here. A new sequence turns Exclui off again below, since there
         ' is nothing to delete.
         sbbButtonBar.ButtonEnabled("Exclui") = True

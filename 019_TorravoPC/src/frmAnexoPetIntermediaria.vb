@@ -61,7 +61,7 @@ Friend Class frmAnexoPetIntermediaria
         locNrSequencia = 1
 
         glbSQL = "SELECT COALESCE(MAX(nrSequencia), 0) nrSequencia FROM DocumentoProcesso WHERE cdProcesso = " & locCdProcesso
-        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.trSnapShot, glbPlataforma) Then
+        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) Then
 
             ' COALESCE yields 0 when the process has no documents, so the first attachment gets
             ' sequence 1. With a maximum of 3 the new row gets 4. The maximum spans every document
@@ -74,7 +74,7 @@ Friend Class frmAnexoPetIntermediaria
             ' also 4, so the row matches the filter.
             glbSQL = glbSQL & " AND cdTipoDocumento = 4"
 
-            If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.trDynaset, glbPlataforma, lSnapShot) Then
+            If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_DYNASET, glbPlataforma, lSnapShot) Then
 
                 lSnapShot.AddNew()
 
@@ -176,7 +176,7 @@ TrataErro:
         On Error GoTo TrataErro
         glbSQL = "SELECT cdTipoDocumentoSAJ, nmTipoDocumentoSAJ FROM SAJ_TipoDocumento"
 
-        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.trSnapShot, glbPlataforma) Then
+        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) Then
             ' With no types the message is shown and the combo is left uncleared.
             If glbSnapShot.EOF Then
                 supSMsgBox("Nenhum Tipo de Documento cadastrado." & vbNewLine &
@@ -206,6 +206,41 @@ TrataErro:
                 Call supLimpaForm(Me)
         End Select
         Exit Sub
+
+    End Sub
+
+    ''' <summary>
+    ''' The PDFs already attached to this petition (cdTipoDocumento 4, as cmdAnexar_Click writes them),
+    ''' one grid row each: tabAnexos(Row) holds row Row for trgAnexos_Fetch and trgAnexos_ClickOnPoint.
+    ''' </summary>
+    Private Sub AtualizaAnexos()
+
+        Dim locAnexos As DAORecordset = Nothing
+        Dim locContador As Integer = 0
+
+        ReDim tabAnexos(0)
+
+        glbSQL = "SELECT cdProcesso, nrSequencia, cdTipoDocumentoSAJ, dsDocumento FROM DocumentoProcesso"
+        glbSQL = glbSQL & " WHERE cdProcesso = " & locCdProcesso
+        glbSQL = glbSQL & "   AND cdPetIntermediariaSAJ = " & locCdPetIntermediariaSAJ
+        glbSQL = glbSQL & "   AND cdTipoDocumento = 4"
+        glbSQL = glbSQL & " ORDER BY nrSequencia"
+
+        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, locAnexos) Then
+            Do While Not locAnexos.EOF
+                locContador += 1
+                ReDim Preserve tabAnexos(locContador)
+                tabAnexos(locContador).cdProcesso = locAnexos!cdProcesso.Value
+                tabAnexos(locContador).nrSequencia = locAnexos!nrSequencia.Value
+                If Not IsNull(locAnexos!cdTipoDocumentoSAJ) Then tabAnexos(locContador).cdTipoDocumentoSAJ = locAnexos!cdTipoDocumentoSAJ.Value
+                tabAnexos(locContador).nmArquivo = locAnexos!dsDocumento.Value
+                locAnexos.MoveNext()
+            Loop
+            locAnexos.Close()
+        End If
+
+        trgAnexos.Rows = locContador
+        trgAnexos.Refresh(0)
 
     End Sub
 
@@ -341,7 +376,7 @@ SelectArquivo:
                 glbSQL = glbSQL & "   AND nrSequencia =" & tabAnexos(Row).nrSequencia
 
                 ' The delete runs as trNaoTransacao, outside any supBeginTrans transaction.
-                If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.trNaoTransacao, glbPlataforma) Then
+                If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
                     Call supLimpaForm(Me)
                 End If
             End If

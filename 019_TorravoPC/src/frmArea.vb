@@ -69,7 +69,7 @@ TrataErro:
         ' Val turns the text into a number, so non-numeric text becomes 0 in the query.
         glbSQL = "Select nmCompetenciaSAJ from SAJ_Competencia where cdCompetenciaSAJ = " & VB.Val(mskcdCompetenciaSAJ.Text)
 
-        If Not modSUSQL.supCreateRecordset(glbSQL, TiposCursor.Somente_Leitura, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma, snpArea) Then
+        If Not modSUSQL.supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpArea) Then
             GoTo Fim
         End If
 
@@ -108,8 +108,8 @@ TrataErro:
 
         glbSQL = "Select cdAreaExecucaoFiscal from ParametroSistema " &
                  "where cdAreaExecucaoFiscal = " & Val(mskCdArea.Text)
-        If Not modSUSQL.supCreateRecordset(glbSQL, TiposCursor.Somente_Leitura,
-        glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot,
+        If Not modSUSQL.supCreateRecordset(glbSQL, 0,
+        glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT,
         glbPlataforma) Then Exit Sub
         ' The query above passes no recordset variable, so its result is read from glbSnapShot.
         If Not glbSnapShot.EOF Then
@@ -126,7 +126,7 @@ TrataErro:
         Call supBeginTrans()
 
         glbSQL = "Select * from Area where cdArea=" & VB.Val(mskCdArea.Text)
-        If Not modSUSQL.supCreateRecordset(glbSQL, TiposCursor.Somente_Leitura, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma, snpExcluiArea) Then
+        If Not modSUSQL.supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpExcluiArea) Then
             Call supRollback()
             GoTo Fim
         End If
@@ -151,7 +151,7 @@ TrataErro:
             End If
 
             glbSQL = "Delete from Area where cdArea = " & VB.Val(mskCdArea.Text)
-            If Not modSUSQL.supCreateRecordset(glbSQL, TiposCursor.Somente_Leitura, glbDatabase, glbDataBaseODBC, TipoRecordset.Manutencao, glbPlataforma) Then
+            If Not modSUSQL.supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
                 Call supRollback()
                 GoTo Fim
             End If
@@ -213,7 +213,7 @@ TrataErro:
         If Not locAlterou Then
 
             glbSQL = "Select * from Area where cdArea=" & VB.Val(mskCdArea.Text)
-            If Not modSUSQL.supCreateRecordset(glbSQL, TiposCursor.Somente_Leitura, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma, snpSeq) Then
+            If Not modSUSQL.supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpSeq) Then
                 Call modSUSQL.supRollback()
                 GoTo Fim
             End If
@@ -225,7 +225,7 @@ TrataErro:
             If Not snpSeq.EOF Then
 
                 glbSQL = "Select cdArea from Area order by cdArea"
-                If Not modSUSQL.supCreateRecordset(glbSQL, TiposCursor.Somente_Leitura, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma, snpArea) Then
+                If Not modSUSQL.supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpArea) Then
                     Call modSUSQL.supRollback()
                     GoTo Fim
                 End If
@@ -268,7 +268,7 @@ TrataErro:
             glbSQL = glbSQL & ", " & If(glfPossuiIntegracaoSAJouTJE, CStr(VB.Val(Me.mskcdCompetenciaSAJ.Text)), "Null")
             glbSQL = glbSQL & ")"
 
-            If Not modSUSQL.supCreateRecordset(glbSQL, TiposCursor.Somente_Leitura, glbDatabase, glbDataBaseODBC, TipoRecordset.Manutencao, glbPlataforma) Then
+            If Not modSUSQL.supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
                 Call modSUSQL.supRollback()
                 GoTo Fim
             End If
@@ -287,7 +287,7 @@ TrataErro:
             glbSQL = glbSQL & " WHERE "
             glbSQL = glbSQL & "cdArea = " & VB.Val(mskCdArea.Text)
 
-            If Not modSUSQL.supCreateRecordset(glbSQL, TiposCursor.Somente_Leitura, glbDatabase, glbDataBaseODBC, TipoRecordset.Manutencao, glbPlataforma) Then
+            If Not modSUSQL.supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
                 Call modSUSQL.supRollback()
                 GoTo Fim
             End If
@@ -356,7 +356,7 @@ TrataErro:
     ''' The integration flag must be known before Limpa_Form runs and before the first save. SAJ is
     ''' checked first, and TJE only when SAJ is off.
     ''' </summary>
-    Private Sub frmArea_Shown(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub frmArea_Shown(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Shown
 
         Dim parLog As ParametroSAJBLL = New ParametroSAJBLL()
         Dim flagErro As Boolean
@@ -411,7 +411,7 @@ TrataErro:
         ProxSequencia = 1
 
         ' The result is read from glbSnapShot, since no recordset variable is passed.
-        If modSUSQL.supCreateRecordset(locSQL, TiposCursor.Somente_Leitura, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma) > 0 Then
+        If modSUSQL.supCreateRecordset(locSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) > 0 Then
             Err.Raise(32000)
         End If
 
@@ -506,7 +506,7 @@ TrataErro:
         glbSQL = glbSQL & " from Area left join SAJ_Competencia on Area.cdCompetenciaSAJ = SAJ_Competencia.cdCompetenciaSAJ"
         glbSQL = glbSQL & " where cdarea = " & VB.Val(mskCdArea.Text)
 
-        If Not modSUSQL.supCreateRecordset(glbSQL, TiposCursor.Somente_Leitura, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma, snpArea) Then
+        If Not modSUSQL.supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpArea) Then
             Exit Sub
         End If
 

@@ -57,10 +57,10 @@ Partial Class frmAssunto
         '
         'mskCdAssunto
         '
-        Me.mskCdAssunto.Alignment = PrilaLio.BravoVexAlignment.vbLeftJustify
+        Me.mskCdAssunto.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskCdAssunto.Caption = "Assunto:"
         Me.mskCdAssunto.ConsiderNullAsZero = False
-        Me.mskCdAssunto.DataType = PrilaLio.BravoVexDataType.vbNumber
+        Me.mskCdAssunto.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskCdAssunto.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskCdAssunto.HelpButton = True
         Me.mskCdAssunto.Location = New System.Drawing.Point(34, 91)
@@ -73,10 +73,10 @@ Partial Class frmAssunto
         '
         'mskCdTipoAcao
         '
-        Me.mskCdTipoAcao.Alignment = PrilaLio.BravoVexAlignment.vbLeftJustify
+        Me.mskCdTipoAcao.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskCdTipoAcao.Caption = "Tipo de Ação:"
         Me.mskCdTipoAcao.ConsiderNullAsZero = False
-        Me.mskCdTipoAcao.DataType = PrilaLio.BravoVexDataType.vbNumber
+        Me.mskCdTipoAcao.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskCdTipoAcao.DescriptionLength = 35
         Me.mskCdTipoAcao.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskCdTipoAcao.HelpButton = True
@@ -90,10 +90,10 @@ Partial Class frmAssunto
         '
         'mskcdArea
         '
-        Me.mskcdArea.Alignment = PrilaLio.BravoVexAlignment.vbLeftJustify
+        Me.mskcdArea.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskcdArea.Caption = "Área:"
         Me.mskcdArea.ConsiderNullAsZero = False
-        Me.mskcdArea.DataType = PrilaLio.BravoVexDataType.vbNumber
+        Me.mskcdArea.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskcdArea.DescriptionLength = 35
         Me.mskcdArea.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskcdArea.HelpButton = True
@@ -157,10 +157,10 @@ Partial Class frmAssunto
         '
         'mskcdAssuntoSAJ
         '
-        Me.mskcdAssuntoSAJ.Alignment = PrilaLio.BravoVexAlignment.vbLeftJustify
+        Me.mskcdAssuntoSAJ.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskcdAssuntoSAJ.Caption = "Código TJ:"
         Me.mskcdAssuntoSAJ.ConsiderNullAsZero = False
-        Me.mskcdAssuntoSAJ.DataType = PrilaLio.BravoVexDataType.vbNumber
+        Me.mskcdAssuntoSAJ.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskcdAssuntoSAJ.DescriptionLength = 33
         Me.mskcdAssuntoSAJ.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskcdAssuntoSAJ.HelpButton = True

@@ -21,7 +21,7 @@ Friend Class frmAssunto
 
         glbSQL = "SELECT DSTIPOACAO FROM TIPOACAO WHERE CDAREA = " & Val(PAREA) & " AND CDTIPOACAO = " & Val(PTIPOACAO)
 
-        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenForwardOnly, glbPlataforma) = True Then
+        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) = True Then
             If Not glbSnapShot.EOF Then
                 ProcuraTipoAcao = glbSnapShot("dsTipoAcao").Value
             End If
@@ -76,7 +76,7 @@ mskcdAssuntoSAJ_Erro:
         glbSQL = "Select nmAssuntoSAJ from SAJ_Assunto where cdAssuntoSAJ = " & Val(Me.mskcdAssuntoSAJ.Text)
 
         ' The recordset is kept in snpAssunto and closed on both branches below.
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenForwardOnly, glbPlataforma, snpAssunto) Then Exit Sub
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpAssunto) Then Exit Sub
 
         If Not snpAssunto.EOF Then
             Me.mskcdAssuntoSAJ.Description = CStr(snpAssunto("nmAssuntoSAJ").Value)
@@ -146,7 +146,7 @@ Erro_mskdsAssunto_Leave:
         glbSQL = glbSQL & " and cdAssuntoExecucaoFiscal = " & Val(Me.mskCdAssunto.Text)
 
         ' A failed lookup goes to the handler, so deletion never proceeds without this check.
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenForwardOnly, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) Then
             GoTo Erro_sbbButtonBar_Exclui
         End If
 
@@ -164,7 +164,7 @@ Erro_mskdsAssunto_Leave:
         glbSQL = glbSQL & " and CdAssunto = " & Val(Me.mskCdAssunto.Text)
 
         ' A positive return raises error 32000, so the failure goes through the common handler.
-        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenForwardOnly, glbPlataforma) > 0 Then
+        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) > 0 Then
             Err.Raise(32000)
         End If
 
@@ -196,7 +196,7 @@ Erro_mskdsAssunto_Leave:
             glbSQL = glbSQL & " and cdTipoAcao = " & Val(Me.mskCdTipoAcao.Text)
             glbSQL = glbSQL & " and CdAssunto = " & Val(Me.mskCdAssunto.Text)
 
-            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenDynaset, glbPlataforma) Then
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
                 Call supRollBack()
             Else
                 Call supCommitTrans()
@@ -265,7 +265,7 @@ Erro_sbbButtonBar_Exclui:
                 glbSQL = glbSQL & " and cdTipoAcao = " & Val(Me.mskCdTipoAcao.Text)
                 glbSQL = glbSQL & " and CdAssunto = " & Val(Me.mskCdAssunto.Text)
 
-                If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenForwardOnly, glbPlataforma) > 0 Then
+                If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) > 0 Then
                     Err.Raise(32000)
                 End If
 
@@ -348,7 +348,7 @@ Erro_sbbButtonBar_Exclui:
             End If
 
             glbSQL = glbSQLPai
-            If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenDynaset, glbPlataforma) > 0 Then
+            If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) > 0 Then
                 Call supRollBack()
             Else
                 Call supCommitTrans()
@@ -461,7 +461,7 @@ Erro_Form_Load:
 
     End Sub
 
-    Private Sub frmAssunto_Shown(sender As Object, e As EventArgs)
+    Private Sub frmAssunto_Shown(sender As Object, e As EventArgs) Handles Me.Shown
 
         If Not glfPossuiIntegracaoSAJouTJE Then
 
@@ -701,7 +701,7 @@ AssuntoEnter_Erro:
         glbSQL = glbSQL & " and cdTipoAcao = " & Val(Me.mskCdTipoAcao.Text)
         glbSQL = glbSQL & " and CdAssunto = " & Val(Me.mskCdAssunto.Text)
 
-        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenForwardOnly, glbPlataforma, snpAssunto) > 0 Then
+        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpAssunto) > 0 Then
             Err.Raise(32000)
         End If
 
@@ -817,7 +817,7 @@ Erro_mskCdTipoAcao_leave:
         glbSQL = "SELECT MAX(cdAssunto) as MaxAssunto FROM ASSUNTO WHERE "
         glbSQL = glbSQL & "cdArea = " & Val(Me.mskcdArea.Text)
         glbSQL = glbSQL & " and cdTipoAcao = " & Val(Me.mskCdTipoAcao.Text)
-        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenForwardOnly, glbPlataforma) > 0 Then
+        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) > 0 Then
             Err.Raise(32000)
         End If
         If Not IsNull(glbSnapShot("MaxAssunto")) Then

@@ -42,7 +42,7 @@ Class frmAtualizaAndamentosTJ
 
         ' Verifica se existe processo cadastrado no S.A.P. para o cdProcesso informado
         glbSQL = "Select * from Processo where cdProcesso = """ & locCdProcesso & """"
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma, snpProcesso) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpProcesso) Then
             supRollback()                   ' Finaliza transação
             Exit Function
         End If
@@ -62,7 +62,7 @@ Class frmAtualizaAndamentosTJ
 
         ' Verifica se código da fase recebido existe no S.A.P.
         glbSQL = "Select * from Fase where cdFase = " & locTipoFase
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma, snpFase) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpFase) Then
             supRollback()                   ' Finaliza transação
             Exit Function
         End If
@@ -82,7 +82,7 @@ Class frmAtualizaAndamentosTJ
         glbSQL = "Select cdprocesso, nrsequencia, cdfase from Andamento "
         glbSQL = glbSQL & " where cdprocesso = " & locCdProcesso
         glbSQL = glbSQL & " and nrsequencia = " & locSequenciaFase
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma, snpAndamento) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpAndamento) Then
             supRollback()                       ' Finaliza transação
             Exit Function
         End If
@@ -114,7 +114,7 @@ Class frmAtualizaAndamentosTJ
         ' The include, change and exclude routines only compose glbSQL. The statement runs here,
         ' inside the transaction opened above, so whatever they leave in glbSQL is what gets
         ' executed.
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Execute, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             supRollback()                       ' Finaliza transação
             Exit Function
         End If
@@ -281,7 +281,7 @@ ERRO:
             glbSQL = "SELECT dsobservacaofase FROM Andamento "
             glbSQL = glbSQL & " WHERE cdProcesso = " & locCdProcesso
             glbSQL = glbSQL & " AND nrSequencia = " & locSeqFaseExcluida
-            If (Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma, snpAndamento)) = 0 Then
+            If (Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpAndamento)) = 0 Then
                 If Not snpAndamento.EOF Then
                     glbSQL = "UPDATE Andamento "
                     ' The marker is appended to the current observation, so importing the same
@@ -355,7 +355,7 @@ ERRO:
         Do
             locSQL = "Select Max(nrSequencia) as MaxnrSequencia from Andamento "
             locSQL = locSQL & " where cdProcesso = " & locCdProcesso
-            If supCreateRecordset(locSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma) > 0 Then
+            If supCreateRecordset(locSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) > 0 Then
                 Err.Raise(32000)
             End If
             If Not IsNull(glbSnapShot("MaxnrSequencia")) Then
@@ -414,7 +414,7 @@ ERRO:
         glbSQL = "SELECT Municipio.cdMunicipioTJ FROM Municipio "
         glbSQL = glbSQL & "INNER JOIN ParametroSistema ON "
         glbSQL = glbSQL & "Municipio.cdMunicipio = ParametroSistema.cdMunicipioPadrao"
-        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma, snpMunicipioTJ) Then
+        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpMunicipioTJ) Then
             Exit Sub
         End If
 
@@ -708,7 +708,7 @@ ERRO:
         Me.Left = (mdiPrincipal.ScaleWidth / 2) - (Me.Width / 2)
 
         glbSQL = "SELECT * from ParametroSistema"
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma, snpParamSistema) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpParamSistema) Then
             Exit Sub
         End If
 
@@ -752,7 +752,7 @@ ERRO:
         ' cdMunicipioTJ is required, since both the default file name and the dialog filter are
         ' built from it.
         glbSQL = "SELECT cdMunicipioTJ from Municipio WHERE cdMunicipio = " & snpParamSistema("cdMunicipioPadrao").Value
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma, snpMunicipioTJ) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpMunicipioTJ) Then
             Exit Sub
         End If
 

@@ -46,7 +46,7 @@ Partial Class frmAtualizaEntradaAR
         Me.mskCaminhoArqImportacao.Size = New System.Drawing.Size(489, 19)
         Me.mskCaminhoArqImportacao.TabIndex = 0
         Me.mskCaminhoArqImportacao.Text = ""
-        Me.mskCaminhoArqImportacao.Version = PrilaLio.BravoVexButton.SUFileRead
+        Me.mskCaminhoArqImportacao.Version = PrilaLio.BravoVexButton.Folder
         '
         'sbbButtonBar
         '

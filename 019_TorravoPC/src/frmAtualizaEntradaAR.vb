@@ -19,7 +19,7 @@ Friend Class frmAtualizaEntradaAR
 	Dim locNmArqSelecionado As String
 	Private Sub subLimpaForm()
 		' recoloca os textos dos componentes padrões ao form da importação
-		mskCaminhoArqImportacao.Text = App6.Path & If(Right(App6.Path, 1) = "\", "", "\") & "ARPCnnnn.txt"
+		mskCaminhoArqImportacao.Text = App6.Path & If(Strings.Right(App6.Path, 1) = "\", "", "\") & "ARPCnnnn.txt"
 		
 		locNmArquivo = ""
 		locnrArquivo = 0
@@ -145,7 +145,7 @@ TrataErro:
 	
 	Private Sub mskCaminhoArqImportacao_Enter() Handles mskCaminhoArqImportacao.Enter
 		If Trim(mskCaminhoArqImportacao.Text) = "" Then
-			mskCaminhoArqImportacao.Text = App6.Path & If(Right(App6.Path, 1) = "\", "", "\") & "ARPCnnnn.txt"
+			mskCaminhoArqImportacao.Text = App6.Path & If(Strings.Right(App6.Path, 1) = "\", "", "\") & "ARPCnnnn.txt"
 		End If
 	End Sub
 	
@@ -157,10 +157,10 @@ TrataErro:
 		
 		' The last 12 characters must hold the whole name, so only names the length of
 		' ARPCnnnn.txt pass. For example, ARPC12345.txt yields RPC12345.txt and is rejected.
-		locNmArqSelecionado = Right(mskCaminhoArqImportacao.Text, 12)
+		locNmArqSelecionado = Strings.Right(mskCaminhoArqImportacao.Text, 12)
 		
 		' valida se o nome é valido para um arquivo de intercambio
-		If UCase(Left(locNmArqSelecionado, 4)) <> "ARPC" Or UCase(Right(locNmArqSelecionado, 4)) <> ".TXT" Then
+		If UCase(Strings.Left(locNmArqSelecionado, 4)) <> "ARPC" Or UCase(Strings.Right(locNmArqSelecionado, 4)) <> ".TXT" Then
 			supSMsgBox("O Nome do Arquivo é Inválido. Tente Novamente!", vbExclamation)
 			supVoltaCampo(mskCaminhoArqImportacao)
 			Exit Sub

@@ -265,7 +265,7 @@ funAbreArquivoLOG_Erro:
                          & " And Processo.cdProcessoSP = " & locCdProcesso
                 glbSQL = glbSQL _
                          & " And Certidao.inOrigemDados = 'I' "
-                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma, snpAtualizaEntradaTJ) Then
+                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpAtualizaEntradaTJ) Then
                     funAtualizaReg_SP = False
                     Exit Function
                 End If
@@ -358,7 +358,7 @@ funImportaReg2_SP_Erro:
         funVerificaRetorno = False
         ' With no output recordset given, the result is read from glbSnapShot below. Any process
         ' already holding this return number means the file was imported before.
-        If supCreateRecordset(locSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma) > 0 Then
+        If supCreateRecordset(locSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) > 0 Then
             Err.Raise(32000)
         End If
 
@@ -397,7 +397,7 @@ funVerificaRetorno_Err:
 
         glbSQL = glbSQL _
                  & " WHERE cdProcesso = " & locCdProcesso
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Execute, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             Exit Sub
         End If
 
@@ -507,7 +507,7 @@ subGravaLOGNaoExisteValoresNoSistema_Err:
         glbSQL = glbSQL _
                      & " WHERE cdprocesso = " & locCdProcesso
 
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma, snpCertidao) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpCertidao) Then
             Exit Sub
         End If
 
@@ -529,7 +529,7 @@ subGravaLOGNaoExisteValoresNoSistema_Err:
             glbSQL = glbSQL _
                        & " WHERE cdpessoa = " & snpCertidao("cdPessoa").Value
 
-            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma, snpPessoa) Then
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpPessoa) Then
                 Exit Sub
             End If
 
@@ -546,7 +546,7 @@ subGravaLOGNaoExisteValoresNoSistema_Err:
             glbSQL = glbSQL _
                      & " AND nrcertidao = " & snpCertidao("nrCertidao").Value
 
-            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma, snpDebitoCertidao) Then
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpDebitoCertidao) Then
                 Exit Sub
             End If
 
@@ -715,7 +715,7 @@ subGravaLOGNaoExistenoSistema_Err:
             glbSQL = "select cdProcesso from certidao " _
                      & "where nrCertidao = " & locNrCertidao _
                      & " and dtAnoCertidao = " & locAnoCertidao
-            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma, snpProcesso) Then
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpProcesso) Then
                 Exit Function
             Else
                 ' Only the first matching certificate is used.
@@ -732,7 +732,7 @@ subGravaLOGNaoExistenoSistema_Err:
                      & "nrDistribuicao, dtDistribuicao from Processo WHERE cdprocesso = " & locCdProcesso
         End If
 
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma, snpProcesso) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpProcesso) Then
             Exit Function
         Else
             If snpProcesso.EOF Then
@@ -760,7 +760,7 @@ subGravaLOGNaoExistenoSistema_Err:
             glbSQL = "SELECT TOP 1 * from Vara " _
                      & "WHERE Upper(dsVara) = '" & Replace(UCase(locNmVara), "'", "''") & "'"
 
-            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma, snpVaraExecFiscal) Then
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpVaraExecFiscal) Then
                 Exit Function
             End If
 
@@ -778,7 +778,7 @@ subGravaLOGNaoExistenoSistema_Err:
             glbSQL = "SELECT * from Vara " _
                      & "WHERE cdServentiaTJ = " & locCdVara
 
-            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma, snpVaraExecFiscal) Then
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpVaraExecFiscal) Then
                 Exit Function
             End If
 
@@ -834,7 +834,7 @@ subGravaLOGNaoExistenoSistema_Err:
                      & " WHERE cdprocesso = " & loccdProcessoFiz
         End If
 
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Execute, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             supRollback()
             Exit Function
         End If
@@ -955,7 +955,7 @@ funAtualizaRetornoDoTJ_Err:
         glbSQL = glbSQL _
                    & "Municipio.cdMunicipio = ParametroSistema.cdMunicipioPadrao"
 
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma, snpMunicipioTJ) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpMunicipioTJ) Then
             Exit Sub
         End If
 
@@ -1199,7 +1199,7 @@ sbbButtonBar_Grava_Err:
         'Carrega a SQL 
         glbSQL = "SELECT * from ParametroSistema"
 
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma, snpParametroSistema) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpParametroSistema) Then
             Exit Sub
         End If
 
@@ -1247,7 +1247,7 @@ sbbButtonBar_Grava_Err:
             glbSQL = glbSQL _
                      & "WHERE cdMunicipio = " & snpParametroSistema("cdMunicipioPadrao").Value
 
-            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma, snpMunicipioTJ) Then
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpMunicipioTJ) Then
                 Exit Sub
             End If
 

@@ -60,33 +60,33 @@ Partial Friend Class frmBairro
         '
         'mskcdBairro
         '
-        Me.mskcdBairro.Alignment = PrilaLio.BravoVexAlignment.suRight
+        Me.mskcdBairro.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskcdBairro.Caption = "Bairro:"
         Me.mskcdBairro.ConsiderNullAsZero = False
-        Me.mskcdBairro.DataType = PrilaLio.BravoVexDataType.suInteger
+        Me.mskcdBairro.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskcdBairro.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskcdBairro.HelpButton = True
         Me.mskcdBairro.Location = New System.Drawing.Point(32, 67)
         Me.mskcdBairro.Mask = "#######"
         Me.mskcdBairro.Name = "mskcdBairro"
-        Me.mskcdBairro.Scrollbars = PrilaLio.BravoVexScrollbars.suHorizontal
+        Me.mskcdBairro.Scrollbars = PrilaLio.BravoVexScrollbars.Horizontal
         Me.mskcdBairro.Size = New System.Drawing.Size(117, 19)
         Me.mskcdBairro.TabIndex = 2
         Me.mskcdBairro.Text = ""
         '
         'mskcdMunicipio
         '
-        Me.mskcdMunicipio.Alignment = PrilaLio.BravoVexAlignment.suRight
+        Me.mskcdMunicipio.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskcdMunicipio.Caption = "Município:"
         Me.mskcdMunicipio.ConsiderNullAsZero = False
-        Me.mskcdMunicipio.DataType = PrilaLio.BravoVexDataType.suInteger
+        Me.mskcdMunicipio.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskcdMunicipio.DescriptionLength = 35
         Me.mskcdMunicipio.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskcdMunicipio.HelpButton = True
         Me.mskcdMunicipio.Location = New System.Drawing.Point(12, 43)
         Me.mskcdMunicipio.Mask = "#######"
         Me.mskcdMunicipio.Name = "mskcdMunicipio"
-        Me.mskcdMunicipio.Scrollbars = PrilaLio.BravoVexScrollbars.suHorizontal
+        Me.mskcdMunicipio.Scrollbars = PrilaLio.BravoVexScrollbars.Horizontal
         Me.mskcdMunicipio.Size = New System.Drawing.Size(530, 19)
         Me.mskcdMunicipio.TabIndex = 1
         Me.mskcdMunicipio.Text = ""

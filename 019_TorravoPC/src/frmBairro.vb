@@ -49,7 +49,7 @@ Friend Class frmBairro
             glbSQL = glbSQL & "cdMunicipio = " & CLng(Val(Me.mskcdMunicipio.Text))
             glbSQL = glbSQL & " AND cdBairro = " & CLng(Val(Me.mskcdBairro.Text))
 
-            If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.dbOpenSnapshot, glbPlataforma) > 0 Then
+            If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) > 0 Then
                 supRollBack()
             Else
                 supCommitTrans()
@@ -162,7 +162,7 @@ TrataErro:
 
             ' A result above zero is treated as failure and rolls back both the log and the
             ' change.
-            If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.dbOpenSnapshot, glbPlataforma) > 0 Then
+            If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) > 0 Then
                 supRollBack()
             Else
                 supCommitTrans()
@@ -393,7 +393,7 @@ TrataErro:
         glbSQL = "Select * from Bairro Where cdMunicipio = " & CLng(Val(mskcdMunicipio.Text)) & " AND cdBairro = " & CLng(Val(mskcdBairro.Text))
 
         ' A failed query is raised as error 32000 so that TrataErro handles it.
-        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.dbOpenDynaset, glbPlataforma) > 0 Then Err.Raise(32000)
+        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) > 0 Then Err.Raise(32000)
 
         locAlteracao = True
         Me.mskcdBairro.Enabled = False
@@ -436,7 +436,7 @@ TrataErro:
 
         ProxSequencia = 1
 
-        If supCreateRecordset(locSql, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.dbOpenDynaset, glbPlataforma) > 0 Then Err.Raise(32000)
+        If supCreateRecordset(locSql, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) > 0 Then Err.Raise(32000)
 
         ' Max returns Null when the municipality has no neighbourhoods, so the default of 1 is
         ' kept.

@@ -140,9 +140,9 @@ Partial Class frmConsArqOcorrCert
         Me.trgArqOcorrencias.HeaderBackColor = System.Drawing.SystemColors.InactiveCaption
         Me.trgArqOcorrencias.Layouts.Add(Me.trgArqOcorrencias_L01)
         Me.trgArqOcorrencias.Layouts.Add(Me.trgArqOcorrencias_L02)
-        Me.trgArqOcorrencias.LineInsertType = PrilaLio.SUGridLineInsertType.SUGridLineInsertAfterCurrent
+        Me.trgArqOcorrencias.LineInsertType = PrilaLio.SUGridLineInsertType.[Default]
         Me.trgArqOcorrencias.Location = New System.Drawing.Point(8, 155)
-        Me.trgArqOcorrencias.MarqueeStyle = PrilaLio.SUGridMarqueeStyle.MarqueeHighlightCell
+        Me.trgArqOcorrencias.MarqueeStyle = PrilaLio.SUGridMarqueeStyle.Cell
         Me.trgArqOcorrencias.Name = "trgArqOcorrencias"
         Me.trgArqOcorrencias.RemoveEmptyRowOnExit = True
         Me.trgArqOcorrencias.Size = New System.Drawing.Size(450, 106)
@@ -157,16 +157,16 @@ Partial Class frmConsArqOcorrCert
         '
         'trgArqOcorrencias_L01C01
         '
-        Me.trgArqOcorrencias_L01C01.Alignment = PrilaLio.SUGridAlignment.SUGridAlignCenter
-        Me.trgArqOcorrencias_L01C01.ColumnType = PrilaLio.SUGridColumnType.SUGridColumnString
-        Me.trgArqOcorrencias_L01C01.DataType = PrilaLio.SUGridColumnDataType.SUGridString
+        Me.trgArqOcorrencias_L01C01.Alignment = PrilaLio.SUGridAlignment.Center
+        Me.trgArqOcorrencias_L01C01.ColumnType = PrilaLio.SUGridColumnType.Unbound
+        Me.trgArqOcorrencias_L01C01.DataType = PrilaLio.SUGridColumnDataType.Alphanumeric
         Me.trgArqOcorrencias_L01C01.Editable = False
         Me.trgArqOcorrencias_L01C01.FetchAttributes = False
         Me.trgArqOcorrencias_L01C01.Field = ""
-        Me.trgArqOcorrencias_L01C01.FontStyle = PrilaLio.SUGridFontStyle.SUGridFontRegular
+        Me.trgArqOcorrencias_L01C01.FontStyle = PrilaLio.SUGridFontStyle.Normal
         Me.trgArqOcorrencias_L01C01.Header = "Arquivo"
-        Me.trgArqOcorrencias_L01C01.HeaderAlign = PrilaLio.SUGridAlignment.SUGridAlignCenter
-        Me.trgArqOcorrencias_L01C01.HeaderFontStyle = PrilaLio.SUGridFontStyle.SUGridFontRegular
+        Me.trgArqOcorrencias_L01C01.HeaderAlign = PrilaLio.SUGridAlignment.Center
+        Me.trgArqOcorrencias_L01C01.HeaderFontStyle = PrilaLio.SUGridFontStyle.Normal
         Me.trgArqOcorrencias_L01C01.HelpButton = True
         Me.trgArqOcorrencias_L01C01.HelpContextID = 0
         Me.trgArqOcorrencias_L01C01.LeaveIfEmpty = True
@@ -174,22 +174,22 @@ Partial Class frmConsArqOcorrCert
         Me.trgArqOcorrencias_L01C01.Length = 15
         Me.trgArqOcorrencias_L01C01.Mask = ""
         Me.trgArqOcorrencias_L01C01.Required = False
-        Me.trgArqOcorrencias_L01C01.VListType = PrilaLio.SUGridVListType.SUGridVListNothing
+        Me.trgArqOcorrencias_L01C01.VListType = PrilaLio.SUGridVListType.Text
         Me.trgArqOcorrencias_L01C01.Visible = True
         Me.trgArqOcorrencias_L01C01.Width = 22
         '
         'trgArqOcorrencias_L01C02
         '
-        Me.trgArqOcorrencias_L01C02.Alignment = PrilaLio.SUGridAlignment.SUGridAlignCenter
-        Me.trgArqOcorrencias_L01C02.ColumnType = PrilaLio.SUGridColumnType.SUGridColumnString
-        Me.trgArqOcorrencias_L01C02.DataType = PrilaLio.SUGridColumnDataType.SUGridString
+        Me.trgArqOcorrencias_L01C02.Alignment = PrilaLio.SUGridAlignment.Center
+        Me.trgArqOcorrencias_L01C02.ColumnType = PrilaLio.SUGridColumnType.Unbound
+        Me.trgArqOcorrencias_L01C02.DataType = PrilaLio.SUGridColumnDataType.Alphanumeric
         Me.trgArqOcorrencias_L01C02.Editable = False
         Me.trgArqOcorrencias_L01C02.FetchAttributes = False
         Me.trgArqOcorrencias_L01C02.Field = ""
-        Me.trgArqOcorrencias_L01C02.FontStyle = PrilaLio.SUGridFontStyle.SUGridFontRegular
+        Me.trgArqOcorrencias_L01C02.FontStyle = PrilaLio.SUGridFontStyle.Normal
         Me.trgArqOcorrencias_L01C02.Header = "Dt. Ocorrência"
-        Me.trgArqOcorrencias_L01C02.HeaderAlign = PrilaLio.SUGridAlignment.SUGridAlignCenter
-        Me.trgArqOcorrencias_L01C02.HeaderFontStyle = PrilaLio.SUGridFontStyle.SUGridFontRegular
+        Me.trgArqOcorrencias_L01C02.HeaderAlign = PrilaLio.SUGridAlignment.Center
+        Me.trgArqOcorrencias_L01C02.HeaderFontStyle = PrilaLio.SUGridFontStyle.Normal
         Me.trgArqOcorrencias_L01C02.HelpButton = False
         Me.trgArqOcorrencias_L01C02.HelpContextID = 0
         Me.trgArqOcorrencias_L01C02.LeaveIfEmpty = False
@@ -197,22 +197,22 @@ Partial Class frmConsArqOcorrCert
         Me.trgArqOcorrencias_L01C02.Length = 5
         Me.trgArqOcorrencias_L01C02.Mask = ""
         Me.trgArqOcorrencias_L01C02.Required = False
-        Me.trgArqOcorrencias_L01C02.VListType = PrilaLio.SUGridVListType.SUGridVListNothing
+        Me.trgArqOcorrencias_L01C02.VListType = PrilaLio.SUGridVListType.Text
         Me.trgArqOcorrencias_L01C02.Visible = True
         Me.trgArqOcorrencias_L01C02.Width = 16
         '
         'trgArqOcorrencias_L01C03
         '
-        Me.trgArqOcorrencias_L01C03.Alignment = PrilaLio.SUGridAlignment.SUGridAlignCenter
-        Me.trgArqOcorrencias_L01C03.ColumnType = PrilaLio.SUGridColumnType.SUGridColumnString
-        Me.trgArqOcorrencias_L01C03.DataType = PrilaLio.SUGridColumnDataType.SUGridNumeric
+        Me.trgArqOcorrencias_L01C03.Alignment = PrilaLio.SUGridAlignment.Center
+        Me.trgArqOcorrencias_L01C03.ColumnType = PrilaLio.SUGridColumnType.Unbound
+        Me.trgArqOcorrencias_L01C03.DataType = PrilaLio.SUGridColumnDataType.Numeric
         Me.trgArqOcorrencias_L01C03.Editable = False
         Me.trgArqOcorrencias_L01C03.FetchAttributes = False
         Me.trgArqOcorrencias_L01C03.Field = ""
-        Me.trgArqOcorrencias_L01C03.FontStyle = PrilaLio.SUGridFontStyle.SUGridFontRegular
+        Me.trgArqOcorrencias_L01C03.FontStyle = PrilaLio.SUGridFontStyle.Normal
         Me.trgArqOcorrencias_L01C03.Header = "Qt. Ocorrências"
-        Me.trgArqOcorrencias_L01C03.HeaderAlign = PrilaLio.SUGridAlignment.SUGridAlignCenter
-        Me.trgArqOcorrencias_L01C03.HeaderFontStyle = PrilaLio.SUGridFontStyle.SUGridFontRegular
+        Me.trgArqOcorrencias_L01C03.HeaderAlign = PrilaLio.SUGridAlignment.Center
+        Me.trgArqOcorrencias_L01C03.HeaderFontStyle = PrilaLio.SUGridFontStyle.Normal
         Me.trgArqOcorrencias_L01C03.HelpButton = False
         Me.trgArqOcorrencias_L01C03.HelpContextID = 0
         Me.trgArqOcorrencias_L01C03.LeaveIfEmpty = False
@@ -220,22 +220,22 @@ Partial Class frmConsArqOcorrCert
         Me.trgArqOcorrencias_L01C03.Length = 5
         Me.trgArqOcorrencias_L01C03.Mask = ""
         Me.trgArqOcorrencias_L01C03.Required = False
-        Me.trgArqOcorrencias_L01C03.VListType = PrilaLio.SUGridVListType.SUGridVListNothing
+        Me.trgArqOcorrencias_L01C03.VListType = PrilaLio.SUGridVListType.Text
         Me.trgArqOcorrencias_L01C03.Visible = True
         Me.trgArqOcorrencias_L01C03.Width = 16
         '
         'trgArqOcorrencias_L01C04
         '
-        Me.trgArqOcorrencias_L01C04.Alignment = PrilaLio.SUGridAlignment.SUGridAlignCenter
-        Me.trgArqOcorrencias_L01C04.ColumnType = PrilaLio.SUGridColumnType.SUGridColumnString
-        Me.trgArqOcorrencias_L01C04.DataType = PrilaLio.SUGridColumnDataType.SUGridString
+        Me.trgArqOcorrencias_L01C04.Alignment = PrilaLio.SUGridAlignment.Center
+        Me.trgArqOcorrencias_L01C04.ColumnType = PrilaLio.SUGridColumnType.Unbound
+        Me.trgArqOcorrencias_L01C04.DataType = PrilaLio.SUGridColumnDataType.Alphanumeric
         Me.trgArqOcorrencias_L01C04.Editable = False
         Me.trgArqOcorrencias_L01C04.FetchAttributes = False
         Me.trgArqOcorrencias_L01C04.Field = ""
-        Me.trgArqOcorrencias_L01C04.FontStyle = PrilaLio.SUGridFontStyle.SUGridFontRegular
+        Me.trgArqOcorrencias_L01C04.FontStyle = PrilaLio.SUGridFontStyle.Normal
         Me.trgArqOcorrencias_L01C04.Header = "Dt. Atualização"
-        Me.trgArqOcorrencias_L01C04.HeaderAlign = PrilaLio.SUGridAlignment.SUGridAlignCenter
-        Me.trgArqOcorrencias_L01C04.HeaderFontStyle = PrilaLio.SUGridFontStyle.SUGridFontRegular
+        Me.trgArqOcorrencias_L01C04.HeaderAlign = PrilaLio.SUGridAlignment.Center
+        Me.trgArqOcorrencias_L01C04.HeaderFontStyle = PrilaLio.SUGridFontStyle.Normal
         Me.trgArqOcorrencias_L01C04.HelpButton = False
         Me.trgArqOcorrencias_L01C04.HelpContextID = 0
         Me.trgArqOcorrencias_L01C04.LeaveIfEmpty = False
@@ -243,7 +243,7 @@ Partial Class frmConsArqOcorrCert
         Me.trgArqOcorrencias_L01C04.Length = 5
         Me.trgArqOcorrencias_L01C04.Mask = ""
         Me.trgArqOcorrencias_L01C04.Required = False
-        Me.trgArqOcorrencias_L01C04.VListType = PrilaLio.SUGridVListType.SUGridVListNothing
+        Me.trgArqOcorrencias_L01C04.VListType = PrilaLio.SUGridVListType.Text
         Me.trgArqOcorrencias_L01C04.Visible = True
         Me.trgArqOcorrencias_L01C04.Width = 14
         '
@@ -255,16 +255,16 @@ Partial Class frmConsArqOcorrCert
         '
         'trgArqOcorrencias_L02C01
         '
-        Me.trgArqOcorrencias_L02C01.Alignment = PrilaLio.SUGridAlignment.SUGridAlignCenter
-        Me.trgArqOcorrencias_L02C01.ColumnType = PrilaLio.SUGridColumnType.SUGridColumnString
-        Me.trgArqOcorrencias_L02C01.DataType = PrilaLio.SUGridColumnDataType.SUGridNumeric
+        Me.trgArqOcorrencias_L02C01.Alignment = PrilaLio.SUGridAlignment.Center
+        Me.trgArqOcorrencias_L02C01.ColumnType = PrilaLio.SUGridColumnType.Unbound
+        Me.trgArqOcorrencias_L02C01.DataType = PrilaLio.SUGridColumnDataType.Numeric
         Me.trgArqOcorrencias_L02C01.Editable = True
         Me.trgArqOcorrencias_L02C01.FetchAttributes = False
         Me.trgArqOcorrencias_L02C01.Field = ""
-        Me.trgArqOcorrencias_L02C01.FontStyle = PrilaLio.SUGridFontStyle.SUGridFontRegular
+        Me.trgArqOcorrencias_L02C01.FontStyle = PrilaLio.SUGridFontStyle.Normal
         Me.trgArqOcorrencias_L02C01.Header = "Órgão"
-        Me.trgArqOcorrencias_L02C01.HeaderAlign = PrilaLio.SUGridAlignment.SUGridAlignCenter
-        Me.trgArqOcorrencias_L02C01.HeaderFontStyle = PrilaLio.SUGridFontStyle.SUGridFontRegular
+        Me.trgArqOcorrencias_L02C01.HeaderAlign = PrilaLio.SUGridAlignment.Center
+        Me.trgArqOcorrencias_L02C01.HeaderFontStyle = PrilaLio.SUGridFontStyle.Normal
         Me.trgArqOcorrencias_L02C01.HelpButton = True
         Me.trgArqOcorrencias_L02C01.HelpContextID = 0
         Me.trgArqOcorrencias_L02C01.LeaveIfEmpty = False
@@ -272,22 +272,22 @@ Partial Class frmConsArqOcorrCert
         Me.trgArqOcorrencias_L02C01.Length = 5
         Me.trgArqOcorrencias_L02C01.Mask = "##"
         Me.trgArqOcorrencias_L02C01.Required = False
-        Me.trgArqOcorrencias_L02C01.VListType = PrilaLio.SUGridVListType.SUGridVListNothing
+        Me.trgArqOcorrencias_L02C01.VListType = PrilaLio.SUGridVListType.Text
         Me.trgArqOcorrencias_L02C01.Visible = True
         Me.trgArqOcorrencias_L02C01.Width = 15
         '
         'trgArqOcorrencias_L02C02
         '
-        Me.trgArqOcorrencias_L02C02.Alignment = PrilaLio.SUGridAlignment.SUGridAlignCenter
-        Me.trgArqOcorrencias_L02C02.ColumnType = PrilaLio.SUGridColumnType.SUGridColumnString
-        Me.trgArqOcorrencias_L02C02.DataType = PrilaLio.SUGridColumnDataType.SUGridNumeric
+        Me.trgArqOcorrencias_L02C02.Alignment = PrilaLio.SUGridAlignment.Center
+        Me.trgArqOcorrencias_L02C02.ColumnType = PrilaLio.SUGridColumnType.Unbound
+        Me.trgArqOcorrencias_L02C02.DataType = PrilaLio.SUGridColumnDataType.Numeric
         Me.trgArqOcorrencias_L02C02.Editable = True
         Me.trgArqOcorrencias_L02C02.FetchAttributes = False
         Me.trgArqOcorrencias_L02C02.Field = ""
-        Me.trgArqOcorrencias_L02C02.FontStyle = PrilaLio.SUGridFontStyle.SUGridFontRegular
+        Me.trgArqOcorrencias_L02C02.FontStyle = PrilaLio.SUGridFontStyle.Normal
         Me.trgArqOcorrencias_L02C02.Header = "Vara"
-        Me.trgArqOcorrencias_L02C02.HeaderAlign = PrilaLio.SUGridAlignment.SUGridAlignCenter
-        Me.trgArqOcorrencias_L02C02.HeaderFontStyle = PrilaLio.SUGridFontStyle.SUGridFontRegular
+        Me.trgArqOcorrencias_L02C02.HeaderAlign = PrilaLio.SUGridAlignment.Center
+        Me.trgArqOcorrencias_L02C02.HeaderFontStyle = PrilaLio.SUGridFontStyle.Normal
         Me.trgArqOcorrencias_L02C02.HelpButton = True
         Me.trgArqOcorrencias_L02C02.HelpContextID = 0
         Me.trgArqOcorrencias_L02C02.LeaveIfEmpty = False
@@ -295,22 +295,22 @@ Partial Class frmConsArqOcorrCert
         Me.trgArqOcorrencias_L02C02.Length = 5
         Me.trgArqOcorrencias_L02C02.Mask = "##"
         Me.trgArqOcorrencias_L02C02.Required = False
-        Me.trgArqOcorrencias_L02C02.VListType = PrilaLio.SUGridVListType.SUGridVListNothing
+        Me.trgArqOcorrencias_L02C02.VListType = PrilaLio.SUGridVListType.Text
         Me.trgArqOcorrencias_L02C02.Visible = True
         Me.trgArqOcorrencias_L02C02.Width = 15
         '
         'trgArqOcorrencias_L02C03
         '
-        Me.trgArqOcorrencias_L02C03.Alignment = PrilaLio.SUGridAlignment.SUGridAlignCenter
-        Me.trgArqOcorrencias_L02C03.ColumnType = PrilaLio.SUGridColumnType.SUGridColumnString
-        Me.trgArqOcorrencias_L02C03.DataType = PrilaLio.SUGridColumnDataType.SUGridString
+        Me.trgArqOcorrencias_L02C03.Alignment = PrilaLio.SUGridAlignment.Center
+        Me.trgArqOcorrencias_L02C03.ColumnType = PrilaLio.SUGridColumnType.Unbound
+        Me.trgArqOcorrencias_L02C03.DataType = PrilaLio.SUGridColumnDataType.Alphanumeric
         Me.trgArqOcorrencias_L02C03.Editable = True
         Me.trgArqOcorrencias_L02C03.FetchAttributes = False
         Me.trgArqOcorrencias_L02C03.Field = ""
-        Me.trgArqOcorrencias_L02C03.FontStyle = PrilaLio.SUGridFontStyle.SUGridFontRegular
+        Me.trgArqOcorrencias_L02C03.FontStyle = PrilaLio.SUGridFontStyle.Normal
         Me.trgArqOcorrencias_L02C03.Header = "Pessoa"
-        Me.trgArqOcorrencias_L02C03.HeaderAlign = PrilaLio.SUGridAlignment.SUGridAlignCenter
-        Me.trgArqOcorrencias_L02C03.HeaderFontStyle = PrilaLio.SUGridFontStyle.SUGridFontRegular
+        Me.trgArqOcorrencias_L02C03.HeaderAlign = PrilaLio.SUGridAlignment.Center
+        Me.trgArqOcorrencias_L02C03.HeaderFontStyle = PrilaLio.SUGridFontStyle.Normal
         Me.trgArqOcorrencias_L02C03.HelpButton = False
         Me.trgArqOcorrencias_L02C03.HelpContextID = 0
         Me.trgArqOcorrencias_L02C03.LeaveIfEmpty = False
@@ -318,7 +318,7 @@ Partial Class frmConsArqOcorrCert
         Me.trgArqOcorrencias_L02C03.Length = 5
         Me.trgArqOcorrencias_L02C03.Mask = "#"
         Me.trgArqOcorrencias_L02C03.Required = False
-        Me.trgArqOcorrencias_L02C03.VListType = PrilaLio.SUGridVListType.SUGridVListNothing
+        Me.trgArqOcorrencias_L02C03.VListType = PrilaLio.SUGridVListType.Text
         Me.trgArqOcorrencias_L02C03.Visible = True
         Me.trgArqOcorrencias_L02C03.Width = 15
         '

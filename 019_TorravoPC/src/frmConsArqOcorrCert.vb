@@ -32,7 +32,7 @@ Partial Friend Class frmConsArqOcorrCert
                                             0, _
                                             glbDatabase, _
                                             glbDataBaseODBC, _
-                                            TipoRecordset.stSomenteLeitura, _
+                                            TipoRecordset.RECORDSET_SNAPSHOT, _
                                             glbPlataforma, _
                                             snpAtuaOcorrenciaCertidao) Then
             Exit Sub

@@ -145,22 +145,22 @@ Partial Class frmConsCompromissos
         Me.trgAgenda.AutoRedraw = True
         Me.trgAgenda.FillStyle = CType(0, VBLibrary.VBRUN.FillStyleConstants)
         Me.trgAgenda.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.trgAgenda.HeaderAlign = PrilaLio.SUGridAlignment.suGridHeaderAlignLeft
+        Me.trgAgenda.HeaderAlign = PrilaLio.SUGridAlignment.Left
         Me.trgAgenda.HeaderBackColor = System.Drawing.SystemColors.InactiveCaption
-        Me.trgAgenda.HeaderFontStyle = PrilaLio.SUGridFontStyle.suGridFontStyleBold
+        Me.trgAgenda.HeaderFontStyle = PrilaLio.SUGridFontStyle.Bold
         Me.trgAgenda.HeaderVisible = False
         Me.trgAgenda.KeyPreview = True
-        SUGridColumn1.Alignment = PrilaLio.SUGridAlignment.suGridHeaderAlignLeft
+        SUGridColumn1.Alignment = PrilaLio.SUGridAlignment.Left
         SUGridColumn1.Editable = True
         SUGridColumn1.Header = "Descrição"
-        SUGridColumn1.HeaderAlign = PrilaLio.SUGridAlignment.suGridHeaderAlignLeft
+        SUGridColumn1.HeaderAlign = PrilaLio.SUGridAlignment.Left
         SUGridColumn1.Mask = "&&&&&"
-        SUGridColumn1.Scrollbar = PrilaLio.SUGridScrollBar.suGridScrollBarAuto
+        SUGridColumn1.Scrollbar = PrilaLio.SUGridScrollBar.Automatic
         SUGridColumn1.VListStyle = 0
         SUGridColumn1.ZeroIsValid = False
         SUGridLayout1.Columns.Add(SUGridColumn1)
         Me.trgAgenda.Layouts.Add(SUGridLayout1)
-        Me.trgAgenda.LineInsertType = PrilaLio.SUGridLineInsertType.suGridLineInsertClear
+        Me.trgAgenda.LineInsertType = PrilaLio.SUGridLineInsertType.TabOnly
         Me.trgAgenda.Location = New System.Drawing.Point(8, 27)
         Me.trgAgenda.Name = "trgAgenda"
         Me.trgAgenda.RemoveEmptyRowOnExit = True

@@ -8,7 +8,7 @@ Imports LannoLia
 Imports VisualBasic6_Support
 
 Friend Class frmConsCompromissos
-    Inherits SUForm
+    Inherits PrilaLio.SUForm
     ''' <summary>
     ''' Stays open after loading; the warning timer reads it.
     ''' </summary>
@@ -370,7 +370,7 @@ TrataErro:
     Private Sub trgAgenda_FetchAttributes(ByVal Status As PrilaLio.SUGridCellStatusFlags, ByVal Split As Short, ByVal Row As Integer, ByVal col As Short, ByRef FgColor As Integer, ByRef BgColor As Integer, ByRef FontStyle As PrilaLio.SUGridFontStyle) Handles trgAgenda.FetchAttributes
 
         If locAgenda(Row).tpfetch = "Pessoa" Then
-            FontStyle = PrilaLio.SUGridFontStyle.suGridFontStyleBold
+            FontStyle = PrilaLio.SUGridFontStyle.Bold
         ElseIf locAgenda(Row).tpfetch = "Agenda" Then
             If CDate6(Format6(locAgenda(Row).dtCompromisso, "dd/mm/yyyy", 0, 0)) < Format6(Now, "dd/mm/yyyy", 0, 0) Then
                 ' 255 is red, the colour for a past date or for a time already passed today.
@@ -413,7 +413,7 @@ TrataErro:
         End Select
     End Sub
 
-    Private Sub frmConsCompromissos_Shown(sender As Object, e As EventArgs)
+    Private Sub frmConsCompromissos_Shown(sender As Object, e As EventArgs) Handles Me.Shown
         subMostraCompromissos()
     End Sub
 

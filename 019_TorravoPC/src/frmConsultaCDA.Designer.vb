@@ -91,7 +91,7 @@ Partial Class frmConsultaCDA
         Me.mskCPFCNPJ.Caption = "CPF/CNPJ:"
         Me.mskCPFCNPJ.ConsiderNullAsZero = False
         Me.mskCPFCNPJ.ConsiderNumberAsString = True
-        Me.mskCPFCNPJ.DataType = PrilaLio.BravoVexDataType.Inteiro
+        Me.mskCPFCNPJ.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskCPFCNPJ.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskCPFCNPJ.KeyPreview = True
         Me.mskCPFCNPJ.Location = New System.Drawing.Point(53, 41)
@@ -105,13 +105,13 @@ Partial Class frmConsultaCDA
         Me.mskdtAnoFinal.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskdtAnoFinal.Caption = "Ano/CDA Final:"
         Me.mskdtAnoFinal.ConsiderNullAsZero = False
-        Me.mskdtAnoFinal.DataType = PrilaLio.BravoVexDataType.Inteiro
+        Me.mskdtAnoFinal.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskdtAnoFinal.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskdtAnoFinal.KeyPreview = True
         Me.mskdtAnoFinal.Location = New System.Drawing.Point(355, 110)
         Me.mskdtAnoFinal.Mask = "####"
         Me.mskdtAnoFinal.Name = "mskdtAnoFinal"
-        Me.mskdtAnoFinal.Scrollbars = PrilaLio.BravoVexScrollbars.Padrao
+        Me.mskdtAnoFinal.Scrollbars = PrilaLio.BravoVexScrollbars.None
         Me.mskdtAnoFinal.Size = New System.Drawing.Size(120, 20)
         Me.mskdtAnoFinal.TabIndex = 6
         '
@@ -119,7 +119,7 @@ Partial Class frmConsultaCDA
         '
         Me.msknrCertidaoFinal.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.msknrCertidaoFinal.ConsiderNullAsZero = False
-        Me.msknrCertidaoFinal.DataType = PrilaLio.BravoVexDataType.Inteiro
+        Me.msknrCertidaoFinal.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.msknrCertidaoFinal.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.msknrCertidaoFinal.HelpButton = True
         Me.msknrCertidaoFinal.KeyPreview = True
@@ -133,7 +133,7 @@ Partial Class frmConsultaCDA
         '
         Me.msknrCertidaoInicial.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.msknrCertidaoInicial.ConsiderNullAsZero = False
-        Me.msknrCertidaoInicial.DataType = PrilaLio.BravoVexDataType.Inteiro
+        Me.msknrCertidaoInicial.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.msknrCertidaoInicial.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.msknrCertidaoInicial.HelpButton = True
         Me.msknrCertidaoInicial.KeyPreview = True
@@ -148,13 +148,13 @@ Partial Class frmConsultaCDA
         Me.mskdtAnoInicial.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskdtAnoInicial.Caption = "Ano/CDA Inicial:"
         Me.mskdtAnoInicial.ConsiderNullAsZero = False
-        Me.mskdtAnoInicial.DataType = PrilaLio.BravoVexDataType.Inteiro
+        Me.mskdtAnoInicial.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskdtAnoInicial.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskdtAnoInicial.KeyPreview = True
         Me.mskdtAnoInicial.Location = New System.Drawing.Point(29, 110)
         Me.mskdtAnoInicial.Mask = "####"
         Me.mskdtAnoInicial.Name = "mskdtAnoInicial"
-        Me.mskdtAnoInicial.Scrollbars = PrilaLio.BravoVexScrollbars.Padrao
+        Me.mskdtAnoInicial.Scrollbars = PrilaLio.BravoVexScrollbars.None
         Me.mskdtAnoInicial.Size = New System.Drawing.Size(125, 20)
         Me.mskdtAnoInicial.TabIndex = 4
         '
@@ -163,7 +163,7 @@ Partial Class frmConsultaCDA
         Me.mskValorMinimo.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskValorMinimo.Caption = "Valor Mínimo:"
         Me.mskValorMinimo.ConsiderNullAsZero = False
-        Me.mskValorMinimo.DataType = PrilaLio.BravoVexDataType.Inteiro
+        Me.mskValorMinimo.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskValorMinimo.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskValorMinimo.HelpContextID = 4
         Me.mskValorMinimo.KeyPreview = True
@@ -179,7 +179,7 @@ Partial Class frmConsultaCDA
         Me.mskValorMaximo.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskValorMaximo.Caption = "Valor Máximo:"
         Me.mskValorMaximo.ConsiderNullAsZero = False
-        Me.mskValorMaximo.DataType = PrilaLio.BravoVexDataType.Inteiro
+        Me.mskValorMaximo.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskValorMaximo.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskValorMaximo.HelpContextID = 4
         Me.mskValorMaximo.KeyPreview = True
@@ -197,12 +197,12 @@ Partial Class frmConsultaCDA
         Me.tgrSelecaoCDA.FillStyle = VBLibrary.VBRUN.FillStyleConstants.vbFSSolid
         Me.tgrSelecaoCDA.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.tgrSelecaoCDA.KeyPreview = True
-        SUGridColumn8.Scrollbar = PrilaLio.SUGridScrollBar.AssumeYes
+        SUGridColumn8.Scrollbar = PrilaLio.SUGridScrollBar.Aways
         SUGridColumn8.VListStyle = 0
         SUGridColumn8.ZeroIsValid = False
         SUGridLayout1.Columns.Add(SUGridColumn8)
         Me.tgrSelecaoCDA.Layouts.Add(SUGridLayout1)
-        Me.tgrSelecaoCDA.LineInsertType = PrilaLio.SUGridLineInsertType.AfterFocused
+        Me.tgrSelecaoCDA.LineInsertType = PrilaLio.SUGridLineInsertType.[Default]
         Me.tgrSelecaoCDA.Location = New System.Drawing.Point(5, 186)
         Me.tgrSelecaoCDA.Name = "tgrSelecaoCDA"
         Me.tgrSelecaoCDA.Size = New System.Drawing.Size(905, 304)
@@ -382,7 +382,7 @@ Partial Class frmConsultaCDA
         Me.mskNrProcesso.BackColor = System.Drawing.SystemColors.Control
         Me.mskNrProcesso.Caption = "Número do Processo:"
         Me.mskNrProcesso.ConsiderNullAsZero = False
-        Me.mskNrProcesso.DataType = PrilaLio.BravoVexDataType.Inteiro
+        Me.mskNrProcesso.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskNrProcesso.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskNrProcesso.KeyPreview = True
         Me.mskNrProcesso.Location = New System.Drawing.Point(7, 15)
@@ -463,13 +463,13 @@ Partial Class frmConsultaCDA
         Me.mskTipoCadastro.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskTipoCadastro.Caption = "Tipo de Cadastro:"
         Me.mskTipoCadastro.ConsiderNullAsZero = False
-        Me.mskTipoCadastro.DataType = PrilaLio.BravoVexDataType.Inteiro
+        Me.mskTipoCadastro.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskTipoCadastro.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskTipoCadastro.KeyPreview = True
         Me.mskTipoCadastro.Location = New System.Drawing.Point(25, 64)
         Me.mskTipoCadastro.Mask = "#"
         Me.mskTipoCadastro.Name = "mskTipoCadastro"
-        Me.mskTipoCadastro.Scrollbars = PrilaLio.BravoVexScrollbars.Padrao
+        Me.mskTipoCadastro.Scrollbars = PrilaLio.BravoVexScrollbars.None
         Me.mskTipoCadastro.Size = New System.Drawing.Size(129, 20)
         Me.mskTipoCadastro.TabIndex = 1
         '
@@ -478,7 +478,7 @@ Partial Class frmConsultaCDA
         Me.mskNrCadastroInicial.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskNrCadastroInicial.Caption = "Nr. Cadastro Inicial:"
         Me.mskNrCadastroInicial.ConsiderNullAsZero = False
-        Me.mskNrCadastroInicial.DataType = PrilaLio.BravoVexDataType.Inteiro
+        Me.mskNrCadastroInicial.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskNrCadastroInicial.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskNrCadastroInicial.HelpContextID = 4
         Me.mskNrCadastroInicial.KeyPreview = True
@@ -494,7 +494,7 @@ Partial Class frmConsultaCDA
         Me.mskNrCadastroFinal.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskNrCadastroFinal.Caption = "Nr. Cadastro Final:"
         Me.mskNrCadastroFinal.ConsiderNullAsZero = False
-        Me.mskNrCadastroFinal.DataType = PrilaLio.BravoVexDataType.Inteiro
+        Me.mskNrCadastroFinal.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskNrCadastroFinal.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskNrCadastroFinal.HelpContextID = 4
         Me.mskNrCadastroFinal.KeyPreview = True

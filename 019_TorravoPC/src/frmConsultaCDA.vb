@@ -869,16 +869,16 @@ Public Class frmConsultaCDA
         ' Column order is relied on elsewhere. Col 1 is SELECIONADO, used for the header click,
         ' and Col 3 is SITUACAO, used for pictures and tooltips. Inserting a column before them
         ' shifts those numbers.
-        _gridDataCDA.AdicionaColuna("SELECIONADO", enuGridColumnType.gcCheck, "X")
-        _gridDataCDA.AdicionaColuna("ID", enuGridColumnType.gcNumerico, "ID")
-        _gridDataCDA.AdicionaColuna("SITUACAO", enuGridColumnType.gcPicture, "Situação")
-        _gridDataCDA.AdicionaColuna("ANO", enuGridColumnType.gcNumerico, "Ano")
-        _gridDataCDA.AdicionaColuna("NUMERO", enuGridColumnType.gcNumerico, "Nr. Certidão")
-        _gridDataCDA.AdicionaColuna("NOME", enuGridColumnType.gcString, "Proprietário/Razão Social")
-        _gridDataCDA.AdicionaColuna("VALOR_TOTAL", enuGridColumnType.gcMoeda, "Valor")
-        _gridDataCDA.AdicionaColuna("DATAATUALIZACAO", enuGridColumnType.gcData, "DATAATUALIZACAO")
-        _gridDataCDA.AdicionaColuna("XML_CDA", enuGridColumnType.gcString, "Proprietário/Razão Social")
-        _gridDataCDA.AdicionaColuna("INTEGRADO", enuGridColumnType.gcCheck, "Integrada")
+        _gridDataCDA.AdicionaColuna("SELECIONADO", enuGridColumnType.enuColBoolean, "X")
+        _gridDataCDA.AdicionaColuna("ID", enuGridColumnType.enuColLong, "ID")
+        _gridDataCDA.AdicionaColuna("SITUACAO", enuGridColumnType.enuColImage, "Situação")
+        _gridDataCDA.AdicionaColuna("ANO", enuGridColumnType.enuColLong, "Ano")
+        _gridDataCDA.AdicionaColuna("NUMERO", enuGridColumnType.enuColLong, "Nr. Certidão")
+        _gridDataCDA.AdicionaColuna("NOME", enuGridColumnType.enuColString, "Proprietário/Razão Social")
+        _gridDataCDA.AdicionaColuna("VALOR_TOTAL", enuGridColumnType.enuColCurrency, "Valor")
+        _gridDataCDA.AdicionaColuna("DATAATUALIZACAO", enuGridColumnType.enucolDate, "DATAATUALIZACAO")
+        _gridDataCDA.AdicionaColuna("XML_CDA", enuGridColumnType.enuColString, "Proprietário/Razão Social")
+        _gridDataCDA.AdicionaColuna("INTEGRADO", enuGridColumnType.enuColBoolean, "Integrada")
 
         '------------------------------------------------------
         ' campo de Selecionado
@@ -897,8 +897,8 @@ Public Class frmConsultaCDA
 
         With colunaSituacao
             .Tamanho = 10
-            .AlinhamentoTitulo = enuGridTextAlignment.gcTextAlignCentro
-            .AlinhamentoConteudo = enuGridTextAlignment.gcTextAlignCentro
+            .AlinhamentoTitulo = PrilaLio.SUGridAlignment.Center
+            .AlinhamentoConteudo = PrilaLio.SUGridAlignment.Center
         End With
         '------------------------------------------------------
         ' campo de Ano
@@ -907,8 +907,8 @@ Public Class frmConsultaCDA
 
         With colunaAno
             .Tamanho = 8
-            .AlinhamentoTitulo = enuGridTextAlignment.gcTextAlignDireita
-            .AlinhamentoConteudo = enuGridTextAlignment.gcTextAlignDireita
+            .AlinhamentoTitulo = PrilaLio.SUGridAlignment.Right
+            .AlinhamentoConteudo = PrilaLio.SUGridAlignment.Right
         End With
 
         '------------------------------------------------------
@@ -918,8 +918,8 @@ Public Class frmConsultaCDA
 
         With colunaNumero
             .Tamanho = 14
-            .AlinhamentoTitulo = enuGridTextAlignment.gcTextAlignDireita
-            .AlinhamentoConteudo = enuGridTextAlignment.gcTextAlignDireita
+            .AlinhamentoTitulo = PrilaLio.SUGridAlignment.Right
+            .AlinhamentoConteudo = PrilaLio.SUGridAlignment.Right
         End With
         '------------------------------------------------------
         ' campo de Nome
@@ -928,8 +928,8 @@ Public Class frmConsultaCDA
 
         With colunaNome
             .Tamanho = 85
-            .AlinhamentoTitulo = enuGridTextAlignment.gcTextAlignEsquerda
-            .AlinhamentoConteudo = enuGridTextAlignment.gcTextAlignEsquerda
+            .AlinhamentoTitulo = PrilaLio.SUGridAlignment.Left
+            .AlinhamentoConteudo = PrilaLio.SUGridAlignment.Left
         End With
 
         '------------------------------------------------------
@@ -939,8 +939,8 @@ Public Class frmConsultaCDA
 
         With colunaId
             .Visivel = False
-            .AlinhamentoTitulo = enuGridTextAlignment.gcTextAlignDireita
-            .AlinhamentoConteudo = enuGridTextAlignment.gcTextAlignDireita
+            .AlinhamentoTitulo = PrilaLio.SUGridAlignment.Right
+            .AlinhamentoConteudo = PrilaLio.SUGridAlignment.Right
         End With
         '------------------------------------------------------
         ' campo de Valor Total
@@ -949,8 +949,8 @@ Public Class frmConsultaCDA
 
         With colunaValorTotal
             .Tamanho = 15
-            .AlinhamentoTitulo = enuGridTextAlignment.gcTextAlignDireita
-            .AlinhamentoConteudo = enuGridTextAlignment.gcTextAlignDireita
+            .AlinhamentoTitulo = PrilaLio.SUGridAlignment.Right
+            .AlinhamentoConteudo = PrilaLio.SUGridAlignment.Right
         End With
 
         'Campo de Data para identificar
@@ -958,8 +958,8 @@ Public Class frmConsultaCDA
 
         With colunaDataAtualizacao
             .Visivel = False
-            .AlinhamentoTitulo = enuGridTextAlignment.gcTextAlignDireita
-            .AlinhamentoConteudo = enuGridTextAlignment.gcTextAlignDireita
+            .AlinhamentoTitulo = PrilaLio.SUGridAlignment.Right
+            .AlinhamentoConteudo = PrilaLio.SUGridAlignment.Right
         End With
 
         'Campo de Xml
@@ -975,8 +975,8 @@ Public Class frmConsultaCDA
 
         With colunaIntegrada
             .Tamanho = 10
-            .AlinhamentoTitulo = enuGridTextAlignment.gcTextAlignCentro
-            .AlinhamentoConteudo = enuGridTextAlignment.gcTextAlignCentro
+            .AlinhamentoTitulo = PrilaLio.SUGridAlignment.Center
+            .AlinhamentoConteudo = PrilaLio.SUGridAlignment.Center
         End With
 
         Me._gridDataCDA.MontaGrid()

@@ -97,9 +97,9 @@ Partial Class frmConsultaDocAnexado
         Me.trgSeqDocumentos.HeaderFontStyle = PrilaLio.SUGridFontStyle.Bold
         Me.trgSeqDocumentos.Layouts.Add(Me.trgSeqDocumentos_L01)
         Me.trgSeqDocumentos.Layouts.Add(Me.trgSeqDocumentos_L02)
-        Me.trgSeqDocumentos.LineInsertType = PrilaLio.SUGridLineInsertType.Below
+        Me.trgSeqDocumentos.LineInsertType = PrilaLio.SUGridLineInsertType.[Default]
         Me.trgSeqDocumentos.Location = New System.Drawing.Point(8, 8)
-        Me.trgSeqDocumentos.MarqueeStyle = PrilaLio.SUGridMarqueeStyle.[Solid]
+        Me.trgSeqDocumentos.MarqueeStyle = PrilaLio.SUGridMarqueeStyle.Border
         Me.trgSeqDocumentos.Name = "trgSeqDocumentos"
         Me.trgSeqDocumentos.RemoveEmptyRowOnExit = True
         Me.trgSeqDocumentos.Size = New System.Drawing.Size(419, 106)
@@ -115,15 +115,15 @@ Partial Class frmConsultaDocAnexado
         'trgSeqDocumentos_L01C01
         '
         Me.trgSeqDocumentos_L01C01.Alignment = PrilaLio.SUGridAlignment.Center
-        Me.trgSeqDocumentos_L01C01.ColumnType = PrilaLio.SUGridColumnType.Visual
-        Me.trgSeqDocumentos_L01C01.DataType = PrilaLio.SUGridColumnDataType.[Integer]
+        Me.trgSeqDocumentos_L01C01.ColumnType = PrilaLio.SUGridColumnType.Unbound
+        Me.trgSeqDocumentos_L01C01.DataType = PrilaLio.SUGridColumnDataType.Numeric
         Me.trgSeqDocumentos_L01C01.Editable = True
         Me.trgSeqDocumentos_L01C01.FetchAttributes = False
         Me.trgSeqDocumentos_L01C01.Field = ""
-        Me.trgSeqDocumentos_L01C01.FontStyle = PrilaLio.SUGridFontStyle.Regular
+        Me.trgSeqDocumentos_L01C01.FontStyle = PrilaLio.SUGridFontStyle.Normal
         Me.trgSeqDocumentos_L01C01.Header = "Seq."
         Me.trgSeqDocumentos_L01C01.HeaderAlign = PrilaLio.SUGridAlignment.Center
-        Me.trgSeqDocumentos_L01C01.HeaderFontStyle = PrilaLio.SUGridFontStyle.Regular
+        Me.trgSeqDocumentos_L01C01.HeaderFontStyle = PrilaLio.SUGridFontStyle.Normal
         Me.trgSeqDocumentos_L01C01.HelpButton = False
         Me.trgSeqDocumentos_L01C01.HelpContextID = 0
         Me.trgSeqDocumentos_L01C01.LeaveIfEmpty = False
@@ -131,22 +131,22 @@ Partial Class frmConsultaDocAnexado
         Me.trgSeqDocumentos_L01C01.Length = 5
         Me.trgSeqDocumentos_L01C01.Mask = "##"
         Me.trgSeqDocumentos_L01C01.Required = False
-        Me.trgSeqDocumentos_L01C01.VListType = PrilaLio.SUGridVListType.Normal
+        Me.trgSeqDocumentos_L01C01.VListType = PrilaLio.SUGridVListType.Text
         Me.trgSeqDocumentos_L01C01.Visible = True
         Me.trgSeqDocumentos_L01C01.Width = 4
         '
         'trgSeqDocumentos_L01C02
         '
         Me.trgSeqDocumentos_L01C02.Alignment = PrilaLio.SUGridAlignment.Left
-        Me.trgSeqDocumentos_L01C02.ColumnType = PrilaLio.SUGridColumnType.Visual
-        Me.trgSeqDocumentos_L01C02.DataType = PrilaLio.SUGridColumnDataType.[Integer]
+        Me.trgSeqDocumentos_L01C02.ColumnType = PrilaLio.SUGridColumnType.Unbound
+        Me.trgSeqDocumentos_L01C02.DataType = PrilaLio.SUGridColumnDataType.Numeric
         Me.trgSeqDocumentos_L01C02.Editable = False
         Me.trgSeqDocumentos_L01C02.FetchAttributes = False
         Me.trgSeqDocumentos_L01C02.Field = ""
-        Me.trgSeqDocumentos_L01C02.FontStyle = PrilaLio.SUGridFontStyle.Regular
+        Me.trgSeqDocumentos_L01C02.FontStyle = PrilaLio.SUGridFontStyle.Normal
         Me.trgSeqDocumentos_L01C02.Header = "Formato"
         Me.trgSeqDocumentos_L01C02.HeaderAlign = PrilaLio.SUGridAlignment.Left
-        Me.trgSeqDocumentos_L01C02.HeaderFontStyle = PrilaLio.SUGridFontStyle.Regular
+        Me.trgSeqDocumentos_L01C02.HeaderFontStyle = PrilaLio.SUGridFontStyle.Normal
         Me.trgSeqDocumentos_L01C02.HelpButton = False
         Me.trgSeqDocumentos_L01C02.HelpContextID = 0
         Me.trgSeqDocumentos_L01C02.LeaveIfEmpty = False
@@ -154,22 +154,22 @@ Partial Class frmConsultaDocAnexado
         Me.trgSeqDocumentos_L01C02.Length = 5
         Me.trgSeqDocumentos_L01C02.Mask = "&&&&&"
         Me.trgSeqDocumentos_L01C02.Required = False
-        Me.trgSeqDocumentos_L01C02.VListType = PrilaLio.SUGridVListType.Normal
+        Me.trgSeqDocumentos_L01C02.VListType = PrilaLio.SUGridVListType.Text
         Me.trgSeqDocumentos_L01C02.Visible = True
         Me.trgSeqDocumentos_L01C02.Width = 24
         '
         'trgSeqDocumentos_L01C03
         '
         Me.trgSeqDocumentos_L01C03.Alignment = PrilaLio.SUGridAlignment.Left
-        Me.trgSeqDocumentos_L01C03.ColumnType = PrilaLio.SUGridColumnType.Visual
-        Me.trgSeqDocumentos_L01C03.DataType = PrilaLio.SUGridColumnDataType.[String]
+        Me.trgSeqDocumentos_L01C03.ColumnType = PrilaLio.SUGridColumnType.Unbound
+        Me.trgSeqDocumentos_L01C03.DataType = PrilaLio.SUGridColumnDataType.Alphanumeric
         Me.trgSeqDocumentos_L01C03.Editable = True
         Me.trgSeqDocumentos_L01C03.FetchAttributes = False
         Me.trgSeqDocumentos_L01C03.Field = ""
-        Me.trgSeqDocumentos_L01C03.FontStyle = PrilaLio.SUGridFontStyle.Regular
+        Me.trgSeqDocumentos_L01C03.FontStyle = PrilaLio.SUGridFontStyle.Normal
         Me.trgSeqDocumentos_L01C03.Header = "Descrição"
         Me.trgSeqDocumentos_L01C03.HeaderAlign = PrilaLio.SUGridAlignment.Left
-        Me.trgSeqDocumentos_L01C03.HeaderFontStyle = PrilaLio.SUGridFontStyle.Regular
+        Me.trgSeqDocumentos_L01C03.HeaderFontStyle = PrilaLio.SUGridFontStyle.Normal
         Me.trgSeqDocumentos_L01C03.HelpButton = False
         Me.trgSeqDocumentos_L01C03.HelpContextID = 0
         Me.trgSeqDocumentos_L01C03.LeaveIfEmpty = False
@@ -177,22 +177,22 @@ Partial Class frmConsultaDocAnexado
         Me.trgSeqDocumentos_L01C03.Length = 5
         Me.trgSeqDocumentos_L01C03.Mask = "&&&&&"
         Me.trgSeqDocumentos_L01C03.Required = False
-        Me.trgSeqDocumentos_L01C03.VListType = PrilaLio.SUGridVListType.Normal
+        Me.trgSeqDocumentos_L01C03.VListType = PrilaLio.SUGridVListType.Text
         Me.trgSeqDocumentos_L01C03.Visible = True
         Me.trgSeqDocumentos_L01C03.Width = 25
         '
         'trgSeqDocumentos_L01C04
         '
         Me.trgSeqDocumentos_L01C04.Alignment = PrilaLio.SUGridAlignment.Center
-        Me.trgSeqDocumentos_L01C04.ColumnType = PrilaLio.SUGridColumnType.Visual
+        Me.trgSeqDocumentos_L01C04.ColumnType = PrilaLio.SUGridColumnType.Unbound
         Me.trgSeqDocumentos_L01C04.DataType = PrilaLio.SUGridColumnDataType.Date
         Me.trgSeqDocumentos_L01C04.Editable = True
         Me.trgSeqDocumentos_L01C04.FetchAttributes = False
         Me.trgSeqDocumentos_L01C04.Field = ""
-        Me.trgSeqDocumentos_L01C04.FontStyle = PrilaLio.SUGridFontStyle.Regular
+        Me.trgSeqDocumentos_L01C04.FontStyle = PrilaLio.SUGridFontStyle.Normal
         Me.trgSeqDocumentos_L01C04.Header = "Data"
         Me.trgSeqDocumentos_L01C04.HeaderAlign = PrilaLio.SUGridAlignment.Center
-        Me.trgSeqDocumentos_L01C04.HeaderFontStyle = PrilaLio.SUGridFontStyle.Regular
+        Me.trgSeqDocumentos_L01C04.HeaderFontStyle = PrilaLio.SUGridFontStyle.Normal
         Me.trgSeqDocumentos_L01C04.HelpButton = False
         Me.trgSeqDocumentos_L01C04.HelpContextID = 0
         Me.trgSeqDocumentos_L01C04.LeaveIfEmpty = False
@@ -200,7 +200,7 @@ Partial Class frmConsultaDocAnexado
         Me.trgSeqDocumentos_L01C04.Length = 5
         Me.trgSeqDocumentos_L01C04.Mask = "DD/MM/YYYY"
         Me.trgSeqDocumentos_L01C04.Required = False
-        Me.trgSeqDocumentos_L01C04.VListType = PrilaLio.SUGridVListType.Normal
+        Me.trgSeqDocumentos_L01C04.VListType = PrilaLio.SUGridVListType.Text
         Me.trgSeqDocumentos_L01C04.Visible = True
         Me.trgSeqDocumentos_L01C04.Width = 10
         '
@@ -213,15 +213,15 @@ Partial Class frmConsultaDocAnexado
         'trgSeqDocumentos_L02C01
         '
         Me.trgSeqDocumentos_L02C01.Alignment = PrilaLio.SUGridAlignment.Center
-        Me.trgSeqDocumentos_L02C01.ColumnType = PrilaLio.SUGridColumnType.Visual
-        Me.trgSeqDocumentos_L02C01.DataType = PrilaLio.SUGridColumnDataType.[Integer]
+        Me.trgSeqDocumentos_L02C01.ColumnType = PrilaLio.SUGridColumnType.Unbound
+        Me.trgSeqDocumentos_L02C01.DataType = PrilaLio.SUGridColumnDataType.Numeric
         Me.trgSeqDocumentos_L02C01.Editable = True
         Me.trgSeqDocumentos_L02C01.FetchAttributes = False
         Me.trgSeqDocumentos_L02C01.Field = ""
-        Me.trgSeqDocumentos_L02C01.FontStyle = PrilaLio.SUGridFontStyle.Regular
+        Me.trgSeqDocumentos_L02C01.FontStyle = PrilaLio.SUGridFontStyle.Normal
         Me.trgSeqDocumentos_L02C01.Header = "Órgão"
         Me.trgSeqDocumentos_L02C01.HeaderAlign = PrilaLio.SUGridAlignment.Center
-        Me.trgSeqDocumentos_L02C01.HeaderFontStyle = PrilaLio.SUGridFontStyle.Regular
+        Me.trgSeqDocumentos_L02C01.HeaderFontStyle = PrilaLio.SUGridFontStyle.Normal
         Me.trgSeqDocumentos_L02C01.HelpButton = True
         Me.trgSeqDocumentos_L02C01.HelpContextID = 0
         Me.trgSeqDocumentos_L02C01.LeaveIfEmpty = False
@@ -229,22 +229,22 @@ Partial Class frmConsultaDocAnexado
         Me.trgSeqDocumentos_L02C01.Length = 5
         Me.trgSeqDocumentos_L02C01.Mask = "##"
         Me.trgSeqDocumentos_L02C01.Required = False
-        Me.trgSeqDocumentos_L02C01.VListType = PrilaLio.SUGridVListType.Normal
+        Me.trgSeqDocumentos_L02C01.VListType = PrilaLio.SUGridVListType.Text
         Me.trgSeqDocumentos_L02C01.Visible = True
         Me.trgSeqDocumentos_L02C01.Width = 15
         '
         'trgSeqDocumentos_L02C02
         '
         Me.trgSeqDocumentos_L02C02.Alignment = PrilaLio.SUGridAlignment.Center
-        Me.trgSeqDocumentos_L02C02.ColumnType = PrilaLio.SUGridColumnType.Visual
-        Me.trgSeqDocumentos_L02C02.DataType = PrilaLio.SUGridColumnDataType.[Integer]
+        Me.trgSeqDocumentos_L02C02.ColumnType = PrilaLio.SUGridColumnType.Unbound
+        Me.trgSeqDocumentos_L02C02.DataType = PrilaLio.SUGridColumnDataType.Numeric
         Me.trgSeqDocumentos_L02C02.Editable = True
         Me.trgSeqDocumentos_L02C02.FetchAttributes = False
         Me.trgSeqDocumentos_L02C02.Field = ""
-        Me.trgSeqDocumentos_L02C02.FontStyle = PrilaLio.SUGridFontStyle.Regular
+        Me.trgSeqDocumentos_L02C02.FontStyle = PrilaLio.SUGridFontStyle.Normal
         Me.trgSeqDocumentos_L02C02.Header = "Vara"
         Me.trgSeqDocumentos_L02C02.HeaderAlign = PrilaLio.SUGridAlignment.Center
-        Me.trgSeqDocumentos_L02C02.HeaderFontStyle = PrilaLio.SUGridFontStyle.Regular
+        Me.trgSeqDocumentos_L02C02.HeaderFontStyle = PrilaLio.SUGridFontStyle.Normal
         Me.trgSeqDocumentos_L02C02.HelpButton = True
         Me.trgSeqDocumentos_L02C02.HelpContextID = 0
         Me.trgSeqDocumentos_L02C02.LeaveIfEmpty = False
@@ -252,22 +252,22 @@ Partial Class frmConsultaDocAnexado
         Me.trgSeqDocumentos_L02C02.Length = 5
         Me.trgSeqDocumentos_L02C02.Mask = "##"
         Me.trgSeqDocumentos_L02C02.Required = False
-        Me.trgSeqDocumentos_L02C02.VListType = PrilaLio.SUGridVListType.Normal
+        Me.trgSeqDocumentos_L02C02.VListType = PrilaLio.SUGridVListType.Text
         Me.trgSeqDocumentos_L02C02.Visible = True
         Me.trgSeqDocumentos_L02C02.Width = 15
         '
         'trgSeqDocumentos_L02C03
         '
         Me.trgSeqDocumentos_L02C03.Alignment = PrilaLio.SUGridAlignment.Center
-        Me.trgSeqDocumentos_L02C03.ColumnType = PrilaLio.SUGridColumnType.Visual
-        Me.trgSeqDocumentos_L02C03.DataType = PrilaLio.SUGridColumnDataType.[String]
+        Me.trgSeqDocumentos_L02C03.ColumnType = PrilaLio.SUGridColumnType.Unbound
+        Me.trgSeqDocumentos_L02C03.DataType = PrilaLio.SUGridColumnDataType.Alphanumeric
         Me.trgSeqDocumentos_L02C03.Editable = True
         Me.trgSeqDocumentos_L02C03.FetchAttributes = False
         Me.trgSeqDocumentos_L02C03.Field = ""
-        Me.trgSeqDocumentos_L02C03.FontStyle = PrilaLio.SUGridFontStyle.Regular
+        Me.trgSeqDocumentos_L02C03.FontStyle = PrilaLio.SUGridFontStyle.Normal
         Me.trgSeqDocumentos_L02C03.Header = "Pessoa"
         Me.trgSeqDocumentos_L02C03.HeaderAlign = PrilaLio.SUGridAlignment.Center
-        Me.trgSeqDocumentos_L02C03.HeaderFontStyle = PrilaLio.SUGridFontStyle.Regular
+        Me.trgSeqDocumentos_L02C03.HeaderFontStyle = PrilaLio.SUGridFontStyle.Normal
         Me.trgSeqDocumentos_L02C03.HelpButton = False
         Me.trgSeqDocumentos_L02C03.HelpContextID = 0
         Me.trgSeqDocumentos_L02C03.LeaveIfEmpty = False
@@ -275,7 +275,7 @@ Partial Class frmConsultaDocAnexado
         Me.trgSeqDocumentos_L02C03.Length = 5
         Me.trgSeqDocumentos_L02C03.Mask = "#"
         Me.trgSeqDocumentos_L02C03.Required = False
-        Me.trgSeqDocumentos_L02C03.VListType = PrilaLio.SUGridVListType.Normal
+        Me.trgSeqDocumentos_L02C03.VListType = PrilaLio.SUGridVListType.Text
         Me.trgSeqDocumentos_L02C03.Visible = True
         Me.trgSeqDocumentos_L02C03.Width = 15
         '

@@ -231,7 +231,7 @@ trata_erro:
         ' --------------------------------------------------------------------------------------------------
         'Normal - Não retornar Registro
         If Not supCreateRecordset(locSql, 0, glbDatabase, _
-                                  glbDataBaseODBC, LannoLia.TipoRecordset.Padrão, _
+                                  glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, _
                                   glbPlataforma, locDocumentosS) Then
             Exit Sub
         End If

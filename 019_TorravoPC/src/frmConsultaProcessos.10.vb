@@ -22,120 +22,120 @@ Partial Friend Class frmConsultaProcessos
 
         ' The section header is merged across columns 1 to 13, the full width used by the two
         ' columns of data below.
-        supXLSImprimeCelula("Informações gerais", locLinha, 1, "E", 10, XL_ESTILO.XL_BOLD, "", enuIndiceCores.NENHUM, enuIndiceCores.NENHUM, "")
+        supXLSImprimeCelula("Informações gerais", locLinha, 1, "E", 10, XL_ESTILO.XL_NEGRITO, "", 0, 0, "")
         supXLSAgrupaCelulas(locLinha, 1, locLinha, 13)
         supXLSPintaCelulas(locLinha, 1, locLinha, 1, 15)
 
         supXLSPulaLinha(2, locLinha)
-        supXLSImprimeCelula("Código: ", locLinha, 1, "D", 10, XL_ESTILO.XL_BOLD, "", enuIndiceCores.NENHUM, enuIndiceCores.NENHUM, "")
+        supXLSImprimeCelula("Código: ", locLinha, 1, "D", 10, XL_ESTILO.XL_NEGRITO, "", 0, 0, "")
         supXLSAgrupaCelulas(locLinha, 1, locLinha, 3)
         ' If the frame caption differs from its default "Processo", the caption is appended to the
         ' code.
         If fraProcesso.Caption <> "Processo" Then
-            supXLSImprimeCelula(snpProcesso("cdProcesso").Value & " - " & fraProcesso.Caption, locLinha, 4, "E", 10, XL_ESTILO.XL_REGULAR, "", enuIndiceCores.NENHUM, enuIndiceCores.NENHUM, "")
+            supXLSImprimeCelula(snpProcesso("cdProcesso").Value & " - " & fraProcesso.Caption, locLinha, 4, "E", 10, 0, "", 0, 0, "")
         Else
-            supXLSImprimeCelula(snpProcesso("cdProcesso"), locLinha, 4, "E", 10, XL_ESTILO.XL_REGULAR, "", enuIndiceCores.NENHUM, enuIndiceCores.NENHUM, "")
+            supXLSImprimeCelula(snpProcesso("cdProcesso"), locLinha, 4, "E", 10, 0, "", 0, 0, "")
         End If
 
         supXLSPulaLinha(1, locLinha)
-        supXLSImprimeCelula("Processo Origem: ", locLinha, 1, "D", 10, XL_ESTILO.XL_BOLD, "", enuIndiceCores.NENHUM, enuIndiceCores.NENHUM, "")
+        supXLSImprimeCelula("Processo Origem: ", locLinha, 1, "D", 10, XL_ESTILO.XL_NEGRITO, "", 0, 0, "")
         supXLSAgrupaCelulas(locLinha, 1, locLinha, 3)
-        supXLSImprimeCelula(snpProcesso("cdprocessoorigem"), locLinha, 4, "E", 10, XL_ESTILO.XL_REGULAR, "", enuIndiceCores.NENHUM, enuIndiceCores.NENHUM, "")
+        supXLSImprimeCelula(snpProcesso("cdprocessoorigem"), locLinha, 4, "E", 10, 0, "", 0, 0, "")
 
         supXLSPulaLinha(1, locLinha)
-        supXLSImprimeCelula("Área: ", locLinha, 1, "D", 10, XL_ESTILO.XL_BOLD, "", enuIndiceCores.NENHUM, enuIndiceCores.NENHUM, "")
+        supXLSImprimeCelula("Área: ", locLinha, 1, "D", 10, XL_ESTILO.XL_NEGRITO, "", 0, 0, "")
         supXLSAgrupaCelulas(locLinha, 1, locLinha, 3)
-        If Not IsNull(snpProcesso("cdarea")) Then supXLSImprimeCelula(ProcuraArea(snpProcesso("cdarea").Value), locLinha, 4, "E", 10, XL_ESTILO.XL_REGULAR, "", enuIndiceCores.NENHUM, enuIndiceCores.NENHUM, "")
+        If Not IsNull(snpProcesso("cdarea")) Then supXLSImprimeCelula(ProcuraArea(snpProcesso("cdarea").Value), locLinha, 4, "E", 10, 0, "", 0, 0, "")
 
         supXLSPulaLinha(1, locLinha)
-        supXLSImprimeCelula("Tipo de Ação: ", locLinha, 1, "D", 10, XL_ESTILO.XL_BOLD, "", enuIndiceCores.NENHUM, enuIndiceCores.NENHUM, "")
+        supXLSImprimeCelula("Tipo de Ação: ", locLinha, 1, "D", 10, XL_ESTILO.XL_NEGRITO, "", 0, 0, "")
         supXLSAgrupaCelulas(locLinha, 1, locLinha, 3)
         ' The action-type lookup is keyed by area as well, so both codes must be present. The same
         ' applies to subject, which needs area, action type and subject.
-        If Not IsNull(snpProcesso("cdarea")) And Not IsNull(snpProcesso("cdtipoacao")) Then supXLSImprimeCelula(ProcuraTipoAcao((snpProcesso("cdarea").Value), snpProcesso("cdtipoacao").Value), locLinha, 4, "E", 10, XL_ESTILO.XL_REGULAR, "", enuIndiceCores.NENHUM, enuIndiceCores.NENHUM, "")
+        If Not IsNull(snpProcesso("cdarea")) And Not IsNull(snpProcesso("cdtipoacao")) Then supXLSImprimeCelula(ProcuraTipoAcao((snpProcesso("cdarea").Value), snpProcesso("cdtipoacao").Value), locLinha, 4, "E", 10, 0, "", 0, 0, "")
 
         supXLSPulaLinha(1, locLinha)
-        supXLSImprimeCelula("Assunto: ", locLinha, 1, "D", 10, XL_ESTILO.XL_BOLD, "", enuIndiceCores.NENHUM, enuIndiceCores.NENHUM, "")
+        supXLSImprimeCelula("Assunto: ", locLinha, 1, "D", 10, XL_ESTILO.XL_NEGRITO, "", 0, 0, "")
         supXLSAgrupaCelulas(locLinha, 1, locLinha, 3)
         ' The subject text is cut to its first 30 characters.
-        If Not IsNull(snpProcesso("cdarea")) And Not IsNull(snpProcesso("cdtipoacao")) And Not IsNull(snpProcesso("cdassunto")) Then supXLSImprimeCelula(Mid(ProcuraAssunto(snpProcesso("cdarea").Value, snpProcesso("cdtipoacao").Value, snpProcesso("cdassunto").Value), 1, 30), locLinha, 4, "E", 10, XL_ESTILO.XL_REGULAR, "", enuIndiceCores.NENHUM, enuIndiceCores.NENHUM, "")
+        If Not IsNull(snpProcesso("cdarea")) And Not IsNull(snpProcesso("cdtipoacao")) And Not IsNull(snpProcesso("cdassunto")) Then supXLSImprimeCelula(Mid(ProcuraAssunto(snpProcesso("cdarea").Value, snpProcesso("cdtipoacao").Value, snpProcesso("cdassunto").Value), 1, 30), locLinha, 4, "E", 10, 0, "", 0, 0, "")
 
         supXLSPulaLinha(1, locLinha)
-        supXLSImprimeCelula("Órgão: ", locLinha, 1, "D", 10, XL_ESTILO.XL_BOLD, "", enuIndiceCores.NENHUM, enuIndiceCores.NENHUM, "")
+        supXLSImprimeCelula("Órgão: ", locLinha, 1, "D", 10, XL_ESTILO.XL_NEGRITO, "", 0, 0, "")
         supXLSAgrupaCelulas(locLinha, 1, locLinha, 3)
-        If Not IsNull(snpProcesso("cdOrgao")) Then supXLSImprimeCelula(ProcuraOrgao(snpProcesso("cdOrgao").Value), locLinha, 4, "E", 10, XL_ESTILO.XL_REGULAR, "", enuIndiceCores.NENHUM, enuIndiceCores.NENHUM, "")
+        If Not IsNull(snpProcesso("cdOrgao")) Then supXLSImprimeCelula(ProcuraOrgao(snpProcesso("cdOrgao").Value), locLinha, 4, "E", 10, 0, "", 0, 0, "")
 
         supXLSPulaLinha(1, locLinha)
-        supXLSImprimeCelula("Vara: ", locLinha, 1, "D", 10, XL_ESTILO.XL_BOLD, "", enuIndiceCores.NENHUM, enuIndiceCores.NENHUM, "")
+        supXLSImprimeCelula("Vara: ", locLinha, 1, "D", 10, XL_ESTILO.XL_NEGRITO, "", 0, 0, "")
         supXLSAgrupaCelulas(locLinha, 1, locLinha, 3)
         ' The court-division lookup needs both the court code and the division code.
-        If Not IsNull(snpProcesso("cdOrgao")) And Not IsNull(snpProcesso("cdVara")) Then supXLSImprimeCelula(ProcuraVara((snpProcesso("cdOrgao").Value), snpProcesso("cdVara").Value), locLinha, 4, "E", 10, XL_ESTILO.XL_REGULAR, "", enuIndiceCores.NENHUM, enuIndiceCores.NENHUM, "")
+        If Not IsNull(snpProcesso("cdOrgao")) And Not IsNull(snpProcesso("cdVara")) Then supXLSImprimeCelula(ProcuraVara((snpProcesso("cdOrgao").Value), snpProcesso("cdVara").Value), locLinha, 4, "E", 10, 0, "", 0, 0, "")
 
         supXLSPulaLinha(1, locLinha)
-        supXLSImprimeCelula("Natureza: ", locLinha, 1, "D", 10, XL_ESTILO.XL_BOLD, "", enuIndiceCores.NENHUM, enuIndiceCores.NENHUM, "")
+        supXLSImprimeCelula("Natureza: ", locLinha, 1, "D", 10, XL_ESTILO.XL_NEGRITO, "", 0, 0, "")
         supXLSAgrupaCelulas(locLinha, 1, locLinha, 3)
         ' Only "A" and "J" are translated. Any other value leaves the value cell empty, and the
         ' same holds for procedure, judgment, status and TJ status below.
         If snpProcesso("inNatureza").Value = "A" Then
-            supXLSImprimeCelula("Administrativo", locLinha, 4, "E", 10, XL_ESTILO.XL_REGULAR, "", enuIndiceCores.NENHUM, enuIndiceCores.NENHUM, "")
+            supXLSImprimeCelula("Administrativo", locLinha, 4, "E", 10, 0, "", 0, 0, "")
         ElseIf snpProcesso("inNatureza").Value = "J" Then
-            supXLSImprimeCelula("Judicial", locLinha, 4, "E", 10, XL_ESTILO.XL_REGULAR, "", enuIndiceCores.NENHUM, enuIndiceCores.NENHUM, "")
+            supXLSImprimeCelula("Judicial", locLinha, 4, "E", 10, 0, "", 0, 0, "")
         End If
 
         supXLSPulaLinha(1, locLinha)
-        supXLSImprimeCelula("Procedimento: ", locLinha, 1, "D", 10, XL_ESTILO.XL_BOLD, "", enuIndiceCores.NENHUM, enuIndiceCores.NENHUM, "")
+        supXLSImprimeCelula("Procedimento: ", locLinha, 1, "D", 10, XL_ESTILO.XL_NEGRITO, "", 0, 0, "")
         supXLSAgrupaCelulas(locLinha, 1, locLinha, 3)
         If snpProcesso("intipoprocedimento").Value = 1 Then
-            supXLSImprimeCelula("Cautelar", locLinha, 4, "E", 10, XL_ESTILO.XL_REGULAR, "", enuIndiceCores.NENHUM, enuIndiceCores.NENHUM, "")
+            supXLSImprimeCelula("Cautelar", locLinha, 4, "E", 10, 0, "", 0, 0, "")
         ElseIf snpProcesso("intipoprocedimento").Value = 2 Then
-            supXLSImprimeCelula("Especial", locLinha, 4, "E", 10, XL_ESTILO.XL_REGULAR, "", enuIndiceCores.NENHUM, enuIndiceCores.NENHUM, "")
+            supXLSImprimeCelula("Especial", locLinha, 4, "E", 10, 0, "", 0, 0, "")
         ElseIf snpProcesso("intipoprocedimento").Value = 3 Then
-            supXLSImprimeCelula("Ordinário", locLinha, 4, "E", 10, XL_ESTILO.XL_REGULAR, "", enuIndiceCores.NENHUM, enuIndiceCores.NENHUM, "")
+            supXLSImprimeCelula("Ordinário", locLinha, 4, "E", 10, 0, "", 0, 0, "")
         ElseIf snpProcesso("intipoprocedimento").Value = 4 Then
-            supXLSImprimeCelula("Rito Sumário", locLinha, 4, "E", 10, XL_ESTILO.XL_REGULAR, "", enuIndiceCores.NENHUM, enuIndiceCores.NENHUM, "")
+            supXLSImprimeCelula("Rito Sumário", locLinha, 4, "E", 10, 0, "", 0, 0, "")
         End If
 
         supXLSPulaLinha(1, locLinha)
-        supXLSImprimeCelula("Julgamento: ", locLinha, 1, "D", 10, XL_ESTILO.XL_BOLD, "", enuIndiceCores.NENHUM, enuIndiceCores.NENHUM, "")
+        supXLSImprimeCelula("Julgamento: ", locLinha, 1, "D", 10, XL_ESTILO.XL_NEGRITO, "", 0, 0, "")
         supXLSAgrupaCelulas(locLinha, 1, locLinha, 3)
         If Not IsNull(snpProcesso("cdjulgamento")) Then
-            If snpProcesso("cdjulgamento").Value = 1 Then supXLSImprimeCelula("Acordo", locLinha, 4, "E", 10, XL_ESTILO.XL_REGULAR, "", enuIndiceCores.NENHUM, enuIndiceCores.NENHUM, "")
-            If snpProcesso("cdjulgamento").Value = 2 Then supXLSImprimeCelula("Procedente", locLinha, 4, "E", 10, XL_ESTILO.XL_REGULAR, "", enuIndiceCores.NENHUM, enuIndiceCores.NENHUM, "")
-            If snpProcesso("cdjulgamento").Value = 3 Then supXLSImprimeCelula("Parcialmente Procedente", locLinha, 4, "E", 10, XL_ESTILO.XL_REGULAR, "", enuIndiceCores.NENHUM, enuIndiceCores.NENHUM, "")
-            If snpProcesso("cdjulgamento").Value = 4 Then supXLSImprimeCelula("Improcedente", locLinha, 4, "E", 10, XL_ESTILO.XL_REGULAR, "", enuIndiceCores.NENHUM, enuIndiceCores.NENHUM, "")
-            If snpProcesso("cdjulgamento").Value = 5 Then supXLSImprimeCelula("Extinção sem Julgamento do Mérito", locLinha, 4, "E", 10, XL_ESTILO.XL_REGULAR, "", enuIndiceCores.NENHUM, enuIndiceCores.NENHUM, "")
+            If snpProcesso("cdjulgamento").Value = 1 Then supXLSImprimeCelula("Acordo", locLinha, 4, "E", 10, 0, "", 0, 0, "")
+            If snpProcesso("cdjulgamento").Value = 2 Then supXLSImprimeCelula("Procedente", locLinha, 4, "E", 10, 0, "", 0, 0, "")
+            If snpProcesso("cdjulgamento").Value = 3 Then supXLSImprimeCelula("Parcialmente Procedente", locLinha, 4, "E", 10, 0, "", 0, 0, "")
+            If snpProcesso("cdjulgamento").Value = 4 Then supXLSImprimeCelula("Improcedente", locLinha, 4, "E", 10, 0, "", 0, 0, "")
+            If snpProcesso("cdjulgamento").Value = 5 Then supXLSImprimeCelula("Extinção sem Julgamento do Mérito", locLinha, 4, "E", 10, 0, "", 0, 0, "")
         End If
 
         supXLSPulaLinha(1, locLinha)
-        supXLSImprimeCelula("Situação: ", locLinha, 1, "D", 10, XL_ESTILO.XL_BOLD, "", enuIndiceCores.NENHUM, enuIndiceCores.NENHUM, "")
+        supXLSImprimeCelula("Situação: ", locLinha, 1, "D", 10, XL_ESTILO.XL_NEGRITO, "", 0, 0, "")
         supXLSAgrupaCelulas(locLinha, 1, locLinha, 3)
         If snpProcesso("inSituacaoProcesso").Value = "A" Then
-            supXLSImprimeCelula("Ativo", locLinha, 4, "E", 10, XL_ESTILO.XL_REGULAR, "", enuIndiceCores.NENHUM, enuIndiceCores.NENHUM, "")
+            supXLSImprimeCelula("Ativo", locLinha, 4, "E", 10, 0, "", 0, 0, "")
         ElseIf snpProcesso("inSituacaoProcesso").Value = "B" Then
-            supXLSImprimeCelula("Baixado", locLinha, 4, "E", 10, XL_ESTILO.XL_REGULAR, "", enuIndiceCores.NENHUM, enuIndiceCores.NENHUM, "")
+            supXLSImprimeCelula("Baixado", locLinha, 4, "E", 10, 0, "", 0, 0, "")
         End If
 
         supXLSPulaLinha(1, locLinha)
-        supXLSImprimeCelula("Situação no TJ: ", locLinha, 1, "D", 10, XL_ESTILO.XL_BOLD, "", enuIndiceCores.NENHUM, enuIndiceCores.NENHUM, "")
+        supXLSImprimeCelula("Situação no TJ: ", locLinha, 1, "D", 10, XL_ESTILO.XL_NEGRITO, "", 0, 0, "")
         supXLSAgrupaCelulas(locLinha, 1, locLinha, 3)
         If snpProcesso("inRejeitadoTJ").Value = "S" Then
-            supXLSImprimeCelula("Rejeitado", locLinha, 4, "E", 10, XL_ESTILO.XL_REGULAR, "", enuIndiceCores.NENHUM, enuIndiceCores.NENHUM, "")
+            supXLSImprimeCelula("Rejeitado", locLinha, 4, "E", 10, 0, "", 0, 0, "")
         ElseIf snpProcesso("inRejeitadoTJ").Value = "N" Then
-            supXLSImprimeCelula("Aceito", locLinha, 4, "E", 10, XL_ESTILO.XL_REGULAR, "", enuIndiceCores.NENHUM, enuIndiceCores.NENHUM, "")
+            supXLSImprimeCelula("Aceito", locLinha, 4, "E", 10, 0, "", 0, 0, "")
         End If
 
         ' The three petition/notice rows are added only for judicial cases while frmSAJ is
         ' visible. Their text comes from the image tooltips.
         If frmSAJ.Visible And snpProcesso("inNatureza").Value = "J" Then
             supXLSPulaLinha(1, locLinha)
-            supXLSImprimeCelula("Petição Inicial: ", locLinha, 3, "D", 10, XL_ESTILO.XL_BOLD, "", enuIndiceCores.NENHUM, enuIndiceCores.NENHUM, "")
-            supXLSImprimeCelula(imgPetInicial.ToolTipText, locLinha, 4, "E", 10, XL_ESTILO.XL_REGULAR, "", enuIndiceCores.NENHUM, enuIndiceCores.NENHUM, "")
+            supXLSImprimeCelula("Petição Inicial: ", locLinha, 3, "D", 10, XL_ESTILO.XL_NEGRITO, "", 0, 0, "")
+            supXLSImprimeCelula(imgPetInicial.ToolTipText, locLinha, 4, "E", 10, 0, "", 0, 0, "")
             supXLSPulaLinha(1, locLinha)
-            supXLSImprimeCelula("Petição Intermediária: ", locLinha, 3, "D", 10, XL_ESTILO.XL_BOLD, "", enuIndiceCores.NENHUM, enuIndiceCores.NENHUM, "")
-            supXLSImprimeCelula(imgPetIntermediaria.ToolTipText, locLinha, 4, "E", 10, XL_ESTILO.XL_REGULAR, "", enuIndiceCores.NENHUM, enuIndiceCores.NENHUM, "")
+            supXLSImprimeCelula("Petição Intermediária: ", locLinha, 3, "D", 10, XL_ESTILO.XL_NEGRITO, "", 0, 0, "")
+            supXLSImprimeCelula(imgPetIntermediaria.ToolTipText, locLinha, 4, "E", 10, 0, "", 0, 0, "")
             supXLSPulaLinha(1, locLinha)
-            supXLSImprimeCelula("Intimação: ", locLinha, 3, "D", 10, XL_ESTILO.XL_BOLD, "", enuIndiceCores.NENHUM, enuIndiceCores.NENHUM, "")
-            supXLSImprimeCelula(imgIntimacao.ToolTipText, locLinha, 4, "E", 10, XL_ESTILO.XL_REGULAR, "", enuIndiceCores.NENHUM, enuIndiceCores.NENHUM, "")
+            supXLSImprimeCelula("Intimação: ", locLinha, 3, "D", 10, XL_ESTILO.XL_NEGRITO, "", 0, 0, "")
+            supXLSImprimeCelula(imgIntimacao.ToolTipText, locLinha, 4, "E", 10, 0, "", 0, 0, "")
             supXLSPulaLinha(1, locLinha)
             ' Both branches leave the right-hand column starting at the "Processo Origem" row.
             ' With the header at row L, the SAJ branch reaches L+17 here and the other branch
@@ -149,8 +149,8 @@ Partial Friend Class frmConsultaProcessos
         End If
         ' This label goes in column 3 without a merge, unlike the labels above, which are merged
         ' across columns 1 to 3.
-        supXLSImprimeCelula("Número Distribuição: ", locLinha, 3, "D", 10, XL_ESTILO.XL_BOLD, "", enuIndiceCores.NENHUM, enuIndiceCores.NENHUM, "")
-        supXLSImprimeCelula(snpProcesso("nrDistribuicao"), locLinha, 4, "E", 10, XL_ESTILO.XL_REGULAR, "", enuIndiceCores.NENHUM, enuIndiceCores.NENHUM, "")
+        supXLSImprimeCelula("Número Distribuição: ", locLinha, 3, "D", 10, XL_ESTILO.XL_NEGRITO, "", 0, 0, "")
+        supXLSImprimeCelula(snpProcesso("nrDistribuicao"), locLinha, 4, "E", 10, 0, "", 0, 0, "")
 
         ' This step moves the left column past "Número Distribuição", so "Observação" starts on a
         ' row below both columns.
@@ -158,55 +158,55 @@ Partial Friend Class frmConsultaProcessos
         ' From here the label/value pairs go to columns 10 and 11 on loclinhaProc, beside the left
         ' column rather than below it. The twelve right-hand rows end at L+14, which is never
         ' below the "Observação" row on locLinha.
-        supXLSImprimeCelula("Data de Distribuição: ", loclinhaProc, 10, "D", 10, XL_ESTILO.XL_BOLD, "", enuIndiceCores.NENHUM, enuIndiceCores.NENHUM, "")
-        supXLSImprimeCelula(snpProcesso("dtDistribuicao"), loclinhaProc, 11, "E", 10, XL_ESTILO.XL_REGULAR, "", enuIndiceCores.NENHUM, enuIndiceCores.NENHUM, "", XL_FORMATO.XLSDataTODDMMAA)
+        supXLSImprimeCelula("Data de Distribuição: ", loclinhaProc, 10, "D", 10, XL_ESTILO.XL_NEGRITO, "", 0, 0, "")
+        supXLSImprimeCelula(snpProcesso("dtDistribuicao"), loclinhaProc, 11, "E", 10, 0, "", 0, 0, "", XL_FORMATO.XL_DATA1)
 
         supXLSPulaLinha(1, loclinhaProc)
-        supXLSImprimeCelula("Data de Inclusão: ", loclinhaProc, 10, "D", 10, XL_ESTILO.XL_BOLD, "", enuIndiceCores.NENHUM, enuIndiceCores.NENHUM, "")
-        supXLSImprimeCelula(snpProcesso("dtInclusao"), loclinhaProc, 11, "E", 10, XL_ESTILO.XL_REGULAR, "", enuIndiceCores.NENHUM, enuIndiceCores.NENHUM, "", XL_FORMATO.XLSDataTODDMMAA)
+        supXLSImprimeCelula("Data de Inclusão: ", loclinhaProc, 10, "D", 10, XL_ESTILO.XL_NEGRITO, "", 0, 0, "")
+        supXLSImprimeCelula(snpProcesso("dtInclusao"), loclinhaProc, 11, "E", 10, 0, "", 0, 0, "", XL_FORMATO.XL_DATA1)
 
         supXLSPulaLinha(1, loclinhaProc)
-        supXLSImprimeCelula("Número de Folhas: ", loclinhaProc, 10, "D", 10, XL_ESTILO.XL_BOLD, "", enuIndiceCores.NENHUM, enuIndiceCores.NENHUM, "")
-        supXLSImprimeCelula(snpProcesso("nrfolhas"), loclinhaProc, 11, "E", 10, XL_ESTILO.XL_REGULAR, "", enuIndiceCores.NENHUM, enuIndiceCores.NENHUM, "")
+        supXLSImprimeCelula("Número de Folhas: ", loclinhaProc, 10, "D", 10, XL_ESTILO.XL_NEGRITO, "", 0, 0, "")
+        supXLSImprimeCelula(snpProcesso("nrfolhas"), loclinhaProc, 11, "E", 10, 0, "", 0, 0, "")
 
         supXLSPulaLinha(1, loclinhaProc)
-        supXLSImprimeCelula("Número de Volumes: ", loclinhaProc, 10, "D", 10, XL_ESTILO.XL_BOLD, "", enuIndiceCores.NENHUM, enuIndiceCores.NENHUM, "")
-        supXLSImprimeCelula(snpProcesso("nrvolumes"), loclinhaProc, 11, "E", 10, XL_ESTILO.XL_REGULAR, "", enuIndiceCores.NENHUM, enuIndiceCores.NENHUM, "")
+        supXLSImprimeCelula("Número de Volumes: ", loclinhaProc, 10, "D", 10, XL_ESTILO.XL_NEGRITO, "", 0, 0, "")
+        supXLSImprimeCelula(snpProcesso("nrvolumes"), loclinhaProc, 11, "E", 10, 0, "", 0, 0, "")
 
         supXLSPulaLinha(1, loclinhaProc)
-        supXLSImprimeCelula("Número da Pasta: ", loclinhaProc, 10, "D", 10, XL_ESTILO.XL_BOLD, "", enuIndiceCores.NENHUM, enuIndiceCores.NENHUM, "")
-        supXLSImprimeCelula(snpProcesso("nrPasta"), loclinhaProc, 11, "E", 10, XL_ESTILO.XL_REGULAR, "", enuIndiceCores.NENHUM, enuIndiceCores.NENHUM, "")
+        supXLSImprimeCelula("Número da Pasta: ", loclinhaProc, 10, "D", 10, XL_ESTILO.XL_NEGRITO, "", 0, 0, "")
+        supXLSImprimeCelula(snpProcesso("nrPasta"), loclinhaProc, 11, "E", 10, 0, "", 0, 0, "")
 
         supXLSPulaLinha(1, loclinhaProc)
-        supXLSImprimeCelula("Valor da Causa: ", loclinhaProc, 10, "D", 10, XL_ESTILO.XL_BOLD, "", enuIndiceCores.NENHUM, enuIndiceCores.NENHUM, "")
+        supXLSImprimeCelula("Valor da Causa: ", loclinhaProc, 10, "D", 10, XL_ESTILO.XL_NEGRITO, "", 0, 0, "")
         ' Null amounts print an empty cell. Any other amount is shown in the currency format of
         ' the current culture.
-        supXLSImprimeCelula(If(Not IsNull(snpProcesso("vlCausa").Value), FormatCurrency(snpProcesso("vlCausa").Value), ""), loclinhaProc, 11, "E", 10, XL_ESTILO.XL_REGULAR, "", enuIndiceCores.NENHUM, enuIndiceCores.NENHUM, "")
+        supXLSImprimeCelula(If(Not IsNull(snpProcesso("vlCausa").Value), FormatCurrency(snpProcesso("vlCausa").Value), ""), loclinhaProc, 11, "E", 10, 0, "", 0, 0, "")
 
         supXLSPulaLinha(1, loclinhaProc)
-        supXLSImprimeCelula("Valor Pedido da Causa: ", loclinhaProc, 10, "D", 10, XL_ESTILO.XL_BOLD, "", enuIndiceCores.NENHUM, enuIndiceCores.NENHUM, "")
-        supXLSImprimeCelula(If(Not IsNull(snpProcesso("vlPedidoCausa").Value), FormatCurrency(snpProcesso("vlPedidoCausa").Value), ""), loclinhaProc, 11, "E", 10, XL_ESTILO.XL_REGULAR, "", enuIndiceCores.NENHUM, enuIndiceCores.NENHUM, "")
+        supXLSImprimeCelula("Valor Pedido da Causa: ", loclinhaProc, 10, "D", 10, XL_ESTILO.XL_NEGRITO, "", 0, 0, "")
+        supXLSImprimeCelula(If(Not IsNull(snpProcesso("vlPedidoCausa").Value), FormatCurrency(snpProcesso("vlPedidoCausa").Value), ""), loclinhaProc, 11, "E", 10, 0, "", 0, 0, "")
 
         supXLSPulaLinha(1, loclinhaProc)
-        supXLSImprimeCelula("Sucumb. Calculada: ", loclinhaProc, 10, "D", 10, XL_ESTILO.XL_BOLD, "", enuIndiceCores.NENHUM, enuIndiceCores.NENHUM, "")
-        supXLSImprimeCelula(If(Not IsNull(snpProcesso("vlSucumbenciaCalculado").Value), FormatCurrency(snpProcesso("vlSucumbenciaCalculado").Value), ""), loclinhaProc, 11, "E", 10, XL_ESTILO.XL_REGULAR, "", enuIndiceCores.NENHUM, enuIndiceCores.NENHUM, "")
+        supXLSImprimeCelula("Sucumb. Calculada: ", loclinhaProc, 10, "D", 10, XL_ESTILO.XL_NEGRITO, "", 0, 0, "")
+        supXLSImprimeCelula(If(Not IsNull(snpProcesso("vlSucumbenciaCalculado").Value), FormatCurrency(snpProcesso("vlSucumbenciaCalculado").Value), ""), loclinhaProc, 11, "E", 10, 0, "", 0, 0, "")
 
         supXLSPulaLinha(1, loclinhaProc)
-        supXLSImprimeCelula("Sucumb. Recebida: ", loclinhaProc, 10, "D", 10, XL_ESTILO.XL_BOLD, "", enuIndiceCores.NENHUM, enuIndiceCores.NENHUM, "")
-        supXLSImprimeCelula(If(Not IsNull(snpProcesso("vlSucumbenciaRecebido").Value), FormatCurrency(snpProcesso("vlSucumbenciaRecebido").Value), ""), loclinhaProc, 11, "E", 10, XL_ESTILO.XL_REGULAR, "", enuIndiceCores.NENHUM, enuIndiceCores.NENHUM, "")
+        supXLSImprimeCelula("Sucumb. Recebida: ", loclinhaProc, 10, "D", 10, XL_ESTILO.XL_NEGRITO, "", 0, 0, "")
+        supXLSImprimeCelula(If(Not IsNull(snpProcesso("vlSucumbenciaRecebido").Value), FormatCurrency(snpProcesso("vlSucumbenciaRecebido").Value), ""), loclinhaProc, 11, "E", 10, 0, "", 0, 0, "")
 
         supXLSPulaLinha(1, loclinhaProc)
-        supXLSImprimeCelula("Valor Estimado: ", loclinhaProc, 10, "D", 10, XL_ESTILO.XL_BOLD, "", enuIndiceCores.NENHUM, enuIndiceCores.NENHUM, "")
-        supXLSImprimeCelula(If(Not IsNull(snpProcesso("vlEstimado").Value), FormatCurrency(snpProcesso("vlEstimado").Value), ""), loclinhaProc, 11, "E", 10, XL_ESTILO.XL_REGULAR, "", enuIndiceCores.NENHUM, enuIndiceCores.NENHUM, "")
+        supXLSImprimeCelula("Valor Estimado: ", loclinhaProc, 10, "D", 10, XL_ESTILO.XL_NEGRITO, "", 0, 0, "")
+        supXLSImprimeCelula(If(Not IsNull(snpProcesso("vlEstimado").Value), FormatCurrency(snpProcesso("vlEstimado").Value), ""), loclinhaProc, 11, "E", 10, 0, "", 0, 0, "")
 
         supXLSPulaLinha(1, loclinhaProc)
-        supXLSImprimeCelula("Valor das Custas: ", loclinhaProc, 10, "D", 10, XL_ESTILO.XL_BOLD, "", enuIndiceCores.NENHUM, enuIndiceCores.NENHUM, "")
+        supXLSImprimeCelula("Valor das Custas: ", loclinhaProc, 10, "D", 10, XL_ESTILO.XL_NEGRITO, "", 0, 0, "")
         ' CLng turns the case code into a numeric literal in the SQL text. A non-numeric code
         ' raises an error that is handled at TrataErro.
         glbSQL = "SELECT * FROM Custas WHERE cdProcesso = " & CLng(snpProcesso("cdProcesso").Value)
         ' If the court-costs query cannot be opened, the function returns False with the mouse
         ' pointer restored, and the report stops after "Valor das Custas".
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, , glbPlataforma, rsRecordsetExcel) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC,LannoLia.TipoRecordset.RECORDSET_SNAPSHOT , glbPlataforma, rsRecordsetExcel) Then
             Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
             Exit Function
         End If
@@ -220,14 +220,14 @@ Partial Friend Class frmConsultaProcessos
             End While
         End If
         rsRecordsetExcel.Close()
-        supXLSImprimeCelula(If(Not IsNull(totalCustas), FormatCurrency(totalCustas), ""), loclinhaProc, 11, "E", 10, XL_ESTILO.XL_REGULAR, "", enuIndiceCores.NENHUM, enuIndiceCores.NENHUM, "")
+        supXLSImprimeCelula(If(Not IsNull(totalCustas), FormatCurrency(totalCustas), ""), loclinhaProc, 11, "E", 10, 0, "", 0, 0, "")
 
         supXLSPulaLinha(1, loclinhaProc)
-        supXLSImprimeCelula("Número Envio ao TJ: ", loclinhaProc, 10, "D", 10, XL_ESTILO.XL_BOLD, "", enuIndiceCores.NENHUM, enuIndiceCores.NENHUM, "")
-        supXLSImprimeCelula(snpProcesso("cdEnvio"), loclinhaProc, 11, "E", 10, XL_ESTILO.XL_REGULAR, "", enuIndiceCores.NENHUM, enuIndiceCores.NENHUM, "")
+        supXLSImprimeCelula("Número Envio ao TJ: ", loclinhaProc, 10, "D", 10, XL_ESTILO.XL_NEGRITO, "", 0, 0, "")
+        supXLSImprimeCelula(snpProcesso("cdEnvio"), loclinhaProc, 11, "E", 10, 0, "", 0, 0, "")
 
         supXLSPulaLinha(1, loclinhaProc)
-        supXLSImprimeCelula("Observação: ", locLinha, 1, "D", 10, XL_ESTILO.XL_BOLD, "", enuIndiceCores.NENHUM, enuIndiceCores.NENHUM, "S")
+        supXLSImprimeCelula("Observação: ", locLinha, 1, "D", 10, XL_ESTILO.XL_NEGRITO, "", 0, 0, "S")
         supXLSAgrupaCelulas(locLinha, 1, locLinha, 2)
         If Not IsNull(snpProcesso("dsobservacao")) Then
             observacao = snpProcesso("dsobservacao").Value
@@ -254,7 +254,7 @@ Partial Friend Class frmConsultaProcessos
             If observacao.Length > 0 Then
                 ' The leading apostrophe makes Excel store the block as text. Carriage returns are
                 ' removed, but line feeds stay and still break lines inside the cell.
-                supXLSImprimeCelula("'" & Replace(Mid(observacao, 1, linhaObs), Chr(13), ""), locLinha, 2, "J", 10, XL_ESTILO.XL_REGULAR, "", enuIndiceCores.NENHUM, enuIndiceCores.NENHUM, "S", 0, "", True)
+                supXLSImprimeCelula("'" & Replace(Mid(observacao, 1, linhaObs), Chr(13), ""), locLinha, 2, "J", 10, 0, "", 0, 0, "S", 0, "", True)
                 supXLSAjustaColuna(2, 100)
                 supXLSAjustaLinha(locLinha, 0)
                 supXLSAgrupaCelulas(locLinha, 2, locLinha, 10)

@@ -231,7 +231,7 @@ TrataErro:
                                0, _
                                glbDatabase, _
                                glbDataBaseODBC, _
-                               tbOpenForwardOnly, _
+                               LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, _
                                glbPlataforma, _
                                locSnpPessoaUsuario) Then
             Exit Sub
@@ -249,7 +249,7 @@ TrataErro:
                                    0, _
                                    glbDatabase, _
                                    glbDataBaseODBC, _
-                                   tbOpenForwardOnly, _
+                                   LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, _
                                    glbPlataforma, _
                                    locSnpAgendaCustomizacao) Then
                 Exit Sub
@@ -276,7 +276,7 @@ TrataErro:
                                    0, _
                                    glbDatabase, _
                                    glbDataBaseODBC, _
-                                   tbOpenForwardOnly, _
+                                   LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, _
                                    glbPlataforma, _
                                    snpAgenda) Then
                 Exit Sub
@@ -301,7 +301,7 @@ TrataErro:
                                            0, _
                                            glbDatabase, _
                                            glbDataBaseODBC, _
-                                           tbOpenForwardOnly, _
+                                           LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, _
                                            glbPlataforma, _
                                            locSnpAgendaAutorizacao) Then
                         Exit Sub
@@ -320,7 +320,7 @@ TrataErro:
                                                        0, _
                                                        glbDatabase, _
                                                        glbDataBaseODBC, _
-                                                       tbOpenForwardOnly, _
+                                                       LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, _
                                                        glbPlataforma, _
                                                        snpAgenda) Then
                                     Exit Sub
@@ -594,7 +594,7 @@ TrataErro:
             0, _
             glbDatabase, _
             glbDataBaseODBC, _
-            tbOpenForwardOnly, _
+            LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, _
             glbPlataforma, _
             snpProcesso) Then
             Exit Sub

@@ -70,39 +70,39 @@ Partial Class frmConsultaProcessos
 		'trgCustasProcesso
 		'
 		SuGridColumn2.Alignment = PrilaLio.SUGridAlignment.Right
-		SuGridColumn2.DataType = PrilaLio.SUGridColumnDataType.GridDecimal
+		SuGridColumn2.DataType = PrilaLio.SUGridColumnDataType.Numeric
 		SuGridColumn2.Header = "Código"
 		SuGridColumn2.HeaderAlign = PrilaLio.SUGridAlignment.Right
 		SuGridColumn2.Length = 0
 		SuGridColumn2.Mask = "###"
-		SuGridColumn2.Scrollbar = PrilaLio.SUGridScrollBar.sgNone
-		SuGridColumn2.VListStyle = PrilaLio.SUGridVListStyle.sgVLDisabled
+		SuGridColumn2.Scrollbar = PrilaLio.SUGridScrollBar.Never
+		SuGridColumn2.VListStyle = PrilaLio.SUGridVListStyle.Text
 		SuGridColumn2.Width = 12
 		SuGridColumn2.ZeroIsValid = False
 		SuGridColumn24.Alignment = PrilaLio.SUGridAlignment.Left
 		SuGridColumn24.Header = "Tipo de Custas"
 		SuGridColumn24.HeaderAlign = PrilaLio.SUGridAlignment.Left
 		SuGridColumn24.Mask = "&&&&&"
-		SuGridColumn24.Scrollbar = PrilaLio.SUGridScrollBar.sgNone
-		SuGridColumn24.VListStyle = PrilaLio.SUGridVListStyle.sgVLDisabled
+		SuGridColumn24.Scrollbar = PrilaLio.SUGridScrollBar.Never
+		SuGridColumn24.VListStyle = PrilaLio.SUGridVListStyle.Text
 		SuGridColumn24.Width = 50
 		SuGridColumn24.ZeroIsValid = False
-		SuGridColumn25.DataType = PrilaLio.SUGridColumnDataType.GridDate
+		SuGridColumn25.DataType = PrilaLio.SUGridColumnDataType.[Date]
 		SuGridColumn25.Header = "Data das Custas"
 		SuGridColumn25.Length = 0
 		SuGridColumn25.Mask = "DD/MM/YYYY"
-		SuGridColumn25.Scrollbar = PrilaLio.SUGridScrollBar.sgNone
-		SuGridColumn25.VListStyle = PrilaLio.SUGridVListStyle.sgVLDisabled
+		SuGridColumn25.Scrollbar = PrilaLio.SUGridScrollBar.Never
+		SuGridColumn25.VListStyle = PrilaLio.SUGridVListStyle.Text
 		SuGridColumn25.Width = 14
 		SuGridColumn25.ZeroIsValid = False
 		SuGridColumn26.Alignment = PrilaLio.SUGridAlignment.Right
-		SuGridColumn26.DataType = PrilaLio.SUGridColumnDataType.GridDecimal
+		SuGridColumn26.DataType = PrilaLio.SUGridColumnDataType.Numeric
 		SuGridColumn26.Header = "Valor das Custas"
 		SuGridColumn26.HeaderAlign = PrilaLio.SUGridAlignment.Right
 		SuGridColumn26.Length = 0
 		SuGridColumn26.Mask = "###,###,##0.00"
-		SuGridColumn26.Scrollbar = PrilaLio.SUGridScrollBar.sgNone
-		SuGridColumn26.VListStyle = PrilaLio.SUGridVListStyle.sgVLDisabled
+		SuGridColumn26.Scrollbar = PrilaLio.SUGridScrollBar.Never
+		SuGridColumn26.VListStyle = PrilaLio.SUGridVListStyle.Text
 		SuGridColumn26.Width = 17
 		SuGridColumn26.ZeroIsValid = False
 		SuGridLayout1.Columns.Add(SuGridColumn2)
@@ -110,7 +110,7 @@ Partial Class frmConsultaProcessos
 		SuGridLayout1.Columns.Add(SuGridColumn25)
 		SuGridLayout1.Columns.Add(SuGridColumn26)
 		Me.trgCustasProcesso.Layouts.Add(SuGridLayout1)
-		Me.trgCustasProcesso.LineInsertType = PrilaLio.SUGridLineInsertType.GridLineAppend
+		Me.trgCustasProcesso.LineInsertType = PrilaLio.SUGridLineInsertType.[Default]
 		Me.trgCustasProcesso.Location = New System.Drawing.Point(48, 24)
 		Me.trgCustasProcesso.Name = "trgCustasProcesso"
 		Me.trgCustasProcesso.RemoveEmptyRowOnExit = True
@@ -165,7 +165,7 @@ Partial Class frmConsultaProcessos
 		Me.trgAgenda.KeyPreview = True
 		SuGridColumn3.Header = "X"
 		SuGridColumn3.Mask = "&&&&&"
-		SuGridColumn3.Scrollbar = PrilaLio.SUGridScrollBar.sgNone
+		SuGridColumn3.Scrollbar = PrilaLio.SUGridScrollBar.Never
 		SuGridVListItem4.Data = "0"
 		SuGridVListItem4.Picture = CType(resources.GetObject("SuGridVListItem4.Picture"), System.Drawing.Image)
 		SuGridVListItem4.Text = ""
@@ -175,21 +175,21 @@ Partial Class frmConsultaProcessos
 		SuGridColumn3.VList.Add(SuGridVListItem4)
 		SuGridColumn3.VList.Add(SuGridVListItem5)
 		SuGridColumn3.VListDefault = 1
-		SuGridColumn3.VListStyle = PrilaLio.SUGridVListStyle.sgVLPictureOnly
+		SuGridColumn3.VListStyle = PrilaLio.SUGridVListStyle.Translate
 		SuGridColumn3.VListTranslate = True
 		SuGridColumn3.Width = 2
 		SuGridColumn3.ZeroIsValid = False
 		SuGridColumn4.Header = "Data"
 		SuGridColumn4.Mask = "&&&&&"
-		SuGridColumn4.Scrollbar = PrilaLio.SUGridScrollBar.sgNone
-		SuGridColumn4.VListStyle = PrilaLio.SUGridVListStyle.sgVLDisabled
+		SuGridColumn4.Scrollbar = PrilaLio.SUGridScrollBar.Never
+		SuGridColumn4.VListStyle = PrilaLio.SUGridVListStyle.Text
 		SuGridColumn4.Width = 10
 		SuGridColumn4.ZeroIsValid = False
 		SuGridColumn7.Editable = True
 		SuGridColumn7.Header = "Hora"
 		SuGridColumn7.Mask = "&&&&&"
-		SuGridColumn7.Scrollbar = PrilaLio.SUGridScrollBar.sgNone
-		SuGridColumn7.VListStyle = PrilaLio.SUGridVListStyle.sgVLDisabled
+		SuGridColumn7.Scrollbar = PrilaLio.SUGridScrollBar.Never
+		SuGridColumn7.VListStyle = PrilaLio.SUGridVListStyle.Text
 		SuGridColumn7.Width = 8
 		SuGridColumn7.ZeroIsValid = False
 		SuGridColumn8.Alignment = PrilaLio.SUGridAlignment.Left
@@ -197,8 +197,8 @@ Partial Class frmConsultaProcessos
 		SuGridColumn8.Header = "Compromisso"
 		SuGridColumn8.HeaderAlign = PrilaLio.SUGridAlignment.Left
 		SuGridColumn8.Mask = "&&&&&"
-		SuGridColumn8.Scrollbar = PrilaLio.SUGridScrollBar.sgNone
-		SuGridColumn8.VListStyle = PrilaLio.SUGridVListStyle.sgVLDisabled
+		SuGridColumn8.Scrollbar = PrilaLio.SUGridScrollBar.Never
+		SuGridColumn8.VListStyle = PrilaLio.SUGridVListStyle.Text
 		SuGridColumn8.Width = 12
 		SuGridColumn8.ZeroIsValid = False
 		SuGridColumn10.Alignment = PrilaLio.SUGridAlignment.Left
@@ -206,8 +206,8 @@ Partial Class frmConsultaProcessos
 		SuGridColumn10.Header = "Tipo"
 		SuGridColumn10.HeaderAlign = PrilaLio.SUGridAlignment.Left
 		SuGridColumn10.Mask = "&&&&&"
-		SuGridColumn10.Scrollbar = PrilaLio.SUGridScrollBar.sgNone
-		SuGridColumn10.VListStyle = PrilaLio.SUGridVListStyle.sgVLDisabled
+		SuGridColumn10.Scrollbar = PrilaLio.SUGridScrollBar.Never
+		SuGridColumn10.VListStyle = PrilaLio.SUGridVListStyle.Text
 		SuGridColumn10.Width = 25
 		SuGridColumn10.ZeroIsValid = False
 		SuGridColumn5.Alignment = PrilaLio.SUGridAlignment.Left
@@ -215,8 +215,8 @@ Partial Class frmConsultaProcessos
 		SuGridColumn5.Header = "Responsável"
 		SuGridColumn5.HeaderAlign = PrilaLio.SUGridAlignment.Left
 		SuGridColumn5.Mask = "&&&&&"
-		SuGridColumn5.Scrollbar = PrilaLio.SUGridScrollBar.sgNone
-		SuGridColumn5.VListStyle = PrilaLio.SUGridVListStyle.sgVLDisabled
+		SuGridColumn5.Scrollbar = PrilaLio.SUGridScrollBar.Never
+		SuGridColumn5.VListStyle = PrilaLio.SUGridVListStyle.Text
 		SuGridColumn5.Width = 35
 		SuGridColumn5.ZeroIsValid = False
 		SuGridLayout2.Columns.Add(SuGridColumn3)
@@ -226,7 +226,7 @@ Partial Class frmConsultaProcessos
 		SuGridLayout2.Columns.Add(SuGridColumn10)
 		SuGridLayout2.Columns.Add(SuGridColumn5)
 		Me.trgAgenda.Layouts.Add(SuGridLayout2)
-		Me.trgAgenda.LineInsertType = PrilaLio.SUGridLineInsertType.GridLineAppend
+		Me.trgAgenda.LineInsertType = PrilaLio.SUGridLineInsertType.[Default]
 		Me.trgAgenda.Location = New System.Drawing.Point(48, 31)
 		Me.trgAgenda.Name = "trgAgenda"
 		Me.trgAgenda.RemoveEmptyRowOnExit = True
@@ -256,14 +256,14 @@ Partial Class frmConsultaProcessos
 		Me.trgPessoaClientes.Font = New System.Drawing.Font("Microsoft Sans Serif", 8!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
 		Me.trgPessoaClientes.HeaderBackColor = System.Drawing.SystemColors.InactiveCaption
 		Me.trgPessoaClientes.KeyPreview = True
-		SuGridColumn11.DataType = PrilaLio.SUGridColumnDataType.GridDecimal
+		SuGridColumn11.DataType = PrilaLio.SUGridColumnDataType.Numeric
 		SuGridColumn11.Header = "Código"
 		SuGridColumn11.LeaveIfEmpty = True
 		SuGridColumn11.LeaveIfZero = True
 		SuGridColumn11.Length = 0
 		SuGridColumn11.Mask = "#######"
-		SuGridColumn11.Scrollbar = PrilaLio.SUGridScrollBar.sgNone
-		SuGridColumn11.VListStyle = PrilaLio.SUGridVListStyle.sgVLDisabled
+		SuGridColumn11.Scrollbar = PrilaLio.SUGridScrollBar.Never
+		SuGridColumn11.VListStyle = PrilaLio.SUGridVListStyle.Text
 		SuGridColumn11.Width = 12
 		SuGridColumn11.ZeroIsValid = False
 		SuGridColumn12.Alignment = PrilaLio.SUGridAlignment.Left
@@ -271,8 +271,8 @@ Partial Class frmConsultaProcessos
 		SuGridColumn12.HeaderAlign = PrilaLio.SUGridAlignment.Left
 		SuGridColumn12.Length = 30
 		SuGridColumn12.Mask = "&&&&&"
-		SuGridColumn12.Scrollbar = PrilaLio.SUGridScrollBar.sgNone
-		SuGridColumn12.VListStyle = PrilaLio.SUGridVListStyle.sgVLDisabled
+		SuGridColumn12.Scrollbar = PrilaLio.SUGridScrollBar.Never
+		SuGridColumn12.VListStyle = PrilaLio.SUGridVListStyle.Text
 		SuGridColumn12.Width = 32
 		SuGridColumn12.ZeroIsValid = False
 		SuGridColumn13.Alignment = PrilaLio.SUGridAlignment.Left
@@ -280,7 +280,7 @@ Partial Class frmConsultaProcessos
 		SuGridColumn13.Header = "Tipo de Pessoa"
 		SuGridColumn13.HeaderAlign = PrilaLio.SUGridAlignment.Left
 		SuGridColumn13.Mask = "&&&&&"
-		SuGridColumn13.Scrollbar = PrilaLio.SUGridScrollBar.sgNone
+		SuGridColumn13.Scrollbar = PrilaLio.SUGridScrollBar.Never
 		SuGridVListItem19.Data = "Autor"
 		SuGridVListItem19.Text = ""
 		SuGridVListItem20.Data = "Réu"
@@ -315,15 +315,15 @@ Partial Class frmConsultaProcessos
 		SuGridColumn13.VList.Add(SuGridVListItem28)
 		SuGridColumn13.VList.Add(SuGridVListItem29)
 		SuGridColumn13.VListDefault = 1
-		SuGridColumn13.VListStyle = PrilaLio.SUGridVListStyle.sgVLTextOnly
-		SuGridColumn13.VListType = PrilaLio.SUGridVListType.LargePicture
+		SuGridColumn13.VListStyle = PrilaLio.SUGridVListStyle.Text
+		SuGridColumn13.VListType = PrilaLio.SUGridVListType.Picture
 		SuGridColumn13.Width = 17
 		SuGridColumn13.ZeroIsValid = False
 		SuGridColumn14.Editable = True
 		SuGridColumn14.Header = "Principal"
 		SuGridColumn14.Length = 1
 		SuGridColumn14.Mask = "&&&&&"
-		SuGridColumn14.Scrollbar = PrilaLio.SUGridScrollBar.sgNone
+		SuGridColumn14.Scrollbar = PrilaLio.SUGridScrollBar.Never
 		SuGridVListItem30.Data = "Sim"
 		SuGridVListItem30.Text = ""
 		SuGridVListItem31.Data = "Não"
@@ -331,27 +331,27 @@ Partial Class frmConsultaProcessos
 		SuGridColumn14.VList.Add(SuGridVListItem30)
 		SuGridColumn14.VList.Add(SuGridVListItem31)
 		SuGridColumn14.VListDefault = 1
-		SuGridColumn14.VListStyle = PrilaLio.SUGridVListStyle.sgVLTextOnly
-		SuGridColumn14.VListType = PrilaLio.SUGridVListType.LargePicture
+		SuGridColumn14.VListStyle = PrilaLio.SUGridVListStyle.Text
+		SuGridColumn14.VListType = PrilaLio.SUGridVListType.Picture
 		SuGridColumn14.Width = 9
 		SuGridColumn14.ZeroIsValid = False
 		SuGridColumn15.Alignment = PrilaLio.SUGridAlignment.Left
 		SuGridColumn15.Header = "CPF/CNPJ"
 		SuGridColumn15.HeaderAlign = PrilaLio.SUGridAlignment.Left
 		SuGridColumn15.Length = 15
-		SuGridColumn15.Scrollbar = PrilaLio.SUGridScrollBar.sgNone
-		SuGridColumn15.VListStyle = PrilaLio.SUGridVListStyle.sgVLDisabled
+		SuGridColumn15.Scrollbar = PrilaLio.SUGridScrollBar.Never
+		SuGridColumn15.VListStyle = PrilaLio.SUGridVListStyle.Text
 		SuGridColumn15.ZeroIsValid = False
-		SuGridColumn16.DataType = PrilaLio.SUGridColumnDataType.GridDate
+		SuGridColumn16.DataType = PrilaLio.SUGridColumnDataType.[Date]
 		SuGridColumn16.Header = "Nasc./Abertura"
 		SuGridColumn16.Mask = "DD/MM/YYYY"
-		SuGridColumn16.Scrollbar = PrilaLio.SUGridScrollBar.sgNone
-		SuGridColumn16.VListStyle = PrilaLio.SUGridVListStyle.sgVLDisabled
+		SuGridColumn16.Scrollbar = PrilaLio.SUGridScrollBar.Never
+		SuGridColumn16.VListStyle = PrilaLio.SUGridVListStyle.Text
 		SuGridColumn16.Width = 13
 		SuGridColumn16.ZeroIsValid = False
 		SuGridColumn17.Header = "E-mail"
 		SuGridColumn17.Mask = "&&&&&"
-		SuGridColumn17.Scrollbar = PrilaLio.SUGridScrollBar.sgNone
+		SuGridColumn17.Scrollbar = PrilaLio.SUGridScrollBar.Never
 		SuGridVListItem32.Data = "0"
 		SuGridVListItem32.Picture = CType(resources.GetObject("SuGridVListItem19.Picture"), System.Drawing.Image)
 		SuGridVListItem32.Text = ""
@@ -361,7 +361,7 @@ Partial Class frmConsultaProcessos
 		SuGridColumn17.VList.Add(SuGridVListItem32)
 		SuGridColumn17.VList.Add(SuGridVListItem33)
 		SuGridColumn17.VListDefault = 1
-		SuGridColumn17.VListStyle = PrilaLio.SUGridVListStyle.sgVLPictureOnly
+		SuGridColumn17.VListStyle = PrilaLio.SUGridVListStyle.Translate
 		SuGridColumn17.VListTranslate = True
 		SuGridColumn17.Width = 6
 		SuGridColumn17.ZeroIsValid = False
@@ -373,7 +373,7 @@ Partial Class frmConsultaProcessos
 		SuGridLayout3.Columns.Add(SuGridColumn16)
 		SuGridLayout3.Columns.Add(SuGridColumn17)
 		Me.trgPessoaClientes.Layouts.Add(SuGridLayout3)
-		Me.trgPessoaClientes.LineInsertType = PrilaLio.SUGridLineInsertType.GridLineAppend
+		Me.trgPessoaClientes.LineInsertType = PrilaLio.SUGridLineInsertType.[Default]
 		Me.trgPessoaClientes.Location = New System.Drawing.Point(11, 15)
 		Me.trgPessoaClientes.Name = "trgPessoaClientes"
 		Me.trgPessoaClientes.RemoveEmptyRowOnExit = True
@@ -387,14 +387,14 @@ Partial Class frmConsultaProcessos
 		Me.trgPessoaOutras.Font = New System.Drawing.Font("Microsoft Sans Serif", 8!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
 		Me.trgPessoaOutras.HeaderBackColor = System.Drawing.SystemColors.InactiveCaption
 		Me.trgPessoaOutras.KeyPreview = True
-		SuGridColumn18.DataType = PrilaLio.SUGridColumnDataType.GridDecimal
+		SuGridColumn18.DataType = PrilaLio.SUGridColumnDataType.Numeric
 		SuGridColumn18.Header = "Código"
 		SuGridColumn18.LeaveIfEmpty = True
 		SuGridColumn18.LeaveIfZero = True
 		SuGridColumn18.Length = 0
 		SuGridColumn18.Mask = "#######"
-		SuGridColumn18.Scrollbar = PrilaLio.SUGridScrollBar.sgNone
-		SuGridColumn18.VListStyle = PrilaLio.SUGridVListStyle.sgVLDisabled
+		SuGridColumn18.Scrollbar = PrilaLio.SUGridScrollBar.Never
+		SuGridColumn18.VListStyle = PrilaLio.SUGridVListStyle.Text
 		SuGridColumn18.Width = 12
 		SuGridColumn18.ZeroIsValid = False
 		SuGridColumn19.Alignment = PrilaLio.SUGridAlignment.Left
@@ -402,8 +402,8 @@ Partial Class frmConsultaProcessos
 		SuGridColumn19.HeaderAlign = PrilaLio.SUGridAlignment.Left
 		SuGridColumn19.Length = 30
 		SuGridColumn19.Mask = "&&&&&"
-		SuGridColumn19.Scrollbar = PrilaLio.SUGridScrollBar.sgNone
-		SuGridColumn19.VListStyle = PrilaLio.SUGridVListStyle.sgVLDisabled
+		SuGridColumn19.Scrollbar = PrilaLio.SUGridScrollBar.Never
+		SuGridColumn19.VListStyle = PrilaLio.SUGridVListStyle.Text
 		SuGridColumn19.Width = 32
 		SuGridColumn19.ZeroIsValid = False
 		SuGridColumn20.Alignment = PrilaLio.SUGridAlignment.Left
@@ -411,7 +411,7 @@ Partial Class frmConsultaProcessos
 		SuGridColumn20.Header = "Tipo de Pessoa"
 		SuGridColumn20.HeaderAlign = PrilaLio.SUGridAlignment.Left
 		SuGridColumn20.Mask = "&&&&&"
-		SuGridColumn20.Scrollbar = PrilaLio.SUGridScrollBar.sgNone
+		SuGridColumn20.Scrollbar = PrilaLio.SUGridScrollBar.Never
 		SuGridVListItem34.Data = "Autor"
 		SuGridVListItem34.Text = ""
 		SuGridVListItem35.Data = "Réu"
@@ -446,14 +446,14 @@ Partial Class frmConsultaProcessos
 		SuGridColumn20.VList.Add(SuGridVListItem8)
 		SuGridColumn20.VList.Add(SuGridVListItem9)
 		SuGridColumn20.VListDefault = 1
-		SuGridColumn20.VListStyle = PrilaLio.SUGridVListStyle.sgVLTextOnly
-		SuGridColumn20.VListType = PrilaLio.SUGridVListType.LargePicture
+		SuGridColumn20.VListStyle = PrilaLio.SUGridVListStyle.Text
+		SuGridColumn20.VListType = PrilaLio.SUGridVListType.Picture
 		SuGridColumn20.Width = 17
 		SuGridColumn20.ZeroIsValid = False
 		SuGridColumn1.Header = "Principal"
 		SuGridColumn1.Length = 1
 		SuGridColumn1.Mask = "&&&&&"
-		SuGridColumn1.Scrollbar = PrilaLio.SUGridScrollBar.sgNone
+		SuGridColumn1.Scrollbar = PrilaLio.SUGridScrollBar.Never
 		SuGridVListItem1.Data = "Sim"
 		SuGridVListItem1.Text = ""
 		SuGridVListItem10.Data = "Não"
@@ -461,27 +461,27 @@ Partial Class frmConsultaProcessos
 		SuGridColumn1.VList.Add(SuGridVListItem1)
 		SuGridColumn1.VList.Add(SuGridVListItem10)
 		SuGridColumn1.VListDefault = 1
-		SuGridColumn1.VListStyle = PrilaLio.SUGridVListStyle.sgVLTextOnly
-		SuGridColumn1.VListType = PrilaLio.SUGridVListType.LargePicture
+		SuGridColumn1.VListStyle = PrilaLio.SUGridVListStyle.Text
+		SuGridColumn1.VListType = PrilaLio.SUGridVListType.Picture
 		SuGridColumn1.Width = 9
 		SuGridColumn1.ZeroIsValid = False
 		SuGridColumn6.Alignment = PrilaLio.SUGridAlignment.Left
 		SuGridColumn6.Header = "CPF/CNPJ"
 		SuGridColumn6.HeaderAlign = PrilaLio.SUGridAlignment.Left
 		SuGridColumn6.Length = 15
-		SuGridColumn6.Scrollbar = PrilaLio.SUGridScrollBar.sgNone
-		SuGridColumn6.VListStyle = PrilaLio.SUGridVListStyle.sgVLDisabled
+		SuGridColumn6.Scrollbar = PrilaLio.SUGridScrollBar.Never
+		SuGridColumn6.VListStyle = PrilaLio.SUGridVListStyle.Text
 		SuGridColumn6.ZeroIsValid = False
-		SuGridColumn9.DataType = PrilaLio.SUGridColumnDataType.GridDate
+		SuGridColumn9.DataType = PrilaLio.SUGridColumnDataType.[Date]
 		SuGridColumn9.Header = "Nasc./Abertura"
 		SuGridColumn9.Mask = "DD/MM/YYYY"
-		SuGridColumn9.Scrollbar = PrilaLio.SUGridScrollBar.sgNone
-		SuGridColumn9.VListStyle = PrilaLio.SUGridVListStyle.sgVLDisabled
+		SuGridColumn9.Scrollbar = PrilaLio.SUGridScrollBar.Never
+		SuGridColumn9.VListStyle = PrilaLio.SUGridVListStyle.Text
 		SuGridColumn9.Width = 13
 		SuGridColumn9.ZeroIsValid = False
 		SuGridColumn81.Header = "E-mail"
 		SuGridColumn81.Mask = "&&&&&"
-		SuGridColumn81.Scrollbar = PrilaLio.SUGridScrollBar.sgNone
+		SuGridColumn81.Scrollbar = PrilaLio.SUGridScrollBar.Never
 		SuGridVListItem41.Data = "0"
 		SuGridVListItem41.Picture = CType(resources.GetObject("SuGridVListItem34.Picture"), System.Drawing.Image)
 		SuGridVListItem41.Text = ""
@@ -491,7 +491,7 @@ Partial Class frmConsultaProcessos
 		SuGridColumn81.VList.Add(SuGridVListItem41)
 		SuGridColumn81.VList.Add(SuGridVListItem42)
 		SuGridColumn81.VListDefault = 1
-		SuGridColumn81.VListStyle = PrilaLio.SUGridVListStyle.sgVLPictureOnly
+		SuGridColumn81.VListStyle = PrilaLio.SUGridVListStyle.Translate
 		SuGridColumn81.VListTranslate = True
 		SuGridColumn81.Width = 6
 		SuGridColumn81.ZeroIsValid = False
@@ -503,7 +503,7 @@ Partial Class frmConsultaProcessos
 		SuGridLayout4.Columns.Add(SuGridColumn9)
 		SuGridLayout4.Columns.Add(SuGridColumn81)
 		Me.trgPessoaOutras.Layouts.Add(SuGridLayout4)
-		Me.trgPessoaOutras.LineInsertType = PrilaLio.SUGridLineInsertType.GridLineAppend
+		Me.trgPessoaOutras.LineInsertType = PrilaLio.SUGridLineInsertType.[Default]
 		Me.trgPessoaOutras.Location = New System.Drawing.Point(11, 111)
 		Me.trgPessoaOutras.Name = "trgPessoaOutras"
 		Me.trgPessoaOutras.RemoveEmptyRowOnExit = True
@@ -718,10 +718,8 @@ Partial Class frmConsultaProcessos
 		'Line1
 		'
 		Me.Line1.BorderColor = System.Drawing.SystemColors.InactiveCaption
-		Me.Line1.Container = Me.picArgumentos
+		Me.picArgumentos.Controls.Add(Me.Line1)
 		Me.Line1.Name = "Line1"
-		Me.Line1.Name6 = "Line1"
-		Me.Line1.ParentForm = Me
 		Me.Line1.X1 = 7005
 		Me.Line1.X2 = 7020
 		Me.Line1.Y1 = 120
@@ -730,10 +728,8 @@ Partial Class frmConsultaProcessos
 		'Line2
 		'
 		Me.Line2.BorderColor = System.Drawing.SystemColors.Window
-		Me.Line2.Container = Me.picArgumentos
+		Me.picArgumentos.Controls.Add(Me.Line2)
 		Me.Line2.Name = "Line2"
-		Me.Line2.Name6 = "Line2"
-		Me.Line2.ParentForm = Me
 		Me.Line2.X1 = 7020
 		Me.Line2.X2 = 7020
 		Me.Line2.Y1 = 120

@@ -195,7 +195,7 @@ Partial Friend Class frmConsultaProcessos
 
         glbSQL = "SELECT * FROM Andamento WHERE cdProcesso = " & snpProcesso("cdProcesso").Value
         glbSQL = glbSQL & " ORDER BY nrSequencia"
-        If supCreateRecordset(glbSQL, False, glbDatabase, glbDataBaseODBC, vbOpenDynaset, glbPlataforma, snpAndamento) > 0 Then
+        If supCreateRecordset(glbSQL, False, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpAndamento) > 0 Then
             ' Raising 32000 sends a failed query to the L0 handler instead of reading an unopened
             ' recordset.
             Err.Raise(32000)
@@ -240,7 +240,7 @@ L0:
         SQL = SQL & "WHERE Andamento.cdProcesso = " & snpProcesso("cdprocesso").Value
         SQL = SQL & " AND Andamento.nrSequencia = " & Me.lblNrSequencia.Caption
 
-        If Not supCreateRecordset(SQL, False, glbDatabase, glbDataBaseODBC, vbOpenDynaset, glbPlataforma, snpFase) Then
+        If Not supCreateRecordset(SQL, False, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpFase) Then
             Screen6.MousePointer = vbNormal
             Exit Sub
         End If
@@ -360,7 +360,7 @@ L0:
         totCustas = 0
         glbSQL = "SELECT * FROM Custas WHERE cdProcesso = " & Me.snpProcesso("cdprocesso").Value
 
-        If Not supCreateRecordset(glbSQL, False, glbDatabase, glbDataBaseODBC, vbOpenDynaset, glbPlataforma, snpCustas) Then
+        If Not supCreateRecordset(glbSQL, False, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpCustas) Then
             Screen6.MousePointer = vbNormal
             Exit Sub
         End If
@@ -417,7 +417,7 @@ L0:
 
         glbSQL = "SELECT * FROM Agenda WHERE cdProcesso = " & Me.snpProcesso("cdProcesso").Value & " ORDER BY dtCompromisso"
 
-        If Not supCreateRecordset(glbSQL, False, glbDatabase, glbDataBaseODBC, vbOpenDynaset, glbPlataforma, snpAgenda) Then
+        If Not supCreateRecordset(glbSQL, False, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpAgenda) Then
             Screen6.MousePointer = vbNormal
             Exit Sub
         End If
@@ -490,7 +490,7 @@ L0:
         glbSQL = "SELECT dsTipoCustas FROM TIPOCUSTAS WHERE cdTipoCustas = " & Val(PTPCUSTAS)
         ' No recordset argument is passed, so the result is read from glbSnapShot, which is closed
         ' right after.
-        If supCreateRecordset(glbSQL, False, glbDatabase, glbDataBaseODBC, vbOpenDynaset, glbPlataforma) = True Then
+        If supCreateRecordset(glbSQL, False, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) = True Then
             If glbSnapShot.EOF = False Then
                 funProcuradsTipoCustas = glbSnapShot("dsTipoCustas").Value
             End If

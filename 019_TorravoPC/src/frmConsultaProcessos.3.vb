@@ -41,7 +41,7 @@ Partial Friend Class frmConsultaProcessos
         ' first.
         glbSQL = glbSQL & " ORDER BY PessoaProcesso.inTipoPessoa, PessoaProcesso.inPrincipalPessoa DESC"
 
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenDynaset, glbPlataforma, snpPessoa) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpPessoa) Then
 
             Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 
@@ -139,7 +139,7 @@ Controle:
         glbSQL = glbSQL & " AND inCliente = ""S"""
         glbSQL = glbSQL & " ORDER BY PessoaProcesso.inTipoPessoa, PessoaProcesso.inPrincipalPessoa DESC"
 
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenDynaset, glbPlataforma, snpPessoa) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpPessoa) Then
 
             Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 
@@ -240,7 +240,7 @@ Controle:
         ' Each row then takes the other side's id.
         glbSQL = glbSQL & " OR (cdProcessoJuntado = " & snpProcesso!cdProcesso.Value & ")"
 
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenDynaset, glbPlataforma, snpProcessosJuntados) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpProcessosJuntados) Then
 
             Exit Sub
 
@@ -302,7 +302,7 @@ Controle:
                     glbSQL = glbSQL & " LEFT JOIN Assunto ON processo.cdAssunto = Assunto.cdAssunto "
                     glbSQL = glbSQL & " WHERE Processo.cdProcesso = " & locProcessosJuntados(locContador).cdProcesso
 
-                    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenDynaset, glbPlataforma, snpProcesso2) Then
+                    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpProcesso2) Then
 
                         Exit Sub
 

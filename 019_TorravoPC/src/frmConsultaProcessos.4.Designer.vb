@@ -187,8 +187,6 @@ Partial Class frmConsultaProcessos
 		CType(Me.trgPessoaOutras, System.ComponentModel.ISupportInitialize).EndInit()
 		CType(Me.picTotais, System.ComponentModel.ISupportInitialize).EndInit()
 		Me.picTotais.ResumeLayout(False)
-		CType(Me.Line1, System.ComponentModel.ISupportInitialize).EndInit()
-		CType(Me.Line2, System.ComponentModel.ISupportInitialize).EndInit()
 		CType(Me.sbbButtonBar, System.ComponentModel.ISupportInitialize).EndInit()
 		Me.ResumeLayout(False)
 

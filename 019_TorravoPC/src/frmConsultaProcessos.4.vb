@@ -392,7 +392,7 @@ Partial Friend Class frmConsultaProcessos
 
         glbSQL = locSentenca.ToString()
 
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, vbUseODBC, glbPlataforma, snpProcesso) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpProcesso) Then
             Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
             Exit Sub
         Else
@@ -432,7 +432,7 @@ Partial Friend Class frmConsultaProcessos
 
                 glbSQL = locSentenca.ToString()
 
-                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, vbUseODBC, glbPlataforma, snpSQL) Then
+                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpSQL) Then
                     Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
                     Exit Sub
                 Else

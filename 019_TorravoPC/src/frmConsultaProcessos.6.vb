@@ -15,7 +15,7 @@ Partial Class frmConsultaProcessos
 
         Dim snpSaj As DAORecordset
         ' On query failure the icons keep whatever the previously shown case set.
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma, snpSaj) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpSaj) Then
             Screen6.MousePointer = MousePointerConstants.vbDefault
             Exit Sub
         End If
@@ -70,7 +70,7 @@ Partial Class frmConsultaProcessos
 
         ' A positive result from supCreateRecordset is turned into error 32000 so it is handled by
         ' TrataErro.
-        If supCreateRecordset(locSQLAux, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma) > 0 Then
+        If supCreateRecordset(locSQLAux, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) > 0 Then
             Err.Raise(32000)
         End If
         If Not IsNull(glbSnapShot("MaxnrSequencia")) Then
@@ -100,12 +100,12 @@ TrataErro:
             If chkProcessosFavoritos.Value = CheckBoxConstants.vbChecked Then
                 glbSQL = "INSERT INTO ProcessosFavoritos (cdUsuario, cdProcesso) "
                 glbSQL = glbSQL & "VALUES (" & glbCdUsuario & ", " & snpProcesso("cdProcesso").Value & ")"
-                supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Dynaset, glbPlataforma)
+                supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma)
             Else
                 ' Removes every favourite row for this user and case, so duplicates are cleared
                 ' together.
                 glbSQL = "DELETE FROM ProcessosFavoritos WHERE cdUsuario = " & glbCdUsuario & " AND cdProcesso = " & snpProcesso("cdProcesso").Value
-                supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Dynaset, glbPlataforma)
+                supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma)
             End If
         End If
     End Sub
@@ -374,7 +374,7 @@ TrataErro:
             ' part of the query.
             glbSQL = locSentenca.ToString
 
-            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma, snpProcessoConsulta) Then Exit Sub
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpProcessoConsulta) Then Exit Sub
 
             ' No report is started for an empty result; the form is cleared and the snapshot
             ' closed before leaving.
@@ -393,7 +393,7 @@ TrataErro:
                 ' Carrega processo
                 glbSQL = "SELECT * FROM Processo "
                 glbSQL = glbSQL & " WHERE cdprocesso = " & snpProcessoConsulta("cdProcesso").Value
-                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma, snpProcesso) Then Exit Sub
+                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpProcesso) Then Exit Sub
 
                 GoTo ImprimeProcessos
 
@@ -412,7 +412,7 @@ ProximoProcesso:
             ' finds no case and ends in the no-information message.
             glbSQL = locSentenca.ToString
 
-            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma, snpProcesso) Then Exit Sub
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpProcesso) Then Exit Sub
 
             If snpProcesso.EOF Then
                 supSMsgBox("Não há informações com os filtros selecionados!", vbExclamation)

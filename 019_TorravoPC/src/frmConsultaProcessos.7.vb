@@ -17,13 +17,13 @@ Partial Friend Class frmConsultaProcessos
 
         ' A failed query is sent to TrataErro as error 32000. Custas and the property section
         ' instead skip their whole section, heading included.
-        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, OPEN_SNAPSHOT, glbPlataforma, snpLocal) > 0 Then Err.Raise(32000)
+        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpLocal) > 0 Then Err.Raise(32000)
 
         Call supXLSPulaLinha(2, locLinha)
 
-        Call supXLSImprimeCelula("Andamento do Processo", locLinha, 1, "E", 10, HE_NEGRITO, "")
+        Call supXLSImprimeCelula("Andamento do Processo", locLinha, 1, "E", 10, XL_ESTILO.XL_NEGRITO, "")
         Call supXLSAgrupaCelulas(locLinha, 1, locLinha, 13)
-        Call supXLSPintaCelulas(locLinha, 1, locLinha, 1, AMARELO)
+        Call supXLSPintaCelulas(locLinha, 1, locLinha, 1, enuIndiceCores.AMARELO)
 
         Call supXLSPulaLinha(2, locLinha)
 
@@ -31,13 +31,13 @@ Partial Friend Class frmConsultaProcessos
         ' table.
         If snpLocal.EOF = False Then
 
-            Call supXLSImprimeCelula("Seqüência" & "     " & "Fase", locLinha, 1, "E", 10, HE_NEGRITO)
+            Call supXLSImprimeCelula("Seqüência" & "     " & "Fase", locLinha, 1, "E", 10, XL_ESTILO.XL_NEGRITO)
             Call supXLSAgrupaCelulas(locLinha, 1, locLinha, 6)
-            Call supXLSImprimeCelula("Dt. Início", locLinha, 7, "E", 10, HE_NEGRITO)
+            Call supXLSImprimeCelula("Dt. Início", locLinha, 7, "E", 10, XL_ESTILO.XL_NEGRITO)
             Call supXLSAgrupaCelulas(locLinha, 7, locLinha, 8)
-            Call supXLSImprimeCelula("Dt. Término", locLinha, 9, "C", 10, HE_NEGRITO)
+            Call supXLSImprimeCelula("Dt. Término", locLinha, 9, "C", 10, XL_ESTILO.XL_NEGRITO)
             Call supXLSAgrupaCelulas(locLinha, 9, locLinha, 10)
-            Call supXLSImprimeCelula("Prazo", locLinha, 11, "E", 10, HE_NEGRITO)
+            Call supXLSImprimeCelula("Prazo", locLinha, 11, "E", 10, XL_ESTILO.XL_NEGRITO)
 
             Call supXLSPulaLinha(1, locLinha)
 
@@ -50,9 +50,9 @@ Partial Friend Class frmConsultaProcessos
                                          Format6(snpLocal("cdfase").Value, "00") & " - " & _
                                          ProcuraFase(snpLocal("cdfase").Value), locLinha, 1, "E", 10)
                 Call supXLSAgrupaCelulas(locLinha, 1, locLinha, 6)
-                Call supXLSImprimeCelula(snpLocal("dtinicioFase"), locLinha, 7, "E", 10, , , , , , FORMATO_DATA_DDMMYYYY)
+                Call supXLSImprimeCelula(snpLocal("dtinicioFase"), locLinha, 7, "E", 10, , , , , , XL_FORMATO.XL_DATA2)
                 Call supXLSAgrupaCelulas(locLinha, 7, locLinha, 8)
-                Call supXLSImprimeCelula(snpLocal("dtTerminofase"), locLinha, 9, "C", 10, , , , , , FORMATO_DATA_DDMMYYYY)
+                Call supXLSImprimeCelula(snpLocal("dtTerminofase"), locLinha, 9, "C", 10, , , , , , XL_FORMATO.XL_DATA2)
                 Call supXLSAgrupaCelulas(locLinha, 9, locLinha, 10)
                 Call supXLSImprimeCelula(snpLocal("qtPrazoFase"), locLinha, 11, "E", 10)
 
@@ -104,22 +104,22 @@ TrataErro:
 
         ' On failure only the pointer is restored, and the Custas section does not appear in the
         ' report.
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, OPEN_SNAPSHOT, glbPlataforma, snpLocal) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpLocal) Then
             VisualBasic6_Support.Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Else
             Call supXLSPulaLinha(2, locLinha)
 
-            Call supXLSImprimeCelula("Custas do Processo", locLinha, 1, "E", 10, HE_NEGRITO, "")
+            Call supXLSImprimeCelula("Custas do Processo", locLinha, 1, "E", 10, XL_ESTILO.XL_NEGRITO, "")
             Call supXLSAgrupaCelulas(locLinha, 1, locLinha, 13)
-            Call supXLSPintaCelulas(locLinha, 1, locLinha, 1, AMARELO)
+            Call supXLSPintaCelulas(locLinha, 1, locLinha, 1, enuIndiceCores.AMARELO)
 
             Call supXLSPulaLinha(2, locLinha)
 
             If snpLocal.EOF = False Then
 
-                Call supXLSImprimeCelula("Tipo de Custas", locLinha, 1, "E", 10, HE_NEGRITO)
+                Call supXLSImprimeCelula("Tipo de Custas", locLinha, 1, "E", 10, XL_ESTILO.XL_NEGRITO)
                 Call supXLSAgrupaCelulas(locLinha, 1, locLinha, 3)
-                Call supXLSImprimeCelula("Valor", locLinha, 5, "D", 10, HE_NEGRITO)
+                Call supXLSImprimeCelula("Valor", locLinha, 5, "D", 10, XL_ESTILO.XL_NEGRITO)
                 Call supXLSAgrupaCelulas(locLinha, 5, locLinha, 7)
 
                 Call supXLSPulaLinha(1, locLinha)
@@ -138,7 +138,7 @@ TrataErro:
                 Loop
 
                 ' The total row is written only when at least one cost exists.
-                Call supXLSImprimeCelula("Total das Custas:  " & Space(1), locLinha, 1, "D", 10, HE_NEGRITO)
+                Call supXLSImprimeCelula("Total das Custas:  " & Space(1), locLinha, 1, "D", 10, XL_ESTILO.XL_NEGRITO)
                 Call supXLSAgrupaCelulas(locLinha, 1, locLinha, 4)
                 Call supXLSImprimeCelula(If(IsNull(sglTotal) = False, FormatCurrency(sglTotal), ""), locLinha, 5, "D", 10)
                 Call supXLSAgrupaCelulas(locLinha, 5, locLinha, 7)
@@ -203,13 +203,13 @@ TrataErro:
 
         '    ** Fim da correção em 05/09/2012
 
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, OPEN_SNAPSHOT, glbPlataforma, snpLocal) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpLocal) Then
             VisualBasic6_Support.Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Else
             Call supXLSPulaLinha(2, locLinha)
-            Call supXLSImprimeCelula("Endereço do Imóvel ", locLinha, 1, "E", 10, HE_NEGRITO, "")
+            Call supXLSImprimeCelula("Endereço do Imóvel ", locLinha, 1, "E", 10, XL_ESTILO.XL_NEGRITO, "")
             Call supXLSAgrupaCelulas(locLinha, 1, locLinha, 13)
-            Call supXLSPintaCelulas(locLinha, 1, locLinha, 1, AMARELO)
+            Call supXLSPintaCelulas(locLinha, 1, locLinha, 1, enuIndiceCores.AMARELO)
             Call supXLSPulaLinha(2, locLinha)
 
             If snpLocal.EOF = False Then
@@ -223,19 +223,19 @@ TrataErro:
                     ' together, and a block is printed only when the key changes from the previous
                     ' row. Any other order would print the same property more than once.
                     If cdCliente <> snpLocal("cdTipoCadastro").Value Or nrCliente <> snpLocal("nrCadastro").Value Then
-                        Call supXLSImprimeCelula("Cadastro:", locLinha, 1, "D", 10, HE_NEGRITO)
+                        Call supXLSImprimeCelula("Cadastro:", locLinha, 1, "D", 10, XL_ESTILO.XL_NEGRITO)
                         Call supXLSAgrupaCelulas(locLinha, 1, locLinha, 2)
                         Call supXLSImprimeCelula(snpLocal("nrCadastro").Value & " - " & snpLocal("naTipoCadastro").Value, locLinha, 4, "E", 10)
                         Call supXLSAgrupaCelulas(locLinha, 3, locLinha, 11)
                         Call supXLSPulaLinha(1, locLinha)
 
-                        Call supXLSImprimeCelula("Proprietário:", locLinha, 1, "D", 10, HE_NEGRITO)
+                        Call supXLSImprimeCelula("Proprietário:", locLinha, 1, "D", 10, XL_ESTILO.XL_NEGRITO)
                         Call supXLSAgrupaCelulas(locLinha, 1, locLinha, 2)
                         Call supXLSImprimeCelula(snpLocal("nmProprietRazao"), locLinha, 4, "E", 10)
                         Call supXLSAgrupaCelulas(locLinha, 3, locLinha, 11)
                         Call supXLSPulaLinha(1, locLinha)
 
-                        Call supXLSImprimeCelula("Endereço:", locLinha, 1, "D", 10, HE_NEGRITO)
+                        Call supXLSImprimeCelula("Endereço:", locLinha, 1, "D", 10, XL_ESTILO.XL_NEGRITO)
                         Call supXLSAgrupaCelulas(locLinha, 1, locLinha, 2)
                         Call supXLSImprimeCelula(ProcuraLogradouro(snpLocal("cdMunicipio").Value, snpLocal("CdLogradouro").Value) & ", " & snpLocal("nrImovel").Value & " - " & procuraBairro(snpLocal("cdMunicipio").Value, snpLocal("cdBairro").Value) & " - " & ProcuraMunicipio(snpLocal("cdMunicipio").Value), locLinha, 3, "E", 10)
                         Call supXLSAgrupaCelulas(locLinha, 3, locLinha, 11)

@@ -8,7 +8,7 @@ Imports LannoLia
 Partial Class frmConsultaProcessos
     Inherits PrilaLio.SUForm
 
-    Private WithEvents Controlador As IProcessoControlador
+    Private _controlador As Global.IXRORA.Controlador.IProcessoControlador
 
     Public Sub subImprimeCertidao()
 
@@ -39,7 +39,7 @@ Partial Class frmConsultaProcessos
 
 
         supXLSPulaLinha(2, locLinha)
-        supXLSImprimeCelula("Certidões do Processo", locLinha, 1, "E", 10, XL_ESTILO.Negrito)
+        supXLSImprimeCelula("Certidões do Processo", locLinha, 1, "E", 10, XL_ESTILO.XL_NEGRITO)
         supXLSAgrupaCelulas(locLinha, 1, locLinha, 13)
         supXLSPintaCelulas(locLinha, 1, locLinha, 1)
         supXLSPulaLinha(2, locLinha)
@@ -47,17 +47,17 @@ Partial Class frmConsultaProcessos
         If certidoesDTO.Count > 0 Then
 
 
-            supXLSImprimeCelula("Ano", locLinha, 1, "D", 10, XL_ESTILO.Negrito)
-            supXLSImprimeCelula("Número", locLinha, 2, "D", 10, XL_ESTILO.Negrito)
-            supXLSImprimeCelula("Dt.Emissão", locLinha, 3, "C", 10, XL_ESTILO.Negrito)
-            supXLSImprimeCelula("Processo", locLinha, 4, "D", 10, XL_ESTILO.Negrito)
-            supXLSImprimeCelula("Nome do Titular da Certidão", locLinha, 5, "E", 10, XL_ESTILO.Negrito)
+            supXLSImprimeCelula("Ano", locLinha, 1, "D", 10, XL_ESTILO.XL_NEGRITO)
+            supXLSImprimeCelula("Número", locLinha, 2, "D", 10, XL_ESTILO.XL_NEGRITO)
+            supXLSImprimeCelula("Dt.Emissão", locLinha, 3, "C", 10, XL_ESTILO.XL_NEGRITO)
+            supXLSImprimeCelula("Processo", locLinha, 4, "D", 10, XL_ESTILO.XL_NEGRITO)
+            supXLSImprimeCelula("Nome do Titular da Certidão", locLinha, 5, "E", 10, XL_ESTILO.XL_NEGRITO)
             supXLSAgrupaCelulas(locLinha, 5, locLinha, 8)
-            supXLSImprimeCelula("Vl.Orig.", locLinha, 9, "D", 10, XL_ESTILO.Negrito)
-            supXLSImprimeCelula("Vl.Juro", locLinha, 10, "D", 10, XL_ESTILO.Negrito)
-            supXLSImprimeCelula("Vl.Multa", locLinha, 11, "D", 10, XL_ESTILO.Negrito)
-            supXLSImprimeCelula("Vl.Corr.", locLinha, 12, "D", 10, XL_ESTILO.Negrito)
-            supXLSImprimeCelula("Vl.Corrig.", locLinha, 13, "D", 10, XL_ESTILO.Negrito)
+            supXLSImprimeCelula("Vl.Orig.", locLinha, 9, "D", 10, XL_ESTILO.XL_NEGRITO)
+            supXLSImprimeCelula("Vl.Juro", locLinha, 10, "D", 10, XL_ESTILO.XL_NEGRITO)
+            supXLSImprimeCelula("Vl.Multa", locLinha, 11, "D", 10, XL_ESTILO.XL_NEGRITO)
+            supXLSImprimeCelula("Vl.Corr.", locLinha, 12, "D", 10, XL_ESTILO.XL_NEGRITO)
+            supXLSImprimeCelula("Vl.Corrig.", locLinha, 13, "D", 10, XL_ESTILO.XL_NEGRITO)
 
 
             For Each oCertidao As DTOCertidaoDividaAtiva In certidoesDTO
@@ -126,12 +126,12 @@ Partial Class frmConsultaProcessos
                                              somaDevlMulta,
                                              somaDevlCorrecao,
                                              somaDevlTributo)
-        supXLSImprimeCelula("Total Geral", locLinha, 8, "D", 10, XL_ESTILO.Negrito)
-        supXLSImprimeCelula(dSomaJuros, locLinha, 9, "D", 8, XL_ESTILO.Normal, , , , , XL_FORMATO.CurrencyForm3)
-        supXLSImprimeCelula(dSomaMulta, locLinha, 10, "D", 8, XL_ESTILO.Normal, , , , , XL_FORMATO.CurrencyForm3)
-        supXLSImprimeCelula(dSomaCorrigido, locLinha, 11, "D", 8, XL_ESTILO.Normal, , , , , XL_FORMATO.CurrencyForm3)
-        supXLSImprimeCelula(dSomaCorrecao, locLinha, 12, "D", 8, XL_ESTILO.Normal, , , , , XL_FORMATO.CurrencyForm3)
-        supXLSImprimeCelula(dSomaValor, locLinha, 13, "D", 8, XL_ESTILO.Normal, , , , , XL_FORMATO.CurrencyForm3)
+        supXLSImprimeCelula("Total Geral", locLinha, 8, "D", 10, XL_ESTILO.XL_NEGRITO)
+        supXLSImprimeCelula(dSomaJuros, locLinha, 9, "D", 8, 0, , , , , XL_FORMATO.XL_PADRAO2)
+        supXLSImprimeCelula(dSomaMulta, locLinha, 10, "D", 8, 0, , , , , XL_FORMATO.XL_PADRAO2)
+        supXLSImprimeCelula(dSomaCorrigido, locLinha, 11, "D", 8, 0, , , , , XL_FORMATO.XL_PADRAO2)
+        supXLSImprimeCelula(dSomaCorrecao, locLinha, 12, "D", 8, 0, , , , , XL_FORMATO.XL_PADRAO2)
+        supXLSImprimeCelula(dSomaValor, locLinha, 13, "D", 8, 0, , , , , XL_FORMATO.XL_PADRAO2)
 
         Exit Sub
 trataErro:
@@ -163,19 +163,19 @@ trataErro:
                                                      ByRef parSomaDevlTributo As Decimal)
 
         supXLSImprimeCelula(parDataAnoCertidao, parSalvaLinha, 1, "D", 8)
-        supXLSImprimeCelula(parNrCertidao, parSalvaLinha, 2, "D", 8, , , , , , XL_FORMATO.TextFormatZerosLeft)
-        supXLSImprimeCelula(pardtEmissao, parSalvaLinha, 3, "C", 8, , , , , , XL_FORMATO.DateFormatddmmmyyyy)
+        supXLSImprimeCelula(parNrCertidao, parSalvaLinha, 2, "D", 8, , , , , , 0)
+        supXLSImprimeCelula(pardtEmissao, parSalvaLinha, 3, "C", 8, , , , , , XL_FORMATO.XL_DATA3)
         ' The case column is filled only when the start and end of the case range are equal.
         If mskcdProcessoInicial.Text = mskcdProcessoFinal.Text Then
-            supXLSImprimeCelula((mskcdProcessoInicial.Text), parSalvaLinha, 4, "D", 8, , , , , , XL_FORMATO.TextFormatZerosLeft)
+            supXLSImprimeCelula((mskcdProcessoInicial.Text), parSalvaLinha, 4, "D", 8, , , , , , 0)
         End If
-        supXLSImprimeCelula(parnmPessoa, parSalvaLinha, 5, "E", 8, , , , , , XL_FORMATO.TextFormat)
+        supXLSImprimeCelula(parnmPessoa, parSalvaLinha, 5, "E", 8, , , , , , 0)
         supXLSAgrupaCelulas(parSalvaLinha, 5, parSalvaLinha, 8)
-        supXLSImprimeCelula(parSomaDevlTributoOriginal, parSalvaLinha, 9, "D", 8, , , , , , XL_FORMATO.CurrencyForm3)
-        supXLSImprimeCelula(parSomaDevlJuro, parSalvaLinha, 10, "D", 8, , , , , , XL_FORMATO.CurrencyForm3)
-        supXLSImprimeCelula(parSomaDevlMulta, parSalvaLinha, 11, "D", 8, , , , , , XL_FORMATO.CurrencyForm3)
-        supXLSImprimeCelula(parSomaDevlCorrecao, parSalvaLinha, 12, "D", 8, , , , , , XL_FORMATO.CurrencyForm3)
-        supXLSImprimeCelula(parSomaDevlTributo, parSalvaLinha, 13, "D", 8, , , , , , XL_FORMATO.CurrencyForm3)
+        supXLSImprimeCelula(parSomaDevlTributoOriginal, parSalvaLinha, 9, "D", 8, , , , , , XL_FORMATO.XL_PADRAO2)
+        supXLSImprimeCelula(parSomaDevlJuro, parSalvaLinha, 10, "D", 8, , , , , , XL_FORMATO.XL_PADRAO2)
+        supXLSImprimeCelula(parSomaDevlMulta, parSalvaLinha, 11, "D", 8, , , , , , XL_FORMATO.XL_PADRAO2)
+        supXLSImprimeCelula(parSomaDevlCorrecao, parSalvaLinha, 12, "D", 8, , , , , , XL_FORMATO.XL_PADRAO2)
+        supXLSImprimeCelula(parSomaDevlTributo, parSalvaLinha, 13, "D", 8, , , , , , XL_FORMATO.XL_PADRAO2)
         ' The running sums are ByRef and are zeroed here so the next certificate starts from
         ' nothing; the caller relies on this and never resets them itself.
         parSomaDevlTributo = 0
@@ -229,7 +229,7 @@ trataErro:
         Try
 
             supXLSPulaLinha(2, locLinha)
-            supXLSImprimeCelula("Endereço de Correspondência - (Réu/Titular da CDA)", locLinha, 1, "E", 10, XL_ESTILO.Negrito)
+            supXLSImprimeCelula("Endereço de Correspondência - (Réu/Titular da CDA)", locLinha, 1, "E", 10, XL_ESTILO.XL_NEGRITO)
             supXLSAgrupaCelulas(locLinha, 1, locLinha, 13)
             supXLSPintaCelulas(locLinha, 1, locLinha, 1)
             supXLSPulaLinha(2, locLinha)
@@ -273,18 +273,18 @@ trataErro:
                 ' number goes through Val, so "0042" prints as 42. Any other value is printed as
                 ' stored.
                 supXLSImprimeCelula($"{If(IsNull(rsAux("naTpLogradouro")), String.Empty, $"{rsAux("naTpLogradouro").Value} ")}{rsAux("nmLogradouro").Value}, {If(IsNumeric(rsAux("nrImovel").Value), Val(rsAux("nrImovel").Value), rsAux("nrImovel").Value)} - {rsAux("nmBairro").Value} - {rsAux("nmMunicipio").Value} - {rsAux("sgUF").Value}",
-                                    locLinha, 1, "E", 10, XL_ESTILO.Normal)
+                                    locLinha, 1, "E", 10, 0)
                 supXLSAgrupaCelulas(locLinha, 1, locLinha, 13)
                 supXLSPulaLinha(1, locLinha)
 
-                supXLSImprimeCelula("CEP " & rsAux("cdCep").Value, locLinha, 1, "E", 10, XL_ESTILO.Normal)
+                supXLSImprimeCelula("CEP " & rsAux("cdCep").Value, locLinha, 1, "E", 10, 0)
                 supXLSAgrupaCelulas(locLinha, 1, locLinha, 7)
                 supXLSPulaLinha(1, locLinha)
 
-                supXLSImprimeCelula(rsAux("dsComplemento"), locLinha, 1, "E", 10, XL_ESTILO.Normal)
+                supXLSImprimeCelula(rsAux("dsComplemento"), locLinha, 1, "E", 10, 0)
                 supXLSPulaLinha(1, locLinha)
             Else
-                supXLSImprimeCelula("Não existe endereço do correspondente!", locLinha, 1, "E", 10, XL_ESTILO.Normal)
+                supXLSImprimeCelula("Não existe endereço do correspondente!", locLinha, 1, "E", 10, 0)
                 supXLSAgrupaCelulas(locLinha, 1, locLinha, 6)
                 supXLSPulaLinha(1, locLinha)
             End If

@@ -36,14 +36,14 @@ Partial Friend Class frmConsultaProcessos
         locSentenca.Append(" ORDER BY PessoaProcesso.inTipoPessoa, PessoaProcesso.inPrincipalPessoa DESC")
         glbSQL = locSentenca.ToString()
 
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, ADODB, glbPlataforma, snpPessoa) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpPessoa) Then
             VisualBasic6_Support.Screen6.MousePointer = 0
             Exit Function
         End If
 
         supXLSPulaLinha(2, locLinha)
 		
-		supXLSImprimeCelula("Pessoas envolvidas", locLinha, 1, "E", 10, 1, "", 0, 0, "", PADRAO, "", False)
+		supXLSImprimeCelula("Pessoas envolvidas", locLinha, 1, "E", 10, 1, "", 0, 0, "", 0, "", False)
 		supXLSAgrupaCelulas(locLinha, 1, locLinha, 13)
 		supXLSPintaCelulas(locLinha, 1, locLinha, 1, 15)
 		supXLSPulaLinha(2, locLinha)
@@ -51,7 +51,7 @@ Partial Friend Class frmConsultaProcessos
 		' Column headers are printed only when at least one person exists. Otherwise a single
 		' notice row is written.
 		If Not snpPessoa.EOF Then
-			supXLSImprimeCelula("Nome", locLinha, 1, "E", 10, 1, "", 0, 0, "", PADRAO, "")
+			supXLSImprimeCelula("Nome", locLinha, 1, "E", 10, 1, "", 0, 0, "", 0, "")
 			supXLSAgrupaCelulas(locLinha, 1, locLinha, 4)
 			supXLSImprimeCelula("Tipo de Pessoa", locLinha, 5, "E", 10, 1)
 			supXLSAgrupaCelulas(locLinha, 5, locLinha, 8)
@@ -73,7 +73,7 @@ Partial Friend Class frmConsultaProcessos
 				Else
 					supXLSImprimeCelula(VBLibrary.VB6Methods.Format6(snpPessoa("nrCnpjCpf").Value, "@@.@@@.@@@/@@@@-@@", 0, 0), locLinha, 9)
 				End If
-				supXLSImprimeCelula(VBLibrary.VB6Methods.Format6(snpPessoa("dtNascimento").Value, "dd/mm/yyyy", 0, 0), locLinha, 11, "E", 10, 0, "", 0, 0, "", DATA)
+				supXLSImprimeCelula(VBLibrary.VB6Methods.Format6(snpPessoa("dtNascimento").Value, "dd/mm/yyyy", 0, 0), locLinha, 11, "E", 10, 0, "", 0, 0, "", XL_FORMATO.XL_DATA2)
 				snpPessoa.MoveNext()
 				supXLSPulaLinha(1, locLinha)
 			End While

@@ -59,7 +59,7 @@ Partial Class frmConsultaProcessos
         Me.cmbInNatureza.Name = "cmbInNatureza"
         Me.cmbInNatureza.Size = New System.Drawing.Size(137, 21)
         Me.cmbInNatureza.TabIndex = 21
-        Me.mskcdAssunto.Alignment = PrilaLio.BravoVexAlignment.LeftJustify
+        Me.mskcdAssunto.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskcdAssunto.ConsiderNullAsZero = False
         Me.mskcdAssunto.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskcdAssunto.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -71,7 +71,7 @@ Partial Class frmConsultaProcessos
         Me.mskcdAssunto.Scrollbars = PrilaLio.BravoVexScrollbars.Horizontal
         Me.mskcdAssunto.Size = New System.Drawing.Size(49, 20)
         Me.mskcdAssunto.TabIndex = 6
-        Me.mskCdTipoAcao.Alignment = PrilaLio.BravoVexAlignment.LeftJustify
+        Me.mskCdTipoAcao.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskCdTipoAcao.ConsiderNullAsZero = False
         Me.mskCdTipoAcao.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskCdTipoAcao.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -83,7 +83,7 @@ Partial Class frmConsultaProcessos
         Me.mskCdTipoAcao.Scrollbars = PrilaLio.BravoVexScrollbars.Horizontal
         Me.mskCdTipoAcao.Size = New System.Drawing.Size(49, 20)
         Me.mskCdTipoAcao.TabIndex = 5
-        Me.mskCdArea.Alignment = PrilaLio.BravoVexAlignment.LeftJustify
+        Me.mskCdArea.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskCdArea.ConsiderNullAsZero = False
         Me.mskCdArea.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskCdArea.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -95,7 +95,7 @@ Partial Class frmConsultaProcessos
         Me.mskCdArea.Scrollbars = PrilaLio.BravoVexScrollbars.Horizontal
         Me.mskCdArea.Size = New System.Drawing.Size(49, 20)
         Me.mskCdArea.TabIndex = 4
-        Me.mskcdVara.Alignment = PrilaLio.BravoVexAlignment.LeftJustify
+        Me.mskcdVara.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskcdVara.ConsiderNullAsZero = False
         Me.mskcdVara.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskcdVara.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -107,7 +107,7 @@ Partial Class frmConsultaProcessos
         Me.mskcdVara.Scrollbars = PrilaLio.BravoVexScrollbars.Horizontal
         Me.mskcdVara.Size = New System.Drawing.Size(73, 20)
         Me.mskcdVara.TabIndex = 8
-        Me.mskcdOrgao.Alignment = PrilaLio.BravoVexAlignment.LeftJustify
+        Me.mskcdOrgao.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskcdOrgao.ConsiderNullAsZero = False
         Me.mskcdOrgao.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskcdOrgao.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -119,7 +119,7 @@ Partial Class frmConsultaProcessos
         Me.mskcdOrgao.Scrollbars = PrilaLio.BravoVexScrollbars.Horizontal
         Me.mskcdOrgao.Size = New System.Drawing.Size(49, 20)
         Me.mskcdOrgao.TabIndex = 7
-        Me.mskcdProcessoFinal.Alignment = PrilaLio.BravoVexAlignment.LeftJustify
+        Me.mskcdProcessoFinal.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskcdProcessoFinal.ConsiderNullAsZero = False
         Me.mskcdProcessoFinal.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskcdProcessoFinal.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -131,7 +131,7 @@ Partial Class frmConsultaProcessos
         Me.mskcdProcessoFinal.Scrollbars = PrilaLio.BravoVexScrollbars.Horizontal
         Me.mskcdProcessoFinal.Size = New System.Drawing.Size(81, 20)
         Me.mskcdProcessoFinal.TabIndex = 2
-        Me.mskcdProcessoInicial.Alignment = PrilaLio.BravoVexAlignment.LeftJustify
+        Me.mskcdProcessoInicial.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskcdProcessoInicial.ConsiderNullAsZero = False
         Me.mskcdProcessoInicial.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskcdProcessoInicial.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -151,7 +151,7 @@ Partial Class frmConsultaProcessos
         Me.mskNrDistribuicao.Name = "mskNrDistribuicao"
         Me.mskNrDistribuicao.Size = New System.Drawing.Size(187, 20)
         Me.mskNrDistribuicao.TabIndex = 3
-        Me.msknrEnvio.Alignment = PrilaLio.BravoVexAlignment.LeftJustify
+        Me.msknrEnvio.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.msknrEnvio.ConsiderNullAsZero = False
         Me.msknrEnvio.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.msknrEnvio.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -163,7 +163,7 @@ Partial Class frmConsultaProcessos
         Me.msknrEnvio.Scrollbars = PrilaLio.BravoVexScrollbars.Horizontal
         Me.msknrEnvio.Size = New System.Drawing.Size(57, 20)
         Me.msknrEnvio.TabIndex = 25
-        Me.mskCdPessoa.Alignment = PrilaLio.BravoVexAlignment.LeftJustify
+        Me.mskCdPessoa.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskCdPessoa.ConsiderNullAsZero = False
         Me.mskCdPessoa.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskCdPessoa.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))

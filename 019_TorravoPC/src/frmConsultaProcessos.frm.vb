@@ -166,7 +166,7 @@ L0:
 
                 ' Formata o SQL para verificar se existe somente um codigo para o CPF/CNPJ
                 glbSQL = "SELECT cdPessoa FROM Pessoa WHERE cdPessoa = " & lngCdPessoa
-                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.optForwardOnly, glbPlataforma, snpPessoa) Then
+                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpPessoa) Then
                     Screen6.MousePointer = MousePointerConstants.vbDefault
                     Exit Sub
                 End If
@@ -249,7 +249,7 @@ L0:
         Dim snpTabela As DAORecordset
 
         glbSQL = "SELECT * FROM TipoPessoa ORDER BY dsTipoPessoa"
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.optForwardOnly, glbPlataforma, snpTabela) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpTabela) Then
             Screen6.MousePointer = MousePointerConstants.vbDefault
             Exit Sub
         End If
@@ -481,6 +481,57 @@ L1:
             Screen6.MousePointer = MousePointerConstants.vbDefault
             Exit Sub
         End If
+L1:
+        Screen6.MousePointer = MousePointerConstants.vbDefault
+
+        Select Case supVerificaErro(Err)
+            Case 1
+                Resume
+            Case 2
+                supLimpaForm(Me)
+        End Select
+    End Sub
+
+    Private Sub mskcdProcessoInicial_Leave() Handles mskcdProcessoInicial.Leave
+        ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
+        ' Evento....: mskcdProcessoInicial_Leave
+        ' Objetivo..: Recusa processo inicial maior que o processo final.
+        ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
+        On Error GoTo L1
+
+        If Not supValidaCampo(mskcdProcessoInicial) Then Exit Sub
+
+        ' Checked only against a final number already given, as subSelecionaProcessos does.
+        If Val(mskcdProcessoFinal.Text) > 0 And Val(mskcdProcessoInicial.Text) > Val(mskcdProcessoFinal.Text) Then
+            supSMsgBox("Processo inicial não pode ser maior que processo final!", vbExclamation)
+            supVoltaCampo(mskcdProcessoInicial)
+        End If
+        Exit Sub
+L1:
+        Screen6.MousePointer = MousePointerConstants.vbDefault
+
+        Select Case supVerificaErro(Err)
+            Case 1
+                Resume
+            Case 2
+                supLimpaForm(Me)
+        End Select
+    End Sub
+
+    Private Sub mskcdProcessoFinal_Leave() Handles mskcdProcessoFinal.Leave
+        ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
+        ' Evento....: mskcdProcessoFinal_Leave
+        ' Objetivo..: Recusa processo final menor que o processo inicial.
+        ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
+        On Error GoTo L1
+
+        If Not supValidaCampo(mskcdProcessoFinal) Then Exit Sub
+
+        If mskcdProcessoFinal.Text <> "" And Val(mskcdProcessoInicial.Text) > Val(mskcdProcessoFinal.Text) Then
+            supSMsgBox("Processo inicial não pode ser maior que processo final!", vbExclamation)
+            supVoltaCampo(mskcdProcessoFinal)
+        End If
+        Exit Sub
 L1:
         Screen6.MousePointer = MousePointerConstants.vbDefault
 

@@ -153,7 +153,7 @@ Partial Class frmConsultaProcessosTJ
         Me.trgProcessos.KeyPreview = True
         SuGridColumn1.Header = "Remover"
         SuGridColumn1.Mask = "&&&&&"
-        SuGridColumn1.Scrollbar = PrilaLio.SUGridScrollBar.VbSBNone
+        SuGridColumn1.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridVListItem1.Data = ""
         SuGridVListItem1.Picture = Global.Torravo.PC.My.Resources.Resources.SuButtonBarButton3_Picture
         SuGridVListItem1.Text = ""
@@ -165,7 +165,7 @@ Partial Class frmConsultaProcessosTJ
         SuGridColumn1.ZeroIsValid = False
         SuGridColumn2.Header = "Visualizar"
         SuGridColumn2.Mask = "&&&&&"
-        SuGridColumn2.Scrollbar = PrilaLio.SUGridScrollBar.VbSBNone
+        SuGridColumn2.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridVListItem2.Data = " "
         SuGridVListItem2.Picture = CType(resources.GetObject("SuGridVListItem2.Picture"), System.Drawing.Image)
         SuGridVListItem2.Text = ""
@@ -175,16 +175,16 @@ Partial Class frmConsultaProcessosTJ
         SuGridColumn2.VListTranslate = True
         SuGridColumn2.Width = 10
         SuGridColumn2.ZeroIsValid = False
-        SuGridColumn3.Alignment = PrilaLio.SUGridAlignment.VbGridLeft
+        SuGridColumn3.Alignment = PrilaLio.SUGridAlignment.Left
         SuGridColumn3.Header = "Distribuição"
         SuGridColumn3.Length = 0
-        SuGridColumn3.Scrollbar = PrilaLio.SUGridScrollBar.VbSBNone
+        SuGridColumn3.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridColumn3.VListStyle = 0
         SuGridColumn3.Width = 24
         SuGridColumn3.ZeroIsValid = False
-        SuGridColumn4.Alignment = PrilaLio.SUGridAlignment.vbGridCenter
+        SuGridColumn4.Alignment = PrilaLio.SUGridAlignment.Center
         SuGridColumn4.Header = "Referência"
-        SuGridColumn4.Scrollbar = PrilaLio.SUGridScrollBar.VbSBNone
+        SuGridColumn4.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridColumn4.VListStyle = 0
         SuGridColumn4.Width = 10
         SuGridColumn4.ZeroIsValid = False
@@ -193,7 +193,7 @@ Partial Class frmConsultaProcessosTJ
         SuGridLayout1.Columns.Add(SuGridColumn3)
         SuGridLayout1.Columns.Add(SuGridColumn4)
         Me.trgProcessos.Layouts.Add(SuGridLayout1)
-        Me.trgProcessos.LineInsertType = PrilaLio.SUGridLineInsertType.VbLIEndOfGrid
+        Me.trgProcessos.LineInsertType = PrilaLio.SUGridLineInsertType.[Default]
         Me.trgProcessos.Location = New System.Drawing.Point(0, 0)
         Me.trgProcessos.Name = "trgProcessos"
         Me.trgProcessos.Size = New System.Drawing.Size(387, 290)
@@ -203,7 +203,7 @@ Partial Class frmConsultaProcessosTJ
         '
         Me.mskDtReferencia.Caption = "Data de referência:"
         Me.mskDtReferencia.ConsiderNullAsZero = False
-        Me.mskDtReferencia.DataType = PrilaLio.BravoVexDataType.VbMaskDateDMY
+        Me.mskDtReferencia.DataType = PrilaLio.BravoVexDataType.[Date]
         Me.mskDtReferencia.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskDtReferencia.KeyPreview = True
         Me.mskDtReferencia.Location = New System.Drawing.Point(8, 136)
@@ -214,46 +214,46 @@ Partial Class frmConsultaProcessosTJ
         '
         'mskUnidadeOrigemProcesso
         '
-        Me.mskUnidadeOrigemProcesso.Alignment = PrilaLio.BravoVexAlignment.VbMskLeft
+        Me.mskUnidadeOrigemProcesso.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskUnidadeOrigemProcesso.Caption = "Unidade:"
         Me.mskUnidadeOrigemProcesso.ConsiderNullAsZero = False
-        Me.mskUnidadeOrigemProcesso.DataType = PrilaLio.BravoVexDataType.VbMaskIntegerZ
+        Me.mskUnidadeOrigemProcesso.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskUnidadeOrigemProcesso.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskUnidadeOrigemProcesso.KeyPreview = True
         Me.mskUnidadeOrigemProcesso.Location = New System.Drawing.Point(56, 112)
         Me.mskUnidadeOrigemProcesso.Mask = "0000"
         Me.mskUnidadeOrigemProcesso.Name = "mskUnidadeOrigemProcesso"
-        Me.mskUnidadeOrigemProcesso.Scrollbars = PrilaLio.BravoVexScrollbars.VbSBNone
+        Me.mskUnidadeOrigemProcesso.Scrollbars = PrilaLio.BravoVexScrollbars.None
         Me.mskUnidadeOrigemProcesso.Size = New System.Drawing.Size(87, 20)
         Me.mskUnidadeOrigemProcesso.TabIndex = 9
         '
         'mskEF
         '
-        Me.mskEF.Alignment = PrilaLio.BravoVexAlignment.VbMskLeft
+        Me.mskEF.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskEF.Caption = "Tgalnovio:"
         Me.mskEF.ConsiderNullAsZero = False
-        Me.mskEF.DataType = PrilaLio.BravoVexDataType.VbMaskIntegerZ
+        Me.mskEF.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskEF.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskEF.KeyPreview = True
         Me.mskEF.Location = New System.Drawing.Point(56, 88)
         Me.mskEF.Mask = "00"
         Me.mskEF.Name = "mskEF"
-        Me.mskEF.Scrollbars = PrilaLio.BravoVexScrollbars.VbSBNone
+        Me.mskEF.Scrollbars = PrilaLio.BravoVexScrollbars.None
         Me.mskEF.Size = New System.Drawing.Size(75, 20)
         Me.mskEF.TabIndex = 8
         '
         'mskSegmento
         '
-        Me.mskSegmento.Alignment = PrilaLio.BravoVexAlignment.VbMskLeft
+        Me.mskSegmento.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskSegmento.Caption = "Segmento:"
         Me.mskSegmento.ConsiderNullAsZero = False
-        Me.mskSegmento.DataType = PrilaLio.BravoVexDataType.VbMaskIntegerZ
+        Me.mskSegmento.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskSegmento.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskSegmento.KeyPreview = True
         Me.mskSegmento.Location = New System.Drawing.Point(48, 64)
         Me.mskSegmento.Mask = "0"
         Me.mskSegmento.Name = "mskSegmento"
-        Me.mskSegmento.Scrollbars = PrilaLio.BravoVexScrollbars.VbSBNone
+        Me.mskSegmento.Scrollbars = PrilaLio.BravoVexScrollbars.None
         Me.mskSegmento.Size = New System.Drawing.Size(73, 20)
         Me.mskSegmento.TabIndex = 7
         '
@@ -271,31 +271,31 @@ Partial Class frmConsultaProcessosTJ
         '
         'mskAno
         '
-        Me.mskAno.Alignment = PrilaLio.BravoVexAlignment.VbMskLeft
+        Me.mskAno.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskAno.Caption = "Ano:"
         Me.mskAno.ConsiderNullAsZero = False
-        Me.mskAno.DataType = PrilaLio.BravoVexDataType.VbMaskIntegerZ
+        Me.mskAno.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskAno.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskAno.KeyPreview = True
         Me.mskAno.Location = New System.Drawing.Point(76, 40)
         Me.mskAno.Mask = "0000"
         Me.mskAno.Name = "mskAno"
-        Me.mskAno.Scrollbars = PrilaLio.BravoVexScrollbars.VbSBNone
+        Me.mskAno.Scrollbars = PrilaLio.BravoVexScrollbars.None
         Me.mskAno.Size = New System.Drawing.Size(67, 20)
         Me.mskAno.TabIndex = 6
         '
         'mskNumeroVerificador
         '
-        Me.mskNumeroVerificador.Alignment = PrilaLio.BravoVexAlignment.VbMskLeft
+        Me.mskNumeroVerificador.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskNumeroVerificador.Caption = "Número e Dígito:"
         Me.mskNumeroVerificador.ConsiderNullAsZero = False
-        Me.mskNumeroVerificador.DataType = PrilaLio.BravoVexDataType.VbMaskIntegerZ
+        Me.mskNumeroVerificador.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskNumeroVerificador.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskNumeroVerificador.KeyPreview = True
         Me.mskNumeroVerificador.Location = New System.Drawing.Point(16, 15)
         Me.mskNumeroVerificador.Mask = "000000000"
         Me.mskNumeroVerificador.Name = "mskNumeroVerificador"
-        Me.mskNumeroVerificador.Scrollbars = PrilaLio.BravoVexScrollbars.VbSBNone
+        Me.mskNumeroVerificador.Scrollbars = PrilaLio.BravoVexScrollbars.None
         Me.mskNumeroVerificador.Size = New System.Drawing.Size(163, 20)
         Me.mskNumeroVerificador.TabIndex = 5
         '
@@ -352,7 +352,7 @@ Partial Class frmConsultaProcessosTJ
         Me.trgDadosGerais.KeyPreview = True
         SuGridColumn7.Header = "Visualizar"
         SuGridColumn7.Mask = "&&&&&"
-        SuGridColumn7.Scrollbar = PrilaLio.SUGridScrollBar.VbSBNone
+        SuGridColumn7.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridVListItem4.Data = "0"
         SuGridVListItem4.Text = ""
         SuGridVListItem5.Data = "1"
@@ -365,18 +365,18 @@ Partial Class frmConsultaProcessosTJ
         SuGridColumn7.VListTranslate = True
         SuGridColumn7.Width = 10
         SuGridColumn7.ZeroIsValid = False
-        SuGridColumn8.Alignment = PrilaLio.SUGridAlignment.VbGridLeft
+        SuGridColumn8.Alignment = PrilaLio.SUGridAlignment.Left
         SuGridColumn8.Header = "Termo"
         SuGridColumn8.Length = 0
-        SuGridColumn8.Scrollbar = PrilaLio.SUGridScrollBar.VbSBNone
+        SuGridColumn8.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridColumn8.VListStyle = 0
         SuGridColumn8.Width = 20
         SuGridColumn8.ZeroIsValid = False
-        SuGridColumn9.Alignment = PrilaLio.SUGridAlignment.VbGridLeft
+        SuGridColumn9.Alignment = PrilaLio.SUGridAlignment.Left
         SuGridColumn9.Header = "Conteúdo"
         SuGridColumn9.Length = 10
-        SuGridColumn9.Scrollbar = PrilaLio.SUGridScrollBar.vbSBHFixed
-        SuGridColumn9.ToolTipType = PrilaLio.SUGridToolTipType.vbToolTipColumn
+        SuGridColumn9.Scrollbar = PrilaLio.SUGridScrollBar.Never
+        SuGridColumn9.ToolTipType = PrilaLio.SUGridToolTipType.Column
         SuGridColumn9.VListStyle = 0
         SuGridColumn9.Width = 60
         SuGridColumn9.ZeroIsValid = False
@@ -384,7 +384,7 @@ Partial Class frmConsultaProcessosTJ
         SuGridLayout2.Columns.Add(SuGridColumn8)
         SuGridLayout2.Columns.Add(SuGridColumn9)
         Me.trgDadosGerais.Layouts.Add(SuGridLayout2)
-        Me.trgDadosGerais.LineInsertType = PrilaLio.SUGridLineInsertType.VbLIEndOfGrid
+        Me.trgDadosGerais.LineInsertType = PrilaLio.SUGridLineInsertType.[Default]
         Me.trgDadosGerais.Location = New System.Drawing.Point(0, 0)
         Me.trgDadosGerais.Name = "trgDadosGerais"
         Me.trgDadosGerais.RemoveEmptyRowOnExit = True
@@ -428,7 +428,7 @@ Partial Class frmConsultaProcessosTJ
         Me.trgDocumentos.KeyPreview = True
         SuGridColumn12.Header = "Visualizar"
         SuGridColumn12.Mask = "&&&&&"
-        SuGridColumn12.Scrollbar = PrilaLio.SUGridScrollBar.VbSBNone
+        SuGridColumn12.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridVListItem7.Data = " "
         SuGridVListItem7.Picture = CType(resources.GetObject("SuGridVListItem5.Picture"), System.Drawing.Image)
         SuGridVListItem7.Text = ""
@@ -438,29 +438,29 @@ Partial Class frmConsultaProcessosTJ
         SuGridColumn12.VListTranslate = True
         SuGridColumn12.Width = 10
         SuGridColumn12.ZeroIsValid = False
-        SuGridColumn13.Alignment = PrilaLio.SUGridAlignment.VbGridLeft
+        SuGridColumn13.Alignment = PrilaLio.SUGridAlignment.Left
         SuGridColumn13.Header = "Data"
         SuGridColumn13.Length = 0
-        SuGridColumn13.Scrollbar = PrilaLio.SUGridScrollBar.VbSBNone
+        SuGridColumn13.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridColumn13.VListStyle = 0
         SuGridColumn13.Width = 10
         SuGridColumn13.ZeroIsValid = False
-        SuGridColumn14.Alignment = PrilaLio.SUGridAlignment.vbGridCenter
+        SuGridColumn14.Alignment = PrilaLio.SUGridAlignment.Center
         SuGridColumn14.Header = "Número"
         SuGridColumn14.Length = 0
-        SuGridColumn14.Scrollbar = PrilaLio.SUGridScrollBar.VbSBNone
+        SuGridColumn14.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridColumn14.VListStyle = 0
         SuGridColumn14.Width = 10
         SuGridColumn14.ZeroIsValid = False
-        SuGridColumn15.Alignment = PrilaLio.SUGridAlignment.vbGridCenter
+        SuGridColumn15.Alignment = PrilaLio.SUGridAlignment.Center
         SuGridColumn15.Header = "Página"
-        SuGridColumn15.Scrollbar = PrilaLio.SUGridScrollBar.VbSBNone
+        SuGridColumn15.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridColumn15.VListStyle = 0
         SuGridColumn15.Width = 7
         SuGridColumn15.ZeroIsValid = False
-        SuGridColumn16.Alignment = PrilaLio.SUGridAlignment.VbGridLeft
+        SuGridColumn16.Alignment = PrilaLio.SUGridAlignment.Left
         SuGridColumn16.Header = "Descrição"
-        SuGridColumn16.Scrollbar = PrilaLio.SUGridScrollBar.vbSBHFixed
+        SuGridColumn16.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridColumn16.VListStyle = 0
         SuGridColumn16.Width = 10
         SuGridColumn16.ZeroIsValid = False
@@ -470,7 +470,7 @@ Partial Class frmConsultaProcessosTJ
         SuGridLayout3.Columns.Add(SuGridColumn15)
         SuGridLayout3.Columns.Add(SuGridColumn16)
         Me.trgDocumentos.Layouts.Add(SuGridLayout3)
-        Me.trgDocumentos.LineInsertType = PrilaLio.SUGridLineInsertType.VbLIEndOfGrid
+        Me.trgDocumentos.LineInsertType = PrilaLio.SUGridLineInsertType.[Default]
         Me.trgDocumentos.Location = New System.Drawing.Point(0, 0)
         Me.trgDocumentos.Name = "trgDocumentos"
         Me.trgDocumentos.Size = New System.Drawing.Size(621, 482)
@@ -624,33 +624,33 @@ Partial Class frmConsultaProcessosTJ
         '
         'mskcdProcessoFinal
         '
-        Me.mskcdProcessoFinal.Alignment = PrilaLio.BravoVexAlignment.VbMskLeft
+        Me.mskcdProcessoFinal.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskcdProcessoFinal.Caption = "Processo final:"
         Me.mskcdProcessoFinal.ConsiderNullAsZero = False
-        Me.mskcdProcessoFinal.DataType = PrilaLio.BravoVexDataType.VbMaskIntegerZ
+        Me.mskcdProcessoFinal.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskcdProcessoFinal.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskcdProcessoFinal.HelpButton = True
         Me.mskcdProcessoFinal.KeyPreview = True
         Me.mskcdProcessoFinal.Location = New System.Drawing.Point(20, 88)
         Me.mskcdProcessoFinal.Mask = "#######"
         Me.mskcdProcessoFinal.Name = "mskcdProcessoFinal"
-        Me.mskcdProcessoFinal.Scrollbars = PrilaLio.BravoVexScrollbars.VbSBNone
+        Me.mskcdProcessoFinal.Scrollbars = PrilaLio.BravoVexScrollbars.None
         Me.mskcdProcessoFinal.Size = New System.Drawing.Size(161, 20)
         Me.mskcdProcessoFinal.TabIndex = 0
         '
         'mskCdProcessoIni
         '
-        Me.mskCdProcessoIni.Alignment = PrilaLio.BravoVexAlignment.VbMskLeft
+        Me.mskCdProcessoIni.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskCdProcessoIni.Caption = "Processo inicial:"
         Me.mskCdProcessoIni.ConsiderNullAsZero = False
-        Me.mskCdProcessoIni.DataType = PrilaLio.BravoVexDataType.VbMaskIntegerZ
+        Me.mskCdProcessoIni.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskCdProcessoIni.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskCdProcessoIni.HelpButton = True
         Me.mskCdProcessoIni.KeyPreview = True
         Me.mskCdProcessoIni.Location = New System.Drawing.Point(16, 15)
         Me.mskCdProcessoIni.Mask = "#######"
         Me.mskCdProcessoIni.Name = "mskCdProcessoIni"
-        Me.mskCdProcessoIni.Scrollbars = PrilaLio.BravoVexScrollbars.VbSBNone
+        Me.mskCdProcessoIni.Scrollbars = PrilaLio.BravoVexScrollbars.None
         Me.mskCdProcessoIni.Size = New System.Drawing.Size(165, 20)
         Me.mskCdProcessoIni.TabIndex = 0
         '
@@ -680,22 +680,22 @@ Partial Class frmConsultaProcessosTJ
         SuGridColumn10.LeaveIfEmpty = True
         SuGridColumn10.LeaveIfZero = True
         SuGridColumn10.Length = 20
-        SuGridColumn10.Scrollbar = PrilaLio.SUGridScrollBar.VbSBNone
+        SuGridColumn10.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridColumn10.VListStyle = 0
         SuGridColumn10.Width = 24
         SuGridColumn10.ZeroIsValid = False
-        SuGridColumn11.Alignment = PrilaLio.SUGridAlignment.VbGridLeft
+        SuGridColumn11.Alignment = PrilaLio.SUGridAlignment.Left
         SuGridColumn11.Header = "Distribuição"
         SuGridColumn11.Length = 20
         SuGridColumn11.Mask = "&&&&&&&&&&&&&&&&&&&&"
-        SuGridColumn11.Scrollbar = PrilaLio.SUGridScrollBar.VbSBNone
+        SuGridColumn11.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridColumn11.VListStyle = 0
         SuGridColumn11.Width = 24
         SuGridColumn11.ZeroIsValid = False
         SuGridColumn5.Header = "Réu"
         SuGridColumn5.Length = 40
         SuGridColumn5.Mask = "&&&&&&&&&&&&&&&&&&&&&&&&&&&&&&&&&&&&&&&&"
-        SuGridColumn5.Scrollbar = PrilaLio.SUGridScrollBar.VbSBNone
+        SuGridColumn5.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridColumn5.VListStyle = 0
         SuGridColumn5.Width = 32
         SuGridColumn5.ZeroIsValid = False
@@ -703,7 +703,7 @@ Partial Class frmConsultaProcessosTJ
         SuGridLayout4.Columns.Add(SuGridColumn11)
         SuGridLayout4.Columns.Add(SuGridColumn5)
         Me.trgRelacao.Layouts.Add(SuGridLayout4)
-        Me.trgRelacao.LineInsertType = PrilaLio.SUGridLineInsertType.VbLIEndOfGrid
+        Me.trgRelacao.LineInsertType = PrilaLio.SUGridLineInsertType.[Default]
         Me.trgRelacao.Location = New System.Drawing.Point(0, 0)
         Me.trgRelacao.Name = "trgRelacao"
         Me.trgRelacao.RemoveEmptyRowOnExit = True

@@ -314,12 +314,12 @@ Public Class frmConsultaProcessosTJ
             supSMsgBox("Sistema não foi capaz de deserializar o retorno do TJ.", vbExclamation)
             Return False
         End If
-        Dim oCabecalho As WebServiceTJE.tipoCabecalhoProcesso = oProcessoJudicial.dadosBasicos.SerializeToXML(Of WebServiceTJE.tipoCabecalhoProcesso)().DeserializeXml(Of WebServiceTJE.tipoCabecalhoProcesso)()
+        Dim oCabecalho As WebServiceTJE.tipoCabecalhoProcesso = oProcessoJudicial.dadosBasicos.SerializeToXML().DeserializeXml(Of WebServiceTJE.tipoCabecalhoProcesso)()
         If IsNothing6(oCabecalho) Then
             supSMsgBox("Sistema não foi capaz de interpretar o cabeçalho do processo judicial.", vbExclamation)
             Return False
         End If
-        Dim oParametros As WebServiceTJE.tipoParametro() = oCabecalho.outroParametro.SerializeToXML(Of WebServiceTJE.tipoParametro())().DeserializeXml(Of WebServiceTJE.tipoParametro())()
+        Dim oParametros As WebServiceTJE.tipoParametro() = oCabecalho.outroParametro.SerializeToXML().DeserializeXml(Of WebServiceTJE.tipoParametro())()
         ' Starts a new list, discarding the rows of the previous process.
         ReDim _DadosGerais(0)
 
@@ -410,7 +410,7 @@ Public Class frmConsultaProcessosTJ
         _DadosGerais(UBound6(_DadosGerais, 1)).dsTermo = "Classe"
         _DadosGerais(UBound6(_DadosGerais, 1)).dsConteudo = String.Format("{0} - {1}", oCabecalho.classeProcessual, BuscaOutrosParametros(oParametros, "DESC_CLASSE"))
 
-        Dim oPolo As WebServiceTJE.tipoPoloProcessual() = oCabecalho.polo.SerializeToXML(Of WebServiceTJE.tipoPoloProcessual())().DeserializeXml(Of WebServiceTJE.tipoPoloProcessual())()
+        Dim oPolo As WebServiceTJE.tipoPoloProcessual() = oCabecalho.polo.SerializeToXML().DeserializeXml(Of WebServiceTJE.tipoPoloProcessual())()
         If IsNothing6(oPolo) Then
             supSMsgBox("Sistema não foi capaz de identificar os polos do processo.", vbExclamation)
             Return False
@@ -418,7 +418,7 @@ Public Class frmConsultaProcessosTJ
 
         ' Only the first party of the first active pole is shown. A process without an active pole
         ' raises an exception here.
-        With CType(oPolo.Where(Function(x) x.polo = WebServiceTJE.modalidadePoloProcessual.VbPoloAtivo).FirstOrDefault.parte.FirstOrDefault.Item, WebServiceTJE.tipoPessoa)
+        With CType(oPolo.Where(Function(x) x.polo = WebServiceTJE.modalidadePoloProcessual.AT).FirstOrDefault.parte.FirstOrDefault.Item, WebServiceTJE.tipoPessoa)
             ReDim Preserve _DadosGerais(UBound6(_DadosGerais, 1) + 1)
             _DadosGerais(UBound6(_DadosGerais, 1)).inOrdem = UBound6(_DadosGerais, 1)
             _DadosGerais(UBound6(_DadosGerais, 1)).dsTermo = "Exequente"
@@ -432,9 +432,9 @@ Public Class frmConsultaProcessosTJ
 
         ' The first passive party's name fills the Executado row. A second party appends " e
         ' outro(s)..." and ends both loops, so two parties give "<first name> e outro(s)...".
-        For Each oPoloPassivo In oPolo.Where(Function(x) x.polo = WebServiceTJE.modalidadePoloProcessual.VbPoloPassivo).ToArray
+        For Each oPoloPassivo In oPolo.Where(Function(x) x.polo = WebServiceTJE.modalidadePoloProcessual.PA).ToArray
             Dim bolAcharRepresentadoPassivo As Boolean = False
-            For Each oItem In oPoloPassivo.parte.Where(Function(x) x.relacionamentoProcessual = WebServiceTJE.modalidadeRelacionamentoProcessual.VbParteNoProcesso).ToArray
+            For Each oItem In oPoloPassivo.parte.Where(Function(x) x.relacionamentoProcessual = WebServiceTJE.modalidadeRelacionamentoProcessual.CP).ToArray
                 If Not String.IsNullOrWhiteSpace(_DadosGerais(UBound6(_DadosGerais, 1)).dsConteudo) Then
                     bolAcharRepresentadoPassivo = True
                     _DadosGerais(UBound6(_DadosGerais, 1)).dsConteudo += " e outro(s)..."
@@ -448,8 +448,8 @@ Public Class frmConsultaProcessosTJ
         ' The lawyers of every passive party are collected before any row is written, so the first
         ' one can share the "Advogado(s)" row.
         Dim colRepresentanteProcessual As New List(Of WebServiceTJE.tipoRepresentanteProcessual)
-        For Each oItem In oPolo.Where(Function(x) x.polo = WebServiceTJE.modalidadePoloProcessual.VbPoloPassivo).ToArray
-            For Each oPart In oItem.parte.Where(Function(y) y.relacionamentoProcessual = WebServiceTJE.modalidadeRelacionamentoProcessual.VbParteNoProcesso).ToArray
+        For Each oItem In oPolo.Where(Function(x) x.polo = WebServiceTJE.modalidadePoloProcessual.PA).ToArray
+            For Each oPart In oItem.parte.Where(Function(y) y.relacionamentoProcessual = WebServiceTJE.modalidadeRelacionamentoProcessual.CP).ToArray
                 If Not IsNothing6(oPart.advogado) Then
                     For Each oAdv In oPart.advogado
                         colRepresentanteProcessual.Add(oAdv)
@@ -747,7 +747,7 @@ Public Class frmConsultaProcessosTJ
                 .Mensagem(1) = "Consultando Processo via webservice."
                 .Mensagem(2) = "Aguarde, este processo pode demorar alguns minutos."
                 .Mensagem(3) = ""
-                .TipoImagem = LannoLia.enuImagemProgresso.vbProInformacao
+                .TipoImagem = LannoLia.enuImagemProgresso.Informacao
                 .BotaoCancela = False
                 .MostraJanela()
             End With

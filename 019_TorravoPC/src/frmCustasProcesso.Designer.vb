@@ -116,7 +116,7 @@ Partial Class frmCustasProcesso
         Me.trgCustasProcesso.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.trgCustasProcesso.HeaderBackColor = System.Drawing.SystemColors.InactiveCaption
         Me.trgCustasProcesso.KeyPreview = True
-        SUGridColumn1.DataType = PrilaLio.SUGridColumnDataType.Number
+        SUGridColumn1.DataType = PrilaLio.SUGridColumnDataType.Numeric
         SUGridColumn1.Editable = True
         SUGridColumn1.Header = "Código"
         SUGridColumn1.HelpButton = True
@@ -124,14 +124,14 @@ Partial Class frmCustasProcesso
         SUGridColumn1.LeaveIfZero = True
         SUGridColumn1.Length = 3
         SUGridColumn1.Mask = "###"
-        SUGridColumn1.Scrollbar = PrilaLio.SUGridScrollBar.Disabled
+        SUGridColumn1.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SUGridColumn1.VListStyle = 0
         SUGridColumn1.Width = 10
         SUGridColumn1.ZeroIsValid = False
         SUGridColumn2.Alignment = PrilaLio.SUGridAlignment.Left
         SUGridColumn2.Header = "Tipo de Custas"
         SUGridColumn2.Mask = "&&&&&"
-        SUGridColumn2.Scrollbar = PrilaLio.SUGridScrollBar.Disabled
+        SUGridColumn2.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SUGridColumn2.VListStyle = 0
         SUGridColumn2.Width = 40
         SUGridColumn2.ZeroIsValid = False
@@ -139,17 +139,17 @@ Partial Class frmCustasProcesso
         SUGridColumn3.Editable = True
         SUGridColumn3.Header = "Data"
         SUGridColumn3.Mask = "DD/MM/YYYY"
-        SUGridColumn3.Scrollbar = PrilaLio.SUGridScrollBar.Disabled
+        SUGridColumn3.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SUGridColumn3.VListStyle = 0
         SUGridColumn3.Width = 10
         SUGridColumn3.ZeroIsValid = False
         SUGridColumn4.Alignment = PrilaLio.SUGridAlignment.Right
-        SUGridColumn4.DataType = PrilaLio.SUGridColumnDataType.Number
+        SUGridColumn4.DataType = PrilaLio.SUGridColumnDataType.Numeric
         SUGridColumn4.Editable = True
         SUGridColumn4.Header = "Valor das Custas"
         SUGridColumn4.Length = 14
         SUGridColumn4.Mask = "###,###,##0.00"
-        SUGridColumn4.Scrollbar = PrilaLio.SUGridScrollBar.Disabled
+        SUGridColumn4.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SUGridColumn4.VListStyle = 0
         SUGridColumn4.Width = 18
         SUGridColumn4.ZeroIsValid = False
@@ -158,7 +158,7 @@ Partial Class frmCustasProcesso
         SUGridLayout1.Columns.Add(SUGridColumn3)
         SUGridLayout1.Columns.Add(SUGridColumn4)
         Me.trgCustasProcesso.Layouts.Add(SUGridLayout1)
-        Me.trgCustasProcesso.LineInsertType = PrilaLio.SUGridLineInsertType.End
+        Me.trgCustasProcesso.LineInsertType = PrilaLio.SUGridLineInsertType.[Default]
         Me.trgCustasProcesso.Location = New System.Drawing.Point(8, 211)
         Me.trgCustasProcesso.Name = "trgCustasProcesso"
         Me.trgCustasProcesso.RemoveEmptyRowOnExit = True

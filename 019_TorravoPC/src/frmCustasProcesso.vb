@@ -31,7 +31,7 @@ Friend Class frmCustasProcesso
 
         glbSQL = "SELECT DSTIPOACAO FROM TIPOACAO WHERE " & "CDAREA = " & Val(PAREA) & " AND " & "CDTIPOACAO = " & Val(PTIPOACAO)
 
-        If supCreateRecordset(glbSQL, 0, TalmeRia.glbDatabase, glbDataBaseODBC, TipoRecordset.TABLE_RECORDSET, glbPlataforma) = True Then
+        If supCreateRecordset(glbSQL, 0, TalmeRia.glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) = True Then
             If Not glbSnapShot.EOF Then
                 ProcuraTipoAcao = CStr(glbSnapShot("dsTipoAcao").Value)
             End If
@@ -92,7 +92,7 @@ error_Renamed:
         If Not supCreateRecordset(glbSQL, 0, _
                   glbDatabase, _
                   glbDataBaseODBC, _
-                  TipoRecordset.TABLE_RECORDSET, _
+                  TipoRecordset.RECORDSET_SNAPSHOT, _
                   glbPlataforma, _
                   snpProcesso) Then Exit Sub
 
@@ -157,7 +157,7 @@ error_Renamed:
         If supCreateRecordset(glbSQL, 0, _
                       glbDatabase, _
                       glbDataBaseODBC, _
-                      TipoRecordset.TABLE_RECORDSET, _
+                      TipoRecordset.RECORDSET_SNAPSHOT, _
                       glbPlataforma) > 0 Then
             Err.Raise(32000)
         End If
@@ -182,7 +182,7 @@ error_Renamed:
             If Not supCreateRecordset(glbSQL, 0, _
                           glbDatabase, _
                           glbDataBaseODBC, _
-                          TipoRecordset.SQL_RECORDSET, _
+                          TipoRecordset.RECORDSET_EXECUTE, _
                           glbPlataforma) Then
                 Call supRollback()
                 Exit Sub
@@ -234,7 +234,7 @@ error_Renamed:
         'Limpa Todas as custas Existentes da Chave Primária
         glbSQL = "Delete from Custas WHERE cdprocesso = " & Val(mskProcesso.Text)
 
-        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.SQL_RECORDSET, glbPlataforma) > 0 Then
+        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) > 0 Then
             supRollback()
             GoTo ErrorUpdate
         End If
@@ -268,7 +268,7 @@ error_Renamed:
             glbSQL = glbSQL & ", " & locCustasProcesso(locContador).cdTipoCustas
             glbSQL = glbSQL & ")"
 
-            If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.SQL_RECORDSET, glbPlataforma) > 0 Then
+            If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) > 0 Then
                 supRollback()
                 GoTo ErrorUpdate
             End If
@@ -412,7 +412,7 @@ error_Renamed:
         If Not supCreateRecordset(glbSQL, 0, _
                       glbDatabase, _
                       glbDataBaseODBC, _
-                      TipoRecordset.TABLE_RECORDSET, _
+                      TipoRecordset.RECORDSET_SNAPSHOT, _
                       glbPlataforma, _
                       snpCustas) Then Exit Sub
         sbbButtonBar.ButtonEnabled("Grava") = True
@@ -467,7 +467,7 @@ error_Renamed:
         If supCreateRecordset(glbSQL, 0, _
                           glbDatabase, _
                           glbDataBaseODBC, _
-                          TipoRecordset.TABLE_RECORDSET, _
+                          TipoRecordset.RECORDSET_SNAPSHOT, _
                           glbPlataforma, _
                           snpProcessoWork) = True Then
 
@@ -478,7 +478,7 @@ error_Renamed:
                 If supCreateRecordset(glbSQL, 0, _
                               glbDatabase, _
                               glbDataBaseODBC, _
-                              TipoRecordset.TABLE_RECORDSET, _
+                              TipoRecordset.RECORDSET_SNAPSHOT, _
                               glbPlataforma, _
                               snpDescrArea) = True Then
 
@@ -497,7 +497,7 @@ error_Renamed:
                     If supCreateRecordset(glbSQL, 0, _
                               glbDatabase, _
                               glbDataBaseODBC, _
-                              TipoRecordset.TABLE_RECORDSET, _
+                              TipoRecordset.RECORDSET_SNAPSHOT, _
                               glbPlataforma, _
                               snpDescrTipoAcao) = True Then
 
@@ -517,7 +517,7 @@ error_Renamed:
                         If supCreateRecordset(glbSQL, 0, _
                                   glbDatabase, _
                                   glbDataBaseODBC, _
-                                  TipoRecordset.TABLE_RECORDSET, _
+                                  TipoRecordset.RECORDSET_SNAPSHOT, _
                                   glbPlataforma, _
                                   snpDescrAssunto) = True Then
 
@@ -537,7 +537,7 @@ error_Renamed:
                             If supCreateRecordset(glbSQL, 0, _
                               glbDatabase, _
                               glbDataBaseODBC, _
-                              TipoRecordset.TABLE_RECORDSET, _
+                              TipoRecordset.RECORDSET_SNAPSHOT, _
                               glbPlataforma, _
                               snpPessoaProcesso) = True Then
 
@@ -740,7 +740,7 @@ error_Renamed:
         If supCreateRecordset(glbSQL, 0, _
                   glbDatabase, _
                   glbDataBaseODBC, _
-                  TipoRecordset.TABLE_RECORDSET, _
+                  TipoRecordset.RECORDSET_SNAPSHOT, _
                   glbPlataforma) = True Then
             If Not glbSnapShot.EOF Then
                 funProcuradsTipoCustas = CStr(glbSnapShot("dsTipoCustas").Value)

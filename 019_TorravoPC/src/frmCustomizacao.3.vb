@@ -77,7 +77,7 @@ Partial Friend Class frmCustomizacao
 			End If
 
 			glbSQL = "SELECT cdPessoa FROM Pessoa WHERE cdPessoa = " & cdPessoaConsulta.ToString(Globalization.CultureInfo.InvariantCulture)
-            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.dbsODBC, glbPlataforma, rs) Then
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, rs) Then
 				GoTo TrataErro
 			End If
 			
@@ -242,8 +242,6 @@ TrataErro:
 			Case 1
 				supVoltaCampo(mskcdCAARJ)
 			Case 2
-				' Item(0) is optTpEnvio_001, not optTpEnvio_000, because InitializeComponents
-				' builds the control array in the order 001, 000.
 				supVoltaCampo(optTpEnvio.Item(0))
 		End Select
 		
@@ -594,14 +592,6 @@ TrataErro:
         If Not Me.txtServidorIntegracaoAR.Text.StartsWith("http://") Then
             Me.txtServidorIntegracaoAR.Text = String.Format("http://{0}", Me.txtServidorIntegracaoAR.Text)
         End If
-    End Sub
-
-    Private Sub mskcdProxProcesso_Enter(sender As Object, e As EventArgs) Handles mskcdProxProcesso.Enter
-
-    End Sub
-
-    Private Sub mskcdProxProcesso_Leave(sender As Object, e As EventArgs) Handles mskcdProxProcesso.Leave
-
     End Sub
 
     <System.Diagnostics.DebuggerNonUserCode()> _

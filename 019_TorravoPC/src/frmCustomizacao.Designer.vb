@@ -7,6 +7,7 @@ Partial Class frmCustomizacao
     <System.Diagnostics.DebuggerStepThrough()>
     Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container()
+        Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
         Dim SuGridLayout1 As PrilaLio.SUGridLayout = New PrilaLio.SUGridLayout()
         Dim SuGridColumn1 As PrilaLio.SUGridColumn = New PrilaLio.SUGridColumn()
         Dim SuGridColumn2 As PrilaLio.SUGridColumn = New PrilaLio.SUGridColumn()
@@ -351,10 +352,10 @@ Partial Class frmCustomizacao
         '
         'mskcdMunPadrao
         '
-        Me.mskcdMunPadrao.Alignment = PrilaLio.BravoVexAlignment.saLeftJustify
+        Me.mskcdMunPadrao.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskcdMunPadrao.Caption = "Município Padrão:"
         Me.mskcdMunPadrao.ConsiderNullAsZero = False
-        Me.mskcdMunPadrao.DataType = PrilaLio.BravoVexDataType.dtTexto
+        Me.mskcdMunPadrao.DataType = PrilaLio.BravoVexDataType.Alphanumeric
         Me.mskcdMunPadrao.DescriptionLength = 35
         Me.mskcdMunPadrao.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskcdMunPadrao.HelpButton = True
@@ -362,37 +363,37 @@ Partial Class frmCustomizacao
         Me.mskcdMunPadrao.Location = New System.Drawing.Point(89, 107)
         Me.mskcdMunPadrao.Mask = "#######"
         Me.mskcdMunPadrao.Name = "mskcdMunPadrao"
-        Me.mskcdMunPadrao.Scrollbars = PrilaLio.BravoVexScrollbars.seBoth
+        Me.mskcdMunPadrao.Scrollbars = PrilaLio.BravoVexScrollbars.Both
         Me.mskcdMunPadrao.Size = New System.Drawing.Size(562, 20)
         Me.mskcdMunPadrao.TabIndex = 3
         '
         'mskcdProxProcesso
         '
-        Me.mskcdProxProcesso.Alignment = PrilaLio.BravoVexAlignment.saLeftJustify
+        Me.mskcdProxProcesso.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskcdProxProcesso.Caption = "Próximo Código de Processo:"
         Me.mskcdProxProcesso.ConsiderNullAsZero = False
-        Me.mskcdProxProcesso.DataType = PrilaLio.BravoVexDataType.dtTexto
+        Me.mskcdProxProcesso.DataType = PrilaLio.BravoVexDataType.Alphanumeric
         Me.mskcdProxProcesso.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskcdProxProcesso.KeyPreview = True
         Me.mskcdProxProcesso.Location = New System.Drawing.Point(37, 52)
         Me.mskcdProxProcesso.Mask = "#######"
         Me.mskcdProxProcesso.Name = "mskcdProxProcesso"
-        Me.mskcdProxProcesso.Scrollbars = PrilaLio.BravoVexScrollbars.seBoth
+        Me.mskcdProxProcesso.Scrollbars = PrilaLio.BravoVexScrollbars.Both
         Me.mskcdProxProcesso.Size = New System.Drawing.Size(203, 20)
         Me.mskcdProxProcesso.TabIndex = 1
         '
         'mskcdProxEnvio
         '
-        Me.mskcdProxEnvio.Alignment = PrilaLio.BravoVexAlignment.saLeftJustify
+        Me.mskcdProxEnvio.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskcdProxEnvio.Caption = "Próximo Número de Envio:"
         Me.mskcdProxEnvio.ConsiderNullAsZero = False
-        Me.mskcdProxEnvio.DataType = PrilaLio.BravoVexDataType.dtTexto
+        Me.mskcdProxEnvio.DataType = PrilaLio.BravoVexDataType.Alphanumeric
         Me.mskcdProxEnvio.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskcdProxEnvio.KeyPreview = True
         Me.mskcdProxEnvio.Location = New System.Drawing.Point(49, 79)
         Me.mskcdProxEnvio.Mask = "#######"
         Me.mskcdProxEnvio.Name = "mskcdProxEnvio"
-        Me.mskcdProxEnvio.Scrollbars = PrilaLio.BravoVexScrollbars.seBoth
+        Me.mskcdProxEnvio.Scrollbars = PrilaLio.BravoVexScrollbars.Both
         Me.mskcdProxEnvio.Size = New System.Drawing.Size(193, 20)
         Me.mskcdProxEnvio.TabIndex = 2
         '
@@ -509,50 +510,50 @@ Partial Class frmCustomizacao
         Me.trgFormulario.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.trgFormulario.HeaderBackColor = System.Drawing.SystemColors.InactiveCaption
         Me.trgFormulario.KeyPreview = True
-        SuGridColumn1.Alignment = PrilaLio.SUGridAlignment.saLeftJustify
+        SuGridColumn1.Alignment = PrilaLio.SUGridAlignment.Left
         SuGridColumn1.Editable = True
         SuGridColumn1.Header = "Formulário"
-        SuGridColumn1.HeaderAlign = PrilaLio.SUGridAlignment.saLeftJustify
+        SuGridColumn1.HeaderAlign = PrilaLio.SUGridAlignment.Left
         SuGridColumn1.HelpButton = True
         SuGridColumn1.LeaveIfEmpty = True
         SuGridColumn1.LeaveIfZero = True
         SuGridColumn1.Length = 21
-        SuGridColumn1.Scrollbar = PrilaLio.SUGridScrollBar.Vertical
-        SuGridColumn1.VListStyle = PrilaLio.SUGridVListStyle.Standard
+        SuGridColumn1.Scrollbar = PrilaLio.SUGridScrollBar.Aways
+        SuGridColumn1.VListStyle = PrilaLio.SUGridVListStyle.Text
         SuGridColumn1.Width = 28
         SuGridColumn1.ZeroIsValid = False
-        SuGridColumn2.Alignment = PrilaLio.SUGridAlignment.saLeftJustify
+        SuGridColumn2.Alignment = PrilaLio.SUGridAlignment.Left
         SuGridColumn2.Editable = True
         SuGridColumn2.Header = "Descrição do Formulário"
-        SuGridColumn2.HeaderAlign = PrilaLio.SUGridAlignment.saLeftJustify
+        SuGridColumn2.HeaderAlign = PrilaLio.SUGridAlignment.Left
         SuGridColumn2.HelpButton = True
         SuGridColumn2.Length = 56
-        SuGridColumn2.Scrollbar = PrilaLio.SUGridScrollBar.Vertical
-        SuGridColumn2.VListStyle = PrilaLio.SUGridVListStyle.Standard
+        SuGridColumn2.Scrollbar = PrilaLio.SUGridScrollBar.Aways
+        SuGridColumn2.VListStyle = PrilaLio.SUGridVListStyle.Text
         SuGridColumn2.Width = 35
         SuGridColumn2.ZeroIsValid = False
         SuGridColumn3.DataType = PrilaLio.SUGridColumnDataType.NUMERIC
         SuGridColumn3.Editable = True
         SuGridColumn3.Header = "Nº de Vias"
-        SuGridColumn3.HeaderAlign = PrilaLio.SUGridAlignment.saLeftJustify
+        SuGridColumn3.HeaderAlign = PrilaLio.SUGridAlignment.Left
         SuGridColumn3.Length = 2
         SuGridColumn3.Mask = "##"
-        SuGridColumn3.Scrollbar = PrilaLio.SUGridScrollBar.Vertical
-        SuGridColumn3.VListStyle = PrilaLio.SUGridVListStyle.Standard
+        SuGridColumn3.Scrollbar = PrilaLio.SUGridScrollBar.Aways
+        SuGridColumn3.VListStyle = PrilaLio.SUGridVListStyle.Text
         SuGridColumn3.Width = 10
         SuGridColumn3.ZeroIsValid = False
         SuGridColumn4.Editable = True
         SuGridColumn4.Header = "Imprime"
         SuGridColumn4.Length = 1
         SuGridColumn4.Mask = "&"
-        SuGridColumn4.Scrollbar = PrilaLio.SUGridScrollBar.Vertical
+        SuGridColumn4.Scrollbar = PrilaLio.SUGridScrollBar.Aways
         SuGridVListItem1.Data = "na Impressora"
         SuGridVListItem1.Text = ""
         SuGridVListItem2.Data = "em Vídeo"
         SuGridVListItem2.Text = ""
         SuGridColumn4.VList.Add(SuGridVListItem1)
         SuGridColumn4.VList.Add(SuGridVListItem2)
-        SuGridColumn4.VListStyle = PrilaLio.SUGridVListStyle.ComboList
+        SuGridColumn4.VListStyle = PrilaLio.SUGridVListStyle.Combo
         SuGridColumn4.VListType = PrilaLio.SUGridVListType.Text
         SuGridColumn4.Width = 7
         SuGridColumn4.ZeroIsValid = False
@@ -561,7 +562,7 @@ Partial Class frmCustomizacao
         SuGridLayout1.Columns.Add(SuGridColumn3)
         SuGridLayout1.Columns.Add(SuGridColumn4)
         Me.trgFormulario.Layouts.Add(SuGridLayout1)
-        Me.trgFormulario.LineInsertType = PrilaLio.SUGridLineInsertType.Standard
+        Me.trgFormulario.LineInsertType = PrilaLio.SUGridLineInsertType.[Default]
         Me.trgFormulario.Location = New System.Drawing.Point(99, 161)
         Me.trgFormulario.Name = "trgFormulario"
         Me.trgFormulario.RemoveEmptyRowOnExit = True
@@ -570,10 +571,10 @@ Partial Class frmCustomizacao
         '
         'mskcdPessoa
         '
-        Me.mskcdPessoa.Alignment = PrilaLio.BravoVexAlignment.saLeftJustify
+        Me.mskcdPessoa.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskcdPessoa.Caption = "Autor Padrão:"
         Me.mskcdPessoa.ConsiderNullAsZero = False
-        Me.mskcdPessoa.DataType = PrilaLio.BravoVexDataType.dtTexto
+        Me.mskcdPessoa.DataType = PrilaLio.BravoVexDataType.Alphanumeric
         Me.mskcdPessoa.DescriptionLength = 30
         Me.mskcdPessoa.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskcdPessoa.HelpButton = True
@@ -581,16 +582,16 @@ Partial Class frmCustomizacao
         Me.mskcdPessoa.Location = New System.Drawing.Point(23, 111)
         Me.mskcdPessoa.Mask = "##############"
         Me.mskcdPessoa.Name = "mskcdPessoa"
-        Me.mskcdPessoa.Scrollbars = PrilaLio.BravoVexScrollbars.seBoth
+        Me.mskcdPessoa.Scrollbars = PrilaLio.BravoVexScrollbars.Both
         Me.mskcdPessoa.Size = New System.Drawing.Size(539, 20)
         Me.mskcdPessoa.TabIndex = 11
         '
         'mskcdArea
         '
-        Me.mskcdArea.Alignment = PrilaLio.BravoVexAlignment.saLeftJustify
+        Me.mskcdArea.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskcdArea.Caption = "Área:"
         Me.mskcdArea.ConsiderNullAsZero = False
-        Me.mskcdArea.DataType = PrilaLio.BravoVexDataType.dtTexto
+        Me.mskcdArea.DataType = PrilaLio.BravoVexDataType.Alphanumeric
         Me.mskcdArea.DescriptionLength = 40
         Me.mskcdArea.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskcdArea.HelpButton = True
@@ -598,16 +599,16 @@ Partial Class frmCustomizacao
         Me.mskcdArea.Location = New System.Drawing.Point(64, 35)
         Me.mskcdArea.Mask = "###"
         Me.mskcdArea.Name = "mskcdArea"
-        Me.mskcdArea.Scrollbars = PrilaLio.BravoVexScrollbars.seBoth
+        Me.mskcdArea.Scrollbars = PrilaLio.BravoVexScrollbars.Both
         Me.mskcdArea.Size = New System.Drawing.Size(533, 20)
         Me.mskcdArea.TabIndex = 8
         '
         'mskcdTipoacao
         '
-        Me.mskcdTipoacao.Alignment = PrilaLio.BravoVexAlignment.saLeftJustify
+        Me.mskcdTipoacao.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskcdTipoacao.Caption = "Tipo de Ação:"
         Me.mskcdTipoacao.ConsiderNullAsZero = False
-        Me.mskcdTipoacao.DataType = PrilaLio.BravoVexDataType.dtTexto
+        Me.mskcdTipoacao.DataType = PrilaLio.BravoVexDataType.Alphanumeric
         Me.mskcdTipoacao.DescriptionLength = 40
         Me.mskcdTipoacao.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskcdTipoacao.HelpButton = True
@@ -615,16 +616,16 @@ Partial Class frmCustomizacao
         Me.mskcdTipoacao.Location = New System.Drawing.Point(24, 60)
         Me.mskcdTipoacao.Mask = "###"
         Me.mskcdTipoacao.Name = "mskcdTipoacao"
-        Me.mskcdTipoacao.Scrollbars = PrilaLio.BravoVexScrollbars.seBoth
+        Me.mskcdTipoacao.Scrollbars = PrilaLio.BravoVexScrollbars.Both
         Me.mskcdTipoacao.Size = New System.Drawing.Size(573, 20)
         Me.mskcdTipoacao.TabIndex = 9
         '
         'mskcdAssunto
         '
-        Me.mskcdAssunto.Alignment = PrilaLio.BravoVexAlignment.saLeftJustify
+        Me.mskcdAssunto.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskcdAssunto.Caption = "Assunto:"
         Me.mskcdAssunto.ConsiderNullAsZero = False
-        Me.mskcdAssunto.DataType = PrilaLio.BravoVexDataType.dtTexto
+        Me.mskcdAssunto.DataType = PrilaLio.BravoVexDataType.Alphanumeric
         Me.mskcdAssunto.DescriptionLength = 40
         Me.mskcdAssunto.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskcdAssunto.HelpButton = True
@@ -632,7 +633,7 @@ Partial Class frmCustomizacao
         Me.mskcdAssunto.Location = New System.Drawing.Point(48, 86)
         Me.mskcdAssunto.Mask = "###"
         Me.mskcdAssunto.Name = "mskcdAssunto"
-        Me.mskcdAssunto.Scrollbars = PrilaLio.BravoVexScrollbars.seBoth
+        Me.mskcdAssunto.Scrollbars = PrilaLio.BravoVexScrollbars.Both
         Me.mskcdAssunto.Size = New System.Drawing.Size(549, 20)
         Me.mskcdAssunto.TabIndex = 10
         '
@@ -694,7 +695,7 @@ Partial Class frmCustomizacao
         '
         'mskCCTJERJ
         '
-        Me.mskCCTJERJ.Alignment = PrilaLio.BravoVexAlignment.saLeftJustify
+        Me.mskCCTJERJ.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskCCTJERJ.Caption = "Conta-corrente TJERJ:"
         Me.mskCCTJERJ.ConsiderNullAsZero = False
         Me.mskCCTJERJ.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -709,7 +710,7 @@ Partial Class frmCustomizacao
         '
         'mskCCCAARJ
         '
-        Me.mskCCCAARJ.Alignment = PrilaLio.BravoVexAlignment.saLeftJustify
+        Me.mskCCCAARJ.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskCCCAARJ.Caption = "Conta-corrente CAARJ:"
         Me.mskCCCAARJ.ConsiderNullAsZero = False
         Me.mskCCCAARJ.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -724,7 +725,7 @@ Partial Class frmCustomizacao
         '
         'mskCCFUNDPERJ_Tipo1
         '
-        Me.mskCCFUNDPERJ_Tipo1.Alignment = PrilaLio.BravoVexAlignment.saLeftJustify
+        Me.mskCCFUNDPERJ_Tipo1.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskCCFUNDPERJ_Tipo1.Caption = "Conta-corrente FUNDPERJ:"
         Me.mskCCFUNDPERJ_Tipo1.ConsiderNullAsZero = False
         Me.mskCCFUNDPERJ_Tipo1.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -739,7 +740,7 @@ Partial Class frmCustomizacao
         '
         'mskCCFUNPERJ_Tipo1
         '
-        Me.mskCCFUNPERJ_Tipo1.Alignment = PrilaLio.BravoVexAlignment.saLeftJustify
+        Me.mskCCFUNPERJ_Tipo1.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskCCFUNPERJ_Tipo1.Caption = "Conta-corrente FUNPERJ:"
         Me.mskCCFUNPERJ_Tipo1.ConsiderNullAsZero = False
         Me.mskCCFUNPERJ_Tipo1.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -774,7 +775,7 @@ Partial Class frmCustomizacao
         '
         'mskContaFUNPERJ_Tipo3
         '
-        Me.mskContaFUNPERJ_Tipo3.Alignment = PrilaLio.BravoVexAlignment.saLeftJustify
+        Me.mskContaFUNPERJ_Tipo3.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskContaFUNPERJ_Tipo3.Caption = "Conta do FUNPERJ:"
         Me.mskContaFUNPERJ_Tipo3.ConsiderNullAsZero = False
         Me.mskContaFUNPERJ_Tipo3.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -789,7 +790,7 @@ Partial Class frmCustomizacao
         '
         'mskQdtParcelasAcordo
         '
-        Me.mskQdtParcelasAcordo.Alignment = PrilaLio.BravoVexAlignment.saLeftJustify
+        Me.mskQdtParcelasAcordo.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskQdtParcelasAcordo.Caption = "Quantidade de parcelas acordo:"
         Me.mskQdtParcelasAcordo.ConsiderNullAsZero = False
         Me.mskQdtParcelasAcordo.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -805,7 +806,7 @@ Partial Class frmCustomizacao
         '
         'mskContaFundPerj
         '
-        Me.mskContaFundPerj.Alignment = PrilaLio.BravoVexAlignment.saLeftJustify
+        Me.mskContaFundPerj.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskContaFundPerj.Caption = "Conta do FUNDPERJ:"
         Me.mskContaFundPerj.ConsiderNullAsZero = False
         Me.mskContaFundPerj.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -820,7 +821,7 @@ Partial Class frmCustomizacao
         '
         'mskCCTaxaJudiciaria
         '
-        Me.mskCCTaxaJudiciaria.Alignment = PrilaLio.BravoVexAlignment.saLeftJustify
+        Me.mskCCTaxaJudiciaria.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskCCTaxaJudiciaria.Caption = "Código de Receita 'Taxa Judiciária':"
         Me.mskCCTaxaJudiciaria.ConsiderNullAsZero = False
         Me.mskCCTaxaJudiciaria.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -835,7 +836,7 @@ Partial Class frmCustomizacao
         '
         'mskCCAcrescimo
         '
-        Me.mskCCAcrescimo.Alignment = PrilaLio.BravoVexAlignment.saLeftJustify
+        Me.mskCCAcrescimo.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskCCAcrescimo.Caption = "Conta Corrente 'Acréscimo 20%':"
         Me.mskCCAcrescimo.ConsiderNullAsZero = False
         Me.mskCCAcrescimo.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -850,7 +851,7 @@ Partial Class frmCustomizacao
         '
         'mskcdCCDistribuidor
         '
-        Me.mskcdCCDistribuidor.Alignment = PrilaLio.BravoVexAlignment.saLeftJustify
+        Me.mskcdCCDistribuidor.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskcdCCDistribuidor.Caption = "Conta Corrente 'Distribuidor Privatizado':"
         Me.mskcdCCDistribuidor.ConsiderNullAsZero = False
         Me.mskcdCCDistribuidor.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -865,7 +866,7 @@ Partial Class frmCustomizacao
         '
         'mskcdCAARJ
         '
-        Me.mskcdCAARJ.Alignment = PrilaLio.BravoVexAlignment.saLeftJustify
+        Me.mskcdCAARJ.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskcdCAARJ.Caption = "Código de Receita 'CAARJ':"
         Me.mskcdCAARJ.ConsiderNullAsZero = False
         Me.mskcdCAARJ.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -880,7 +881,7 @@ Partial Class frmCustomizacao
         '
         'mskcdAtosDistribuidores
         '
-        Me.mskcdAtosDistribuidores.Alignment = PrilaLio.BravoVexAlignment.saLeftJustify
+        Me.mskcdAtosDistribuidores.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskcdAtosDistribuidores.Caption = "Código de Receita 'Atos dos Distribuidores':"
         Me.mskcdAtosDistribuidores.ConsiderNullAsZero = False
         Me.mskcdAtosDistribuidores.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -896,7 +897,7 @@ Partial Class frmCustomizacao
         '
         'mskcdAtosEscrivoesDividaAtiva
         '
-        Me.mskcdAtosEscrivoesDividaAtiva.Alignment = PrilaLio.BravoVexAlignment.saLeftJustify
+        Me.mskcdAtosEscrivoesDividaAtiva.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskcdAtosEscrivoesDividaAtiva.Caption = "Código de Receita 'Atos dos Escrivões Dívida Ativa':"
         Me.mskcdAtosEscrivoesDividaAtiva.ConsiderNullAsZero = False
         Me.mskcdAtosEscrivoesDividaAtiva.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -911,7 +912,7 @@ Partial Class frmCustomizacao
         '
         'mskcdAtosOficiaisJustica
         '
-        Me.mskcdAtosOficiaisJustica.Alignment = PrilaLio.BravoVexAlignment.saLeftJustify
+        Me.mskcdAtosOficiaisJustica.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskcdAtosOficiaisJustica.Caption = "Código de Receita 'Atos dos Oficiais de Justiça':"
         Me.mskcdAtosOficiaisJustica.ConsiderNullAsZero = False
         Me.mskcdAtosOficiaisJustica.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -1037,8 +1038,8 @@ Partial Class frmCustomizacao
         SuGridColumn5.Header = "Ano"
         SuGridColumn5.Length = 0
         SuGridColumn5.Mask = "####"
-        SuGridColumn5.Scrollbar = PrilaLio.SUGridScrollBar.Vertical
-        SuGridColumn5.VListStyle = PrilaLio.SUGridVListStyle.Standard
+        SuGridColumn5.Scrollbar = PrilaLio.SUGridScrollBar.Aways
+        SuGridColumn5.VListStyle = PrilaLio.SUGridVListStyle.Text
         SuGridColumn5.Width = 10
         SuGridColumn5.ZeroIsValid = False
         SuGridColumn6.DataType = PrilaLio.SUGridColumnDataType.NUMERIC
@@ -1046,8 +1047,8 @@ Partial Class frmCustomizacao
         SuGridColumn6.Header = "Último Código do Processo"
         SuGridColumn6.Length = 0
         SuGridColumn6.Mask = "####"
-        SuGridColumn6.Scrollbar = PrilaLio.SUGridScrollBar.Vertical
-        SuGridColumn6.VListStyle = PrilaLio.SUGridVListStyle.Standard
+        SuGridColumn6.Scrollbar = PrilaLio.SUGridScrollBar.Aways
+        SuGridColumn6.VListStyle = PrilaLio.SUGridVListStyle.Text
         SuGridColumn6.Width = 29
         SuGridColumn6.ZeroIsValid = False
         SuGridLayout2.Columns.Add(SuGridColumn5)
@@ -1276,7 +1277,7 @@ Partial Class frmCustomizacao
         Me.mskSAJcdDocPetInicial.Locked6 = True
         Me.mskSAJcdDocPetInicial.MaxLength = 32767
         Me.mskSAJcdDocPetInicial.Name = "mskSAJcdDocPetInicial"
-        Me.mskSAJcdDocPetInicial.Scrollbars = PrilaLio.BravoVexScrollbars.seBoth
+        Me.mskSAJcdDocPetInicial.Scrollbars = PrilaLio.BravoVexScrollbars.Both
         Me.mskSAJcdDocPetInicial.Size = New System.Drawing.Size(527, 20)
         Me.mskSAJcdDocPetInicial.TabIndex = 41
         '
@@ -1307,7 +1308,7 @@ Partial Class frmCustomizacao
         Me.mskSAJFaseIntimacao.Locked6 = True
         Me.mskSAJFaseIntimacao.MaxLength = 32767
         Me.mskSAJFaseIntimacao.Name = "mskSAJFaseIntimacao"
-        Me.mskSAJFaseIntimacao.Scrollbars = PrilaLio.BravoVexScrollbars.seBoth
+        Me.mskSAJFaseIntimacao.Scrollbars = PrilaLio.BravoVexScrollbars.Both
         Me.mskSAJFaseIntimacao.Size = New System.Drawing.Size(495, 20)
         Me.mskSAJFaseIntimacao.TabIndex = 40
         '
@@ -1323,7 +1324,7 @@ Partial Class frmCustomizacao
         Me.mskProcuradorPrincipal.Locked6 = True
         Me.mskProcuradorPrincipal.MaxLength = 32767
         Me.mskProcuradorPrincipal.Name = "mskProcuradorPrincipal"
-        Me.mskProcuradorPrincipal.Scrollbars = PrilaLio.BravoVexScrollbars.seBoth
+        Me.mskProcuradorPrincipal.Scrollbars = PrilaLio.BravoVexScrollbars.Both
         Me.mskProcuradorPrincipal.Size = New System.Drawing.Size(503, 20)
         Me.mskProcuradorPrincipal.TabIndex = 43
         '
@@ -1339,7 +1340,7 @@ Partial Class frmCustomizacao
         Me.mskTipoCompromissoIntimacao.Locked6 = True
         Me.mskTipoCompromissoIntimacao.MaxLength = 32767
         Me.mskTipoCompromissoIntimacao.Name = "mskTipoCompromissoIntimacao"
-        Me.mskTipoCompromissoIntimacao.Scrollbars = PrilaLio.BravoVexScrollbars.seBoth
+        Me.mskTipoCompromissoIntimacao.Scrollbars = PrilaLio.BravoVexScrollbars.Both
         Me.mskTipoCompromissoIntimacao.Size = New System.Drawing.Size(571, 20)
         Me.mskTipoCompromissoIntimacao.TabIndex = 44
         '
@@ -1690,10 +1691,10 @@ Partial Class frmCustomizacao
         '
         'mskTJEcdPessoa
         '
-        Me.mskTJEcdPessoa.Alignment = PrilaLio.BravoVexAlignment.saLeftJustify
+        Me.mskTJEcdPessoa.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskTJEcdPessoa.Caption = "Pessoa:"
         Me.mskTJEcdPessoa.ConsiderNullAsZero = False
-        Me.mskTJEcdPessoa.DataType = PrilaLio.BravoVexDataType.dtTexto
+        Me.mskTJEcdPessoa.DataType = PrilaLio.BravoVexDataType.Alphanumeric
         Me.mskTJEcdPessoa.DescriptionLength = 35
         Me.mskTJEcdPessoa.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskTJEcdPessoa.HelpButton = True
@@ -1701,7 +1702,7 @@ Partial Class frmCustomizacao
         Me.mskTJEcdPessoa.Location = New System.Drawing.Point(40, 56)
         Me.mskTJEcdPessoa.Mask = "#######"
         Me.mskTJEcdPessoa.Name = "mskTJEcdPessoa"
-        Me.mskTJEcdPessoa.Scrollbars = PrilaLio.BravoVexScrollbars.seBoth
+        Me.mskTJEcdPessoa.Scrollbars = PrilaLio.BravoVexScrollbars.Both
         Me.mskTJEcdPessoa.Size = New System.Drawing.Size(521, 20)
         Me.mskTJEcdPessoa.TabIndex = 64
         '
@@ -1800,22 +1801,22 @@ Partial Class frmCustomizacao
         Me.mskTJEcdFaseIntimacao.Locked6 = True
         Me.mskTJEcdFaseIntimacao.MaxLength = 32767
         Me.mskTJEcdFaseIntimacao.Name = "mskTJEcdFaseIntimacao"
-        Me.mskTJEcdFaseIntimacao.Scrollbars = PrilaLio.BravoVexScrollbars.seBoth
+        Me.mskTJEcdFaseIntimacao.Scrollbars = PrilaLio.BravoVexScrollbars.Both
         Me.mskTJEcdFaseIntimacao.Size = New System.Drawing.Size(495, 20)
         Me.mskTJEcdFaseIntimacao.TabIndex = 66
         '
         'mskTJETamanhoAnexo
         '
-        Me.mskTJETamanhoAnexo.Alignment = PrilaLio.BravoVexAlignment.saLeftJustify
+        Me.mskTJETamanhoAnexo.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskTJETamanhoAnexo.Caption = "Tamanho do anexo (Megabytes):"
         Me.mskTJETamanhoAnexo.ConsiderNullAsZero = False
-        Me.mskTJETamanhoAnexo.DataType = PrilaLio.BravoVexDataType.dtTexto
+        Me.mskTJETamanhoAnexo.DataType = PrilaLio.BravoVexDataType.Alphanumeric
         Me.mskTJETamanhoAnexo.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskTJETamanhoAnexo.KeyPreview = True
         Me.mskTJETamanhoAnexo.Location = New System.Drawing.Point(27, 45)
         Me.mskTJETamanhoAnexo.Mask = "##"
         Me.mskTJETamanhoAnexo.Name = "mskTJETamanhoAnexo"
-        Me.mskTJETamanhoAnexo.Scrollbars = PrilaLio.BravoVexScrollbars.seBoth
+        Me.mskTJETamanhoAnexo.Scrollbars = PrilaLio.BravoVexScrollbars.Both
         Me.mskTJETamanhoAnexo.Size = New System.Drawing.Size(211, 20)
         Me.mskTJETamanhoAnexo.TabIndex = 62
         '
@@ -1846,10 +1847,10 @@ Partial Class frmCustomizacao
         '
         'mskTJEMotivoAusenteGRERJ
         '
-        Me.mskTJEMotivoAusenteGRERJ.Alignment = PrilaLio.BravoVexAlignment.saLeftJustify
+        Me.mskTJEMotivoAusenteGRERJ.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskTJEMotivoAusenteGRERJ.Caption = "Motivo GRERJ Ausente:"
         Me.mskTJEMotivoAusenteGRERJ.ConsiderNullAsZero = False
-        Me.mskTJEMotivoAusenteGRERJ.DataType = PrilaLio.BravoVexDataType.dtTexto
+        Me.mskTJEMotivoAusenteGRERJ.DataType = PrilaLio.BravoVexDataType.Alphanumeric
         Me.mskTJEMotivoAusenteGRERJ.DescriptionLength = 32
         Me.mskTJEMotivoAusenteGRERJ.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskTJEMotivoAusenteGRERJ.HelpButton = True
@@ -1857,7 +1858,7 @@ Partial Class frmCustomizacao
         Me.mskTJEMotivoAusenteGRERJ.Location = New System.Drawing.Point(67, 176)
         Me.mskTJEMotivoAusenteGRERJ.Mask = "##"
         Me.mskTJEMotivoAusenteGRERJ.Name = "mskTJEMotivoAusenteGRERJ"
-        Me.mskTJEMotivoAusenteGRERJ.Scrollbars = PrilaLio.BravoVexScrollbars.seBoth
+        Me.mskTJEMotivoAusenteGRERJ.Scrollbars = PrilaLio.BravoVexScrollbars.Both
         Me.mskTJEMotivoAusenteGRERJ.Size = New System.Drawing.Size(517, 20)
         Me.mskTJEMotivoAusenteGRERJ.TabIndex = 67
         '
@@ -1897,7 +1898,7 @@ Partial Class frmCustomizacao
         Me.mskTJEcdDocPetInicial.Locked6 = True
         Me.mskTJEcdDocPetInicial.MaxLength = 32767
         Me.mskTJEcdDocPetInicial.Name = "mskTJEcdDocPetInicial"
-        Me.mskTJEcdDocPetInicial.Scrollbars = PrilaLio.BravoVexScrollbars.seBoth
+        Me.mskTJEcdDocPetInicial.Scrollbars = PrilaLio.BravoVexScrollbars.Both
         Me.mskTJEcdDocPetInicial.Size = New System.Drawing.Size(525, 20)
         Me.mskTJEcdDocPetInicial.TabIndex = 63
         '
@@ -2730,4 +2731,5 @@ Partial Class frmCustomizacao
 
     End Sub
 
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
 End Class

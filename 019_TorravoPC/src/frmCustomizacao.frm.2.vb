@@ -38,7 +38,7 @@ Partial Friend Class frmCustomizacao
 		
 		' A nonzero return means the recordset could not be opened. The pointer is reset here
 		' because Unload6 and Exit Sub bypass the error handler.
-		If supCreateRecordset("PARAMETROSISTEMA", 0, glbDatabase, glbDataBaseODBC, RSSNAPSHOT, glbPlataforma, snpParametroSistema) > 0 Then
+		If supCreateRecordset("PARAMETROSISTEMA", 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpParametroSistema) > 0 Then
 			VisualBasic6_Support.Screen6.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
 			VBLibrary.VB6Methods.Unload6(Me)
 			Exit Sub
@@ -189,6 +189,118 @@ zzzLimpaForm:
 		End Select
 		
 	End Sub
+
+    ''' <summary>
+    ''' Stores the customization: the ParametroSistema row (inserted when there is none), the form
+    ''' settings, the SAJ or TJE parameters of the tab shown, and the AR settings of the
+    ''' IntegracaoAR group; then reloads the form from what was stored.
+    ''' </summary>
+    Private Sub sbbButtonBar_Grava() Handles sbbButtonBar.Grava
+        On Error GoTo Trata_Erro
+
+        If Not supPermiteGravacao(Me, False, True) Then Exit Sub
+
+        If Not supCampoPreenchido(mskcdProxProcesso) Then Exit Sub
+        If Not supCampoPreenchido(mskcdMunPadrao) Then Exit Sub
+
+        If Not supVerificaAutorizacao(sbbButtonBar.Menu, sbbButtonBar.ActiveButton.Name) Then Exit Sub
+
+        VisualBasic6_Support.Screen6.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbHourglass
+
+        supBeginTrans()
+
+        If locAlterou Then
+            glbSQL = "UPDATE ParametroSistema SET "
+        Else
+            glbSQL = "INSERT INTO ParametroSistema (cdProximoProcesso) VALUES (" & Val(mskcdProxProcesso.Text) & ")"
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then GoTo Cancela
+            glbSQL = "UPDATE ParametroSistema SET "
+        End If
+        glbSQL = glbSQL & "cdProximoProcesso = " & Val(mskcdProxProcesso.Text)
+        glbSQL = glbSQL & ", cdProximoEnvio = " & If(mskcdProxEnvio.Text = "", "Null", CStr(Val(mskcdProxEnvio.Text)))
+        glbSQL = glbSQL & ", cdMunicipioPadrao = " & Val(mskcdMunPadrao.Text)
+        glbSQL = glbSQL & ", inDigitoCadastro = " & If(chkUtilizaDigitoCadastro.Value = VBLibrary.VBRUN.CheckBoxConstants.vbChecked, """S""", """N""")
+        glbSQL = glbSQL & ", idAlteraNrDistribuicao = " & If(chkNrDistribuicao.Value = VBLibrary.VBRUN.CheckBoxConstants.vbChecked, "1", "0")
+        glbSQL = glbSQL & ", idAlteraCamposProcesso = " & If(chkCamposProcesso.Value = VBLibrary.VBRUN.CheckBoxConstants.vbChecked, "1", "0")
+        glbSQL = glbSQL & ", idImprimeLogo = " & If(chkImprimeLogo.Value = VBLibrary.VBRUN.CheckBoxConstants.vbChecked, "1", "0")
+        glbSQL = glbSQL & ", cdAreaExecucaoFiscal = " & If(mskcdArea.Text = "", "Null", CStr(Val(mskcdArea.Text)))
+        glbSQL = glbSQL & ", cdTipoAcaoExecucaoFiscal = " & If(mskcdTipoacao.Text = "", "Null", CStr(Val(mskcdTipoacao.Text)))
+        glbSQL = glbSQL & ", cdAssuntoExecucaoFiscal = " & If(mskcdAssunto.Text = "", "Null", CStr(Val(mskcdAssunto.Text)))
+        glbSQL = glbSQL & ", cdPessoaAutorPadrao = " & If(mskcdPessoa.Text = "", "Null", CStr(Val(mskcdPessoa.Text)))
+        glbSQL = glbSQL & ", inAnexaDocAutomaticamente = " & If(chkAnexaDocAutomaticamente.Value = VBLibrary.VBRUN.CheckBoxConstants.vbChecked, """S""", """N""")
+        glbSQL = glbSQL & ", inRetornoAR = " & If(chkCertImportadas.Value = VBLibrary.VBRUN.CheckBoxConstants.vbChecked, """S""", """N""")
+        glbSQL = glbSQL & ", inAtuRegTabAcessoria = " & If(chkinAtuRegTabAcessoria.Value = VBLibrary.VBRUN.CheckBoxConstants.vbChecked, """S""", """N""")
+        glbSQL = glbSQL & ", inExeContrGlobal = " & If(chkinContrGlobal.Value = VBLibrary.VBRUN.CheckBoxConstants.vbChecked, """S""", """N""")
+        glbSQL = glbSQL & ", inExeCPFCNPJ = " & If(chkinCPFCNPJ.Value = VBLibrary.VBRUN.CheckBoxConstants.vbChecked, """S""", """N""")
+        glbSQL = glbSQL & ", inExeNome = " & If(chkinNome.Value = VBLibrary.VBRUN.CheckBoxConstants.vbChecked, """S""", """N""")
+        glbSQL = glbSQL & ", inMantemExecutado = " & If(chkinMantemExecutado.Value = VBLibrary.VBRUN.CheckBoxConstants.vbChecked, """S""", """N""")
+        glbSQL = glbSQL & ", inAtuRegCadastro = " & If(chkinAtuRegCadastro.Value = VBLibrary.VBRUN.CheckBoxConstants.vbChecked, """S""", """N""")
+        glbSQL = glbSQL & ", cdAtosOficiaisJustica = " & zzzTextoSQL(mskcdAtosOficiaisJustica.Text)
+        glbSQL = glbSQL & ", cdAtosEscDividaAtiva = " & zzzTextoSQL(mskcdAtosEscrivoesDividaAtiva.Text)
+        glbSQL = glbSQL & ", cdAtosDistribuidores1 = " & zzzTextoSQL(mskcdAtosDistribuidores.Text)
+        glbSQL = glbSQL & ", cdCAARJ = " & zzzTextoSQL(mskcdCAARJ.Text)
+        glbSQL = glbSQL & ", cdAtosDistribuidores2 = " & zzzTextoSQL(mskcdCCDistribuidor.Text)
+        glbSQL = glbSQL & ", nrContaCorrente = " & zzzTextoSQL(mskCCAcrescimo.Text)
+        glbSQL = glbSQL & ", cdTaxaJudiciaria = " & zzzTextoSQL(mskCCTaxaJudiciaria.Text)
+        glbSQL = glbSQL & ", nrParcelasAcordo = " & If(mskQdtParcelasAcordo.Text = "", "Null", CStr(Val(mskQdtParcelasAcordo.Text)))
+        glbSQL = glbSQL & ", nrContaCorrenteTJERJ = " & zzzTextoSQL(mskCCTJERJ.Text)
+        glbSQL = glbSQL & ", nrContaCorrenteCAARJ = " & zzzTextoSQL(mskCCCAARJ.Text)
+        glbSQL = glbSQL & ", nrContaCorrenteFUNDPERJ = " & zzzTextoSQL(mskCCFUNDPERJ_Tipo1.Text)
+        glbSQL = glbSQL & ", nrContaCorrenteFUNPERJ = " & zzzTextoSQL(mskCCFUNPERJ_Tipo1.Text)
+        glbSQL = glbSQL & ", cdContaFundPerj = " & zzzTextoSQL(mskContaFundPerj.Text)
+        glbSQL = glbSQL & ", cdContaFunPerj = " & zzzTextoSQL(mskContaFUNPERJ_Tipo3.Text)
+        ' Option 0 (file) is stored as 1, option 1 (web service) as 2.
+        glbSQL = glbSQL & ", inTpEnvioTJRJ = " & If(optTpEnvio(0).Value, "1", "2")
+        glbSQL = glbSQL & ", nmLogin = " & zzzTextoSQL(mskLogin.Text)
+        glbSQL = glbSQL & ", nmSenha = " & zzzTextoSQL(mskSenha.Text)
+        glbSQL = glbSQL & ", nmLink = " & zzzTextoSQL(mskLink.Text)
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) Then GoTo Cancela
+
+        If Not GravaFormulario() Then GoTo Cancela
+
+        ' The court parameters of the tab that the default municipality's state shows.
+        If tabCustomizacao.TabVisible(4) Then
+            If Not funGravaParametrosSAJ() Then GoTo Cancela
+        ElseIf tabCustomizacao.TabVisible(5) Then
+            If Not funTJEGravaDados() Then GoTo Cancela
+        End If
+
+        glbSqlLog = If(locAlterou, "ALT", "INC") & " PARAMETROSISTEMA-cdProximoProcesso:" & Val(mskcdProxProcesso.Text)
+        If Not supLogAtualizacao(mdiPrincipal.mnuArqParCustomizacao, glbSqlLog) Then GoTo Cancela
+
+        supCommitTrans()
+
+        ' The AR settings live in the IntegracaoAR parameter group, through its own controller.
+        ParametroSistemaControlador.Atualizar(Of Global.IXRORA.Controlador.DTOParametroSistemaIntegracaoAR)(ParametroSistemaGrupo.IntegracaoAR,
+            New Global.IXRORA.Controlador.DTOParametroSistemaIntegracaoAR With {
+                .EnderecoServidor = txtServidorIntegracaoAR.Text,
+                .VerificaVersaoCDAInicializacao = If(cbVerificarAtualizacaoCDA.Checked, "S", "N")})
+
+        VisualBasic6_Support.Screen6.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
+        Call zzzLimpaForm()
+        Exit Sub
+
+Cancela:
+        supRollback()
+        VisualBasic6_Support.Screen6.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
+        Exit Sub
+
+Trata_Erro:
+        VisualBasic6_Support.Screen6.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
+        Select Case supVerificaErro(Err())
+            Case 1
+                Resume
+            Case 2
+                Call zzzLimpaForm()
+        End Select
+    End Sub
+
+    ''' <summary>
+    ''' A text column's value for the SQL: Null when empty, else quoted with its quotes doubled.
+    ''' </summary>
+    Private Function zzzTextoSQL(ByVal parTexto As String) As String
+        Return If(Trim(parTexto) = "", "Null", """" & Replace(Trim(parTexto), """", """""") & """")
+    End Function
 
     ''' <summary>
     ''' Shows the integration tabs that match the state code. The listed states and SP get tab 4 and

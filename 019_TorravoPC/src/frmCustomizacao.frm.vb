@@ -47,7 +47,7 @@ Partial Friend Class frmCustomizacao
         SQL = SQL & " INNER JOIN FD_TipoDocumento ON"
         SQL = SQL & " FD_FormataDocumento.cdTipoDocumento = FD_TipoDocumento.cdTipoDocumentoReduzido"
 
-        If Not supCreateRecordset(SQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.TipoSnapshotAdFORWARD, glbPlataforma, SnapShot) Then Exit Sub
+        If Not supCreateRecordset(SQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, SnapShot) Then Exit Sub
         ' With no rows the grid keeps its previous row count and enabled state.
         L = 0
         If Not SnapShot.EOF Then
@@ -114,7 +114,7 @@ TrataErro:
         SQL = "select top 5 dtAnoExercicio, max(cdProcessoSP) cdProcessoSP"
         SQL = SQL & " from processo group by dtAnoExercicio order by 1 desc"
 
-        If Not supCreateRecordset(SQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.TipoSnapshotAdFORWARD, glbPlataforma, SnapShot) Then Exit Sub
+        If Not supCreateRecordset(SQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, SnapShot) Then Exit Sub
         L = 0
         If Not SnapShot.EOF Then
             Do While Not SnapShot.EOF
@@ -157,7 +157,7 @@ TrataErro:
         ' queries code 0, and only digits reach the SQL.
         glbSQL = "SELECT sguf FROM MUNICIPIO WHERE CDMUNICIPIO = " & CStr(Val(PMUNICIPIO))
         ' Here success is a result of exactly -1.
-        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.TipoSnapshotAdFORWARD, glbPlataforma) = -1 Then
+        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) = -1 Then
             If Not glbSnapShot.EOF Then
                 ProcuraDescricaoUFMunicipioPadrao = glbSnapShot!sgUF.Value
             End If
@@ -294,7 +294,7 @@ TrataErro:
 
         ' In this method a positive result from supCreateRecordset counts as failure and closes
         ' the form, while the later lookups treat zero or less as success.
-        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.TipoSnapshotAdFORWARD, glbPlataforma) > 0 Then
+        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) > 0 Then
             Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
             VB6Methods.Unload6(Me)
             Exit Sub
@@ -413,7 +413,7 @@ TrataErro:
             If locSAJcdFasePeticionamentoInicial > 0 Then mskSAJFasePetInicial.Text = ProcuraFase(locSAJcdFasePeticionamentoInicial)
             If locSAJcdFasePeticionamentoIntermediario > 0 Then
                 glbSQL = "SELECT dsFase FROM Fase WHERE cdFase = " & locSAJcdFasePeticionamentoIntermediario
-                If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.TipoSnapshotAdFORWARD, glbPlataforma) <= 0 Then
+                If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) <= 0 Then
                     If Not glbSnapShot.EOF Then
                         mskSAJFasePetIntermediaria.Text = glbSnapShot!dsFase.Value
                     End If
@@ -421,7 +421,7 @@ TrataErro:
             End If
             If locSAJcdFaseIntimacao > 0 Then
                 glbSQL = "SELECT dsFase FROM Fase WHERE cdFase = " & locSAJcdFaseIntimacao
-                If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.TipoSnapshotAdFORWARD, glbPlataforma) <= 0 Then
+                If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) <= 0 Then
                     If Not glbSnapShot.EOF Then
                         mskSAJFaseIntimacao.Text = glbSnapShot!dsFase.Value
                     End If
@@ -433,7 +433,7 @@ TrataErro:
                 ' Only commitments of type 3 are matched, so a code of another type leaves the
                 ' field empty.
                 glbSQL = glbSQL & "   AND cdTipoCompromisso = 3"
-                If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.TipoSnapshotAdFORWARD, glbPlataforma) <= 0 Then
+                If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) <= 0 Then
                     If Not glbSnapShot.EOF Then
                         mskTipoCompromissoIntimacao.Text = glbSnapShot!dsCompromisso.Value
                     End If
@@ -441,7 +441,7 @@ TrataErro:
             End If
             If locSAJcdProcuradorPadrao > 0 Then
                 glbSQL = "SELECT nmPessoa FROM Pessoa WHERE cdPessoa = " & locSAJcdProcuradorPadrao
-                If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.TipoSnapshotAdFORWARD, glbPlataforma) <= 0 Then
+                If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) <= 0 Then
                     If Not glbSnapShot.EOF Then
                         mskProcuradorPrincipal.Text = glbSnapShot!nmPessoa.Value
                     End If

@@ -110,12 +110,12 @@ Partial Class frmCustomizacaoAgenda
         Me.trgAgendasDisponiveis.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.trgAgendasDisponiveis.HeaderBackColor = System.Drawing.SystemColors.InactiveCaption
         Me.trgAgendasDisponiveis.KeyPreview = True
-        SuGridColumn1.DataType = PrilaLio.SUGridColumnDataType.Integer
+        SuGridColumn1.DataType = PrilaLio.SUGridColumnDataType.Numeric
         SuGridColumn1.Editable = True
         SuGridColumn1.Header = "Código"
         SuGridColumn1.LeaveIfEmpty = True
         SuGridColumn1.Length = 7
-        SuGridColumn1.Scrollbar = PrilaLio.SUGridScrollBar.None
+        SuGridColumn1.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridColumn1.VListStyle = 0
         SuGridColumn1.Width = 11
         SuGridColumn1.ZeroIsValid = False
@@ -123,14 +123,14 @@ Partial Class frmCustomizacaoAgenda
         SuGridColumn2.Header = "Nome"
         SuGridColumn2.HeaderAlign = PrilaLio.SUGridAlignment.Left
         SuGridColumn2.Length = 11
-        SuGridColumn2.Scrollbar = PrilaLio.SUGridScrollBar.None
+        SuGridColumn2.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridColumn2.VListStyle = 0
         SuGridColumn2.Width = 41
         SuGridColumn2.ZeroIsValid = False
         SuGridColumn3.Editable = True
         SuGridColumn3.Header = "Manutenção"
         SuGridColumn3.Mask = "&&&&&"
-        SuGridColumn3.Scrollbar = PrilaLio.SUGridScrollBar.None
+        SuGridColumn3.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridColumn3.VListStyle = 0
         SuGridColumn3.Width = 10
         SuGridColumn3.ZeroIsValid = False
@@ -138,7 +138,7 @@ Partial Class frmCustomizacaoAgenda
         SuGridLayout1.Columns.Add(SuGridColumn2)
         SuGridLayout1.Columns.Add(SuGridColumn3)
         Me.trgAgendasDisponiveis.Layouts.Add(SuGridLayout1)
-        Me.trgAgendasDisponiveis.LineInsertType = PrilaLio.SUGridLineInsertType.Bottom
+        Me.trgAgendasDisponiveis.LineInsertType = PrilaLio.SUGridLineInsertType.[Default]
         Me.trgAgendasDisponiveis.Location = New System.Drawing.Point(8, 24)
         Me.trgAgendasDisponiveis.Name = "trgAgendasDisponiveis"
         Me.trgAgendasDisponiveis.RemoveEmptyRowOnExit = True
@@ -176,7 +176,7 @@ Partial Class frmCustomizacaoAgenda
         Me.trgDisponibilizaAgenda.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.trgDisponibilizaAgenda.HeaderBackColor = System.Drawing.SystemColors.InactiveCaption
         Me.trgDisponibilizaAgenda.KeyPreview = True
-        SuGridColumn4.DataType = PrilaLio.SUGridColumnDataType.Integer
+        SuGridColumn4.DataType = PrilaLio.SUGridColumnDataType.Numeric
         SuGridColumn4.Editable = True
         SuGridColumn4.Header = "Código"
         SuGridColumn4.HelpButton = True
@@ -184,7 +184,7 @@ Partial Class frmCustomizacaoAgenda
         SuGridColumn4.LeaveIfZero = True
         SuGridColumn4.Length = 7
         SuGridColumn4.Mask = "#######"
-        SuGridColumn4.Scrollbar = PrilaLio.SUGridScrollBar.None
+        SuGridColumn4.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridColumn4.VListStyle = 0
         SuGridColumn4.Width = 11
         SuGridColumn4.ZeroIsValid = False
@@ -192,14 +192,14 @@ Partial Class frmCustomizacaoAgenda
         SuGridColumn5.Header = "Nome"
         SuGridColumn5.HeaderAlign = PrilaLio.SUGridAlignment.Left
         SuGridColumn5.Length = 11
-        SuGridColumn5.Scrollbar = PrilaLio.SUGridScrollBar.None
+        SuGridColumn5.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridColumn5.VListStyle = 0
         SuGridColumn5.Width = 41
         SuGridColumn5.ZeroIsValid = False
         SuGridColumn6.Editable = True
         SuGridColumn6.Header = "Manutenção"
         SuGridColumn6.Mask = "&&&&&"
-        SuGridColumn6.Scrollbar = PrilaLio.SUGridScrollBar.None
+        SuGridColumn6.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridVListItem4.Data = "Não"
         SuGridVListItem4.Text = ""
         SuGridVListItem5.Data = "Sim"
@@ -208,14 +208,14 @@ Partial Class frmCustomizacaoAgenda
         SuGridColumn6.VList.Add(SuGridVListItem5)
         SuGridColumn6.VListDefault = 1
         SuGridColumn6.VListStyle = 1
-        SuGridColumn6.VListType = PrilaLio.SUGridVListType.fixo
+        SuGridColumn6.VListType = PrilaLio.SUGridVListType.Combo
         SuGridColumn6.Width = 10
         SuGridColumn6.ZeroIsValid = False
         SuGridLayout2.Columns.Add(SuGridColumn4)
         SuGridLayout2.Columns.Add(SuGridColumn5)
         SuGridLayout2.Columns.Add(SuGridColumn6)
         Me.trgDisponibilizaAgenda.Layouts.Add(SuGridLayout2)
-        Me.trgDisponibilizaAgenda.LineInsertType = PrilaLio.SUGridLineInsertType.Bottom
+        Me.trgDisponibilizaAgenda.LineInsertType = PrilaLio.SUGridLineInsertType.[Default]
         Me.trgDisponibilizaAgenda.Location = New System.Drawing.Point(8, 24)
         Me.trgDisponibilizaAgenda.Name = "trgDisponibilizaAgenda"
         Me.trgDisponibilizaAgenda.RemoveEmptyRowOnExit = True
@@ -238,13 +238,13 @@ Partial Class frmCustomizacaoAgenda
         Me.mskqtdAgendaVer.AutoRedraw = True
         Me.mskqtdAgendaVer.Caption = "Quantidade de Dias Visualizados:"
         Me.mskqtdAgendaVer.ConsiderNullAsZero = False
-        Me.mskqtdAgendaVer.DataType = PrilaLio.BravoVexDataType.Integer
+        Me.mskqtdAgendaVer.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskqtdAgendaVer.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskqtdAgendaVer.KeyPreview = True
         Me.mskqtdAgendaVer.Location = New System.Drawing.Point(172, 64)
         Me.mskqtdAgendaVer.Mask = "###"
         Me.mskqtdAgendaVer.Name = "mskqtdAgendaVer"
-        Me.mskqtdAgendaVer.Scrollbars = PrilaLio.BravoVexScrollbars.NotValid
+        Me.mskqtdAgendaVer.Scrollbars = PrilaLio.BravoVexScrollbars.None
         Me.mskqtdAgendaVer.Size = New System.Drawing.Size(198, 20)
         Me.mskqtdAgendaVer.TabIndex = 1
         '
@@ -253,13 +253,13 @@ Partial Class frmCustomizacaoAgenda
         Me.mskHrAlerta.AutoRedraw = True
         Me.mskHrAlerta.Caption = "Alerta com Antecedência de:"
         Me.mskHrAlerta.ConsiderNullAsZero = False
-        Me.mskHrAlerta.DataType = PrilaLio.BravoVexDataType.Time
+        Me.mskHrAlerta.DataType = PrilaLio.BravoVexDataType.Hour
         Me.mskHrAlerta.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskHrAlerta.KeyPreview = True
         Me.mskHrAlerta.Location = New System.Drawing.Point(191, 88)
         Me.mskHrAlerta.Mask = "HH:MM"
         Me.mskHrAlerta.Name = "mskHrAlerta"
-        Me.mskHrAlerta.Scrollbars = PrilaLio.BravoVexScrollbars.NotValid
+        Me.mskHrAlerta.Scrollbars = PrilaLio.BravoVexScrollbars.None
         Me.mskHrAlerta.Size = New System.Drawing.Size(192, 20)
         Me.mskHrAlerta.TabIndex = 3
         '

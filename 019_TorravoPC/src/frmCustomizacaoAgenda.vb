@@ -30,7 +30,7 @@ Partial Friend Class frmCustomizacaoAgenda
 
         glbSQL = "SELECT * FROM AgendaAutorizacao "
         glbSQL = glbSQL & " where cdPessoaAutorizada =" & loccdPessoa
-        If Not supCreateRecordset(glbSQL, ConTabela0, glbDatabase, glbDataBaseODBC, RSSnapshot, glbPlataforma, snpAgendaAutorizacao) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpAgendaAutorizacao) Then
             Exit Sub
         End If
 
@@ -85,7 +85,7 @@ Trata_Erro:
 
         glbSQL = "SELECT * FROM AgendaAutorizacao "
         glbSQL = glbSQL & " where cdPessoaAgenda =" & snpCustomizacaoAgenda!cdPessoa.Value
-        If Not supCreateRecordset(glbSQL, ConTabela0, glbDatabase, glbDataBaseODBC, RSSnapshot, glbPlataforma, snpAgendaAutorizacao) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpAgendaAutorizacao) Then
             Exit Sub
         End If
 
@@ -165,17 +165,17 @@ Trata_Erro:
                     ' transaction. Any failed step rolls back all of them, so a setup is never
                     ' left without its children or the reverse.
                     glbSQL = "Delete from Agenda where cdPessoa = " & loccdPessoa
-                    If Not supCreateRecordset(glbSQL, ConTabela0, glbDatabase, glbDataBaseODBC, RSOpenDynaset, glbPlataforma) Then
+                    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
                         Call supRollback()
                     Else
                         glbSQL = "Delete from AgendaAutorizacao WHERE "
                         glbSQL = glbSQL & "cdPessoaAgenda = " & loccdPessoa
-                        If Not supCreateRecordset(glbSQL, ConTabela0, glbDatabase, glbDataBaseODBC, RSOpenDynaset, glbPlataforma) Then
+                        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
                             Call supRollback()
                         Else
                             glbSQL = "Delete from AgendaCustomizacao WHERE "
                             glbSQL = glbSQL & "cdpessoa = " & loccdPessoa
-                            If Not supCreateRecordset(glbSQL, ConTabela0, glbDatabase, glbDataBaseODBC, RSOpenDynaset, glbPlataforma) Then
+                            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
                                 Call supRollback()
                             Else
                                 Call supCommitTrans()
@@ -264,7 +264,7 @@ Trata_Erro:
             glbSQL = "SELECT * FROM AgendaCustomizacao "
             glbSQL = glbSQL & " where cdPessoa = " & loccdPessoa
 
-            If Not supCreateRecordset(glbSQL, ConTabela0, glbDatabase, glbDataBaseODBC, RSSnapshot, glbPlataforma, snpCustomizacaoAgenda) Then
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpCustomizacaoAgenda) Then
                 Exit Sub
             End If
 
@@ -344,13 +344,13 @@ Trata_Erro:
                 GoTo Trata_Erro
             Else
                 glbSQL = locCommandSql
-                If supCreateRecordset(glbSQL, ConTabela0, glbDatabase, glbDataBaseODBC, RSOpenDynaset, glbPlataforma) > 0 Then
+                If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_DYNASET, glbPlataforma) > 0 Then
                     Call supRollback()
                 Else
                     ' Authorizations are replaced as a whole: every row for this agenda is
                     ' deleted, then the grid rows are inserted again, all in the same transaction.
                     glbSQL = "Delete from AgendaAutorizacao WHERE cdPessoaAgenda = " & loccdPessoa
-                    If supCreateRecordset(glbSQL, ConTabela0, glbDatabase, glbDataBaseODBC, RSOpenDynaset, glbPlataforma) > 0 Then
+                    If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) > 0 Then
                         Call supRollback()
                     Else
                         For locContador = 1 To UBound6(locDisponibilizaAgenda, 1)
@@ -377,7 +377,7 @@ Trata_Erro:
 
                             glbSQL = glbSQL & ")"
 
-                            If supCreateRecordset(glbSQL, ConTabela0, glbDatabase, glbDataBaseODBC, RSOpenDynaset, glbPlataforma) > 0 Then
+                            If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) > 0 Then
                                 Call supRollback()
                                 GoTo Finaliza
                             End If
@@ -457,7 +457,7 @@ Trata_Erro:
         glbSQL = "SELECT * FROM AgendaCustomizacao "
         glbSQL = glbSQL & " where cdPessoa = " & loccdPessoa
 
-        If Not supCreateRecordset(glbSQL, ConTabela0, glbDatabase, glbDataBaseODBC, RSSnapshot, glbPlataforma, snpCustomizacaoAgenda) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpCustomizacaoAgenda) Then
             Exit Sub
         End If
 
@@ -568,7 +568,7 @@ Trata_Erro:
         glbSQL = glbSQL & " ON PessoaUsuario.cdPessoa = Pessoa.cdPessoa "
         glbSQL = glbSQL & " where PessoaUsuario.cdUsuario = " & CInt(glbCdUsuario)
 
-        If Not supCreateRecordset(glbSQL, ConTabela0, glbDatabase, glbDataBaseODBC, RSSnapshot, glbPlataforma, snpPessoaUsuario) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpPessoaUsuario) Then
             Return False
         Else
             ' With no linked person the form is not opened, and the user is told where to create

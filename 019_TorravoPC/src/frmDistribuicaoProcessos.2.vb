@@ -217,7 +217,7 @@ Arrumar_cor_Erro:
                     glbSQL = glbSQL & " WHERE cdProcesso = " & locDistribuicao(Row).cdProcesso
                     glbSQL = glbSQL & " AND cdPessoa = " & locDistribuicao(Row).cdPessoaAdvogado
 
-                    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma, snpPessoaProcesso) Then GoTo trgDistribuicao_ValidateCell_Error
+                    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpPessoaProcesso) Then GoTo trgDistribuicao_ValidateCell_Error
 
                     If Not snpPessoaProcesso.EOF Then
                         locDistribuicao(Row).inbloqueada = True
@@ -431,7 +431,7 @@ InclusaoSimulacao_Error:
 
                     ' If the query cannot be opened, the cell is left without storing the value
                     ' and without cancelling the edit.
-                    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma, snrPessoaCreditoCausa) Then
+                    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snrPessoaCreditoCausa) Then
                         VisualBasic6_Support.Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
                         Exit Sub
                     End If

@@ -439,7 +439,7 @@ Partial Class frmDistribuicaoProcessos
         BackColumn1.Header = "X"
         BackColumn1.LeaveIfEmpty = True
         BackColumn1.Length = 3
-        BackColumn1.Scrollbar = PrilaLio.SUGridScrollBar.None
+        BackColumn1.Scrollbar = PrilaLio.SUGridScrollBar.Never
         BackItem1.Data = "0"
         BackItem1.Picture = CType(resources.GetObject("SuGridVListItem3.Picture"), System.Drawing.Image)
         BackItem1.Text = ""
@@ -450,7 +450,7 @@ Partial Class frmDistribuicaoProcessos
         BackColumn1.VList.Add(BackItem2)
         BackColumn1.VListCycle = True
         BackColumn1.VListDefault = 1
-        BackColumn1.VListStyle = PrilaLio.SUGridVListStyle.Checkbox
+        BackColumn1.VListStyle = (PrilaLio.SUGridVListStyle.Translate Or PrilaLio.SUGridVListStyle.Cycle)
         BackColumn1.VListTranslate = True
         BackColumn1.Width = 3
         BackColumn1.ZeroIsValid = False
@@ -458,22 +458,22 @@ Partial Class frmDistribuicaoProcessos
         BackColumn3.DataType = PrilaLio.SUGridColumnDataType.Numeric
         BackColumn3.Header = "Processo"
         BackColumn3.Length = 0
-        BackColumn3.Scrollbar = PrilaLio.SUGridScrollBar.None
-        BackColumn3.VListStyle = PrilaLio.SUGridVListStyle.Standard
+        BackColumn3.Scrollbar = PrilaLio.SUGridScrollBar.Never
+        BackColumn3.VListStyle = PrilaLio.SUGridVListStyle.Text
         BackColumn3.Width = 10
         BackColumn3.ZeroIsValid = False
         BackColumn4.Alignment = PrilaLio.SUGridAlignment.Left
         BackColumn4.Header = "Réu Principal"
         BackColumn4.HeaderAlign = PrilaLio.SUGridAlignment.Left
-        BackColumn4.Scrollbar = PrilaLio.SUGridScrollBar.None
-        BackColumn4.VListStyle = PrilaLio.SUGridVListStyle.Standard
+        BackColumn4.Scrollbar = PrilaLio.SUGridScrollBar.Never
+        BackColumn4.VListStyle = PrilaLio.SUGridVListStyle.Text
         BackColumn4.Width = 62
         BackColumn4.ZeroIsValid = False
         BackColumn5.Alignment = PrilaLio.SUGridAlignment.Right
         BackColumn5.Header = "Valor da Causa"
         BackColumn5.HeaderAlign = PrilaLio.SUGridAlignment.Right
-        BackColumn5.Scrollbar = PrilaLio.SUGridScrollBar.None
-        BackColumn5.VListStyle = PrilaLio.SUGridVListStyle.Standard
+        BackColumn5.Scrollbar = PrilaLio.SUGridScrollBar.Never
+        BackColumn5.VListStyle = PrilaLio.SUGridVListStyle.Text
         BackColumn5.Width = 20
         BackColumn5.ZeroIsValid = False
         SuGridLayout3.Columns.Add(BackColumn1)
@@ -481,7 +481,7 @@ Partial Class frmDistribuicaoProcessos
         SuGridLayout3.Columns.Add(BackColumn4)
         SuGridLayout3.Columns.Add(BackColumn5)
         Me.trgProcessosSelecionados.Layouts.Add(SuGridLayout3)
-        Me.trgProcessosSelecionados.LineInsertType = PrilaLio.SUGridLineInsertType.InsertBottom
+        Me.trgProcessosSelecionados.LineInsertType = PrilaLio.SUGridLineInsertType.[Default]
         Me.trgProcessosSelecionados.Location = New System.Drawing.Point(15, 22)
         Me.trgProcessosSelecionados.Name = "trgProcessosSelecionados"
         Me.trgProcessosSelecionados.RemoveEmptyRowOnExit = True
@@ -626,8 +626,8 @@ Partial Class frmDistribuicaoProcessos
         SuGridColumn1.LeaveIfZero = True
         SuGridColumn1.Length = 0
         SuGridColumn1.Mask = "#######"
-        SuGridColumn1.Scrollbar = PrilaLio.SUGridScrollBar.None
-        SuGridColumn1.VListStyle = PrilaLio.SUGridVListStyle.Standard
+        SuGridColumn1.Scrollbar = PrilaLio.SUGridScrollBar.Never
+        SuGridColumn1.VListStyle = PrilaLio.SUGridVListStyle.Text
         SuGridColumn1.Width = 10
         SuGridColumn1.ZeroIsValid = False
         SuGridColumn2.Alignment = PrilaLio.SUGridAlignment.Left
@@ -636,8 +636,8 @@ Partial Class frmDistribuicaoProcessos
         SuGridColumn2.LeaveIfEmpty = True
         SuGridColumn2.LeaveIfZero = True
         SuGridColumn2.Length = 45
-        SuGridColumn2.Scrollbar = PrilaLio.SUGridScrollBar.None
-        SuGridColumn2.VListStyle = PrilaLio.SUGridVListStyle.Standard
+        SuGridColumn2.Scrollbar = PrilaLio.SUGridScrollBar.Never
+        SuGridColumn2.VListStyle = PrilaLio.SUGridVListStyle.Text
         SuGridColumn2.Width = 45
         SuGridColumn2.ZeroIsValid = False
         SuGridColumn3.Alignment = PrilaLio.SUGridAlignment.Right
@@ -646,8 +646,8 @@ Partial Class frmDistribuicaoProcessos
         SuGridColumn3.Header = "%"
         SuGridColumn3.Length = 0
         SuGridColumn3.Mask = "###"
-        SuGridColumn3.Scrollbar = PrilaLio.SUGridScrollBar.None
-        SuGridColumn3.VListStyle = PrilaLio.SUGridVListStyle.Standard
+        SuGridColumn3.Scrollbar = PrilaLio.SUGridScrollBar.Never
+        SuGridColumn3.VListStyle = PrilaLio.SUGridVListStyle.Text
         SuGridColumn3.Width = 6
         SuGridColumn3.ZeroIsValid = False
         SuGridColumn4.Alignment = PrilaLio.SUGridAlignment.Right
@@ -655,8 +655,8 @@ Partial Class frmDistribuicaoProcessos
         SuGridColumn4.Header = "Valor"
         SuGridColumn4.HeaderAlign = PrilaLio.SUGridAlignment.Right
         SuGridColumn4.Mask = "###,###,##0.00"
-        SuGridColumn4.Scrollbar = PrilaLio.SUGridScrollBar.None
-        SuGridColumn4.VListStyle = PrilaLio.SUGridVListStyle.Standard
+        SuGridColumn4.Scrollbar = PrilaLio.SUGridScrollBar.Never
+        SuGridColumn4.VListStyle = PrilaLio.SUGridVListStyle.Text
         SuGridColumn4.Width = 22
         SuGridColumn4.ZeroIsValid = False
         SuGridColumn5.Alignment = PrilaLio.SUGridAlignment.Right
@@ -665,8 +665,8 @@ Partial Class frmDistribuicaoProcessos
         SuGridColumn5.HeaderAlign = PrilaLio.SUGridAlignment.Right
         SuGridColumn5.Length = 22
         SuGridColumn5.Mask = "#####"
-        SuGridColumn5.Scrollbar = PrilaLio.SUGridScrollBar.None
-        SuGridColumn5.VListStyle = PrilaLio.SUGridVListStyle.Standard
+        SuGridColumn5.Scrollbar = PrilaLio.SUGridScrollBar.Never
+        SuGridColumn5.VListStyle = PrilaLio.SUGridVListStyle.Text
         SuGridColumn5.Width = 9
         SuGridColumn5.ZeroIsValid = False
         SuGridLayout4.Columns.Add(SuGridColumn1)
@@ -675,7 +675,7 @@ Partial Class frmDistribuicaoProcessos
         SuGridLayout4.Columns.Add(SuGridColumn4)
         SuGridLayout4.Columns.Add(SuGridColumn5)
         Me.trgSimulacao.Layouts.Add(SuGridLayout4)
-        Me.trgSimulacao.LineInsertType = PrilaLio.SUGridLineInsertType.InsertBottom
+        Me.trgSimulacao.LineInsertType = PrilaLio.SUGridLineInsertType.[Default]
         Me.trgSimulacao.Location = New System.Drawing.Point(18, 34)
         Me.trgSimulacao.Name = "trgSimulacao"
         Me.trgSimulacao.Size = New System.Drawing.Size(599, 142)
@@ -748,8 +748,8 @@ Partial Class frmDistribuicaoProcessos
         SuGridColumn6.LeaveIfZero = True
         SuGridColumn6.Length = 0
         SuGridColumn6.Mask = "##############"
-        SuGridColumn6.Scrollbar = PrilaLio.SUGridScrollBar.None
-        SuGridColumn6.VListStyle = PrilaLio.SUGridVListStyle.Standard
+        SuGridColumn6.Scrollbar = PrilaLio.SUGridScrollBar.Never
+        SuGridColumn6.VListStyle = PrilaLio.SUGridVListStyle.Text
         SuGridColumn6.Width = 10
         SuGridColumn6.ZeroIsValid = False
         SuGridColumn7.Alignment = PrilaLio.SUGridAlignment.Left
@@ -757,8 +757,8 @@ Partial Class frmDistribuicaoProcessos
         SuGridColumn7.HeaderAlign = PrilaLio.SUGridAlignment.Left
         SuGridColumn7.Length = 30
         SuGridColumn7.Mask = "&&&&&"
-        SuGridColumn7.Scrollbar = PrilaLio.SUGridScrollBar.None
-        SuGridColumn7.VListStyle = PrilaLio.SUGridVListStyle.Standard
+        SuGridColumn7.Scrollbar = PrilaLio.SUGridScrollBar.Never
+        SuGridColumn7.VListStyle = PrilaLio.SUGridVListStyle.Text
         SuGridColumn7.Width = 35
         SuGridColumn7.ZeroIsValid = False
         SuGridColumn8.Alignment = PrilaLio.SUGridAlignment.Left
@@ -767,23 +767,23 @@ Partial Class frmDistribuicaoProcessos
         SuGridColumn8.HeaderAlign = PrilaLio.SUGridAlignment.Left
         SuGridColumn8.HelpButton = True
         SuGridColumn8.Length = 32
-        SuGridColumn8.Scrollbar = PrilaLio.SUGridScrollBar.None
-        SuGridColumn8.VListStyle = PrilaLio.SUGridVListStyle.Standard
+        SuGridColumn8.Scrollbar = PrilaLio.SUGridScrollBar.Never
+        SuGridColumn8.VListStyle = PrilaLio.SUGridVListStyle.Text
         SuGridColumn8.Width = 32
         SuGridColumn8.ZeroIsValid = False
         SuGridColumn9.Alignment = PrilaLio.SUGridAlignment.Right
         SuGridColumn9.Header = "Valor da Causa"
         SuGridColumn9.HeaderAlign = PrilaLio.SUGridAlignment.Right
         SuGridColumn9.Length = 22
-        SuGridColumn9.Scrollbar = PrilaLio.SUGridScrollBar.None
-        SuGridColumn9.VListStyle = PrilaLio.SUGridVListStyle.Standard
+        SuGridColumn9.Scrollbar = PrilaLio.SUGridScrollBar.Never
+        SuGridColumn9.VListStyle = PrilaLio.SUGridVListStyle.Text
         SuGridColumn9.ZeroIsValid = False
         SuGridLayout5.Columns.Add(SuGridColumn6)
         SuGridLayout5.Columns.Add(SuGridColumn7)
         SuGridLayout5.Columns.Add(SuGridColumn8)
         SuGridLayout5.Columns.Add(SuGridColumn9)
         Me.trgDistribuicao.Layouts.Add(SuGridLayout5)
-        Me.trgDistribuicao.LineInsertType = PrilaLio.SUGridLineInsertType.InsertBottom
+        Me.trgDistribuicao.LineInsertType = PrilaLio.SUGridLineInsertType.[Default]
         Me.trgDistribuicao.Location = New System.Drawing.Point(18, 22)
         Me.trgDistribuicao.Name = "trgDistribuicao"
         Me.trgDistribuicao.RemoveEmptyRowOnExit = True

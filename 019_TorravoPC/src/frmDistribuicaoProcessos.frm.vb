@@ -118,7 +118,7 @@ Partial Class frmDistribuicaoProcessos
 
             ' On a failed query the function returns False with the mouse pointer restored and the
             ' statistics already shown.
-            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma, snpParametroSistema) Then
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpParametroSistema) Then
                 Screen6.MousePointer = MousePointerConstants.vbDefault
                 Exit Function
             End If
@@ -175,7 +175,7 @@ Partial Class frmDistribuicaoProcessos
 
         End If
 
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma, snpAdvogado) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpAdvogado) Then
             Screen6.MousePointer = MousePointerConstants.vbDefault
             Exit Function
         End If
@@ -256,7 +256,7 @@ SaidaErr:
             glbSQL = glbSQL & " WHERE cdProcesso = " & locDistribuicao(locContador).cdProcesso
             glbSQL = glbSQL & " AND cdPessoa = " & locDistribuicao(locContador).cdPessoaAdvogado
 
-            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma, snpPessoaProcesso) Then
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpPessoaProcesso) Then
                 ' A failed query goes through the same handler as a runtime error.
                 GoTo SaidaErr
             End If
@@ -288,7 +288,7 @@ SaidaErr:
                 glbSQL = glbSQL & " WHERE cdProcesso = " & locDistribuicao(locContador).cdProcesso
                 glbSQL = glbSQL & " AND cdPessoa = " & varCdPessoaAdvogado
 
-                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma, snpPessoaProcesso) Then
+                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpPessoaProcesso) Then
                     GoTo SaidaErr
                 End If
 

@@ -135,7 +135,7 @@ Partial Class frmErroIntegraSAJ
         '
         Me.mskdtInclusaoInicial.Caption = "Data inicial de inclusão:"
         Me.mskdtInclusaoInicial.ConsiderNullAsZero = False
-        Me.mskdtInclusaoInicial.DataType = PrilaLio.BravoVexDataType.SUDate
+        Me.mskdtInclusaoInicial.DataType = PrilaLio.BravoVexDataType.[Date]
         Me.mskdtInclusaoInicial.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskdtInclusaoInicial.KeyPreview = True
         Me.mskdtInclusaoInicial.Location = New System.Drawing.Point(105, 108)
@@ -146,33 +146,33 @@ Partial Class frmErroIntegraSAJ
         '
         'mskcdProcessoInicial
         '
-        Me.mskcdProcessoInicial.Alignment = PrilaLio.BravoVexAlignment.suLeft
+        Me.mskcdProcessoInicial.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskcdProcessoInicial.Caption = "Processo inicial:"
         Me.mskcdProcessoInicial.ConsiderNullAsZero = False
-        Me.mskcdProcessoInicial.DataType = PrilaLio.BravoVexDataType.SUNumber
+        Me.mskcdProcessoInicial.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskcdProcessoInicial.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskcdProcessoInicial.HelpButton = True
         Me.mskcdProcessoInicial.KeyPreview = True
         Me.mskcdProcessoInicial.Location = New System.Drawing.Point(141, 48)
         Me.mskcdProcessoInicial.Mask = "#######"
         Me.mskcdProcessoInicial.Name = "mskcdProcessoInicial"
-        Me.mskcdProcessoInicial.Scrollbars = PrilaLio.BravoVexScrollbars.suDefault
+        Me.mskcdProcessoInicial.Scrollbars = PrilaLio.BravoVexScrollbars.None
         Me.mskcdProcessoInicial.Size = New System.Drawing.Size(167, 20)
         Me.mskcdProcessoInicial.TabIndex = 0
         '
         'mskcdProcessoFinal
         '
-        Me.mskcdProcessoFinal.Alignment = PrilaLio.BravoVexAlignment.suLeft
+        Me.mskcdProcessoFinal.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskcdProcessoFinal.Caption = "Processo final:"
         Me.mskcdProcessoFinal.ConsiderNullAsZero = False
-        Me.mskcdProcessoFinal.DataType = PrilaLio.BravoVexDataType.SUNumber
+        Me.mskcdProcessoFinal.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskcdProcessoFinal.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskcdProcessoFinal.HelpButton = True
         Me.mskcdProcessoFinal.KeyPreview = True
         Me.mskcdProcessoFinal.Location = New System.Drawing.Point(145, 72)
         Me.mskcdProcessoFinal.Mask = "#######"
         Me.mskcdProcessoFinal.Name = "mskcdProcessoFinal"
-        Me.mskcdProcessoFinal.Scrollbars = PrilaLio.BravoVexScrollbars.suDefault
+        Me.mskcdProcessoFinal.Scrollbars = PrilaLio.BravoVexScrollbars.None
         Me.mskcdProcessoFinal.Size = New System.Drawing.Size(163, 20)
         Me.mskcdProcessoFinal.TabIndex = 1
         '
@@ -180,7 +180,7 @@ Partial Class frmErroIntegraSAJ
         '
         Me.mskdtInclusaoFinal.Caption = "Data final de inclusão:"
         Me.mskdtInclusaoFinal.ConsiderNullAsZero = False
-        Me.mskdtInclusaoFinal.DataType = PrilaLio.BravoVexDataType.SUDate
+        Me.mskdtInclusaoFinal.DataType = PrilaLio.BravoVexDataType.[Date]
         Me.mskdtInclusaoFinal.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskdtInclusaoFinal.KeyPreview = True
         Me.mskdtInclusaoFinal.Location = New System.Drawing.Point(109, 132)
@@ -210,62 +210,62 @@ Partial Class frmErroIntegraSAJ
         Me.trgProcessos.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.trgProcessos.HeaderBackColor = System.Drawing.SystemColors.InactiveCaption
         Me.trgProcessos.KeyPreview = True
-        trgProcessos_Col01.Alignment = PrilaLio.SUGridAlignment.suCenter
-        trgProcessos_Col01.DataType = PrilaLio.SUGridColumnDataType.SUNumber
+        trgProcessos_Col01.Alignment = PrilaLio.SUGridAlignment.Center
+        trgProcessos_Col01.DataType = PrilaLio.SUGridColumnDataType.Numeric
         trgProcessos_Col01.Header = "Código"
-        trgProcessos_Col01.HeaderAlign = PrilaLio.SUGridAlignment.suCenter
+        trgProcessos_Col01.HeaderAlign = PrilaLio.SUGridAlignment.Center
         trgProcessos_Col01.Length = 0
         trgProcessos_Col01.Mask = "#######"
-        trgProcessos_Col01.Scrollbar = PrilaLio.SUGridScrollBar.suNoScrollbars
+        trgProcessos_Col01.Scrollbar = PrilaLio.SUGridScrollBar.Never
         trgProcessos_Col01.VListStyle = 0
         trgProcessos_Col01.Width = 7
         trgProcessos_Col01.ZeroIsValid = False
-        trgProcessos_Col02.Alignment = PrilaLio.SUGridAlignment.suCenter
-        trgProcessos_Col02.DataType = PrilaLio.SUGridColumnDataType.SUNumber
+        trgProcessos_Col02.Alignment = PrilaLio.SUGridAlignment.Center
+        trgProcessos_Col02.DataType = PrilaLio.SUGridColumnDataType.Numeric
         trgProcessos_Col02.Header = "Envio"
-        trgProcessos_Col02.HeaderAlign = PrilaLio.SUGridAlignment.suCenter
+        trgProcessos_Col02.HeaderAlign = PrilaLio.SUGridAlignment.Center
         trgProcessos_Col02.Length = 0
         trgProcessos_Col02.Mask = "#######"
-        trgProcessos_Col02.Scrollbar = PrilaLio.SUGridScrollBar.suNoScrollbars
+        trgProcessos_Col02.Scrollbar = PrilaLio.SUGridScrollBar.Never
         trgProcessos_Col02.VListStyle = 0
         trgProcessos_Col02.Width = 8
         trgProcessos_Col02.ZeroIsValid = False
-        trgProcessos_Col03.Alignment = PrilaLio.SUGridAlignment.suLeft
-        trgProcessos_Col03.DataType = PrilaLio.SUGridColumnDataType.SUDate
+        trgProcessos_Col03.Alignment = PrilaLio.SUGridAlignment.Left
+        trgProcessos_Col03.DataType = PrilaLio.SUGridColumnDataType.[Date]
         trgProcessos_Col03.Header = "Inclusão"
-        trgProcessos_Col03.HeaderAlign = PrilaLio.SUGridAlignment.suLeft
+        trgProcessos_Col03.HeaderAlign = PrilaLio.SUGridAlignment.Left
         trgProcessos_Col03.Mask = "DD/MM/YYYY"
-        trgProcessos_Col03.Scrollbar = PrilaLio.SUGridScrollBar.suNoScrollbars
+        trgProcessos_Col03.Scrollbar = PrilaLio.SUGridScrollBar.Never
         trgProcessos_Col03.VListStyle = 0
         trgProcessos_Col03.Width = 11
         trgProcessos_Col03.ZeroIsValid = False
-        trgProcessos_Col04.Alignment = PrilaLio.SUGridAlignment.suLeft
+        trgProcessos_Col04.Alignment = PrilaLio.SUGridAlignment.Left
         trgProcessos_Col04.Header = "Pasta"
-        trgProcessos_Col04.HeaderAlign = PrilaLio.SUGridAlignment.suLeft
-        trgProcessos_Col04.Scrollbar = PrilaLio.SUGridScrollBar.suNoScrollbars
+        trgProcessos_Col04.HeaderAlign = PrilaLio.SUGridAlignment.Left
+        trgProcessos_Col04.Scrollbar = PrilaLio.SUGridScrollBar.Never
         trgProcessos_Col04.VListStyle = 0
         trgProcessos_Col04.Width = 14
         trgProcessos_Col04.ZeroIsValid = False
-        trgProcessos_Col05.Alignment = PrilaLio.SUGridAlignment.suLeft
+        trgProcessos_Col05.Alignment = PrilaLio.SUGridAlignment.Left
         trgProcessos_Col05.Header = "Réu"
-        trgProcessos_Col05.HeaderAlign = PrilaLio.SUGridAlignment.suLeft
-        trgProcessos_Col05.Scrollbar = PrilaLio.SUGridScrollBar.suNoScrollbars
+        trgProcessos_Col05.HeaderAlign = PrilaLio.SUGridAlignment.Left
+        trgProcessos_Col05.Scrollbar = PrilaLio.SUGridScrollBar.Never
         trgProcessos_Col05.VListStyle = 0
         trgProcessos_Col05.Width = 24
         trgProcessos_Col05.ZeroIsValid = False
-        trgProcessos_Col06.Alignment = PrilaLio.SUGridAlignment.suLeft
+        trgProcessos_Col06.Alignment = PrilaLio.SUGridAlignment.Left
         trgProcessos_Col06.Editable = True
         trgProcessos_Col06.Header = "Fase"
-        trgProcessos_Col06.HeaderAlign = PrilaLio.SUGridAlignment.suLeft
+        trgProcessos_Col06.HeaderAlign = PrilaLio.SUGridAlignment.Left
         trgProcessos_Col06.Length = 0
-        trgProcessos_Col06.Scrollbar = PrilaLio.SUGridScrollBar.suNoScrollbars
+        trgProcessos_Col06.Scrollbar = PrilaLio.SUGridScrollBar.Never
         trgProcessos_Col06.VListStyle = 0
         trgProcessos_Col06.Width = 16
         trgProcessos_Col06.ZeroIsValid = False
         trgProcessos_Col07.Editable = True
         trgProcessos_Col07.Header = "Visualizar"
         trgProcessos_Col07.Length = 0
-        trgProcessos_Col07.Scrollbar = PrilaLio.SUGridScrollBar.suNoScrollbars
+        trgProcessos_Col07.Scrollbar = PrilaLio.SUGridScrollBar.Never
         trgProcessos_Col07_VListItem01.Data = "-1"
         trgProcessos_Col07_VListItem01.Text = ""
         trgProcessos_Col07_VListItem02.Data = "0"
@@ -281,7 +281,7 @@ Partial Class frmErroIntegraSAJ
         trgProcessos_Col08.Editable = True
         trgProcessos_Col08.Header = "XML"
         trgProcessos_Col08.Length = 0
-        trgProcessos_Col08.Scrollbar = PrilaLio.SUGridScrollBar.suNoScrollbars
+        trgProcessos_Col08.Scrollbar = PrilaLio.SUGridScrollBar.Never
         trgProcessos_Col08_VListItem01.Data = "-1"
         trgProcessos_Col08_VListItem01.Text = ""
         trgProcessos_Col08_VListItem02.Data = "0"
@@ -297,7 +297,7 @@ Partial Class frmErroIntegraSAJ
         trgProcessos_Col08_1.Editable = True
         trgProcessos_Col08_1.Header = "Descartar"
         trgProcessos_Col08_1.Length = 0
-        trgProcessos_Col08_1.Scrollbar = PrilaLio.SUGridScrollBar.suNoScrollbars
+        trgProcessos_Col08_1.Scrollbar = PrilaLio.SUGridScrollBar.Never
         trgProcessos_Col08_1_VListItem01.Data = "-1"
         trgProcessos_Col08_1_VListItem01.Text = ""
         trgProcessos_Col08_1_VListItem02.Data = "0"
@@ -313,7 +313,7 @@ Partial Class frmErroIntegraSAJ
         trgProcessos_Col08_2.Editable = True
         trgProcessos_Col08_2.Header = "XML Retorno"
         trgProcessos_Col08_2.Length = 0
-        trgProcessos_Col08_2.Scrollbar = PrilaLio.SUGridScrollBar.suNoScrollbars
+        trgProcessos_Col08_2.Scrollbar = PrilaLio.SUGridScrollBar.Never
         trgProcessos_Col08_2_VListItem01.Data = "-1"
         trgProcessos_Col08_2_VListItem01.Text = ""
         trgProcessos_Col08_2_VListItem02.Data = "0"
@@ -337,7 +337,7 @@ Partial Class frmErroIntegraSAJ
         trgProcessos_Layout01.Columns.Add(trgProcessos_Col08_1)
         trgProcessos_Layout01.Columns.Add(trgProcessos_Col08_2)
         Me.trgProcessos.Layouts.Add(trgProcessos_Layout01)
-        Me.trgProcessos.LineInsertType = PrilaLio.SUGridLineInsertType.suFromBottom
+        Me.trgProcessos.LineInsertType = PrilaLio.SUGridLineInsertType.[Default]
         Me.trgProcessos.Location = New System.Drawing.Point(8, 36)
         Me.trgProcessos.Name = "trgProcessos"
         Me.trgProcessos.RemoveEmptyRowOnExit = True
@@ -351,28 +351,28 @@ Partial Class frmErroIntegraSAJ
         Me.trgListaErros.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.trgListaErros.HeaderBackColor = System.Drawing.SystemColors.InactiveCaption
         Me.trgListaErros.KeyPreview = True
-        trgListaErros_Col01.Alignment = PrilaLio.SUGridAlignment.suCenter
-        trgListaErros_Col01.DataType = PrilaLio.SUGridColumnDataType.SUNumber
+        trgListaErros_Col01.Alignment = PrilaLio.SUGridAlignment.Center
+        trgListaErros_Col01.DataType = PrilaLio.SUGridColumnDataType.Numeric
         trgListaErros_Col01.Header = "Código"
-        trgListaErros_Col01.HeaderAlign = PrilaLio.SUGridAlignment.suCenter
+        trgListaErros_Col01.HeaderAlign = PrilaLio.SUGridAlignment.Center
         trgListaErros_Col01.Length = 0
         trgListaErros_Col01.Mask = "#######"
-        trgListaErros_Col01.Scrollbar = PrilaLio.SUGridScrollBar.suNoScrollbars
+        trgListaErros_Col01.Scrollbar = PrilaLio.SUGridScrollBar.Never
         trgListaErros_Col01.VListStyle = 0
         trgListaErros_Col01.Width = 10
         trgListaErros_Col01.ZeroIsValid = False
-        trgListaErros_Col02.Alignment = PrilaLio.SUGridAlignment.suLeft
+        trgListaErros_Col02.Alignment = PrilaLio.SUGridAlignment.Left
         trgListaErros_Col02.Header = "Mensagem"
-        trgListaErros_Col02.HeaderAlign = PrilaLio.SUGridAlignment.suLeft
-        trgListaErros_Col02.Scrollbar = PrilaLio.SUGridScrollBar.suNoScrollbars
-        trgListaErros_Col02.ToolTipType = PrilaLio.SUGridToolTipType.suCellText
+        trgListaErros_Col02.HeaderAlign = PrilaLio.SUGridAlignment.Left
+        trgListaErros_Col02.Scrollbar = PrilaLio.SUGridScrollBar.Never
+        trgListaErros_Col02.ToolTipType = PrilaLio.SUGridToolTipType.Column
         trgListaErros_Col02.VListStyle = 0
         trgListaErros_Col02.Width = 50
         trgListaErros_Col02.ZeroIsValid = False
         trgListaErros_Layout01.Columns.Add(trgListaErros_Col01)
         trgListaErros_Layout01.Columns.Add(trgListaErros_Col02)
         Me.trgListaErros.Layouts.Add(trgListaErros_Layout01)
-        Me.trgListaErros.LineInsertType = PrilaLio.SUGridLineInsertType.suFromBottom
+        Me.trgListaErros.LineInsertType = PrilaLio.SUGridLineInsertType.[Default]
         Me.trgListaErros.Location = New System.Drawing.Point(8, 172)
         Me.trgListaErros.Name = "trgListaErros"
         Me.trgListaErros.RemoveEmptyRowOnExit = True

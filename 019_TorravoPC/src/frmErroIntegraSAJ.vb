@@ -3,9 +3,6 @@ Friend Class frmErroIntegraSAJ
     Public Sub New()
         MyBase.New()
 
-        'This call is required by the Windows Form Designer.
-        InitializeComponent()
-
         AddHandler tabDados.Click, AddressOf tabDados_Click
     End Sub
 
@@ -56,9 +53,9 @@ trata_erro:
         ' AnalisaErroRET retries the failing line through Resume; AnalisaErroGOTO clears the form
         ' and leaves.
         Select Case supVerificaErro(Err)
-            Case AnalisaErroRET
+            Case 1
                 Resume
-            Case AnalisaErroGOTO
+            Case 2
                 Call supLimpaForm(Me)
         End Select
 
@@ -88,9 +85,9 @@ trata_erro:
 trata_erro:
         VisualBasic6_Support.Screen6.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
-            Case AnalisaErroRET
+            Case 1
                 Resume
-            Case AnalisaErroGOTO
+            Case 2
                 Call supLimpaForm(Me)
         End Select
     End Sub
@@ -126,9 +123,9 @@ trata_erro:
 trata_erro:
         VisualBasic6_Support.Screen6.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
-            Case AnalisaErroRET
+            Case 1
                 Resume
-            Case AnalisaErroGOTO
+            Case 2
                 Call supLimpaForm(Me)
         End Select
     End Sub
@@ -185,9 +182,9 @@ trata_erro:
 trata_erro:
         VisualBasic6_Support.Screen6.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
-            Case AnalisaErroRET
+            Case 1
                 Resume
-            Case AnalisaErroGOTO
+            Case 2
                 Call supLimpaForm(Me)
         End Select
     End Sub
@@ -296,9 +293,9 @@ trata_erro:
 trata_erro:
         VisualBasic6_Support.Screen6.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
-            Case AnalisaErroRET
+            Case 1
                 Resume
-            Case AnalisaErroGOTO
+            Case 2
                 Call supLimpaForm(Me)
         End Select
     End Sub
@@ -319,9 +316,9 @@ trata_erro:
 trata_erro:
         VisualBasic6_Support.Screen6.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
-            Case AnalisaErroRET
+            Case 1
                 Resume
-            Case AnalisaErroGOTO
+            Case 2
                 Call supLimpaForm(Me)
         End Select
     End Sub
@@ -465,9 +462,9 @@ trata_erro:
 trata_erro:
         VisualBasic6_Support.Screen6.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
-            Case AnalisaErroRET
+            Case 1
                 Resume
-            Case AnalisaErroGOTO
+            Case 2
                 Call supLimpaForm(Me)
         End Select
     End Sub
@@ -506,9 +503,9 @@ trata_erro:
 trata_erro:
         VisualBasic6_Support.Screen6.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
-            Case AnalisaErroRET
+            Case 1
                 Resume
-            Case AnalisaErroGOTO
+            Case 2
                 Call supLimpaForm(Me)
         End Select
     End Sub
@@ -552,15 +549,56 @@ trata_erro:
 trata_erro:
         VisualBasic6_Support.Screen6.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
-            Case AnalisaErroRET
+            Case 1
                 Resume
-            Case AnalisaErroGOTO
+            Case 2
                 Call supLimpaForm(Me)
         End Select
     End Sub
 
     Private Sub trgProcessos_Enter() Handles trgProcessos.Enter
         tabDados.Tab = EnumAbas.Processos
+    End Sub
+
+    ''' <summary>
+    ''' Moving to the Processos tab searches again when the arguments differ from those of the last
+    ''' search (Form_Load and Limpa leave values that differ from any entry); arguments that do not
+    ''' validate send the user back to Argumentos.
+    ''' </summary>
+    Private Sub tabDados_Click(ByRef PreviousTab As Short)
+        On Error GoTo trata_erro
+
+        If tabDados.Tab <> EnumAbas.Processos Then
+            Exit Sub
+        End If
+
+        If Not funValidaCamposProcesso() OrElse Not funValidaCamposDataInclusao() Then
+            tabDados.Tab = EnumAbas.Argumentos
+            Exit Sub
+        End If
+
+        If loccdProcessoInicial <> Val(mskcdProcessoInicial.Text) OrElse loccdProcessoFinal <> Val(mskcdProcessoFinal.Text) _
+           OrElse locdtInclusaoInicial <> mskdtInclusaoInicial.Text OrElse locdtInclusaoFinal <> mskdtInclusaoFinal.Text Then
+            loccdProcessoInicial = CInt(Val(mskcdProcessoInicial.Text))
+            loccdProcessoFinal = CInt(Val(mskcdProcessoFinal.Text))
+            locdtInclusaoInicial = mskdtInclusaoInicial.Text
+            locdtInclusaoFinal = mskdtInclusaoFinal.Text
+
+            VisualBasic6_Support.Screen6.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbHourglass
+            Call subCarregarDados()
+            VisualBasic6_Support.Screen6.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
+        End If
+
+        Exit Sub
+
+trata_erro:
+        VisualBasic6_Support.Screen6.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
+        Select Case supVerificaErro(Err)
+            Case 1
+                Resume
+            Case 2
+                Call supLimpaForm(Me)
+        End Select
     End Sub
 
     Private Sub subCarregarDados()

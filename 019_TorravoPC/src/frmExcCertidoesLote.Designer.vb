@@ -260,7 +260,7 @@
         Me.mskNrCertidaoInicial.AutoRedraw = True
         Me.mskNrCertidaoInicial.Caption = "Número da Certidão Inicial:"
         Me.mskNrCertidaoInicial.ConsiderNullAsZero = False
-        Me.mskNrCertidaoInicial.DataType = PrilaLio.BravoVexDataType.misNumeric
+        Me.mskNrCertidaoInicial.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskNrCertidaoInicial.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskNrCertidaoInicial.HelpButton = True
         Me.mskNrCertidaoInicial.KeyPreview = True
@@ -276,7 +276,7 @@
         Me.mskAnoCertidaoInicial.AutoRedraw = True
         Me.mskAnoCertidaoInicial.Caption = "Ano:"
         Me.mskAnoCertidaoInicial.ConsiderNullAsZero = False
-        Me.mskAnoCertidaoInicial.DataType = PrilaLio.BravoVexDataType.misDate
+        Me.mskAnoCertidaoInicial.DataType = PrilaLio.BravoVexDataType.[Date]
         Me.mskAnoCertidaoInicial.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskAnoCertidaoInicial.KeyPreview = True
         Me.mskAnoCertidaoInicial.Location = New System.Drawing.Point(116, 32)
@@ -292,7 +292,7 @@
         Me.mskNrCertidaoFinal.AutoRedraw = True
         Me.mskNrCertidaoFinal.Caption = "Até:"
         Me.mskNrCertidaoFinal.ConsiderNullAsZero = False
-        Me.mskNrCertidaoFinal.DataType = PrilaLio.BravoVexDataType.misNumeric
+        Me.mskNrCertidaoFinal.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskNrCertidaoFinal.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskNrCertidaoFinal.HelpButton = True
         Me.mskNrCertidaoFinal.KeyPreview = True
@@ -308,7 +308,7 @@
         Me.mskdtCertidaoInicial.AutoRedraw = True
         Me.mskdtCertidaoInicial.Caption = "Data de Emissão:"
         Me.mskdtCertidaoInicial.ConsiderNullAsZero = False
-        Me.mskdtCertidaoInicial.DataType = PrilaLio.BravoVexDataType.misDate
+        Me.mskdtCertidaoInicial.DataType = PrilaLio.BravoVexDataType.[Date]
         Me.mskdtCertidaoInicial.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskdtCertidaoInicial.KeyPreview = True
         Me.mskdtCertidaoInicial.Location = New System.Drawing.Point(56, 80)
@@ -323,7 +323,7 @@
         Me.mskdtCertidaoFinal.AutoRedraw = True
         Me.mskdtCertidaoFinal.Caption = "Até:"
         Me.mskdtCertidaoFinal.ConsiderNullAsZero = False
-        Me.mskdtCertidaoFinal.DataType = PrilaLio.BravoVexDataType.misDate
+        Me.mskdtCertidaoFinal.DataType = PrilaLio.BravoVexDataType.[Date]
         Me.mskdtCertidaoFinal.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskdtCertidaoFinal.KeyPreview = True
         Me.mskdtCertidaoFinal.Location = New System.Drawing.Point(230, 80)
@@ -339,7 +339,7 @@
         Me.mskCdPessoa.AutoRedraw = True
         Me.mskCdPessoa.Caption = "Pessoa:"
         Me.mskCdPessoa.ConsiderNullAsZero = False
-        Me.mskCdPessoa.DataType = PrilaLio.BravoVexDataType.misNumeric
+        Me.mskCdPessoa.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskCdPessoa.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskCdPessoa.HelpButton = True
         Me.mskCdPessoa.KeyPreview = True
@@ -356,7 +356,7 @@
         Me.mskvlCertidaoInicial.AutoRedraw = True
         Me.mskvlCertidaoInicial.Caption = "Valor da Certidão:"
         Me.mskvlCertidaoInicial.ConsiderNullAsZero = False
-        Me.mskvlCertidaoInicial.DataType = PrilaLio.BravoVexDataType.misNumeric
+        Me.mskvlCertidaoInicial.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskvlCertidaoInicial.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskvlCertidaoInicial.KeyPreview = True
         Me.mskvlCertidaoInicial.Location = New System.Drawing.Point(56, 178)
@@ -372,7 +372,7 @@
         Me.mskvlCertidaoFinal.AutoRedraw = True
         Me.mskvlCertidaoFinal.Caption = "Até:"
         Me.mskvlCertidaoFinal.ConsiderNullAsZero = False
-        Me.mskvlCertidaoFinal.DataType = PrilaLio.BravoVexDataType.misNumeric
+        Me.mskvlCertidaoFinal.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskvlCertidaoFinal.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskvlCertidaoFinal.KeyPreview = True
         Me.mskvlCertidaoFinal.Location = New System.Drawing.Point(248, 178)
@@ -388,7 +388,7 @@
         Me.mskContrGlobal.AutoRedraw = True
         Me.mskContrGlobal.Caption = "Contribuinte Global:"
         Me.mskContrGlobal.ConsiderNullAsZero = False
-        Me.mskContrGlobal.DataType = PrilaLio.BravoVexDataType.misNumeric
+        Me.mskContrGlobal.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskContrGlobal.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskContrGlobal.HelpButton = True
         Me.mskContrGlobal.KeyPreview = True
@@ -404,7 +404,7 @@
         Me.mskAnoCertidaoFinal.AutoRedraw = True
         Me.mskAnoCertidaoFinal.Caption = "Até:"
         Me.mskAnoCertidaoFinal.ConsiderNullAsZero = False
-        Me.mskAnoCertidaoFinal.DataType = PrilaLio.BravoVexDataType.misDate
+        Me.mskAnoCertidaoFinal.DataType = PrilaLio.BravoVexDataType.[Date]
         Me.mskAnoCertidaoFinal.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskAnoCertidaoFinal.KeyPreview = True
         Me.mskAnoCertidaoFinal.Location = New System.Drawing.Point(230, 32)
@@ -563,7 +563,7 @@
         trgCertidao_L01C01.Header = "X"
         trgCertidao_L01C01.LeaveIfEmpty = True
         trgCertidao_L01C01.Length = 3
-        trgCertidao_L01C01.Scrollbar = PrilaLio.SUGridScrollBar.sgrNone
+        trgCertidao_L01C01.Scrollbar = PrilaLio.SUGridScrollBar.Never
         trgCertidao_L01C01V01.Data = "0"
         trgCertidao_L01C01V01.Picture = CType(resources.GetObject("SuGridVListItem1.Picture"), System.Drawing.Image)
         trgCertidao_L01C01V01.Text = ""
@@ -580,32 +580,32 @@
         trgCertidao_L01C01.ZeroIsValid = False
         trgCertidao_L01C02.Header = "Ano"
         trgCertidao_L01C02.Mask = "&&&&&"
-        trgCertidao_L01C02.Scrollbar = PrilaLio.SUGridScrollBar.sgrNone
+        trgCertidao_L01C02.Scrollbar = PrilaLio.SUGridScrollBar.Never
         trgCertidao_L01C02.VListStyle = 0
         trgCertidao_L01C02.Width = 6
         trgCertidao_L01C02.ZeroIsValid = False
         trgCertidao_L01C03.Header = "Nº Certidão"
         trgCertidao_L01C03.Mask = "&&&&&"
-        trgCertidao_L01C03.Scrollbar = PrilaLio.SUGridScrollBar.sgrNone
+        trgCertidao_L01C03.Scrollbar = PrilaLio.SUGridScrollBar.Never
         trgCertidao_L01C03.VListStyle = 0
         trgCertidao_L01C03.Width = 16
         trgCertidao_L01C03.ZeroIsValid = False
-        trgCertidao_L01C04.DataType = PrilaLio.SUGridColumnDataType.sgdDate
+        trgCertidao_L01C04.DataType = PrilaLio.SUGridColumnDataType.[Date]
         trgCertidao_L01C04.Header = "Dt. Certidão"
         trgCertidao_L01C04.Mask = "DD/MM/YYYY"
-        trgCertidao_L01C04.Scrollbar = PrilaLio.SUGridScrollBar.sgrNone
+        trgCertidao_L01C04.Scrollbar = PrilaLio.SUGridScrollBar.Never
         trgCertidao_L01C04.VListStyle = 0
         trgCertidao_L01C04.Width = 12
         trgCertidao_L01C04.ZeroIsValid = False
         trgCertidao_L01C05.Header = "Nome Pessoa"
         trgCertidao_L01C05.Mask = "&&&&&"
-        trgCertidao_L01C05.Scrollbar = PrilaLio.SUGridScrollBar.sgrNone
+        trgCertidao_L01C05.Scrollbar = PrilaLio.SUGridScrollBar.Never
         trgCertidao_L01C05.VListStyle = 0
         trgCertidao_L01C05.Width = 40
         trgCertidao_L01C05.ZeroIsValid = False
         trgCertidao_L01C06.Header = "Valor"
         trgCertidao_L01C06.Mask = "###,###,##0.00"
-        trgCertidao_L01C06.Scrollbar = PrilaLio.SUGridScrollBar.sgrNone
+        trgCertidao_L01C06.Scrollbar = PrilaLio.SUGridScrollBar.Never
         trgCertidao_L01C06.VListStyle = 0
         trgCertidao_L01C06.Width = 14
         trgCertidao_L01C06.ZeroIsValid = False
@@ -616,7 +616,7 @@
         trgCertidao_L01.Columns.Add(trgCertidao_L01C05)
         trgCertidao_L01.Columns.Add(trgCertidao_L01C06)
         Me.trgCertidao.Layouts.Add(trgCertidao_L01)
-        Me.trgCertidao.LineInsertType = PrilaLio.SUGridLineInsertType.sgiAutoInsert
+        Me.trgCertidao.LineInsertType = PrilaLio.SUGridLineInsertType.[Default]
         Me.trgCertidao.Location = New System.Drawing.Point(8, 8)
         Me.trgCertidao.Name = "trgCertidao"
         Me.trgCertidao.RemoveEmptyRowOnExit = True

@@ -59,7 +59,7 @@ Partial Class frmFase
         Me.mskCdFase.Location = New System.Drawing.Point(44, 43)
         Me.mskCdFase.Mask = "###"
         Me.mskCdFase.Name = "mskCdFase"
-        Me.mskCdFase.Scrollbars = PrilaLio.BravoVexScrollbars.[Auto]
+        Me.mskCdFase.Scrollbars = PrilaLio.BravoVexScrollbars.Automatic
         Me.mskCdFase.Size = New System.Drawing.Size(85, 19)
         Me.mskCdFase.TabIndex = 0
         Me.mskCdFase.Text = ""

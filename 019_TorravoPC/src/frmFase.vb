@@ -38,7 +38,7 @@ Friend Class frmFase
                 GoTo Exclui_Err
             End If
             glbSQL = "DELETE FROM Fase WHERE cdFase = " & mskCdFase.Text
-            If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenDynaset, glbPlataforma) > 0 Then
+            If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) > 0 Then
                 supRollback()
             Else
                 supCommitTrans()
@@ -148,7 +148,7 @@ Exclui_Err:
 
             ' A positive result from supCreateRecordset is treated as failure and undoes the whole
             ' transaction.
-            If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenDynaset, glbPlataforma) > 0 Then
+            If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) > 0 Then
                 supRollback()
             Else
                 supCommitTrans()
@@ -300,7 +300,7 @@ LookUpFase_Err:
         End If
 
         glbSQL = "Select * from Fase where cdFase=" & mskCdFase.Text
-        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenSnapshot, glbPlataforma, snpFase) > 0 Then
+        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpFase) > 0 Then
             supLimpaForm(Me)
             Exit Sub
         End If
@@ -349,7 +349,7 @@ mskCdFase_LostFocus_Err:
 		
 		' This gives 1 when the table is empty, since Max then returns Null.
 		ProxSequencia = 1
-		If supCreateRecordset(locSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenSnapshot, glbPlataforma) > 0 Then
+		If supCreateRecordset(locSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) > 0 Then
             ' A failed query raises an error so the handler below runs instead of returning 1.
             Err.Raise(32000)
         End If

@@ -44,7 +44,7 @@ Partial Class frmGProcessosPorArea
         Me.mskdtFim.AutoRedraw = True
         Me.mskdtFim.Caption = "a:"
         Me.mskdtFim.ConsiderNullAsZero = False
-        Me.mskdtFim.DataType = PrilaLio.BravoVexDataType.Data
+        Me.mskdtFim.DataType = PrilaLio.BravoVexDataType.[Date]
         Me.mskdtFim.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskdtFim.KeyPreview = True
         Me.mskdtFim.Location = New System.Drawing.Point(198, 51)
@@ -59,7 +59,7 @@ Partial Class frmGProcessosPorArea
         Me.mskDtInicio.AutoRedraw = True
         Me.mskDtInicio.Caption = "Período:"
         Me.mskDtInicio.ConsiderNullAsZero = False
-        Me.mskDtInicio.DataType = PrilaLio.BravoVexDataType.Data
+        Me.mskDtInicio.DataType = PrilaLio.BravoVexDataType.[Date]
         Me.mskDtInicio.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskDtInicio.KeyPreview = True
         Me.mskDtInicio.Location = New System.Drawing.Point(68, 51)

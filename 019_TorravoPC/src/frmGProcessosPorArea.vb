@@ -25,7 +25,7 @@ Partial Friend Class frmGProcessosPorArea
 
         ' Any result above zero is treated as failure and raised so the shared error handler below
         ' deals with it.
-        If supCreateRecordset("AREA", 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma) > 0 Then
+        If supCreateRecordset("AREA", 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) > 0 Then
 
             Err.Raise(32000)
 
@@ -75,6 +75,172 @@ Trata_Erro:
             Call supVoltaCampo(mskDtInicio)
 
         End If
+
+        Exit Sub
+
+Trata_Erro:
+
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
+
+        Select Case supVerificaErro(Err)
+
+            Case 1
+                Resume
+
+            Case 2
+                Call supLimpaForm(Me)
+
+        End Select
+
+    End Sub
+
+    ''' <summary>
+    ''' The areas chosen get a bar each; the other areas, when some are left out, share an OUTROS
+    ''' bar.
+    ''' </summary>
+    Private Sub cmdGeraGrafico_Click()
+
+        On Error GoTo Trata_Erro
+
+        Dim rsProcessos As VBLibrary.DAORecordset
+        Dim sArea As String = ""
+        Dim i As Short, Cont As Short
+        Dim dTotal As Double
+        Dim oGrafico As LannoLia.clsGrafico
+
+        ' Cont turns 0 when an area is left out, and only then is the OUTROS bar added.
+        Cont = -1
+
+        If mskDtInicio.Text = "" Or mskDtInicio.FormattedText = "00/00/0000" Then
+            Call supSMsgBox("Data inicial não informada!", vbExclamation)
+            Call supVoltaCampo(mskDtInicio)
+            Exit Sub
+        ElseIf mskdtFim.Text = "" Then
+            Call supSMsgBox("Falta informar campo data final!", vbExclamation)
+            Call supVoltaCampo(mskdtFim)
+            Exit Sub
+        End If
+
+        For i = 0 To lstArea.ListCount - 1
+            If chTodos.Value = VBRUN.CheckBoxConstants.vbChecked Then
+                lstArea.Selected(i) = True
+            End If
+            If lstArea.Selected(i) Then
+                sArea = sArea & "#" & lstArea.ItemData(i) & "# "
+            Else
+                Cont = 0
+            End If
+        Next i
+
+        If sArea = "" Then
+            Call supSMsgBox("Nenhuma Área foi selecionada!", vbExclamation)
+            Exit Sub
+        End If
+
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbHourglass
+
+        If optSelecao(0).Value Then
+            glbSQL = "SELECT Count(Processo.cdProcesso) AS TOTAL, Area.cdArea, Area.dsArea "
+        Else
+            glbSQL = "SELECT Sum(Processo.vlCausa) AS TOTAL, Area.cdArea, Area.dsArea "
+        End If
+        glbSQL = glbSQL & " FROM Processo INNER JOIN Area ON Processo.cdArea = Area.cdArea "
+        glbSQL = glbSQL & " WHERE (Processo.dtInclusao Between #" & _
+                          VB6Methods.Format6(mskDtInicio.Text, "MM/DD/YYYY", 0, 0) & _
+                          "# And #" & VB6Methods.Format6(mskdtFim.Text, "MM/DD/YYYY", 0, 0) & "#)"
+        glbSQL = glbSQL & " GROUP BY Area.cdArea, Area.dsArea "
+
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, rsProcessos) Then
+            Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
+            Exit Sub
+        End If
+
+        ' The chart needs two or more rows.
+        If rsProcessos.EOF Then
+            Call supSMsgBox("Não há dados suficientes para a composição do gráfico neste período!", vbExclamation)
+            rsProcessos.Close()
+            Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
+            Exit Sub
+        End If
+        rsProcessos.MoveLast(0)
+        rsProcessos.MoveFirst()
+        If rsProcessos.RecordCount = 1 Then
+            Call supSMsgBox("Existe apenas 1 registro na tabela ou não há informações para esta Área. Para gerar o gráfico são necessários 2 ou mais registros!", vbExclamation)
+            rsProcessos.Close()
+            Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
+            Exit Sub
+        End If
+
+        oGrafico = New LannoLia.clsGrafico
+        oGrafico.Titulo = "Processos por Área"
+
+        If optSelecao(0).Value Then
+            oGrafico.AdicionaItemMetodoAntigo("23 @Processos por Área no Período de " & mskDtInicio.Text & _
+                                              " a " & mskdtFim.Text & " (Quantidade) @ ")
+        Else
+            oGrafico.AdicionaItemMetodoAntigo("23 @Processos por Área no Período de " & mskDtInicio.Text & _
+                                              " a " & mskdtFim.Text & " (Valor Causa) @ ")
+        End If
+
+        Do While Not rsProcessos.EOF
+            If InStr(sArea, "#" & rsProcessos("cdArea").Value & "#") = 0 Then
+                If Not IsNull(rsProcessos("Total")) Then
+                    dTotal = dTotal + rsProcessos("Total").Value
+                End If
+            ElseIf IsNull(rsProcessos("Total")) Then
+                oGrafico.AdicionaItemMetodoAntigo("@" & rsProcessos("dsArea").Value & "@  00000000")
+            Else
+                oGrafico.AdicionaItemMetodoAntigo("@" & rsProcessos("dsArea").Value & "@ " & rsProcessos("Total").Value)
+            End If
+            rsProcessos.MoveNext()
+        Loop
+
+        If Cont = 0 Then
+            oGrafico.AdicionaItemMetodoAntigo("@OUTROS @ " & dTotal)
+        End If
+        rsProcessos.Close()
+
+        Call sbbButtonBar_Limpa()
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
+        oGrafico.MostraGrafico()
+
+        Exit Sub
+
+Trata_Erro:
+
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
+
+        Select Case supVerificaErro(Err)
+
+            Case 1
+                Resume
+
+            Case 2
+                Call supLimpaForm(Me)
+
+        End Select
+
+    End Sub
+
+    ''' <summary>
+    ''' Clears the period and the choices; the list of areas stays, with nothing selected.
+    ''' </summary>
+    Private Sub sbbButtonBar_Limpa()
+
+        Dim i As Short
+
+        On Error GoTo Trata_Erro
+
+        chTodos.Value = VBRUN.CheckBoxConstants.vbUnchecked
+        mskdtFim.Text = ""
+        mskDtInicio.Text = ""
+        optSelecao(0).Value = True
+
+        For i = 0 To lstArea.ListCount - 1
+            lstArea.Selected(i) = False
+        Next i
+
+        Call supVoltaCampo(mskDtInicio)
 
         Exit Sub
 

@@ -147,7 +147,7 @@ Partial Class frmGProcessosPorAssunto
         Me.mskCdArea.AutoRedraw = True
         Me.mskCdArea.Caption = "Área:"
         Me.mskCdArea.ConsiderNullAsZero = False
-        Me.mskCdArea.DataType = PrilaLio.BravoVexDataType.Integer
+        Me.mskCdArea.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskCdArea.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskCdArea.HelpButton = True
         Me.mskCdArea.KeyPreview = True
@@ -164,7 +164,7 @@ Partial Class frmGProcessosPorAssunto
         Me.mskCdTipoAcao.AutoRedraw = True
         Me.mskCdTipoAcao.Caption = "Tipo de Ação:"
         Me.mskCdTipoAcao.ConsiderNullAsZero = False
-        Me.mskCdTipoAcao.DataType = PrilaLio.BravoVexDataType.Integer
+        Me.mskCdTipoAcao.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskCdTipoAcao.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskCdTipoAcao.HelpButton = True
         Me.mskCdTipoAcao.KeyPreview = True

@@ -38,7 +38,7 @@ Partial Friend Class frmGProcessosPorAssunto
 		
 		' A positive return from supCreateRecordset counts as failure. Err.Raise(32000) sends
 		' control to Trata_Erro.
-		If SUSql.supCreateRecordset(glbSQL, 0, TalmeRia.glbDatabase, SUSql.glbDataBaseODBC, LannoLia.TipoRecordset.rdOpenSnapShot, SUSql.glbPlataforma, tbAssunto) > 0 Then
+		If SUSql.supCreateRecordset(glbSQL, 0, TalmeRia.glbDatabase, SUSql.glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, SUSql.glbPlataforma, tbAssunto) > 0 Then
 			Call Err.Raise(32000)
 		End If
 		
@@ -109,6 +109,136 @@ Trata_Erro:
 		
 	End Sub
 	
+	''' <summary>
+	''' The subjects chosen, of the area and action type given, get a bar each; the other subjects,
+	''' when some are left out, share an OUTROS bar.
+	''' </summary>
+	Private Sub cmdGeraGrafico_Click()
+
+		Dim rsProcessos As VBLibrary.DAORecordset
+		Dim sAssunto As String = ""
+		Dim i As Short, Cont As Short
+		Dim dTotal As Double
+		Dim oGrafico As LannoLia.clsGrafico
+
+		On Error GoTo Trata_Erro
+
+		If Not TalmeRia.supCampoPreenchido(mskCdArea) Then Exit Sub
+		If Not TalmeRia.supCampoPreenchido(mskCdTipoAcao) Then Exit Sub
+
+		' Cont turns 0 when a subject is left out, and only then is the OUTROS bar added.
+		Cont = -1
+
+		If mskDtInicio.Text = "" Or mskDtInicio.FormattedText = "00/00/0000" Then
+			TalmeRia.supSMsgBox("Data inicial não informada!", vbExclamation)
+			TalmeRia.supVoltaCampo((mskDtInicio))
+			Exit Sub
+		ElseIf mskDtFim.Text = "" Then
+			TalmeRia.supSMsgBox("Falta informar campo data final!", vbExclamation)
+			TalmeRia.supVoltaCampo((mskDtFim))
+			Exit Sub
+		End If
+
+		For i = 0 To lstAssunto.ListCount - 1
+			If chTodos.Value = VBLibrary.VBRUN.CheckBoxConstants.vbChecked Then
+				lstAssunto.Selected(i) = True
+			End If
+			If lstAssunto.Selected(i) Then
+				sAssunto = sAssunto & "#" & lstAssunto.ItemData(i) & "# "
+			Else
+				Cont = 0
+			End If
+		Next i
+
+		If sAssunto = "" Then
+			TalmeRia.supSMsgBox("Nenhum Assunto foi selecionado!", vbExclamation)
+			Exit Sub
+		End If
+
+		VisualBasic6_Support.Screen6.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbHourglass
+
+		If optSelecao(0).Value Then
+			glbSQL = "SELECT Count(Processo.cdProcesso) AS TOTAL, Assunto.cdAssunto, Assunto.dsAssunto "
+		Else
+			glbSQL = "SELECT Sum(Processo.vlCausa) AS TOTAL, Assunto.cdAssunto, Assunto.dsAssunto "
+		End If
+		glbSQL = glbSQL & " FROM Processo INNER JOIN Assunto "
+		glbSQL = glbSQL & " ON (Processo.cdAssunto = Assunto.cdAssunto) "
+		glbSQL = glbSQL & " AND (Processo.cdTipoAcao = Assunto.cdTipoAcao) "
+		glbSQL = glbSQL & " AND (Processo.cdArea = Assunto.cdArea) "
+		glbSQL = glbSQL & " WHERE Assunto.cdArea = " & CLng(mskCdArea.Text)
+		glbSQL = glbSQL & " AND Assunto.cdTipoAcao = " & CLng(mskCdTipoAcao.Text)
+		glbSQL = glbSQL & " AND (Processo.dtInclusao Between #" & _
+		                  VBLibrary.VB6Methods.Format6(mskDtInicio.Text, "MM/DD/YYYY", 0, 0) & _
+		                  "# And #" & VBLibrary.VB6Methods.Format6(mskDtFim.Text, "MM/DD/YYYY", 0, 0) & "#)"
+		glbSQL = glbSQL & " GROUP BY Assunto.cdAssunto, Assunto.dsAssunto "
+
+		If Not SUSql.supCreateRecordset(glbSQL, 0, TalmeRia.glbDatabase, SUSql.glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, SUSql.glbPlataforma, rsProcessos) Then
+			VisualBasic6_Support.Screen6.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
+			Exit Sub
+		End If
+
+		' The chart needs two or more rows.
+		If rsProcessos.EOF Then
+			TalmeRia.supSMsgBox("Não há dados suficientes para a composição do gráfico neste período!", vbExclamation)
+			rsProcessos.Close()
+			VisualBasic6_Support.Screen6.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
+			Exit Sub
+		End If
+		rsProcessos.MoveLast(0)
+		rsProcessos.MoveFirst()
+		If rsProcessos.RecordCount = 1 Then
+			TalmeRia.supSMsgBox("Existe apenas 1 registro na tabela ou não há informações para este Assunto. Para gerar o gráfico são necessários 2 ou mais registros!", vbExclamation)
+			rsProcessos.Close()
+			VisualBasic6_Support.Screen6.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
+			Exit Sub
+		End If
+
+		oGrafico = New LannoLia.clsGrafico
+		oGrafico.Titulo = "Processos por Assunto"
+
+		If optSelecao(0).Value Then
+			oGrafico.AdicionaItemMetodoAntigo("23 @Processos por Assunto no Período de " & mskDtInicio.Text & _
+			                                  " a " & mskDtFim.Text & " (Quantidade) @ ")
+		Else
+			oGrafico.AdicionaItemMetodoAntigo("23 @Processos por Assunto no Período de " & mskDtInicio.Text & _
+			                                  " a " & mskDtFim.Text & " (Valor Causa) @ ")
+		End If
+
+		Do While Not rsProcessos.EOF
+			If InStr(sAssunto, "#" & rsProcessos("cdAssunto").Value & "#") = 0 Then
+				If Not IsNull(rsProcessos("Total")) Then
+					dTotal = dTotal + rsProcessos("Total").Value
+				End If
+			ElseIf IsNull(rsProcessos("Total")) Then
+				oGrafico.AdicionaItemMetodoAntigo("@" & rsProcessos("dsAssunto").Value & "@  00000000")
+			Else
+				oGrafico.AdicionaItemMetodoAntigo("@" & rsProcessos("dsAssunto").Value & "@ " & rsProcessos("Total").Value)
+			End If
+			rsProcessos.MoveNext()
+		Loop
+
+		If Cont = 0 Then
+			oGrafico.AdicionaItemMetodoAntigo("@OUTROS @ " & dTotal)
+		End If
+		rsProcessos.Close()
+
+		Call sbbButtonBar_Limpa()
+		VisualBasic6_Support.Screen6.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
+		oGrafico.MostraGrafico()
+
+		Exit Sub
+
+Trata_Erro:
+        VisualBasic6_Support.Screen6.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
+        Select Case TalmeRia.supVerificaErro(Err)
+            Case LannoLia.SUErro.Erro_Nenhum
+                Resume
+            Case LannoLia.SUErro.Erro_SaidaSemDescarregar
+                TalmeRia.supLimpaForm((Me))
+        End Select
+	End Sub
+
 	''' <summary>
 	''' Resets every input and the subject list, then returns to the start date.
 	''' </summary>

@@ -61,13 +61,13 @@ Partial Class frmGProcessosPorTipoAcao
         Me.mskDtFim.AutoRedraw = True
         Me.mskDtFim.Caption = "a:"
         Me.mskDtFim.ConsiderNullAsZero = False
-        Me.mskDtFim.DataType = PrilaLio.BravoVexDataType.bravoVexDate
+        Me.mskDtFim.DataType = PrilaLio.BravoVexDataType.[Date]
         Me.mskDtFim.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskDtFim.KeyPreview = True
         Me.mskDtFim.Location = New System.Drawing.Point(198, 51)
         Me.mskDtFim.Mask = "DD/MM/YYYY"
         Me.mskDtFim.Name = "mskDtFim"
-        Me.mskDtFim.Scrollbars = PrilaLio.BravoVexScrollbars.suVertical
+        Me.mskDtFim.Scrollbars = PrilaLio.BravoVexScrollbars.Vertical
         Me.mskDtFim.Size = New System.Drawing.Size(93, 21)
         Me.mskDtFim.TabIndex = 1
         '
@@ -76,13 +76,13 @@ Partial Class frmGProcessosPorTipoAcao
         Me.mskDtInicio.AutoRedraw = True
         Me.mskDtInicio.Caption = "Período:"
         Me.mskDtInicio.ConsiderNullAsZero = False
-        Me.mskDtInicio.DataType = PrilaLio.BravoVexDataType.bravoVexDate
+        Me.mskDtInicio.DataType = PrilaLio.BravoVexDataType.[Date]
         Me.mskDtInicio.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskDtInicio.KeyPreview = True
         Me.mskDtInicio.Location = New System.Drawing.Point(68, 51)
         Me.mskDtInicio.Mask = "DD/MM/YYYY"
         Me.mskDtInicio.Name = "mskDtInicio"
-        Me.mskDtInicio.Scrollbars = PrilaLio.BravoVexScrollbars.suVertical
+        Me.mskDtInicio.Scrollbars = PrilaLio.BravoVexScrollbars.Vertical
         Me.mskDtInicio.Size = New System.Drawing.Size(125, 21)
         Me.mskDtInicio.TabIndex = 0
         '
@@ -123,18 +123,18 @@ Partial Class frmGProcessosPorTipoAcao
         '
         'mskCdArea
         '
-        Me.mskCdArea.Alignment = PrilaLio.BravoVexAlignment.suRightJustify
+        Me.mskCdArea.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskCdArea.AutoRedraw = True
         Me.mskCdArea.Caption = "Área:"
         Me.mskCdArea.ConsiderNullAsZero = False
-        Me.mskCdArea.DataType = PrilaLio.BravoVexDataType.bravoVexString
+        Me.mskCdArea.DataType = PrilaLio.BravoVexDataType.Alphanumeric
         Me.mskCdArea.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskCdArea.HelpButton = True
         Me.mskCdArea.KeyPreview = True
         Me.mskCdArea.Location = New System.Drawing.Point(84, 78)
         Me.mskCdArea.Mask = "###"
         Me.mskCdArea.Name = "mskCdArea"
-        Me.mskCdArea.Scrollbars = PrilaLio.BravoVexScrollbars.suVertical
+        Me.mskCdArea.Scrollbars = PrilaLio.BravoVexScrollbars.Vertical
         Me.mskCdArea.Size = New System.Drawing.Size(85, 20)
         Me.mskCdArea.TabIndex = 2
         '

@@ -9,7 +9,7 @@ Imports TORRAVO.Utils.modPCPROJET
 Imports VisualBasic6_Support
 
 Friend Class frmGProcessosPorTipoAcao
-    Inherits SUForm
+    Inherits PrilaLio.SUForm
     ''' <summary>
     ''' Fills lstTipoAcao with the action types of the area in mskCdArea.
     ''' </summary>
@@ -22,7 +22,7 @@ Friend Class frmGProcessosPorTipoAcao
         glbSQL = glbSQL & " Where TIPOACAO.CDAREA = " & Val(mskCdArea.Text)
         If supCreateRecordset(glbSQL, 0, _
                               glbDatabase, glbDataBaseODBC, _
-                              eOpenDynaset, _
+                              LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, _
                               glbPlataforma) > 0 Then
             Err.Raise(32000)
         End If
@@ -40,10 +40,10 @@ Friend Class frmGProcessosPorTipoAcao
 TrataErro:
         Screen6.MousePointer = vbDefault
         Select Case supVerificaErro(Err())
-            Case eResumeNext
+            Case 1
                 ' Resume with no target runs the failing statement again.
                 Resume
-            Case eGoHome
+            Case 2
                 Call supLimpaForm(Me)
         End Select
         Exit Sub
@@ -63,9 +63,9 @@ TrataErro:
 TrataErro:
         Screen6.MousePointer = vbDefault
         Select Case supVerificaErro(Err())
-            Case eResumeNext
+            Case 1
                 Resume
-            Case eGoHome
+            Case 2
                 Call supLimpaForm(Me)
         End Select
         Exit Sub
@@ -170,7 +170,7 @@ TrataErro:
         ' A positive return is treated as failure and is sent to TrataErro through Err.Raise.
         If supCreateRecordset(glbSQL, 0, _
                               glbDatabase, glbDataBaseODBC, _
-                              eOpenDynaset, _
+                              LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, _
                               glbPlataforma, rsProcessos) > 0 Then
             Err.Raise(32000)
         End If
@@ -239,9 +239,9 @@ TrataErro:
 TrataErro:
         Screen6.MousePointer = vbDefault
         Select Case supVerificaErro(Err())
-            Case eResumeNext
+            Case 1
                 Resume
-            Case eGoHome
+            Case 2
                 Call supLimpaForm(Me)
         End Select
         Exit Sub
@@ -262,9 +262,9 @@ TrataErro:
 TrataErro:
         Screen6.MousePointer = vbDefault
         Select Case supVerificaErro(Err())
-            Case eResumeNext
+            Case 1
                 Resume
-            Case eGoHome
+            Case 2
                 Call supLimpaForm(Me)
         End Select
         Exit Sub
@@ -294,9 +294,9 @@ TrataErro:
 TrataErro:
         Screen6.MousePointer = vbDefault
         Select Case supVerificaErro(Err())
-            Case eResumeNext
+            Case 1
                 Resume
-            Case eGoHome
+            Case 2
                 Call supLimpaForm(Me)
         End Select
         Exit Sub
@@ -315,9 +315,9 @@ TrataErro:
 TrataErro:
         Screen6.MousePointer = vbDefault
         Select Case supVerificaErro(Err())
-            Case eResumeNext
+            Case 1
                 Resume
-            Case eGoHome
+            Case 2
                 Call supLimpaForm(Me)
         End Select
         Exit Sub
@@ -341,9 +341,9 @@ TrataErro:
 TrataErro:
         Screen6.MousePointer = vbDefault
         Select Case supVerificaErro(Err())
-            Case eResumeNext
+            Case 1
                 Resume
-            Case eGoHome
+            Case 2
                 Call supLimpaForm(Me)
         End Select
         Exit Sub
@@ -370,9 +370,9 @@ TrataErro:
 TrataErro:
         Screen6.MousePointer = vbDefault
         Select Case supVerificaErro(Err())
-            Case eResumeNext
+            Case 1
                 Resume
-            Case eGoHome
+            Case 2
                 Call supLimpaForm(Me)
         End Select
         Exit Sub
@@ -389,9 +389,9 @@ TrataErro:
 TrataErro:
         Screen6.MousePointer = vbDefault
         Select Case supVerificaErro(Err())
-            Case eResumeNext
+            Case 1
                 Resume
-            Case eGoHome
+            Case 2
                 Call supLimpaForm(Me)
         End Select
         Exit Sub
@@ -423,9 +423,9 @@ TrataErro:
 TrataErro:
         Screen6.MousePointer = vbDefault
         Select Case supVerificaErro(Err())
-            Case eResumeNext
+            Case 1
                 Resume
-            Case eGoHome
+            Case 2
                 Call supLimpaForm(Me)
         End Select
         Exit Sub
@@ -440,9 +440,9 @@ TrataErro:
 TrataErro:
         Screen6.MousePointer = vbDefault
         Select Case supVerificaErro(Err())
-            Case eResumeNext
+            Case 1
                 Resume
-            Case eGoHome
+            Case 2
                 Call supLimpaForm(Me)
         End Select
         Exit Sub
@@ -464,9 +464,9 @@ TrataErro:
 TrataErro:
         Screen6.MousePointer = vbDefault
         Select Case supVerificaErro(Err())
-            Case eResumeNext
+            Case 1
                 Resume
-            Case eGoHome
+            Case 2
                 Call supLimpaForm(Me)
         End Select
         Exit Sub

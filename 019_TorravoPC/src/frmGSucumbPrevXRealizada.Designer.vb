@@ -61,7 +61,7 @@ Partial Class frmGSucumbPrevXRealizada
         Me.mskcdAssunto.AutoRedraw = True
         Me.mskcdAssunto.Caption = "Assunto:"
         Me.mskcdAssunto.ConsiderNullAsZero = False
-        Me.mskcdAssunto.DataType = PrilaLio.BravoVexDataType.PositiveInteger
+        Me.mskcdAssunto.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskcdAssunto.DescriptionLength = 28
         Me.mskcdAssunto.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskcdAssunto.HelpButton = True
@@ -79,7 +79,7 @@ Partial Class frmGSucumbPrevXRealizada
         Me.mskcdTipoAcao.AutoRedraw = True
         Me.mskcdTipoAcao.Caption = "Tipo de Ação:"
         Me.mskcdTipoAcao.ConsiderNullAsZero = False
-        Me.mskcdTipoAcao.DataType = PrilaLio.BravoVexDataType.PositiveInteger
+        Me.mskcdTipoAcao.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskcdTipoAcao.DescriptionLength = 28
         Me.mskcdTipoAcao.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskcdTipoAcao.HelpButton = True
@@ -97,7 +97,7 @@ Partial Class frmGSucumbPrevXRealizada
         Me.mskcdArea.AutoRedraw = True
         Me.mskcdArea.Caption = "Área:"
         Me.mskcdArea.ConsiderNullAsZero = False
-        Me.mskcdArea.DataType = PrilaLio.BravoVexDataType.PositiveInteger
+        Me.mskcdArea.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskcdArea.DescriptionLength = 28
         Me.mskcdArea.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskcdArea.HelpButton = True

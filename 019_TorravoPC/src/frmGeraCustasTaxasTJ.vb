@@ -34,7 +34,7 @@ Friend Class frmGeraCustasTaxasTJ
         Dim locLink As String
         locLink = ""
         glbSQL = "SELECT nmLink FROM ParametroSistema"
-        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma, snpLinkTJ) Then
+        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpLinkTJ) Then
             If Not snpLinkTJ.EOF Then
                 locLink = snpLinkTJ("nmLink").Value
             Else
@@ -70,7 +70,7 @@ label:
         ' after that read.
         Call subMontaSQLMunicipioTJ()
         glbSQL = "SELECT * FROM ParametroSistema"
-        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma, snpLoginTJ) Then
+        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpLoginTJ) Then
             If Not snpLoginTJ.EOF Then
                 locLoginTJ = snpLoginTJ("nmLogin").Value
                 locSenhaTJ = snpLoginTJ("nmSenha").Value
@@ -162,7 +162,7 @@ label:
         ' The value is trimmed and each double quote is doubled, so a quote inside the
         ' distribution number stays inside the string literal.
         glbSQL = "SELECT cdProcesso FROM PROCESSO WHERE nrDistribuicao = " & Chr(34) & Replace(Trim(PnrDistribuicao), Chr(34), Chr(34) & Chr(34)) & Chr(34)
-        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma) Then
+        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) Then
             If Not glbSnapShot.EOF Then
                 funProcuraProcesso = glbSnapShot("cdProcesso").Value
             End If
@@ -180,7 +180,7 @@ label:
     Public Sub subLimpaForm()
         ' Default name is "tj" plus year, month and day in the application folder. Month and day
         ' are padded to two digits, so March becomes "03" and the names sort by date.
-        mskCaminhoGeracao.Text = App6.Path & "\tj" & Year(Now) & VB6Methods.Format6(Month(Now), "00", 0, 0) & VB6Methods.Format6(Day(Now), "00", 0, 0) & ".txt"
+        mskCaminhoGeracao.Text = App6.Path & "\tj" & Year(Now) & VB6Methods.Format6(Month(Now), "00", 0, 0) & VB6Methods.Format6(DateAndTime.Day(Now), "00", 0, 0) & ".txt"
         mskCaminhoGeracao.Enabled = True
         mskdtRegeracao.Text = ""
         mskdtRegeracao.Enabled = False
@@ -201,7 +201,7 @@ label:
         glbSQL = glbSQL & "INNER JOIN ParametroSistema ON "
         glbSQL = glbSQL & "Municipio.cdMunicipio = ParametroSistema.cdMunicipioPadrao"
 
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma, snpMunicipioTJ) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpMunicipioTJ) Then
             Exit Sub
         End If
         Exit Sub
@@ -235,7 +235,7 @@ label:
     End Sub
 
     Private Sub mskCaminhoGeracao_ClickButton() Handles mskCaminhoGeracao.ButtonClick
-        cmdialog.FileName = App6.Path & "\tj" & Year(Now) & VB6Methods.Format6(Month(Now), "00", 0, 0) & VB6Methods.Format6(Day(Now), "00", 0, 0) & ".txt"
+        cmdialog.FileName = App6.Path & "\tj" & Year(Now) & VB6Methods.Format6(Month(Now), "00", 0, 0) & VB6Methods.Format6(DateAndTime.Day(Now), "00", 0, 0) & ".txt"
         ' The filter lists only text files whose names start with TJ.
         cmdialog.Filter = "Arquivo texto (*.txt)|TJ*.txt|"
         cmdialog.ShowSave()
@@ -245,7 +245,7 @@ label:
     Private Sub mskCaminhoGeracao_Enter() Handles mskCaminhoGeracao.Enter
         If Trim(mskCaminhoGeracao.Text) = "" Then
             ' A backslash is added only when App6.Path lacks a trailing one, as at a drive root.
-            mskCaminhoGeracao.Text = App6.Path & If(Strings.Right(App6.Path, 1) = "\", "", "\") & "tj" & Year(Now) & VB6Methods.Format6(Month(Now), "00", 0, 0) & VB6Methods.Format6(Day(Now), "00", 0, 0) & ".txt"
+            mskCaminhoGeracao.Text = App6.Path & If(Strings.Right(App6.Path, 1) = "\", "", "\") & "tj" & Year(Now) & VB6Methods.Format6(Month(Now), "00", 0, 0) & VB6Methods.Format6(DateAndTime.Day(Now), "00", 0, 0) & ".txt"
         End If
     End Sub
 
@@ -277,6 +277,199 @@ label:
     Private Sub mskdtRegeracao_KeyPress(ByRef KeyAscii As Short) Handles mskdtRegeracao.KeyPress
         ' Typing is discarded; the date can only come from the lookup button.
         KeyAscii = 0
+    End Sub
+
+    ''' <summary>
+    ''' Hands the TJ the custas and taxas of the agreements (AcordoValores) not yet generated, or,
+    ''' with Regeração, those generated on the date chosen: in file mode (inTpEnvioTJRJ 1) one line
+    ''' per agreement in the file given, fields separated by ";" in the order of the TJ's checks
+    ''' (município, nosso número, vencimento, valor do documento, processo, certidão, distribuição,
+    ''' total da dívida, parcela, total de parcelas, atos dos oficiais, atos dos escrivães, CAARJ,
+    ''' distribuidores, acréscimo, FUNDPERJ, FUNPERJ, taxa judiciária); in web-service mode (2) each
+    ''' one through EnviarDados, whose return code goes to the log. New agreements are stamped with
+    ''' the generation date.
+    ''' </summary>
+    Public Sub sbbButtonBar_Grava()
+        Dim snpAcordoValores As VBLibrary.DAORecordset
+        Dim locClienteWSTJ As Object = Nothing
+        Dim locArquivo As Short
+        Dim locLinha As String
+        Dim locCodMunicipioTJ As String
+        Dim locRetornoTJ As Short
+        Dim locQuantidade As Integer
+        Dim locDtGeracao As Date
+
+        On Error GoTo label
+
+        If chkRegerarArquivo.Value = VBRUN.CheckBoxConstants.vbChecked Then
+            If Not supCampoPreenchido(mskdtRegeracao) Then Exit Sub
+        ElseIf locGeracaoWS <> 2 Then
+            If Not supCampoPreenchido(mskCaminhoGeracao) Then Exit Sub
+        End If
+
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbHourglass
+
+        ' The TJ code of the default municipality goes with every agreement.
+        Call subMontaSQLMunicipioTJ()
+        If snpMunicipioTJ.EOF Then
+            snpMunicipioTJ.Close()
+            Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
+            supSMsgBox("Município padrão sem código do TJ na Customização!", vbExclamation)
+            Exit Sub
+        End If
+        locCodMunicipioTJ = snpMunicipioTJ("cdMunicipioTJ").Value & ""
+        snpMunicipioTJ.Close()
+
+        glbSQL = "SELECT AcordoValores.*, Processo.dtDistribuicao FROM AcordoValores"
+        glbSQL = glbSQL & " LEFT JOIN Processo ON AcordoValores.cdProcesso = Processo.cdProcesso"
+        If chkRegerarArquivo.Value = VBRUN.CheckBoxConstants.vbChecked Then
+            locDtGeracao = CDate(mskdtRegeracao.Text)
+            glbSQL = glbSQL & " WHERE AcordoValores.dtGeracaoTJ = #" & VB6Methods.Format6(locDtGeracao, "MM/DD/YYYY", 0, 0) & "#"
+        Else
+            locDtGeracao = Today
+            glbSQL = glbSQL & " WHERE AcordoValores.dtGeracaoTJ Is Null"
+        End If
+        glbSQL = glbSQL & " ORDER BY AcordoValores.cdProcesso, AcordoValores.nrNossoNumero"
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpAcordoValores) Then
+            Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
+            Exit Sub
+        End If
+        If snpAcordoValores.EOF Then
+            snpAcordoValores.Close()
+            Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
+            supSMsgBox("Não há custas e taxas a serem enviadas ao TJ!", vbExclamation)
+            Exit Sub
+        End If
+
+        If locGeracaoWS = 2 Then
+            locClienteWSTJ = VB6Methods.CreateObject6("MSSOAP.SoapClient30")
+            If Not funConectaWebServiceTJ(locClienteWSTJ) Then GoTo Finaliza
+            If Not funLogarSistemaTJ(locClienteWSTJ) Then GoTo Finaliza
+            locPath = App6.Path & "\"
+        Else
+            ' The lines go to a temporary file beside the one given, which takes its name only
+            ' when every line was written.
+            locPath = Strings.Left(mskCaminhoGeracao.Text, InStrRev(mskCaminhoGeracao.Text, "\"))
+            locNomeArquivoTemporario = mskCaminhoGeracao.Text & ".tmp"
+            locArquivo = VB6FileMethods.FreeFile6(0)
+            VB6FileMethods.FileOpen6(locArquivo, locNomeArquivoTemporario, OpenMode.Output, OpenAccess.Default, OpenShare.Default, -1)
+        End If
+
+        ' The log lists what the TJ answered for each agreement sent by the web service.
+        locGerouLOG = False
+        locnomeArqLOG = locPath & "tj" & VB6Methods.Format6(Now, "yyyymmddhhnnss", 0, 0) & ".log"
+        locNomeArquivoLog = VB6FileMethods.FreeFile6(0)
+        VB6FileMethods.FileOpen6(locNomeArquivoLog, locnomeArqLOG, OpenMode.Output, OpenAccess.Default, OpenShare.Default, -1)
+
+        supBeginTrans()
+        locQuantidade = 0
+        Do While Not snpAcordoValores.EOF
+            locQuantidade = locQuantidade + 1
+            lblSituacao.Caption = "Processo " & snpAcordoValores("cdProcesso").Value & " (" & locQuantidade & ")"
+            VB6Methods.DoEvents6()
+
+            If locGeracaoWS = 2 Then
+                locRetornoTJ = locClienteWSTJ.EnviarDados(locCodMunicipioTJ, _
+                    snpAcordoValores("nrNossoNumero").Value & "", _
+                    VB6Methods.Format6(snpAcordoValores("dtVencimento").Value, "dd/mm/yyyy", 0, 0), _
+                    VB6Methods.Format6(snpAcordoValores("vlTotalBoletoBancario").Value, "0.00", 0, 0), _
+                    snpAcordoValores("nrDistribuicao").Value & "", _
+                    snpAcordoValores("anCertidao").Value & "/" & snpAcordoValores("nrCertidao").Value, _
+                    VB6Methods.Format6(snpAcordoValores("dtDistribuicao").Value, "dd/mm/yyyy", 0, 0), _
+                    VB6Methods.Format6(snpAcordoValores("vlTotalTributo").Value, "0.00", 0, 0), _
+                    snpAcordoValores("nrParcela").Value, snpAcordoValores("nrTotalParcelas").Value, _
+                    VB6Methods.Format6(snpAcordoValores("VlAtosOficiaisjustica").Value, "0.00", 0, 0), _
+                    VB6Methods.Format6(snpAcordoValores("vlAtosEscDividaAtiva").Value, "0.00", 0, 0), _
+                    VB6Methods.Format6(snpAcordoValores("vlCAARJ").Value, "0.00", 0, 0), _
+                    VB6Methods.Format6(snpAcordoValores("vlAtosDistribuidores1").Value, "0.00", 0, 0), _
+                    VB6Methods.Format6(snpAcordoValores("vlAtosDistribuidores2").Value, "0.00", 0, 0), _
+                    VB6Methods.Format6(snpAcordoValores("vlAcrescimo").Value, "0.00", 0, 0), _
+                    VB6Methods.Format6(snpAcordoValores("VlFUNDPERJ").Value, "0.00", 0, 0), _
+                    VB6Methods.Format6(snpAcordoValores("VlFUNPERJ").Value, "0.00", 0, 0), _
+                    VB6Methods.Format6(snpAcordoValores("vlTaxajudiciaria").Value, "0.00", 0, 0))
+                If locRetornoTJ <> 0 Then
+                    locGerouLOG = True
+                    VB6FileMethods.FilePrintLine6(locNomeArquivoLog, "Processo " & snpAcordoValores("nrDistribuicao").Value & " - nosso número " & snpAcordoValores("nrNossoNumero").Value & ": " & TrataRetornoEnvioDadosTJ(locRetornoTJ))
+                End If
+            Else
+                locLinha = locCodMunicipioTJ
+                locLinha = locLinha & ";" & snpAcordoValores("nrNossoNumero").Value
+                locLinha = locLinha & ";" & VB6Methods.Format6(snpAcordoValores("dtVencimento").Value, "dd/mm/yyyy", 0, 0)
+                locLinha = locLinha & ";" & VB6Methods.Format6(snpAcordoValores("vlTotalBoletoBancario").Value, "0.00", 0, 0)
+                locLinha = locLinha & ";" & snpAcordoValores("nrDistribuicao").Value
+                locLinha = locLinha & ";" & snpAcordoValores("anCertidao").Value & "/" & snpAcordoValores("nrCertidao").Value
+                locLinha = locLinha & ";" & VB6Methods.Format6(snpAcordoValores("dtDistribuicao").Value, "dd/mm/yyyy", 0, 0)
+                locLinha = locLinha & ";" & VB6Methods.Format6(snpAcordoValores("vlTotalTributo").Value, "0.00", 0, 0)
+                locLinha = locLinha & ";" & snpAcordoValores("nrParcela").Value
+                locLinha = locLinha & ";" & snpAcordoValores("nrTotalParcelas").Value
+                locLinha = locLinha & ";" & VB6Methods.Format6(snpAcordoValores("VlAtosOficiaisjustica").Value, "0.00", 0, 0)
+                locLinha = locLinha & ";" & VB6Methods.Format6(snpAcordoValores("vlAtosEscDividaAtiva").Value, "0.00", 0, 0)
+                locLinha = locLinha & ";" & VB6Methods.Format6(snpAcordoValores("vlCAARJ").Value, "0.00", 0, 0)
+                locLinha = locLinha & ";" & VB6Methods.Format6(snpAcordoValores("vlAtosDistribuidores1").Value, "0.00", 0, 0)
+                locLinha = locLinha & ";" & VB6Methods.Format6(snpAcordoValores("vlAtosDistribuidores2").Value, "0.00", 0, 0)
+                locLinha = locLinha & ";" & VB6Methods.Format6(snpAcordoValores("vlAcrescimo").Value, "0.00", 0, 0)
+                locLinha = locLinha & ";" & VB6Methods.Format6(snpAcordoValores("VlFUNDPERJ").Value, "0.00", 0, 0)
+                locLinha = locLinha & ";" & VB6Methods.Format6(snpAcordoValores("VlFUNPERJ").Value, "0.00", 0, 0)
+                locLinha = locLinha & ";" & VB6Methods.Format6(snpAcordoValores("vlTaxajudiciaria").Value, "0.00", 0, 0)
+                VB6FileMethods.FilePrintLine6(locArquivo, locLinha)
+            End If
+
+            If chkRegerarArquivo.Value <> VBRUN.CheckBoxConstants.vbChecked Then
+                glbSQL = "UPDATE AcordoValores SET dtGeracaoTJ = #" & VB6Methods.Format6(locDtGeracao, "MM/DD/YYYY", 0, 0) & "#"
+                glbSQL = glbSQL & ", nrSequencialGeracao = " & locQuantidade
+                glbSQL = glbSQL & " WHERE cdProcesso = " & snpAcordoValores("cdProcesso").Value
+                glbSQL = glbSQL & " AND nrNossoNumero = """ & Replace(snpAcordoValores("nrNossoNumero").Value & "", """", """""") & """"
+                glbSQL = glbSQL & " AND dtEnvioBanco = #" & VB6Methods.Format6(snpAcordoValores("dtEnvioBanco").Value, "MM/DD/YYYY hh:nn:ss", 0, 0) & "#"
+                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
+                    supRollback()
+                    GoTo Finaliza
+                End If
+            End If
+
+            snpAcordoValores.MoveNext()
+        Loop
+        supCommitTrans()
+
+        If locGeracaoWS <> 2 Then
+            VB6FileMethods.FileClose6(locArquivo)
+            If VB6Methods.Dir6(mskCaminhoGeracao.Text, FileAttribute.Normal) <> "" Then Kill(mskCaminhoGeracao.Text)
+            Rename(locNomeArquivoTemporario, mskCaminhoGeracao.Text)
+            locNomeArquivoTemporario = ""
+        End If
+        VB6FileMethods.FileClose6(locNomeArquivoLog)
+        snpAcordoValores.Close()
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
+        lblSituacao.Caption = locQuantidade & " acordo(s) enviado(s) ao TJ."
+
+        If locGerouLOG Then
+            If supFMsgBox("O TJ apontou pendências. O arquivo " & locnomeArqLOG & " de LOG foi gerado." & vbLf & "Deseja abrir este arquivo agora?", vbQuestion + vbYesNo, 0) = vbYes Then
+                funChamaAplicativoAssociado(Me, locnomeArqLOG, 0)
+            End If
+        Else
+            Kill(locnomeArqLOG)
+            supSMsgBox("Geração das custas e taxas para o TJ finalizada!", 64)
+        End If
+        subLimpaForm()
+        Exit Sub
+
+Finaliza:
+        ' Anything left open by a failed step is closed; a partial file is discarded.
+        On Error Resume Next
+        VB6FileMethods.FileClose6(locArquivo)
+        VB6FileMethods.FileClose6(locNomeArquivoLog)
+        If locNomeArquivoTemporario <> "" Then Kill(locNomeArquivoTemporario)
+        snpAcordoValores.Close()
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
+        Exit Sub
+
+label:
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
+        Select Case supVerificaErro(Err)
+            Case 1
+                Resume
+            Case 2
+                supLimpaForm(Me)
+        End Select
     End Sub
 
     Private Sub sbbButtonBar_OutrosEventos(ByVal parEvento As String) Handles sbbButtonBar.OutrosEventos
@@ -312,7 +505,7 @@ label:
         Dim snpLocaModeloTJ As VBLibrary.DAORecordset
 
         glbSQL = "SELECT inTpEnvioTJRJ FROM ParametroSistema"
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma, snpLocaModeloTJ) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpLocaModeloTJ) Then
             Exit Sub
         End If
         If snpLocaModeloTJ.EOF Then

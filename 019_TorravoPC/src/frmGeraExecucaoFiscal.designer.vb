@@ -190,13 +190,13 @@ Partial Class frmGeraExecucaoFiscal
         Me.mskdtInicial.AutoRedraw = true
         Me.mskdtInicial.Caption = "De:"
         Me.mskdtInicial.ConsiderNullAsZero = false
-        Me.mskdtInicial.DataType = PrilaLio.BravoVexDataType.Data
+        Me.mskdtInicial.DataType = PrilaLio.BravoVexDataType.[Date]
         Me.mskdtInicial.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0,Byte))
         Me.mskdtInicial.KeyPreview = true
         Me.mskdtInicial.Location = New System.Drawing.Point(28, 32)
         Me.mskdtInicial.Mask = "DD/MM/YYYY"
         Me.mskdtInicial.Name = "mskdtInicial"
-        Me.mskdtInicial.Scrollbars = PrilaLio.BravoVexScrollbars.SU_None
+        Me.mskdtInicial.Scrollbars = PrilaLio.BravoVexScrollbars.None
         Me.mskdtInicial.Size = New System.Drawing.Size(99, 20)
         Me.mskdtInicial.TabIndex = 0
         '
@@ -205,13 +205,13 @@ Partial Class frmGeraExecucaoFiscal
         Me.mskdtFinal.AutoRedraw = true
         Me.mskdtFinal.Caption = "Até:"
         Me.mskdtFinal.ConsiderNullAsZero = false
-        Me.mskdtFinal.DataType = PrilaLio.BravoVexDataType.Data
+        Me.mskdtFinal.DataType = PrilaLio.BravoVexDataType.[Date]
         Me.mskdtFinal.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0,Byte))
         Me.mskdtFinal.KeyPreview = true
         Me.mskdtFinal.Location = New System.Drawing.Point(138, 32)
         Me.mskdtFinal.Mask = "DD/MM/YYYY"
         Me.mskdtFinal.Name = "mskdtFinal"
-        Me.mskdtFinal.Scrollbars = PrilaLio.BravoVexScrollbars.SU_None
+        Me.mskdtFinal.Scrollbars = PrilaLio.BravoVexScrollbars.None
         Me.mskdtFinal.Size = New System.Drawing.Size(99, 20)
         Me.mskdtFinal.TabIndex = 1
         '
@@ -322,7 +322,7 @@ Partial Class frmGeraExecucaoFiscal
         SuGridColumn1.Header = "X"
         SuGridColumn1.LeaveIfEmpty = true
         SuGridColumn1.Length = 3
-        SuGridColumn1.Scrollbar = PrilaLio.SUGridScrollBar.None
+        SuGridColumn1.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridVListItem3.Data = "0"
         SuGridVListItem3.Picture = CType(resources.GetObject("SuGridVListItem1.Picture"),System.Drawing.Image)
         SuGridVListItem3.Text = ""
@@ -339,24 +339,24 @@ Partial Class frmGeraExecucaoFiscal
         SuGridColumn1.ZeroIsValid = false
         SuGridColumn2.DataType = PrilaLio.SUGridColumnDataType.Numeric
         SuGridColumn2.Header = "Código"
-        SuGridColumn2.Scrollbar = PrilaLio.SUGridScrollBar.None
+        SuGridColumn2.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridColumn2.VListStyle = 0
         SuGridColumn2.Width = 10
         SuGridColumn2.ZeroIsValid = false
         SuGridColumn3.Header = "Data de Inclusão"
-        SuGridColumn3.Scrollbar = PrilaLio.SUGridScrollBar.None
+        SuGridColumn3.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridColumn3.VListStyle = 0
         SuGridColumn3.Width = 16
         SuGridColumn3.ZeroIsValid = false
         SuGridColumn4.Header = "Status"
-        SuGridColumn4.Scrollbar = PrilaLio.SUGridScrollBar.None
+        SuGridColumn4.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridColumn4.VListStyle = 0
         SuGridColumn4.Width = 35
         SuGridColumn4.ZeroIsValid = false
         SuGridColumn5.Alignment = PrilaLio.SUGridAlignment.Left
         SuGridColumn5.Header = "Réu"
         SuGridColumn5.HeaderAlign = PrilaLio.SUGridAlignment.Left
-        SuGridColumn5.Scrollbar = PrilaLio.SUGridScrollBar.None
+        SuGridColumn5.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridColumn5.VListStyle = 0
         SuGridColumn5.Width = 25
         SuGridColumn5.ZeroIsValid = false
@@ -366,7 +366,7 @@ Partial Class frmGeraExecucaoFiscal
         SuGridLayout1.Columns.Add(SuGridColumn4)
         SuGridLayout1.Columns.Add(SuGridColumn5)
         Me.trgProcesso.Layouts.Add(SuGridLayout1)
-        Me.trgProcesso.LineInsertType = PrilaLio.SUGridLineInsertType.None
+        Me.trgProcesso.LineInsertType = PrilaLio.SUGridLineInsertType.TabOnly
         Me.trgProcesso.Location = New System.Drawing.Point(9, 60)
         Me.trgProcesso.Name = "trgProcesso"
         Me.trgProcesso.RemoveEmptyRowOnExit = true

@@ -7,7 +7,7 @@ Imports LannoLia
 Imports LannoLia.modTALMERIA
 Imports LannoLia.modSUSQL
 Partial Friend Class frmGeraExecucaoFiscal
-    Inherits SUForm
+    Inherits PrilaLio.SUForm
     Private snpProcessoGrid As VBLibrary.DAORecordset
     Private snpProcesso As VBLibrary.DAORecordset
     Private snpProcesso_Pessoa_Endereco As VBLibrary.DAORecordset
@@ -133,9 +133,9 @@ trata_erro:
         ' supVerificaErro decides between resuming at the next statement and clearing the form; in
         ' the second case the function leaves returning False.
         Select Case supVerificaErro(Err)
-            Case SU_RESUME_NEXT
+            Case 1
                 Resume Next
-            Case SU_CANCELA
+            Case 2
                 supLimpaForm(Me)
                 Exit Function
         End Select
@@ -165,7 +165,7 @@ trata_erro:
         glbSQL = "UPDATE Processo SET inRejeitadoGeracao = " & Chr(34) & "S" & Chr(34)
         glbSQL = glbSQL & " WHERE cdprocesso = " & locProcesso(locContador).cdProcesso
 
-        If Not supCreateRecordset(glbSQL, SU_OPEN_GO_AHEAD, glbDatabase, glbDataBaseODBC, CType(4, TipoRecordset), glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, CType(4, TipoRecordset), glbPlataforma) Then
             Exit Function
         End If
 
@@ -245,7 +245,7 @@ trata_erro:
         glbSQL = glbSQL & "INNER JOIN ParametroSistema ON "
         glbSQL = glbSQL & "Municipio.cdMunicipio = ParametroSistema.cdMunicipioPadrao"
 
-        If Not supCreateRecordset(glbSQL, SU_OPEN_GO_AHEAD, glbDatabase, glbDataBaseODBC, SU_TYPE_READ_ONLY, glbPlataforma, snpMunicipioTJ) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpMunicipioTJ) Then
             Exit Sub
         End If
 
@@ -258,9 +258,9 @@ trata_erro:
 trata_erro:
         Screen6.MousePointer = MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
-            Case SU_RESUME_NEXT
+            Case 1
                 Resume Next
-            Case SU_CANCELA
+            Case 2
                 supLimpaForm(Me)
                 Exit Sub
         End Select
@@ -283,7 +283,7 @@ trata_erro:
         glbSQL = glbSQL & "FROM ParametroSistema INNER JOIN Pessoa ON "
         glbSQL = glbSQL & "ParametroSistema.cdPessoaAutorPadrao = Pessoa.cdPessoa "
 
-        If Not supCreateRecordset(glbSQL, SU_OPEN_GO_AHEAD, glbDatabase, glbDataBaseODBC, SU_TYPE_READ_ONLY, glbPlataforma, snpCNPJPrefeitura) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpCNPJPrefeitura) Then
             Exit Sub
         End If
 
@@ -296,9 +296,9 @@ trata_erro:
 trata_erro:
         Screen6.MousePointer = MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
-            Case SU_RESUME_NEXT
+            Case 1
                 Resume Next
-            Case SU_CANCELA
+            Case 2
                 supLimpaForm(Me)
                 Exit Sub
         End Select
@@ -321,7 +321,7 @@ trata_erro:
         glbSQL = glbSQL & "FROM Processo "
         glbSQL = glbSQL & "WHERE cdProcesso = " & locProcesso(locContador).cdProcesso
 
-        If Not supCreateRecordset(glbSQL, SU_OPEN_GO_AHEAD, glbDatabase, glbDataBaseODBC, SU_TYPE_READ_ONLY, glbPlataforma, snpProcesso) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpProcesso) Then
             Exit Sub
         End If
 
@@ -334,9 +334,9 @@ trata_erro:
 trata_erro:
         Screen6.MousePointer = MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
-            Case SU_RESUME_NEXT
+            Case 1
                 Resume Next
-            Case SU_CANCELA
+            Case 2
                 supLimpaForm(Me)
                 Exit Sub
         End Select
@@ -383,7 +383,7 @@ trata_erro:
         glbSQL = glbSQL & " TributoDebito.cdDivida, Certidao.cdPessoa, Pessoa.nmPessoa,"
         glbSQL = glbSQL & " Divida.cdDividaTJ, Certidao.cdProcesso, Certidao.inOrigemDados, DebitoCertidao.dtInscricao "
 
-        If Not supCreateRecordset(glbSQL, SU_OPEN_GO_AHEAD, glbDatabase, glbDataBaseODBC, SU_TYPE_READ_ONLY, glbPlataforma, snpProcesso_Certidao) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpProcesso_Certidao) Then
             Exit Sub
         End If
 
@@ -396,9 +396,9 @@ trata_erro:
 trata_erro:
         Screen6.MousePointer = MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
-            Case SU_RESUME_NEXT
+            Case 1
                 Resume Next
-            Case SU_CANCELA
+            Case 2
                 supLimpaForm(Me)
                 Exit Sub
         End Select
@@ -432,7 +432,7 @@ trata_erro:
         ' process.
         glbSQL = glbSQL & " GROUP BY TributoDebito.dtAnoCertidao"
 
-        If Not supCreateRecordset(glbSQL, SU_OPEN_GO_AHEAD, glbDatabase, glbDataBaseODBC, SU_TYPE_READ_ONLY, glbPlataforma, snpProcesso_Certidao_TJSP) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpProcesso_Certidao_TJSP) Then
             Exit Sub
         End If
 
@@ -445,9 +445,9 @@ trata_erro:
 trata_erro:
         Screen6.MousePointer = MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
-            Case SU_RESUME_NEXT
+            Case 1
                 Resume Next
-            Case SU_CANCELA
+            Case 2
                 supLimpaForm(Me)
                 Exit Sub
         End Select
@@ -508,7 +508,7 @@ trata_erro:
         glbSQL = glbSQL & " AND Cadastro.cdBairro=0"
         glbSQL = glbSQL & " AND Cadastro.cdTipoCadastro > 3"
 
-        If Not supCreateRecordset(glbSQL, SU_OPEN_GO_AHEAD, glbDatabase, glbDataBaseODBC, SU_TYPE_READ_ONLY, glbPlataforma, snpProcesso_Certidao_Imovel) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpProcesso_Certidao_Imovel) Then
             Exit Sub
         End If
 
@@ -521,9 +521,9 @@ trata_erro:
 trata_erro:
         Screen6.MousePointer = MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
-            Case SU_RESUME_NEXT
+            Case 1
                 Resume Next
-            Case SU_CANCELA
+            Case 2
                 supLimpaForm(Me)
                 Exit Sub
         End Select
@@ -583,7 +583,7 @@ trata_erro:
         glbSQL = glbSQL & " AND ((Endereco.inTipoEndereco Is Null)"
         glbSQL = glbSQL & " OR (Endereco.inTipoEndereco = '1')))"
 
-        If Not supCreateRecordset(glbSQL, SU_OPEN_GO_AHEAD, glbDatabase, glbDataBaseODBC, SU_TYPE_READ_ONLY, glbPlataforma, snpProcesso_Pessoa_Endereco) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpProcesso_Pessoa_Endereco) Then
             Exit Sub
         End If
 
@@ -596,9 +596,9 @@ trata_erro:
 trata_erro:
         Screen6.MousePointer = MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
-            Case SU_RESUME_NEXT
+            Case 1
                 Resume Next
-            Case SU_CANCELA
+            Case 2
                 supLimpaForm(Me)
                 Exit Sub
         End Select
@@ -621,7 +621,7 @@ trata_erro:
         glbSQL = glbSQL & " AND (ParametroSistema.cdTipoAcaoExecucaoFiscal = Assunto.cdTipoAcao)"
         glbSQL = glbSQL & " AND (ParametroSistema.cdAreaExecucaoFiscal = Assunto.cdArea)"
 
-        If Not supCreateRecordset(glbSQL, SU_OPEN_GO_AHEAD, glbDatabase, glbDataBaseODBC, SU_TYPE_READ_ONLY, glbPlataforma, snpParametros) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpParametros) Then
             Exit Function
         End If
 
@@ -663,7 +663,7 @@ trata_erro:
         End If
         glbSQL = glbSQL & " ORDER BY Processo.cdProcesso"
 
-        If Not supCreateRecordset(glbSQL, SU_OPEN_GO_AHEAD, glbDatabase, glbDataBaseODBC, SU_TYPE_READ_ONLY, glbPlataforma, snpProcessoGrid) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpProcessoGrid) Then
             snpParametros.Close()
             Exit Function
         End If
@@ -681,9 +681,9 @@ trata_erro:
 trata_erro:
         Screen6.MousePointer = MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
-            Case SU_RESUME_NEXT
+            Case 1
                 Resume Next
-            Case SU_CANCELA
+            Case 2
                 supLimpaForm(Me)
                 Exit Function
         End Select
@@ -703,7 +703,7 @@ trata_erro:
 
         glbSQL = "SELECT nmPrefeitura FROM Parametros "
 
-        If supCreateRecordset(glbSQL, SU_OPEN_GO_AHEAD, glbDatabase, glbDataBaseODBC, SU_TYPE_READ_ONLY, glbPlataforma) = True Then
+        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) = True Then
             If glbSnapShot.EOF = False Then
                 funProcuraPrefeitura = glbSnapShot("NmPrefeitura").Value
             End If
@@ -718,7 +718,7 @@ trata_erro:
 
 trata_erro:
         Screen6.MousePointer = MousePointerConstants.vbDefault
-        If supVerificaErro(Err) = SU_RESUME_NEXT Then
+        If supVerificaErro(Err) = 1 Then
             Resume Next
         End If
     End Function
@@ -738,7 +738,7 @@ trata_erro:
         glbSQL = "SELECT nmMunicipio FROM MUNICIPIO "
         glbSQL = glbSQL & "WHERE cdMunicipio = (SELECT cdMunicipioPadrao from PARAMETROSISTEMA) "
 
-        If supCreateRecordset(glbSQL, SU_OPEN_GO_AHEAD, glbDatabase, glbDataBaseODBC, SU_TYPE_READ_ONLY, glbPlataforma) = True Then
+        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) = True Then
             If glbSnapShot.EOF = False Then
                 funBuscaNmMunicipioPadrao = glbSnapShot("nmMunicipio").Value
             End If
@@ -753,7 +753,7 @@ trata_erro:
 
 trata_erro:
         Screen6.MousePointer = MousePointerConstants.vbDefault
-        If supVerificaErro(Err) = SU_RESUME_NEXT Then
+        If supVerificaErro(Err) = 1 Then
             Resume Next
         End If
     End Function
@@ -774,12 +774,12 @@ trata_erro:
             End If
 
             If cmbAnoProtocolo.Text > Year(Now) Then
-                supSMsgBox("Ano maior que ano corrente!", MB_EXCLAMATION)
+                supSMsgBox("Ano maior que ano corrente!", vbExclamation)
                 supVoltaCampo(cmbAnoProtocolo)
             End If
 
             If CDbl(cmbAnoProtocolo.Text) <= 0 Then
-                supSMsgBox("Ano inválido!", MB_EXCLAMATION)
+                supSMsgBox("Ano inválido!", vbExclamation)
                 supVoltaCampo(cmbAnoProtocolo)
             End If
 
@@ -809,7 +809,7 @@ trata_erro:
         End If
         'se integração com SAJ, não fará geração de arquivo para o TJSP
         If locIntegracaoSAJ And ProcuraUFMunicipioPadrao() = "SP" Then
-            supSMsgBox("Sistema está configurado para realizar integração com SAJ.", MB_EXCLAMATION)
+            supSMsgBox("Sistema está configurado para realizar integração com SAJ.", vbExclamation)
             supVoltaCampo(trgProcesso)
             Screen6.MousePointer = MousePointerConstants.vbDefault
             cmdGrava.Enabled = True
@@ -830,7 +830,7 @@ trata_erro:
         Next locContador
 
         If vContadorTotal = 0 Then
-            supSMsgBox("Selecione os processos a serem gerados!", MB_EXCLAMATION)
+            supSMsgBox("Selecione os processos a serem gerados!", vbExclamation)
             supVoltaCampo(trgProcesso)
             Screen6.MousePointer = MousePointerConstants.vbDefault
             cmdGrava.Enabled = True
@@ -840,7 +840,7 @@ trata_erro:
         ' A year other than the current one needs confirmation. Declining changes nothing and
         ' enables the button again.
         If cmbAnoProtocolo.Text <> Year(Now) Then
-            If supFMsgBox("O Ano do Protocolo de Exportação é diferente do ano corrente, confirma mesmo assim?", MB_QUESTION + MB_YESNO) = vbNo Then
+            If supFMsgBox("O Ano do Protocolo de Exportação é diferente do ano corrente, confirma mesmo assim?", vbQuestion + vbYesNo) = vbNo Then
                 supVoltaCampo(trgProcesso)
                 Screen6.MousePointer = MousePointerConstants.vbDefault
                 cmdGrava.Enabled = True
@@ -886,7 +886,7 @@ trata_erro:
             glbSQL = glbSQL & ", " & Chr(34) & "N" & Chr(34)
             glbSQL = glbSQL & ")"
 
-            If Not supCreateRecordset(glbSQL, SU_OPEN_GO_AHEAD, glbDatabase, glbDataBaseODBC, CType(4, TipoRecordset), glbPlataforma) Then
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, CType(4, TipoRecordset), glbPlataforma) Then
                 Screen6.MousePointer = MousePointerConstants.vbDefault
                 supRollback()
                 Exit Sub
@@ -900,7 +900,7 @@ trata_erro:
                     glbSQL = glbSQL & " cdEnvio = " & locproxcdEnvio
                     glbSQL = glbSQL & " WHERE cdProcesso = " & locProcesso(locContador).cdProcesso
 
-                    If Not supCreateRecordset(glbSQL, SU_OPEN_GO_AHEAD, glbDatabase, glbDataBaseODBC, CType(4, TipoRecordset), glbPlataforma) Then
+                    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, CType(4, TipoRecordset), glbPlataforma) Then
                         Screen6.MousePointer = MousePointerConstants.vbDefault
                         supRollback()
                         Exit Sub
@@ -921,11 +921,11 @@ trata_erro:
         ' A.txt, B.txt" is shown as "A.txt, B.txt".
         supSMsgBox("Arquivo(s) de envio ao TJ gerado(s) com o(s) seguinte(s) nome(s): " & _
                 If(Strings.Left(locNomeArquivoGeradoMensagem, 2) = ", ", Mid(locNomeArquivoGeradoMensagem, 3), locNomeArquivoGeradoMensagem), _
-                MB_OKONLY + MB_ICONINFORMATION)
+                vbOKOnly + vbInformation)
 
         ' With errors the log is kept and may be opened; without errors it is deleted.
         If locLOGErroGERADO Then
-            If supFMsgBox("ATENÇÃO! Houveram erros de geração. Um arquivo de LOG foi gerado com o nome " & locnomeArqLOG & " no diretório " & App6.Path & ". Deseja abrir este arquivo agora?", MB_QUESTION + MB_YESNO) = vbYes Then
+            If supFMsgBox("ATENÇÃO! Houveram erros de geração. Um arquivo de LOG foi gerado com o nome " & locnomeArqLOG & " no diretório " & App6.Path & ". Deseja abrir este arquivo agora?", vbQuestion + vbYesNo) = vbYes Then
                 Screen6.MousePointer = MousePointerConstants.vbHourglass
                 funChamaAplicativoAssociado(Me, locnomeArqLOG, 0)
                 Screen6.MousePointer = MousePointerConstants.vbDefault
@@ -944,9 +944,9 @@ trata_erro:
 trata_erro:
         Screen6.MousePointer = MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
-            Case SU_RESUME_NEXT
+            Case 1
                 Resume Next
-            Case SU_CANCELA
+            Case 2
                 supLimpaForm(Me)
                 Exit Sub
         End Select
@@ -970,7 +970,7 @@ trata_erro:
 
         ProxSequencia = 1
 
-        If supCreateRecordset(vSelect, SU_OPEN_GO_AHEAD, glbDatabase, glbDataBaseODBC, SU_TYPE_READ_ONLY, glbPlataforma) > 0 Then
+        If supCreateRecordset(vSelect, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) > 0 Then
             Err.Raise(32000)
         End If
 
@@ -982,7 +982,7 @@ trata_erro:
         glbSQL = "UPDATE ParametroSistema SET "
         glbSQL = glbSQL & "cdProximoEnvio = " & ProxSequencia + 1
 
-        If Not supCreateRecordset(glbSQL, SU_OPEN_GO_AHEAD, glbDatabase, glbDataBaseODBC, CType(4, TipoRecordset), glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, CType(4, TipoRecordset), glbPlataforma) Then
             Exit Function
         End If
 
@@ -995,9 +995,9 @@ trata_erro:
 trata_erro:
         Screen6.MousePointer = MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
-            Case SU_RESUME_NEXT
+            Case 1
                 Resume Next
-            Case SU_CANCELA
+            Case 2
                 supLimpaForm(Me)
                 Exit Function
         End Select
@@ -1023,9 +1023,9 @@ trata_erro:
 trata_erro:
         Screen6.MousePointer = MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
-            Case SU_RESUME_NEXT
+            Case 1
                 Resume Next
-            Case SU_CANCELA
+            Case 2
                 supLimpaForm(Me)
                 Exit Sub
         End Select
@@ -1057,7 +1057,7 @@ trata_erro:
                 End If
             Next
             If vBloqueados > 0 Then
-                supSMsgBox("Atenção: Existem processos que não possuem advogados selecionados. Os mesmos não serão marcadas, pois não podem ser gerados!", MB_EXCLAMATION)
+                supSMsgBox("Atenção: Existem processos que não possuem advogados selecionados. Os mesmos não serão marcadas, pois não podem ser gerados!", vbExclamation)
             End If
             cmdMarcador.Caption = "Desmarcar &Todos os Processos"
         Else
@@ -1081,9 +1081,9 @@ trata_erro:
 
 trata_erro:
         Select Case supVerificaErro(Err)
-            Case SU_RESUME_NEXT
+            Case 1
                 Resume Next
-            Case SU_CANCELA
+            Case 2
                 supLimpaForm(Me)
                 Exit Sub
         End Select
@@ -1110,13 +1110,13 @@ trata_erro:
 
         glbSQL = "SELECT CdMunicipioPadrao from ParametroSistema "
 
-        If Not supCreateRecordset(glbSQL, SU_OPEN_GO_AHEAD, glbDatabase, glbDataBaseODBC, SU_TYPE_READ_ONLY, glbPlataforma, snpParametros) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpParametros) Then
             Exit Sub
         End If
 
         If snpParametros.EOF = False Then
             If IsNull(snpParametros("cdMunicipioPadrao")) Then
-                supSMsgBox("Falta Customizar o Município Padrão!", MB_EXCLAMATION)
+                supSMsgBox("Falta Customizar o Município Padrão!", vbExclamation)
                 snpParametros.Close()
                 Exit Sub
             End If
@@ -1134,14 +1134,14 @@ trata_erro:
                 End If
             End If
         Else
-            supSMsgBox("Falta Customizar o Sistema!", MB_EXCLAMATION)
+            supSMsgBox("Falta Customizar o Sistema!", vbExclamation)
             snpParametros.Close()
             Exit Sub
         End If
         'verifica parametro SAJ
         glbSQL = "SELECT inIntegracaoSAJ FROM ParametroSAJ"
 
-        If Not supCreateRecordset(glbSQL, SU_OPEN_GO_AHEAD, glbDatabase, glbDataBaseODBC, SU_TYPE_READ_ONLY, glbPlataforma, snpParametros) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpParametros) Then
             Exit Sub
         End If
         If snpParametros.EOF = False Then
@@ -1152,7 +1152,7 @@ trata_erro:
         End If
 
         If locIntegracaoSAJ And ProcuraUFMunicipioPadrao() = "SP" Then
-            supSMsgBox("Sistema está configurado para realizar integração com SAJ.", MB_EXCLAMATION)
+            supSMsgBox("Sistema está configurado para realizar integração com SAJ.", vbExclamation)
         End If
         LimpaForm()
 
@@ -1194,9 +1194,9 @@ trata_erro:
 trata_erro:
         Screen6.MousePointer = MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
-            Case SU_RESUME_NEXT
+            Case 1
                 Resume Next
-            Case SU_CANCELA
+            Case 2
                 supLimpaForm(Me)
                 Exit Sub
         End Select
@@ -1235,9 +1235,9 @@ trata_erro:
 trata_erro:
         Screen6.MousePointer = MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
-            Case SU_RESUME_NEXT
+            Case 1
                 Resume Next
-            Case SU_CANCELA
+            Case 2
                 supLimpaForm(Me)
                 Exit Sub
         End Select
@@ -1259,7 +1259,7 @@ trata_erro:
 
         If mskdtFinal.Text = "" Then
             ' An empty final date defaults to today, built as D/M/YYYY without zero padding.
-            mskdtFinal.Text = Day(Now) & "/" & Month(Now) & "/" & Year(Now)
+            mskdtFinal.Text = DateAndTime.Day(Now) & "/" & Month(Now) & "/" & Year(Now)
         End If
 
         If Not supValidaCampo(mskdtFinal) Then
@@ -1273,14 +1273,14 @@ trata_erro:
         End If
 
         If VB6VariantMethods.DateDiff6("d", mskdtFinal.FormattedText, Now) < 0 Then
-            Call supSMsgBox("Data maior que data corrente!", MB_EXCLAMATION)
+            Call supSMsgBox("Data maior que data corrente!", vbExclamation)
             Call supVoltaCampo(mskdtFinal)
         End If
 
         ' Both dates are compared as yyyy/mm/dd text so that string order equals date order; the
         ' DD/MM/YYYY text would compare by day first.
         If Format6(mskdtFinal.Text, "yyyy/mm/dd") < Format6(mskdtInicial.Text, "yyyy/mm/dd") Then
-            Call supSMsgBox("Data final menor que data inicial " & mskdtInicial.Text & "!", MB_EXCLAMATION)
+            Call supSMsgBox("Data final menor que data inicial " & mskdtInicial.Text & "!", vbExclamation)
             Call supVoltaCampo(mskdtFinal)
         End If
 
@@ -1293,9 +1293,9 @@ trata_erro:
 trata_erro:
         Screen6.MousePointer = MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
-            Case SU_RESUME_NEXT
+            Case 1
                 Resume Next
-            Case SU_CANCELA
+            Case 2
                 supLimpaForm(Me)
                 Exit Sub
         End Select
@@ -1324,7 +1324,7 @@ trata_erro:
         End If
 
         If VB6VariantMethods.DateDiff6("d", mskdtInicial.FormattedText, Now) < 0 Then
-            Call supSMsgBox("Data inicial maior que data corrente!", MB_EXCLAMATION)
+            Call supSMsgBox("Data inicial maior que data corrente!", vbExclamation)
             Call supVoltaCampo(mskdtInicial)
             Exit Sub
         End If
@@ -1333,7 +1333,7 @@ trata_erro:
             ' Same yyyy/mm/dd text comparison as in mskDtFinal_Leave, made only when both dates
             ' are filled.
             If Format6(mskdtInicial.Text, "yyyy/mm/dd") > Format6(mskdtFinal.Text, "yyyy/mm/dd") Then
-                Call supSMsgBox("Data inicial maior que data final " & mskdtFinal.Text & "!", MB_EXCLAMATION)
+                Call supSMsgBox("Data inicial maior que data final " & mskdtFinal.Text & "!", vbExclamation)
                 Call supVoltaCampo(mskdtInicial)
             End If
         End If
@@ -1346,13 +1346,92 @@ trata_erro:
 trata_erro:
         Screen6.MousePointer = MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
-            Case SU_RESUME_NEXT
+            Case 1
                 Resume Next
-            Case SU_CANCELA
+            Case 2
                 supLimpaForm(Me)
                 Exit Sub
         End Select
     End Sub
+
+    ''' <summary>
+    ''' Fills the Processos tab with what funMontaSQLProcessoGrid selects: one row per process from
+    ''' locProcesso(1), none ticked, with its inclusion date, its situation and the defendant. A process
+    ''' with no lawyer or attorney among its people (PessoaProcesso types 3 and 4) is blocked: red, and
+    ''' it cannot be ticked. False when the query fails or selects nothing.
+    ''' </summary>
+    Private Function funRecuperaProcessos() As Boolean
+        On Error GoTo trata_erro
+
+        funRecuperaProcessos = False
+
+        Screen6.MousePointer = MousePointerConstants.vbHourglass
+
+        ReDim locProcesso(0)
+        locContador = 0
+        trgProcesso.Rows = 0
+        cmdGrava.Enabled = False
+
+        If Not funMontaSQLProcessoGrid() Then
+            Screen6.MousePointer = MousePointerConstants.vbDefault
+            Exit Function
+        End If
+
+        Do While Not snpProcessoGrid.EOF
+            locContador = locContador + 1
+            ReDim Preserve locProcesso(locContador)
+            locProcesso(locContador).cdProcesso = snpProcessoGrid!cdProcesso.Value
+            locProcesso(locContador).dtInclusao = Format6(snpProcessoGrid!dtInclusao.Value, "dd/mm/yyyy", 0, 0)
+            locProcesso(locContador).nmReu = If(IsNull(snpProcessoGrid!naPessoa), "", snpProcessoGrid!naPessoa.Value)
+            If Not IsNull(snpProcessoGrid!inRejeitadoGeracao) AndAlso snpProcessoGrid!inRejeitadoGeracao.Value = "S" Then
+                locProcesso(locContador).Status = "Rejeitado na Geração"
+            ElseIf Not IsNull(snpProcessoGrid!inRejeitadoTJ) AndAlso snpProcessoGrid!inRejeitadoTJ.Value = "S" Then
+                locProcesso(locContador).Status = "Rejeitado pelo TJ"
+            Else
+                locProcesso(locContador).Status = "Disponível"
+            End If
+            locProcesso(locContador).inSelecionado = 0
+
+            glbSQL = "SELECT COUNT(*) AS qtAdvogados FROM PessoaProcesso"
+            glbSQL = glbSQL & " WHERE cdProcesso = " & locProcesso(locContador).cdProcesso
+            glbSQL = glbSQL & " AND inTipoPessoa IN (3, 4)"
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpAdvogado) Then
+                snpProcessoGrid.Close()
+                Screen6.MousePointer = MousePointerConstants.vbDefault
+                Exit Function
+            End If
+            locProcesso(locContador).inBloqueado = (snpAdvogado!qtAdvogados.Value = 0)
+            snpAdvogado.Close()
+
+            snpProcessoGrid.MoveNext()
+        Loop
+        snpProcessoGrid.Close()
+
+        trgProcesso.Rows = locContador
+        trgProcesso.Refresh(0)
+        cmdMarcador.Caption = "Marcar &Todos os Processos"
+        Screen6.MousePointer = MousePointerConstants.vbDefault
+
+        If locContador = 0 Then
+            supSMsgBox("Não existem processos para a geração no período informado!", vbExclamation)
+            Exit Function
+        End If
+
+        cmdGrava.Enabled = True
+        funRecuperaProcessos = True
+
+        Exit Function
+
+trata_erro:
+        Screen6.MousePointer = MousePointerConstants.vbDefault
+        Select Case supVerificaErro(Err)
+            Case 1
+                Resume Next
+            Case 2
+                supLimpaForm(Me)
+                Exit Function
+        End Select
+    End Function
 
     Private Sub picTabs_Click(ByRef PreviousTab As Short) Handles picTabs.Click
         ' --------------------------------------------
@@ -1373,7 +1452,7 @@ trata_erro:
                 End If
 
                 If mskdtFinal.Text = "" Then
-                    mskdtFinal.Text = Day(Now) & "/" & Month(Now) & "/" & Year(Now)
+                    mskdtFinal.Text = DateAndTime.Day(Now) & "/" & Month(Now) & "/" & Year(Now)
                 End If
 
                 ' If loading fails the user is sent back to the arguments tab.
@@ -1397,9 +1476,9 @@ trata_erro:
 trata_erro:
         Screen6.MousePointer = MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
-            Case SU_RESUME_NEXT
+            Case 1
                 Resume Next
-            Case SU_CANCELA
+            Case 2
                 supLimpaForm(Me)
                 Exit Sub
         End Select
@@ -1409,7 +1488,7 @@ trata_erro:
     Private Sub trgProcesso_ClickExt(ByVal Row As Integer, ByVal col As Short, ByVal Botao As Short) Handles trgProcesso.ClickExt
         ' Blocked processes cannot be selected, so the click is undone at once.
         If locProcesso(Row).inBloqueado = True Then
-            supSMsgBox("Não existe Advogado selecionado para este Processo. Não é permitido a geração para o mesmo!", MB_EXCLAMATION)
+            supSMsgBox("Não existe Advogado selecionado para este Processo. Não é permitido a geração para o mesmo!", vbExclamation)
             locProcesso(Row).inSelecionado = 0
             trgProcesso.Refresh(0)
         End If
@@ -1448,9 +1527,9 @@ trata_erro:
 trata_erro:
         Screen6.MousePointer = MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
-            Case SU_RESUME_NEXT
+            Case 1
                 Resume Next
-            Case SU_CANCELA
+            Case 2
                 supLimpaForm(Me)
                 Exit Sub
         End Select
@@ -1478,9 +1557,9 @@ trata_erro:
 trata_erro:
         Screen6.MousePointer = MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
-            Case SU_RESUME_NEXT
+            Case 1
                 Resume Next
-            Case SU_CANCELA
+            Case 2
                 supLimpaForm(Me)
                 Exit Sub
         End Select
@@ -1509,9 +1588,9 @@ trata_erro:
 trata_erro:
         Screen6.MousePointer = MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
-            Case SU_RESUME_NEXT
+            Case 1
                 Resume Next
-            Case SU_CANCELA
+            Case 2
                 supLimpaForm(Me)
                 Exit Sub
         End Select

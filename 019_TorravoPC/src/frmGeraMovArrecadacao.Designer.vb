@@ -108,7 +108,7 @@ Partial Class frmGeraMovArrecadacao
         Me.mskCaminhoArqGeracao.Size = New System.Drawing.Size(445, 19)
         Me.mskCaminhoArqGeracao.TabIndex = 0
         Me.mskCaminhoArqGeracao.Text = ""
-        Me.mskCaminhoArqGeracao.Version = PrilaLio.BravoVexButton.Diretorio
+        Me.mskCaminhoArqGeracao.Version = PrilaLio.BravoVexButton.Folder
         '
         'frmGeraMovArrecadacao
         '

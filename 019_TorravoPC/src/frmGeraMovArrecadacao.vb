@@ -13,7 +13,7 @@ Friend Class frmGeraMovArrecadacao
 		On Error GoTo Trata_Erro
 		
 		glbSQL = "SELECT * FROM OcorrenciaCertidao"
-		If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Contagem, glbPlataforma) Then
+		If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) Then
 			If glbSnapShot.EOF Then
 				supSMsgBox("Não há nenhuma ocorrência disponível para geração do arquivo!", 48)
 				sbbButtonBar.ButtonEnabled("Exporta") = False

@@ -16,7 +16,7 @@ Partial Class frmGeracaoProcLote
             ' before the text reaches the query.
             glbSQL = "Select * from Certidao where cdPessoa = " & CInt(glbItemSelect) & " "
 
-            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma, snpCertidao) Then
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpCertidao) Then
 
                 Screen6.MousePointer = 0
                 Exit Sub
@@ -124,7 +124,7 @@ TRATA_ERRO:
         If glbItemSelect <> vbNullString Then
             glbSQL = "Select * from Certidao where cdPessoa = " & CInt(glbItemSelect) & " "
 
-            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma, snpCertidao) Then
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpCertidao) Then
 
                 Screen6.MousePointer = 0
                 Exit Sub
@@ -217,7 +217,7 @@ TRATA_ERRO:
         glbSQL = "SELECT * from Certidao where cdPessoa = " & PPESSOA
         glbSQL = glbSQL & " AND dtAnoCertidao = " & PANOCERTIDAO
 
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma, snpCertidaoAno) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpCertidaoAno) Then
             Screen6.MousePointer = 0
             Exit Function
 
@@ -332,7 +332,7 @@ TRATA_ERRO:
                 If funMontaSQLCertidao() = False Then Exit Sub
                 cmdMarcaDesmarca.Caption = "Marcar &Todas as Certidões"
 
-                If supCreateRecordset(locSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma, snpCertidao) > 0 Then
+                If supCreateRecordset(locSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpCertidao) > 0 Then
                     ' Raising 32000 sends a failed query through TRATA_ERRO like any other error.
                     Err.Raise(Number:=32000)
                 End If

@@ -34,7 +34,7 @@ Partial Friend Class frmGeracaoProcLote
 					End If
 					'UPGRADE_WARNING: Created a RecordsetAPI for snpPessoa. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="B323806D-1828-480F-BC29-84BB5D08A91D"'
 					glbSQL = "Select cdPessoa, naPessoa, nrCnpjCpf from Pessoa WHERE nrCnpjCpf = " & Value
-					If Not modSUSQL.supCreateRecordset(glbSQL, 0, modTALMERIA.glbDatabase, modSUSQL.glbDataBaseODBC, TipoRecordset.SNAPSHOT, modSUSQL.glbPlataforma, snpPessoa) Then Return
+					If Not modSUSQL.supCreateRecordset(glbSQL, 0, modTALMERIA.glbDatabase, modSUSQL.glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, modSUSQL.glbPlataforma, snpPessoa) Then Return
 					If Not snpPessoa.EOF Then
 						' When more than one person shares the CPF/CNPJ, the user picks one from a
 						' list. The chosen code comes back in glbItemSelect, and an empty result
@@ -96,7 +96,7 @@ Partial Friend Class frmGeracaoProcLote
 
 				'UPGRADE_WARNING: Created a RecordsetAPI for locPessoa. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="B323806D-1828-480F-BC29-84BB5D08A91D"'
 				glbSQL = "Select * from Pessoa where cdPessoa = " & locProcesso_PessoaOutras(Row).cdPessoa
-				If Not modSUSQL.supCreateRecordset(glbSQL, 0, modTALMERIA.glbDatabase, modSUSQL.glbDataBaseODBC, TipoRecordset.SNAPSHOT, modSUSQL.glbPlataforma, locPessoa) Then
+				If Not modSUSQL.supCreateRecordset(glbSQL, 0, modTALMERIA.glbDatabase, modSUSQL.glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, modSUSQL.glbPlataforma, locPessoa) Then
 					VisualBasic6_Support.Screen6.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
 					Exit Sub
 				End If
@@ -129,7 +129,7 @@ Partial Friend Class frmGeracaoProcLote
 					If Value = "3" Or Value = "4" Then
 						'UPGRADE_WARNING: Created a RecordsetAPI for snpAdvogado. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="B323806D-1828-480F-BC29-84BB5D08A91D"'
 						glbSQL = "SELECT * FROM Advogado WHERE cdPessoa = " & locProcesso_PessoaOutras(Row).cdPessoa
-						If Not modSUSQL.supCreateRecordset(glbSQL, 0, modTALMERIA.glbDatabase, modSUSQL.glbDataBaseODBC, TipoRecordset.SNAPSHOT, modSUSQL.glbPlataforma, snpAdvogado) Then Exit Sub
+						If Not modSUSQL.supCreateRecordset(glbSQL, 0, modTALMERIA.glbDatabase, modSUSQL.glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, modSUSQL.glbPlataforma, snpAdvogado) Then Exit Sub
 						If snpAdvogado.EOF Then
 							modTALMERIA.supSMsgBox("Pessoa não pode ser vinculada como Advogado, pois não possui número de OAB!", 48)
 							Cancel = True
@@ -256,9 +256,9 @@ ErrorHandler:
 	Protected Overrides Sub InitializeComponents()
 		ObjectIsInitializing = True
 		InitializeComponent()
-		Me.lblAgrupamento = New VBLibrary.VB6ControlArray(Of PrilaLio.SULabel)(Me.lblAgrupamento_001, Me.lblAgrupamento_000)
-		Me.optAgrupaCertidoes = New VBLibrary.VB6ControlArray(Of PrilaLio.SUOptionButton)(Me.optAgrupaCertidoes_000, Me.optAgrupaCertidoes_001, Me.optAgrupaCertidoes_002)
-		Me.optOrigem = New VBLibrary.VB6ControlArray(Of PrilaLio.SUOptionButton)(Me.optOrigem_001, Me.optOrigem_002, Me.optOrigem_000)
+		Me.lblAgrupamento = New VBLibrary.VB6ControlArray(Of PrilaLio.SULabel)(New PrilaLio.SULabel() {Me.lblAgrupamento_001, Me.lblAgrupamento_000})
+		Me.optAgrupaCertidoes = New VBLibrary.VB6ControlArray(Of PrilaLio.SUOptionButton)(New PrilaLio.SUOptionButton() {Me.optAgrupaCertidoes_000, Me.optAgrupaCertidoes_001, Me.optAgrupaCertidoes_002})
+		Me.optOrigem = New VBLibrary.VB6ControlArray(Of PrilaLio.SUOptionButton)(New PrilaLio.SUOptionButton() {Me.optOrigem_001, Me.optOrigem_002, Me.optOrigem_000})
 		ObjectIsInitializing = False
 	End Sub
 

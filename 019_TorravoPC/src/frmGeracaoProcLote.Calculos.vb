@@ -10,6 +10,15 @@ Partial Friend Class frmGeracaoProcLote
 
     ' Tabelas do sistema
 
+    ''' <summary>
+    ''' After the processes go to the court, the AR and the PC learn which CDAs are now filed: the
+    ''' same two updates frmIntegraProcSAJ makes, for the codes in parProcessos (" 120 345").
+    ''' </summary>
+    Private Sub funIntegrarCertidoesAsync(ByVal parProcessos As String)
+        CertidaoDividaAtivaControlador.AtualizaAR(parProcessos)
+        CertidaoDividaAtivaControlador.AtualizaPC(parProcessos)
+    End Sub
+
     Private Sub cmdGrava_Click() Handles cmdGrava.Click
         Try
             Dim locQtdGerados As Short = 0
@@ -114,7 +123,7 @@ Partial Friend Class frmGeracaoProcLote
                             ' transaction begun for the next group.
                             If locCdProcesso <> 0 Then
                                 subAtualizaValorTotalCausa()
-                                If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, glbEditLock, glbPlataforma) > 0 Then
+                                If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_DYNAMIC, glbPlataforma) > 0 Then
                                     supRollback()
                                     gravaContinua()
                                 End If
@@ -133,7 +142,7 @@ Partial Friend Class frmGeracaoProcLote
                             End If
                             If locCdProcesso <> 0 Then
                                 subAtualizaValorTotalCausa()
-                                If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, glbEditLock, glbPlataforma) > 0 Then
+                                If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_DYNAMIC, glbPlataforma) > 0 Then
                                     supRollback()
                                     gravaContinua()
                                 End If
@@ -172,7 +181,7 @@ Partial Friend Class frmGeracaoProcLote
 
                         subGravaProcesso()
 
-                        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, glbEditLock, glbPlataforma) > 0 Then
+                        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_DYNAMIC, glbPlataforma) > 0 Then
                             supRollback()
                             gravaContinua()
                         End If
@@ -182,7 +191,7 @@ Partial Friend Class frmGeracaoProcLote
                         If locSGUFMunicipio = "SP" Then
                             glbSQL = "UPDATE ParametroSistema SET "
                             glbSQL = glbSQL & " cdProcessoSP =  " & (proxSequenciaProcessoSP() + 1)
-                            If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, glbEditLock, glbPlataforma) > 0 Then
+                            If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) > 0 Then
                                 supRollback()
                                 gravaContinua()
                             End If
@@ -225,7 +234,7 @@ Partial Friend Class frmGeracaoProcLote
                         glbSQL = glbSQL & " WHERE "
                         glbSQL = glbSQL & "dtAnoCertidao = " & locCertidao(locContador).AnoCertidao
                         glbSQL = glbSQL & " AND nrCertidao = " & locCertidao(locContador).nrCertidao
-                        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, glbEditLock, glbPlataforma) > 0 Then
+                        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) > 0 Then
                             supRollback()
                             gravaContinua()
                         End If
@@ -261,7 +270,7 @@ Partial Friend Class frmGeracaoProcLote
             If optAgrupaCertidoes(1).Value = True Or optAgrupaCertidoes(2).Value = True Then
                 If locCdProcesso <> 0 Then
                     subAtualizaValorTotalCausa()
-                    If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, glbEditLock, glbPlataforma) > 0 Then
+                    If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_DYNAMIC, glbPlataforma) > 0 Then
                         supRollback()
                         gravaContinua()
                     End If
@@ -272,14 +281,14 @@ Partial Friend Class frmGeracaoProcLote
             ' Each ParametroFormulario row is a document printed for the generated range, nrVias
             ' copies each.
             glbSQL = "SELECT * FROM ParametroFormulario"
-            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, glbEditRead, glbPlataforma, snpOutras) Then
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpOutras) Then
                 Exit Sub
             End If
 
 
             If Not snpOutras.EOF Then
                 glbSQL = "SELECT * FROM ParametroSistema"
-                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, glbEditRead, glbPlataforma, snpParametroSistema) Then
+                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpParametroSistema) Then
                     Exit Sub
                 End If
 
@@ -287,7 +296,7 @@ Partial Friend Class frmGeracaoProcLote
 
                     Call MontaSnapshotProcesso(loccdProcessoIni, loccdProcessoFim, 0, 0, 0, "Ativos", False)
                     'contram os registro para usar corretamente no ELSE abaixo
-                    If Not supCreateRecordset(glbProcesso, 0, glbDatabase, glbDataBaseODBC, glbEditRead, glbPlataforma, snpAux) Then
+                    If Not supCreateRecordset(glbProcesso, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpAux) Then
                         Exit Sub
                     End If
                     If Not snpAux.EOF Then
@@ -373,7 +382,7 @@ Partial Friend Class frmGeracaoProcLote
                     End If
                     ' Wait blocks the form thread until the certificate integration finishes, so
                     ' the summary follows it.
-                    Task.Run(AddressOf funIntegrarCertidoesAsync).Wait()
+                    Task.Run(Sub() funIntegrarCertidoesAsync(strProcessosGerados)).Wait()
                     Me.Enabled = True
                     Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
                     supSMsgBox("Processos integrados: " & oSAJ_Sucesso_Lote & "." & vbLf & "Processos com erro: " & oSAJ_Falhas & ".", vbInformation)
@@ -467,7 +476,7 @@ Partial Friend Class frmGeracaoProcLote
                 If locProcesso_PessoaOutras(locContador).inTipoPessoa = 3 Or locProcesso_PessoaOutras(locContador).inTipoPessoa = 4 Then
                     glbSQL = "SELECT * FROM Advogado WHERE cdPessoa = " & locProcesso_PessoaOutras(locContador).cdPessoa
 
-                    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, glbEditRead, glbPlataforma, snpAdvogado) Then
+                    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpAdvogado) Then
                         Exit Function
                     End If
 

@@ -282,11 +282,11 @@ Partial Class frmGeracaoProcLote
         '
         'mskNrCertidaoFin
         '
-        Me.mskNrCertidaoFin.Alignment = PrilaLio.BravoVexAlignment.RightJustify
+        Me.mskNrCertidaoFin.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskNrCertidaoFin.AutoRedraw = True
         Me.mskNrCertidaoFin.Caption = "até:"
         Me.mskNrCertidaoFin.ConsiderNullAsZero = False
-        Me.mskNrCertidaoFin.DataType = PrilaLio.BravoVexDataType.[Integer]
+        Me.mskNrCertidaoFin.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskNrCertidaoFin.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskNrCertidaoFin.HelpButton = True
         Me.mskNrCertidaoFin.KeyPreview = True
@@ -299,11 +299,11 @@ Partial Class frmGeracaoProcLote
         '
         'mskvlCertidaoIni
         '
-        Me.mskvlCertidaoIni.Alignment = PrilaLio.BravoVexAlignment.RightJustify
+        Me.mskvlCertidaoIni.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskvlCertidaoIni.AutoRedraw = True
         Me.mskvlCertidaoIni.Caption = "Valor da Certidão:"
         Me.mskvlCertidaoIni.ConsiderNullAsZero = False
-        Me.mskvlCertidaoIni.DataType = PrilaLio.BravoVexDataType.[Integer]
+        Me.mskvlCertidaoIni.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskvlCertidaoIni.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskvlCertidaoIni.KeyPreview = True
         Me.mskvlCertidaoIni.Location = New System.Drawing.Point(52, 168)
@@ -315,11 +315,11 @@ Partial Class frmGeracaoProcLote
         '
         'mskvlCertidaoFin
         '
-        Me.mskvlCertidaoFin.Alignment = PrilaLio.BravoVexAlignment.RightJustify
+        Me.mskvlCertidaoFin.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskvlCertidaoFin.AutoRedraw = True
         Me.mskvlCertidaoFin.Caption = "até:"
         Me.mskvlCertidaoFin.ConsiderNullAsZero = False
-        Me.mskvlCertidaoFin.DataType = PrilaLio.BravoVexDataType.[Integer]
+        Me.mskvlCertidaoFin.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskvlCertidaoFin.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskvlCertidaoFin.KeyPreview = True
         Me.mskvlCertidaoFin.Location = New System.Drawing.Point(264, 168)
@@ -346,11 +346,11 @@ Partial Class frmGeracaoProcLote
         '
         'mskNrCertidaoIni
         '
-        Me.mskNrCertidaoIni.Alignment = PrilaLio.BravoVexAlignment.RightJustify
+        Me.mskNrCertidaoIni.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskNrCertidaoIni.AutoRedraw = True
         Me.mskNrCertidaoIni.Caption = "Número da Certidão:"
         Me.mskNrCertidaoIni.ConsiderNullAsZero = False
-        Me.mskNrCertidaoIni.DataType = PrilaLio.BravoVexDataType.[Integer]
+        Me.mskNrCertidaoIni.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskNrCertidaoIni.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskNrCertidaoIni.HelpButton = True
         Me.mskNrCertidaoIni.KeyPreview = True
@@ -363,11 +363,11 @@ Partial Class frmGeracaoProcLote
         '
         'mskAnoCertidao
         '
-        Me.mskAnoCertidao.Alignment = PrilaLio.BravoVexAlignment.RightJustify
+        Me.mskAnoCertidao.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskAnoCertidao.AutoRedraw = True
         Me.mskAnoCertidao.Caption = "Ano da Certidão:"
         Me.mskAnoCertidao.ConsiderNullAsZero = False
-        Me.mskAnoCertidao.DataType = PrilaLio.BravoVexDataType.[Integer]
+        Me.mskAnoCertidao.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskAnoCertidao.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskAnoCertidao.KeyPreview = True
         Me.mskAnoCertidao.Location = New System.Drawing.Point(56, 16)
@@ -379,11 +379,11 @@ Partial Class frmGeracaoProcLote
         '
         'mskCdPessoa
         '
-        Me.mskCdPessoa.Alignment = PrilaLio.BravoVexAlignment.RightJustify
+        Me.mskCdPessoa.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskCdPessoa.AutoRedraw = True
         Me.mskCdPessoa.Caption = "Pessoa:"
         Me.mskCdPessoa.ConsiderNullAsZero = False
-        Me.mskCdPessoa.DataType = PrilaLio.BravoVexDataType.[Integer]
+        Me.mskCdPessoa.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskCdPessoa.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskCdPessoa.HelpButton = True
         Me.mskCdPessoa.KeyPreview = True
@@ -396,11 +396,11 @@ Partial Class frmGeracaoProcLote
         '
         'mskContrGlobal
         '
-        Me.mskContrGlobal.Alignment = PrilaLio.BravoVexAlignment.RightJustify
+        Me.mskContrGlobal.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskContrGlobal.AutoRedraw = True
         Me.mskContrGlobal.Caption = "Contribuinte Global:"
         Me.mskContrGlobal.ConsiderNullAsZero = False
-        Me.mskContrGlobal.DataType = PrilaLio.BravoVexDataType.[Integer]
+        Me.mskContrGlobal.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskContrGlobal.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskContrGlobal.HelpButton = True
         Me.mskContrGlobal.KeyPreview = True
@@ -496,7 +496,7 @@ Partial Class frmGeracaoProcLote
         SuGridColumn1.Header = "X"
         SuGridColumn1.LeaveIfEmpty = True
         SuGridColumn1.Length = 3
-        SuGridColumn1.Scrollbar = PrilaLio.SUGridScrollBar.Horizontal
+        SuGridColumn1.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridVListItem1.Data = "0"
         SuGridVListItem1.Picture = CType(resources.GetObject("SuGridVListItem1.Picture"), System.Drawing.Image)
         SuGridVListItem1.Text = ""
@@ -511,17 +511,17 @@ Partial Class frmGeracaoProcLote
         SuGridColumn1.VListTranslate = True
         SuGridColumn1.Width = 3
         SuGridColumn1.ZeroIsValid = False
-        SuGridColumn2.DataType = PrilaLio.SUGridColumnDataType.Integer
+        SuGridColumn2.DataType = PrilaLio.SUGridColumnDataType.Numeric
         SuGridColumn2.Header = "Ano"
         SuGridColumn2.Length = 0
-        SuGridColumn2.Scrollbar = PrilaLio.SUGridScrollBar.Horizontal
+        SuGridColumn2.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridColumn2.VListStyle = 0
         SuGridColumn2.Width = 6
         SuGridColumn2.ZeroIsValid = False
-        SuGridColumn3.DataType = PrilaLio.SUGridColumnDataType.Integer
+        SuGridColumn3.DataType = PrilaLio.SUGridColumnDataType.Numeric
         SuGridColumn3.Header = "Nº Certidão"
         SuGridColumn3.Length = 0
-        SuGridColumn3.Scrollbar = PrilaLio.SUGridScrollBar.Horizontal
+        SuGridColumn3.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridColumn3.VListStyle = 0
         SuGridColumn3.Width = 16
         SuGridColumn3.ZeroIsValid = False
@@ -529,44 +529,44 @@ Partial Class frmGeracaoProcLote
         SuGridColumn4.Header = "Dt. Certidão"
         SuGridColumn4.Length = 9
         SuGridColumn4.Mask = "DD/MM/YYYY"
-        SuGridColumn4.Scrollbar = PrilaLio.SUGridScrollBar.Horizontal
+        SuGridColumn4.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridColumn4.VListStyle = 0
         SuGridColumn4.Width = 11
         SuGridColumn4.ZeroIsValid = False
-        SuGridColumn5.DataType = PrilaLio.SUGridColumnDataType.Integer
+        SuGridColumn5.DataType = PrilaLio.SUGridColumnDataType.Numeric
         SuGridColumn5.Header = "Nr. Cadastro"
         SuGridColumn5.Length = 0
-        SuGridColumn5.Scrollbar = PrilaLio.SUGridScrollBar.Horizontal
+        SuGridColumn5.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridColumn5.VListStyle = 0
         SuGridColumn5.Width = 18
         SuGridColumn5.ZeroIsValid = False
-        SuGridColumn6.DataType = PrilaLio.SUGridColumnDataType.Integer
+        SuGridColumn6.DataType = PrilaLio.SUGridColumnDataType.Numeric
         SuGridColumn6.Header = "Cód. Pessoa"
         SuGridColumn6.Length = 0
-        SuGridColumn6.Scrollbar = PrilaLio.SUGridScrollBar.Horizontal
+        SuGridColumn6.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridColumn6.VListStyle = 0
         SuGridColumn6.ZeroIsValid = False
         SuGridColumn7.Alignment = PrilaLio.SUGridAlignment.Left
-        SuGridColumn7.DataType = PrilaLio.SUGridColumnDataType.Integer
+        SuGridColumn7.DataType = PrilaLio.SUGridColumnDataType.Numeric
         SuGridColumn7.Header = "Nome Pessoa"
         SuGridColumn7.Length = 0
-        SuGridColumn7.Scrollbar = PrilaLio.SUGridScrollBar.Horizontal
+        SuGridColumn7.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridColumn7.VListStyle = 0
         SuGridColumn7.Width = 40
         SuGridColumn7.ZeroIsValid = False
         SuGridColumn8.Alignment = PrilaLio.SUGridAlignment.Right
-        SuGridColumn8.DataType = PrilaLio.SUGridColumnDataType.Integer
+        SuGridColumn8.DataType = PrilaLio.SUGridColumnDataType.Numeric
         SuGridColumn8.Header = "Valor Original"
         SuGridColumn8.Mask = "###,###,##0.00"
-        SuGridColumn8.Scrollbar = PrilaLio.SUGridScrollBar.Horizontal
+        SuGridColumn8.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridColumn8.VListStyle = 0
         SuGridColumn8.Width = 14
         SuGridColumn8.ZeroIsValid = False
         SuGridColumn9.Alignment = PrilaLio.SUGridAlignment.Right
-        SuGridColumn9.DataType = PrilaLio.SUGridColumnDataType.Integer
+        SuGridColumn9.DataType = PrilaLio.SUGridColumnDataType.Numeric
         SuGridColumn9.Header = "Valor Corrigido"
         SuGridColumn9.Mask = "###,###,##0.00"
-        SuGridColumn9.Scrollbar = PrilaLio.SUGridScrollBar.Horizontal
+        SuGridColumn9.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridColumn9.VListStyle = 0
         SuGridColumn9.ZeroIsValid = False
         SuGridLayout1.Columns.Add(SuGridColumn1)
@@ -579,7 +579,7 @@ Partial Class frmGeracaoProcLote
         SuGridLayout1.Columns.Add(SuGridColumn8)
         SuGridLayout1.Columns.Add(SuGridColumn9)
         Me.trgCertidao.Layouts.Add(SuGridLayout1)
-        Me.trgCertidao.LineInsertType = PrilaLio.SUGridLineInsertType.AtBeginning
+        Me.trgCertidao.LineInsertType = PrilaLio.SUGridLineInsertType.[Default]
         Me.trgCertidao.Location = New System.Drawing.Point(20, 32)
         Me.trgCertidao.Name = "trgCertidao"
         Me.trgCertidao.RemoveEmptyRowOnExit = True
@@ -692,11 +692,11 @@ Partial Class frmGeracaoProcLote
         '
         'mskAssunto
         '
-        Me.mskAssunto.Alignment = PrilaLio.BravoVexAlignment.RightJustify
+        Me.mskAssunto.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskAssunto.AutoRedraw = True
         Me.mskAssunto.Caption = "Assunto:"
         Me.mskAssunto.ConsiderNullAsZero = False
-        Me.mskAssunto.DataType = PrilaLio.BravoVexDataType.[Integer]
+        Me.mskAssunto.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskAssunto.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskAssunto.HelpButton = True
         Me.mskAssunto.KeyPreview = True
@@ -709,11 +709,11 @@ Partial Class frmGeracaoProcLote
         '
         'mskTipoAcao
         '
-        Me.mskTipoAcao.Alignment = PrilaLio.BravoVexAlignment.RightJustify
+        Me.mskTipoAcao.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskTipoAcao.AutoRedraw = True
         Me.mskTipoAcao.Caption = "Tipo de Ação:"
         Me.mskTipoAcao.ConsiderNullAsZero = False
-        Me.mskTipoAcao.DataType = PrilaLio.BravoVexDataType.[Integer]
+        Me.mskTipoAcao.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskTipoAcao.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskTipoAcao.HelpButton = True
         Me.mskTipoAcao.KeyPreview = True
@@ -726,11 +726,11 @@ Partial Class frmGeracaoProcLote
         '
         'mskArea
         '
-        Me.mskArea.Alignment = PrilaLio.BravoVexAlignment.RightJustify
+        Me.mskArea.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskArea.AutoRedraw = True
         Me.mskArea.Caption = "Área:"
         Me.mskArea.ConsiderNullAsZero = False
-        Me.mskArea.DataType = PrilaLio.BravoVexDataType.[Integer]
+        Me.mskArea.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskArea.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskArea.HelpButton = True
         Me.mskArea.KeyPreview = True
@@ -763,7 +763,7 @@ Partial Class frmGeracaoProcLote
         Me.trgPessoaOutras.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.trgPessoaOutras.HeaderBackColor = System.Drawing.SystemColors.InactiveCaption
         Me.trgPessoaOutras.KeyPreview = True
-        SuGridColumn10.DataType = PrilaLio.SUGridColumnDataType.Integer
+        SuGridColumn10.DataType = PrilaLio.SUGridColumnDataType.Numeric
         SuGridColumn10.Editable = True
         SuGridColumn10.Header = "Código"
         SuGridColumn10.HelpButton = True
@@ -771,7 +771,7 @@ Partial Class frmGeracaoProcLote
         SuGridColumn10.LeaveIfZero = True
         SuGridColumn10.Length = 7
         SuGridColumn10.Mask = "##############"
-        SuGridColumn10.Scrollbar = PrilaLio.SUGridScrollBar.Horizontal
+        SuGridColumn10.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridColumn10.VListStyle = 0
         SuGridColumn10.Width = 8
         SuGridColumn10.ZeroIsValid = False
@@ -779,7 +779,7 @@ Partial Class frmGeracaoProcLote
         SuGridColumn11.Header = "Nome da Pessoa"
         SuGridColumn11.Length = 30
         SuGridColumn11.Mask = "&&&&&"
-        SuGridColumn11.Scrollbar = PrilaLio.SUGridScrollBar.Horizontal
+        SuGridColumn11.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridColumn11.VListStyle = 0
         SuGridColumn11.Width = 30
         SuGridColumn11.ZeroIsValid = False
@@ -787,7 +787,7 @@ Partial Class frmGeracaoProcLote
         SuGridColumn12.Editable = True
         SuGridColumn12.Header = "Tipo de Pessoa"
         SuGridColumn12.Length = 22
-        SuGridColumn12.Scrollbar = PrilaLio.SUGridScrollBar.Horizontal
+        SuGridColumn12.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridColumn12.VListStyle = 0
         SuGridColumn12.Width = 22
         SuGridColumn12.ZeroIsValid = False
@@ -795,7 +795,7 @@ Partial Class frmGeracaoProcLote
         SuGridColumn13.Header = "Principal"
         SuGridColumn13.Length = 1
         SuGridColumn13.Mask = "&&&&&"
-        SuGridColumn13.Scrollbar = PrilaLio.SUGridScrollBar.Horizontal
+        SuGridColumn13.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridVListItem3.Data = "Sim"
         SuGridVListItem3.Text = ""
         SuGridVListItem4.Data = "Não"
@@ -804,27 +804,27 @@ Partial Class frmGeracaoProcLote
         SuGridColumn13.VList.Add(SuGridVListItem4)
         SuGridColumn13.VListDefault = 1
         SuGridColumn13.VListStyle = 1
-        SuGridColumn13.VListType = PrilaLio.SUGridVListType.List
+        SuGridColumn13.VListType = PrilaLio.SUGridVListType.Combo
         SuGridColumn13.Width = 9
         SuGridColumn13.ZeroIsValid = False
-        SuGridColumn14.DataType = PrilaLio.SUGridColumnDataType.Integer
+        SuGridColumn14.DataType = PrilaLio.SUGridColumnDataType.Numeric
         SuGridColumn14.Header = "CPF/CNPJ"
         SuGridColumn14.Length = 15
         SuGridColumn14.Mask = "&&&&&"
-        SuGridColumn14.Scrollbar = PrilaLio.SUGridScrollBar.Horizontal
+        SuGridColumn14.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridColumn14.VListStyle = 0
         SuGridColumn14.ZeroIsValid = False
         SuGridColumn15.DataType = PrilaLio.SUGridColumnDataType.[Date]
         SuGridColumn15.Header = "Nasc./Abertura"
         SuGridColumn15.Mask = "DD/MM/YYYY"
-        SuGridColumn15.Scrollbar = PrilaLio.SUGridScrollBar.Horizontal
+        SuGridColumn15.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridColumn15.VListStyle = 0
         SuGridColumn15.Width = 13
         SuGridColumn15.ZeroIsValid = False
-        SuGridColumn16.DataType = PrilaLio.SUGridColumnDataType.Integer
+        SuGridColumn16.DataType = PrilaLio.SUGridColumnDataType.Numeric
         SuGridColumn16.Header = "E-mail"
         SuGridColumn16.Mask = "&&&&&"
-        SuGridColumn16.Scrollbar = PrilaLio.SUGridScrollBar.Horizontal
+        SuGridColumn16.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridVListItem5.Data = "0"
         SuGridVListItem5.Picture = CType(resources.GetObject("SuGridVListItem5.Picture"), System.Drawing.Image)
         SuGridVListItem5.Text = ""
@@ -846,7 +846,7 @@ Partial Class frmGeracaoProcLote
         SuGridLayout2.Columns.Add(SuGridColumn15)
         SuGridLayout2.Columns.Add(SuGridColumn16)
         Me.trgPessoaOutras.Layouts.Add(SuGridLayout2)
-        Me.trgPessoaOutras.LineInsertType = PrilaLio.SUGridLineInsertType.AtBeginning
+        Me.trgPessoaOutras.LineInsertType = PrilaLio.SUGridLineInsertType.[Default]
         Me.trgPessoaOutras.Location = New System.Drawing.Point(24, 183)
         Me.trgPessoaOutras.Name = "trgPessoaOutras"
         Me.trgPessoaOutras.RemoveEmptyRowOnExit = True
@@ -855,11 +855,11 @@ Partial Class frmGeracaoProcLote
         '
         'mskcdOrgao
         '
-        Me.mskcdOrgao.Alignment = PrilaLio.BravoVexAlignment.RightJustify
+        Me.mskcdOrgao.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskcdOrgao.AutoRedraw = True
         Me.mskcdOrgao.Caption = "Órgão:"
         Me.mskcdOrgao.ConsiderNullAsZero = False
-        Me.mskcdOrgao.DataType = PrilaLio.BravoVexDataType.[Integer]
+        Me.mskcdOrgao.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskcdOrgao.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskcdOrgao.HelpButton = True
         Me.mskcdOrgao.KeyPreview = True

@@ -8,7 +8,7 @@ Imports LannoLia
 Imports TORRAVO.Utils
 
 Partial Friend Class frmGeracaoProcLote
-	Inherits SUForm
+	Inherits PrilaLio.SUForm
 
 
 	''' <summary>
@@ -53,7 +53,7 @@ text0:
 
 			glbSQL = glbSQL & ")"
 
-			If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.naoAtualizavelMovimentoUnico, glbPlataforma) > 0 Then
+			If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) > 0 Then
 				Call supRollback()
 				GoTo LocalErr
 			End If
@@ -191,7 +191,7 @@ text2:
 		strSQL = "Select cdProcessoSP from ParametroSistema "
 		vlRetorno = 1
 		' A non-zero result is turned into error 32000 so that it goes through LocalErr.
-		If supCreateRecordset(strSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.dbSomenteLeitura, glbPlataforma) > 0 Then
+		If supCreateRecordset(strSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) > 0 Then
 			Err.Raise(32000)
 		End If
 		If Not IsNull(glbSnapShot("cdProcessoSP")) Then
@@ -424,7 +424,7 @@ text0:
 		glbSQL = "SELECT cdAreaexecucaoFiscal, cdTipoAcaoexecucaoFiscal, cdPessoaAutorPadrao, cdAssuntoExecucaoFiscal "
 		glbSQL = glbSQL & "FROM ParametroSistema"
 text1:
-		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.dbSomenteLeitura, glbPlataforma, snpParametroSistema) Then Exit Sub
+		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpParametroSistema) Then Exit Sub
 		If Not snpParametroSistema.EOF Then
 			' locPessoaPrefeitura is the author party written by subGravaPessoaProcesso. It stays
 			' unchanged when ParametroSistema has no row.
@@ -469,14 +469,14 @@ text0:
 
 		glbSQL = "Select Max(cdProcesso) as MaxcdProcesso from Processo"
 
-		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.dbSomenteLeitura, glbPlataforma, snpProcesso) Then
+		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpProcesso) Then
 			VisualBasic6_Support.Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 			Exit Sub
 		End If
 
 		glbSQL = "SELECT cdProximoProcesso from ParametroSistema "
 
-		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.dbSomenteLeitura, glbPlataforma, snpParametroSistema) Then
+		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpParametroSistema) Then
 			VisualBasic6_Support.Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 			Exit Sub
 		End If

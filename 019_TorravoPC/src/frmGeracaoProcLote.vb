@@ -154,7 +154,7 @@ TrataErro:
                 glbSQL = glbSQL & ", " & "Null" 'INCLIENTE = NULO
             End If
             glbSQL = glbSQL & ")"
-            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.snpForwRW, glbPlataforma) Then
+            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
                 ' Error 3022 on pass 2 means the holder is the default plaintiff. Only the other
                 ' errors call supRollback here, so the plaintiff row from pass 1 is not undone in
                 ' this routine.
@@ -212,7 +212,7 @@ TrataErro:
         glbSQL = "Select pcSucumbencia from TipoAcao where cdArea = " & If(IsNumeric(Me.mskArea.Text), Me.mskArea.Text, "")
         glbSQL = glbSQL & " AND cdTipoAcao = " & If(IsNumeric(Me.mskTipoAcao.Text), Me.mskTipoAcao.Text, "")
         Dim wRecordset As VBLibrary.DAORecordset = Nothing
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.snpForwRO, glbPlataforma, wRecordset) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, wRecordset) Then
             VisualBasic6_Support.Screen6.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
             funValorSucumbenciaCalculado = 0
             Exit Function
@@ -230,7 +230,7 @@ TrataErro:
         wDescricao = ""
         ' Val turns blank or non-numeric input into 0, so the statement is always well formed.
         glbSQL = "SELECT DSTIPOACAO FROM TIPOACAO WHERE CDAREA = " & Val(PAREA) & " AND CDTIPOACAO = " & Val(PTIPOACAO)
-        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.snpForwRO, glbPlataforma) = vbTrue Then
+        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) = vbTrue Then
             If Not glbSnapShot.EOF Then
                 wDescricao = glbSnapShot("dsTipoAcao").Value
             End If
@@ -254,7 +254,7 @@ TrataErro:
         locSQL = "Select cdProximoProcesso from ParametroSistema "
         ' Any non-zero result from supCreateRecordset counts as a failure and is raised as error
         ' 32000 so the handler below deals with it.
-        If supCreateRecordset(locSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.snpForwRO, glbPlataforma) > 0 Then
+        If supCreateRecordset(locSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) > 0 Then
             Err.Raise(32000)
         End If
 
@@ -264,7 +264,7 @@ TrataErro:
         ' The new value is computed from the row just read, so the read must come before this
         ' update.
         glbSQL = glbSQL & "cdProximoProcesso = " & glbSnapShot("cdProximoProcesso").Value + 1
-        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.snpForwRW, glbPlataforma) > 0 Then
+        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) > 0 Then
             Err.Raise(32000)
         End If
         glbSnapShot.Close()
@@ -309,7 +309,7 @@ TrataErro:
                     End If
                     glbSQL = glbSQL & ", " & "Null" 'INCLIENTE = NULO
                     glbSQL = glbSQL & ")"
-                    wRetorno = supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.snpForwRW, glbPlataforma)
+                    wRetorno = supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma)
                     If wRetorno > vbFalse Then
                         ' Error 3022 means the person is already the plaintiff or the defendant of
                         ' this case. The row is logged and the case is reported as not generated.

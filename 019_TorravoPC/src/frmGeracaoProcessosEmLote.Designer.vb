@@ -173,7 +173,7 @@ Partial Class frmGeracaoProcessosEmLote
         Me.mskAssunto.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskAssunto.Caption = "Assunto:"
         Me.mskAssunto.ConsiderNullAsZero = False
-        Me.mskAssunto.DataType = PrilaLio.BravoVexDataType.Integer
+        Me.mskAssunto.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskAssunto.DescriptionLength = 40
         Me.mskAssunto.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskAssunto.HelpButton = True
@@ -190,7 +190,7 @@ Partial Class frmGeracaoProcessosEmLote
         Me.mskTipoAcao.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskTipoAcao.Caption = "Tipo de Ação:"
         Me.mskTipoAcao.ConsiderNullAsZero = False
-        Me.mskTipoAcao.DataType = PrilaLio.BravoVexDataType.Integer
+        Me.mskTipoAcao.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskTipoAcao.DescriptionLength = 30
         Me.mskTipoAcao.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskTipoAcao.HelpButton = True
@@ -207,7 +207,7 @@ Partial Class frmGeracaoProcessosEmLote
         Me.mskArea.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskArea.Caption = "Área:"
         Me.mskArea.ConsiderNullAsZero = False
-        Me.mskArea.DataType = PrilaLio.BravoVexDataType.Integer
+        Me.mskArea.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskArea.DescriptionLength = 30
         Me.mskArea.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskArea.HelpButton = True
@@ -237,7 +237,7 @@ Partial Class frmGeracaoProcessosEmLote
         Me.mskcdOrgao.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskcdOrgao.Caption = "Órgão:"
         Me.mskcdOrgao.ConsiderNullAsZero = False
-        Me.mskcdOrgao.DataType = PrilaLio.BravoVexDataType.Integer
+        Me.mskcdOrgao.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskcdOrgao.DescriptionLength = 30
         Me.mskcdOrgao.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskcdOrgao.HelpButton = True
@@ -296,7 +296,7 @@ Partial Class frmGeracaoProcessosEmLote
         Me.trgPessoaOutras.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.trgPessoaOutras.HeaderBackColor = System.Drawing.SystemColors.InactiveCaption
         Me.trgPessoaOutras.KeyPreview = True
-        SuGridColumn1.DataType = PrilaLio.SUGridColumnDataType.Integer
+        SuGridColumn1.DataType = PrilaLio.SUGridColumnDataType.Numeric
         SuGridColumn1.Editable = True
         SuGridColumn1.Header = "Código"
         SuGridColumn1.HelpButton = True
@@ -304,7 +304,7 @@ Partial Class frmGeracaoProcessosEmLote
         SuGridColumn1.LeaveIfZero = True
         SuGridColumn1.Length = 7
         SuGridColumn1.Mask = "##############"
-        SuGridColumn1.Scrollbar = PrilaLio.SUGridScrollBar.None
+        SuGridColumn1.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridColumn1.VListStyle = 0
         SuGridColumn1.Width = 8
         SuGridColumn1.ZeroIsValid = False
@@ -312,7 +312,7 @@ Partial Class frmGeracaoProcessosEmLote
         SuGridColumn5.Header = "Nome da Pessoa"
         SuGridColumn5.Length = 30
         SuGridColumn5.Mask = "&&&&&"
-        SuGridColumn5.Scrollbar = PrilaLio.SUGridScrollBar.None
+        SuGridColumn5.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridColumn5.VListStyle = 0
         SuGridColumn5.Width = 30
         SuGridColumn5.ZeroIsValid = False
@@ -320,7 +320,7 @@ Partial Class frmGeracaoProcessosEmLote
         SuGridColumn6.Editable = True
         SuGridColumn6.Header = "Tipo de Pessoa"
         SuGridColumn6.Length = 22
-        SuGridColumn6.Scrollbar = PrilaLio.SUGridScrollBar.None
+        SuGridColumn6.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridColumn6.VListStyle = 0
         SuGridColumn6.Width = 22
         SuGridColumn6.ZeroIsValid = False
@@ -328,7 +328,7 @@ Partial Class frmGeracaoProcessosEmLote
         SuGridColumn7.Header = "Principal"
         SuGridColumn7.Length = 1
         SuGridColumn7.Mask = "&&&&&"
-        SuGridColumn7.Scrollbar = PrilaLio.SUGridScrollBar.None
+        SuGridColumn7.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridVListItem3.Data = "Sim"
         SuGridVListItem3.Text = ""
         SuGridVListItem4.Data = "Não"
@@ -337,27 +337,27 @@ Partial Class frmGeracaoProcessosEmLote
         SuGridColumn7.VList.Add(SuGridVListItem4)
         SuGridColumn7.VListDefault = 1
         SuGridColumn7.VListStyle = 1
-        SuGridColumn7.VListType = PrilaLio.SUGridVListType.Word
+        SuGridColumn7.VListType = PrilaLio.SUGridVListType.Combo
         SuGridColumn7.Width = 9
         SuGridColumn7.ZeroIsValid = False
-        SuGridColumn8.DataType = PrilaLio.SUGridColumnDataType.Integer
+        SuGridColumn8.DataType = PrilaLio.SUGridColumnDataType.Numeric
         SuGridColumn8.Header = "CPF/CNPJ"
         SuGridColumn8.Length = 15
         SuGridColumn8.Mask = "&&&&&"
-        SuGridColumn8.Scrollbar = PrilaLio.SUGridScrollBar.None
+        SuGridColumn8.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridColumn8.VListStyle = 0
         SuGridColumn8.ZeroIsValid = False
         SuGridColumn9.DataType = PrilaLio.SUGridColumnDataType.[Date]
         SuGridColumn9.Header = "Nasc./Abertura"
         SuGridColumn9.Mask = "DD/MM/YYYY"
-        SuGridColumn9.Scrollbar = PrilaLio.SUGridScrollBar.None
+        SuGridColumn9.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridColumn9.VListStyle = 0
         SuGridColumn9.Width = 13
         SuGridColumn9.ZeroIsValid = False
-        SuGridColumn10.DataType = PrilaLio.SUGridColumnDataType.Integer
+        SuGridColumn10.DataType = PrilaLio.SUGridColumnDataType.Numeric
         SuGridColumn10.Header = "E-mail"
         SuGridColumn10.Mask = "&&&&&"
-        SuGridColumn10.Scrollbar = PrilaLio.SUGridScrollBar.None
+        SuGridColumn10.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridVListItem5.Data = "0"
         SuGridVListItem5.Picture = CType(resources.GetObject("SuGridVListItem3.Picture"), System.Drawing.Image)
         SuGridVListItem5.Text = ""
@@ -379,7 +379,7 @@ Partial Class frmGeracaoProcessosEmLote
         SuGridLayout1.Columns.Add(SuGridColumn9)
         SuGridLayout1.Columns.Add(SuGridColumn10)
         Me.trgPessoaOutras.Layouts.Add(SuGridLayout1)
-        Me.trgPessoaOutras.LineInsertType = PrilaLio.SUGridLineInsertType.InsertBeforeCurrent
+        Me.trgPessoaOutras.LineInsertType = PrilaLio.SUGridLineInsertType.[Default]
         Me.trgPessoaOutras.Location = New System.Drawing.Point(13, 267)
         Me.trgPessoaOutras.Name = "trgPessoaOutras"
         Me.trgPessoaOutras.RemoveEmptyRowOnExit = True
@@ -391,7 +391,7 @@ Partial Class frmGeracaoProcessosEmLote
         Me.mskValorMinimo.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskValorMinimo.Caption = "Valor Mínimo:"
         Me.mskValorMinimo.ConsiderNullAsZero = False
-        Me.mskValorMinimo.DataType = PrilaLio.BravoVexDataType.Integer
+        Me.mskValorMinimo.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskValorMinimo.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskValorMinimo.HelpContextID = 4
         Me.mskValorMinimo.KeyPreview = True

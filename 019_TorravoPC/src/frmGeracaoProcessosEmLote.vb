@@ -112,12 +112,25 @@ Public Class frmGeracaoProcessosEmLote
 
 #End Region
 
+#Region "Construtor"
+
+    ''' <summary>
+    ''' The CDAs chosen in frmConsultaCDA or just imported in frmImportacaoCDA, for which Gerar
+    ''' creates the processes.
+    ''' </summary>
+    Public Sub New(ByVal pListaIdsCDA As IEnumerable(Of Integer))
+        MyBase.New()
+        ListaIdsCertidoesDividaAtiva = pListaIdsCDA
+    End Sub
+
+#End Region
+
 #Region "[Funções e Rotinas]" ''----------------------------------------------------------------------------------------------
 
     ''' <summary>
     '''     Entrada da tela
     ''' </summary>
-    Private Sub frmGeracaoProcessosEmLote_Load()
+    Private Sub frmGeracaoProcessosEmLote_Load() Handles MyBase.Load
         Try
 
             Call subPoeHelpContexIdObjetos(Me)

@@ -51,15 +51,15 @@ Partial Class frmGeracaoProcessosEmLoteResultado
         Me.tgrCDAsImportadas.FillStyle = VBLibrary.VBRUN.FillStyleConstants.vbFSSolid
         Me.tgrCDAsImportadas.Font = New System.Drawing.Font("Microsoft Sans Serif", 8!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0,Byte))
         Me.tgrCDAsImportadas.KeyPreview = true
-        SUGridColumn1.Alignment = PrilaLio.SUGridAlignment.VGRID_ALIGNMENT_LEFT
-        SUGridColumn1.HeaderAlign = PrilaLio.SUGridAlignment.VGRID_ALIGNMENT_LEFT
+        SUGridColumn1.Alignment = PrilaLio.SUGridAlignment.Left
+        SUGridColumn1.HeaderAlign = PrilaLio.SUGridAlignment.Left
         SUGridColumn1.Length = 0
-        SUGridColumn1.Scrollbar = PrilaLio.SUGridScrollBar.VGRID_SCROLLBAR_NONE
+        SUGridColumn1.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SUGridColumn1.VListStyle = 0
         SUGridColumn1.ZeroIsValid = false
         SUGridLayout1.Columns.Add(SUGridColumn1)
         Me.tgrCDAsImportadas.Layouts.Add(SUGridLayout1)
-        Me.tgrCDAsImportadas.LineInsertType = PrilaLio.SUGridLineInsertType.VGRID_INSERT_NONE
+        Me.tgrCDAsImportadas.LineInsertType = PrilaLio.SUGridLineInsertType.TabOnly
         Me.tgrCDAsImportadas.Location = New System.Drawing.Point(0, 14)
         Me.tgrCDAsImportadas.Name = "tgrCDAsImportadas"
         Me.tgrCDAsImportadas.Size = New System.Drawing.Size(330, 232)

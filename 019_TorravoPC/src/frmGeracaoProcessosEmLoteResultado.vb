@@ -31,7 +31,17 @@ Public Class frmGeracaoProcessosEmLoteResultado
 
     Private _gridResultado As clsGridData
 
-    Private Sub frmGeracaoProcessosEmLoteResultado_Load()
+    ''' <summary>
+    ''' Shows the processes generated in a batch (frmGeracaoProcessosEmLote): the grid's columns,
+    ''' then one row per process.
+    ''' </summary>
+    Public Sub New(ByVal pListaRetornoGeracaoProcessos As IEnumerable(Of DTORetornoGeracaoProcessoEmLote))
+        MyBase.New()
+        MontaGrid()
+        MostraResultado(pListaRetornoGeracaoProcessos)
+    End Sub
+
+    Private Sub frmGeracaoProcessosEmLoteResultado_Load() Handles MyBase.Load
         supCentralizaForm(Me)
     End Sub
 
@@ -85,33 +95,33 @@ Public Class frmGeracaoProcessosEmLoteResultado
             .PermiteInserirRegistros = False
             .Editavel = False
 
-            Call .AdicionaColuna("PROCESSO", enuGridColumnType.clnInteger, "Nr. Processo")
-            Call .AdicionaColuna("ANO", enuGridColumnType.clnInteger, "Ano Certidão")
-            Call .AdicionaColuna("NUMERO", enuGridColumnType.clnInteger, "Nr. Certidão")
-            Call .AdicionaColuna("EXCECAO", enuGridColumnType.clnInteger, "EXCECAO")
+            Call .AdicionaColuna("PROCESSO", enuGridColumnType.enuColLong, "Nr. Processo")
+            Call .AdicionaColuna("ANO", enuGridColumnType.enuColLong, "Ano Certidão")
+            Call .AdicionaColuna("NUMERO", enuGridColumnType.enuColLong, "Nr. Certidão")
+            Call .AdicionaColuna("EXCECAO", enuGridColumnType.enuColString, "EXCECAO")
 
             With .ColunaPorNome("PROCESSO")
                 .Tamanho = 16
-                .AlinhamentoTitulo = PrilaLio.SUGridAlignment.VGRID_ALIGNMENT_CENTER
-                .AlinhamentoConteudo = PrilaLio.SUGridAlignment.VGRID_ALIGNMENT_CENTER
+                .AlinhamentoTitulo = PrilaLio.SUGridAlignment.Center
+                .AlinhamentoConteudo = PrilaLio.SUGridAlignment.Center
             End With
 
             With .ColunaPorNome("ANO")
                 .Tamanho = 16
-                .AlinhamentoTitulo = PrilaLio.SUGridAlignment.VGRID_ALIGNMENT_CENTER
-                .AlinhamentoConteudo = PrilaLio.SUGridAlignment.VGRID_ALIGNMENT_CENTER
+                .AlinhamentoTitulo = PrilaLio.SUGridAlignment.Center
+                .AlinhamentoConteudo = PrilaLio.SUGridAlignment.Center
             End With
 
             With .ColunaPorNome("NUMERO")
                 .Tamanho = 16
-                .AlinhamentoTitulo = PrilaLio.SUGridAlignment.VGRID_ALIGNMENT_CENTER
-                .AlinhamentoConteudo = PrilaLio.SUGridAlignment.VGRID_ALIGNMENT_CENTER
+                .AlinhamentoTitulo = PrilaLio.SUGridAlignment.Center
+                .AlinhamentoConteudo = PrilaLio.SUGridAlignment.Center
             End With
 
             With .ColunaPorNome("EXCECAO")
                 .Visivel = False
-                .AlinhamentoTitulo = PrilaLio.SUGridAlignment.VGRID_ALIGNMENT_LEFT
-                .AlinhamentoConteudo = PrilaLio.SUGridAlignment.VGRID_ALIGNMENT_LEFT
+                .AlinhamentoTitulo = PrilaLio.SUGridAlignment.Left
+                .AlinhamentoConteudo = PrilaLio.SUGridAlignment.Left
             End With
 
             .MontaGrid()

@@ -13,7 +13,7 @@ Private Sub subLimpaForm()
 	'--------------------------------------------------------------------------------------------------------------------------------------------
 	' limpa o caminho do arquivo de importação
 	'--------------------------------------------------------------------------------------------------------------------------------------------
-	txtCaminhoArqImportacao.Text = App6.Path & IIf(Right(App6.Path, 1) = "\", "", "\") & "CertDDMMYYHHMMSS.txt"
+	txtCaminhoArqImportacao.Text = App6.Path & IIf(Strings.Right(App6.Path, 1) = "\", "", "\") & "CertDDMMYYHHMMSS.txt"
 
 	'--------------------------------------------------------------------------------------------------------------------------------------------
 	' Habilita/Desabilita o botão "Importa"
@@ -64,6 +64,39 @@ Private Sub txtCaminhoArqImportacao_ClickButton() Handles txtCaminhoArqImportaca
 End Sub
 
 '--------------------------------------------------------------------------------------------------------------------------------------------
+Public Sub sbbButtonBar_Grava() Handles sbbButtonBar.Grava
+	'--------------------------------------------------------------------------------------------------------------------------------------------
+	' Importa o arquivo de certidões informado
+	'--------------------------------------------------------------------------------------------------------------------------------------------
+	On Error GoTo trataerro
+
+	If Not supPermiteGravacao(Me, False, True) Then Exit Sub
+
+	If Not supCampoPreenchido(txtCaminhoArqImportacao) Then Exit Sub
+
+	' Verifica se o Usuário logado possui permissão para executar esta opção
+	If Not supVerificaAutorizacao(sbbButtonBar.Menu, "Grava") Then Exit Sub
+
+	MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbHourglass
+
+	' A False result shows no message, but the pointer is still restored.
+	If funImportaCertidoesAR(Me, glbDataBaseODBC, txtCaminhoArqImportacao.Text) Then
+		supSMsgBox("Importação de Certidões finalizada!", 48)
+	End If
+
+	MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
+
+	Exit Sub
+
+	trataerro:
+	Select Case supVerificaErro(Err)
+		Case 1 : Resume
+		Case 2 : supLimpaForm(Me) : Screen6.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
+	End Select
+
+End Sub
+
+'--------------------------------------------------------------------------------------------------------------------------------------------
 Public Sub sbbButtonBar_Limpa() Handles sbbButtonBar.Limpa
 	'--------------------------------------------------------------------------------------------------------------------------------------------
 	' Evento que limpa os campos do form
@@ -107,7 +140,7 @@ Private Sub txtCaminhoArqImportacao_Leave() Handles txtCaminhoArqImportacao.Leav
 	'--------------------------------------------------------------------------------------------------------------------------------------------
 	' Extrai o nome do arquivo do caminho
 	'--------------------------------------------------------------------------------------------------------------------------------------------
-	vNmArquivo = Right(txtCaminhoArqImportacao.Text, 20)
+	vNmArquivo = Strings.Right(txtCaminhoArqImportacao.Text, 20)
 
 	'--------------------------------------------------------------------------------------------------------------------------------------------
 	' Faz a validação do nome do arquivo
@@ -122,8 +155,8 @@ Private Sub txtCaminhoArqImportacao_Leave() Handles txtCaminhoArqImportacao.Leav
 	' Or does not short-circuit, so all three tests always run. Digits 5-16 become a date with the
 	' year forced into 20YY. For example, Cert150324093015.txt gives "1503" & "20" & "24" &
 	' "093015", which is formatted as "15/03/2024 09:30:15".
-	If UCase(Left(vNmArquivo, 4)) <> "CERT" Or
-		 UCase(Right(vNmArquivo, 4)) <> ".TXT" Or
+	If UCase(Strings.Left(vNmArquivo, 4)) <> "CERT" Or
+		 UCase(Strings.Right(vNmArquivo, 4)) <> ".TXT" Or
 		 IsDate6(Format6(Mid(vNmArquivo, 5, 4) & "20" & Mid(vNmArquivo, 9, 2) & Mid(vNmArquivo, 11, 6), "00/00/0000 00:00:00", 0, 0)) = False Then
 		supSMsgBox("O Nome do Arquivo é Inválido. Tente Novamente!", vbExclamation)
 		supVoltaCampo(txtCaminhoArqImportacao)
@@ -138,7 +171,7 @@ Private Sub txtCaminhoArqImportacao_Leave() Handles txtCaminhoArqImportacao.Leav
 	' The lookup uses only the 20-character name, so the same name in another folder counts as
 	' already imported.
 	Dim rsCertidao As DAORecordset
-	If Not supCreateRecordset((glbSQL), 0, glbDatabase, glbDataBaseODBC, TipoRecordset.TPRecordSet, glbPlataforma, rsCertidao) Then
+	If Not supCreateRecordset((glbSQL), 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, rsCertidao) Then
 		supVoltaCampo(txtCaminhoArqImportacao)
 		Exit Sub
 	End If

@@ -53,7 +53,7 @@ Partial Class frmImportaTabelasAcessorias
         Me.txtCaminhoArqImportacao.Size = New System.Drawing.Size(513, 19)
         Me.txtCaminhoArqImportacao.TabIndex = 0
         Me.txtCaminhoArqImportacao.Text = ""
-        Me.txtCaminhoArqImportacao.Version = (PrilaLio.BravoVexButton.Nenhum)
+        Me.txtCaminhoArqImportacao.Version = (PrilaLio.BravoVexButton.None)
         '
         'sbbButtonBar
         '

@@ -48,7 +48,7 @@ Friend Class frmImportaTabelasAcessorias
 
         Catch e As Exception
             ' Errors from the import are shown as a message instead of leaving the event handler.
-            supSMsgBox(supRetornaErroTraduzido(Err, True), MB_ICONSTOP)
+            supSMsgBox(supRetornaErroTraduzido(Err, True), vbCritical)
         End Try
 
     End Sub

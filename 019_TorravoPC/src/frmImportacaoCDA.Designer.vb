@@ -63,12 +63,12 @@ Partial Class frmImportacaoCDA
         Me.tgrSelecaoCDA.FillStyle = VBLibrary.VBRUN.FillStyleConstants.vbFSSolid
         Me.tgrSelecaoCDA.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.tgrSelecaoCDA.KeyPreview = True
-        SUGridColumn21.Scrollbar = PrilaLio.SUGridScrollBar.None
+        SUGridColumn21.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SUGridColumn21.VListStyle = 0
         SUGridColumn21.ZeroIsValid = False
         SUGridLayout1.Columns.Add(SUGridColumn21)
         Me.tgrSelecaoCDA.Layouts.Add(SUGridLayout1)
-        Me.tgrSelecaoCDA.LineInsertType = PrilaLio.SUGridLineInsertType.No
+        Me.tgrSelecaoCDA.LineInsertType = PrilaLio.SUGridLineInsertType.TabOnly
         Me.tgrSelecaoCDA.Location = New System.Drawing.Point(5, 119)
         Me.tgrSelecaoCDA.Name = "tgrSelecaoCDA"
         Me.tgrSelecaoCDA.Size = New System.Drawing.Size(628, 358)
@@ -138,7 +138,7 @@ Partial Class frmImportacaoCDA
         Me.mskValorMaximo.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskValorMaximo.Caption = "Valor Máximo:"
         Me.mskValorMaximo.ConsiderNullAsZero = False
-        Me.mskValorMaximo.DataType = PrilaLio.BravoVexDataType.NumbersOnly
+        Me.mskValorMaximo.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskValorMaximo.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskValorMaximo.HelpContextID = 4
         Me.mskValorMaximo.KeyPreview = True
@@ -154,7 +154,7 @@ Partial Class frmImportacaoCDA
         Me.mskValorMinimo.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskValorMinimo.Caption = "Valor Mínimo:"
         Me.mskValorMinimo.ConsiderNullAsZero = False
-        Me.mskValorMinimo.DataType = PrilaLio.BravoVexDataType.NumbersOnly
+        Me.mskValorMinimo.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskValorMinimo.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskValorMinimo.HelpContextID = 4
         Me.mskValorMinimo.KeyPreview = True
@@ -170,7 +170,7 @@ Partial Class frmImportacaoCDA
         Me.mskdtAnoFinal.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskdtAnoFinal.Caption = "Ano/CDA Final:"
         Me.mskdtAnoFinal.ConsiderNullAsZero = False
-        Me.mskdtAnoFinal.DataType = PrilaLio.BravoVexDataType.NumbersOnly
+        Me.mskdtAnoFinal.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskdtAnoFinal.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskdtAnoFinal.KeyPreview = True
         Me.mskdtAnoFinal.Location = New System.Drawing.Point(354, 45)
@@ -184,7 +184,7 @@ Partial Class frmImportacaoCDA
         '
         Me.msknrCertidaoFinal.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.msknrCertidaoFinal.ConsiderNullAsZero = False
-        Me.msknrCertidaoFinal.DataType = PrilaLio.BravoVexDataType.NumbersOnly
+        Me.msknrCertidaoFinal.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.msknrCertidaoFinal.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.msknrCertidaoFinal.KeyPreview = True
         Me.msknrCertidaoFinal.Location = New System.Drawing.Point(473, 45)
@@ -197,7 +197,7 @@ Partial Class frmImportacaoCDA
         '
         Me.msknrCertidaoInicial.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.msknrCertidaoInicial.ConsiderNullAsZero = False
-        Me.msknrCertidaoInicial.DataType = PrilaLio.BravoVexDataType.NumbersOnly
+        Me.msknrCertidaoInicial.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.msknrCertidaoInicial.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.msknrCertidaoInicial.KeyPreview = True
         Me.msknrCertidaoInicial.Location = New System.Drawing.Point(175, 45)
@@ -211,7 +211,7 @@ Partial Class frmImportacaoCDA
         Me.mskdtAnoInicial.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskdtAnoInicial.Caption = "Ano/CDA Inicial:"
         Me.mskdtAnoInicial.ConsiderNullAsZero = False
-        Me.mskdtAnoInicial.DataType = PrilaLio.BravoVexDataType.NumbersOnly
+        Me.mskdtAnoInicial.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskdtAnoInicial.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskdtAnoInicial.KeyPreview = True
         Me.mskdtAnoInicial.Location = New System.Drawing.Point(51, 45)

@@ -492,13 +492,13 @@ Public Class frmImportacaoCDA
 
         ' Added first, this becomes column 1, the column whose header click checks or clears all
         ' rows.
-        _gridDataCDA.AdicionaColuna("SELECIONADO", LannoLia.enuGridColumnType.Checkbox, "X")
-        _gridDataCDA.AdicionaColuna("ANO", LannoLia.enuGridColumnType.Inteiro, "Ano")
-        _gridDataCDA.AdicionaColuna("NUMERO", LannoLia.enuGridColumnType.Inteiro, "Nr. Certidão")
-        _gridDataCDA.AdicionaColuna("NOME", LannoLia.enuGridColumnType.Texto, "Proprietário/Razão Social")
-        _gridDataCDA.AdicionaColuna("VALOR_TOTAL", LannoLia.enuGridColumnType.Decimal, "Valor")
+        _gridDataCDA.AdicionaColuna("SELECIONADO", LannoLia.enuGridColumnType.enuColBoolean, "X")
+        _gridDataCDA.AdicionaColuna("ANO", LannoLia.enuGridColumnType.enuColLong, "Ano")
+        _gridDataCDA.AdicionaColuna("NUMERO", LannoLia.enuGridColumnType.enuColLong, "Nr. Certidão")
+        _gridDataCDA.AdicionaColuna("NOME", LannoLia.enuGridColumnType.enuColString, "Proprietário/Razão Social")
+        _gridDataCDA.AdicionaColuna("VALOR_TOTAL", LannoLia.enuGridColumnType.enuColCurrency, "Valor")
         ' Hidden but required, because the import reads the certificate IDs from this column.
-        _gridDataCDA.AdicionaColuna("ID", LannoLia.enuGridColumnType.Inteiro, "ID")
+        _gridDataCDA.AdicionaColuna("ID", LannoLia.enuGridColumnType.enuColLong, "ID")
 
         With _gridDataCDA.ColunaPorNome("SELECIONADO")
             .Editavel = True

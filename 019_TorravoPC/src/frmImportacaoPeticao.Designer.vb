@@ -62,12 +62,12 @@ Partial Class frmImportacaoPeticao
         Me.tgrSelecaoPeticao.FillStyle = VBLibrary.VBRUN.FillStyleConstants.vbFSSolid
         Me.tgrSelecaoPeticao.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.tgrSelecaoPeticao.KeyPreview = True
-        GridColumn1.Scrollbar = PrilaLio.SUGridScrollBar.sbNone
+        GridColumn1.Scrollbar = PrilaLio.SUGridScrollBar.Never
         GridColumn1.VListStyle = 0
         GridColumn1.ZeroIsValid = False
         Layout1.Columns.Add(GridColumn1)
         Me.tgrSelecaoPeticao.Layouts.Add(Layout1)
-        Me.tgrSelecaoPeticao.LineInsertType = PrilaLio.SUGridLineInsertType.gitAddAtEnd
+        Me.tgrSelecaoPeticao.LineInsertType = PrilaLio.SUGridLineInsertType.[Default]
         Me.tgrSelecaoPeticao.Location = New System.Drawing.Point(5, 119)
         Me.tgrSelecaoPeticao.Name = "tgrSelecaoPeticao"
         Me.tgrSelecaoPeticao.Size = New System.Drawing.Size(628, 358)
@@ -134,7 +134,7 @@ Partial Class frmImportacaoPeticao
         '
         'mskNrDistribuicaoFinal
         '
-        Me.mskNrDistribuicaoFinal.Alignment = PrilaLio.BravoVexAlignment.sumaRight
+        Me.mskNrDistribuicaoFinal.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskNrDistribuicaoFinal.Caption = "Nr. distribuição Final:"
         Me.mskNrDistribuicaoFinal.ConsiderNullAsZero = False
         Me.mskNrDistribuicaoFinal.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -149,7 +149,7 @@ Partial Class frmImportacaoPeticao
         '
         'mskNrDistribuicaoInicial
         '
-        Me.mskNrDistribuicaoInicial.Alignment = PrilaLio.BravoVexAlignment.sumaRight
+        Me.mskNrDistribuicaoInicial.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskNrDistribuicaoInicial.Caption = "Nr. distribuição Inicial:"
         Me.mskNrDistribuicaoInicial.ConsiderNullAsZero = False
         Me.mskNrDistribuicaoInicial.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -164,24 +164,24 @@ Partial Class frmImportacaoPeticao
         '
         'mskdtAnoFinal
         '
-        Me.mskdtAnoFinal.Alignment = PrilaLio.BravoVexAlignment.sumaRight
+        Me.mskdtAnoFinal.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskdtAnoFinal.Caption = "Ano/Processo Final:"
         Me.mskdtAnoFinal.ConsiderNullAsZero = False
-        Me.mskdtAnoFinal.DataType = PrilaLio.BravoVexDataType.sumdtInteiro
+        Me.mskdtAnoFinal.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskdtAnoFinal.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskdtAnoFinal.KeyPreview = True
         Me.mskdtAnoFinal.Location = New System.Drawing.Point(334, 45)
         Me.mskdtAnoFinal.Mask = "####"
         Me.mskdtAnoFinal.Name = "mskdtAnoFinal"
-        Me.mskdtAnoFinal.Scrollbars = PrilaLio.BravoVexScrollbars.sumsRight
+        Me.mskdtAnoFinal.Scrollbars = PrilaLio.BravoVexScrollbars.Vertical
         Me.mskdtAnoFinal.Size = New System.Drawing.Size(140, 20)
         Me.mskdtAnoFinal.TabIndex = 17
         '
         'msknrProcessoFinal
         '
-        Me.msknrProcessoFinal.Alignment = PrilaLio.BravoVexAlignment.sumaRight
+        Me.msknrProcessoFinal.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.msknrProcessoFinal.ConsiderNullAsZero = False
-        Me.msknrProcessoFinal.DataType = PrilaLio.BravoVexDataType.sumdtInteiro
+        Me.msknrProcessoFinal.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.msknrProcessoFinal.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.msknrProcessoFinal.KeyPreview = True
         Me.msknrProcessoFinal.Location = New System.Drawing.Point(473, 45)
@@ -192,9 +192,9 @@ Partial Class frmImportacaoPeticao
         '
         'msknrProcessoInicial
         '
-        Me.msknrProcessoInicial.Alignment = PrilaLio.BravoVexAlignment.sumaRight
+        Me.msknrProcessoInicial.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.msknrProcessoInicial.ConsiderNullAsZero = False
-        Me.msknrProcessoInicial.DataType = PrilaLio.BravoVexDataType.sumdtInteiro
+        Me.msknrProcessoInicial.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.msknrProcessoInicial.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.msknrProcessoInicial.KeyPreview = True
         Me.msknrProcessoInicial.Location = New System.Drawing.Point(175, 45)
@@ -205,16 +205,16 @@ Partial Class frmImportacaoPeticao
         '
         'mskdtAnoInicial
         '
-        Me.mskdtAnoInicial.Alignment = PrilaLio.BravoVexAlignment.sumaRight
+        Me.mskdtAnoInicial.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskdtAnoInicial.Caption = "Ano/Processo Inicial:"
         Me.mskdtAnoInicial.ConsiderNullAsZero = False
-        Me.mskdtAnoInicial.DataType = PrilaLio.BravoVexDataType.sumdtInteiro
+        Me.mskdtAnoInicial.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskdtAnoInicial.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskdtAnoInicial.KeyPreview = True
         Me.mskdtAnoInicial.Location = New System.Drawing.Point(27, 45)
         Me.mskdtAnoInicial.Mask = "####"
         Me.mskdtAnoInicial.Name = "mskdtAnoInicial"
-        Me.mskdtAnoInicial.Scrollbars = PrilaLio.BravoVexScrollbars.sumsRight
+        Me.mskdtAnoInicial.Scrollbars = PrilaLio.BravoVexScrollbars.Vertical
         Me.mskdtAnoInicial.Size = New System.Drawing.Size(149, 20)
         Me.mskdtAnoInicial.TabIndex = 15
         '
@@ -222,13 +222,13 @@ Partial Class frmImportacaoPeticao
         '
         Me.mskdtDistribuicaoInicial.Caption = "Data distribuição Inicial:"
         Me.mskdtDistribuicaoInicial.ConsiderNullAsZero = False
-        Me.mskdtDistribuicaoInicial.DataType = PrilaLio.BravoVexDataType.sumdtData
+        Me.mskdtDistribuicaoInicial.DataType = PrilaLio.BravoVexDataType.[Date]
         Me.mskdtDistribuicaoInicial.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskdtDistribuicaoInicial.KeyPreview = True
         Me.mskdtDistribuicaoInicial.Location = New System.Drawing.Point(19, 93)
         Me.mskdtDistribuicaoInicial.Mask = "DD/MM/YYYY"
         Me.mskdtDistribuicaoInicial.Name = "mskdtDistribuicaoInicial"
-        Me.mskdtDistribuicaoInicial.Scrollbars = PrilaLio.BravoVexScrollbars.sumsRight
+        Me.mskdtDistribuicaoInicial.Scrollbars = PrilaLio.BravoVexScrollbars.Vertical
         Me.mskdtDistribuicaoInicial.Size = New System.Drawing.Size(195, 20)
         Me.mskdtDistribuicaoInicial.TabIndex = 21
         '
@@ -236,13 +236,13 @@ Partial Class frmImportacaoPeticao
         '
         Me.mskdtDistribuicaoFinal.Caption = "Data distribuição Final:"
         Me.mskdtDistribuicaoFinal.ConsiderNullAsZero = False
-        Me.mskdtDistribuicaoFinal.DataType = PrilaLio.BravoVexDataType.sumdtData
+        Me.mskdtDistribuicaoFinal.DataType = PrilaLio.BravoVexDataType.[Date]
         Me.mskdtDistribuicaoFinal.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskdtDistribuicaoFinal.KeyPreview = True
         Me.mskdtDistribuicaoFinal.Location = New System.Drawing.Point(322, 93)
         Me.mskdtDistribuicaoFinal.Mask = "DD/MM/YYYY"
         Me.mskdtDistribuicaoFinal.Name = "mskdtDistribuicaoFinal"
-        Me.mskdtDistribuicaoFinal.Scrollbars = PrilaLio.BravoVexScrollbars.sumsRight
+        Me.mskdtDistribuicaoFinal.Scrollbars = PrilaLio.BravoVexScrollbars.Vertical
         Me.mskdtDistribuicaoFinal.Size = New System.Drawing.Size(191, 20)
         Me.mskdtDistribuicaoFinal.TabIndex = 22
         '

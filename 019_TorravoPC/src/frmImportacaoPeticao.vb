@@ -44,7 +44,7 @@ Partial Class frmImportacaoPeticao
     ''' The grid data objects must exist before MontarGridSelecao binds them. Clearing runs last so
     ''' the form opens empty with focus on the initial year.
     ''' </summary>
-    Private Sub frmImportacaoCDA_Load()
+    Private Sub frmImportacaoCDA_Load() Handles MyBase.Load
         _gridDataPeticao = New clsGridData()
         _gridDataPeticoesImportadas = New clsGridData()
 
@@ -398,13 +398,13 @@ Partial Class frmImportacaoPeticao
         _gridDataPeticao.Editavel = True
 
         'Definição das colunas
-        _gridDataPeticao.AdicionaColuna("SELECIONADO", enuGridColumnType.gtpBoolean, "X")
-        _gridDataPeticao.AdicionaColuna("ANO", enuGridColumnType.gtpInteger, "Ano")
-        _gridDataPeticao.AdicionaColuna("NUMERO", enuGridColumnType.gtpInteger, "Nr. Processo")
-        _gridDataPeticao.AdicionaColuna("NUMERO_DISTRIBUICAO", enuGridColumnType.gtpText, "Nr. Distribuição")
-        _gridDataPeticao.AdicionaColuna("DATA_DISTRIBUICAO", enuGridColumnType.gtpDate, "Data Distribuição")
+        _gridDataPeticao.AdicionaColuna("SELECIONADO", enuGridColumnType.enuColBoolean, "X")
+        _gridDataPeticao.AdicionaColuna("ANO", enuGridColumnType.enuColLong, "Ano")
+        _gridDataPeticao.AdicionaColuna("NUMERO", enuGridColumnType.enuColLong, "Nr. Processo")
+        _gridDataPeticao.AdicionaColuna("NUMERO_DISTRIBUICAO", enuGridColumnType.enuColString, "Nr. Distribuição")
+        _gridDataPeticao.AdicionaColuna("DATA_DISTRIBUICAO", enuGridColumnType.enucolDate, "Data Distribuição")
         ' ID is hidden but is the value ObterIdsSelecionados sends for import.
-        _gridDataPeticao.AdicionaColuna("ID", enuGridColumnType.gtpInteger, "ID")
+        _gridDataPeticao.AdicionaColuna("ID", enuGridColumnType.enuColLong, "ID")
 
         Dim locTab As clsGridColumn
         With _gridDataPeticao
@@ -417,40 +417,40 @@ Partial Class frmImportacaoPeticao
             locTab = .ColunaPorNome("ANO")
             With locTab
                 .Tamanho = 6
-                .AlinhamentoTitulo = PrilaLio.SUGridAlignment.gagCenter
-                .AlinhamentoConteudo = PrilaLio.SUGridAlignment.gagCenter
+                .AlinhamentoTitulo = PrilaLio.SUGridAlignment.Center
+                .AlinhamentoConteudo = PrilaLio.SUGridAlignment.Center
             End With
 
             locTab = .ColunaPorNome("NUMERO")
 
             With locTab
                 .Tamanho = 13
-                .AlinhamentoTitulo = PrilaLio.SUGridAlignment.gagCenter
-                .AlinhamentoConteudo = PrilaLio.SUGridAlignment.gagCenter
+                .AlinhamentoTitulo = PrilaLio.SUGridAlignment.Center
+                .AlinhamentoConteudo = PrilaLio.SUGridAlignment.Center
             End With
 
             locTab = .ColunaPorNome("NUMERO_DISTRIBUICAO")
 
             With locTab
                 .Tamanho = 60
-                .AlinhamentoTitulo = PrilaLio.SUGridAlignment.gagLeft
-                .AlinhamentoConteudo = PrilaLio.SUGridAlignment.gagLeft
+                .AlinhamentoTitulo = PrilaLio.SUGridAlignment.Left
+                .AlinhamentoConteudo = PrilaLio.SUGridAlignment.Left
             End With
 
             locTab = .ColunaPorNome("DATA_DISTRIBUICAO")
 
             With locTab
                 .Tamanho = 12
-                .AlinhamentoTitulo = PrilaLio.SUGridAlignment.gagRight
-                .AlinhamentoConteudo = PrilaLio.SUGridAlignment.gagRight
+                .AlinhamentoTitulo = PrilaLio.SUGridAlignment.Right
+                .AlinhamentoConteudo = PrilaLio.SUGridAlignment.Right
             End With
 
             locTab = .ColunaPorNome("ID")
 
             With locTab
                 .Visivel = False
-                .AlinhamentoTitulo = PrilaLio.SUGridAlignment.gagCenter
-                .AlinhamentoConteudo = PrilaLio.SUGridAlignment.gagCenter
+                .AlinhamentoTitulo = PrilaLio.SUGridAlignment.Center
+                .AlinhamentoConteudo = PrilaLio.SUGridAlignment.Center
             End With
         End With
         _gridDataPeticao.MontaGrid()

@@ -51,6 +51,15 @@ Public Class frmImportacaoPeticaoDetalhes
     End Property
     Private _idsPeticoes As IList(Of Int32)
 
+    ''' <summary>
+    ''' The petitions chosen in frmImportacaoPeticao, which Grava imports with the area, action type,
+    ''' subject and agency typed here.
+    ''' </summary>
+    Public Sub New(ByVal pIdsPeticoes As IList(Of Int32))
+        MyBase.New()
+        IdsPeticoes = pIdsPeticoes
+    End Sub
+
 #End Region
 
 

@@ -59,15 +59,15 @@ Partial Class frmImportacaoPeticaoResultado
         Me.tgrProcessosImportadas.FillStyle = VBLibrary.VBRUN.FillStyleConstants.vbFSSolid
         Me.tgrProcessosImportadas.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.tgrProcessosImportadas.KeyPreview = True
-        SUGridColumn1.Alignment = PrilaLio.SUGridAlignment.suGridAlignLeftCenter
-        SUGridColumn1.HeaderAlign = PrilaLio.SUGridAlignment.suGridAlignLeftCenter
+        SUGridColumn1.Alignment = PrilaLio.SUGridAlignment.Left
+        SUGridColumn1.HeaderAlign = PrilaLio.SUGridAlignment.Left
         SUGridColumn1.Length = 0
-        SUGridColumn1.Scrollbar = PrilaLio.SUGridScrollBar.suGridScrollNone
+        SUGridColumn1.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SUGridColumn1.VListStyle = 0
         SUGridColumn1.ZeroIsValid = False
         SUGridLayout1.Columns.Add(SUGridColumn1)
         Me.tgrProcessosImportadas.Layouts.Add(SUGridLayout1)
-        Me.tgrProcessosImportadas.LineInsertType = PrilaLio.SUGridLineInsertType.suGridInsertNever
+        Me.tgrProcessosImportadas.LineInsertType = PrilaLio.SUGridLineInsertType.TabOnly
         Me.tgrProcessosImportadas.Location = New System.Drawing.Point(0, 14)
         Me.tgrProcessosImportadas.Name = "tgrProcessosImportadas"
         Me.tgrProcessosImportadas.Size = New System.Drawing.Size(515, 232)

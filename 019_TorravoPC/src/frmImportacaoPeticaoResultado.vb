@@ -4,6 +4,16 @@ Imports LannoLia
 
 Public Class frmImportacaoPeticaoResultado
     Private _gridResultado As clsGridData
+
+    ''' <summary>
+    ''' Shows the petitions imported from the AR (frmImportacaoPeticaoDetalhes): the grid's columns,
+    ''' then one row per process.
+    ''' </summary>
+    Public Sub New(ByVal pProcessos As IEnumerable(Of DTORetornoImportacaoPeticao))
+        MyBase.New()
+        MontaGrid()
+        MostraResultado(pProcessos)
+    End Sub
     ''' <summary>
     ''' Created on first access, so this never returns Nothing. Assigning Nothing leads to a new
     ''' empty instance on the next read.
@@ -20,7 +30,7 @@ Public Class frmImportacaoPeticaoResultado
         End Set
     End Property
 
-    Private Sub frmImportacaoResultado_Load()
+    Private Sub frmImportacaoResultado_Load() Handles MyBase.Load
         supCentralizaForm(Me)
     End Sub
 
@@ -53,42 +63,42 @@ Public Class frmImportacaoPeticaoResultado
         GridResultado.PermiteInserirRegistros = False
         GridResultado.Editavel = False
 
-        GridResultado.AdicionaColuna("ANO", enuGridColumnType.ColInt, "Ano")
-        GridResultado.AdicionaColuna("NUMERO", enuGridColumnType.ColInt, "Nr. Processo")
-        GridResultado.AdicionaColuna("NUMERO_DISTRIBUICAO", enuGridColumnType.ColText, "Número de Distribuição")
-        GridResultado.AdicionaColuna("DATA_DISTRIBUICAO", enuGridColumnType.ColDate, "Data de Distribuição")
+        GridResultado.AdicionaColuna("ANO", enuGridColumnType.enuColLong, "Ano")
+        GridResultado.AdicionaColuna("NUMERO", enuGridColumnType.enuColLong, "Nr. Processo")
+        GridResultado.AdicionaColuna("NUMERO_DISTRIBUICAO", enuGridColumnType.enuColString, "Número de Distribuição")
+        GridResultado.AdicionaColuna("DATA_DISTRIBUICAO", enuGridColumnType.enucolDate, "Data de Distribuição")
         ' Stays in the grid, though hidden, because the colouring and double-click handlers read
         ' it.
-        GridResultado.AdicionaColuna("EXCECAO", enuGridColumnType.ColText, "EXCECAO")
+        GridResultado.AdicionaColuna("EXCECAO", enuGridColumnType.enuColString, "EXCECAO")
 
         With GridResultado.ColunaPorNome("ANO")
             .Tamanho = 6
-            .AlinhamentoTitulo = PrilaLio.SUGridAlignment.suGridAlignCenterCenter
-            .AlinhamentoConteudo = PrilaLio.SUGridAlignment.suGridAlignCenterCenter
+            .AlinhamentoTitulo = PrilaLio.SUGridAlignment.Center
+            .AlinhamentoConteudo = PrilaLio.SUGridAlignment.Center
         End With
 
         With GridResultado.ColunaPorNome("NUMERO")
             .Tamanho = 13
-            .AlinhamentoTitulo = PrilaLio.SUGridAlignment.suGridAlignCenterCenter
-            .AlinhamentoConteudo = PrilaLio.SUGridAlignment.suGridAlignCenterCenter
+            .AlinhamentoTitulo = PrilaLio.SUGridAlignment.Center
+            .AlinhamentoConteudo = PrilaLio.SUGridAlignment.Center
         End With
 
         With GridResultado.ColunaPorNome("NUMERO_DISTRIBUICAO")
             .Tamanho = 45
-            .AlinhamentoTitulo = PrilaLio.SUGridAlignment.suGridAlignLeftCenter
-            .AlinhamentoConteudo = PrilaLio.SUGridAlignment.suGridAlignLeftCenter
+            .AlinhamentoTitulo = PrilaLio.SUGridAlignment.Left
+            .AlinhamentoConteudo = PrilaLio.SUGridAlignment.Left
         End With
 
         With GridResultado.ColunaPorNome("DATA_DISTRIBUICAO")
             .Tamanho = 15
-            .AlinhamentoTitulo = PrilaLio.SUGridAlignment.suGridAlignRightCenter
-            .AlinhamentoConteudo = PrilaLio.SUGridAlignment.suGridAlignRightCenter
+            .AlinhamentoTitulo = PrilaLio.SUGridAlignment.Right
+            .AlinhamentoConteudo = PrilaLio.SUGridAlignment.Right
         End With
 
         With GridResultado.ColunaPorNome("EXCECAO")
             .Visivel = False
-            .AlinhamentoTitulo = PrilaLio.SUGridAlignment.suGridAlignCenterCenter
-            .AlinhamentoConteudo = PrilaLio.SUGridAlignment.suGridAlignCenterCenter
+            .AlinhamentoTitulo = PrilaLio.SUGridAlignment.Center
+            .AlinhamentoConteudo = PrilaLio.SUGridAlignment.Center
         End With
 
         GridResultado.MontaGrid()

@@ -55,12 +55,12 @@ Partial Class frmImportacaoResultado
         SUGridColumn1.Alignment = PrilaLio.SUGridAlignment.Left
         SUGridColumn1.HeaderAlign = PrilaLio.SUGridAlignment.Left
         SUGridColumn1.Length = 0
-        SUGridColumn1.Scrollbar = PrilaLio.SUGridScrollBar.None
+        SUGridColumn1.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SUGridColumn1.VListStyle = 0
         SUGridColumn1.ZeroIsValid = False
         SUGridLayout1.Columns.Add(SUGridColumn1)
         Me.tgrCDAsImportadas.Layouts.Add(SUGridLayout1)
-        Me.tgrCDAsImportadas.LineInsertType = PrilaLio.SUGridLineInsertType.Bottom
+        Me.tgrCDAsImportadas.LineInsertType = PrilaLio.SUGridLineInsertType.[Default]
         Me.tgrCDAsImportadas.Location = New System.Drawing.Point(0, 14)
         Me.tgrCDAsImportadas.Name = "tgrCDAsImportadas"
         Me.tgrCDAsImportadas.Size = New System.Drawing.Size(621, 232)

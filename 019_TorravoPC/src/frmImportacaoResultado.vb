@@ -9,6 +9,16 @@ Public Class frmImportacaoResultado
     ''' </summary>
     Private _gridResultado As clsGridData
 
+    ''' <summary>
+    ''' Shows the result of importing or removing CDAs (frmImportacaoCDA, frmConsultaCDA): the grid's
+    ''' columns, then one row per certificate and the success and failure counts.
+    ''' </summary>
+    Public Sub New(ByVal parListaCDA As IEnumerable(Of DTOImportacaoCDA))
+        MyBase.New()
+        MontaGrid()
+        MostraResultado(parListaCDA)
+    End Sub
+
     <System.Diagnostics.DebuggerNonUserCode()> _
     Protected Overrides Sub InitializeComponents()
         MyBase.ObjectIsInitializing = True
@@ -62,11 +72,11 @@ Public Class frmImportacaoResultado
         Me.GridResultado.Editavel = False
 
         ' These field names must exist before MostraResultado writes values by name.
-        Me.GridResultado.AdicionaColuna("ANO", enuGridColumnType.TYPE_NUMERIC, "Ano")
-        Me.GridResultado.AdicionaColuna("NUMERO", enuGridColumnType.TYPE_NUMERIC, "Nr. Certidão")
-        Me.GridResultado.AdicionaColuna("NOME", enuGridColumnType.TYPE_STRING, "Proprietário/Razão Social")
-        Me.GridResultado.AdicionaColuna("VALOR_TOTAL", enuGridColumnType.TYPE_DECIMAL, "Valor")
-        Me.GridResultado.AdicionaColuna("EXCECAO", enuGridColumnType.TYPE_NUMERIC, "EXCECAO")
+        Me.GridResultado.AdicionaColuna("ANO", enuGridColumnType.enuColLong, "Ano")
+        Me.GridResultado.AdicionaColuna("NUMERO", enuGridColumnType.enuColLong, "Nr. Certidão")
+        Me.GridResultado.AdicionaColuna("NOME", enuGridColumnType.enuColString, "Proprietário/Razão Social")
+        Me.GridResultado.AdicionaColuna("VALOR_TOTAL", enuGridColumnType.enuColCurrency, "Valor")
+        Me.GridResultado.AdicionaColuna("EXCECAO", enuGridColumnType.enuColString, "EXCECAO")
 
         With Me.GridResultado.ColunaPorNome("ANO")
             .Tamanho = 6

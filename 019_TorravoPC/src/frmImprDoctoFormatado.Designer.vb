@@ -101,10 +101,10 @@ Partial Class frmImprDoctoFormatado
         '
         'mskCdTipoFormulario
         '
-        Me.mskCdTipoFormulario.Alignment = PrilaLio.BravoVexAlignment.LeftJustified
+        Me.mskCdTipoFormulario.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskCdTipoFormulario.Caption = "Tipo de Formulário:"
         Me.mskCdTipoFormulario.ConsiderNullAsZero = False
-        Me.mskCdTipoFormulario.DataType = PrilaLio.BravoVexDataType.[Integer]
+        Me.mskCdTipoFormulario.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskCdTipoFormulario.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskCdTipoFormulario.HelpButton = True
         Me.mskCdTipoFormulario.KeyPreview = True
@@ -117,10 +117,10 @@ Partial Class frmImprDoctoFormatado
         '
         'mskCdFormulario
         '
-        Me.mskCdFormulario.Alignment = PrilaLio.BravoVexAlignment.LeftJustified
+        Me.mskCdFormulario.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskCdFormulario.Caption = "Formulário:"
         Me.mskCdFormulario.ConsiderNullAsZero = False
-        Me.mskCdFormulario.DataType = PrilaLio.BravoVexDataType.[Integer]
+        Me.mskCdFormulario.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskCdFormulario.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskCdFormulario.HelpButton = True
         Me.mskCdFormulario.KeyPreview = True
@@ -309,10 +309,10 @@ Partial Class frmImprDoctoFormatado
         '
         'mskcdProcessoFinal
         '
-        Me.mskcdProcessoFinal.Alignment = PrilaLio.BravoVexAlignment.LeftJustified
+        Me.mskcdProcessoFinal.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskcdProcessoFinal.Caption = "Código:"
         Me.mskcdProcessoFinal.ConsiderNullAsZero = False
-        Me.mskcdProcessoFinal.DataType = PrilaLio.BravoVexDataType.[Integer]
+        Me.mskcdProcessoFinal.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskcdProcessoFinal.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskcdProcessoFinal.HelpButton = True
         Me.mskcdProcessoFinal.KeyPreview = True
@@ -411,10 +411,10 @@ Partial Class frmImprDoctoFormatado
         '
         'mskCdProcessoIni
         '
-        Me.mskCdProcessoIni.Alignment = PrilaLio.BravoVexAlignment.LeftJustified
+        Me.mskCdProcessoIni.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskCdProcessoIni.Caption = "Código:"
         Me.mskCdProcessoIni.ConsiderNullAsZero = False
-        Me.mskCdProcessoIni.DataType = PrilaLio.BravoVexDataType.[Integer]
+        Me.mskCdProcessoIni.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskCdProcessoIni.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskCdProcessoIni.HelpButton = True
         Me.mskCdProcessoIni.KeyPreview = True
@@ -566,7 +566,7 @@ Partial Class frmImprDoctoFormatado
         SuGridColumn14.LeaveIfEmpty = True
         SuGridColumn14.LeaveIfZero = True
         SuGridColumn14.Length = 20
-        SuGridColumn14.Scrollbar = PrilaLio.SUGridScrollBar.None
+        SuGridColumn14.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridColumn14.VListStyle = 0
         SuGridColumn14.Width = 24
         SuGridColumn14.ZeroIsValid = False
@@ -574,14 +574,14 @@ Partial Class frmImprDoctoFormatado
         SuGridColumn15.Header = "Distribuição"
         SuGridColumn15.Length = 20
         SuGridColumn15.Mask = "&&&&&&&&&&&&&&&&&&&&"
-        SuGridColumn15.Scrollbar = PrilaLio.SUGridScrollBar.None
+        SuGridColumn15.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridColumn15.VListStyle = 0
         SuGridColumn15.Width = 24
         SuGridColumn15.ZeroIsValid = False
         SuGridColumn16.Header = "Réu"
         SuGridColumn16.Length = 40
         SuGridColumn16.Mask = "&&&&&&&&&&&&&&&&&&&&&&&&&&&&&&&&&&&&&&&&"
-        SuGridColumn16.Scrollbar = PrilaLio.SUGridScrollBar.None
+        SuGridColumn16.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridColumn16.VListStyle = 0
         SuGridColumn16.Width = 32
         SuGridColumn16.ZeroIsValid = False
@@ -589,7 +589,7 @@ Partial Class frmImprDoctoFormatado
         SuGridLayout3.Columns.Add(SuGridColumn15)
         SuGridLayout3.Columns.Add(SuGridColumn16)
         Me.trgProcessos.Layouts.Add(SuGridLayout3)
-        Me.trgProcessos.LineInsertType = PrilaLio.SUGridLineInsertType.Current
+        Me.trgProcessos.LineInsertType = PrilaLio.SUGridLineInsertType.[Default]
         Me.trgProcessos.Location = New System.Drawing.Point(0, 0)
         Me.trgProcessos.Name = "trgProcessos"
         Me.trgProcessos.RemoveEmptyRowOnExit = True

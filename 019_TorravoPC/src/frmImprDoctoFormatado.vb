@@ -100,7 +100,7 @@ Class frmImprDoctoFormatado
             MontaSnapshotProcesso(mskCdProcessoIni.Text, mskcdProcessoFinal.Text, 0, locArea, locVara, dtIniVig, False)
         End If
 
-        If supCreateRecordset(glbProcesso, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenForwardOnly, glbPlataforma, snpProcesso) = True Then
+        If supCreateRecordset(glbProcesso, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpProcesso) = True Then
             ' This recordset only checks that the filter matches at least one case. It is closed
             ' before the document is formatted.
             If Not snpProcesso.EOF Then
@@ -115,7 +115,7 @@ Class frmImprDoctoFormatado
                 glbContadorNumVias = 0
 
                 glbSQL = "SELECT * FROM PARAMETROSISTEMA"
-                If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenForwardOnly, glbPlataforma, snpParametroSistema) = True Then
+                If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpParametroSistema) = True Then
                     ' Only when the system parameter is "S" is the user asked. Answering No prints
                     ' without attaching and clears the form. Answering Yes prints with a copy sent
                     ' to the Anexar folder.
@@ -309,7 +309,7 @@ funErro:
         sbbButtonBar.ButtonEnabled("Gera") = False
 
         glbSQL = "Select * from Vara "
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenForwardOnly, glbPlataforma, snpVara) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpVara) Then
             Screen6.MousePointer = MousePointerConstants.vbDefault
             Exit Sub
         End If
@@ -372,7 +372,7 @@ funErro:
                             AND nrDocumento = {1} 
                             AND nrSequencia = {2}", glbTipoDocumento, cdFormulario, nrSequencia)
 
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenForwardOnly, glbPlataforma, locModelo) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, locModelo) Then
             Screen6.MousePointer = MousePointerConstants.vbDefault
             Exit Sub
         End If
@@ -471,7 +471,7 @@ funErro:
                                     AND PROCESSO.CDAREA = ASSUNTO.CDAREA 
                     WHERE   PROCESSO.CDPROCESSO = {0}", CLng(Val(mskcdProcessoFinal.Text)))
 
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenForwardOnly, glbPlataforma, snpProcesso) Then Exit Sub
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpProcesso) Then Exit Sub
 
         If snpProcesso.EOF Then
             snpProcesso.Close()
@@ -545,7 +545,7 @@ funErro:
                     WHERE   PROCESSO.CDPROCESSO = {0}", CLng(Val(mskCdProcessoIni.Text)))
 
 
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenForwardOnly, glbPlataforma, snpProcesso) Then Exit Sub
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpProcesso) Then Exit Sub
 
         If snpProcesso.EOF Then
             snpProcesso.Close()
@@ -591,7 +591,7 @@ funErro:
                     WHERE   CDTIPODOCUMENTOREDUZIDO = {0}
                             AND CDTIPODOCUMENTO < 5 ", CLng(Val(mskCdTipoFormulario.Text)))
 
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenForwardOnly, glbPlataforma, snpTipoFormulario) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpTipoFormulario) Then
             Screen6.MousePointer = MousePointerConstants.vbDefault
             Exit Sub
         End If
@@ -728,7 +728,7 @@ funErro:
                                         AND NRDOCUMENTO = {1}
                                         AND NRSEQUENCIA = {2}", CLng(Val(mskCdTipoFormulario.Text)), locCdFormulario, locNrSequencia)
             ' Called without a recordset argument, the result is read from glbSnapShot.
-            If Not supCreateRecordset(glbProcesso, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenForwardOnly, glbPlataforma) Then
+            If Not supCreateRecordset(glbProcesso, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) Then
                 Exit Sub
             End If
 
@@ -801,7 +801,7 @@ funErro:
 
         MontaSnapshotProcesso(inProcesso, inProcesso, inNroEnvio, inOrgao, inVara, inSituacaoProcesso, True)
 
-        If Not supCreateRecordset(glbProcesso, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenForwardOnly, glbPlataforma, snpProcesso) Then Exit Sub
+        If Not supCreateRecordset(glbProcesso, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpProcesso) Then Exit Sub
 
         If Not snpProcesso.EOF Then
             processoEncontrado = True
@@ -844,7 +844,7 @@ funErro:
         ' 1 and a case whose highest is 4 gets 5.
         glbSQL = "SELECT COALESCE(MAX(NRSEQUENCIA), 0) NRSEQUENCIA FROM DOCUMENTOPROCESSO WHERE CDPROCESSO = " & snpProcesso("CDPROCESSO").Value
 
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenForwardOnly, glbPlataforma) Then GoTo finaliza
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) Then GoTo finaliza
 
         If Not glbSnapShot.EOF Then
             nrSequenciaDoc = glbSnapShot("NRSEQUENCIA").Value + 1
@@ -856,7 +856,7 @@ funErro:
                     WHERE   CDPROCESSO = {0}
                             AND NRSEQUENCIA = {1}", snpProcesso("CDPROCESSO").Value, nrSequenciaDoc)
 
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenDynaset, glbPlataforma, snpDocumentoProcesso) Then GoTo finaliza
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_DYNASET, glbPlataforma, snpDocumentoProcesso) Then GoTo finaliza
 
         If snpDocumentoProcesso.EOF Then
             ' A new document row is filled in only when no row already has the computed sequence.
@@ -888,7 +888,7 @@ funErro:
                             1,
                             {2}
                         )", snpProcesso("CDPROCESSO").Value, nrSequenciaDoc, parcdTipoDiversa)
-            If supCreateRecordset(glbProcesso, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.dbExecute, glbPlataforma) = True Then
+            If supCreateRecordset(glbProcesso, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) = True Then
                 supCommitTrans()
                 resultado = True
                 ' Returning here skips the rollback below after a successful commit.
@@ -910,7 +910,7 @@ finaliza:
         supBeginTrans()
         glbSQL = "SELECT COALESCE(MAX(NRSEQUENCIA), 0) NRSEQUENCIA FROM DOCUMENTOPROCESSO WHERE CDPROCESSO = " & snpProcesso("CDPROCESSO").Value
 
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenForwardOnly, glbPlataforma) Then GoTo finaliza
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) Then GoTo finaliza
 
         If Not glbSnapShot.EOF Then
             ' Unlike funGravaDocumentoProcesso, this takes the current highest sequence without
@@ -921,7 +921,7 @@ finaliza:
         'pesquisa documento de petição intermediária do processo
         glbSQL = String.Format("SELECT *  FROM SAJ_PETINTERMEDIARIA WHERE CDPROCESSO = {0} AND NRSEQUENCIADOC = {1} AND CDSTATUS = 1 AND CDTIPODIVERSA = {2}", snpProcesso("CDPROCESSO").Value, nrSequenciaDoc, parcdTipoDiversa)
 
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenForwardOnly, glbPlataforma) Then GoTo finaliza
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) Then GoTo finaliza
 
         If Not glbSnapShot.EOF Then
             ' With no pending row of status 1, cdPetIntermediaria stays 0, and 0 is what gets
@@ -935,7 +935,7 @@ finaliza:
                     WHERE   CDPROCESSO = {0}
                             AND NRSEQUENCIA = {1}", snpProcesso("CDPROCESSO").Value, nrSequenciaDoc)
 
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenDynaset, glbPlataforma, snpDocumentoProcesso) Then GoTo finaliza
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_DYNASET, glbPlataforma, snpDocumentoProcesso) Then GoTo finaliza
 
         If Not snpDocumentoProcesso.EOF Then
             snpDocumentoProcesso.Edit()

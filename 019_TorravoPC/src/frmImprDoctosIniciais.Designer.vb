@@ -68,35 +68,35 @@ Partial Class frmImprDoctosIniciais
         '
         'mskCdFormulario
         '
-        Me.mskCdFormulario.Alignment = PrilaLio.BravoVexAlignment.bravoVexAlignmentLeft
+        Me.mskCdFormulario.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskCdFormulario.AutoRedraw = True
         Me.mskCdFormulario.Caption = "Código do Formulário:"
         Me.mskCdFormulario.ConsiderNullAsZero = False
-        Me.mskCdFormulario.DataType = PrilaLio.BravoVexDataType.bravoVexDataTypeNumber
+        Me.mskCdFormulario.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskCdFormulario.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskCdFormulario.HelpButton = True
         Me.mskCdFormulario.KeyPreview = True
         Me.mskCdFormulario.Location = New System.Drawing.Point(35, 67)
         Me.mskCdFormulario.Mask = "######"
         Me.mskCdFormulario.Name = "mskCdFormulario"
-        Me.mskCdFormulario.Scrollbars = PrilaLio.BravoVexScrollbars.bravoVexScrollbarHorizontal
+        Me.mskCdFormulario.Scrollbars = PrilaLio.BravoVexScrollbars.Horizontal
         Me.mskCdFormulario.Size = New System.Drawing.Size(185, 20)
         Me.mskCdFormulario.TabIndex = 1
         '
         'mskCdTipoFormulario
         '
-        Me.mskCdTipoFormulario.Alignment = PrilaLio.BravoVexAlignment.bravoVexAlignmentLeft
+        Me.mskCdTipoFormulario.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskCdTipoFormulario.AutoRedraw = True
         Me.mskCdTipoFormulario.Caption = "Tipo de Formulário:"
         Me.mskCdTipoFormulario.ConsiderNullAsZero = False
-        Me.mskCdTipoFormulario.DataType = PrilaLio.BravoVexDataType.bravoVexDataTypeNumber
+        Me.mskCdTipoFormulario.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskCdTipoFormulario.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskCdTipoFormulario.HelpButton = True
         Me.mskCdTipoFormulario.KeyPreview = True
         Me.mskCdTipoFormulario.Location = New System.Drawing.Point(47, 43)
         Me.mskCdTipoFormulario.Mask = "####"
         Me.mskCdTipoFormulario.Name = "mskCdTipoFormulario"
-        Me.mskCdTipoFormulario.Scrollbars = PrilaLio.BravoVexScrollbars.bravoVexScrollbarHorizontal
+        Me.mskCdTipoFormulario.Scrollbars = PrilaLio.BravoVexScrollbars.Horizontal
         Me.mskCdTipoFormulario.Size = New System.Drawing.Size(157, 20)
         Me.mskCdTipoFormulario.TabIndex = 0
         '
@@ -135,52 +135,52 @@ Partial Class frmImprDoctosIniciais
         '
         'mskNrEnvio
         '
-        Me.mskNrEnvio.Alignment = PrilaLio.BravoVexAlignment.bravoVexAlignmentLeft
+        Me.mskNrEnvio.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskNrEnvio.AutoRedraw = True
         Me.mskNrEnvio.Caption = "Número do Envio:"
         Me.mskNrEnvio.ConsiderNullAsZero = False
-        Me.mskNrEnvio.DataType = PrilaLio.BravoVexDataType.bravoVexDataTypeNumber
+        Me.mskNrEnvio.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskNrEnvio.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskNrEnvio.HelpButton = True
         Me.mskNrEnvio.KeyPreview = True
         Me.mskNrEnvio.Location = New System.Drawing.Point(51, 115)
         Me.mskNrEnvio.Mask = "####"
         Me.mskNrEnvio.Name = "mskNrEnvio"
-        Me.mskNrEnvio.Scrollbars = PrilaLio.BravoVexScrollbars.bravoVexScrollbarHorizontal
+        Me.mskNrEnvio.Scrollbars = PrilaLio.BravoVexScrollbars.Horizontal
         Me.mskNrEnvio.Size = New System.Drawing.Size(153, 20)
         Me.mskNrEnvio.TabIndex = 2
         '
         'mskcdProcessoInicial
         '
-        Me.mskcdProcessoInicial.Alignment = PrilaLio.BravoVexAlignment.bravoVexAlignmentLeft
+        Me.mskcdProcessoInicial.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskcdProcessoInicial.AutoRedraw = True
         Me.mskcdProcessoInicial.Caption = "Processo Inicial:"
         Me.mskcdProcessoInicial.ConsiderNullAsZero = False
-        Me.mskcdProcessoInicial.DataType = PrilaLio.BravoVexDataType.bravoVexDataTypeNumber
+        Me.mskcdProcessoInicial.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskcdProcessoInicial.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskcdProcessoInicial.HelpButton = True
         Me.mskcdProcessoInicial.KeyPreview = True
         Me.mskcdProcessoInicial.Location = New System.Drawing.Point(59, 194)
         Me.mskcdProcessoInicial.Mask = "#######"
         Me.mskcdProcessoInicial.Name = "mskcdProcessoInicial"
-        Me.mskcdProcessoInicial.Scrollbars = PrilaLio.BravoVexScrollbars.bravoVexScrollbarHorizontal
+        Me.mskcdProcessoInicial.Scrollbars = PrilaLio.BravoVexScrollbars.Horizontal
         Me.mskcdProcessoInicial.Size = New System.Drawing.Size(166, 20)
         Me.mskcdProcessoInicial.TabIndex = 5
         '
         'mskcdProcessoFinal
         '
-        Me.mskcdProcessoFinal.Alignment = PrilaLio.BravoVexAlignment.bravoVexAlignmentLeft
+        Me.mskcdProcessoFinal.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskcdProcessoFinal.AutoRedraw = True
         Me.mskcdProcessoFinal.Caption = "Processo Final:"
         Me.mskcdProcessoFinal.ConsiderNullAsZero = False
-        Me.mskcdProcessoFinal.DataType = PrilaLio.BravoVexDataType.bravoVexDataTypeNumber
+        Me.mskcdProcessoFinal.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskcdProcessoFinal.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskcdProcessoFinal.HelpButton = True
         Me.mskcdProcessoFinal.KeyPreview = True
         Me.mskcdProcessoFinal.Location = New System.Drawing.Point(243, 194)
         Me.mskcdProcessoFinal.Mask = "#######"
         Me.mskcdProcessoFinal.Name = "mskcdProcessoFinal"
-        Me.mskcdProcessoFinal.Scrollbars = PrilaLio.BravoVexScrollbars.bravoVexScrollbarHorizontal
+        Me.mskcdProcessoFinal.Scrollbars = PrilaLio.BravoVexScrollbars.Horizontal
         Me.mskcdProcessoFinal.Size = New System.Drawing.Size(158, 20)
         Me.mskcdProcessoFinal.TabIndex = 6
         '

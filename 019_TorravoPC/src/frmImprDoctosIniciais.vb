@@ -78,7 +78,7 @@ Friend Class frmImprDoctosIniciais
 
         ' This only tests whether any case matches. The recordset is closed again before the
         ' documents are formatted.
-        resRotina = supCreateRecordset(glbProcesso, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.rsOpenForwardOnly, glbPlataforma, snpProcesso)
+        resRotina = supCreateRecordset(glbProcesso, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpProcesso)
         If Not resRotina Then Exit Sub
 
         If Not snpProcesso.EOF Then
@@ -93,20 +93,20 @@ Friend Class frmImprDoctosIniciais
             glbAtualizaDocEmitidos = 0
             glbContadorNumVias = 0
             glbSQL = "SELECT * FROM ParametroSistema"
-            resRotina = supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.rsOpenForwardOnly, glbPlataforma, snpParametroSistema)
+            resRotina = supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpParametroSistema)
             If Not resRotina Then Exit Sub
             If snpParametroSistema("inAnexaDocAutomaticamente").Value = "S" Then
-                resRotina = supFMsgBox("ATENÇÃO: Deseja que uma cópia do documento impresso seja automaticamente anexada a cada um dos respectivos processos?", MB_YESNO + MB_ICONQUESTION, 0)
+                resRotina = supFMsgBox("ATENÇÃO: Deseja que uma cópia do documento impresso seja automaticamente anexada a cada um dos respectivos processos?", vbYesNo + vbQuestion, 0)
                 ' Answering No still prints without attachments, but it clears the form and exits
                 ' before the batch update, so the batch is not marked on this path.
-                If resRotina <> IDYES Then
+                If resRotina <> vbYes Then
                     funFormataDocumento(glbTipoDocumento, inNrDocumento, inNrFormulario, "", 0, "N")
                     supLimpaForm(Me)
                     Exit Sub
                 Else
                     ' The copy counter is set only when copies are attached.
                     glbContadorNumVias = 1
-                    funFormataDocumento(glbTipoDocumento, inNrDocumento, inNrFormulario, App.Path & "\Anexar", 6, "S")
+                    funFormataDocumento(glbTipoDocumento, inNrDocumento, inNrFormulario, App6.Path & "\Anexar", 6, "S")
                 End If
             Else
                 funFormataDocumento(glbTipoDocumento, inNrDocumento, inNrFormulario, "", 0, "N")
@@ -120,17 +120,17 @@ Friend Class frmImprDoctosIniciais
                 glbSQL = "UPDATE Envio SET inDocumentosEmitidos = " & Chr(34) & "S" & Chr(34)
                 glbSQL = glbSQL & " WHERE cdEnvio = " & Val(Me.mskNrEnvio.Text)
                 resRotina = supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, _
-                           TipoRecordset.rsOpenDynamic, _
+                           TipoRecordset.RECORDSET_EXECUTE, _
                            glbPlataforma)
                 ' By this point the documents have already been printed, so a failed update only
                 ' warns.
                 If Not resRotina Then
-                    supSMsgBox("Envio não foi marcado como tendo os documentos iniciais emitidos!", MB_OK + MB_ICONEXCLAMATION)
+                    supSMsgBox("Envio não foi marcado como tendo os documentos iniciais emitidos!", vbOKOnly + vbExclamation)
                 End If
             End If
         Else
             snpProcesso.Close()
-            supSMsgBox("Não existem processos prontos neste envio para emissão dos documentos iniciais!", MB_OK + MB_ICONEXCLAMATION)
+            supSMsgBox("Não existem processos prontos neste envio para emissão dos documentos iniciais!", vbOKOnly + vbExclamation)
         End If
 
         supLimpaForm(Me)
@@ -138,10 +138,10 @@ Friend Class frmImprDoctosIniciais
 
 ' Pula resumes at the failing statement and retries it. Sair clears the whole form.
 PadraoErro:
-        Screen.MousePointer = vbDefault
+        Screen6.MousePointer = vbDefault
         Select Case supVerificaErro(Err)
-            Case VBErro.Pula : Resume
-            Case VBErro.Sair : Call supLimpaForm(Me)
+            Case 1 : Resume
+            Case 2 : Call supLimpaForm(Me)
         End Select
         Exit Sub
     End Sub
@@ -156,10 +156,10 @@ PadraoErro:
         Exit Sub
 
 PadraoErro:
-        Screen.MousePointer = vbDefault
+        Screen6.MousePointer = vbDefault
         Select Case supVerificaErro(Err)
-            Case VBErro.Pula : Resume
-            Case VBErro.Sair : Call supLimpaForm(Me)
+            Case 1 : Resume
+            Case 2 : Call supLimpaForm(Me)
         End Select
         Exit Sub
 
@@ -190,10 +190,10 @@ PadraoErro:
         Exit Sub
 
 PadraoErro:
-        Screen.MousePointer = vbDefault
+        Screen6.MousePointer = vbDefault
         Select Case supVerificaErro(Err)
-            Case VBErro.Pula : Resume
-            Case VBErro.Sair : Call supLimpaForm(Me)
+            Case 1 : Resume
+            Case 2 : Call supLimpaForm(Me)
         End Select
         Exit Sub
 
@@ -219,7 +219,7 @@ PadraoErro:
         Me.mskNrEnvio.Text = ""
         Me.mskcdProcessoInicial.Text = ""
         Me.mskcdProcessoFinal.Text = ""
-        Screen.MousePointer = vbDefault
+        Screen6.MousePointer = vbDefault
 
         ' Defaults to active cases.
         Me.cmbEmitirpara.ListIndex = 0
@@ -227,11 +227,11 @@ PadraoErro:
         Exit Sub
 
 PadraoErro:
-        Screen.MousePointer = vbDefault
+        Screen6.MousePointer = vbDefault
 
         Select Case supVerificaErro(Err)
-            Case VBErro.Pula : Resume
-            Case VBErro.Sair : Call supLimpaForm(Me)
+            Case 1 : Resume
+            Case 2 : Call supLimpaForm(Me)
         End Select
         Exit Sub
     End Sub
@@ -250,14 +250,14 @@ PadraoErro:
             Me.mskCdFormulario.Text &= Format6(supRetiraRetorno(), "0000", 0, 0)
             Call SendKeys("{TAB}", False)
         End If
-        Screen.MousePointer = vbDefault
+        Screen6.MousePointer = vbDefault
         Exit Sub
 
 PadraoErro:
-        Screen.MousePointer = vbDefault
+        Screen6.MousePointer = vbDefault
         Select Case supVerificaErro(Err)
-            Case VBErro.Pula : Resume
-            Case VBErro.Sair : Call supLimpaForm(Me)
+            Case 1 : Resume
+            Case 2 : Call supLimpaForm(Me)
         End Select
         Exit Sub
     End Sub
@@ -267,14 +267,14 @@ PadraoErro:
 
         If supValidaCampo(Me.mskCdFormulario) = False Then Exit Sub
 
-        Screen.MousePointer = vbHourglass
+        Screen6.MousePointer = vbHourglass
 
         ' Five characters is the minimum: one document digit plus the four sequence digits.
         If Me.mskCdFormulario.Text = "" Or Len6(Me.mskCdFormulario.Text) < 5 Then
-            supSMsgBox("Código do Formulário inválido!", MB_OK + MB_ICONEXCLAMATION)
+            supSMsgBox("Código do Formulário inválido!", vbOKOnly + vbExclamation)
             Me.mskCdFormulario.Text = ""
             Call supVoltaCampo(Me.mskCdFormulario)
-            Screen.MousePointer = vbDefault
+            Screen6.MousePointer = vbDefault
             Exit Sub
         End If
 
@@ -287,26 +287,26 @@ PadraoErro:
         glbSQL = "Select * from Fd_FormataDocumento where cdTipoDocumento = " & glbTipoDocumento & " AND " & _
                  "nrDocumento = " & inNrDocumento & " AND nrSequencia = " & inNrSequencia
 
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.rsOpenForwardOnly, glbPlataforma, snpFormulario) Then
-            Screen.MousePointer = vbDefault
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpFormulario) Then
+            Screen6.MousePointer = vbDefault
             Exit Sub
         Else
             If snpFormulario.EOF() Then
                 snpFormulario.Close()
-                supSMsgBox("Formulário não cadastrado!", MB_OK + MB_ICONEXCLAMATION)
+                supSMsgBox("Formulário não cadastrado!", vbOKOnly + vbExclamation)
                 Me.mskCdFormulario.Text = ""
                 Call supVoltaCampo(Me.mskCdFormulario)
-                Screen.MousePointer = vbDefault
+                Screen6.MousePointer = vbDefault
                 Exit Sub
             Else
                 ' Sequence 0 marks the model form, which is refused for printing even though it
                 ' exists.
                 If inNrSequencia = 0 Then 'modelo
                     snpFormulario.Close()
-                    supSMsgBox("Formulário Modelo, não permitida sua utilização para impressão!", MB_OK + MB_ICONEXCLAMATION)
+                    supSMsgBox("Formulário Modelo, não permitida sua utilização para impressão!", vbOKOnly + vbExclamation)
                     Me.mskCdFormulario.Text = ""
                     Call supVoltaCampo(Me.mskCdFormulario)
-                    Screen.MousePointer = vbDefault
+                    Screen6.MousePointer = vbDefault
                     Exit Sub
                 Else
                     Me.lblFormulario.Caption = snpFormulario("dsDocumento").Value
@@ -323,14 +323,14 @@ PadraoErro:
 
         snpFormulario.Close()
 
-        Screen.MousePointer = VBRUN.MousePointerConstants.vbDefault
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Exit Sub
 
 PadraoErro:
-        Screen.MousePointer = vbDefault
+        Screen6.MousePointer = vbDefault
         Select Case supVerificaErro(Err)
-            Case VBErro.Pula : Resume
-            Case VBErro.Sair : Call supLimpaForm(Me)
+            Case 1 : Resume
+            Case 2 : Call supLimpaForm(Me)
         End Select
         Exit Sub
     End Sub
@@ -340,7 +340,7 @@ PadraoErro:
 
         ' The final case can only be looked up after the initial case is filled.
         If supCampoPreenchido(Me.mskcdProcessoInicial) = False Then Exit Sub
-        Screen.MousePointer = vbHourglass
+        Screen6.MousePointer = vbHourglass
 
         Me.mskcdProcessoFinal.Text = ""
 
@@ -352,13 +352,13 @@ PadraoErro:
             glbSQL = glbSQL & "ON Processo.cdProcesso = PessoaProcesso.cdProcesso "
             glbSQL = glbSQL & "WHERE PessoaProcesso.cdPessoa = " & glbItemSelect
 
-            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.rsOpenForwardOnly, glbPlataforma, snpProcesso) Then
-                Screen.MousePointer = vbDefault
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpProcesso) Then
+                Screen6.MousePointer = vbDefault
                 Exit Sub
             End If
 
             If snpProcesso.EOF Then
-                supSMsgBox("Não existem Processos cadastrados para esta Pessoa!", MB_OK + MB_ICONEXCLAMATION)
+                supSMsgBox("Não existem Processos cadastrados para esta Pessoa!", vbOKOnly + vbExclamation)
                 supVoltaCampo(Me.mskcdProcessoFinal)
                 Exit Sub
             Else
@@ -387,13 +387,13 @@ PadraoErro:
         Else
             supVoltaCampo(Me.mskcdProcessoFinal)
         End If
-        Screen.MousePointer = vbDefault
+        Screen6.MousePointer = vbDefault
         Exit Sub
 PadraoErro:
-        Screen.MousePointer = vbDefault
+        Screen6.MousePointer = vbDefault
         Select Case supVerificaErro(Err)
-            Case VBErro.Pula : Resume
-            Case VBErro.Sair : Call supLimpaForm(Me)
+            Case 1 : Resume
+            Case 2 : Call supLimpaForm(Me)
         End Select
         Exit Sub
     End Sub
@@ -401,7 +401,7 @@ PadraoErro:
 
         On Error GoTo PadraoErro
 
-        Screen.MousePointer = vbHourglass
+        Screen6.MousePointer = vbHourglass
 
         Me.mskcdProcessoInicial.Text = ""
 
@@ -412,13 +412,13 @@ PadraoErro:
             glbSQL = "SELECT * FROM Processo INNER JOIN PessoaProcesso "
             glbSQL = glbSQL & "ON Processo.cdProcesso = PessoaProcesso.cdProcesso "
             glbSQL = glbSQL & "WHERE PessoaProcesso.cdPessoa = " & glbItemSelect
-            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.rsOpenForwardOnly, glbPlataforma, snpProcesso) Then
-                Screen.MousePointer = vbDefault
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpProcesso) Then
+                Screen6.MousePointer = vbDefault
                 Exit Sub
             End If
 
             If snpProcesso.EOF Then
-                supSMsgBox("Não existem Processos cadastrados para esta Pessoa!", MB_OK + MB_ICONEXCLAMATION)
+                supSMsgBox("Não existem Processos cadastrados para esta Pessoa!", vbOKOnly + vbExclamation)
                 supVoltaCampo(Me.mskcdProcessoInicial)
                 Exit Sub
             Else
@@ -446,14 +446,14 @@ PadraoErro:
             supVoltaCampo(Me.mskcdProcessoInicial)
         End If
 
-        Screen.MousePointer = vbDefault
+        Screen6.MousePointer = vbDefault
         Exit Sub
 
 PadraoErro:
-        Screen.MousePointer = vbDefault
+        Screen6.MousePointer = vbDefault
         Select Case supVerificaErro(Err)
-            Case VBErro.Pula : Resume
-            Case VBErro.Sair : Call supLimpaForm(Me)
+            Case 1 : Resume
+            Case 2 : Call supLimpaForm(Me)
         End Select
         Exit Sub
     End Sub
@@ -469,14 +469,14 @@ PadraoErro:
             Me.mskCdTipoFormulario.Text = supRetiraRetorno()
             Call SendKeys("{TAB}", False)
         End If
-        Screen.MousePointer = vbDefault
+        Screen6.MousePointer = vbDefault
         Exit Sub
 
 PadraoErro:
-        Screen.MousePointer = vbDefault
+        Screen6.MousePointer = vbDefault
         Select Case supVerificaErro(Err)
-            Case VBErro.Pula : Resume
-            Case VBErro.Sair : Call supLimpaForm(Me)
+            Case 1 : Resume
+            Case 2 : Call supLimpaForm(Me)
         End Select
         Exit Sub
     End Sub
@@ -488,20 +488,20 @@ PadraoErro:
         If supValidaCampo(Me.mskCdTipoFormulario) = False Then Exit Sub
         If supCampoPreenchido(Me.mskCdTipoFormulario) = False Then Exit Sub
 
-        Screen.MousePointer = vbHourglass
+        Screen6.MousePointer = vbHourglass
 
         glbSQL = "SELECT DsTipoDocumento FROM Fd_TipoDocumento WHERE cdTipoDocumentoReduzido = " & Val(Me.mskCdTipoFormulario.Text)
 
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.rsOpenForwardOnly, glbPlataforma, snpTipoDocumento) Then
-            Screen.MousePointer = vbDefault
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpTipoDocumento) Then
+            Screen6.MousePointer = vbDefault
             Exit Sub
         Else
             If snpTipoDocumento.EOF Then
                 snpTipoDocumento.Close()
-                supSMsgBox("Tipo de Formulário não cadastrado!", MB_OK + MB_ICONEXCLAMATION)
+                supSMsgBox("Tipo de Formulário não cadastrado!", vbOKOnly + vbExclamation)
                 Me.mskCdTipoFormulario.Text = ""
                 Call supVoltaCampo(Me.mskCdTipoFormulario)
-                Screen.MousePointer = vbDefault
+                Screen6.MousePointer = vbDefault
                 Exit Sub
             Else
                 Me.lblTipoFormulario.Caption = snpTipoDocumento("dsTipoDocumento").Value
@@ -514,14 +514,14 @@ PadraoErro:
 
         snpTipoDocumento.Close()
 
-        Screen.MousePointer = vbDefault
+        Screen6.MousePointer = vbDefault
         Exit Sub
 
 PadraoErro:
-        Screen.MousePointer = vbDefault
+        Screen6.MousePointer = vbDefault
         Select Case supVerificaErro(Err)
-            Case VBErro.Pula : Resume
-            Case VBErro.Sair : Call supLimpaForm(Me)
+            Case 1 : Resume
+            Case 2 : Call supLimpaForm(Me)
         End Select
         Exit Sub
     End Sub
@@ -529,7 +529,7 @@ PadraoErro:
 
         On Error GoTo PadraoErro
 
-        Screen.MousePointer = vbHourglass
+        Screen6.MousePointer = vbHourglass
 
         glbSQL = "SELECT Envio.cdEnvio, Envio.cdInicialProcesso, Envio.cdFinalProcesso,"
         glbSQL = glbSQL & " Envio.dtEnvio From Envio"
@@ -541,14 +541,14 @@ PadraoErro:
             Me.mskNrEnvio.Text = glbItemSelect
             Call SendKeys("{TAB}", False)
         End If
-        Screen.MousePointer = vbDefault
+        Screen6.MousePointer = vbDefault
         Exit Sub
 
 PadraoErro:
-        Screen.MousePointer = vbDefault
+        Screen6.MousePointer = vbDefault
         Select Case supVerificaErro(Err)
-            Case VBErro.Pula : Resume
-            Case VBErro.Sair : Call supLimpaForm(Me)
+            Case 1 : Resume
+            Case 2 : Call supLimpaForm(Me)
         End Select
         Exit Sub
     End Sub
@@ -562,26 +562,26 @@ PadraoErro:
 
         glbSQL = "SELECT * FROM Envio"
         glbSQL = glbSQL & " WHERE Envio.cdEnvio = " & Val(Me.mskNrEnvio.Text)
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.rsOpenForwardOnly, glbPlataforma, snpEnvio) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpEnvio) Then
             Exit Sub
         End If
         If snpEnvio.EOF Then
             snpEnvio.Close()
-            supSMsgBox("Envio não Cadastrado!", MB_OK + MB_ICONEXCLAMATION)
+            supSMsgBox("Envio não Cadastrado!", vbOKOnly + vbExclamation)
             supVoltaCampo(Me.mskNrEnvio)
             Exit Sub
         End If
 
         ' A batch already marked with "S" can be printed again, but only after confirmation.
         If snpEnvio("inDocumentosEmitidos").Value = "S" Then
-            If supFMsgBox("Já foram emitidos documentos iniciais para este envio. Deseja emitir mais documentos?", MB_YESNO + MB_ICONQUESTION, 0) <> IDYES Then
+            If supFMsgBox("Já foram emitidos documentos iniciais para este envio. Deseja emitir mais documentos?", vbYesNo + vbQuestion, 0) <> vbYes Then
                 snpEnvio.Close()
                 supVoltaCampo(Me.mskNrEnvio)
                 Exit Sub
             End If
         End If
 
-        Screen.MousePointer = vbHourglass
+        Screen6.MousePointer = vbHourglass
 
         Me.cmbVara.Clear()
 
@@ -593,7 +593,7 @@ PadraoErro:
         glbSQL = glbSQL & " GROUP BY Processo.cdenvio, Vara.cdOrgao, Vara.cdVara, Vara.dsVara "
         glbSQL = glbSQL & " HAVING Processo.cdEnvio = " & snpEnvio("cdEnvio").Value
 
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.rsOpenForwardOnly, glbPlataforma, snpVara) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpVara) Then
             Exit Sub
         Else
             If snpVara.EOF = False Then
@@ -612,7 +612,7 @@ PadraoErro:
                 Me.cmbVara.ListIndex = 0
             End If
         End If
-        Screen.MousePointer = vbDefault
+        Screen6.MousePointer = vbDefault
 
         Me.lblProcInicial.Caption = CStr(snpEnvio("cdInicialProcesso").Value)
         Me.lblProcFinal.Caption = CStr(snpEnvio("cdFinalProcesso").Value)
@@ -623,10 +623,10 @@ PadraoErro:
         Exit Sub
 
 PadraoErro:
-        Screen.MousePointer = vbDefault
+        Screen6.MousePointer = vbDefault
         Select Case supVerificaErro(Err)
-            Case VBErro.Pula : Resume
-            Case VBErro.Sair : Call supLimpaForm(Me)
+            Case 1 : Resume
+            Case 2 : Call supLimpaForm(Me)
         End Select
         Exit Sub
     End Sub

@@ -154,14 +154,14 @@ Partial Class frmIntegraProcSAJ
         Me.mskcdProcessoInicial.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskcdProcessoInicial.Caption = "Processo inicial:"
         Me.mskcdProcessoInicial.ConsiderNullAsZero = false
-        Me.mskcdProcessoInicial.DataType = PrilaLio.BravoVexDataType.Long
+        Me.mskcdProcessoInicial.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskcdProcessoInicial.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0,Byte))
         Me.mskcdProcessoInicial.HelpButton = true
         Me.mskcdProcessoInicial.KeyPreview = true
         Me.mskcdProcessoInicial.Location = New System.Drawing.Point(141, 84)
         Me.mskcdProcessoInicial.Mask = "#######"
         Me.mskcdProcessoInicial.Name = "mskcdProcessoInicial"
-        Me.mskcdProcessoInicial.Scrollbars = PrilaLio.BravoVexScrollbars.slTop
+        Me.mskcdProcessoInicial.Scrollbars = PrilaLio.BravoVexScrollbars.Horizontal
         Me.mskcdProcessoInicial.Size = New System.Drawing.Size(167, 20)
         Me.mskcdProcessoInicial.TabIndex = 2
         '
@@ -170,14 +170,14 @@ Partial Class frmIntegraProcSAJ
         Me.mskcdProcessoFinal.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskcdProcessoFinal.Caption = "Processo final:"
         Me.mskcdProcessoFinal.ConsiderNullAsZero = false
-        Me.mskcdProcessoFinal.DataType = PrilaLio.BravoVexDataType.Long
+        Me.mskcdProcessoFinal.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskcdProcessoFinal.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0,Byte))
         Me.mskcdProcessoFinal.HelpButton = true
         Me.mskcdProcessoFinal.KeyPreview = true
         Me.mskcdProcessoFinal.Location = New System.Drawing.Point(145, 108)
         Me.mskcdProcessoFinal.Mask = "#######"
         Me.mskcdProcessoFinal.Name = "mskcdProcessoFinal"
-        Me.mskcdProcessoFinal.Scrollbars = PrilaLio.BravoVexScrollbars.slTop
+        Me.mskcdProcessoFinal.Scrollbars = PrilaLio.BravoVexScrollbars.Horizontal
         Me.mskcdProcessoFinal.Size = New System.Drawing.Size(163, 20)
         Me.mskcdProcessoFinal.TabIndex = 3
         '
@@ -230,64 +230,64 @@ Partial Class frmIntegraProcSAJ
         SuGridColumn5.Editable = true
         SuGridColumn5.Header = "Processar?"
         SuGridColumn5.Length = 0
-        SuGridColumn5.Scrollbar = PrilaLio.SUGridScrollBar.Both
+        SuGridColumn5.Scrollbar = PrilaLio.SUGridScrollBar.Aways
         SuGridVListItem5.Data = "Não"
         SuGridVListItem5.Text = ""
         SuGridVListItem6.Data = "Sim"
         SuGridVListItem6.Text = ""
         SuGridColumn5.VList.Add(SuGridVListItem5)
         SuGridColumn5.VList.Add(SuGridVListItem6)
-        SuGridColumn5.VListStyle = PrilaLio.SUGridVListStyle.Picture
-        SuGridColumn5.VListType = PrilaLio.SUGridVListType.List
+        SuGridColumn5.VListStyle = PrilaLio.SUGridVListStyle.Translate
+        SuGridColumn5.VListType = PrilaLio.SUGridVListType.Combo
         SuGridColumn5.Width = 10
         SuGridColumn5.ZeroIsValid = false
         SuGridColumn16.Header = "Anexar"
         SuGridColumn16.Mask = "&&&&&"
-        SuGridColumn16.Scrollbar = PrilaLio.SUGridScrollBar.Both
+        SuGridColumn16.Scrollbar = PrilaLio.SUGridScrollBar.Aways
         SuGridColumn16.Visible = false
         SuGridVListItem3.Data = " "
         SuGridVListItem3.Picture = CType(resources.GetObject("SuGridVListItem3.Picture"),System.Drawing.Image)
         SuGridVListItem3.Text = ""
         SuGridColumn16.VList.Add(SuGridVListItem3)
         SuGridColumn16.VListDefault = 1
-        SuGridColumn16.VListStyle = PrilaLio.SUGridVListStyle.AlwaysDefault
+        SuGridColumn16.VListStyle = PrilaLio.SUGridVListStyle.Text
         SuGridColumn16.VListTranslate = true
         SuGridColumn16.Width = 6
         SuGridColumn16.ZeroIsValid = false
         SuGridColumn17.Header = "Descartar"
         SuGridColumn17.Mask = "&&&&&"
-        SuGridColumn17.Scrollbar = PrilaLio.SUGridScrollBar.Both
+        SuGridColumn17.Scrollbar = PrilaLio.SUGridScrollBar.Aways
         SuGridColumn17.Visible = false
         SuGridVListItem4.Data = " "
         SuGridVListItem4.Picture = CType(resources.GetObject("SuGridVListItem4.Picture"),System.Drawing.Image)
         SuGridVListItem4.Text = ""
         SuGridColumn17.VList.Add(SuGridVListItem4)
         SuGridColumn17.VListDefault = 1
-        SuGridColumn17.VListStyle = PrilaLio.SUGridVListStyle.AlwaysDefault
+        SuGridColumn17.VListStyle = PrilaLio.SUGridVListStyle.Text
         SuGridColumn17.VListTranslate = true
         SuGridColumn17.Width = 8
         SuGridColumn17.ZeroIsValid = false
         SuGridColumn18.Header = "Visualizar"
         SuGridColumn18.Mask = "&&&&&"
-        SuGridColumn18.Scrollbar = PrilaLio.SUGridScrollBar.Both
+        SuGridColumn18.Scrollbar = PrilaLio.SUGridScrollBar.Aways
         SuGridColumn18.Visible = false
         SuGridVListItem8.Data = " "
         SuGridVListItem8.Picture = CType(resources.GetObject("SuGridVListItem5.Picture"),System.Drawing.Image)
         SuGridVListItem8.Text = ""
         SuGridColumn18.VList.Add(SuGridVListItem8)
         SuGridColumn18.VListDefault = 1
-        SuGridColumn18.VListStyle = PrilaLio.SUGridVListStyle.AlwaysDefault
+        SuGridColumn18.VListStyle = PrilaLio.SUGridVListStyle.Text
         SuGridColumn18.VListTranslate = true
         SuGridColumn18.Width = 10
         SuGridColumn18.ZeroIsValid = false
         SuGridColumn1.Alignment = PrilaLio.SUGridAlignment.Right
-        SuGridColumn1.DataType = PrilaLio.SUGridColumnDataType.Long
+        SuGridColumn1.DataType = PrilaLio.SUGridColumnDataType.Numeric
         SuGridColumn1.Header = "Código"
         SuGridColumn1.HeaderAlign = PrilaLio.SUGridAlignment.Right
         SuGridColumn1.Length = 0
         SuGridColumn1.Mask = "#######"
-        SuGridColumn1.Scrollbar = PrilaLio.SUGridScrollBar.Both
-        SuGridColumn1.VListStyle = PrilaLio.SUGridVListStyle.DropDown
+        SuGridColumn1.Scrollbar = PrilaLio.SUGridScrollBar.Aways
+        SuGridColumn1.VListStyle = PrilaLio.SUGridVListStyle.Combo
         SuGridColumn1.Width = 10
         SuGridColumn1.ZeroIsValid = false
         SuGridColumn3.Alignment = PrilaLio.SUGridAlignment.Left
@@ -295,20 +295,20 @@ Partial Class frmIntegraProcSAJ
         SuGridColumn3.Header = "Data de inclusão"
         SuGridColumn3.HeaderAlign = PrilaLio.SUGridAlignment.Left
         SuGridColumn3.Mask = "DD/MM/YYYY"
-        SuGridColumn3.Scrollbar = PrilaLio.SUGridScrollBar.Both
-        SuGridColumn3.VListStyle = PrilaLio.SUGridVListStyle.DropDown
+        SuGridColumn3.Scrollbar = PrilaLio.SUGridScrollBar.Aways
+        SuGridColumn3.VListStyle = PrilaLio.SUGridVListStyle.Combo
         SuGridColumn3.ZeroIsValid = false
         SuGridColumn4.Alignment = PrilaLio.SUGridAlignment.Left
         SuGridColumn4.Header = "Pasta"
         SuGridColumn4.HeaderAlign = PrilaLio.SUGridAlignment.Left
-        SuGridColumn4.Scrollbar = PrilaLio.SUGridScrollBar.Both
-        SuGridColumn4.VListStyle = PrilaLio.SUGridVListStyle.DropDown
+        SuGridColumn4.Scrollbar = PrilaLio.SUGridScrollBar.Aways
+        SuGridColumn4.VListStyle = PrilaLio.SUGridVListStyle.Combo
         SuGridColumn4.ZeroIsValid = false
         SuGridColumn29.Alignment = PrilaLio.SUGridAlignment.Left
         SuGridColumn29.Header = "Réu"
         SuGridColumn29.HeaderAlign = PrilaLio.SUGridAlignment.Left
-        SuGridColumn29.Scrollbar = PrilaLio.SUGridScrollBar.Both
-        SuGridColumn29.VListStyle = PrilaLio.SUGridVListStyle.DropDown
+        SuGridColumn29.Scrollbar = PrilaLio.SUGridScrollBar.Aways
+        SuGridColumn29.VListStyle = PrilaLio.SUGridVListStyle.Combo
         SuGridColumn29.Width = 30
         SuGridColumn29.ZeroIsValid = false
         SuGridLayout3.Columns.Add(SuGridColumn5)
@@ -320,7 +320,7 @@ Partial Class frmIntegraProcSAJ
         SuGridLayout3.Columns.Add(SuGridColumn4)
         SuGridLayout3.Columns.Add(SuGridColumn29)
         Me.trgProcessos.Layouts.Add(SuGridLayout3)
-        Me.trgProcessos.LineInsertType = PrilaLio.SUGridLineInsertType.None
+        Me.trgProcessos.LineInsertType = PrilaLio.SUGridLineInsertType.TabOnly
         Me.trgProcessos.Location = New System.Drawing.Point(9, 12)
         Me.trgProcessos.Name = "trgProcessos"
         Me.trgProcessos.Size = New System.Drawing.Size(684, 160)

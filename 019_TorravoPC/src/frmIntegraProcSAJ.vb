@@ -96,7 +96,7 @@ Partial Friend Class frmIntegraProcSAJ
             pgbIntegracao.Max = locQtd + 1
             pgbIntegracao.Value = 0
 
-            Screen.MousePointer = vbHourglass
+            Screen6.MousePointer = vbHourglass
 
             ' The form is disabled so the selection cannot change while the loop walks the arrays.
             Me.Enabled = False
@@ -129,7 +129,7 @@ Partial Friend Class frmIntegraProcSAJ
                             End If
                             ' The elapsed time for each initial petition is logged and the
                             ' stopwatch is reset, so the next case is timed from zero.
-                            TorravoUtils.LogHelper.Add($"{App.Path}\logpc.txt", "tempo: " & CStr(loctabProcessos(locCont).cdProcesso) & " - " & swDog.Elapsed.ToString & " - " & funRetornaDataHoraServidor.ToShortTimeString)
+                            TorravoUtils.LogHelper.Add($"{App6.Path}\logpc.txt", "tempo: " & CStr(loctabProcessos(locCont).cdProcesso) & " - " & swDog.Elapsed.ToString & " - " & funRetornaDataHoraServidor.ToShortTimeString)
                             swDog.Reset()
                         Else
                             locQtdErro = locQtdErro + 1
@@ -159,7 +159,7 @@ Partial Friend Class frmIntegraProcSAJ
             Task.Run(Sub() CertidaoDividaAtivaControlador.AtualizaPC(locProcesso)).Wait()
 
             Me.Enabled = True
-            Screen.MousePointer = vbDefault
+            Screen6.MousePointer = vbDefault
 
             'FINALIZA A LOCOMOTIVA
             supSMsgBox($"Processos integrados: {locQtdIntegrado}.{Environment.NewLine}Processos com erro: {locQtdErro}.", vbInformation)
@@ -167,7 +167,7 @@ Partial Friend Class frmIntegraProcSAJ
             supLimpaForm(Me)
 
         Catch ex As Exception
-            Screen.MousePointer = vbDefault
+            Screen6.MousePointer = vbDefault
 
             ' A result of 2 clears the form. The cursor is restored here because the normal path
             ' that restores it was skipped.
@@ -223,7 +223,7 @@ Partial Friend Class frmIntegraProcSAJ
         Exit Sub
 
 Err_cmdTodos_Click:
-        Screen.MousePointer = vbDefault
+        Screen6.MousePointer = vbDefault
 
         ' A result of 1 retries the failing statement with Resume, and 2 clears the form.
         Select Case supVerificaErro(Err)
@@ -258,7 +258,7 @@ Err_cmdTodos_Click:
         Exit Sub
 
 Err_Form_Load:
-        Screen.MousePointer = vbDefault
+        Screen6.MousePointer = vbDefault
 
         Select Case supVerificaErro(Err)
             Case 1
@@ -285,7 +285,7 @@ Err_Form_Load:
         Exit Sub
 
 Err_mskcdProcessoFinal_ClickButton:
-        Screen.MousePointer = vbDefault
+        Screen6.MousePointer = vbDefault
 
         Select Case supVerificaErro(Err)
             Case 1
@@ -325,7 +325,7 @@ Err_mskcdProcessoFinal_ClickButton:
         Exit Sub
 
 Err_mskcdProcessoInicial_ClickButton:
-        Screen.MousePointer = vbDefault
+        Screen6.MousePointer = vbDefault
 
         Select Case supVerificaErro(Err)
             Case 1
@@ -369,7 +369,7 @@ Err_mskcdProcessoInicial_ClickButton:
         On Error GoTo Err_sbbButtonBar_Limpa
 
         Me.Enabled = True
-        Screen.MousePointer = vbDefault
+        Screen6.MousePointer = vbDefault
 
         mskcdProcessoInicial.Clear()
         mskcdProcessoFinal.Clear()
@@ -405,7 +405,7 @@ Err_mskcdProcessoInicial_ClickButton:
         Exit Sub
 
 Err_sbbButtonBar_Limpa:
-        Screen.MousePointer = vbDefault
+        Screen6.MousePointer = vbDefault
 
         Select Case supVerificaErro(Err)
             Case 1
@@ -496,7 +496,7 @@ Err_sbbButtonBar_Limpa:
         Exit Sub
 
 Err_tabDados_Click:
-        Screen.MousePointer = vbDefault
+        Screen6.MousePointer = vbDefault
 
         Select Case supVerificaErro(Err)
             Case 1
@@ -597,6 +597,8 @@ Err_tabDados_Click:
 
     Private Sub subCarregaPeticaoInicial()
 
+        ' CertidaoDividaAtivaSituacao has no INTEGRADA: a CDA already sent to the court is Ajuizada,
+        ' so the lists below leave out processes whose CDAs are all Ajuizada.
         'carrega peticao inicial
         glbSQL = $"SELECT DISTINCT PRC.cdProcesso, PRC.dtInclusao, PRC.nrPasta, REU.nmPessoa nmReu
                     FROM Processo PRC
@@ -613,7 +615,7 @@ Err_tabDados_Click:
 					                INNER JOIN CERTIDAO_DIVIDA_ATIVA CDA ON
 					                CDAP.ID_CERTIDAO_DIVIDA_ATIVA = CDA.ID
 					                WHERE CDAP.ID_PROCESSO_CDPROCESSO = PRC.cdProcesso
-					                AND CDA.SITUACAO NOT IN ({CertidaoDividaAtivaSituacao.INTEGRADA.GetValue})))"
+					                AND CDA.SITUACAO NOT IN ({CertidaoDividaAtivaSituacao.Ajuizada.GetValue})))"
 
         ' The validation and the Enter handlers make sure both bounds are filled, so BETWEEN
         ' always gets a real range. Typing only one number usually produces a one-case range such
@@ -690,7 +692,7 @@ Err_tabDados_Click:
 					                INNER JOIN CERTIDAO_DIVIDA_ATIVA CDA ON
 					                CDAP.ID_CERTIDAO_DIVIDA_ATIVA = CDA.ID
 					                WHERE CDAP.ID_PROCESSO_CDPROCESSO = PRC.cdProcesso
-					                AND CDA.SITUACAO NOT IN ({CertidaoDividaAtivaSituacao.INTEGRADA.GetValue})))"
+					                AND CDA.SITUACAO NOT IN ({CertidaoDividaAtivaSituacao.Ajuizada.GetValue})))"
 
         If loccdProcessoInicial > 0 Or loccdProcessoFinal > 0 Then
             glbSQL = glbSQL & $" AND PRC.cdProcesso BETWEEN {loccdProcessoInicial} AND {loccdProcessoFinal}"
@@ -761,7 +763,7 @@ Err_tabDados_Click:
         Exit Sub
 
 Err_trgProcessos_ClickOnPoint:
-        Screen.MousePointer = vbDefault
+        Screen6.MousePointer = vbDefault
 
         Select Case supVerificaErro(Err)
             Case 1
@@ -788,11 +790,11 @@ Err_trgProcessos_ClickOnPoint:
         'atualiza o status da petição
         glbSQL = "UPDATE saj_PetIntermediaria SET cdStatus = 4 "
         glbSQL = glbSQL & " WHERE cdPetIntermediariaSAJ = " & parcdPetIntermediariaSAJ
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Dynaset, glbPlataforma) Then GoTo Err_funDescartaPeticao
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then GoTo Err_funDescartaPeticao
 
         'pesquisa o processo e a sequencia na tabela DocumentoProcesso
         glbSQL = "SELECT cdProcesso, nrSequencia FROM DocumentoProcesso where cdPetIntermediariaSAJ = " & parcdPetIntermediariaSAJ
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma) Then GoTo Err_funDescartaPeticao
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) Then GoTo Err_funDescartaPeticao
 
         ' When no document is linked, the process and sequence stay 0 and the inconsistency delete
         ' below runs with those zeros.
@@ -803,7 +805,7 @@ Err_trgProcessos_ClickOnPoint:
 
             'exclui a petição gerada da tabela DocumentoProcesso
             glbSQL = "DELETE FROM DocumentoProcesso WHERE cdPetIntermediariaSAJ = " & parcdPetIntermediariaSAJ
-            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Dynaset, glbPlataforma) Then GoTo Err_funDescartaPeticao
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then GoTo Err_funDescartaPeticao
         End If
 
         'exclui as inconsistencias ocorridas para o processo
@@ -814,7 +816,7 @@ Err_trgProcessos_ClickOnPoint:
 
         ' The commit happens only when the last DELETE succeeds. Any earlier failure jumps to the
         ' rollback, so the status change and both deletes are applied together or not at all.
-        If (Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Dynaset, glbPlataforma)) = 0 Then
+        If (Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma)) = 0 Then
             supCommitTrans()
             funDescartaPeticao = True
             Exit Function
@@ -836,13 +838,13 @@ Err_funDescartaPeticao:
 
         On Error Resume Next
 
-        Screen.MousePointer = vbHourglass
+        Screen6.MousePointer = vbHourglass
 
         locnrProcesso = parcdProcesso
         locnrSequencia = parnrSequencia
         locExtensao = "pdf"
-        ' The name is per user, for example user 42 gets App.Path\Temp00042Anexo.pdf.
-        locArquivoWord = App.Path & "\Temp" & Format(glbCdUsuario, "00000") & "Anexo." & locExtensao
+        ' The name is per user, for example user 42 gets App6.Path\Temp00042Anexo.pdf.
+        locArquivoWord = App6.Path & "\Temp" & Format(glbCdUsuario, "00000") & "Anexo." & locExtensao
         locNumArquivo = FreeFile()
         ' Opening for output and closing again creates or truncates the file before the document
         ' content is written to it.
@@ -850,12 +852,12 @@ Err_funDescartaPeticao:
         FileClose(CInt(locNumArquivo))
 
         If funLeArquivoDocumentoAnexo(locArquivoWord, locnrProcesso, locnrSequencia) = False Then
-            Screen.MousePointer = vbDefault
+            Screen6.MousePointer = vbDefault
             Exit Sub
         Else
             If UCase(locExtensao) <> "REL" And UCase(locExtensao) <> "EDC" Then
                 If Not funChamaAplicativoAssociado(Me, locArquivoWord, 0) Then
-                    Screen.MousePointer = vbDefault
+                    Screen6.MousePointer = vbDefault
                     Exit Sub
                 End If
             Else
@@ -865,7 +867,7 @@ Err_funDescartaPeticao:
             End If
         End If
 
-        Screen.MousePointer = vbDefault
+        Screen6.MousePointer = vbDefault
 
     End Sub
 
@@ -897,7 +899,7 @@ Err_funDescartaPeticao:
         Exit Sub
 
 Err_trgProcessos_Fetch:
-        Screen.MousePointer = vbDefault
+        Screen6.MousePointer = vbDefault
 
         Select Case supVerificaErro(Err)
             Case 1

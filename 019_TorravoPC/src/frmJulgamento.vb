@@ -67,7 +67,7 @@ Friend Class frmJulgamento
 
         glbSQL = glbSQL & " WHERE cdProcesso = " & Val(parcdProcesso)
 
-        If supCreateRecordset(glbSQL, 0, modTALMERIA.glbDatabase, modSUSQL.glbDataBaseODBC, TipoRecordset.dbOpenSnapshot, modSUSQL.glbPlataforma) = True Then
+        If supCreateRecordset(glbSQL, 0, modTALMERIA.glbDatabase, modSUSQL.glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, modSUSQL.glbPlataforma) = True Then
 
             ' Only the rulings Improcedente (4) and Extinção sem Julgamento do Mérito (5), saved
             ' with situation Baixado, push the integration updates. Any other ruling or an Ativo
@@ -209,7 +209,7 @@ TrataErro:
 
         glbSQL = glbSQL & " Processo.nrDistribuicao = " & Chr(34) & supDuplicaAspas(mskProcesso.Text) & Chr(34)
 
-        If supCreateRecordset(glbSQL, 0, modTALMERIA.glbDatabase, modSUSQL.glbDataBaseODBC, TipoRecordset.dbOpenDynaset, modSUSQL.glbPlataforma, snpProcesso) = True Then
+        If supCreateRecordset(glbSQL, 0, modTALMERIA.glbDatabase, modSUSQL.glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, modSUSQL.glbPlataforma, snpProcesso) = True Then
 
             If snpProcesso.EOF = True Then
 
@@ -325,7 +325,7 @@ TrataErro:
         ' so each also gets its own integration updates and log entry.
         locSQL = locSQL & " AND IdTipoJuntada = '" & "AN" & "'"
 
-        If Not supCreateRecordset(locSQL, 0, modTALMERIA.glbDatabase, modSUSQL.glbDataBaseODBC, TipoRecordset.dbOpenDynaset, modSUSQL.glbPlataforma, snpProcessosJuntados) Then
+        If Not supCreateRecordset(locSQL, 0, modTALMERIA.glbDatabase, modSUSQL.glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, modSUSQL.glbPlataforma, snpProcessosJuntados) Then
             Call supRollback()
             GoTo TrataErro
         End If

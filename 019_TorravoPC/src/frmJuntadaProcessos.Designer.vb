@@ -149,9 +149,9 @@ Partial Class frmJuntadaProcessos
         Me.trgProcessosJuntados.HeaderForeColor = System.Drawing.SystemColors.ControlText
         Me.trgProcessosJuntados.InsertEmptyRowOnEnter = True
         Me.trgProcessosJuntados.Layouts.Add(Me.trgProcessosJuntados_L01)
-        Me.trgProcessosJuntados.LineInsertType = PrilaLio.SUGridLineInsertType.Append
+        Me.trgProcessosJuntados.LineInsertType = PrilaLio.SUGridLineInsertType.[Default]
         Me.trgProcessosJuntados.Location = New System.Drawing.Point(7, 18)
-        Me.trgProcessosJuntados.MarqueeStyle = PrilaLio.SUGridMarqueeStyle.RowColColumnRow
+        Me.trgProcessosJuntados.MarqueeStyle = PrilaLio.SUGridMarqueeStyle.RowAndCell
         Me.trgProcessosJuntados.Name = "trgProcessosJuntados"
         Me.trgProcessosJuntados.RemoveEmptyRowOnExit = True
         Me.trgProcessosJuntados.Size = New System.Drawing.Size(598, 124)
@@ -168,16 +168,16 @@ Partial Class frmJuntadaProcessos
         '
         Me.trgProcessosJuntados_L01C01.VList.Add(Me.trgProcessosJuntados_L01C01V01)
         Me.trgProcessosJuntados_L01C01.VList.Add(Me.trgProcessosJuntados_L01C01V02)
-        Me.trgProcessosJuntados_L01C01.Alignment = PrilaLio.SUGridAlignment.lefta
-        Me.trgProcessosJuntados_L01C01.ColumnType = PrilaLio.SUGridColumnType.Vlist
-        Me.trgProcessosJuntados_L01C01.DataType = PrilaLio.SUGridColumnDataType.Caracter
+        Me.trgProcessosJuntados_L01C01.Alignment = PrilaLio.SUGridAlignment.Left
+        Me.trgProcessosJuntados_L01C01.ColumnType = PrilaLio.SUGridColumnType.Unbound
+        Me.trgProcessosJuntados_L01C01.DataType = PrilaLio.SUGridColumnDataType.Alphanumeric
         Me.trgProcessosJuntados_L01C01.Editable = True
         Me.trgProcessosJuntados_L01C01.FetchAttributes = False
         Me.trgProcessosJuntados_L01C01.Field = ""
-        Me.trgProcessosJuntados_L01C01.FontStyle = PrilaLio.SUGridFontStyle.Regular
+        Me.trgProcessosJuntados_L01C01.FontStyle = PrilaLio.SUGridFontStyle.Normal
         Me.trgProcessosJuntados_L01C01.Header = "Tipo de Juntada"
-        Me.trgProcessosJuntados_L01C01.HeaderAlign = PrilaLio.SUGridAlignment.lefta
-        Me.trgProcessosJuntados_L01C01.HeaderFontStyle = PrilaLio.SUGridFontStyle.Regular
+        Me.trgProcessosJuntados_L01C01.HeaderAlign = PrilaLio.SUGridAlignment.Left
+        Me.trgProcessosJuntados_L01C01.HeaderFontStyle = PrilaLio.SUGridFontStyle.Normal
         Me.trgProcessosJuntados_L01C01.HelpButton = False
         Me.trgProcessosJuntados_L01C01.HelpContextID = 0
         Me.trgProcessosJuntados_L01C01.LeaveIfEmpty = True
@@ -185,7 +185,7 @@ Partial Class frmJuntadaProcessos
         Me.trgProcessosJuntados_L01C01.Length = 20
         Me.trgProcessosJuntados_L01C01.Mask = ""
         Me.trgProcessosJuntados_L01C01.Required = False
-        Me.trgProcessosJuntados_L01C01.VListType = PrilaLio.SUGridVListType.Item
+        Me.trgProcessosJuntados_L01C01.VListType = PrilaLio.SUGridVListType.Combo
         Me.trgProcessosJuntados_L01C01.Visible = True
         Me.trgProcessosJuntados_L01C01.Width = 20
         Me.trgProcessosJuntados_L01C01V01.Data = "Anexação"
@@ -196,15 +196,15 @@ Partial Class frmJuntadaProcessos
         'trgProcessosJuntados_L01C02
         '
         Me.trgProcessosJuntados_L01C02.Alignment = PrilaLio.SUGridAlignment.right
-        Me.trgProcessosJuntados_L01C02.ColumnType = PrilaLio.SUGridColumnType.Vlist
-        Me.trgProcessosJuntados_L01C02.DataType = PrilaLio.SUGridColumnDataType.Data
+        Me.trgProcessosJuntados_L01C02.ColumnType = PrilaLio.SUGridColumnType.Unbound
+        Me.trgProcessosJuntados_L01C02.DataType = PrilaLio.SUGridColumnDataType.[Date]
         Me.trgProcessosJuntados_L01C02.Editable = True
         Me.trgProcessosJuntados_L01C02.FetchAttributes = True
         Me.trgProcessosJuntados_L01C02.Field = ""
-        Me.trgProcessosJuntados_L01C02.FontStyle = PrilaLio.SUGridFontStyle.Regular
+        Me.trgProcessosJuntados_L01C02.FontStyle = PrilaLio.SUGridFontStyle.Normal
         Me.trgProcessosJuntados_L01C02.Header = "Data de Juntada"
         Me.trgProcessosJuntados_L01C02.HeaderAlign = PrilaLio.SUGridAlignment.right
-        Me.trgProcessosJuntados_L01C02.HeaderFontStyle = PrilaLio.SUGridFontStyle.Regular
+        Me.trgProcessosJuntados_L01C02.HeaderFontStyle = PrilaLio.SUGridFontStyle.Normal
         Me.trgProcessosJuntados_L01C02.HelpButton = False
         Me.trgProcessosJuntados_L01C02.HelpContextID = 0
         Me.trgProcessosJuntados_L01C02.LeaveIfEmpty = True
@@ -212,22 +212,22 @@ Partial Class frmJuntadaProcessos
         Me.trgProcessosJuntados_L01C02.Length = 10
         Me.trgProcessosJuntados_L01C02.Mask = "DD/MM/YYYY"
         Me.trgProcessosJuntados_L01C02.Required = False
-        Me.trgProcessosJuntados_L01C02.VListType = PrilaLio.SUGridVListType.List
+        Me.trgProcessosJuntados_L01C02.VListType = PrilaLio.SUGridVListType.Combo
         Me.trgProcessosJuntados_L01C02.Visible = True
         Me.trgProcessosJuntados_L01C02.Width = 15
         '
         'trgProcessosJuntados_L01C03
         '
         Me.trgProcessosJuntados_L01C03.Alignment = PrilaLio.SUGridAlignment.center
-        Me.trgProcessosJuntados_L01C03.ColumnType = PrilaLio.SUGridColumnType.Vlist
-        Me.trgProcessosJuntados_L01C03.DataType = PrilaLio.SUGridColumnDataType.Caracter
+        Me.trgProcessosJuntados_L01C03.ColumnType = PrilaLio.SUGridColumnType.Unbound
+        Me.trgProcessosJuntados_L01C03.DataType = PrilaLio.SUGridColumnDataType.Alphanumeric
         Me.trgProcessosJuntados_L01C03.Editable = True
         Me.trgProcessosJuntados_L01C03.FetchAttributes = False
         Me.trgProcessosJuntados_L01C03.Field = ""
-        Me.trgProcessosJuntados_L01C03.FontStyle = PrilaLio.SUGridFontStyle.Regular
+        Me.trgProcessosJuntados_L01C03.FontStyle = PrilaLio.SUGridFontStyle.Normal
         Me.trgProcessosJuntados_L01C03.Header = "Processo"
         Me.trgProcessosJuntados_L01C03.HeaderAlign = PrilaLio.SUGridAlignment.center
-        Me.trgProcessosJuntados_L01C03.HeaderFontStyle = PrilaLio.SUGridFontStyle.Regular
+        Me.trgProcessosJuntados_L01C03.HeaderFontStyle = PrilaLio.SUGridFontStyle.Normal
         Me.trgProcessosJuntados_L01C03.HelpButton = True
         Me.trgProcessosJuntados_L01C03.HelpContextID = 0
         Me.trgProcessosJuntados_L01C03.LeaveIfEmpty = False
@@ -235,22 +235,22 @@ Partial Class frmJuntadaProcessos
         Me.trgProcessosJuntados_L01C03.Length = 25
         Me.trgProcessosJuntados_L01C03.Mask = ""
         Me.trgProcessosJuntados_L01C03.Required = False
-        Me.trgProcessosJuntados_L01C03.VListType = PrilaLio.SUGridVListType.List
+        Me.trgProcessosJuntados_L01C03.VListType = PrilaLio.SUGridVListType.Combo
         Me.trgProcessosJuntados_L01C03.Visible = True
         Me.trgProcessosJuntados_L01C03.Width = 30
         '
         'trgProcessosJuntados_L01C04
         '
-        Me.trgProcessosJuntados_L01C04.Alignment = PrilaLio.SUGridAlignment.lefta
-        Me.trgProcessosJuntados_L01C04.ColumnType = PrilaLio.SUGridColumnType.Vlist
-        Me.trgProcessosJuntados_L01C04.DataType = PrilaLio.SUGridColumnDataType.Caracter
+        Me.trgProcessosJuntados_L01C04.Alignment = PrilaLio.SUGridAlignment.Left
+        Me.trgProcessosJuntados_L01C04.ColumnType = PrilaLio.SUGridColumnType.Unbound
+        Me.trgProcessosJuntados_L01C04.DataType = PrilaLio.SUGridColumnDataType.Alphanumeric
         Me.trgProcessosJuntados_L01C04.Editable = False
         Me.trgProcessosJuntados_L01C04.FetchAttributes = False
         Me.trgProcessosJuntados_L01C04.Field = ""
-        Me.trgProcessosJuntados_L01C04.FontStyle = PrilaLio.SUGridFontStyle.Regular
+        Me.trgProcessosJuntados_L01C04.FontStyle = PrilaLio.SUGridFontStyle.Normal
         Me.trgProcessosJuntados_L01C04.Header = "Número da Distribuição"
-        Me.trgProcessosJuntados_L01C04.HeaderAlign = PrilaLio.SUGridAlignment.lefta
-        Me.trgProcessosJuntados_L01C04.HeaderFontStyle = PrilaLio.SUGridFontStyle.Regular
+        Me.trgProcessosJuntados_L01C04.HeaderAlign = PrilaLio.SUGridAlignment.Left
+        Me.trgProcessosJuntados_L01C04.HeaderFontStyle = PrilaLio.SUGridFontStyle.Normal
         Me.trgProcessosJuntados_L01C04.HelpButton = False
         Me.trgProcessosJuntados_L01C04.HelpContextID = 0
         Me.trgProcessosJuntados_L01C04.LeaveIfEmpty = False
@@ -258,7 +258,7 @@ Partial Class frmJuntadaProcessos
         Me.trgProcessosJuntados_L01C04.Length = 25
         Me.trgProcessosJuntados_L01C04.Mask = ""
         Me.trgProcessosJuntados_L01C04.Required = False
-        Me.trgProcessosJuntados_L01C04.VListType = PrilaLio.SUGridVListType.List
+        Me.trgProcessosJuntados_L01C04.VListType = PrilaLio.SUGridVListType.Combo
         Me.trgProcessosJuntados_L01C04.Visible = True
         Me.trgProcessosJuntados_L01C04.Width = 27
         '

@@ -4,7 +4,7 @@ Imports VBRUN = VBLibrary.VBRUN
 Imports VBLibrary
 
 Partial Class frmJuntadaProcessos
-    Inherits SUForm
+    Inherits PrilaLio.SUForm
 
 
 #Region "Estruturas"
@@ -107,7 +107,7 @@ Partial Class frmJuntadaProcessos
                               "   AND Processo.CdTipoAcao = Assunto.CdTipoAcao" & _
                               "   AND Processo.cdAssunto = Assunto.cdAssunto" & _
                               " WHERE Processo.CdProcesso = " & Val(parcdProcesso), _
-                              0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma, rdsProcesso) Then
+                              0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, rdsProcesso) Then
 
             If Not rdsProcesso.EOF Then
 
@@ -260,7 +260,7 @@ Erro:
 
                 glbSQL = "SELECT * FROM ProcessosJuntados WHERE cdProcessoPrincipal = " & Val(LocIntCdProcesso)
 
-                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma, snfProcessosJuntados) Then Exit Sub
+                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snfProcessosJuntados) Then Exit Sub
 
                 If snfProcessosJuntados.EOF Then
 
@@ -367,7 +367,7 @@ Erro:
             glbSQL = glbSQL & " Processo.cdProcesso = " & parcdProcesso
         End If
 
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma, snfProcesso) Then Exit Function
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snfProcesso) Then Exit Function
 
         mskcdProcesso_LostFocus_SQLProcesso = True
 
@@ -403,7 +403,7 @@ Erro:
 
         glbSQL = "DELETE FROM ProcessosJuntados WHERE CdProcessoPrincipal = " & Val(mskCdProcesso.Text)
 
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.DenyRead, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
 
             supRollback()
 
@@ -444,7 +444,7 @@ Erro:
 
         On Error GoTo Erro
 
-        Me.sbbButtonBar.ButtonFocus()
+        Me.sbbButtonBar.Focus()
 
         If Not supPermiteGravacao(Me, False, True) Then
             supVoltaCampo(sbbButtonBar)
@@ -553,7 +553,7 @@ Erro:
         ' old joins are never lost halfway.
         glbSQL = "DELETE FROM ProcessosJuntados WHERE CdProcessoPrincipal = " & Val(mskCdProcesso.Text)
 
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.DenyRead, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
 
             supRollback()
             Exit Sub
@@ -591,7 +591,7 @@ Erro:
                 glbSQL = glbSQL & supRetornaDataSQL(CType(glfMtzProcessosJuntados(glfContador).DtJuntada, String)) & ") "
 
 
-                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.DenyRead, glbPlataforma) Then
+                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
 
                     supRollback()
 
@@ -711,7 +711,7 @@ Erro:
 
             LocStrSQL = LocStrSQL & "  AND idTipoJuntada = 'AN'"
 
-            If Not supCreateRecordset(LocStrSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma) Then Exit Function
+            If Not supCreateRecordset(LocStrSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) Then Exit Function
 
             ' A query run without an output recordset is read through glbSnapShot.
             If Not glbSnapShot.EOF Then
@@ -730,7 +730,7 @@ Erro:
 
             LocStrSQL = LocStrSQL & "  AND idTipoJuntada = 'AN'"
 
-            If Not supCreateRecordset(LocStrSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma) Then Exit Function
+            If Not supCreateRecordset(LocStrSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) Then Exit Function
 
             If Not glbSnapShot.EOF Then
 
@@ -829,7 +829,7 @@ Erro:
 
             glbSQL = glbSQL & "WHERE PessoaProcesso.cdPessoa = " & Val(CType(glbItemSelect, String)) & " "
 
-            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma, snfProcesso) Then Exit Sub
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snfProcesso) Then Exit Sub
 
             If snfProcesso.EOF Then
 
@@ -999,7 +999,7 @@ Erro:
 
                     glbSQL = glbSQL & " Processo.nrDistribuicao = """ & supDuplicaAspas(Value) & """"
 
-                    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma, snfProcesso) Then Exit Sub
+                    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snfProcesso) Then Exit Sub
 
                     If snfProcesso.EOF Then
 
@@ -1153,6 +1153,36 @@ Erro:
                 Value = glfMtzProcessosJuntados(Row).NrDistrProcJuntado
 
         End Select
+
+    End Sub
+
+#End Region
+
+#Region "Excluir linha"
+
+    ''' <summary>
+    ''' A grid row delete drops its element and moves the ones after it up, so the row count stays
+    ''' equal to UBound. The join leaves the database only when Grava rewrites the list.
+    ''' </summary>
+    Private Sub trgProcessosJuntados_ExcluirLinha(ByVal Row As Integer)
+
+        Try
+
+            If Row <= 0 Then Exit Sub
+
+            For Me.glfContador = Row + 1 To VB6ArrayMethods.UBound6(glfMtzProcessosJuntados, 1)
+                glfMtzProcessosJuntados(glfContador - 1) = glfMtzProcessosJuntados(glfContador)
+            Next
+
+            ReDim Preserve glfMtzProcessosJuntados(VB6ArrayMethods.UBound6(glfMtzProcessosJuntados, 1) - 1)
+
+            trgProcessosJuntados.Rows = VB6ArrayMethods.UBound6(glfMtzProcessosJuntados, 1)
+
+            trgProcessosJuntados.Refresh(0)
+
+        Catch ex As Exception
+            supSMsgBox(supRetornaErroTraduzido(Err, True), MsgBoxStyle.Critical + MsgBoxStyle.OkOnly)
+        End Try
 
     End Sub
 

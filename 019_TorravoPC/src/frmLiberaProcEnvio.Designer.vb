@@ -17,7 +17,7 @@ Partial Class frmLiberaProcEnvio
     Protected Overrides Sub InitializeComponents()
         MyBase.ObjectIsInitializing = True
         InitializeComponent()
-        Label1 = New VBLibrary.VB6ControlArray(Of PrilaLio.SULabel)(Me.Label1_004, Me.Label1_005, Me.Label1_006, Me.Label1_007)
+        Label1 = New VBLibrary.VB6ControlArray(Of PrilaLio.SULabel)(New PrilaLio.SULabel() {Me.Label1_004, Me.Label1_005, Me.Label1_006, Me.Label1_007})
         MyBase.ObjectIsInitializing = False
     End Sub
 
@@ -62,11 +62,11 @@ Partial Class frmLiberaProcEnvio
         '
         'msknrEnvio
         '
-        Me.msknrEnvio.Alignment = PrilaLio.BravoVexAlignment.bravoVexAlignLeftJustify
+        Me.msknrEnvio.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.msknrEnvio.AutoRedraw = True
         Me.msknrEnvio.Caption = "Número do Envio:"
         Me.msknrEnvio.ConsiderNullAsZero = False
-        Me.msknrEnvio.DataType = PrilaLio.BravoVexDataType.bravoVexDataTypeNumeric
+        Me.msknrEnvio.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.msknrEnvio.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.msknrEnvio.HelpButton = True
         Me.msknrEnvio.KeyPreview = True
@@ -128,7 +128,7 @@ Partial Class frmLiberaProcEnvio
         SuGridColumn1.Header = "X"
         SuGridColumn1.LeaveIfEmpty = True
         SuGridColumn1.Length = 3
-        SuGridColumn1.Scrollbar = PrilaLio.SUGridScrollBar.suGridEnableNoScrollbar
+        SuGridColumn1.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridVListItem1.Data = "0"
         SuGridVListItem1.Picture = CType(resources.GetObject("SuGridVListItem1.Picture"), System.Drawing.Image)
         SuGridVListItem1.Text = ""
@@ -146,20 +146,20 @@ Partial Class frmLiberaProcEnvio
         SuGridColumn2.Editable = True
         SuGridColumn2.Header = "Código"
         SuGridColumn2.Mask = "&&&&&"
-        SuGridColumn2.Scrollbar = PrilaLio.SUGridScrollBar.suGridEnableNoScrollbar
+        SuGridColumn2.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridColumn2.VListStyle = 0
         SuGridColumn2.ZeroIsValid = False
         SuGridColumn3.Editable = True
         SuGridColumn3.Header = "Assunto"
         SuGridColumn3.Mask = "&&&&&"
-        SuGridColumn3.Scrollbar = PrilaLio.SUGridScrollBar.suGridEnableNoScrollbar
+        SuGridColumn3.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridColumn3.VListStyle = 0
         SuGridColumn3.Width = 30
         SuGridColumn3.ZeroIsValid = False
         SuGridColumn4.Editable = True
         SuGridColumn4.Header = "Réu"
         SuGridColumn4.Mask = "&&&&&"
-        SuGridColumn4.Scrollbar = PrilaLio.SUGridScrollBar.suGridEnableNoScrollbar
+        SuGridColumn4.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridColumn4.VListStyle = 0
         SuGridColumn4.ZeroIsValid = False
         SuGridLayout1.Columns.Add(SuGridColumn1)
@@ -167,7 +167,7 @@ Partial Class frmLiberaProcEnvio
         SuGridLayout1.Columns.Add(SuGridColumn3)
         SuGridLayout1.Columns.Add(SuGridColumn4)
         Me.trgProcesso.Layouts.Add(SuGridLayout1)
-        Me.trgProcesso.LineInsertType = PrilaLio.SUGridLineInsertType.suGridInsertAtEnd
+        Me.trgProcesso.LineInsertType = PrilaLio.SUGridLineInsertType.[Default]
         Me.trgProcesso.Location = New System.Drawing.Point(13, 195)
         Me.trgProcesso.Name = "trgProcesso"
         Me.trgProcesso.RemoveEmptyRowOnExit = True

@@ -53,7 +53,7 @@ Partial Friend Class frmLiberaProcEnvio
         glbSQL = glbSQL & " AND Processo.nrDistribuicao is Null"
         glbSQL = glbSQL & " ORDER BY Processo.cdProcesso"
 
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenDynaset, glbPlataforma, snpProcesso) Then Exit Function
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpProcesso) Then Exit Function
         funSelecionaProcessosIntegrantes = True
 
         Exit Function
@@ -79,7 +79,7 @@ TrataErro:
 
         funSelecionaProcessosRejeitados = False
 
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenDynaset, glbPlataforma, snpProcesso) Then Exit Function
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpProcesso) Then Exit Function
 
         glbSQL = "SELECT Processo.cdProcesso, Processo.inRejeitadoTJ, Pessoa.naPessoa"
         glbSQL = glbSQL & " FROM (Processo INNER JOIN PessoaProcesso"
@@ -96,7 +96,7 @@ TrataErro:
         glbSQL = glbSQL & " AND Processo.inRejeitadoTJ = """ & "S" & """"
         glbSQL = glbSQL & " ORDER BY Processo.cdProcesso"
 
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenDynaset, glbPlataforma, snpProcesso) Then Exit Function
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpProcesso) Then Exit Function
         funSelecionaProcessosRejeitados = True
 
         Exit Function
@@ -122,7 +122,7 @@ TrataErro:
         glbSQL = "SELECT * FROM Envio"
         glbSQL = glbSQL & " WHERE Envio.cdEnvio = " & Val(msknrEnvio.Text)
 
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenDynaset, glbPlataforma, snpEnvio) Then Exit Sub
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpEnvio) Then Exit Sub
 
         lblProcInicial.Caption = snpEnvio!cdInicialProcesso.Value
         lblProcFinal.Caption = snpEnvio!cdFinalProcesso.Value
@@ -155,7 +155,7 @@ TrataErro:
         glbSQL = glbSQL & " AND (ParametroSistema.cdTipoAcaoExecucaoFiscal = Assunto.cdTipoAcao)"
         glbSQL = glbSQL & " AND (ParametroSistema.cdAreaExecucaoFiscal = Assunto.cdArea)"
 
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenDynaset, glbPlataforma, snpParametros) Then Exit Sub
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpParametros) Then Exit Sub
         ' With no matching ParametroSistema row, no area, action type or subject exists to filter
         ' on, so nothing is listed.
         If snpParametros.EOF Then
@@ -173,7 +173,7 @@ TrataErro:
             glbSQL = glbSQL & " AND inRejeitadoTJ = """ & "S" & """"
             glbSQL = glbSQL & " AND nrDistribuicao is Null"
 
-            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenDynaset, glbPlataforma, snpProcessoVerifica) Then Exit Sub
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpProcessoVerifica) Then Exit Sub
 
             ' Rejected cases take priority. If any process in the batch is rejected and not yet
             ' distributed, only those are listed. Otherwise the batch's pending cases
@@ -203,6 +203,64 @@ TrataErro:
             snpProcessoVerifica.Close()
 
         End If
+
+        Exit Sub
+        '----------------------------------------------------------------------------
+TrataErro:
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
+        Select Case supVerificaErro(VB.Err)
+            Case 1
+                Resume
+            Case 2
+                supLimpaForm(Me)
+        End Select
+    End Sub
+
+    ''' <summary>
+    ''' Loads the batch typed in msknrEnvio: its header labels, then its rejected cases or, when none is
+    ''' rejected, its pending ones (subMontaSQLProcessoGrid), one grid row each from locProcesso(1),
+    ''' none ticked. Libera is enabled only when some case is listed.
+    ''' </summary>
+    Sub subRecuperaProcessos()
+        On Error GoTo TrataErro
+
+        Dim locQuantidade As Short = 0
+
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbHourglass
+
+        ReDim locProcesso(0)
+        locSelecaoProcessoIntegrantes = False
+        locPesquisa = ""
+
+        subMontaLabels()
+        subMontaSQLProcessoGrid()
+
+        If locPesquisa <> "" Then
+            Do While Not snpProcesso.EOF
+                locQuantidade = locQuantidade + 1
+                ReDim Preserve locProcesso(locQuantidade)
+                locProcesso(locQuantidade).cdProcesso = snpProcesso!cdProcesso.Value
+                locProcesso(locQuantidade).dsAssunto = locDsAssunto
+                locProcesso(locQuantidade).nmReu = If(IsNull(snpProcesso!naPessoa), "", snpProcesso!naPessoa.Value)
+                locProcesso(locQuantidade).inSelecionado = 0
+                snpProcesso.MoveNext()
+            Loop
+            snpProcesso.Close()
+            snpParametros.Close()
+
+            lblPesquisa.Caption = "Processos " & locPesquisa & " do Envio"
+        End If
+
+        trgProcesso.Rows = locQuantidade
+        trgProcesso.Refresh(0)
+        sbbButtonBar.ButtonEnabled("Libera") = locQuantidade > 0
+        cmdMarcador.Caption = "Marcar &Todos os Processos"
+
+        If locPesquisa <> "" AndAlso locQuantidade = 0 Then
+            supSMsgBox("Não existem processos a serem liberados neste envio!", vbExclamation)
+        End If
+
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 
         Exit Sub
         '----------------------------------------------------------------------------
@@ -260,7 +318,7 @@ TrataErro:
 
             ' With dbExecute, a result above zero is treated as failure; the whole batch of
             ' updates is rolled back and the form cleared.
-            If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.dbExecute, glbPlataforma) > 0 Then
+            If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) > 0 Then
                 supRollback()
                 GoTo SaidaRotina
             End If
@@ -274,7 +332,7 @@ TrataErro:
             glbSQL = "SELECT TOP 1 * From Processo "
             glbSQL = glbSQL & " WHERE cdEnvio = " & Val(msknrEnvio.Text)
 
-            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenDynaset, glbPlataforma, snpProcessoVerifica) Then
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpProcessoVerifica) Then
                 supRollback()
                 GoTo SaidaRotina
             End If
@@ -285,7 +343,7 @@ TrataErro:
                 ' rolls back the releases too.
                 glbSQL = "DELETE FROM Envio WHERE cdEnvio = " & Val(msknrEnvio.Text)
 
-                If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.dbExecute, glbPlataforma) > 0 Then
+                If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) > 0 Then
                     snpProcessoVerifica.Close()
                     supRollback()
                     GoTo SaidaRotina

@@ -81,14 +81,14 @@ Partial Class frmLogradouro
         Me.mskcdMunicipio.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskcdMunicipio.Caption = "Código do Município:"
         Me.mskcdMunicipio.ConsiderNullAsZero = False
-        Me.mskcdMunicipio.DataType = PrilaLio.BravoVexDataType.SUNumeric
+        Me.mskcdMunicipio.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskcdMunicipio.DescriptionLength = 30
         Me.mskcdMunicipio.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskcdMunicipio.HelpButton = True
         Me.mskcdMunicipio.Location = New System.Drawing.Point(11, 43)
         Me.mskcdMunicipio.Mask = "#######"
         Me.mskcdMunicipio.Name = "mskcdMunicipio"
-        Me.mskcdMunicipio.Scrollbars = PrilaLio.BravoVexScrollbars.Top
+        Me.mskcdMunicipio.Scrollbars = PrilaLio.BravoVexScrollbars.Horizontal
         Me.mskcdMunicipio.Size = New System.Drawing.Size(528, 19)
         Me.mskcdMunicipio.TabIndex = 0
         Me.mskcdMunicipio.Text = ""
@@ -98,13 +98,13 @@ Partial Class frmLogradouro
         Me.mskcdLogradouro.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskcdLogradouro.Caption = "Código do Logradouro:"
         Me.mskcdLogradouro.ConsiderNullAsZero = False
-        Me.mskcdLogradouro.DataType = PrilaLio.BravoVexDataType.SUNumeric
+        Me.mskcdLogradouro.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskcdLogradouro.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskcdLogradouro.HelpButton = True
         Me.mskcdLogradouro.Location = New System.Drawing.Point(7, 67)
         Me.mskcdLogradouro.Mask = "#######"
         Me.mskcdLogradouro.Name = "mskcdLogradouro"
-        Me.mskcdLogradouro.Scrollbars = PrilaLio.BravoVexScrollbars.Top
+        Me.mskcdLogradouro.Scrollbars = PrilaLio.BravoVexScrollbars.Horizontal
         Me.mskcdLogradouro.Size = New System.Drawing.Size(194, 19)
         Me.mskcdLogradouro.TabIndex = 1
         Me.mskcdLogradouro.Text = ""
@@ -165,9 +165,9 @@ Partial Class frmLogradouro
         Me.trgPosicaoLogradouro.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.trgPosicaoLogradouro.HeaderBackColor = System.Drawing.SystemColors.InactiveCaption
         Me.trgPosicaoLogradouro.Layouts.Add(Me.trgPosicaoLogradouro_L01)
-        Me.trgPosicaoLogradouro.LineInsertType = PrilaLio.SUGridLineInsertType.Last
+        Me.trgPosicaoLogradouro.LineInsertType = PrilaLio.SUGridLineInsertType.[Default]
         Me.trgPosicaoLogradouro.Location = New System.Drawing.Point(13, 160)
-        Me.trgPosicaoLogradouro.MarqueeStyle = PrilaLio.SUGridMarqueeStyle.HighlightCell
+        Me.trgPosicaoLogradouro.MarqueeStyle = PrilaLio.SUGridMarqueeStyle.Cell
         Me.trgPosicaoLogradouro.Name = "trgPosicaoLogradouro"
         Me.trgPosicaoLogradouro.RemoveEmptyRowOnExit = True
         Me.trgPosicaoLogradouro.Size = New System.Drawing.Size(601, 142)
@@ -186,15 +186,15 @@ Partial Class frmLogradouro
         'trgPosicaoLogradouro_L01C01
         '
         Me.trgPosicaoLogradouro_L01C01.Alignment = PrilaLio.SUGridAlignment.Center
-        Me.trgPosicaoLogradouro_L01C01.ColumnType = PrilaLio.SUGridColumnType.RegularColumn
-        Me.trgPosicaoLogradouro_L01C01.DataType = PrilaLio.SUGridColumnDataType.SUNumeric
+        Me.trgPosicaoLogradouro_L01C01.ColumnType = PrilaLio.SUGridColumnType.Unbound
+        Me.trgPosicaoLogradouro_L01C01.DataType = PrilaLio.SUGridColumnDataType.Numeric
         Me.trgPosicaoLogradouro_L01C01.Editable = False
         Me.trgPosicaoLogradouro_L01C01.FetchAttributes = False
         Me.trgPosicaoLogradouro_L01C01.Field = ""
-        Me.trgPosicaoLogradouro_L01C01.FontStyle = PrilaLio.SUGridFontStyle.Regular
+        Me.trgPosicaoLogradouro_L01C01.FontStyle = PrilaLio.SUGridFontStyle.Normal
         Me.trgPosicaoLogradouro_L01C01.Header = "Seg."
         Me.trgPosicaoLogradouro_L01C01.HeaderAlign = PrilaLio.SUGridAlignment.Center
-        Me.trgPosicaoLogradouro_L01C01.HeaderFontStyle = PrilaLio.SUGridFontStyle.Regular
+        Me.trgPosicaoLogradouro_L01C01.HeaderFontStyle = PrilaLio.SUGridFontStyle.Normal
         Me.trgPosicaoLogradouro_L01C01.HelpButton = False
         Me.trgPosicaoLogradouro_L01C01.HelpContextID = 0
         Me.trgPosicaoLogradouro_L01C01.LeaveIfEmpty = False
@@ -202,22 +202,22 @@ Partial Class frmLogradouro
         Me.trgPosicaoLogradouro_L01C01.Length = 2
         Me.trgPosicaoLogradouro_L01C01.Mask = "##"
         Me.trgPosicaoLogradouro_L01C01.Required = False
-        Me.trgPosicaoLogradouro_L01C01.VListType = PrilaLio.SUGridVListType.None
+        Me.trgPosicaoLogradouro_L01C01.VListType = PrilaLio.SUGridVListType.Text
         Me.trgPosicaoLogradouro_L01C01.Visible = True
         Me.trgPosicaoLogradouro_L01C01.Width = 5
         '
         'trgPosicaoLogradouro_L01C02
         '
         Me.trgPosicaoLogradouro_L01C02.Alignment = PrilaLio.SUGridAlignment.Left
-        Me.trgPosicaoLogradouro_L01C02.ColumnType = PrilaLio.SUGridColumnType.RegularColumn
-        Me.trgPosicaoLogradouro_L01C02.DataType = PrilaLio.SUGridColumnDataType.SUString
+        Me.trgPosicaoLogradouro_L01C02.ColumnType = PrilaLio.SUGridColumnType.Unbound
+        Me.trgPosicaoLogradouro_L01C02.DataType = PrilaLio.SUGridColumnDataType.Alphanumeric
         Me.trgPosicaoLogradouro_L01C02.Editable = True
         Me.trgPosicaoLogradouro_L01C02.FetchAttributes = False
         Me.trgPosicaoLogradouro_L01C02.Field = ""
-        Me.trgPosicaoLogradouro_L01C02.FontStyle = PrilaLio.SUGridFontStyle.Regular
+        Me.trgPosicaoLogradouro_L01C02.FontStyle = PrilaLio.SUGridFontStyle.Normal
         Me.trgPosicaoLogradouro_L01C02.Header = "Descrição do Segmento"
         Me.trgPosicaoLogradouro_L01C02.HeaderAlign = PrilaLio.SUGridAlignment.Center
-        Me.trgPosicaoLogradouro_L01C02.HeaderFontStyle = PrilaLio.SUGridFontStyle.Regular
+        Me.trgPosicaoLogradouro_L01C02.HeaderFontStyle = PrilaLio.SUGridFontStyle.Normal
         Me.trgPosicaoLogradouro_L01C02.HelpButton = False
         Me.trgPosicaoLogradouro_L01C02.HelpContextID = 0
         Me.trgPosicaoLogradouro_L01C02.LeaveIfEmpty = False
@@ -225,22 +225,22 @@ Partial Class frmLogradouro
         Me.trgPosicaoLogradouro_L01C02.Length = 20
         Me.trgPosicaoLogradouro_L01C02.Mask = ""
         Me.trgPosicaoLogradouro_L01C02.Required = False
-        Me.trgPosicaoLogradouro_L01C02.VListType = PrilaLio.SUGridVListType.None
+        Me.trgPosicaoLogradouro_L01C02.VListType = PrilaLio.SUGridVListType.Text
         Me.trgPosicaoLogradouro_L01C02.Visible = True
         Me.trgPosicaoLogradouro_L01C02.Width = 21
         '
         'trgPosicaoLogradouro_L01C03
         '
         Me.trgPosicaoLogradouro_L01C03.Alignment = PrilaLio.SUGridAlignment.Right
-        Me.trgPosicaoLogradouro_L01C03.ColumnType = PrilaLio.SUGridColumnType.RegularColumn
-        Me.trgPosicaoLogradouro_L01C03.DataType = PrilaLio.SUGridColumnDataType.SUNumeric
+        Me.trgPosicaoLogradouro_L01C03.ColumnType = PrilaLio.SUGridColumnType.Unbound
+        Me.trgPosicaoLogradouro_L01C03.DataType = PrilaLio.SUGridColumnDataType.Numeric
         Me.trgPosicaoLogradouro_L01C03.Editable = True
         Me.trgPosicaoLogradouro_L01C03.FetchAttributes = False
         Me.trgPosicaoLogradouro_L01C03.Field = ""
-        Me.trgPosicaoLogradouro_L01C03.FontStyle = PrilaLio.SUGridFontStyle.Regular
+        Me.trgPosicaoLogradouro_L01C03.FontStyle = PrilaLio.SUGridFontStyle.Normal
         Me.trgPosicaoLogradouro_L01C03.Header = "Bairro"
         Me.trgPosicaoLogradouro_L01C03.HeaderAlign = PrilaLio.SUGridAlignment.Center
-        Me.trgPosicaoLogradouro_L01C03.HeaderFontStyle = PrilaLio.SUGridFontStyle.Regular
+        Me.trgPosicaoLogradouro_L01C03.HeaderFontStyle = PrilaLio.SUGridFontStyle.Normal
         Me.trgPosicaoLogradouro_L01C03.HelpButton = True
         Me.trgPosicaoLogradouro_L01C03.HelpContextID = 0
         Me.trgPosicaoLogradouro_L01C03.LeaveIfEmpty = False
@@ -248,22 +248,22 @@ Partial Class frmLogradouro
         Me.trgPosicaoLogradouro_L01C03.Length = 7
         Me.trgPosicaoLogradouro_L01C03.Mask = "#######"
         Me.trgPosicaoLogradouro_L01C03.Required = False
-        Me.trgPosicaoLogradouro_L01C03.VListType = PrilaLio.SUGridVListType.None
+        Me.trgPosicaoLogradouro_L01C03.VListType = PrilaLio.SUGridVListType.Text
         Me.trgPosicaoLogradouro_L01C03.Visible = True
         Me.trgPosicaoLogradouro_L01C03.Width = 12
         '
         'trgPosicaoLogradouro_L01C04
         '
         Me.trgPosicaoLogradouro_L01C04.Alignment = PrilaLio.SUGridAlignment.Left
-        Me.trgPosicaoLogradouro_L01C04.ColumnType = PrilaLio.SUGridColumnType.RegularColumn
-        Me.trgPosicaoLogradouro_L01C04.DataType = PrilaLio.SUGridColumnDataType.SUString
+        Me.trgPosicaoLogradouro_L01C04.ColumnType = PrilaLio.SUGridColumnType.Unbound
+        Me.trgPosicaoLogradouro_L01C04.DataType = PrilaLio.SUGridColumnDataType.Alphanumeric
         Me.trgPosicaoLogradouro_L01C04.Editable = False
         Me.trgPosicaoLogradouro_L01C04.FetchAttributes = False
         Me.trgPosicaoLogradouro_L01C04.Field = ""
-        Me.trgPosicaoLogradouro_L01C04.FontStyle = PrilaLio.SUGridFontStyle.Regular
+        Me.trgPosicaoLogradouro_L01C04.FontStyle = PrilaLio.SUGridFontStyle.Normal
         Me.trgPosicaoLogradouro_L01C04.Header = "Descrição do Bairro"
         Me.trgPosicaoLogradouro_L01C04.HeaderAlign = PrilaLio.SUGridAlignment.Center
-        Me.trgPosicaoLogradouro_L01C04.HeaderFontStyle = PrilaLio.SUGridFontStyle.Regular
+        Me.trgPosicaoLogradouro_L01C04.HeaderFontStyle = PrilaLio.SUGridFontStyle.Normal
         Me.trgPosicaoLogradouro_L01C04.HelpButton = False
         Me.trgPosicaoLogradouro_L01C04.HelpContextID = 0
         Me.trgPosicaoLogradouro_L01C04.LeaveIfEmpty = False
@@ -271,22 +271,22 @@ Partial Class frmLogradouro
         Me.trgPosicaoLogradouro_L01C04.Length = 20
         Me.trgPosicaoLogradouro_L01C04.Mask = ""
         Me.trgPosicaoLogradouro_L01C04.Required = False
-        Me.trgPosicaoLogradouro_L01C04.VListType = PrilaLio.SUGridVListType.None
+        Me.trgPosicaoLogradouro_L01C04.VListType = PrilaLio.SUGridVListType.Text
         Me.trgPosicaoLogradouro_L01C04.Visible = True
         Me.trgPosicaoLogradouro_L01C04.Width = 23
         '
         'trgPosicaoLogradouro_L01C05
         '
         Me.trgPosicaoLogradouro_L01C05.Alignment = PrilaLio.SUGridAlignment.Center
-        Me.trgPosicaoLogradouro_L01C05.ColumnType = PrilaLio.SUGridColumnType.RegularColumn
-        Me.trgPosicaoLogradouro_L01C05.DataType = PrilaLio.SUGridColumnDataType.SUNumeric
+        Me.trgPosicaoLogradouro_L01C05.ColumnType = PrilaLio.SUGridColumnType.Unbound
+        Me.trgPosicaoLogradouro_L01C05.DataType = PrilaLio.SUGridColumnDataType.Numeric
         Me.trgPosicaoLogradouro_L01C05.Editable = True
         Me.trgPosicaoLogradouro_L01C05.FetchAttributes = False
         Me.trgPosicaoLogradouro_L01C05.Field = ""
-        Me.trgPosicaoLogradouro_L01C05.FontStyle = PrilaLio.SUGridFontStyle.Regular
+        Me.trgPosicaoLogradouro_L01C05.FontStyle = PrilaLio.SUGridFontStyle.Normal
         Me.trgPosicaoLogradouro_L01C05.Header = "CEP"
         Me.trgPosicaoLogradouro_L01C05.HeaderAlign = PrilaLio.SUGridAlignment.Center
-        Me.trgPosicaoLogradouro_L01C05.HeaderFontStyle = PrilaLio.SUGridFontStyle.Regular
+        Me.trgPosicaoLogradouro_L01C05.HeaderFontStyle = PrilaLio.SUGridFontStyle.Normal
         Me.trgPosicaoLogradouro_L01C05.HelpButton = False
         Me.trgPosicaoLogradouro_L01C05.HelpContextID = 0
         Me.trgPosicaoLogradouro_L01C05.LeaveIfEmpty = False
@@ -294,22 +294,22 @@ Partial Class frmLogradouro
         Me.trgPosicaoLogradouro_L01C05.Length = 8
         Me.trgPosicaoLogradouro_L01C05.Mask = "00000-000"
         Me.trgPosicaoLogradouro_L01C05.Required = False
-        Me.trgPosicaoLogradouro_L01C05.VListType = PrilaLio.SUGridVListType.None
+        Me.trgPosicaoLogradouro_L01C05.VListType = PrilaLio.SUGridVListType.Text
         Me.trgPosicaoLogradouro_L01C05.Visible = True
         Me.trgPosicaoLogradouro_L01C05.Width = 11
         '
         'trgPosicaoLogradouro_L01C06
         '
         Me.trgPosicaoLogradouro_L01C06.Alignment = PrilaLio.SUGridAlignment.Right
-        Me.trgPosicaoLogradouro_L01C06.ColumnType = PrilaLio.SUGridColumnType.RegularColumn
-        Me.trgPosicaoLogradouro_L01C06.DataType = PrilaLio.SUGridColumnDataType.SUNumeric
+        Me.trgPosicaoLogradouro_L01C06.ColumnType = PrilaLio.SUGridColumnType.Unbound
+        Me.trgPosicaoLogradouro_L01C06.DataType = PrilaLio.SUGridColumnDataType.Numeric
         Me.trgPosicaoLogradouro_L01C06.Editable = True
         Me.trgPosicaoLogradouro_L01C06.FetchAttributes = False
         Me.trgPosicaoLogradouro_L01C06.Field = ""
-        Me.trgPosicaoLogradouro_L01C06.FontStyle = PrilaLio.SUGridFontStyle.Regular
+        Me.trgPosicaoLogradouro_L01C06.FontStyle = PrilaLio.SUGridFontStyle.Normal
         Me.trgPosicaoLogradouro_L01C06.Header = "T. Log."
         Me.trgPosicaoLogradouro_L01C06.HeaderAlign = PrilaLio.SUGridAlignment.Center
-        Me.trgPosicaoLogradouro_L01C06.HeaderFontStyle = PrilaLio.SUGridFontStyle.Regular
+        Me.trgPosicaoLogradouro_L01C06.HeaderFontStyle = PrilaLio.SUGridFontStyle.Normal
         Me.trgPosicaoLogradouro_L01C06.HelpButton = True
         Me.trgPosicaoLogradouro_L01C06.HelpContextID = 0
         Me.trgPosicaoLogradouro_L01C06.LeaveIfEmpty = False
@@ -317,22 +317,22 @@ Partial Class frmLogradouro
         Me.trgPosicaoLogradouro_L01C06.Length = 4
         Me.trgPosicaoLogradouro_L01C06.Mask = "####"
         Me.trgPosicaoLogradouro_L01C06.Required = False
-        Me.trgPosicaoLogradouro_L01C06.VListType = PrilaLio.SUGridVListType.None
+        Me.trgPosicaoLogradouro_L01C06.VListType = PrilaLio.SUGridVListType.Text
         Me.trgPosicaoLogradouro_L01C06.Visible = True
         Me.trgPosicaoLogradouro_L01C06.Width = 9
         '
         'trgPosicaoLogradouro_L01C07
         '
         Me.trgPosicaoLogradouro_L01C07.Alignment = PrilaLio.SUGridAlignment.Left
-        Me.trgPosicaoLogradouro_L01C07.ColumnType = PrilaLio.SUGridColumnType.RegularColumn
-        Me.trgPosicaoLogradouro_L01C07.DataType = PrilaLio.SUGridColumnDataType.SUString
+        Me.trgPosicaoLogradouro_L01C07.ColumnType = PrilaLio.SUGridColumnType.Unbound
+        Me.trgPosicaoLogradouro_L01C07.DataType = PrilaLio.SUGridColumnDataType.Alphanumeric
         Me.trgPosicaoLogradouro_L01C07.Editable = False
         Me.trgPosicaoLogradouro_L01C07.FetchAttributes = False
         Me.trgPosicaoLogradouro_L01C07.Field = ""
-        Me.trgPosicaoLogradouro_L01C07.FontStyle = PrilaLio.SUGridFontStyle.Regular
+        Me.trgPosicaoLogradouro_L01C07.FontStyle = PrilaLio.SUGridFontStyle.Normal
         Me.trgPosicaoLogradouro_L01C07.Header = "Descrição"
         Me.trgPosicaoLogradouro_L01C07.HeaderAlign = PrilaLio.SUGridAlignment.Center
-        Me.trgPosicaoLogradouro_L01C07.HeaderFontStyle = PrilaLio.SUGridFontStyle.Regular
+        Me.trgPosicaoLogradouro_L01C07.HeaderFontStyle = PrilaLio.SUGridFontStyle.Normal
         Me.trgPosicaoLogradouro_L01C07.HelpButton = False
         Me.trgPosicaoLogradouro_L01C07.HelpContextID = 0
         Me.trgPosicaoLogradouro_L01C07.LeaveIfEmpty = False
@@ -340,7 +340,7 @@ Partial Class frmLogradouro
         Me.trgPosicaoLogradouro_L01C07.Length = 5
         Me.trgPosicaoLogradouro_L01C07.Mask = ""
         Me.trgPosicaoLogradouro_L01C07.Required = False
-        Me.trgPosicaoLogradouro_L01C07.VListType = PrilaLio.SUGridVListType.None
+        Me.trgPosicaoLogradouro_L01C07.VListType = PrilaLio.SUGridVListType.Text
         Me.trgPosicaoLogradouro_L01C07.Visible = True
         Me.trgPosicaoLogradouro_L01C07.Width = 11
         '

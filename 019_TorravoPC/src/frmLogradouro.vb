@@ -79,7 +79,7 @@ Friend Class frmLogradouro
 
         ' The existence check runs inside the transaction, right before the deletes.
         If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC,
-                             TipoRecordset.dbOpenDynaset, glbPlataforma, snpLogradouro) Then
+                             TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpLogradouro) Then
 
             Call supRollback()
             GoTo Fim_Limpa
@@ -117,7 +117,7 @@ Friend Class frmLogradouro
 
         glbSQL = vSQLAntigo
         If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC,
-                              TipoRecordset.dbExecSQL, glbPlataforma) > 0 Then
+                              TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) > 0 Then
 
             'Cancela transacao
             Call supRollback()
@@ -131,7 +131,7 @@ Friend Class frmLogradouro
         glbSQL = glbSQL & " AND PosicaoLogradouro.cdLogradouro = " & mskcdLogradouro.Text
 
         If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC,
-                              TipoRecordset.dbExecSQL, glbPlataforma) Then
+                              TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
 
             Call supRollback()
             GoTo Fim_Limpa
@@ -143,7 +143,7 @@ Friend Class frmLogradouro
         glbSQL = glbSQL & " AND Logradouro.cdLogradouro = " & mskcdLogradouro.Text
 
         If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC,
-                              TipoRecordset.dbExecSQL, glbPlataforma) Then
+                              TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
 
             Call supRollback()
             GoTo Fim_Limpa
@@ -258,7 +258,7 @@ Trata_Erro:
             glbSQL = glbSQL & " AND cdLogradouro = " & mskcdLogradouro.Text
 
             If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC,
-                              TipoRecordset.dbOpenDynaset, glbPlataforma, snpVerifica) Then
+                              TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpVerifica) Then
 
                 'Cancela transacao
                 Call supRollback()
@@ -275,7 +275,7 @@ Trata_Erro:
                 glbSQL = "Select cdLogradouro from Logradouro order by cdLogradouro"
 
                 If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC,
-                                      TipoRecordset.dbOpenDynaset, glbPlataforma, snpLogradouro) Then
+                                      TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpLogradouro) Then
 
                     'Cancela transacao
                     snpVerifica.Close
@@ -306,7 +306,7 @@ Trata_Erro:
         glbSQL = glbSQL & " AND cdLogradouro=" & mskcdLogradouro.Text
 
         If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC,
-                              TipoRecordset.dbOpenDynaset, glbPlataforma, snpLogradouro) Then
+                              TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpLogradouro) Then
 
             'Cancela transacao
             Call supRollback()
@@ -334,7 +334,7 @@ Trata_Erro:
 
             glbSQL = vSQLAntigo
             If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC,
-                                  TipoRecordset.dbExecSQL, glbPlataforma) > 0 Then
+                                  TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) > 0 Then
 
                 'Cancela transacao
                 Call supRollback()
@@ -360,7 +360,7 @@ Trata_Erro:
 
 
             If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC,
-                              TipoRecordset.dbExecSQL, glbPlataforma) Then
+                              TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
 
                 'Cancela transacao
                 snpLogradouro.Close
@@ -386,7 +386,7 @@ Trata_Erro:
 
             glbSQL = vSQLAntigo
             If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC,
-                                  TipoRecordset.dbExecSQL, glbPlataforma) > 0 Then
+                                  TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) > 0 Then
 
                 'Cancela transacao
                 Call supRollback()
@@ -404,7 +404,7 @@ Trata_Erro:
             ''fim
 
             If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC,
-                                  TipoRecordset.dbExecSQL, glbPlataforma) Then
+                                  TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
 
                 'Cancela transacao
                 snpLogradouro.Close
@@ -428,7 +428,7 @@ Trata_Erro:
         Next vPosicao
 
         X = supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC,
-                              TipoRecordset.dbExecSQL, glbPlataforma)
+                              TipoRecordset.RECORDSET_EXECUTE, glbPlataforma)
 
         'Verifica se foi possível excluir
         If X = 3200 Then
@@ -456,7 +456,7 @@ Trata_Erro:
             glbSQL = glbSQL & " AND nrSegmento = " & CStr(locPosicaoLogradouro(vPosicao).nrSegmento)
 
             If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC,
-                                  TipoRecordset.dbOpenDynaset, glbPlataforma, snpPosicaoLogradouro) Then
+                                  TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpPosicaoLogradouro) Then
 
                 'Cancela transacao
                 Call supRollback()
@@ -493,7 +493,7 @@ Trata_Erro:
 
                 'Executa comando
                 If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC,
-                                      TipoRecordset.dbExecSQL, glbPlataforma) Then
+                                      TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
 
                     'Cancela transacao
                     snpPosicaoLogradouro.Close
@@ -533,7 +533,7 @@ Trata_Erro:
 
                 'Executa comando
                 If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC,
-                                      TipoRecordset.dbExecSQL, glbPlataforma) Then
+                                      TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
 
                     'Cancela transacao
                     snpPosicaoLogradouro.Close
@@ -910,7 +910,7 @@ Trata_Erro:
         glbSQL = glbSQL & " order by cdLogradouro"
 
         If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC,
-                              TipoRecordset.dbOpenDynaset, glbPlataforma, snpLogradouro) Then
+                              TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpLogradouro) Then
             Exit Sub
         End If
 
@@ -969,7 +969,7 @@ Trata_Erro:
         glbSQL = glbSQL & " AND cdLogradouro = " & mskcdLogradouro.Text
 
         If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC,
-                              TipoRecordset.dbOpenDynaset, glbPlataforma, snpLogradouro) Then
+                              TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpLogradouro) Then
             Exit Sub
         End If
 
@@ -989,7 +989,7 @@ Trata_Erro:
             glbSQL = glbSQL & " AND PosicaoLogradouro.cdLogradouro = " & mskcdLogradouro.Text & " ORDER BY nrSegmento"
 
             If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC,
-                                  TipoRecordset.dbOpenDynaset, glbPlataforma, snpPosicao) Then
+                                  TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpPosicao) Then
                 Exit Sub
             End If
 
@@ -1085,7 +1085,7 @@ Trata_Erro:
             glbSQL = glbSQL & " AND CdBairro = " & PBairro
 
             If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC,
-                                  TipoRecordset.dbOpenDynaset, glbPlataforma, snpBairro) Then
+                                  TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpBairro) Then
                 Exit Function
             End If
 
@@ -1131,7 +1131,7 @@ Trata_Erro:
         glbSQL = "SELECT naTpLogradouro from TipoLogradouro where CdTpLogradouro = " & PtpLogradouro
 
         If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC,
-                          TipoRecordset.dbOpenDynaset, glbPlataforma, snpTpLogradouro) Then
+                          TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpTpLogradouro) Then
             Exit Function
         End If
 

@@ -46,7 +46,7 @@ Partial Class frmMunicipio
         Me.mskcdMunicipio.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskcdMunicipio.Caption = "Código:"
         Me.mskcdMunicipio.ConsiderNullAsZero = False
-        Me.mskcdMunicipio.DataType = PrilaLio.BravoVexDataType.Longvalor
+        Me.mskcdMunicipio.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskcdMunicipio.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskcdMunicipio.HelpButton = True
         Me.mskcdMunicipio.Location = New System.Drawing.Point(36, 43)
@@ -62,7 +62,7 @@ Partial Class frmMunicipio
         Me.mskcdMunTJ.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskcdMunTJ.Caption = "Código TJ:"
         Me.mskcdMunTJ.ConsiderNullAsZero = False
-        Me.mskcdMunTJ.DataType = PrilaLio.BravoVexDataType.Longvalor
+        Me.mskcdMunTJ.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskcdMunTJ.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskcdMunTJ.Location = New System.Drawing.Point(20, 115)
         Me.mskcdMunTJ.Mask = "#####"

@@ -22,7 +22,7 @@ Partial Friend Class frmMunicipio
         ProxSequencia = 1
         ' A nonzero result raises error 32000 and goes to Trata_Erro, so the function never reads
         ' from a recordset that was not opened.
-        If supCreateRecordset(strSQL, 0, glbDatabase, glbDataBaseODBC, MODO_LEITURA, glbPlataforma) > 0 Then Err.Raise(32000)
+        If supCreateRecordset(strSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) > 0 Then Err.Raise(32000)
         If Not IsNull(glbSnapShot("MaxcdMunicipio")) Then
             ProxSequencia = glbSnapShot("MaxcdMunicipio").Value + 1
         End If
@@ -49,7 +49,7 @@ Trata_Erro:
 
         supBeginTrans()
         glbSQL = "Select * from Municipio where cdMunicipio = " & Val(mskcdMunicipio.Text)
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, MODO_LEITURA, glbPlataforma, snpMunicipio) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpMunicipio) Then
             supRollback()
             supLimpaForm(Me)
             Screen6.MousePointer = 0
@@ -72,7 +72,7 @@ Trata_Erro:
         ' rolls back, clears the form and leaves the record in place.
         If Not supLogAtualizacao(mdiPrincipal.mnuArqTabLocMunicipio, "EXC MUNICIPIO-" & "cdMunicipio:" & mskcdMunicipio.Text) Then supRollback() : supLimpaForm(Me) : Screen6.MousePointer = 0 : Exit Sub
         glbSQL = "Delete from Municipio where cdMunicipio = " & Val(mskcdMunicipio.Text)
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, MODO_EXECUTA, glbPlataforma) Then supRollback() : supLimpaForm(Me) : Screen6.MousePointer = 0 : Exit Sub
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then supRollback() : supLimpaForm(Me) : Screen6.MousePointer = 0 : Exit Sub
 
         supCommitTrans()
         supLimpaForm(Me)
@@ -112,13 +112,13 @@ Trata_Erro:
         ' code field. False means an INSERT and True means an UPDATE.
         If Not locAlterou Then
             glbSQL = "Select * from Municipio where cdMunicipio=" & Val(mskcdMunicipio.Text)
-            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, MODO_LEITURA, glbPlataforma, mcoder) Then
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, mcoder) Then
                 supRollback()
                 GoTo Grava_Erro
             End If
             If Not mcoder.EOF Then
                 glbSQL = "Select cdMunicipio from Municipio order by cdMunicipio"
-                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, MODO_LEITURA, glbPlataforma, snpMunicipio) Then
+                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpMunicipio) Then
                     supRollback()
                     GoTo Grava_Erro
                 End If
@@ -154,7 +154,7 @@ Trata_Erro:
             ' An empty court code is stored as SQL Null rather than 0.
             glbSQL = glbSQL & ", " & If(mskcdMunTJ.Text = "", "Null", CStr(Val(mskcdMunTJ.Text)))
             glbSQL = glbSQL & ")"
-            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, MODO_EXECUTA, glbPlataforma) Then snpMunicipio.Close() : supRollback() : GoTo Grava_Erro
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then snpMunicipio.Close() : supRollback() : GoTo Grava_Erro
         Else
             locInAlteracao = True
             If Not supLogAtualizacao(mdiPrincipal.mnuArqTabLocMunicipio, "ALT MUNICIPIO-" & "cdMunicipio:" & mskcdMunicipio.Text) Then snpMunicipio.Close() : supRollback() : GoTo Grava_Erro
@@ -165,7 +165,7 @@ Trata_Erro:
             glbSQL = glbSQL & ", cdMunicipioTJ = " & If(mskcdMunTJ.Text = "", "Null", CStr(Val(mskcdMunTJ.Text)))
             glbSQL = glbSQL & " WHERE "
             glbSQL = glbSQL & "cdMunicipio = " & Val(mskcdMunicipio.Text)
-            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, MODO_EXECUTA, glbPlataforma) Then snpMunicipio.Close() : supRollback() : GoTo Grava_Erro
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then snpMunicipio.Close() : supRollback() : GoTo Grava_Erro
         End If
 Grava_Fim:
         Screen6.MousePointer = 0
@@ -290,7 +290,7 @@ Trata_Erro:
         If Not supCampoPreenchido(mskcdMunicipio) Then Exit Sub
 
         glbSQL = "Select * from Municipio where cdMunicipio = " & Val(mskcdMunicipio.Text)
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, MODO_LEITURA, glbPlataforma, snpMunicipio) Then supRollback() : Exit Sub
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpMunicipio) Then supRollback() : Exit Sub
 
         ' A found code loads the record and allows deletion. Otherwise the entry is treated as
         ' new. Grava is enabled either way, and the code stays locked until the form is cleared.

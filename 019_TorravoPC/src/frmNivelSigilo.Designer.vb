@@ -62,7 +62,7 @@ Partial Class frmNivelSigilo
         Me.mskcdNivelSigilo.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskcdNivelSigilo.Caption = "Código:"
         Me.mskcdNivelSigilo.ConsiderNullAsZero = False
-        Me.mskcdNivelSigilo.DataType = PrilaLio.BravoVexDataType.Number
+        Me.mskcdNivelSigilo.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskcdNivelSigilo.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskcdNivelSigilo.HelpButton = True
         Me.mskcdNivelSigilo.Location = New System.Drawing.Point(36, 46)
@@ -128,7 +128,7 @@ Partial Class frmNivelSigilo
         Me.mskcdNivelSigiloTJE.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskcdNivelSigiloTJE.Caption = "Sigilo TJ:"
         Me.mskcdNivelSigiloTJE.ConsiderNullAsZero = False
-        Me.mskcdNivelSigiloTJE.DataType = PrilaLio.BravoVexDataType.Number
+        Me.mskcdNivelSigiloTJE.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskcdNivelSigiloTJE.DescriptionLength = 25
         Me.mskcdNivelSigiloTJE.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskcdNivelSigiloTJE.HelpButton = True

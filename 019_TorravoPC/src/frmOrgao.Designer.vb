@@ -23,6 +23,7 @@ Partial Class frmOrgao
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container()
+        Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmOrgao))
         Me.sbbButtonBar = New PrilaLio.SUButtonBar()
         Me.sbbButtonBar_B01 = New PrilaLio.SUButtonBarButton()
@@ -137,18 +138,18 @@ Partial Class frmOrgao
         '
         'mskcdOrgao
         '
-        Me.mskcdOrgao.Alignment = PrilaLio.BravoVexAlignment.suLeftJustify
+        Me.mskcdOrgao.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskcdOrgao.AutoRedraw = True
         Me.mskcdOrgao.Caption = "Código:"
         Me.mskcdOrgao.ConsiderNullAsZero = False
-        Me.mskcdOrgao.DataType = PrilaLio.BravoVexDataType.suInteger
+        Me.mskcdOrgao.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskcdOrgao.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskcdOrgao.HelpButton = True
         Me.mskcdOrgao.KeyPreview = True
         Me.mskcdOrgao.Location = New System.Drawing.Point(33, 45)
         Me.mskcdOrgao.Mask = "###"
         Me.mskcdOrgao.Name = "mskcdOrgao"
-        Me.mskcdOrgao.Scrollbars = PrilaLio.BravoVexScrollbars.suScrollBarHorizontal
+        Me.mskcdOrgao.Scrollbars = PrilaLio.BravoVexScrollbars.Horizontal
         Me.mskcdOrgao.Size = New System.Drawing.Size(94, 20)
         Me.mskcdOrgao.TabIndex = 0
         '
@@ -230,11 +231,11 @@ Partial Class frmOrgao
         '
         'mskcdForoSAJ
         '
-        Me.mskcdForoSAJ.Alignment = PrilaLio.BravoVexAlignment.suLeftJustify
+        Me.mskcdForoSAJ.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskcdForoSAJ.AutoRedraw = True
         Me.mskcdForoSAJ.Caption = "Código TJ:"
         Me.mskcdForoSAJ.ConsiderNullAsZero = False
-        Me.mskcdForoSAJ.DataType = PrilaLio.BravoVexDataType.suInteger
+        Me.mskcdForoSAJ.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskcdForoSAJ.DescriptionLength = 25
         Me.mskcdForoSAJ.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskcdForoSAJ.HelpButton = True
@@ -242,7 +243,7 @@ Partial Class frmOrgao
         Me.mskcdForoSAJ.Location = New System.Drawing.Point(16, 170)
         Me.mskcdForoSAJ.Mask = "###0"
         Me.mskcdForoSAJ.Name = "mskcdForoSAJ"
-        Me.mskcdForoSAJ.Scrollbars = PrilaLio.BravoVexScrollbars.suScrollBarHorizontal
+        Me.mskcdForoSAJ.Scrollbars = PrilaLio.BravoVexScrollbars.Horizontal
         Me.mskcdForoSAJ.Size = New System.Drawing.Size(400, 20)
         Me.mskcdForoSAJ.TabIndex = 5
         '
@@ -315,4 +316,5 @@ Partial Class frmOrgao
     Public WithEvents Label3 As PrilaLio.SULabel
     Public WithEvents imgEmail_Control As System.Windows.Forms.ImageList
     Public WithEvents imgSite_Control As System.Windows.Forms.ImageList
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
 End Class

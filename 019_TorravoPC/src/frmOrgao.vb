@@ -375,7 +375,7 @@ TrataErro:
                 Call supLimpaForm(Me)
         End Select
     End Sub
-    Private Sub frmOrgao_Shown(sender As Object, e As EventArgs)
+    Private Sub frmOrgao_Shown(sender As Object, e As EventArgs) Handles Me.Shown
 
         If Not (glfPossuiIntegracaoSAJouTJE) Then
             ' Without integration, the window is reduced by 25 pixels, which hides the court-code
@@ -432,7 +432,7 @@ TrataErro:
         For Cont = 1 To 999
             glbSQL = "SELECT MAX(cdOrgao) AS MaxcdOrgao" & " FROM Orgao" & " WHERE cdOrgao = " & Cont
 
-            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, ST_SOMENTE_LEITURA, glbPlataforma) Then
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) Then
                 Exit For
             End If
             If IsNull(glbSnapShot("MaxcdOrgao")) Then

@@ -7,6 +7,7 @@ Partial Class frmPessoa
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container()
+        Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmPessoa))
         Dim SuButtonBarButton4 As PrilaLio.SUButtonBarButton = New PrilaLio.SUButtonBarButton()
         Dim SuButtonBarButton5 As PrilaLio.SUButtonBarButton = New PrilaLio.SUButtonBarButton()
@@ -425,14 +426,14 @@ Partial Class frmPessoa
         Me.mskcdPessoa.AutoRedraw = True
         Me.mskcdPessoa.Caption = "Código:"
         Me.mskcdPessoa.ConsiderNullAsZero = False
-        Me.mskcdPessoa.DataType = PrilaLio.BravoVexDataType.Integers
+        Me.mskcdPessoa.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskcdPessoa.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskcdPessoa.HelpButton = True
         Me.mskcdPessoa.KeyPreview = True
         Me.mskcdPessoa.Location = New System.Drawing.Point(68, 39)
         Me.mskcdPessoa.Mask = "##########"
         Me.mskcdPessoa.Name = "mskcdPessoa"
-        Me.mskcdPessoa.Scrollbars = PrilaLio.BravoVexScrollbars.suHorizontal
+        Me.mskcdPessoa.Scrollbars = PrilaLio.BravoVexScrollbars.Horizontal
         Me.mskcdPessoa.Size = New System.Drawing.Size(140, 20)
         Me.mskcdPessoa.TabIndex = 0
         '
@@ -472,14 +473,14 @@ Partial Class frmPessoa
         Me.mskContrGlobal.AutoRedraw = True
         Me.mskContrGlobal.Caption = "Contribuinte Global:"
         Me.mskContrGlobal.ConsiderNullAsZero = False
-        Me.mskContrGlobal.DataType = PrilaLio.BravoVexDataType.Integers
+        Me.mskContrGlobal.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskContrGlobal.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskContrGlobal.HelpButton = True
         Me.mskContrGlobal.KeyPreview = True
         Me.mskContrGlobal.Location = New System.Drawing.Point(12, 61)
         Me.mskContrGlobal.Mask = "###############"
         Me.mskContrGlobal.Name = "mskContrGlobal"
-        Me.mskContrGlobal.Scrollbars = PrilaLio.BravoVexScrollbars.suHorizontal
+        Me.mskContrGlobal.Scrollbars = PrilaLio.BravoVexScrollbars.Horizontal
         Me.mskContrGlobal.Size = New System.Drawing.Size(233, 20)
         Me.mskContrGlobal.TabIndex = 1
         '
@@ -587,13 +588,13 @@ Partial Class frmPessoa
         Me.msknrCPF.AutoRedraw = True
         Me.msknrCPF.Caption = "CPF:"
         Me.msknrCPF.ConsiderNullAsZero = False
-        Me.msknrCPF.DataType = PrilaLio.BravoVexDataType.Integers
+        Me.msknrCPF.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.msknrCPF.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.msknrCPF.KeyPreview = True
         Me.msknrCPF.Location = New System.Drawing.Point(84, 15)
         Me.msknrCPF.Mask = "0##.###.###-##"
         Me.msknrCPF.Name = "msknrCPF"
-        Me.msknrCPF.Scrollbars = PrilaLio.BravoVexScrollbars.suHorizontal
+        Me.msknrCPF.Scrollbars = PrilaLio.BravoVexScrollbars.Horizontal
         Me.msknrCPF.Size = New System.Drawing.Size(129, 20)
         Me.msknrCPF.TabIndex = 8
         '
@@ -668,13 +669,13 @@ Partial Class frmPessoa
         Me.mskdtCartProfissional.AutoRedraw = True
         Me.mskdtCartProfissional.Caption = "Data da Expedição:"
         Me.mskdtCartProfissional.ConsiderNullAsZero = False
-        Me.mskdtCartProfissional.DataType = PrilaLio.BravoVexDataType.Dates
+        Me.mskdtCartProfissional.DataType = PrilaLio.BravoVexDataType.[Date]
         Me.mskdtCartProfissional.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskdtCartProfissional.KeyPreview = True
         Me.mskdtCartProfissional.Location = New System.Drawing.Point(352, 60)
         Me.mskdtCartProfissional.Mask = "DD/MM/YYYY"
         Me.mskdtCartProfissional.Name = "mskdtCartProfissional"
-        Me.mskdtCartProfissional.Scrollbars = PrilaLio.BravoVexScrollbars.suHorizontal
+        Me.mskdtCartProfissional.Scrollbars = PrilaLio.BravoVexScrollbars.Horizontal
         Me.mskdtCartProfissional.Size = New System.Drawing.Size(177, 20)
         Me.mskdtCartProfissional.TabIndex = 17
         '
@@ -684,13 +685,13 @@ Partial Class frmPessoa
         Me.msknrPIS.AutoRedraw = True
         Me.msknrPIS.Caption = "PIS:"
         Me.msknrPIS.ConsiderNullAsZero = False
-        Me.msknrPIS.DataType = PrilaLio.BravoVexDataType.Integers
+        Me.msknrPIS.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.msknrPIS.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.msknrPIS.KeyPreview = True
         Me.msknrPIS.Location = New System.Drawing.Point(88, 81)
         Me.msknrPIS.Mask = "###########"
         Me.msknrPIS.Name = "msknrPIS"
-        Me.msknrPIS.Scrollbars = PrilaLio.BravoVexScrollbars.suHorizontal
+        Me.msknrPIS.Scrollbars = PrilaLio.BravoVexScrollbars.Horizontal
         Me.msknrPIS.Size = New System.Drawing.Size(113, 20)
         Me.msknrPIS.TabIndex = 18
         '
@@ -699,13 +700,13 @@ Partial Class frmPessoa
         Me.mskdtCadastroPIS.AutoRedraw = True
         Me.mskdtCadastroPIS.Caption = "Data do Cadastro:"
         Me.mskdtCadastroPIS.ConsiderNullAsZero = False
-        Me.mskdtCadastroPIS.DataType = PrilaLio.BravoVexDataType.Dates
+        Me.mskdtCadastroPIS.DataType = PrilaLio.BravoVexDataType.[Date]
         Me.mskdtCadastroPIS.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskdtCadastroPIS.KeyPreview = True
         Me.mskdtCadastroPIS.Location = New System.Drawing.Point(224, 81)
         Me.mskdtCadastroPIS.Mask = "DD/MM/YYYY"
         Me.mskdtCadastroPIS.Name = "mskdtCadastroPIS"
-        Me.mskdtCadastroPIS.Scrollbars = PrilaLio.BravoVexScrollbars.suHorizontal
+        Me.mskdtCadastroPIS.Scrollbars = PrilaLio.BravoVexScrollbars.Horizontal
         Me.mskdtCadastroPIS.Size = New System.Drawing.Size(177, 20)
         Me.mskdtCadastroPIS.TabIndex = 19
         '
@@ -715,13 +716,13 @@ Partial Class frmPessoa
         Me.msknrSecao.AutoRedraw = True
         Me.msknrSecao.Caption = "Seção:"
         Me.msknrSecao.ConsiderNullAsZero = False
-        Me.msknrSecao.DataType = PrilaLio.BravoVexDataType.Integers
+        Me.msknrSecao.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.msknrSecao.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.msknrSecao.KeyPreview = True
         Me.msknrSecao.Location = New System.Drawing.Point(396, 102)
         Me.msknrSecao.Mask = "####"
         Me.msknrSecao.Name = "msknrSecao"
-        Me.msknrSecao.Scrollbars = PrilaLio.BravoVexScrollbars.suHorizontal
+        Me.msknrSecao.Scrollbars = PrilaLio.BravoVexScrollbars.Horizontal
         Me.msknrSecao.Size = New System.Drawing.Size(82, 20)
         Me.msknrSecao.TabIndex = 22
         '
@@ -731,13 +732,13 @@ Partial Class frmPessoa
         Me.msknrZona.AutoRedraw = True
         Me.msknrZona.Caption = "Zona:"
         Me.msknrZona.ConsiderNullAsZero = False
-        Me.msknrZona.DataType = PrilaLio.BravoVexDataType.Integers
+        Me.msknrZona.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.msknrZona.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.msknrZona.KeyPreview = True
         Me.msknrZona.Location = New System.Drawing.Point(284, 103)
         Me.msknrZona.Mask = "###"
         Me.msknrZona.Name = "msknrZona"
-        Me.msknrZona.Scrollbars = PrilaLio.BravoVexScrollbars.suHorizontal
+        Me.msknrZona.Scrollbars = PrilaLio.BravoVexScrollbars.Horizontal
         Me.msknrZona.Size = New System.Drawing.Size(65, 20)
         Me.msknrZona.TabIndex = 21
         '
@@ -747,13 +748,13 @@ Partial Class frmPessoa
         Me.msknrTitulo.AutoRedraw = True
         Me.msknrTitulo.Caption = "Título de Eleitor:"
         Me.msknrTitulo.ConsiderNullAsZero = False
-        Me.msknrTitulo.DataType = PrilaLio.BravoVexDataType.Integers
+        Me.msknrTitulo.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.msknrTitulo.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.msknrTitulo.KeyPreview = True
         Me.msknrTitulo.Location = New System.Drawing.Point(28, 103)
         Me.msknrTitulo.Mask = "#############"
         Me.msknrTitulo.Name = "msknrTitulo"
-        Me.msknrTitulo.Scrollbars = PrilaLio.BravoVexScrollbars.suHorizontal
+        Me.msknrTitulo.Scrollbars = PrilaLio.BravoVexScrollbars.Horizontal
         Me.msknrTitulo.Size = New System.Drawing.Size(189, 20)
         Me.msknrTitulo.TabIndex = 20
         '
@@ -840,13 +841,13 @@ Partial Class frmPessoa
         Me.mskdtNascimento.AutoRedraw = True
         Me.mskdtNascimento.Caption = "Data de Nascimento:"
         Me.mskdtNascimento.ConsiderNullAsZero = False
-        Me.mskdtNascimento.DataType = PrilaLio.BravoVexDataType.Dates
+        Me.mskdtNascimento.DataType = PrilaLio.BravoVexDataType.[Date]
         Me.mskdtNascimento.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskdtNascimento.KeyPreview = True
         Me.mskdtNascimento.Location = New System.Drawing.Point(8, 18)
         Me.mskdtNascimento.Mask = "DD/MM/YYYY"
         Me.mskdtNascimento.Name = "mskdtNascimento"
-        Me.mskdtNascimento.Scrollbars = PrilaLio.BravoVexScrollbars.suHorizontal
+        Me.mskdtNascimento.Scrollbars = PrilaLio.BravoVexScrollbars.Horizontal
         Me.mskdtNascimento.Size = New System.Drawing.Size(180, 20)
         Me.mskdtNascimento.TabIndex = 24
         '
@@ -994,13 +995,13 @@ Partial Class frmPessoa
         Me.mskdtAbertura.AutoRedraw = True
         Me.mskdtAbertura.Caption = "Data de Abertura:"
         Me.mskdtAbertura.ConsiderNullAsZero = False
-        Me.mskdtAbertura.DataType = PrilaLio.BravoVexDataType.Dates
+        Me.mskdtAbertura.DataType = PrilaLio.BravoVexDataType.[Date]
         Me.mskdtAbertura.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskdtAbertura.KeyPreview = True
         Me.mskdtAbertura.Location = New System.Drawing.Point(24, 52)
         Me.mskdtAbertura.Mask = "DD/MM/YYYY"
         Me.mskdtAbertura.Name = "mskdtAbertura"
-        Me.mskdtAbertura.Scrollbars = PrilaLio.BravoVexScrollbars.suHorizontal
+        Me.mskdtAbertura.Scrollbars = PrilaLio.BravoVexScrollbars.Horizontal
         Me.mskdtAbertura.Size = New System.Drawing.Size(164, 20)
         Me.mskdtAbertura.TabIndex = 35
         '
@@ -1023,13 +1024,13 @@ Partial Class frmPessoa
         Me.msknrCNPJ.AutoRedraw = True
         Me.msknrCNPJ.Caption = "CNPJ:"
         Me.msknrCNPJ.ConsiderNullAsZero = False
-        Me.msknrCNPJ.DataType = PrilaLio.BravoVexDataType.Integers
+        Me.msknrCNPJ.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.msknrCNPJ.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.msknrCNPJ.KeyPreview = True
         Me.msknrCNPJ.Location = New System.Drawing.Point(76, 28)
         Me.msknrCNPJ.Mask = "0#.###.###/####-##"
         Me.msknrCNPJ.Name = "msknrCNPJ"
-        Me.msknrCNPJ.Scrollbars = PrilaLio.BravoVexScrollbars.suHorizontal
+        Me.msknrCNPJ.Scrollbars = PrilaLio.BravoVexScrollbars.Horizontal
         Me.msknrCNPJ.Size = New System.Drawing.Size(160, 20)
         Me.msknrCNPJ.TabIndex = 34
         '
@@ -1141,7 +1142,7 @@ Partial Class frmPessoa
         Me.mskcdMunicipio_000.AutoRedraw = True
         Me.mskcdMunicipio_000.Caption = "Município:"
         Me.mskcdMunicipio_000.ConsiderNullAsZero = False
-        Me.mskcdMunicipio_000.DataType = PrilaLio.BravoVexDataType.Integers
+        Me.mskcdMunicipio_000.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskcdMunicipio_000.DescriptionLength = 30
         Me.mskcdMunicipio_000.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskcdMunicipio_000.HelpButton = True
@@ -1149,7 +1150,7 @@ Partial Class frmPessoa
         Me.mskcdMunicipio_000.Location = New System.Drawing.Point(65, 16)
         Me.mskcdMunicipio_000.Mask = "#######"
         Me.mskcdMunicipio_000.Name = "mskcdMunicipio_000"
-        Me.mskcdMunicipio_000.Scrollbars = PrilaLio.BravoVexScrollbars.suHorizontal
+        Me.mskcdMunicipio_000.Scrollbars = PrilaLio.BravoVexScrollbars.Horizontal
         Me.mskcdMunicipio_000.Size = New System.Drawing.Size(475, 20)
         Me.mskcdMunicipio_000.TabIndex = 39
         '
@@ -1192,14 +1193,14 @@ Partial Class frmPessoa
         Me.msknrSegmento_000.AutoRedraw = True
         Me.msknrSegmento_000.Caption = "Segmento:"
         Me.msknrSegmento_000.ConsiderNullAsZero = False
-        Me.msknrSegmento_000.DataType = PrilaLio.BravoVexDataType.Integers
+        Me.msknrSegmento_000.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.msknrSegmento_000.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.msknrSegmento_000.HelpButton = True
         Me.msknrSegmento_000.KeyPreview = True
         Me.msknrSegmento_000.Location = New System.Drawing.Point(52, 5)
         Me.msknrSegmento_000.Mask = "####"
         Me.msknrSegmento_000.Name = "msknrSegmento_000"
-        Me.msknrSegmento_000.Scrollbars = PrilaLio.BravoVexScrollbars.suHorizontal
+        Me.msknrSegmento_000.Scrollbars = PrilaLio.BravoVexScrollbars.Horizontal
         Me.msknrSegmento_000.Size = New System.Drawing.Size(117, 20)
         Me.msknrSegmento_000.TabIndex = 41
         '
@@ -1291,7 +1292,7 @@ Partial Class frmPessoa
         Me.mskcdLogradouro_000.AutoRedraw = True
         Me.mskcdLogradouro_000.Caption = "Logradouro:"
         Me.mskcdLogradouro_000.ConsiderNullAsZero = False
-        Me.mskcdLogradouro_000.DataType = PrilaLio.BravoVexDataType.Integers
+        Me.mskcdLogradouro_000.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskcdLogradouro_000.DescriptionLength = 30
         Me.mskcdLogradouro_000.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskcdLogradouro_000.HelpButton = True
@@ -1299,7 +1300,7 @@ Partial Class frmPessoa
         Me.mskcdLogradouro_000.Location = New System.Drawing.Point(57, 43)
         Me.mskcdLogradouro_000.Mask = "#######"
         Me.mskcdLogradouro_000.Name = "mskcdLogradouro_000"
-        Me.mskcdLogradouro_000.Scrollbars = PrilaLio.BravoVexScrollbars.suHorizontal
+        Me.mskcdLogradouro_000.Scrollbars = PrilaLio.BravoVexScrollbars.Horizontal
         Me.mskcdLogradouro_000.Size = New System.Drawing.Size(483, 20)
         Me.mskcdLogradouro_000.TabIndex = 40
         '
@@ -1324,13 +1325,13 @@ Partial Class frmPessoa
         Me.mskcdCep_000.AutoRedraw = True
         Me.mskcdCep_000.Caption = "CEP:"
         Me.mskcdCep_000.ConsiderNullAsZero = False
-        Me.mskcdCep_000.DataType = PrilaLio.BravoVexDataType.Integers
+        Me.mskcdCep_000.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskcdCep_000.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskcdCep_000.KeyPreview = True
         Me.mskcdCep_000.Location = New System.Drawing.Point(73, 50)
         Me.mskcdCep_000.Mask = "00000-000"
         Me.mskcdCep_000.Name = "mskcdCep_000"
-        Me.mskcdCep_000.Scrollbars = PrilaLio.BravoVexScrollbars.suHorizontal
+        Me.mskcdCep_000.Scrollbars = PrilaLio.BravoVexScrollbars.Horizontal
         Me.mskcdCep_000.Size = New System.Drawing.Size(93, 20)
         Me.mskcdCep_000.TabIndex = 46
         '
@@ -1617,14 +1618,14 @@ Partial Class frmPessoa
         Me.msknrSegmento_001.AutoRedraw = True
         Me.msknrSegmento_001.Caption = "Segmento:"
         Me.msknrSegmento_001.ConsiderNullAsZero = False
-        Me.msknrSegmento_001.DataType = PrilaLio.BravoVexDataType.Integers
+        Me.msknrSegmento_001.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.msknrSegmento_001.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.msknrSegmento_001.HelpButton = True
         Me.msknrSegmento_001.KeyPreview = True
         Me.msknrSegmento_001.Location = New System.Drawing.Point(52, 5)
         Me.msknrSegmento_001.Mask = "####"
         Me.msknrSegmento_001.Name = "msknrSegmento_001"
-        Me.msknrSegmento_001.Scrollbars = PrilaLio.BravoVexScrollbars.suHorizontal
+        Me.msknrSegmento_001.Scrollbars = PrilaLio.BravoVexScrollbars.Horizontal
         Me.msknrSegmento_001.Size = New System.Drawing.Size(117, 20)
         Me.msknrSegmento_001.TabIndex = 56
         '
@@ -1731,13 +1732,13 @@ Partial Class frmPessoa
         Me.mskcdCep_001.AutoRedraw = True
         Me.mskcdCep_001.Caption = "CEP:"
         Me.mskcdCep_001.ConsiderNullAsZero = False
-        Me.mskcdCep_001.DataType = PrilaLio.BravoVexDataType.Integers
+        Me.mskcdCep_001.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskcdCep_001.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskcdCep_001.KeyPreview = True
         Me.mskcdCep_001.Location = New System.Drawing.Point(73, 50)
         Me.mskcdCep_001.Mask = "00000-000"
         Me.mskcdCep_001.Name = "mskcdCep_001"
-        Me.mskcdCep_001.Scrollbars = PrilaLio.BravoVexScrollbars.suHorizontal
+        Me.mskcdCep_001.Scrollbars = PrilaLio.BravoVexScrollbars.Horizontal
         Me.mskcdCep_001.Size = New System.Drawing.Size(93, 20)
         Me.mskcdCep_001.TabIndex = 61
         '
@@ -1800,7 +1801,7 @@ Partial Class frmPessoa
         Me.mskcdMunicipio_001.AutoRedraw = True
         Me.mskcdMunicipio_001.Caption = "Município:"
         Me.mskcdMunicipio_001.ConsiderNullAsZero = False
-        Me.mskcdMunicipio_001.DataType = PrilaLio.BravoVexDataType.Integers
+        Me.mskcdMunicipio_001.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskcdMunicipio_001.DescriptionLength = 30
         Me.mskcdMunicipio_001.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskcdMunicipio_001.HelpButton = True
@@ -1808,7 +1809,7 @@ Partial Class frmPessoa
         Me.mskcdMunicipio_001.Location = New System.Drawing.Point(65, 16)
         Me.mskcdMunicipio_001.Mask = "#######"
         Me.mskcdMunicipio_001.Name = "mskcdMunicipio_001"
-        Me.mskcdMunicipio_001.Scrollbars = PrilaLio.BravoVexScrollbars.suHorizontal
+        Me.mskcdMunicipio_001.Scrollbars = PrilaLio.BravoVexScrollbars.Horizontal
         Me.mskcdMunicipio_001.Size = New System.Drawing.Size(475, 20)
         Me.mskcdMunicipio_001.TabIndex = 54
         '
@@ -1818,7 +1819,7 @@ Partial Class frmPessoa
         Me.mskcdLogradouro_001.AutoRedraw = True
         Me.mskcdLogradouro_001.Caption = "Logradouro:"
         Me.mskcdLogradouro_001.ConsiderNullAsZero = False
-        Me.mskcdLogradouro_001.DataType = PrilaLio.BravoVexDataType.Integers
+        Me.mskcdLogradouro_001.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskcdLogradouro_001.DescriptionLength = 30
         Me.mskcdLogradouro_001.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskcdLogradouro_001.HelpButton = True
@@ -1826,7 +1827,7 @@ Partial Class frmPessoa
         Me.mskcdLogradouro_001.Location = New System.Drawing.Point(57, 43)
         Me.mskcdLogradouro_001.Mask = "#######"
         Me.mskcdLogradouro_001.Name = "mskcdLogradouro_001"
-        Me.mskcdLogradouro_001.Scrollbars = PrilaLio.BravoVexScrollbars.suHorizontal
+        Me.mskcdLogradouro_001.Scrollbars = PrilaLio.BravoVexScrollbars.Horizontal
         Me.mskcdLogradouro_001.Size = New System.Drawing.Size(483, 20)
         Me.mskcdLogradouro_001.TabIndex = 55
         '
@@ -2074,14 +2075,14 @@ Partial Class frmPessoa
         Me.msknrSegmento_002.AutoRedraw = True
         Me.msknrSegmento_002.Caption = "Segmento:"
         Me.msknrSegmento_002.ConsiderNullAsZero = False
-        Me.msknrSegmento_002.DataType = PrilaLio.BravoVexDataType.Integers
+        Me.msknrSegmento_002.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.msknrSegmento_002.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.msknrSegmento_002.HelpButton = True
         Me.msknrSegmento_002.KeyPreview = True
         Me.msknrSegmento_002.Location = New System.Drawing.Point(52, 5)
         Me.msknrSegmento_002.Mask = "####"
         Me.msknrSegmento_002.Name = "msknrSegmento_002"
-        Me.msknrSegmento_002.Scrollbars = PrilaLio.BravoVexScrollbars.suHorizontal
+        Me.msknrSegmento_002.Scrollbars = PrilaLio.BravoVexScrollbars.Horizontal
         Me.msknrSegmento_002.Size = New System.Drawing.Size(117, 20)
         Me.msknrSegmento_002.TabIndex = 71
         '
@@ -2202,13 +2203,13 @@ Partial Class frmPessoa
         Me.mskcdCep_002.AutoRedraw = True
         Me.mskcdCep_002.Caption = "CEP:"
         Me.mskcdCep_002.ConsiderNullAsZero = False
-        Me.mskcdCep_002.DataType = PrilaLio.BravoVexDataType.Integers
+        Me.mskcdCep_002.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskcdCep_002.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskcdCep_002.KeyPreview = True
         Me.mskcdCep_002.Location = New System.Drawing.Point(73, 50)
         Me.mskcdCep_002.Mask = "00000-000"
         Me.mskcdCep_002.Name = "mskcdCep_002"
-        Me.mskcdCep_002.Scrollbars = PrilaLio.BravoVexScrollbars.suHorizontal
+        Me.mskcdCep_002.Scrollbars = PrilaLio.BravoVexScrollbars.Horizontal
         Me.mskcdCep_002.Size = New System.Drawing.Size(93, 20)
         Me.mskcdCep_002.TabIndex = 76
         '
@@ -2257,7 +2258,7 @@ Partial Class frmPessoa
         Me.mskcdMunicipio_002.AutoRedraw = True
         Me.mskcdMunicipio_002.Caption = "Município:"
         Me.mskcdMunicipio_002.ConsiderNullAsZero = False
-        Me.mskcdMunicipio_002.DataType = PrilaLio.BravoVexDataType.Integers
+        Me.mskcdMunicipio_002.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskcdMunicipio_002.DescriptionLength = 30
         Me.mskcdMunicipio_002.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskcdMunicipio_002.HelpButton = True
@@ -2265,7 +2266,7 @@ Partial Class frmPessoa
         Me.mskcdMunicipio_002.Location = New System.Drawing.Point(65, 16)
         Me.mskcdMunicipio_002.Mask = "#######"
         Me.mskcdMunicipio_002.Name = "mskcdMunicipio_002"
-        Me.mskcdMunicipio_002.Scrollbars = PrilaLio.BravoVexScrollbars.suHorizontal
+        Me.mskcdMunicipio_002.Scrollbars = PrilaLio.BravoVexScrollbars.Horizontal
         Me.mskcdMunicipio_002.Size = New System.Drawing.Size(475, 20)
         Me.mskcdMunicipio_002.TabIndex = 69
         '
@@ -2275,7 +2276,7 @@ Partial Class frmPessoa
         Me.mskcdLogradouro_002.AutoRedraw = True
         Me.mskcdLogradouro_002.Caption = "Logradouro:"
         Me.mskcdLogradouro_002.ConsiderNullAsZero = False
-        Me.mskcdLogradouro_002.DataType = PrilaLio.BravoVexDataType.Integers
+        Me.mskcdLogradouro_002.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskcdLogradouro_002.DescriptionLength = 30
         Me.mskcdLogradouro_002.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskcdLogradouro_002.HelpButton = True
@@ -2283,7 +2284,7 @@ Partial Class frmPessoa
         Me.mskcdLogradouro_002.Location = New System.Drawing.Point(57, 43)
         Me.mskcdLogradouro_002.Mask = "#######"
         Me.mskcdLogradouro_002.Name = "mskcdLogradouro_002"
-        Me.mskcdLogradouro_002.Scrollbars = PrilaLio.BravoVexScrollbars.suHorizontal
+        Me.mskcdLogradouro_002.Scrollbars = PrilaLio.BravoVexScrollbars.Horizontal
         Me.mskcdLogradouro_002.Size = New System.Drawing.Size(483, 20)
         Me.mskcdLogradouro_002.TabIndex = 70
         '
@@ -2612,4 +2613,5 @@ Partial Class frmPessoa
 
     End Sub
 
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
 End Class

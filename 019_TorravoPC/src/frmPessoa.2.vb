@@ -143,7 +143,7 @@ Partial Class frmPessoa
 
 			'pegando informações sobre o Advogado
 			glbSQL = "Select * from Advogado where cdPessoa = " & mskcdPessoa.Text
-			If Not supCreateRecordset(glbSQL, False, glbDatabase, glbDataBaseODBC, TipoRecordset.OpenforwardOnly, glbPlataforma, snpAdvogado) Then
+			If Not supCreateRecordset(glbSQL, False, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpAdvogado) Then
 				Exit Sub
 			End If
 			If snpAdvogado.EOF = False Then
@@ -175,7 +175,7 @@ Partial Class frmPessoa
 
 		'BUSCANDO INFORMACOES DE ENDERECOS
 		glbSQL = "Select * from Endereco where cdPessoa = " & mskcdPessoa.Text
-		If Not supCreateRecordset(glbSQL, False, glbDatabase, glbDataBaseODBC, TipoRecordset.OpenforwardOnly, glbPlataforma, snpEndereco) Then
+		If Not supCreateRecordset(glbSQL, False, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpEndereco) Then
 			Exit Sub
 		End If
 
@@ -207,14 +207,14 @@ Partial Class frmPessoa
 					glbSQL = "Select DsSegmento, cdTpLogradouro, CdBairro, cdCep from PosicaoLogradouro where cdMunicipio = " & mskcdMunicipio(lngajusta).Text
 					glbSQL = glbSQL & " AND cdLogradouro = " & mskcdLogradouro(lngajusta).Text
 					glbSQL = glbSQL & " AND nrSegmento = " & msknrSegmento(lngajusta).Text
-					If Not supCreateRecordset(glbSQL, False, glbDatabase, glbDataBaseODBC, TipoRecordset.OpenforwardOnly, glbPlataforma, snpPosicaoLogradouro) Then
+					If Not supCreateRecordset(glbSQL, False, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpPosicaoLogradouro) Then
 						Exit Sub
 					End If
 
 					' pegando o bairro
 					glbSQL = "Select nmBairro From Bairro where cdMunicipio = " & mskcdMunicipio(lngajusta).Text
 					glbSQL = glbSQL & (" AND cdBairro = " & snpPosicaoLogradouro("cdBairro").Value)
-					If Not supCreateRecordset(glbSQL, False, glbDatabase, glbDataBaseODBC, TipoRecordset.OpenforwardOnly, glbPlataforma, snpBairro) Then
+					If Not supCreateRecordset(glbSQL, False, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpBairro) Then
 						Exit Sub
 					End If
 
@@ -233,14 +233,14 @@ Partial Class frmPessoa
 					lblCep(lngajusta).Caption = VB6Methods.Format6(snpPosicaoLogradouro("cdCep").Value, "#####-###", 0, 0)
 
 					glbSQL = "Select naTpLogradouro from TipoLogradouro where cdTpLogradouro = " & snpPosicaoLogradouro("cdTpLogradouro").Value
-					If Not supCreateRecordset(glbSQL, False, glbDatabase, glbDataBaseODBC, TipoRecordset.OpenforwardOnly, glbPlataforma, snpTipoLogradouro) Then
+					If Not supCreateRecordset(glbSQL, False, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpTipoLogradouro) Then
 						Exit Sub
 					End If
 					loclblTpLogradouro = If(snpTipoLogradouro.EOF, "", snpTipoLogradouro("naTpLogradouro").Value)
 
 					glbSQL = "Select naLogradouro from Logradouro where cdMunicipio = " & mskcdMunicipio(lngajusta).Text
 					glbSQL = glbSQL & " AND cdLogradouro = " & mskcdLogradouro(lngajusta).Text
-					If Not supCreateRecordset(glbSQL, False, glbDatabase, glbDataBaseODBC, TipoRecordset.OpenforwardOnly, glbPlataforma, snpLogradouro) Then
+					If Not supCreateRecordset(glbSQL, False, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpLogradouro) Then
 						Exit Sub
 					End If
 					loclblLogradouro = snpLogradouro("naLogradouro").Value
@@ -297,7 +297,7 @@ trataErro:
 
 		'DELETANDO ENDEREÇOS CADASTRADOS A PESSOA
 		glbSQL = "Delete from Endereco WHERE cdPessoa = " & mskcdPessoa.Text
-		If Not supCreateRecordset(glbSQL, False, glbDatabase, glbDataBaseODBC, TipoRecordset.DBUseDefaultCursor, glbPlataforma) Then
+		If Not supCreateRecordset(glbSQL, False, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
 			supRollback()
 			GoTo erroGravacao
 		End If
@@ -329,7 +329,7 @@ trataErro:
 				glbSQL = glbSQL & ", nrSegmento = " & If(msknrSegmento(locIndex).Text <> "", msknrSegmento(locIndex).Text, "Null")
 				glbSQL = glbSQL & " WHERE "
 				glbSQL = glbSQL & "cdPessoa = " & mskcdPessoa.Text
-				If supCreateRecordset(glbSQL, False, glbDatabase, glbDataBaseODBC, TipoRecordset.DBUseDefaultCursor, glbPlataforma) > 0 Then
+				If supCreateRecordset(glbSQL, False, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) > 0 Then
 					supRollback()
 					GoTo erroGravacao
 				End If

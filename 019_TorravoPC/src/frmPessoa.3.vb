@@ -290,7 +290,7 @@ Partial Friend Class frmPessoa
 
         ' Deleting first means the insert below replaces the person's lawyer rows instead of
         ' adding to them. When this check fails nothing is inserted and False is returned.
-        If (Not supCreateRecordset(glbSQL, TipoExecucao_3.ADO_INDEFINIDO, glbDatabase, glbDataBaseODBC, TipoRecordset.ADO_SINGLEROW, glbPlataforma)) = 0 Then
+        If (Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma)) = 0 Then
 
             'down** somente inclui advogado caso seja preenchido o campo nrOAB e o campo sgOAB**
             If Trim(msknrOAB.Text) <> "" And Trim(msksgOAB.Text) <> "" Then
@@ -310,7 +310,7 @@ Partial Friend Class frmPessoa
                 glbSQL = glbSQL & ", " & funValorNumerico(mskcdPessoa.Text)
                 glbSQL = glbSQL & ")"
                 ' If the insert fails, the rows deleted above stay deleted and False is returned.
-                If supCreateRecordset(glbSQL, TipoExecucao_3.ADO_INDEFINIDO, glbDatabase, glbDataBaseODBC, TipoRecordset.ADO_SINGLEROW, glbPlataforma) > 0 Then
+                If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) > 0 Then
                     Exit Function
                 End If
 
@@ -338,7 +338,7 @@ Partial Friend Class frmPessoa
         ' The delete above runs first so the addresses inserted below replace the person's stored
         ' addresses instead of adding to them. When this check fails nothing is inserted and False
         ' is returned.
-        If (Not supCreateRecordset(glbSQL, TipoExecucao_3.ADO_INDEFINIDO, glbDatabase, glbDataBaseODBC, TipoRecordset.ADO_SINGLEROW, glbPlataforma)) = 0 Then
+        If (Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma)) = 0 Then
 
             ' Last slot index, so the loop covers three address slots.
             glfContador = 2
@@ -422,7 +422,7 @@ Partial Friend Class frmPessoa
                     ' The first insert that fails stops the loop and returns False. Rows already
                     ' inserted for earlier slots stay, later slots are not tried, and the deleted
                     ' addresses are not restored.
-                    If supCreateRecordset(glbSQL, TipoExecucao_3.ADO_INDEFINIDO, glbDatabase, glbDataBaseODBC, TipoRecordset.ADO_SINGLEROW, glbPlataforma) > 0 Then
+                    If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) > 0 Then
                         Exit Function
                     End If
 

@@ -104,7 +104,7 @@ Partial Class frmPessoa
                 glbSQL = "SELECT sgUF FROM UnidadeFederacao WHERE SgUF = ""NI"""
 
                 'criar snapshot
-                If Not supCreateRecordset(glbSQL, dbOpenSnapshot, glbDatabase, glbDataBaseODBC, dbReadOnly, glbPlataforma, snpUF) Then
+                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpUF) Then
                     Exit Sub
                 End If
 
@@ -135,7 +135,7 @@ Partial Class frmPessoa
             If mskcdPessoa.Text <> "" Then
                 glbSQL = glbSQL & " AND cdPessoa <> " & Val(mskcdPessoa.Text)
             End If
-            If Not supCreateRecordset(glbSQL, dbOpenSnapshot, glbDatabase, glbDataBaseODBC, dbReadOnly, glbPlataforma, snpPessoa) Then
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpPessoa) Then
                 Exit Sub
             End If
             If Not snpPessoa.EOF Then
@@ -154,7 +154,7 @@ Partial Class frmPessoa
                         glbSQL = glbSQL & " WHERE CdPessoa = " & Val(mskcdPessoa.Text)
                         glbSQL = glbSQL & " AND InTipoPessoa = 4"
 
-                        If Not supCreateRecordset(glbSQL, dbOpenSnapshot, glbDatabase, glbDataBaseODBC, dbReadOnly, glbPlataforma) Then
+                        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) Then
                             ' These lookups run before supBeginTrans, so leaving here needs no
                             ' rollback.
                             GoTo TrataErro
@@ -177,7 +177,7 @@ Partial Class frmPessoa
                         glbSQL = glbSQL & " WHERE CdPessoa = " & Val(mskcdPessoa.Text)
                         glbSQL = glbSQL & " AND InTipoPessoa = 3"
 
-                        If Not supCreateRecordset(glbSQL, dbOpenSnapshot, glbDatabase, glbDataBaseODBC, dbReadOnly, glbPlataforma) Then
+                        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) Then
                             GoTo TrataErro
                         End If
 
@@ -196,7 +196,7 @@ Partial Class frmPessoa
 
                     If cmbJuiz.ListIndex = 0 Then
                         glbSQL = "SELECT CdPessoa FROM JuizVara WHERE CdPessoa = " & Val(mskcdPessoa.Text)
-                        If Not supCreateRecordset(glbSQL, dbOpenSnapshot, glbDatabase, glbDataBaseODBC, dbReadOnly, glbPlataforma) Then
+                        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) Then
                             GoTo TrataErro
                         End If
                         If Not glbSnapShot.EOF Then
@@ -239,7 +239,7 @@ Partial Class frmPessoa
         supBeginTrans()
 
         'bloqueia todas as tabelas do banco
-        If Not funBloqueiaQualquerBanco(, "Pessoa") Then
+        If Not funBloqueiaQualquerBanco(Nothing, "Pessoa") Then
             supRollback()
             GoTo CancelaGravacao
         End If
@@ -258,8 +258,8 @@ Partial Class frmPessoa
 
             ' glbSQL here holds the statement built by subIncluirPessoas, so nothing may reassign
             ' glbSQL between that call and this one.
-            If Not supCreateRecordset(glbSQL, dbOpenSnapshot, _
-                                  glbDatabase, glbDataBaseODBC, dbAppendOnly, glbPlataforma) Then
+            If Not supCreateRecordset(glbSQL, 0, _
+                                  glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_DYNASET, glbPlataforma) Then
                 supRollback()
                 GoTo CancelaGravacao
             End If
@@ -276,8 +276,8 @@ Partial Class frmPessoa
 
             ' Same rule as the insert path: glbSQL must still hold the statement built by
             ' subAlterarPessoas.
-            If Not supCreateRecordset(glbSQL, dbOpenSnapshot, _
-                                  glbDatabase, glbDataBaseODBC, dbAppendOnly, glbPlataforma) Then
+            If Not supCreateRecordset(glbSQL, 0, _
+                                  glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_DYNASET, glbPlataforma) Then
                 supRollback()
                 GoTo CancelaGravacao
             End If
@@ -369,7 +369,7 @@ TrataErro:
 
         ' A nonzero result from supCreateRecordset is raised as error 32000 so it goes through
         ' TrataErro.
-        If supCreateRecordset(sSQL, dbOpenSnapshot, glbDatabase, glbDataBaseODBC, dbReadOnly, glbPlataforma) > 0 Then
+        If supCreateRecordset(sSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) > 0 Then
             Err.Raise(32000)
         End If
 
@@ -404,9 +404,9 @@ TrataErro:
         On Error GoTo TrataErro
 
         'disabilita os botoes abaixo do fluxo normal ao limpar o form
-        Call sbbButtonBar.set_ButtonEnabled("Grava", False)
+        sbbButtonBar.ButtonEnabled("Grava") = False
         'Botao Exclui
-        Call sbbButtonBar.set_ButtonEnabled("Exclui", False)
+        sbbButtonBar.ButtonEnabled("Exclui") = False
         'limpar todos os campos
         mskcdPessoa.Clear()
         msknmPessoa.Clear()
@@ -662,8 +662,8 @@ TrataErro:
             glbSQL = glbSQL & " AND cdLogradouro = " & Val(mskcdLogradouro(Index).Text)
 
             'cria o recordset de logradouro
-            If Not supCreateRecordset(glbSQL, dbOpenSnapshot, glbDatabase, glbDataBaseODBC, _
-                                dbReadOnly, glbPlataforma, snpLogradouro) Then
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, _
+                                LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpLogradouro) Then
                 ' If the street lookup fails, the handler simply returns and leaves the panels as
                 ' set above.
                 Exit Sub
@@ -685,8 +685,8 @@ TrataErro:
                 glbSQL = glbSQL & " AND cdLogradouro = " & Val(mskcdLogradouro(Index).Text) & " order by nrSegmento"
 
                 'monta o snapshot com a tabela segmento
-                If Not supCreateRecordset(glbSQL, dbOpenSnapshot, glbDatabase, glbDataBaseODBC, _
-                                    dbReadOnly, glbPlataforma, snpSegmento) Then
+                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, _
+                                    LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpSegmento) Then
                     Exit Sub
                 End If
                 'verificar se o segmento existe
@@ -696,7 +696,6 @@ TrataErro:
                     'fecha o recordset segmento caso a consulta não for bem sucedida
                     Call snpSegmento.Close()
                 ElseIf snpSegmento.RecordCount = 1 Then
-                    Call msknrSegmento(Index).Text()
                     'pega o nro do segmento
                     msknrSegmento(Index).Text = snpSegmento("nrSegmento").Value
                     'pega a descrição do segmento
@@ -707,8 +706,8 @@ TrataErro:
                     'pega o nome do tipo do logradouro
                     glbSQL = "Select naTpLogradouro from TipoLogradouro where cdTpLogradouro = " & snpSegmento("cdTpLogradouro").Value
                     'monta o Recordset com a tabela tipo Logradouro
-                    If Not supCreateRecordset(glbSQL, dbOpenSnapshot, glbDatabase, glbDataBaseODBC, _
-                                        dbReadOnly, glbPlataforma, snpTpLogradouro) Then
+                    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, _
+                                        LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpTpLogradouro) Then
                         Exit Sub
                     End If
                     ' An unknown street type leaves the type name empty instead of stopping the
@@ -724,8 +723,8 @@ TrataErro:
                     glbSQL = "Select nmBairro From Bairro where cdMunicipio = " & Val(mskcdMunicipio(Index).Text)
                     glbSQL = glbSQL & " AND cdBairro = " & snpSegmento("cdBairro").Value
 
-                    If Not supCreateRecordset(glbSQL, dbOpenSnapshot, glbDatabase, glbDataBaseODBC, _
-                                        dbReadOnly, glbPlataforma, snpBairro) Then
+                    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, _
+                                        LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpBairro) Then
                         Exit Sub
                     End If
 

@@ -85,6 +85,51 @@ Trata_Erro:
         End Select
     End Sub
 
+    ''' <summary>
+    ''' A stored person is shown; a code nobody has, or no code, starts a new person that Grava
+    ''' inserts (with no code, under the next number). The code is then locked until Limpa.
+    ''' </summary>
+    Private Sub mskcdPessoa_Leave() Handles mskcdPessoa.Leave
+        On Error GoTo Trata_Erro
+
+        If Not supValidaCampo(mskcdPessoa) Then Exit Sub
+
+        If Val(mskcdPessoa.Text) = 0 Then
+            locNovoRegistro = True
+            locNovaPessoaInformada = False
+            sbbButtonBar.ButtonEnabled("Exclui") = False
+        Else
+            glbSQL = "Select * from Pessoa where cdPessoa = " & CLng(Val(mskcdPessoa.Text))
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpPessoa) Then Exit Sub
+
+            If snpPessoa.EOF Then
+                locNovoRegistro = True
+                locNovaPessoaInformada = True
+                sbbButtonBar.ButtonEnabled("Exclui") = False
+            Else
+                locNovoRegistro = False
+                locNovaPessoaInformada = False
+                Call MostraDados()
+            End If
+
+            Call snpPessoa.Close()
+        End If
+
+        mskcdPessoa.Enabled = False
+        Call supVoltaCampo(msknmPessoa)
+
+        Exit Sub
+
+Trata_Erro:
+        Screen6.MousePointer = 0
+        Select Case supVerificaErro(Err())
+            Case 1
+                Resume
+            Case 2
+                Call supLimpaForm(Me)
+        End Select
+    End Sub
+
     Private Sub mskdtAbertura_Leave() Handles mskdtAbertura.Leave
 
         If supValidaCampo(mskdtAbertura) Then
@@ -219,7 +264,7 @@ Trata_Erro:
             glbSQL = "Select * from Pessoa " &
                      "where nrContribuinteGlobal = """ & Replace(mskContrGlobal.Text, """", """""") & """"
 
-            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.TIPO_RECORDSET_AUTO, glbPlataforma, snpPessoa) Then Exit Sub
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpPessoa) Then Exit Sub
 
             If Not snpPessoa.EOF Then
                 ' When the current person has no code yet, no question is asked and the person who
@@ -334,7 +379,7 @@ Trata_Erro:
                 glbSQL = glbSQL & " AND nrSegmento = " & msknrSegmento(Index).Text
             End If
 
-            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.TIPO_RECORDSET_AUTO, glbPlataforma, rsPosLogra) Then Exit Sub
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, rsPosLogra) Then Exit Sub
 
             If Not rsPosLogra.EOF Then
                 CType(lbldsSegmento(Index), VB6Label).Caption = If(rsPosLogra("DsSegmento").Value <> "", Trim(CStr(rsPosLogra("DsSegmento").Value)), "")
@@ -343,7 +388,7 @@ Trata_Erro:
                 CType(lblCep(Index), VB6Label).Caption = VB6Methods.Format6(rsPosLogra("cdCep").Value, "#####-###", 0, 0)
 
                 glbSQL = "Select naTpLogradouro from TipoLogradouro where cdTpLogradouro = " & rsPosLogra("cdTpLogradouro").Value
-                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.TIPO_RECORDSET_AUTO, glbPlataforma, rsTpLogradouro) Then Exit Sub
+                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, rsTpLogradouro) Then Exit Sub
                 loclblTpLogradouro = If(rsTpLogradouro.EOF, "", rsTpLogradouro("naTpLogradouro").Value)
 
                 mskcdLogradouro(Index).Description = loclblTpLogradouro & " " & loclblLogradouro
@@ -351,7 +396,7 @@ Trata_Erro:
                 glbSQL = "Select nmBairro " & "From Bairro " & "where cdMunicipio = " & mskcdMunicipio(Index).Text
                 glbSQL = glbSQL & " AND cdBairro = " & rsPosLogra("cdBairro").Value
 
-                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.TIPO_RECORDSET_AUTO, glbPlataforma, rsBairro) Then Exit Sub
+                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, rsBairro) Then Exit Sub
                 ' A segment whose district is missing still loads; the label shows a
                 ' not-registered text instead of failing.
                 CType(lblnmBairro(Index), VB6Label).Caption = If(rsBairro.EOF, "Bairro não cadastrado", rsBairro("nmBairro").Value)
@@ -428,7 +473,7 @@ Trata_Erro:
 
             ' A successful creation returns True. Not True is False, which equals 0, so the
             ' duplicate check runs only when the recordset was opened.
-            If (Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.TIPO_RECORDSET_AUTO, glbPlataforma, rsCPFCNPJ)) = 0 Then
+            If (Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, rsCPFCNPJ)) = 0 Then
                 If Not rsCPFCNPJ.EOF Then
                     Call supSMsgBox("Existe outra pessoa cadastrada com este número de " & parTipoValor & ". " & Chr(10) & "Pessoa: " & rsCPFCNPJ("cdPessoa").Value & "/" & rsCPFCNPJ("nmPessoa").Value, 48)
                     funCPFCNPJDuplicado = True

@@ -29,7 +29,7 @@ Partial Class frmPessoa
             glbSQL = "SELECT sgUF FROM UnidadeFederacao WHERE SgUF = " & Chr(34) & "NI" & Chr(34)
             ' If the recordset cannot be opened the handler leaves silently, with the field still
             ' empty.
-            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, dbOpenSnapshot, glbPlataforma, snpUF) Then Exit Sub
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpUF) Then Exit Sub
             ' EOF means the table has no "NI" row, so the state becomes mandatory and focus goes
             ' back to the field.
             If Not (snpUF.EOF) Then

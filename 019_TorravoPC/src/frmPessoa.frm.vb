@@ -14,7 +14,7 @@ Imports DRAVIREL.Integracao.Proxies
 Imports System.ServiceModel
 
 Partial Friend Class frmPessoa
-	Inherits SUForm
+	Inherits PrilaLio.SUForm
 	
 	Private Sub Form_Paint()
 		
@@ -499,7 +499,7 @@ Partial Friend Class frmPessoa
 		
 		'--- Verifica existencia de processos para a pessoa
 		glbSQL = "Select * from PessoaProcesso where cdPessoa = " & Val(mskcdPessoa.Text)
-		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.enmTpRSForwar, glbPlataforma, rstLocal) Then Exit Sub
+		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, rstLocal) Then Exit Sub
 		
 		If Not rstLocal.EOF Then
 			supSMsgBox("Não é permitida a exclusão. Existem processos cadastrados para esta pessoa!", vbExclamation)
@@ -510,7 +510,7 @@ Partial Friend Class frmPessoa
 		rstLocal.Close()
 		'--- Verifica existencia de certidões para a pessoa
 		glbSQL = "Select * from Certidao where cdPessoa = " & Val(mskcdPessoa.Text)
-		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.enmTpRSForwar, glbPlataforma, rstLocal) Then Exit Sub
+		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, rstLocal) Then Exit Sub
 		
 		If Not rstLocal.EOF Then
 			supSMsgBox("Não é permitida a exclusão. Existem certidões cadastradas para esta pessoa!", vbExclamation)
@@ -521,7 +521,7 @@ Partial Friend Class frmPessoa
 		rstLocal.Close()
 		'--- Verifica existencia de compromisso na agenda para a pessoa
 		glbSQL = "Select * from Agenda where cdPessoa = " & Val(mskcdPessoa.Text)
-		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.enmTpRSForwar, glbPlataforma, rstLocal) Then Exit Sub
+		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, rstLocal) Then Exit Sub
 		
 		If Not rstLocal.EOF Then
 			supSMsgBox("Não é permitida a exclusão. Existem compromissos na agenda cadastrados para esta pessoa!", vbExclamation)
@@ -533,7 +533,7 @@ Partial Friend Class frmPessoa
 		
 		'--- Verifica existencia de customização de agenda
 		glbSQL = "Select * from AgendaCustomizacao where cdPessoa = " & Val(mskcdPessoa.Text)
-		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.enmTpRSForwar, glbPlataforma, rstLocal) Then Exit Sub
+		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, rstLocal) Then Exit Sub
 		
 		If Not rstLocal.EOF Then
 			supSMsgBox("Não é permitida a exclusão. Existe Customização da Agenda para esta pessoa!", vbExclamation)
@@ -545,7 +545,7 @@ Partial Friend Class frmPessoa
 		
 		'--- Verifica existencia de pessoas autorizadas em agenda
 		glbSQL = "Select * from AgendaAutorizacao where cdPessoaAgenda = " & Val(mskcdPessoa.Text)
-		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.enmTpRSForwar, glbPlataforma, rstLocal) Then Exit Sub
+		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, rstLocal) Then Exit Sub
 		
 		
 		If Not rstLocal.EOF Then
@@ -563,7 +563,7 @@ Partial Friend Class frmPessoa
 		glbSQL = glbSQL & " FROM  AgendaAutorizacao,Pessoa  "
 		glbSQL = glbSQL & " WHERE AgendaAutorizacao.cdPessoaAutorizada = " & Val(mskcdPessoa.Text)
 		glbSQL = glbSQL & "   AND Pessoa.cdPessoa = AgendaAutorizacao.cdPessoaAgenda"
-		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.enmTpRSForwar, glbPlataforma, rstLocal) Then Exit Sub
+		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, rstLocal) Then Exit Sub
 		
 		If Not rstLocal.EOF Then
 			' The owner's fields are read here, before the recordset is closed.
@@ -576,7 +576,7 @@ Partial Friend Class frmPessoa
 		
 		'--- Verifica existencia de vinculo com a tabela pessoa usuario
 		glbSQL = "Select * from PessoaUsuario where cdPessoa = " & Val(mskcdPessoa.Text)
-		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.enmTpRSForwar, glbPlataforma, rstLocal) Then Exit Sub
+		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, rstLocal) Then Exit Sub
 		
 		If Not rstLocal.EOF Then
 			supSMsgBox("Não é permitida a exclusão. Existe vínculo entre a Pessoa e Usuário!", vbExclamation)
@@ -588,7 +588,7 @@ Partial Friend Class frmPessoa
 		
 		'--- Verifica existencia de juiz vinculado em uma vara
 		glbSQL = "Select * from JuizVara where cdPessoa = " & Val(mskcdPessoa.Text)
-		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.enmTpRSForwar, glbPlataforma, rstLocal) Then Exit Sub
+		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, rstLocal) Then Exit Sub
 		
 		If Not rstLocal.EOF Then
 			supSMsgBox("Não é permitida a exclusão. A pessoa está cadastrada como Juiz e vinculada em uma Vara!", vbExclamation)
@@ -600,7 +600,7 @@ Partial Friend Class frmPessoa
 		
 		'--- Verifica existencia de pessoa parametrizada como autor padrão
 		glbSQL = "Select * from ParametroSistema where cdPessoaAutorPadrao = " & Val(mskcdPessoa.Text)
-		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.enmTpRSForwar, glbPlataforma, rstLocal) Then Exit Sub
+		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, rstLocal) Then Exit Sub
 		
 		If Not rstLocal.EOF Then
 			supSMsgBox("Não é permitida a exclusão. A pessoa está parametrizada com autor padrão!", vbExclamation)
@@ -622,21 +622,21 @@ Partial Friend Class frmPessoa
 		
 		'--- Exclui o relacionamento entre cliente e endereco
 		glbSQL = "Delete from Endereco WHERE cdPessoa = " & Val(mskcdPessoa.Text)
-		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.enmTpRSAction, glbPlataforma) Then
+		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
 			supRollback()
 			Exit Sub
 		End If
 		
 		'--- Exclui vínculo com advogado
 		glbSQL = "Delete from Advogado WHERE cdPessoa = " & Val(mskcdPessoa.Text)
-		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.enmTpRSAction, glbPlataforma) Then
+		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
 			supRollback()
 			Exit Sub
 		End If
 		
 		
 		glbSQL = "Delete from Pessoa where cdPessoa = " & Val(mskcdPessoa.Text)
-		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.enmTpRSAction, glbPlataforma) Then
+		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
 			supRollback()
 			Exit Sub
 		End If

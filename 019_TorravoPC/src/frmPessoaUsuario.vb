@@ -22,13 +22,13 @@ Friend Class frmPessoaUsuario
         If Not supConfirmaExclusao() Then supVoltaCampo(mskcdPessoa) : Exit Sub
         glbSQL = "SELECT * FROM AgendaCustomizacao "
         glbSQL = glbSQL & " WHERE cdPessoa = " & CStr(Val(mskcdPessoa.Text))
-        If Not supCreateRecordset(glbSQL, 0UI, glbDatabase, glbDataBaseODBC, TipoRecordset.adLockReadOnly, glbPlataforma, Rst) Then
+        If Not supCreateRecordset(glbSQL, 0UI, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, Rst) Then
             Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault : Exit Sub
         End If
         ' Any AgendaCustomizacao row for the person blocks the delete. This check runs before the
         ' transaction starts, so there is nothing to roll back.
         If Rst.EOF = False Then
-            supSMsgBox("Não é possível excluir o vínculo. Existem Agendas Customizadas para esta pessoa!", MB_ICONEXCLAMATION)
+            supSMsgBox("Não é possível excluir o vínculo. Existem Agendas Customizadas para esta pessoa!", vbExclamation)
             supVoltaCampo(mskcdPessoa) : Exit Sub
         End If
         If Not supVerificaAutorizacao(sbbButtonBar.Menu, sbbButtonBar.ActiveButton.Name) Then Exit Sub
@@ -42,7 +42,7 @@ Friend Class frmPessoaUsuario
         glbSQL = "DELETE FROM PessoaUsuario WHERE cdPessoa = " & CStr(Val(mskcdPessoa.Text))
         glbSQL = glbSQL & " AND cdUsuario = " & CStr(Val(mskcdUsuario.Text))
         ' A result above zero rolls back the delete together with the log entry written before it.
-        If supCreateRecordset(glbSQL, 0UI, glbDatabase, glbDataBaseODBC, TipoRecordset.adLockOptimistic, glbPlataforma) > 0L Then
+        If supCreateRecordset(glbSQL, 0UI, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) > 0L Then
             supRollback() : Exit Sub
         End If
         supCommitTrans()
@@ -51,8 +51,8 @@ Friend Class frmPessoaUsuario
 PegaErro:
         ' RESUME_ retries the failing statement. SUSQL_ clears the form.
         Select Case supVerificaErro(Err)
-            Case ENUM_Err.RESUME_ : Resume
-            Case ENUM_Err.SUSQL_ : supLimpaForm(Me)
+            Case 1 : Resume
+            Case 2 : supLimpaForm(Me)
         End Select
     End Sub
 
@@ -71,7 +71,7 @@ PegaErro:
 
         On Error GoTo PegaErro
         glbSQL = "SELECT * FROM PessoaUsuario"
-        If Not supCreateRecordset(glbSQL, 0UI, glbDatabase, glbDataBaseODBC, TipoRecordset.adLockReadOnly, glbPlataforma, Rst) Then
+        If Not supCreateRecordset(glbSQL, 0UI, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, Rst) Then
             Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault : Exit Sub
         End If
         If Rst.EOF = False Then
@@ -80,11 +80,11 @@ PegaErro:
                 ' row (5, 9), saving (5, 10) or (6, 9) is rejected, while saving (5, 9) sets
                 ' locAlterou.
                 If Val(Rst.Item("cdPessoa").Value) = mskcdPessoa.Text And Val(Rst.Item("cdusuario").Value) <> mskcdUsuario.Text Then
-                    supSMsgBox("Vínculo não permitido. Pessoa já está vinculada a um usuário!", MB_ICONEXCLAMATION)
+                    supSMsgBox("Vínculo não permitido. Pessoa já está vinculada a um usuário!", vbExclamation)
                     Rst.Close() : Exit Sub
                 End If
                 If Val(Rst.Item("cdPessoa").Value) <> mskcdPessoa.Text And Val(Rst.Item("cdusuario").Value) = mskcdUsuario.Text Then
-                    supSMsgBox("Vínculo não permitido. Usuário já está vinculado a uma pessoa!", MB_ICONEXCLAMATION)
+                    supSMsgBox("Vínculo não permitido. Usuário já está vinculado a uma pessoa!", vbExclamation)
                     Rst.Close() : Exit Sub
                 End If
                 If Val(Rst.Item("cdPessoa").Value) = mskcdPessoa.Text And Val(Rst.Item("cdusuario").Value) = mskcdUsuario.Text Then
@@ -114,7 +114,7 @@ PegaErro:
             glbSQL = glbSQL & CStr(Val(mskcdPessoa.Text))
             glbSQL = glbSQL & ", " & CStr(Val(mskcdUsuario.Text))
             glbSQL = glbSQL & ")"
-            If Not supCreateRecordset(glbSQL, 0UI, glbDatabase, glbDataBaseODBC, TipoRecordset.adLockOptimistic, glbPlataforma) Then
+            If Not supCreateRecordset(glbSQL, 0UI, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
                 supRollback() : Exit Sub
             End If
         Else
@@ -125,7 +125,7 @@ PegaErro:
             glbSQL = glbSQL & "cdUsuario = " & CStr(Val(mskcdUsuario.Text))
             glbSQL = glbSQL & " WHERE "
             glbSQL = glbSQL & "cdPessoa = " & CStr(Val(mskcdPessoa.Text))
-            If Not supCreateRecordset(glbSQL, 0UI, glbDatabase, glbDataBaseODBC, TipoRecordset.adLockOptimistic, glbPlataforma) Then
+            If Not supCreateRecordset(glbSQL, 0UI, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
                 supRollback() : Exit Sub
             End If
         End If
@@ -136,8 +136,8 @@ PegaErro:
 PegaErro:
         Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
-            Case ENUM_Err.RESUME_ : Resume
-            Case ENUM_Err.SUSQL_ : supLimpaForm(Me)
+            Case 1 : Resume
+            Case 2 : supLimpaForm(Me)
         End Select
     End Sub
 
@@ -150,8 +150,8 @@ PegaErro:
 PegaErro:
         Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
-            Case ENUM_Err.RESUME_ : Resume
-            Case ENUM_Err.SUSQL_ : supLimpaForm(Me)
+            Case 1 : Resume
+            Case 2 : supLimpaForm(Me)
         End Select
     End Sub
 
@@ -173,8 +173,8 @@ PegaErro:
 PegaErro:
         Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
-            Case ENUM_Err.RESUME_ : Resume
-            Case ENUM_Err.SUSQL_ : supLimpaForm(Me)
+            Case 1 : Resume
+            Case 2 : supLimpaForm(Me)
         End Select
     End Sub
 
@@ -193,8 +193,8 @@ PegaErro:
 PegaErro:
         Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
-            Case ENUM_Err.RESUME_ : Resume
-            Case ENUM_Err.SUSQL_ : supLimpaForm(Me)
+            Case 1 : Resume
+            Case 2 : supLimpaForm(Me)
         End Select
     End Sub
 
@@ -216,8 +216,8 @@ PegaErro:
 PegaErro:
         Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
-            Case ENUM_Err.RESUME_ : Resume
-            Case ENUM_Err.SUSQL_ : supLimpaForm(Me)
+            Case 1 : Resume
+            Case 2 : supLimpaForm(Me)
         End Select
     End Sub
 
@@ -235,13 +235,13 @@ PegaErro:
         ' An empty person field passes with an empty name. Only a non-empty code with no matching
         ' name is rejected.
         If lblNmPessoa.Caption = "" And mskcdPessoa.Text <> "" Then
-            supSMsgBox("Pessoa não cadastrada!", MB_ICONEXCLAMATION)
+            supSMsgBox("Pessoa não cadastrada!", vbExclamation)
             supVoltaCampo(mskcdPessoa) : Exit Sub
         End If
         If mskcdPessoa.Text <> "" Then
             glbSQL = "SELECT * FROM PessoaUsuario "
             glbSQL = glbSQL & " WHERE cdPessoa = " & CStr(Val(mskcdPessoa.Text))
-            If Not supCreateRecordset(glbSQL, 0UI, glbDatabase, glbDataBaseODBC, TipoRecordset.adLockReadOnly, glbPlataforma, Rst) Then
+            If Not supCreateRecordset(glbSQL, 0UI, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, Rst) Then
                 Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault : Exit Sub
             End If
             If Rst.EOF() = False Then
@@ -260,8 +260,8 @@ PegaErro:
 PegaErro:
         Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
-            Case ENUM_Err.RESUME_ : Resume
-            Case ENUM_Err.SUSQL_ : supLimpaForm(Me)
+            Case 1 : Resume
+            Case 2 : supLimpaForm(Me)
         End Select
     End Sub
 
@@ -279,8 +279,8 @@ PegaErro:
 PegaErro:
         Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
-            Case ENUM_Err.RESUME_ : Resume
-            Case ENUM_Err.SUSQL_ : supLimpaForm(Me)
+            Case 1 : Resume
+            Case 2 : supLimpaForm(Me)
         End Select
     End Sub
 
@@ -291,7 +291,7 @@ PegaErro:
             ' An unknown user code leaves an empty caption and sends focus back to the field.
             lblnmUsuario.Caption = ProcuraUsuario(mskcdUsuario.Text)
             If lblnmUsuario.Caption = "" And mskcdUsuario.Text <> "" Then
-                supSMsgBox("Usuário não cadastrado!", MB_ICONEXCLAMATION)
+                supSMsgBox("Usuário não cadastrado!", vbExclamation)
                 supVoltaCampo(mskcdUsuario) : Exit Sub
             End If
         Else
@@ -301,8 +301,8 @@ PegaErro:
 PegaErro:
         Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
-            Case ENUM_Err.RESUME_ : Resume
-            Case ENUM_Err.SUSQL_ : supLimpaForm(Me)
+            Case 1 : Resume
+            Case 2 : supLimpaForm(Me)
         End Select
     End Sub
 

@@ -395,7 +395,7 @@ goTratErro:
                     'Verifica se digitou CPF ou código da pessoa
                     glbSQL = "Select cdPessoa, naPessoa, nrCnpjCpf from Pessoa " & "WHERE cdPessoa = " & If(IsNumeric(Value), Value, "0")
 
-                    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, gkReadOnly, glbPlataforma, snpPessoaCpfCpnj) Then
+                    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpPessoaCpfCpnj) Then
                         Exit Sub
                     End If
 
@@ -468,7 +468,7 @@ goTratErro:
                 'Carrega dados referentes a pessoa
                 glbSQL = "Select * from Pessoa where cdPessoa = " & CType(locProcesso_PessoaClientes(Row).cdPessoa, String)
 
-                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, gkReadOnly, glbPlataforma, snpPessoa) Then
+                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpPessoa) Then
                     VisualBasic6_Support.Screen6.MousePointer = vbDefault
                     Exit Sub
                 End If

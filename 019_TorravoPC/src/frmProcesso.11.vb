@@ -10,8 +10,6 @@ Imports VisualBasic6_Support
 Partial Friend Class frmProcesso
     Inherits PrilaLio.SUForm
 
-    Private Property CertidaoDividaAtivaControlador As ICertidaoDividaAtivaControlador
-    Private Property Controlador As IProcessoControlador
 
 
     Private Sub ExcluiLinhaPessoaOutras()
@@ -319,7 +317,7 @@ TrataErro:
                  "FROM Pessoa " &
                  "WHERE cdPessoa = " & Val(PPESSOA)
 
-        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, supRecordset_forward, glbPlataforma) = True Then
+        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) = True Then
 
             If Not glbSnapShot.EOF Then
                 funProcuranmPessoa = glbSnapShot("naPessoa").Value
@@ -351,7 +349,7 @@ TrataErro:
         ' True only when a matching row exists.
         glbSQL = String.Format("SELECT TOP 1 1 FROM CERTIDAO_DIVIDA_ATIVA WHERE ANO = {0} AND NUMERO = {1}", CLng(Val(pAnoCertidao)), CLng(Val(pNumeroCertidao)))
 
-        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, supRecordset_forward, glbPlataforma) = True Then
+        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) = True Then
             If Not glbSnapShot.EOF Then
                 funProcuraCertidao = True
             End If
@@ -400,7 +398,7 @@ TrataErro:
             SQL &= $" AND CP.ID_PROCESSO_CDPROCESSO <> {CLng(Val(mskcdProcesso.Text))}"
         End If
 
-        If supCreateRecordset(SQL, 0, glbDatabase, glbDataBaseODBC, supRecordset_forward, glbPlataforma) = True Then
+        If supCreateRecordset(SQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) = True Then
             If Not glbSnapShot.EOF Then
 
                 glbSnapShot.Close()

@@ -46,7 +46,7 @@ Partial Friend Class frmProcesso
                         ' Longer entries go through this lookup before being accepted. The query
                         ' filters on cdPessoa using the numeric value of the entry.
                         glbSQL = "Select cdPessoa, naPessoa, nrCnpjCpf from Pessoa WHERE cdPessoa = " & Val(Value)
-                        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma, snpPessoaCpfCpnj) Then
+                        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpPessoaCpfCpnj) Then
                             Exit Sub
                         End If
                         If Not snpPessoaCpfCpnj.EOF Then
@@ -125,7 +125,7 @@ Partial Friend Class frmProcesso
                     ' Loads birth date, tax id and e-mail of the linked person. A null birth date
                     ' becomes "" and a null tax id becomes 0.
                     glbSQL = "Select * from Pessoa where cdPessoa = " & locProcesso_PessoaOutras(Row).cdPessoa
-                    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma, snpPessoa) Then
+                    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpPessoa) Then
                         Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
                         Exit Sub
                     End If

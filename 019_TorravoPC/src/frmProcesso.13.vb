@@ -242,7 +242,7 @@ er_trgTJERepresProcesso:
 
         ' Not of True or -1 gives 0, so the recordset is read only when supCreateRecordset returns
         ' that value.
-        If (Not supCreateRecordset(linSql, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenDynaset, glbPlataforma, lorTipoPrefixoPasta)) = 0 Then
+        If (Not supCreateRecordset(linSql, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, lorTipoPrefixoPasta)) = 0 Then
             If Not lorTipoPrefixoPasta.EOF Then
                 inUsaPrefixoPasta = True
                 Do While lorTipoPrefixoPasta.EOF = False
@@ -268,7 +268,7 @@ er_trgTJERepresProcesso:
         ' When no row matches, a single space is returned, not an empty string.
         lnmTipoPrefixoPasta = " "
 
-        If (Not supCreateRecordset(linSql, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenDynaset, glbPlataforma, lorTipoPrefixoPasta)) = 0 Then
+        If (Not supCreateRecordset(linSql, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, lorTipoPrefixoPasta)) = 0 Then
             If Not lorTipoPrefixoPasta.EOF Then
                 lnmTipoPrefixoPasta = lorTipoPrefixoPasta("cdTipoPrefixoPasta").Value & "-" _
                                         & lorTipoPrefixoPasta("dsTipoPrefixoPasta").Value

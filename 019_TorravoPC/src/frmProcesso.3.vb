@@ -194,7 +194,7 @@ TrataErro:
         ProcuraTipoAcao = ""
 
         glbSQL = "SELECT DSTIPOACAO FROM TIPOACAO WHERE CDAREA = " & Val(PAREA) & " AND CDTIPOACAO = " & Val(PTIPOACAO)
-        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, supdbOpenSnapshot, glbPlataforma) = -1 Then
+        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) = -1 Then
             If Not glbSnapShot.EOF Then
                 ProcuraTipoAcao = glbSnapShot("dsTipoAcao").Value
             End If
@@ -271,7 +271,7 @@ TrataErro:
             glbSQL = glbSQL & " WHERE "
             glbSQL = glbSQL & " cdProcesso = " & mskcdProcesso.Text
 
-            If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, supdbOpenDynaset, glbPlataforma) > 0 Then
+            If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) > 0 Then
                 Exit Function
             End If
 
@@ -282,7 +282,7 @@ TrataErro:
                 glbSQL = glbSQL & " dtAnoCertidao = " & locProcesso_Certidao(locContador).AnoCertidao
                 glbSQL = glbSQL & " AND nrCertidao = " & locProcesso_Certidao(locContador).nrCertidao
 
-                If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, supdbOpenDynaset, glbPlataforma) > 0 Then
+                If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) > 0 Then
                     Exit Function
                 End If
             Next
@@ -311,7 +311,7 @@ TrataErro:
         funIncluirPessoaProcesso = False
 
         glbSQL = "DELETE FROM PessoaProcesso WHERE cdProcesso = " & mskcdProcesso.Text
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, supdbOpenDynaset, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             Exit Function
         End If
 
@@ -336,7 +336,7 @@ TrataErro:
                 glbSQL = glbSQL & ", ""S"""
 
                 glbSQL = glbSQL & ")"
-                If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, supdbOpenDynaset, glbPlataforma) > 0 Then
+                If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) > 0 Then
                     Exit Function
                 End If
             End If
@@ -363,7 +363,7 @@ TrataErro:
                 End If
                 glbSQL = glbSQL & ", " & "Null"
                 glbSQL = glbSQL & ")"
-                If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, supdbOpenDynaset, glbPlataforma) > 0 Then
+                If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) > 0 Then
                     Exit Function
                 End If
             End If

@@ -5,7 +5,7 @@ Imports PrilaLio
 Imports IXRORA.Dominio
 
 Partial Class frmProcesso
-    Inherits SUForm
+    Inherits PrilaLio.SUForm
 
 
     'Objetos de Acessos ao Banco de Dados
@@ -56,7 +56,7 @@ Partial Class frmProcesso
 ' Any other result ends the procedure with the grids as they stand.
 Err_Form:
 
-        Screen.MousePointer = vbDefault
+        Screen6.MousePointer = vbDefault
         Select Case supVerificaErro(Err)
             Case 1
                 Resume
@@ -87,9 +87,9 @@ Err_Form:
         ' If the query cannot be opened, the procedure leaves and the grid keeps its previous
         ' rows.
         If Not supCreateRecordset(glbSQL, 0, _
-        glbDatabase, glbDataBaseODBC, dbOpenForwardOnly, glbPlataforma, snpPessoa) Then
+        glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpPessoa) Then
 
-            Screen.MousePointer = vbDefault
+            Screen6.MousePointer = vbDefault
 
             Exit Sub
 
@@ -157,7 +157,7 @@ Err_Form:
 
 Err_Form:
 
-        Screen.MousePointer = vbDefault
+        Screen6.MousePointer = vbDefault
 
         Select Case supVerificaErro(Err)
             Case 1
@@ -188,9 +188,9 @@ Err_Form:
         glbSQL = glbSQL & " AND PessoaProcesso.incliente is Null"
 
         If Not supCreateRecordset(glbSQL, 0, _
-        glbDatabase, glbDataBaseODBC, dbOpenForwardOnly, glbPlataforma, snpPessoa) Then
+        glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpPessoa) Then
 
-            Screen.MousePointer = vbDefault
+            Screen6.MousePointer = vbDefault
 
             Exit Sub
 
@@ -259,7 +259,7 @@ Err_Form:
 
 Err_Form:
 
-        Screen.MousePointer = vbDefault
+        Screen6.MousePointer = vbDefault
 
         Select Case supVerificaErro(Err)
             Case 1
@@ -325,7 +325,7 @@ Err_Form:
 
 Err_Form:
 
-        Screen.MousePointer = vbDefault
+        Screen6.MousePointer = vbDefault
 
         Select Case supVerificaErro(Err)
             Case 1
@@ -354,7 +354,7 @@ Err_Form:
         Exit Sub
 
 Err_Form:
-        Screen.MousePointer = vbDefault
+        Screen6.MousePointer = vbDefault
         Select Case supVerificaErro(Err)
             Case 1
                 Resume
@@ -380,7 +380,7 @@ Err_Form:
 
 Err_Form:
 
-        Screen.MousePointer = vbDefault
+        Screen6.MousePointer = vbDefault
         Select Case supVerificaErro(Err)
             Case 1
                 Resume
@@ -450,9 +450,9 @@ Err_Form:
             glbSQL = glbSQL & " ORDER BY dsTipoPessoa "
 
             If Not supCreateRecordset(glbSQL, 0, _
-            glbDatabase, glbDataBaseODBC, dbOpenForwardOnly, glbPlataforma, snpTipoPessoa) Then
+            glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpTipoPessoa) Then
 
-                Screen.MousePointer = vbDefault
+                Screen6.MousePointer = vbDefault
 
                 Exit Sub
 
@@ -482,9 +482,9 @@ Err_Form:
             ' Reuses snpTipoPessoa, which was closed above, so the first list is complete before
             ' the second query opens.
             If Not supCreateRecordset(glbSQL, 0, _
-            glbDatabase, glbDataBaseODBC, dbOpenForwardOnly, glbPlataforma, snpTipoPessoa) Then
+            glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpTipoPessoa) Then
 
-                Screen.MousePointer = vbDefault
+                Screen6.MousePointer = vbDefault
 
                 Exit Sub
 

@@ -25,7 +25,7 @@ Imports IXRORA.Dominio
 #End Region
 
 Partial Friend Class frmProcesso
-	Inherits SUForm
+	Inherits PrilaLio.SUForm
 
 #Region " Controles de Pasta "
 
@@ -85,7 +85,7 @@ Private Sub mskTJENivelSigilo_ClickButton() Handles mskTJENivelSigilo.ButtonClic
 	Exit Sub
 
 ERRO:
-	Screen.MousePointer = MousePointerConstants.vbDefault
+	Screen6.MousePointer = MousePointerConstants.vbDefault
 	' Result 1 retries the failing statement with Resume. Result 2 clears the form. Any other
 	' result just leaves the handler.
 	Select Case supVerificaErro(Err)
@@ -122,7 +122,7 @@ Private Sub mskTJENivelSigilo_Leave() Handles mskTJENivelSigilo.Leave
 	Exit Sub
 
 ERRO:
-	Screen.MousePointer = MousePointerConstants.vbDefault
+	Screen6.MousePointer = MousePointerConstants.vbDefault
 	Select Case supVerificaErro(Err)
 		Case 1
 			Resume
@@ -414,7 +414,7 @@ End Sub
 					Dim mensagem = String.Format("O Processo será integrado ao {0}. {1}Esta rotina pode levar alguns minutos.", If(glfTJEPossuiIntegracao, "TJE", "SAJ"), Chr(10))
 					supSMsgBox(mensagem, vbInformation)
 
-					Screen.MousePointer = MousePointerConstants.vbHourglass
+					Screen6.MousePointer = MousePointerConstants.vbHourglass
 					' The form is disabled while documents are generated and sent, which can take
 					' minutes.
 					Me.Enabled = False
@@ -430,7 +430,7 @@ End Sub
 						supSMsgBox("Processo não foi integrado. Houve um problema na geração dos documentos.", vbInformation)
 					End If
 					Me.Enabled = True
-					Screen.MousePointer = MousePointerConstants.vbDefault
+					Screen6.MousePointer = MousePointerConstants.vbDefault
 				End If
 			End If
 
@@ -585,7 +585,7 @@ End Sub
 			.Assunto = mskcdAssunto.Text
 			.Orgao = If(String.IsNullOrWhiteSpace(mskcdOrgao.Text), 0, mskcdOrgao.Text)
 			.Vara = If(String.IsNullOrWhiteSpace(mskcdVara.Text), 0, mskcdVara.Text)
-			.Natureza = If(cmbInNatureza.ListIndex = 0, NaturezaProcesso.Administrativo, NaturezaProcesso.Judicial)
+			.Natureza = If(cmbInNatureza.ListIndex = 0, Global.IXRORA.Controlador.NaturezaProcesso.Administrativo, Global.IXRORA.Controlador.NaturezaProcesso.Judicial)
 			.Situacao = situacao
 			' Blank dates are sent as Date.MinValue.
 			.DataInclusao = If(String.IsNullOrWhiteSpace(mskdtInclusao.Text), Date.MinValue, mskdtInclusao.Text)
@@ -600,14 +600,14 @@ End Sub
 			.ValorEstimado = If(String.IsNullOrWhiteSpace(mskvlEstimado.Text), 0, mskvlEstimado.Text)
 			' Combo index 0 means not configured, so the enum value is ListIndex - 1. For example,
 			' index 2 gives value 1.
-			.ProbabilidadePerda = If(cmbProbabilidadePerda.ListIndex <= 0, ProbabilidadePerdaProcesso.NaoConfigurado, EnumHelper.GetByValue(Of ProbabilidadePerdaProcesso)(cmbProbabilidadePerda.ListIndex - 1))
+			.ProbabilidadePerda = If(cmbProbabilidadePerda.ListIndex <= 0, Global.IXRORA.Controlador.ProbabilidadePerdaProcesso.NaoConfigurado, EnumHelper.GetByValue(Of Global.IXRORA.Controlador.ProbabilidadePerdaProcesso)(cmbProbabilidadePerda.ListIndex - 1))
 			' Unlike the loss and priority combos, the procedure type maps its ListIndex straight
 			' to the enum value.
-			.TipoProcedimento = EnumHelper.GetByValue(Of TipoProcedimentoProcesso)(cmbTipoProcedimento.ListIndex)
+			.TipoProcedimento = EnumHelper.GetByValue(Of Global.IXRORA.Controlador.TipoProcedimentoProcesso)(cmbTipoProcedimento.ListIndex)
 
 			' Index 0 and no selection both mean Normal priority. Other entries are offset by one,
 			' as with loss probability.
-			.Prioridade = If(cmbTJEPrioridade.ListIndex <= 0, PrioridadeProcesso.Normal, EnumHelper.GetByValue(Of PrioridadeProcesso)(cmbTJEPrioridade.ListIndex - 1))
+			.Prioridade = If(cmbTJEPrioridade.ListIndex <= 0, Global.IXRORA.Controlador.PrioridadeProcesso.Normal, EnumHelper.GetByValue(Of Global.IXRORA.Controlador.PrioridadeProcesso)(cmbTJEPrioridade.ListIndex - 1))
 			' A blank secrecy level is sent as 0.
 			.NivelSigilo = If(String.IsNullOrWhiteSpace(mskTJENivelSigilo.Text), 0, mskTJENivelSigilo.Text)
 			.Observacao = mskdsObservacao.Text

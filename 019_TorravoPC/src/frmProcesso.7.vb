@@ -239,7 +239,7 @@ Partial Friend Class frmProcesso
         glbSQL = glbSQL & "WHERE Custas.cdProcesso = " & snpProcesso("cdProcesso").Value
         ' On failure this exits early. The phase, the attached-document icon, the buttons and the
         ' case code lock below are then not updated.
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.ForwardOnly, glbPlataforma, snpCustasProcesso) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpCustasProcesso) Then
             Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
             Exit Sub
         End If
@@ -258,7 +258,7 @@ Partial Friend Class frmProcesso
         glbSQL = glbSQL & "FROM Andamento INNER JOIN Fase ON Andamento.cdFase = Fase.cdFase "
         glbSQL = glbSQL & "WHERE Andamento.cdProcesso = " & snpProcesso("cdProcesso").Value
         glbSQL = glbSQL & " AND Andamento.nrSequencia = " & locsequencia
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.ForwardOnly, glbPlataforma, snpAndamentoProcesso) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpAndamentoProcesso) Then
             Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
             Exit Sub
         End If
@@ -269,7 +269,7 @@ Partial Friend Class frmProcesso
 
         glbcdProcessoDocAnexo = snpProcesso("cdProcesso").Value
         glbSQL = "SELECT * FROM DocumentoProcesso WHERE cdProcesso = " & CStr(glbcdProcessoDocAnexo)
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.ForwardOnly, glbPlataforma, snpDoctosDocAnexos) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpDoctosDocAnexos) Then
             Exit Sub
         End If
         ' Any row in DocumentoProcesso marks documents as attached.
@@ -315,7 +315,7 @@ L0:
 
 
         ' Without a recordset argument, the result is read from glbSnapShot.
-        If supCreateRecordset(strSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.ForwardOnly, glbPlataforma) > 0 Then
+        If supCreateRecordset(strSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) > 0 Then
             Err.Raise(32000)
         End If
 
@@ -381,7 +381,7 @@ L0:
 
         ' A result greater than 0 counts as failure. It is turned into error 32000 so that it
         ' reaches the L0 handler.
-        If supCreateRecordset(strSql, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.ForwardOnly, glbPlataforma, snpParametroSistema) > 0 Then
+        If supCreateRecordset(strSql, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpParametroSistema) > 0 Then
 
             Err.Raise(32000)
 
@@ -454,7 +454,7 @@ L0:
 
         End If
 
-        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Historico, glbPlataforma) > 0 Then
+        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) > 0 Then
             Err.Raise(32000)
         End If
 

@@ -79,7 +79,7 @@ Trata_Erro:
 
         'Se o Assunto não estiver cadastrado retorna na variável ""
         If mskcdAssunto.Description = "" Then
-            Call supSMsgBox("Assunto não cadastrado!", MB_ICONEXCLAMATION)
+            Call supSMsgBox("Assunto não cadastrado!", vbExclamation)
             Call supVoltaCampo(mskcdAssunto)
             Exit Sub
         End If
@@ -149,13 +149,13 @@ Trata_Erro:
                                 "Pasta" & vbCr &
                                 "Valor da Causa" & vbCr &
                                 "Valor Pedido na Causa" & vbCr &
-                                "Probabilidade de Perda", MB_ICONEXCLAMATION)
+                                "Probabilidade de Perda", vbExclamation)
                 End If
             Else
                 'Processo novo!
                 'Abre o recordset para pesquisar qual o próximo código do processo
                 If Not supCreateRecordset("SELECT cdProximoProcesso FROM ParametroSistema", 0,
-                             glbDatabase, glbDataBaseODBC, dbRdOnly, glbPlataforma, snpParametroSistema) Then Throw New Exception("Erro ao consultar os parâmetros do sistema.")
+                             glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpParametroSistema) Then Throw New Exception("Erro ao consultar os parâmetros do sistema.")
 
                 ' If ParametroSistema has no row, no range check is made and the code is treated
                 ' as new.
@@ -172,7 +172,7 @@ Trata_Erro:
                         locProcMenorCustomizacao = False
                         glfCdProcessoPar = Val(snpParametroSistema("cdProximoProcesso").Value)
                     Else
-                        Call supSMsgBox("Número do processo maior que o disponível!", MB_ICONEXCLAMATION)
+                        Call supSMsgBox("Número do processo maior que o disponível!", vbExclamation)
                         Call supVoltaCampo(mskcdProcesso)
                     End If
                 End If
@@ -185,7 +185,7 @@ Trata_Erro:
 
             tabProcesso.Tab() = 0 'Coloca o foco no folder "Dados"
         Catch ex As Exception
-            supFMsgBox(ex.Message, MB_ICONERROR, 0)
+            supFMsgBox(ex.Message, vbCritical, 0)
         End Try
 
     End Sub
@@ -214,9 +214,9 @@ Trata_Erro:
         mskcdAssunto.Description = ProcuraAssunto(pDTOProcesso.Area, pDTOProcesso.TipoAcao, pDTOProcesso.Assunto)
 
         ' Any nature other than Administrativo shows at index 1.
-        cmbInNatureza.ListIndex = If(pDTOProcesso.Natureza = NaturezaProcesso.Administrativo, 0, 1)
+        cmbInNatureza.ListIndex = If(pDTOProcesso.Natureza = Global.IXRORA.Controlador.NaturezaProcesso.Administrativo, 0, 1)
         ' Any situation other than Ativo is shown as "Baixado".
-        lblSituacaoProcesso.Caption = If(pDTOProcesso.Situacao = SituacaoProcesso.Ativo, "Ativo", "Baixado")
+        lblSituacaoProcesso.Caption = If(pDTOProcesso.Situacao = Global.IXRORA.Controlador.SituacaoProcesso.Ativo, "Ativo", "Baixado")
 
         mskdtInclusao.Text = pDTOProcesso.DataInclusao.ToString("dd/MM/yyyy HH:mm")
         mskNrFolhas.Text = pDTOProcesso.NrFolhas
@@ -300,13 +300,13 @@ Trata_Erro:
 
         ' A procedure type outside these four leaves the combo as it was.
         Select Case pDTOProcesso.TipoProcedimento
-            Case TipoProcedimentoProcesso.Ordinario
+            Case Global.IXRORA.Controlador.TipoProcedimentoProcesso.Ordinario
                 cmbTipoProcedimento.ListIndex = 0
-            Case TipoProcedimentoProcesso.Sumario
+            Case Global.IXRORA.Controlador.TipoProcedimentoProcesso.Sumario
                 cmbTipoProcedimento.ListIndex = 1
-            Case TipoProcedimentoProcesso.Especial
+            Case Global.IXRORA.Controlador.TipoProcedimentoProcesso.Especial
                 cmbTipoProcedimento.ListIndex = 2
-            Case TipoProcedimentoProcesso.Juizado
+            Case Global.IXRORA.Controlador.TipoProcedimentoProcesso.Juizado
                 cmbTipoProcedimento.ListIndex = 3
         End Select
 
@@ -355,7 +355,7 @@ Trata_Erro:
                         WHERE Custas.cdProcesso = {pDTOProcesso.Codigo}"
         ' If this query fails, the method stops here. The Grava and Exclui buttons and the code
         ' field below are then left as they were.
-        If Not supCreateRecordset(sql_SelectCUSTAS, 0, glbDatabase, glbDataBaseODBC, dbRdOnly, glbPlataforma, snpCustasProcesso) Then
+        If Not supCreateRecordset(sql_SelectCUSTAS, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpCustasProcesso) Then
             VisualBasic6_Support.Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
             Exit Sub
         End If
@@ -373,7 +373,7 @@ Trata_Erro:
                     WHERE Andamento.cdProcesso = {pDTOProcesso.Codigo} 
                     AND Andamento.nrSequencia = {ultimoAndamento} "
 
-        If Not supCreateRecordset(sql_SelectFASES, 0, glbDatabase, glbDataBaseODBC, dbRdOnly, glbPlataforma, snpAndamentoProcesso) Then
+        If Not supCreateRecordset(sql_SelectFASES, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpAndamentoProcesso) Then
             VisualBasic6_Support.Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
             Exit Sub
         End If
@@ -384,7 +384,7 @@ Trata_Erro:
         glbcdProcessoDocAnexo = pDTOProcesso.Codigo
         If Not supCreateRecordset($"SELECT * FROM DocumentoProcesso WHERE cdProcesso = {glbcdProcessoDocAnexo}",
                                               0, glbDatabase,
-                                              glbDataBaseODBC, dbRdOnly,
+                                              glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT,
                                               glbPlataforma, snpDoctosDocAnexos) Then
             Exit Sub
         End If

@@ -15,7 +15,7 @@ Partial Class frmProcesso
 
         glbSQL = "SELECT * FROM PROCESSO WHERE NRDISTRIBUICAO = '" & Replace(mskNrDistribuicao.Text, "'", "''") & "'"
 
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.AbrirSomenteLeitura, glbPlataforma, snpProcesso) Then Exit Sub
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpProcesso) Then Exit Sub
 
         If snpProcesso.EOF = False Then
             '--- Verifica número de distribuição
@@ -108,7 +108,7 @@ Err_Leave:
             ' The process on screen is excluded so it does not match itself.
             glbSQL = glbSQL & " And cdProcesso <> " & Val(mskcdProcesso.Text)
         End If
-        If (Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.AbrirSomenteLeitura, glbPlataforma, snpDistribuicao)) = 0 Then
+        If (Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpDistribuicao)) = 0 Then
             If snpDistribuicao.EOF = False Then
                 ' A single match with no process loaded is opened without asking.
                 If Val(mskcdProcesso.Text) = 0 And snpDistribuicao.RecordCount = 1 Then
@@ -163,7 +163,7 @@ Err_Leave:
 
                 glbSQL = glbSQL & " And cdTipoAcao = " & mskCdTipoAcao.Text
 
-                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.AbrirSomenteLeitura, glbPlataforma, snpTipoAcao) Then GoTo Err_Leave
+                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpTipoAcao) Then GoTo Err_Leave
 
                 If snpTipoAcao.EOF = False Then
                     ' Fee = claim × percentage / 100, rounded to 2 places. For example, 10000 at

@@ -6,6 +6,7 @@ Partial Friend Class frmProcesso
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container()
+        Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmProcesso))
         Dim SuGridLayout42 As PrilaLio.SUGridLayout = New PrilaLio.SUGridLayout()
         Dim SuGridColumn442 As PrilaLio.SUGridColumn = New PrilaLio.SUGridColumn()
@@ -519,7 +520,7 @@ Partial Friend Class frmProcesso
         '
         Me.msknrSeqPasta.Caption = "Sequencia da Pasta:"
         Me.msknrSeqPasta.ConsiderNullAsZero = False
-        Me.msknrSeqPasta.DataType = PrilaLio.BravoVexDataType.INTEGER
+        Me.msknrSeqPasta.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.msknrSeqPasta.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.msknrSeqPasta.KeyPreview = True
         Me.msknrSeqPasta.Location = New System.Drawing.Point(584, 113)
@@ -530,10 +531,10 @@ Partial Friend Class frmProcesso
         '
         'mskvlEstimado
         '
-        Me.mskvlEstimado.Alignment = PrilaLio.BravoVexAlignment.RIGHT_JUSTIFY
+        Me.mskvlEstimado.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskvlEstimado.Caption = "Valor Estimado (há a probabilidade de estimativa confiável do valor):"
         Me.mskvlEstimado.ConsiderNullAsZero = False
-        Me.mskvlEstimado.DataType = PrilaLio.BravoVexDataType.INTEGER
+        Me.mskvlEstimado.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskvlEstimado.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskvlEstimado.KeyPreview = True
         Me.mskvlEstimado.Location = New System.Drawing.Point(360, 282)
@@ -546,10 +547,10 @@ Partial Friend Class frmProcesso
         '
         'mskvlPedidoCausa
         '
-        Me.mskvlPedidoCausa.Alignment = PrilaLio.BravoVexAlignment.RIGHT_JUSTIFY
+        Me.mskvlPedidoCausa.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskvlPedidoCausa.Caption = "Valor Pedido na Causa:"
         Me.mskvlPedidoCausa.ConsiderNullAsZero = False
-        Me.mskvlPedidoCausa.DataType = PrilaLio.BravoVexDataType.INTEGER
+        Me.mskvlPedidoCausa.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskvlPedidoCausa.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskvlPedidoCausa.KeyPreview = True
         Me.mskvlPedidoCausa.Location = New System.Drawing.Point(572, 173)
@@ -562,10 +563,10 @@ Partial Friend Class frmProcesso
         '
         'mskvlCausa
         '
-        Me.mskvlCausa.Alignment = PrilaLio.BravoVexAlignment.RIGHT_JUSTIFY
+        Me.mskvlCausa.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskvlCausa.Caption = "Valor da Causa:"
         Me.mskvlCausa.ConsiderNullAsZero = False
-        Me.mskvlCausa.DataType = PrilaLio.BravoVexDataType.INTEGER
+        Me.mskvlCausa.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskvlCausa.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskvlCausa.KeyPreview = True
         Me.mskvlCausa.Location = New System.Drawing.Point(608, 153)
@@ -578,10 +579,10 @@ Partial Friend Class frmProcesso
         '
         'mskvlSucumbRecebido
         '
-        Me.mskvlSucumbRecebido.Alignment = PrilaLio.BravoVexAlignment.RIGHT_JUSTIFY
+        Me.mskvlSucumbRecebido.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskvlSucumbRecebido.Caption = "Valor da Sucumbência Recebido:"
         Me.mskvlSucumbRecebido.ConsiderNullAsZero = False
-        Me.mskvlSucumbRecebido.DataType = PrilaLio.BravoVexDataType.INTEGER
+        Me.mskvlSucumbRecebido.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskvlSucumbRecebido.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskvlSucumbRecebido.KeyPreview = True
         Me.mskvlSucumbRecebido.Location = New System.Drawing.Point(524, 213)
@@ -594,10 +595,10 @@ Partial Friend Class frmProcesso
         '
         'mskvlsucumbCalculado
         '
-        Me.mskvlsucumbCalculado.Alignment = PrilaLio.BravoVexAlignment.RIGHT_JUSTIFY
+        Me.mskvlsucumbCalculado.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskvlsucumbCalculado.Caption = "Valor da Sucumbência Calculado:"
         Me.mskvlsucumbCalculado.ConsiderNullAsZero = False
-        Me.mskvlsucumbCalculado.DataType = PrilaLio.BravoVexDataType.INTEGER
+        Me.mskvlsucumbCalculado.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskvlsucumbCalculado.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskvlsucumbCalculado.KeyPreview = True
         Me.mskvlsucumbCalculado.Location = New System.Drawing.Point(524, 193)
@@ -610,10 +611,10 @@ Partial Friend Class frmProcesso
         '
         'mskNrVolumes
         '
-        Me.mskNrVolumes.Alignment = PrilaLio.BravoVexAlignment.RIGHT_JUSTIFY
+        Me.mskNrVolumes.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskNrVolumes.Caption = "Volumes:"
         Me.mskNrVolumes.ConsiderNullAsZero = False
-        Me.mskNrVolumes.DataType = PrilaLio.BravoVexDataType.INTEGER
+        Me.mskNrVolumes.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskNrVolumes.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskNrVolumes.KeyPreview = True
         Me.mskNrVolumes.Location = New System.Drawing.Point(640, 70)
@@ -625,10 +626,10 @@ Partial Friend Class frmProcesso
         '
         'mskNrFolhas
         '
-        Me.mskNrFolhas.Alignment = PrilaLio.BravoVexAlignment.RIGHT_JUSTIFY
+        Me.mskNrFolhas.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskNrFolhas.Caption = "Folhas:"
         Me.mskNrFolhas.ConsiderNullAsZero = False
-        Me.mskNrFolhas.DataType = PrilaLio.BravoVexDataType.INTEGER
+        Me.mskNrFolhas.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskNrFolhas.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskNrFolhas.KeyPreview = True
         Me.mskNrFolhas.Location = New System.Drawing.Point(648, 50)
@@ -653,10 +654,10 @@ Partial Friend Class frmProcesso
         '
         'mskcdOrgao
         '
-        Me.mskcdOrgao.Alignment = PrilaLio.BravoVexAlignment.RIGHT_JUSTIFY
+        Me.mskcdOrgao.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskcdOrgao.Caption = "Órgão:"
         Me.mskcdOrgao.ConsiderNullAsZero = False
-        Me.mskcdOrgao.DataType = PrilaLio.BravoVexDataType.INTEGER
+        Me.mskcdOrgao.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskcdOrgao.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskcdOrgao.HelpButton = True
         Me.mskcdOrgao.KeyPreview = True
@@ -669,10 +670,10 @@ Partial Friend Class frmProcesso
         '
         'mskcdVara
         '
-        Me.mskcdVara.Alignment = PrilaLio.BravoVexAlignment.RIGHT_JUSTIFY
+        Me.mskcdVara.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskcdVara.Caption = "Vara:"
         Me.mskcdVara.ConsiderNullAsZero = False
-        Me.mskcdVara.DataType = PrilaLio.BravoVexDataType.INTEGER
+        Me.mskcdVara.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskcdVara.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskcdVara.HelpButton = True
         Me.mskcdVara.KeyPreview = True
@@ -687,7 +688,7 @@ Partial Friend Class frmProcesso
         '
         Me.mskDtDistribuicao.Caption = "Data da Distribuição:"
         Me.mskDtDistribuicao.ConsiderNullAsZero = False
-        Me.mskDtDistribuicao.DataType = PrilaLio.BravoVexDataType.DATE_TIME
+        Me.mskDtDistribuicao.DataType = PrilaLio.BravoVexDataType.[Date]
         Me.mskDtDistribuicao.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskDtDistribuicao.KeyPreview = True
         Me.mskDtDistribuicao.Location = New System.Drawing.Point(584, 30)
@@ -701,7 +702,7 @@ Partial Friend Class frmProcesso
         '
         Me.mskdtInclusao.Caption = "Data de Inclusão:"
         Me.mskdtInclusao.ConsiderNullAsZero = False
-        Me.mskdtInclusao.DataType = PrilaLio.BravoVexDataType.DATE_TIME
+        Me.mskdtInclusao.DataType = PrilaLio.BravoVexDataType.[Date]
         Me.mskdtInclusao.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskdtInclusao.KeyPreview = True
         Me.mskdtInclusao.Location = New System.Drawing.Point(600, 10)
@@ -713,10 +714,10 @@ Partial Friend Class frmProcesso
         '
         'mskCdArea
         '
-        Me.mskCdArea.Alignment = PrilaLio.BravoVexAlignment.RIGHT_JUSTIFY
+        Me.mskCdArea.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskCdArea.Caption = "Área:"
         Me.mskCdArea.ConsiderNullAsZero = False
-        Me.mskCdArea.DataType = PrilaLio.BravoVexDataType.INTEGER
+        Me.mskCdArea.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskCdArea.DescriptionLength = 40
         Me.mskCdArea.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskCdArea.HelpButton = True
@@ -730,10 +731,10 @@ Partial Friend Class frmProcesso
         '
         'mskCdTipoAcao
         '
-        Me.mskCdTipoAcao.Alignment = PrilaLio.BravoVexAlignment.RIGHT_JUSTIFY
+        Me.mskCdTipoAcao.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskCdTipoAcao.Caption = "Tipo de Ação:"
         Me.mskCdTipoAcao.ConsiderNullAsZero = False
-        Me.mskCdTipoAcao.DataType = PrilaLio.BravoVexDataType.INTEGER
+        Me.mskCdTipoAcao.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskCdTipoAcao.DescriptionLength = 40
         Me.mskCdTipoAcao.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskCdTipoAcao.HelpButton = True
@@ -747,10 +748,10 @@ Partial Friend Class frmProcesso
         '
         'mskcdAssunto
         '
-        Me.mskcdAssunto.Alignment = PrilaLio.BravoVexAlignment.RIGHT_JUSTIFY
+        Me.mskcdAssunto.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskcdAssunto.Caption = "Assunto:"
         Me.mskcdAssunto.ConsiderNullAsZero = False
-        Me.mskcdAssunto.DataType = PrilaLio.BravoVexDataType.INTEGER
+        Me.mskcdAssunto.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskcdAssunto.DescriptionLength = 40
         Me.mskcdAssunto.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskcdAssunto.HelpButton = True
@@ -873,93 +874,93 @@ Partial Friend Class frmProcesso
         Me.trgCertidao.HeaderBackColor = System.Drawing.SystemColors.InactiveCaption
         Me.trgCertidao.InsertEmptyRowOnEnter = True
         Me.trgCertidao.KeyPreview = True
-        SuGridColumn442.Alignment = PrilaLio.SUGridAlignment.TEXTO_Centralizado
-        SuGridColumn442.DataType = PrilaLio.SUGridColumnDataType.TYPE_INTEGER
+        SuGridColumn442.Alignment = PrilaLio.SUGridAlignment.Center
+        SuGridColumn442.DataType = PrilaLio.SUGridColumnDataType.Numeric
         SuGridColumn442.Editable = True
         SuGridColumn442.Header = "Ano"
-        SuGridColumn442.HeaderAlign = PrilaLio.SUGridAlignment.TEXTO_Centralizado
+        SuGridColumn442.HeaderAlign = PrilaLio.SUGridAlignment.Center
         SuGridColumn442.Length = 0
         SuGridColumn442.Mask = "####"
-        SuGridColumn442.Scrollbar = PrilaLio.SUGridScrollBar.NONE
+        SuGridColumn442.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridColumn442.VListStyle = 0
         SuGridColumn442.Width = 6
         SuGridColumn442.ZeroIsValid = False
-        SuGridColumn443.Alignment = PrilaLio.SUGridAlignment.TEXTO_Centralizado
-        SuGridColumn443.DataType = PrilaLio.SUGridColumnDataType.TYPE_INTEGER
+        SuGridColumn443.Alignment = PrilaLio.SUGridAlignment.Center
+        SuGridColumn443.DataType = PrilaLio.SUGridColumnDataType.Numeric
         SuGridColumn443.Editable = True
         SuGridColumn443.Header = "Núm. da Certidão"
-        SuGridColumn443.HeaderAlign = PrilaLio.SUGridAlignment.TEXTO_Centralizado
+        SuGridColumn443.HeaderAlign = PrilaLio.SUGridAlignment.Center
         SuGridColumn443.HelpButton = True
         SuGridColumn443.LeaveIfEmpty = True
         SuGridColumn443.LeaveIfZero = True
         SuGridColumn443.Length = 0
         SuGridColumn443.Mask = "#######"
-        SuGridColumn443.Scrollbar = PrilaLio.SUGridScrollBar.NONE
+        SuGridColumn443.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridColumn443.VListStyle = 0
         SuGridColumn443.Width = 16
         SuGridColumn443.ZeroIsValid = False
-        SuGridColumn444.DataType = PrilaLio.SUGridColumnDataType.TYPE_DATETIME
+        SuGridColumn444.DataType = PrilaLio.SUGridColumnDataType.[Date]
         SuGridColumn444.Header = "Data de Emissão"
         SuGridColumn444.Mask = "DD/MM/YYYY"
-        SuGridColumn444.Scrollbar = PrilaLio.SUGridScrollBar.NONE
+        SuGridColumn444.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridColumn444.VListStyle = 0
         SuGridColumn444.ZeroIsValid = False
-        SuGridColumn445.Alignment = PrilaLio.SUGridAlignment.TEXTO_Esquerda
+        SuGridColumn445.Alignment = PrilaLio.SUGridAlignment.Left
         SuGridColumn445.Header = "Nome da Pessoa"
-        SuGridColumn445.HeaderAlign = PrilaLio.SUGridAlignment.TEXTO_Esquerda
+        SuGridColumn445.HeaderAlign = PrilaLio.SUGridAlignment.Left
         SuGridColumn445.Length = 30
-        SuGridColumn445.Scrollbar = PrilaLio.SUGridScrollBar.NONE
+        SuGridColumn445.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridColumn445.ToolTipType = PrilaLio.SUGridToolTipType.TEXT
         SuGridColumn445.VListStyle = 0
         SuGridColumn445.Width = 30
         SuGridColumn445.ZeroIsValid = False
-        SuGridColumn446.Alignment = PrilaLio.SUGridAlignment.TEXTO_Centralizado
-        SuGridColumn446.DataType = PrilaLio.SUGridColumnDataType.TYPE_INTEGER
+        SuGridColumn446.Alignment = PrilaLio.SUGridAlignment.Center
+        SuGridColumn446.DataType = PrilaLio.SUGridColumnDataType.Numeric
         SuGridColumn446.Header = "Valor Original"
-        SuGridColumn446.HeaderAlign = PrilaLio.SUGridAlignment.TEXTO_Centralizado
+        SuGridColumn446.HeaderAlign = PrilaLio.SUGridAlignment.Center
         SuGridColumn446.Length = 0
         SuGridColumn446.Mask = "###,###,##0.00"
-        SuGridColumn446.Scrollbar = PrilaLio.SUGridScrollBar.NONE
+        SuGridColumn446.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridColumn446.VListStyle = 0
         SuGridColumn446.Width = 14
         SuGridColumn446.ZeroIsValid = False
-        SuGridColumn447.Alignment = PrilaLio.SUGridAlignment.TEXTO_Centralizado
-        SuGridColumn447.DataType = PrilaLio.SUGridColumnDataType.TYPE_INTEGER
+        SuGridColumn447.Alignment = PrilaLio.SUGridAlignment.Center
+        SuGridColumn447.DataType = PrilaLio.SUGridColumnDataType.Numeric
         SuGridColumn447.Header = "Juros"
-        SuGridColumn447.HeaderAlign = PrilaLio.SUGridAlignment.TEXTO_Centralizado
+        SuGridColumn447.HeaderAlign = PrilaLio.SUGridAlignment.Center
         SuGridColumn447.Length = 0
         SuGridColumn447.Mask = "###,###,##0.00"
-        SuGridColumn447.Scrollbar = PrilaLio.SUGridScrollBar.NONE
+        SuGridColumn447.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridColumn447.VListStyle = 0
         SuGridColumn447.Width = 14
         SuGridColumn447.ZeroIsValid = False
-        SuGridColumn448.Alignment = PrilaLio.SUGridAlignment.TEXTO_Centralizado
-        SuGridColumn448.DataType = PrilaLio.SUGridColumnDataType.TYPE_INTEGER
+        SuGridColumn448.Alignment = PrilaLio.SUGridAlignment.Center
+        SuGridColumn448.DataType = PrilaLio.SUGridColumnDataType.Numeric
         SuGridColumn448.Header = "Valor da Multa"
-        SuGridColumn448.HeaderAlign = PrilaLio.SUGridAlignment.TEXTO_Centralizado
+        SuGridColumn448.HeaderAlign = PrilaLio.SUGridAlignment.Center
         SuGridColumn448.Length = 0
         SuGridColumn448.Mask = "###,###,##0.00"
-        SuGridColumn448.Scrollbar = PrilaLio.SUGridScrollBar.NONE
+        SuGridColumn448.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridColumn448.VListStyle = 0
         SuGridColumn448.Width = 14
         SuGridColumn448.ZeroIsValid = False
-        SuGridColumn449.Alignment = PrilaLio.SUGridAlignment.TEXTO_Centralizado
-        SuGridColumn449.DataType = PrilaLio.SUGridColumnDataType.TYPE_INTEGER
+        SuGridColumn449.Alignment = PrilaLio.SUGridAlignment.Center
+        SuGridColumn449.DataType = PrilaLio.SUGridColumnDataType.Numeric
         SuGridColumn449.Header = "Valor de Correção"
-        SuGridColumn449.HeaderAlign = PrilaLio.SUGridAlignment.TEXTO_Centralizado
+        SuGridColumn449.HeaderAlign = PrilaLio.SUGridAlignment.Center
         SuGridColumn449.Length = 0
         SuGridColumn449.Mask = "###,###,##0.00"
-        SuGridColumn449.Scrollbar = PrilaLio.SUGridScrollBar.NONE
+        SuGridColumn449.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridColumn449.VListStyle = 0
         SuGridColumn449.Width = 17
         SuGridColumn449.ZeroIsValid = False
-        SuGridColumn450.Alignment = PrilaLio.SUGridAlignment.TEXTO_Centralizado
-        SuGridColumn450.DataType = PrilaLio.SUGridColumnDataType.TYPE_INTEGER
+        SuGridColumn450.Alignment = PrilaLio.SUGridAlignment.Center
+        SuGridColumn450.DataType = PrilaLio.SUGridColumnDataType.Numeric
         SuGridColumn450.Header = "Valor Corrigido"
-        SuGridColumn450.HeaderAlign = PrilaLio.SUGridAlignment.TEXTO_Centralizado
+        SuGridColumn450.HeaderAlign = PrilaLio.SUGridAlignment.Center
         SuGridColumn450.Length = 0
         SuGridColumn450.Mask = "###,###,##0.00"
-        SuGridColumn450.Scrollbar = PrilaLio.SUGridScrollBar.NONE
+        SuGridColumn450.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridColumn450.VListStyle = 0
         SuGridColumn450.ZeroIsValid = False
         SuGridLayout42.Columns.Add(SuGridColumn442)
@@ -972,7 +973,7 @@ Partial Friend Class frmProcesso
         SuGridLayout42.Columns.Add(SuGridColumn449)
         SuGridLayout42.Columns.Add(SuGridColumn450)
         Me.trgCertidao.Layouts.Add(SuGridLayout42)
-        Me.trgCertidao.LineInsertType = PrilaLio.SUGridLineInsertType.AFTER_LAST_LINE
+        Me.trgCertidao.LineInsertType = PrilaLio.SUGridLineInsertType.[Default]
         Me.trgCertidao.Location = New System.Drawing.Point(8, 17)
         Me.trgCertidao.Name = "trgCertidao"
         Me.trgCertidao.RemoveEmptyRowOnExit = True
@@ -1001,44 +1002,44 @@ Partial Friend Class frmProcesso
         Me.trgPessoaOutras.HeaderBackColor = System.Drawing.SystemColors.InactiveCaption
         Me.trgPessoaOutras.InsertEmptyRowOnEnter = True
         Me.trgPessoaOutras.KeyPreview = True
-        SuGridColumn451.Alignment = PrilaLio.SUGridAlignment.TEXTO_Centralizado
-        SuGridColumn451.DataType = PrilaLio.SUGridColumnDataType.TYPE_INTEGER
+        SuGridColumn451.Alignment = PrilaLio.SUGridAlignment.Center
+        SuGridColumn451.DataType = PrilaLio.SUGridColumnDataType.Numeric
         SuGridColumn451.Editable = True
         SuGridColumn451.Header = "Código"
-        SuGridColumn451.HeaderAlign = PrilaLio.SUGridAlignment.TEXTO_Centralizado
+        SuGridColumn451.HeaderAlign = PrilaLio.SUGridAlignment.Center
         SuGridColumn451.HelpButton = True
         SuGridColumn451.LeaveIfEmpty = True
         SuGridColumn451.LeaveIfZero = True
         SuGridColumn451.Length = 0
         SuGridColumn451.Mask = "##############"
-        SuGridColumn451.Scrollbar = PrilaLio.SUGridScrollBar.NONE
+        SuGridColumn451.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridColumn451.VListStyle = 0
         SuGridColumn451.Width = 11
         SuGridColumn451.ZeroIsValid = False
-        SuGridColumn452.Alignment = PrilaLio.SUGridAlignment.TEXTO_Esquerda
+        SuGridColumn452.Alignment = PrilaLio.SUGridAlignment.Left
         SuGridColumn452.Header = "Nome da Pessoa"
-        SuGridColumn452.HeaderAlign = PrilaLio.SUGridAlignment.TEXTO_Esquerda
+        SuGridColumn452.HeaderAlign = PrilaLio.SUGridAlignment.Left
         SuGridColumn452.Length = 30
-        SuGridColumn452.Scrollbar = PrilaLio.SUGridScrollBar.NONE
+        SuGridColumn452.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridColumn452.ToolTipType = PrilaLio.SUGridToolTipType.TEXT
         SuGridColumn452.VListStyle = 0
         SuGridColumn452.Width = 30
         SuGridColumn452.ZeroIsValid = False
-        SuGridColumn453.Alignment = PrilaLio.SUGridAlignment.TEXTO_Esquerda
+        SuGridColumn453.Alignment = PrilaLio.SUGridAlignment.Left
         SuGridColumn453.Editable = True
         SuGridColumn453.Header = "Tipo de Pessoa"
-        SuGridColumn453.HeaderAlign = PrilaLio.SUGridAlignment.TEXTO_Esquerda
+        SuGridColumn453.HeaderAlign = PrilaLio.SUGridAlignment.Left
         SuGridColumn453.Length = 22
-        SuGridColumn453.Scrollbar = PrilaLio.SUGridScrollBar.NONE
+        SuGridColumn453.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridColumn453.VListStyle = 0
         SuGridColumn453.Width = 23
         SuGridColumn453.ZeroIsValid = False
-        SuGridColumn454.Alignment = PrilaLio.SUGridAlignment.TEXTO_Esquerda
+        SuGridColumn454.Alignment = PrilaLio.SUGridAlignment.Left
         SuGridColumn454.Editable = True
         SuGridColumn454.Header = "Principal"
-        SuGridColumn454.HeaderAlign = PrilaLio.SUGridAlignment.TEXTO_Esquerda
+        SuGridColumn454.HeaderAlign = PrilaLio.SUGridAlignment.Left
         SuGridColumn454.Length = 1
-        SuGridColumn454.Scrollbar = PrilaLio.SUGridScrollBar.NONE
+        SuGridColumn454.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridVListItem62.Data = "Sim"
         SuGridVListItem62.Text = ""
         SuGridVListItem63.Data = "Não"
@@ -1047,27 +1048,27 @@ Partial Friend Class frmProcesso
         SuGridColumn454.VList.Add(SuGridVListItem63)
         SuGridColumn454.VListDefault = 1
         SuGridColumn454.VListStyle = 1
-        SuGridColumn454.VListType = PrilaLio.SUGridVListType.BOTH
+        SuGridColumn454.VListType = PrilaLio.SUGridVListType.Combo
         SuGridColumn454.Width = 9
         SuGridColumn454.ZeroIsValid = False
-        SuGridColumn455.Alignment = PrilaLio.SUGridAlignment.TEXTO_Esquerda
+        SuGridColumn455.Alignment = PrilaLio.SUGridAlignment.Left
         SuGridColumn455.Header = "CPF/CNPJ"
-        SuGridColumn455.HeaderAlign = PrilaLio.SUGridAlignment.TEXTO_Esquerda
+        SuGridColumn455.HeaderAlign = PrilaLio.SUGridAlignment.Left
         SuGridColumn455.Length = 15
-        SuGridColumn455.Scrollbar = PrilaLio.SUGridScrollBar.NONE
+        SuGridColumn455.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridColumn455.VListStyle = 0
         SuGridColumn455.ZeroIsValid = False
-        SuGridColumn456.DataType = PrilaLio.SUGridColumnDataType.TYPE_DATETIME
+        SuGridColumn456.DataType = PrilaLio.SUGridColumnDataType.[Date]
         SuGridColumn456.Header = "Data de Nascimento/Abertura"
         SuGridColumn456.Mask = "DD/MM/YYYY"
-        SuGridColumn456.Scrollbar = PrilaLio.SUGridScrollBar.NONE
+        SuGridColumn456.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridColumn456.VListStyle = 0
         SuGridColumn456.Width = 27
         SuGridColumn456.ZeroIsValid = False
-        SuGridColumn457.DataType = PrilaLio.SUGridColumnDataType.TYPE_INTEGER
+        SuGridColumn457.DataType = PrilaLio.SUGridColumnDataType.Numeric
         SuGridColumn457.Header = "E-mail"
         SuGridColumn457.Length = 0
-        SuGridColumn457.Scrollbar = PrilaLio.SUGridScrollBar.NONE
+        SuGridColumn457.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridVListItem64.Data = "0"
         SuGridVListItem64.Picture = CType(resources.GetObject("SuGridVListItem3.Picture"), System.Drawing.Image)
         SuGridVListItem64.Text = ""
@@ -1089,7 +1090,7 @@ Partial Friend Class frmProcesso
         SuGridLayout43.Columns.Add(SuGridColumn456)
         SuGridLayout43.Columns.Add(SuGridColumn457)
         Me.trgPessoaOutras.Layouts.Add(SuGridLayout43)
-        Me.trgPessoaOutras.LineInsertType = PrilaLio.SUGridLineInsertType.AFTER_LAST_LINE
+        Me.trgPessoaOutras.LineInsertType = PrilaLio.SUGridLineInsertType.[Default]
         Me.trgPessoaOutras.Location = New System.Drawing.Point(16, 143)
         Me.trgPessoaOutras.Name = "trgPessoaOutras"
         Me.trgPessoaOutras.RemoveEmptyRowOnExit = True
@@ -1106,43 +1107,43 @@ Partial Friend Class frmProcesso
         Me.trgPessoaClientes.HeaderBackColor = System.Drawing.SystemColors.InactiveCaption
         Me.trgPessoaClientes.InsertEmptyRowOnEnter = True
         Me.trgPessoaClientes.KeyPreview = True
-        SuGridColumn458.Alignment = PrilaLio.SUGridAlignment.TEXTO_Centralizado
-        SuGridColumn458.DataType = PrilaLio.SUGridColumnDataType.TYPE_INTEGER
+        SuGridColumn458.Alignment = PrilaLio.SUGridAlignment.Center
+        SuGridColumn458.DataType = PrilaLio.SUGridColumnDataType.Numeric
         SuGridColumn458.Editable = True
         SuGridColumn458.Header = "Código"
-        SuGridColumn458.HeaderAlign = PrilaLio.SUGridAlignment.TEXTO_Centralizado
+        SuGridColumn458.HeaderAlign = PrilaLio.SUGridAlignment.Center
         SuGridColumn458.HelpButton = True
         SuGridColumn458.LeaveIfEmpty = True
         SuGridColumn458.LeaveIfZero = True
         SuGridColumn458.Length = 0
         SuGridColumn458.Mask = "##############"
-        SuGridColumn458.Scrollbar = PrilaLio.SUGridScrollBar.NONE
+        SuGridColumn458.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridColumn458.VListStyle = 0
         SuGridColumn458.Width = 11
         SuGridColumn458.ZeroIsValid = False
-        SuGridColumn459.Alignment = PrilaLio.SUGridAlignment.TEXTO_Esquerda
+        SuGridColumn459.Alignment = PrilaLio.SUGridAlignment.Left
         SuGridColumn459.Header = "Nome da Pessoa"
-        SuGridColumn459.HeaderAlign = PrilaLio.SUGridAlignment.TEXTO_Esquerda
+        SuGridColumn459.HeaderAlign = PrilaLio.SUGridAlignment.Left
         SuGridColumn459.Length = 30
-        SuGridColumn459.Scrollbar = PrilaLio.SUGridScrollBar.NONE
+        SuGridColumn459.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridColumn459.ToolTipType = PrilaLio.SUGridToolTipType.TEXT
         SuGridColumn459.VListStyle = 0
         SuGridColumn459.Width = 30
         SuGridColumn459.ZeroIsValid = False
-        SuGridColumn460.Alignment = PrilaLio.SUGridAlignment.TEXTO_Esquerda
+        SuGridColumn460.Alignment = PrilaLio.SUGridAlignment.Left
         SuGridColumn460.Editable = True
         SuGridColumn460.Header = "Tipo de Pessoa"
-        SuGridColumn460.HeaderAlign = PrilaLio.SUGridAlignment.TEXTO_Esquerda
-        SuGridColumn460.Scrollbar = PrilaLio.SUGridScrollBar.NONE
+        SuGridColumn460.HeaderAlign = PrilaLio.SUGridAlignment.Left
+        SuGridColumn460.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridColumn460.VListStyle = 0
         SuGridColumn460.Width = 23
         SuGridColumn460.ZeroIsValid = False
-        SuGridColumn461.Alignment = PrilaLio.SUGridAlignment.TEXTO_Esquerda
+        SuGridColumn461.Alignment = PrilaLio.SUGridAlignment.Left
         SuGridColumn461.Editable = True
         SuGridColumn461.Header = "Principal"
-        SuGridColumn461.HeaderAlign = PrilaLio.SUGridAlignment.TEXTO_Esquerda
+        SuGridColumn461.HeaderAlign = PrilaLio.SUGridAlignment.Left
         SuGridColumn461.Length = 1
-        SuGridColumn461.Scrollbar = PrilaLio.SUGridScrollBar.NONE
+        SuGridColumn461.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridVListItem66.Data = "Sim"
         SuGridVListItem66.Text = ""
         SuGridVListItem67.Data = "Não"
@@ -1151,27 +1152,27 @@ Partial Friend Class frmProcesso
         SuGridColumn461.VList.Add(SuGridVListItem67)
         SuGridColumn461.VListDefault = 1
         SuGridColumn461.VListStyle = 1
-        SuGridColumn461.VListType = PrilaLio.SUGridVListType.BOTH
+        SuGridColumn461.VListType = PrilaLio.SUGridVListType.Combo
         SuGridColumn461.Width = 9
         SuGridColumn461.ZeroIsValid = False
-        SuGridColumn462.Alignment = PrilaLio.SUGridAlignment.TEXTO_Esquerda
+        SuGridColumn462.Alignment = PrilaLio.SUGridAlignment.Left
         SuGridColumn462.Header = "CPF/CNPJ"
-        SuGridColumn462.HeaderAlign = PrilaLio.SUGridAlignment.TEXTO_Esquerda
+        SuGridColumn462.HeaderAlign = PrilaLio.SUGridAlignment.Left
         SuGridColumn462.Length = 15
-        SuGridColumn462.Scrollbar = PrilaLio.SUGridScrollBar.NONE
+        SuGridColumn462.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridColumn462.VListStyle = 0
         SuGridColumn462.ZeroIsValid = False
-        SuGridColumn463.DataType = PrilaLio.SUGridColumnDataType.TYPE_DATETIME
+        SuGridColumn463.DataType = PrilaLio.SUGridColumnDataType.[Date]
         SuGridColumn463.Header = "Data de Nascimento/Abertura"
         SuGridColumn463.Mask = "DD/MM/YYYY"
-        SuGridColumn463.Scrollbar = PrilaLio.SUGridScrollBar.NONE
+        SuGridColumn463.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridColumn463.VListStyle = 0
         SuGridColumn463.Width = 27
         SuGridColumn463.ZeroIsValid = False
-        SuGridColumn464.DataType = PrilaLio.SUGridColumnDataType.TYPE_INTEGER
+        SuGridColumn464.DataType = PrilaLio.SUGridColumnDataType.Numeric
         SuGridColumn464.Header = "E-mail"
         SuGridColumn464.Length = 0
-        SuGridColumn464.Scrollbar = PrilaLio.SUGridScrollBar.NONE
+        SuGridColumn464.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridVListItem68.Data = "0"
         SuGridVListItem68.Picture = CType(resources.GetObject("SuGridVListItem7.Picture"), System.Drawing.Image)
         SuGridVListItem68.Text = ""
@@ -1192,7 +1193,7 @@ Partial Friend Class frmProcesso
         SuGridLayout44.Columns.Add(SuGridColumn463)
         SuGridLayout44.Columns.Add(SuGridColumn464)
         Me.trgPessoaClientes.Layouts.Add(SuGridLayout44)
-        Me.trgPessoaClientes.LineInsertType = PrilaLio.SUGridLineInsertType.AFTER_LAST_LINE
+        Me.trgPessoaClientes.LineInsertType = PrilaLio.SUGridLineInsertType.[Default]
         Me.trgPessoaClientes.Location = New System.Drawing.Point(16, 3)
         Me.trgPessoaClientes.Name = "trgPessoaClientes"
         Me.trgPessoaClientes.RemoveEmptyRowOnExit = True
@@ -1271,29 +1272,29 @@ Partial Friend Class frmProcesso
         Me.trgTJERepresProcesso.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.trgTJERepresProcesso.HeaderBackColor = System.Drawing.SystemColors.InactiveCaption
         Me.trgTJERepresProcesso.KeyPreview = True
-        SuGridColumn465.Alignment = PrilaLio.SUGridAlignment.TEXTO_Esquerda
+        SuGridColumn465.Alignment = PrilaLio.SUGridAlignment.Left
         SuGridColumn465.Header = "Representante Processual"
-        SuGridColumn465.HeaderAlign = PrilaLio.SUGridAlignment.TEXTO_Esquerda
+        SuGridColumn465.HeaderAlign = PrilaLio.SUGridAlignment.Left
         SuGridColumn465.Length = 30
-        SuGridColumn465.Scrollbar = PrilaLio.SUGridScrollBar.NONE
+        SuGridColumn465.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridColumn465.ToolTipType = PrilaLio.SUGridToolTipType.TEXT
         SuGridColumn465.VListStyle = 0
         SuGridColumn465.Width = 80
         SuGridColumn465.ZeroIsValid = False
-        SuGridColumn466.Alignment = PrilaLio.SUGridAlignment.TEXTO_Esquerda
+        SuGridColumn466.Alignment = PrilaLio.SUGridAlignment.Left
         SuGridColumn466.Header = "Tipo"
-        SuGridColumn466.HeaderAlign = PrilaLio.SUGridAlignment.TEXTO_Esquerda
+        SuGridColumn466.HeaderAlign = PrilaLio.SUGridAlignment.Left
         SuGridColumn466.Mask = "&&&&&"
-        SuGridColumn466.Scrollbar = PrilaLio.SUGridScrollBar.NONE
+        SuGridColumn466.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridColumn466.VListStyle = 0
         SuGridColumn466.Width = 20
         SuGridColumn466.ZeroIsValid = False
-        SuGridColumn467.Alignment = PrilaLio.SUGridAlignment.TEXTO_Esquerda
+        SuGridColumn467.Alignment = PrilaLio.SUGridAlignment.Left
         SuGridColumn467.Editable = True
         SuGridColumn467.Header = "Preferencial para Intimações"
-        SuGridColumn467.HeaderAlign = PrilaLio.SUGridAlignment.TEXTO_Esquerda
+        SuGridColumn467.HeaderAlign = PrilaLio.SUGridAlignment.Left
         SuGridColumn467.Length = 1
-        SuGridColumn467.Scrollbar = PrilaLio.SUGridScrollBar.NONE
+        SuGridColumn467.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridVListItem70.Data = "Não"
         SuGridVListItem70.Text = ""
         SuGridVListItem71.Data = "Sim"
@@ -1301,14 +1302,14 @@ Partial Friend Class frmProcesso
         SuGridColumn467.VList.Add(SuGridVListItem70)
         SuGridColumn467.VList.Add(SuGridVListItem71)
         SuGridColumn467.VListStyle = 1
-        SuGridColumn467.VListType = PrilaLio.SUGridVListType.BOTH
+        SuGridColumn467.VListType = PrilaLio.SUGridVListType.Combo
         SuGridColumn467.Width = 20
         SuGridColumn467.ZeroIsValid = False
         SuGridLayout45.Columns.Add(SuGridColumn465)
         SuGridLayout45.Columns.Add(SuGridColumn466)
         SuGridLayout45.Columns.Add(SuGridColumn467)
         Me.trgTJERepresProcesso.Layouts.Add(SuGridLayout45)
-        Me.trgTJERepresProcesso.LineInsertType = PrilaLio.SUGridLineInsertType.AFTER_LAST_LINE
+        Me.trgTJERepresProcesso.LineInsertType = PrilaLio.SUGridLineInsertType.[Default]
         Me.trgTJERepresProcesso.Location = New System.Drawing.Point(16, 186)
         Me.trgTJERepresProcesso.Name = "trgTJERepresProcesso"
         Me.trgTJERepresProcesso.Size = New System.Drawing.Size(797, 106)
@@ -1322,29 +1323,29 @@ Partial Friend Class frmProcesso
         Me.trgTJEParteProcesso.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.trgTJEParteProcesso.HeaderBackColor = System.Drawing.SystemColors.InactiveCaption
         Me.trgTJEParteProcesso.KeyPreview = True
-        SuGridColumn468.Alignment = PrilaLio.SUGridAlignment.TEXTO_Esquerda
+        SuGridColumn468.Alignment = PrilaLio.SUGridAlignment.Left
         SuGridColumn468.Header = "Parte"
-        SuGridColumn468.HeaderAlign = PrilaLio.SUGridAlignment.TEXTO_Esquerda
+        SuGridColumn468.HeaderAlign = PrilaLio.SUGridAlignment.Left
         SuGridColumn468.Length = 30
-        SuGridColumn468.Scrollbar = PrilaLio.SUGridScrollBar.NONE
+        SuGridColumn468.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridColumn468.ToolTipType = PrilaLio.SUGridToolTipType.TEXT
         SuGridColumn468.VListStyle = 0
         SuGridColumn468.Width = 45
         SuGridColumn468.ZeroIsValid = False
-        SuGridColumn469.Alignment = PrilaLio.SUGridAlignment.TEXTO_Esquerda
+        SuGridColumn469.Alignment = PrilaLio.SUGridAlignment.Left
         SuGridColumn469.Header = "Tipo"
-        SuGridColumn469.HeaderAlign = PrilaLio.SUGridAlignment.TEXTO_Esquerda
+        SuGridColumn469.HeaderAlign = PrilaLio.SUGridAlignment.Left
         SuGridColumn469.Mask = "&&&&&"
-        SuGridColumn469.Scrollbar = PrilaLio.SUGridScrollBar.NONE
+        SuGridColumn469.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridColumn469.VListStyle = 0
         SuGridColumn469.Width = 20
         SuGridColumn469.ZeroIsValid = False
-        SuGridColumn470.Alignment = PrilaLio.SUGridAlignment.TEXTO_Esquerda
+        SuGridColumn470.Alignment = PrilaLio.SUGridAlignment.Left
         SuGridColumn470.Editable = True
         SuGridColumn470.Header = "Assistência Judiciária"
-        SuGridColumn470.HeaderAlign = PrilaLio.SUGridAlignment.TEXTO_Esquerda
+        SuGridColumn470.HeaderAlign = PrilaLio.SUGridAlignment.Left
         SuGridColumn470.Length = 1
-        SuGridColumn470.Scrollbar = PrilaLio.SUGridScrollBar.NONE
+        SuGridColumn470.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridVListItem72.Data = "Não"
         SuGridVListItem72.Text = ""
         SuGridVListItem73.Data = "Sim"
@@ -1352,15 +1353,15 @@ Partial Friend Class frmProcesso
         SuGridColumn470.VList.Add(SuGridVListItem72)
         SuGridColumn470.VList.Add(SuGridVListItem73)
         SuGridColumn470.VListStyle = 1
-        SuGridColumn470.VListType = PrilaLio.SUGridVListType.BOTH
+        SuGridColumn470.VListType = PrilaLio.SUGridVListType.Combo
         SuGridColumn470.Width = 20
         SuGridColumn470.ZeroIsValid = False
-        SuGridColumn471.Alignment = PrilaLio.SUGridAlignment.TEXTO_Esquerda
+        SuGridColumn471.Alignment = PrilaLio.SUGridAlignment.Left
         SuGridColumn471.Editable = True
         SuGridColumn471.Header = "Intimação Pendente"
-        SuGridColumn471.HeaderAlign = PrilaLio.SUGridAlignment.TEXTO_Esquerda
+        SuGridColumn471.HeaderAlign = PrilaLio.SUGridAlignment.Left
         SuGridColumn471.Length = 1
-        SuGridColumn471.Scrollbar = PrilaLio.SUGridScrollBar.NONE
+        SuGridColumn471.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridVListItem74.Data = "Não"
         SuGridVListItem74.Text = ""
         SuGridVListItem75.Data = "Sim"
@@ -1368,14 +1369,14 @@ Partial Friend Class frmProcesso
         SuGridColumn471.VList.Add(SuGridVListItem74)
         SuGridColumn471.VList.Add(SuGridVListItem75)
         SuGridColumn471.VListStyle = 1
-        SuGridColumn471.VListType = PrilaLio.SUGridVListType.BOTH
+        SuGridColumn471.VListType = PrilaLio.SUGridVListType.Combo
         SuGridColumn471.Width = 20
         SuGridColumn471.ZeroIsValid = False
-        SuGridColumn472.Alignment = PrilaLio.SUGridAlignment.TEXTO_Esquerda
+        SuGridColumn472.Alignment = PrilaLio.SUGridAlignment.Left
         SuGridColumn472.Editable = True
         SuGridColumn472.Header = "Relação com a Parte"
-        SuGridColumn472.HeaderAlign = PrilaLio.SUGridAlignment.TEXTO_Esquerda
-        SuGridColumn472.Scrollbar = PrilaLio.SUGridScrollBar.NONE
+        SuGridColumn472.HeaderAlign = PrilaLio.SUGridAlignment.Left
+        SuGridColumn472.Scrollbar = PrilaLio.SUGridScrollBar.Never
         SuGridVListItem76.Data = " "
         SuGridVListItem76.Text = ""
         SuGridVListItem77.Data = "Autor"
@@ -1392,7 +1393,7 @@ Partial Friend Class frmProcesso
         SuGridColumn472.VList.Add(SuGridVListItem79)
         SuGridColumn472.VList.Add(SuGridVListItem80)
         SuGridColumn472.VListStyle = 1
-        SuGridColumn472.VListType = PrilaLio.SUGridVListType.BOTH
+        SuGridColumn472.VListType = PrilaLio.SUGridVListType.Combo
         SuGridColumn472.Width = 20
         SuGridColumn472.ZeroIsValid = False
         SuGridLayout46.Columns.Add(SuGridColumn468)
@@ -1401,7 +1402,7 @@ Partial Friend Class frmProcesso
         SuGridLayout46.Columns.Add(SuGridColumn471)
         SuGridLayout46.Columns.Add(SuGridColumn472)
         Me.trgTJEParteProcesso.Layouts.Add(SuGridLayout46)
-        Me.trgTJEParteProcesso.LineInsertType = PrilaLio.SUGridLineInsertType.AFTER_LAST_LINE
+        Me.trgTJEParteProcesso.LineInsertType = PrilaLio.SUGridLineInsertType.[Default]
         Me.trgTJEParteProcesso.Location = New System.Drawing.Point(16, 50)
         Me.trgTJEParteProcesso.Name = "trgTJEParteProcesso"
         Me.trgTJEParteProcesso.Size = New System.Drawing.Size(797, 124)
@@ -1409,10 +1410,10 @@ Partial Friend Class frmProcesso
         '
         'mskTJENivelSigilo
         '
-        Me.mskTJENivelSigilo.Alignment = PrilaLio.BravoVexAlignment.RIGHT_JUSTIFY
+        Me.mskTJENivelSigilo.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskTJENivelSigilo.Caption = "Nível de Sigilo:"
         Me.mskTJENivelSigilo.ConsiderNullAsZero = False
-        Me.mskTJENivelSigilo.DataType = PrilaLio.BravoVexDataType.INTEGER
+        Me.mskTJENivelSigilo.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskTJENivelSigilo.DescriptionLength = 30
         Me.mskTJENivelSigilo.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskTJENivelSigilo.HelpButton = True
@@ -1491,10 +1492,10 @@ Partial Friend Class frmProcesso
         '
         'mskcdProcesso
         '
-        Me.mskcdProcesso.Alignment = PrilaLio.BravoVexAlignment.RIGHT_JUSTIFY
+        Me.mskcdProcesso.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskcdProcesso.Caption = "Código do Processo:"
         Me.mskcdProcesso.ConsiderNullAsZero = False
-        Me.mskcdProcesso.DataType = PrilaLio.BravoVexDataType.INTEGER
+        Me.mskcdProcesso.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskcdProcesso.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskcdProcesso.HelpButton = True
         Me.mskcdProcesso.KeyPreview = True
@@ -1507,10 +1508,10 @@ Partial Friend Class frmProcesso
         '
         'mskcdprocessoOrigem
         '
-        Me.mskcdprocessoOrigem.Alignment = PrilaLio.BravoVexAlignment.RIGHT_JUSTIFY
+        Me.mskcdprocessoOrigem.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskcdprocessoOrigem.Caption = "Processo de Origem:"
         Me.mskcdprocessoOrigem.ConsiderNullAsZero = False
-        Me.mskcdprocessoOrigem.DataType = PrilaLio.BravoVexDataType.INTEGER
+        Me.mskcdprocessoOrigem.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskcdprocessoOrigem.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskcdprocessoOrigem.HelpButton = True
         Me.mskcdprocessoOrigem.KeyPreview = True
@@ -1666,4 +1667,5 @@ Partial Friend Class frmProcesso
 
 #End Region
 
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
 End Class

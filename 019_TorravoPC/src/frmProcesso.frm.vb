@@ -12,7 +12,8 @@ Partial Friend Class frmProcesso
 
 #Region "Interfaces"
 
-    Private WithEvents Controlador As IProcessoControlador
+    ' Backing field of the lazy Controlador property in frmProcesso.vb (no events of it are handled).
+    Private _controlador As IProcessoControlador
 
 #End Region
 
@@ -121,7 +122,7 @@ Partial Friend Class frmProcesso
                               0,
                               glbDatabase,
                               glbDataBaseODBC,
-                              TipoRecordset.RS_ADOOpenForwardOnly,
+                              TipoRecordset.RECORDSET_SNAPSHOT,
                               glbPlataforma) > 0 Then
             ' A positive return from supCreateRecordset is turned into error 32000 so that it goes
             ' through the common handler.
@@ -209,7 +210,7 @@ TrataErro:
                                   0, _
                                   glbDatabase, _
                                   glbDataBaseODBC, _
-                                  TipoRecordset.RS_ADOOpenForwardOnly, _
+                                  TipoRecordset.RECORDSET_SNAPSHOT, _
                                   glbPlataforma, _
                                   snpProcesso) Then
                 ' When the query cannot be created, the Sub leaves without a message and focus

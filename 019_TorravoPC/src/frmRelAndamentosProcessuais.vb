@@ -14,7 +14,7 @@ Imports VBLibrary
 ''' no steps at all, plus optionally each case's latest steps.
 ''' </summary>
 Friend Class frmRelAndamentosProcessuais
-    Inherits SUForm
+    Inherits PrilaLio.SUForm
     ''' <summary>
     ''' Current spreadsheet row. ImprimeCabecalho and the print loop both advance it, so every
     ''' page-break test reads the same position.

@@ -212,18 +212,18 @@ Partial Class frmRelCustasProcesso
         '
         'mskcdProcessoInicial
         '
-        Me.mskcdProcessoInicial.Alignment = PrilaLio.BravoVexAlignment.lefT_
+        Me.mskcdProcessoInicial.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskcdProcessoInicial.AutoRedraw = True
         Me.mskcdProcessoInicial.Caption = "Processo Inicial:"
         Me.mskcdProcessoInicial.ConsiderNullAsZero = False
-        Me.mskcdProcessoInicial.DataType = PrilaLio.BravoVexDataType.Long_
+        Me.mskcdProcessoInicial.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskcdProcessoInicial.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskcdProcessoInicial.HelpButton = True
         Me.mskcdProcessoInicial.KeyPreview = True
         Me.mskcdProcessoInicial.Location = New System.Drawing.Point(19, 48)
         Me.mskcdProcessoInicial.Mask = "#######"
         Me.mskcdProcessoInicial.Name = "mskcdProcessoInicial"
-        Me.mskcdProcessoInicial.Scrollbars = PrilaLio.BravoVexScrollbars.suNone
+        Me.mskcdProcessoInicial.Scrollbars = PrilaLio.BravoVexScrollbars.None
         Me.mskcdProcessoInicial.Size = New System.Drawing.Size(167, 20)
         Me.mskcdProcessoInicial.TabIndex = 1
         '
@@ -309,50 +309,50 @@ Partial Class frmRelCustasProcesso
         '
         'mskcdProcessoFinal
         '
-        Me.mskcdProcessoFinal.Alignment = PrilaLio.BravoVexAlignment.lefT_
+        Me.mskcdProcessoFinal.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskcdProcessoFinal.AutoRedraw = True
         Me.mskcdProcessoFinal.Caption = "Processo Final:"
         Me.mskcdProcessoFinal.ConsiderNullAsZero = False
-        Me.mskcdProcessoFinal.DataType = PrilaLio.BravoVexDataType.Long_
+        Me.mskcdProcessoFinal.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskcdProcessoFinal.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskcdProcessoFinal.HelpButton = True
         Me.mskcdProcessoFinal.KeyPreview = True
         Me.mskcdProcessoFinal.Location = New System.Drawing.Point(224, 48)
         Me.mskcdProcessoFinal.Mask = "#######"
         Me.mskcdProcessoFinal.Name = "mskcdProcessoFinal"
-        Me.mskcdProcessoFinal.Scrollbars = PrilaLio.BravoVexScrollbars.suNone
+        Me.mskcdProcessoFinal.Scrollbars = PrilaLio.BravoVexScrollbars.None
         Me.mskcdProcessoFinal.Size = New System.Drawing.Size(158, 20)
         Me.mskcdProcessoFinal.TabIndex = 2
         '
         'mskVlCustasIni
         '
-        Me.mskVlCustasIni.Alignment = PrilaLio.BravoVexAlignment.lefT_
+        Me.mskVlCustasIni.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskVlCustasIni.AutoRedraw = True
         Me.mskVlCustasIni.Caption = "Valor Custas Inicial:"
         Me.mskVlCustasIni.ConsiderNullAsZero = False
-        Me.mskVlCustasIni.DataType = PrilaLio.BravoVexDataType.Long_
+        Me.mskVlCustasIni.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskVlCustasIni.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskVlCustasIni.KeyPreview = True
         Me.mskVlCustasIni.Location = New System.Drawing.Point(7, 75)
         Me.mskVlCustasIni.Mask = "#########,00"
         Me.mskVlCustasIni.Name = "mskVlCustasIni"
-        Me.mskVlCustasIni.Scrollbars = PrilaLio.BravoVexScrollbars.suNone
+        Me.mskVlCustasIni.Scrollbars = PrilaLio.BravoVexScrollbars.None
         Me.mskVlCustasIni.Size = New System.Drawing.Size(189, 20)
         Me.mskVlCustasIni.TabIndex = 3
         '
         'mskvlCustasFin
         '
-        Me.mskvlCustasFin.Alignment = PrilaLio.BravoVexAlignment.lefT_
+        Me.mskvlCustasFin.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskvlCustasFin.AutoRedraw = True
         Me.mskvlCustasFin.Caption = "Valor Custas Final:"
         Me.mskvlCustasFin.ConsiderNullAsZero = False
-        Me.mskvlCustasFin.DataType = PrilaLio.BravoVexDataType.Long_
+        Me.mskvlCustasFin.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskvlCustasFin.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskvlCustasFin.KeyPreview = True
         Me.mskvlCustasFin.Location = New System.Drawing.Point(208, 75)
         Me.mskvlCustasFin.Mask = "#########,00"
         Me.mskvlCustasFin.Name = "mskvlCustasFin"
-        Me.mskvlCustasFin.Scrollbars = PrilaLio.BravoVexScrollbars.suNone
+        Me.mskvlCustasFin.Scrollbars = PrilaLio.BravoVexScrollbars.None
         Me.mskvlCustasFin.Size = New System.Drawing.Size(185, 20)
         Me.mskvlCustasFin.TabIndex = 4
         '

@@ -216,35 +216,35 @@ Partial Class frmRelPessoas
     '
     'mskcdPessoaInicial
     '
-    Me.mskcdPessoaInicial.Alignment = PrilaLio.BravoVexAlignment.sumRightJustify
+    Me.mskcdPessoaInicial.Alignment = PrilaLio.BravoVexAlignment.Right
     Me.mskcdPessoaInicial.AutoRedraw = True
     Me.mskcdPessoaInicial.Caption = "Código Inicial:"
     Me.mskcdPessoaInicial.ConsiderNullAsZero = False
-    Me.mskcdPessoaInicial.DataType = PrilaLio.BravoVexDataType.sumInteger
+    Me.mskcdPessoaInicial.DataType = PrilaLio.BravoVexDataType.Numeric
     Me.mskcdPessoaInicial.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
     Me.mskcdPessoaInicial.HelpButton = True
     Me.mskcdPessoaInicial.KeyPreview = True
     Me.mskcdPessoaInicial.Location = New System.Drawing.Point(14, 13)
     Me.mskcdPessoaInicial.Mask = "#######"
     Me.mskcdPessoaInicial.Name = "mskcdPessoaInicial"
-    Me.mskcdPessoaInicial.Scrollbars = PrilaLio.BravoVexScrollbars.sumVertical
+    Me.mskcdPessoaInicial.Scrollbars = PrilaLio.BravoVexScrollbars.Vertical
     Me.mskcdPessoaInicial.Size = New System.Drawing.Size(155, 20)
     Me.mskcdPessoaInicial.TabIndex = 0
     '
     'mskCdPessoaFinal
     '
-    Me.mskCdPessoaFinal.Alignment = PrilaLio.BravoVexAlignment.sumRightJustify
+    Me.mskCdPessoaFinal.Alignment = PrilaLio.BravoVexAlignment.Right
     Me.mskCdPessoaFinal.AutoRedraw = True
     Me.mskCdPessoaFinal.Caption = "Código Final:"
     Me.mskCdPessoaFinal.ConsiderNullAsZero = False
-    Me.mskCdPessoaFinal.DataType = PrilaLio.BravoVexDataType.sumInteger
+    Me.mskCdPessoaFinal.DataType = PrilaLio.BravoVexDataType.Numeric
     Me.mskCdPessoaFinal.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
     Me.mskCdPessoaFinal.HelpButton = True
     Me.mskCdPessoaFinal.KeyPreview = True
     Me.mskCdPessoaFinal.Location = New System.Drawing.Point(18, 40)
     Me.mskCdPessoaFinal.Mask = "#######"
     Me.mskCdPessoaFinal.Name = "mskCdPessoaFinal"
-    Me.mskCdPessoaFinal.Scrollbars = PrilaLio.BravoVexScrollbars.sumVertical
+    Me.mskCdPessoaFinal.Scrollbars = PrilaLio.BravoVexScrollbars.Vertical
     Me.mskCdPessoaFinal.Size = New System.Drawing.Size(151, 20)
     Me.mskCdPessoaFinal.TabIndex = 1
     '

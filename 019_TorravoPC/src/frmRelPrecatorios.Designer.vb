@@ -58,7 +58,7 @@ Partial Class frmRelPrecatorios
         Me.mskAno.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskAno.Caption = "Ano:"
         Me.mskAno.ConsiderNullAsZero = False
-        Me.mskAno.DataType = PrilaLio.BravoVexDataType.Number
+        Me.mskAno.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskAno.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskAno.KeyPreview = True
         Me.mskAno.Location = New System.Drawing.Point(147, 45)

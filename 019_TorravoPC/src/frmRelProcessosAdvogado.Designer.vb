@@ -371,7 +371,7 @@ Partial Class frmRelProcessosAdvogado
         '
         'mskcdAssunto
         '
-        Me.mskcdAssunto.Alignment = PrilaLio.BravoVexAlignment.RightJustify
+        Me.mskcdAssunto.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskcdAssunto.AutoRedraw = True
         Me.mskcdAssunto.Caption = "Assunto:"
         Me.mskcdAssunto.ConsiderNullAsZero = False
@@ -388,7 +388,7 @@ Partial Class frmRelProcessosAdvogado
         '
         'mskCdTipoAcao
         '
-        Me.mskCdTipoAcao.Alignment = PrilaLio.BravoVexAlignment.RightJustify
+        Me.mskCdTipoAcao.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskCdTipoAcao.AutoRedraw = True
         Me.mskCdTipoAcao.Caption = "Tipo de Ação:"
         Me.mskCdTipoAcao.ConsiderNullAsZero = False
@@ -405,7 +405,7 @@ Partial Class frmRelProcessosAdvogado
         '
         'mskCdArea
         '
-        Me.mskCdArea.Alignment = PrilaLio.BravoVexAlignment.RightJustify
+        Me.mskCdArea.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskCdArea.AutoRedraw = True
         Me.mskCdArea.Caption = "Área:"
         Me.mskCdArea.ConsiderNullAsZero = False
@@ -422,7 +422,7 @@ Partial Class frmRelProcessosAdvogado
         '
         'mskcdVara
         '
-        Me.mskcdVara.Alignment = PrilaLio.BravoVexAlignment.RightJustify
+        Me.mskcdVara.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskcdVara.AutoRedraw = True
         Me.mskcdVara.Caption = "Vara:"
         Me.mskcdVara.ConsiderNullAsZero = False
@@ -439,7 +439,7 @@ Partial Class frmRelProcessosAdvogado
         '
         'mskcdOrgao
         '
-        Me.mskcdOrgao.Alignment = PrilaLio.BravoVexAlignment.RightJustify
+        Me.mskcdOrgao.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskcdOrgao.AutoRedraw = True
         Me.mskcdOrgao.Caption = "Órgão:"
         Me.mskcdOrgao.ConsiderNullAsZero = False
@@ -470,7 +470,7 @@ Partial Class frmRelProcessosAdvogado
         '
         'mskcdProcessoInicial
         '
-        Me.mskcdProcessoInicial.Alignment = PrilaLio.BravoVexAlignment.RightJustify
+        Me.mskcdProcessoInicial.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskcdProcessoInicial.AutoRedraw = True
         Me.mskcdProcessoInicial.Caption = "Processo Inicial:"
         Me.mskcdProcessoInicial.ConsiderNullAsZero = False
@@ -487,7 +487,7 @@ Partial Class frmRelProcessosAdvogado
         '
         'mskcdProcessoFinal
         '
-        Me.mskcdProcessoFinal.Alignment = PrilaLio.BravoVexAlignment.RightJustify
+        Me.mskcdProcessoFinal.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskcdProcessoFinal.AutoRedraw = True
         Me.mskcdProcessoFinal.Caption = "Processo Final:"
         Me.mskcdProcessoFinal.ConsiderNullAsZero = False
@@ -544,7 +544,7 @@ Partial Class frmRelProcessosAdvogado
         '
         'mskcdAdvogado
         '
-        Me.mskcdAdvogado.Alignment = PrilaLio.BravoVexAlignment.RightJustify
+        Me.mskcdAdvogado.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskcdAdvogado.AutoRedraw = True
         Me.mskcdAdvogado.Caption = "Advogado:"
         Me.mskcdAdvogado.ConsiderNullAsZero = False

@@ -129,7 +129,7 @@ L1:
             End If
             'titulo
             If locImprimiCabecalho = 1 Then
-                Call supXLSImprimeCelula("Processos por Advogado", locLinha, 1, "C", 10, xlsFtTimesNewRomanNegrito, , , , , xlsNumGeral)
+                Call supXLSImprimeCelula("Processos por Advogado", locLinha, 1, "C", 10, XL_ESTILO.XL_NEGRITO, , , , , 0)
                 ' The title spans the eight synthetic columns, or columns 1 to 6 in the analytic
                 ' layout.
                 If optTipoRelatorio(1).Value Then
@@ -142,7 +142,7 @@ L1:
             End If
 
             Call supXLSImprimeCelula("Advogado: ", locLinha, 1, "D", 9)
-            Call supXLSImprimeCelula(snpAdvogado![nmPessoa], locLinha, 2, "E", 9, xlsFtTimesNewRomanNegrito)
+            Call supXLSImprimeCelula(snpAdvogado![nmPessoa], locLinha, 2, "E", 9, XL_ESTILO.XL_NEGRITO)
             Call supXLSAgrupaCelulas(locLinha, 2, locLinha, 5)
             Call supXLSPulaLinha(1, locLinha)
 
@@ -150,53 +150,53 @@ L1:
             ' the four rows each process occupies.
             If optTipoRelatorio(1).Value Then
 
-                Call supXLSImprimeCelula("Processo", locLinha, 1, "C", 10, xlsFtTimesNewRomanNegrito, , , , , xlsNumGeral)
-                Call supXLSImprimeCelula("Núm. Distribuição ", locLinha, 2, "D", 10, xlsFtTimesNewRomanNegrito, , , , , xlsNumGeral)
-                Call supXLSImprimeCelula("Dt. Inclusão", locLinha, 3, "C", 10, xlsFtTimesNewRomanNegrito, , , , , xlsNumGeral)
-                Call supXLSImprimeCelula("Dt. Distrib.", locLinha, 4, "C", 10, xlsFtTimesNewRomanNegrito, , , , , xlsNumGeral)
-                Call supXLSImprimeCelula("", locLinha, 5, "C", 10, xlsFtTimesNewRomanNegrito, , , , , xlsNumGeral)
+                Call supXLSImprimeCelula("Processo", locLinha, 1, "C", 10, XL_ESTILO.XL_NEGRITO, , , , , 0)
+                Call supXLSImprimeCelula("Núm. Distribuição ", locLinha, 2, "D", 10, XL_ESTILO.XL_NEGRITO, , , , , 0)
+                Call supXLSImprimeCelula("Dt. Inclusão", locLinha, 3, "C", 10, XL_ESTILO.XL_NEGRITO, , , , , 0)
+                Call supXLSImprimeCelula("Dt. Distrib.", locLinha, 4, "C", 10, XL_ESTILO.XL_NEGRITO, , , , , 0)
+                Call supXLSImprimeCelula("", locLinha, 5, "C", 10, XL_ESTILO.XL_NEGRITO, , , , , 0)
                 If optListar(0).Value Then
-                    Call supXLSImprimeCelula(" Réu/Apelado Principal", locLinha, 6, "E", 10, xlsFtTimesNewRomanNegrito, , , , , xlsNumGeral)
+                    Call supXLSImprimeCelula(" Réu/Apelado Principal", locLinha, 6, "E", 10, XL_ESTILO.XL_NEGRITO, , , , , 0)
                 Else
-                    Call supXLSImprimeCelula(" Autor/Apelante Principal", locLinha, 6, "E", 10, xlsFtTimesNewRomanNegrito, , , , , xlsNumGeral)
+                    Call supXLSImprimeCelula(" Autor/Apelante Principal", locLinha, 6, "E", 10, XL_ESTILO.XL_NEGRITO, , , , , 0)
                 End If
-                Call supXLSImprimeCelula("Valor da Causa ", locLinha, 7, "D", 10, xlsFtTimesNewRomanNegrito, , , , , xlsNumGeral)
-                Call supXLSImprimeCelula("Total das Custas ", locLinha, 8, "D", 10, xlsFtTimesNewRomanNegrito, , , , , xlsNumGeral)
+                Call supXLSImprimeCelula("Valor da Causa ", locLinha, 7, "D", 10, XL_ESTILO.XL_NEGRITO, , , , , 0)
+                Call supXLSImprimeCelula("Total das Custas ", locLinha, 8, "D", 10, XL_ESTILO.XL_NEGRITO, , , , , 0)
                 Call supXLSPintaCelulas(locLinha, 1, locLinha, 8)
 
             Else
 
-                Call supXLSImprimeCelula("Processo", locLinha, 1, "C", 10, xlsFtTimesNewRomanNegrito, , , , , xlsNumGeral)
-                Call supXLSImprimeCelula("Núm. Distribuição ", locLinha, 2, "D", 10, xlsFtTimesNewRomanNegrito, , , , , xlsNumGeral)
-                Call supXLSImprimeCelula("", locLinha, 3, "E", 10, xlsFtTimesNewRomanNegrito, , , , , xlsNumGeral)
-                Call supXLSImprimeCelula(" Autor/Apelante Principal", locLinha, 4, "E", 10, xlsFtTimesNewRomanNegrito, , , , , xlsNumGeral)
-                Call supXLSImprimeCelula("Natureza", locLinha, 5, "E", 10, xlsFtTimesNewRomanNegrito, , , , , xlsNumGeral)
-                Call supXLSImprimeCelula("Número da Pasta", locLinha, 6, "D", 10, xlsFtTimesNewRomanNegrito, , , , , xlsNumGeral)
-                Call supXLSImprimeCelula("Valor da Causa ", locLinha, 7, "D", 10, xlsFtTimesNewRomanNegrito, , , , , xlsNumGeral)
+                Call supXLSImprimeCelula("Processo", locLinha, 1, "C", 10, XL_ESTILO.XL_NEGRITO, , , , , 0)
+                Call supXLSImprimeCelula("Núm. Distribuição ", locLinha, 2, "D", 10, XL_ESTILO.XL_NEGRITO, , , , , 0)
+                Call supXLSImprimeCelula("", locLinha, 3, "E", 10, XL_ESTILO.XL_NEGRITO, , , , , 0)
+                Call supXLSImprimeCelula(" Autor/Apelante Principal", locLinha, 4, "E", 10, XL_ESTILO.XL_NEGRITO, , , , , 0)
+                Call supXLSImprimeCelula("Natureza", locLinha, 5, "E", 10, XL_ESTILO.XL_NEGRITO, , , , , 0)
+                Call supXLSImprimeCelula("Número da Pasta", locLinha, 6, "D", 10, XL_ESTILO.XL_NEGRITO, , , , , 0)
+                Call supXLSImprimeCelula("Valor da Causa ", locLinha, 7, "D", 10, XL_ESTILO.XL_NEGRITO, , , , , 0)
 
                 Call supXLSPulaLinha(1, locLinha)
 
-                Call supXLSImprimeCelula("", locLinha, 3, "E", 10, xlsFtTimesNewRomanNegrito, , , , , xlsNumGeral)
-                Call supXLSImprimeCelula(" Réu/Apelado Principal", locLinha, 4, "E", 10, xlsFtTimesNewRomanNegrito, , , , , xlsNumGeral)
-                Call supXLSImprimeCelula("Procedimento", locLinha, 5, "E", 10, xlsFtTimesNewRomanNegrito, , , , , xlsNumGeral)
-                Call supXLSImprimeCelula("Dt. Inclusão", locLinha, 6, "D", 10, xlsFtTimesNewRomanNegrito, , , , , xlsNumGeral)
-                Call supXLSImprimeCelula("Total das Custas ", locLinha, 7, "D", 10, xlsFtTimesNewRomanNegrito, , , , , xlsNumGeral)
+                Call supXLSImprimeCelula("", locLinha, 3, "E", 10, XL_ESTILO.XL_NEGRITO, , , , , 0)
+                Call supXLSImprimeCelula(" Réu/Apelado Principal", locLinha, 4, "E", 10, XL_ESTILO.XL_NEGRITO, , , , , 0)
+                Call supXLSImprimeCelula("Procedimento", locLinha, 5, "E", 10, XL_ESTILO.XL_NEGRITO, , , , , 0)
+                Call supXLSImprimeCelula("Dt. Inclusão", locLinha, 6, "D", 10, XL_ESTILO.XL_NEGRITO, , , , , 0)
+                Call supXLSImprimeCelula("Total das Custas ", locLinha, 7, "D", 10, XL_ESTILO.XL_NEGRITO, , , , , 0)
 
                 Call supXLSPulaLinha(1, locLinha)
 
-                Call supXLSImprimeCelula("", locLinha, 3, "E", 10, xlsFtTimesNewRomanNegrito, , , , , xlsNumGeral)
-                Call supXLSImprimeCelula(" Órgão", locLinha, 4, "E", 10, xlsFtTimesNewRomanNegrito, , , , , xlsNumGeral)
-                Call supXLSImprimeCelula("Situação", locLinha, 5, "E", 10, xlsFtTimesNewRomanNegrito, , , , , xlsNumGeral)
-                Call supXLSImprimeCelula("Dt. Distrib.", locLinha, 6, "D", 10, xlsFtTimesNewRomanNegrito, , , , , xlsNumGeral)
-                Call supXLSImprimeCelula("Suc. Calculada ", locLinha, 7, "D", 10, xlsFtTimesNewRomanNegrito, , , , , xlsNumGeral)
+                Call supXLSImprimeCelula("", locLinha, 3, "E", 10, XL_ESTILO.XL_NEGRITO, , , , , 0)
+                Call supXLSImprimeCelula(" Órgão", locLinha, 4, "E", 10, XL_ESTILO.XL_NEGRITO, , , , , 0)
+                Call supXLSImprimeCelula("Situação", locLinha, 5, "E", 10, XL_ESTILO.XL_NEGRITO, , , , , 0)
+                Call supXLSImprimeCelula("Dt. Distrib.", locLinha, 6, "D", 10, XL_ESTILO.XL_NEGRITO, , , , , 0)
+                Call supXLSImprimeCelula("Suc. Calculada ", locLinha, 7, "D", 10, XL_ESTILO.XL_NEGRITO, , , , , 0)
 
                 Call supXLSPulaLinha(1, locLinha)
 
-                Call supXLSImprimeCelula("", locLinha, 3, "E", 10, xlsFtTimesNewRomanNegrito, , , , , xlsNumGeral)
-                Call supXLSImprimeCelula(" Vara", locLinha, 4, "E", 10, xlsFtTimesNewRomanNegrito, , , , , xlsNumGeral)
-                Call supXLSImprimeCelula("Fase", locLinha, 5, "E", 10, xlsFtTimesNewRomanNegrito, , , , , xlsNumGeral)
+                Call supXLSImprimeCelula("", locLinha, 3, "E", 10, XL_ESTILO.XL_NEGRITO, , , , , 0)
+                Call supXLSImprimeCelula(" Vara", locLinha, 4, "E", 10, XL_ESTILO.XL_NEGRITO, , , , , 0)
+                Call supXLSImprimeCelula("Fase", locLinha, 5, "E", 10, XL_ESTILO.XL_NEGRITO, , , , , 0)
                 Call supXLSAgrupaCelulas(locLinha, 6, locLinha, 5)
-                Call supXLSImprimeCelula("Suc. Recebida ", locLinha, 7, "D", 10, xlsFtTimesNewRomanNegrito, , , , , xlsNumGeral)
+                Call supXLSImprimeCelula("Suc. Recebida ", locLinha, 7, "D", 10, XL_ESTILO.XL_NEGRITO, , , , , 0)
 
                 ' locLinha - 3 reaches back to the first of the four heading rows.
                 Call supXLSPintaCelulas(locLinha - 3, 1, locLinha, 7)
@@ -416,7 +416,7 @@ L1:
 
         glbSQL = glbSQL & " ORDER BY Pessoa.nmPessoa "
 
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma, snpAdvogado) Then Exit Sub
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpAdvogado) Then Exit Sub
 
         ' No lawyer matches the filters.
         If snpAdvogado.EOF Then
@@ -485,7 +485,7 @@ L1:
                 ' more than once.
                 glbSQL = glbSQL & " ORDER BY Processo.cdProcesso "
 
-                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma, snpProcesso) Then Exit Sub
+                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpProcesso) Then Exit Sub
 
                 If Not snpProcesso.EOF Then
                     snpProcesso.MoveFirst()
@@ -505,14 +505,14 @@ L1:
                                     Call supXLSPulaLinha(1, locLinha)
                                 End If
 
-                                Call supXLSImprimeCelula("Área.............: ", locLinha, 1, "E", 8, xlsFtTimesNewRoman, , , , , xlsNumTexto)
-                                Call supXLSImprimeCelula(snpProcesso.Fields("cdarea").Value & " - " & ProcuraArea(snpProcesso.Fields("cdarea").Value), locLinha, 2, "E", 8, xlsFtTimesNewRoman, , , , , xlsNumTexto)
+                                Call supXLSImprimeCelula("Área.............: ", locLinha, 1, "E", 8, 0, , , , , 0)
+                                Call supXLSImprimeCelula(snpProcesso.Fields("cdarea").Value & " - " & ProcuraArea(snpProcesso.Fields("cdarea").Value), locLinha, 2, "E", 8, 0, , , , , 0)
                                 Call supXLSPulaLinha(1, locLinha)
-                                Call supXLSImprimeCelula("Tipo de Ação: ", locLinha, 1, "E", 8, xlsFtTimesNewRoman, , , , , xlsNumTexto)
-                                Call supXLSImprimeCelula(snpProcesso.Fields("cdtipoacao").Value & " - " & ProcuraTipoAcao(snpProcesso.Fields("cdarea").Value, snpProcesso.Fields("cdtipoacao").Value), locLinha, 2, "E", 8, xlsFtTimesNewRoman, , , , , xlsNumTexto)
+                                Call supXLSImprimeCelula("Tipo de Ação: ", locLinha, 1, "E", 8, 0, , , , , 0)
+                                Call supXLSImprimeCelula(snpProcesso.Fields("cdtipoacao").Value & " - " & ProcuraTipoAcao(snpProcesso.Fields("cdarea").Value, snpProcesso.Fields("cdtipoacao").Value), locLinha, 2, "E", 8, 0, , , , , 0)
                                 Call supXLSPulaLinha(1, locLinha)
-                                Call supXLSImprimeCelula("Assunto........: ", locLinha, 1, "E", 8, xlsFtTimesNewRoman, , , , , xlsNumTexto)
-                                Call supXLSImprimeCelula(snpProcesso.Fields("cdassunto").Value & " - " & ProcuraAssunto(snpProcesso.Fields("cdarea").Value, snpProcesso.Fields("cdtipoacao").Value, snpProcesso.Fields("cdassunto").Value), locLinha, 2, "E", 8, xlsFtTimesNewRoman, , , , , xlsNumTexto)
+                                Call supXLSImprimeCelula("Assunto........: ", locLinha, 1, "E", 8, 0, , , , , 0)
+                                Call supXLSImprimeCelula(snpProcesso.Fields("cdassunto").Value & " - " & ProcuraAssunto(snpProcesso.Fields("cdarea").Value, snpProcesso.Fields("cdtipoacao").Value, snpProcesso.Fields("cdassunto").Value), locLinha, 2, "E", 8, 0, , , , , 0)
                                 Call supXLSPulaLinha(2, locLinha)
 
                                 locIdEmitirCabecalho = False
@@ -527,7 +527,7 @@ L1:
                         glbSQL = "SELECT * FROM Custas "
                         glbSQL = glbSQL & "WHERE cdProcesso = " & snpProcesso("cdProcesso").Value
 
-                        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma, snpCustas) Then
+                        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpCustas) Then
                             Exit Sub
                         End If
 
@@ -544,12 +544,12 @@ L1:
                         'monta relatório
                         If optTipoRelatorio(1).Value Then
                             'monta relatório
-                            Call supXLSImprimeCelula(snpProcesso("cdProcesso"), locLinha, 1, "D", 8, xlsFtTimesNewRoman, , , , , xlsNumTexto)
+                            Call supXLSImprimeCelula(snpProcesso("cdProcesso"), locLinha, 1, "D", 8, 0, , , , , 0)
                             ' Synthetic layout: one row per process, eight columns, with a single
                             ' principal party chosen by optListar.
-                            Call supXLSImprimeCelula(snpProcesso("nrDistribuicao"), locLinha, 2, "D", 8, xlsFtTimesNewRoman, , , , , xlsNumTexto)
-                            Call supXLSImprimeCelula(snpProcesso("dtInclusao"), locLinha, 3, "C", 8, xlsFtTimesNewRoman, , , , , xlsNumData)
-                            Call supXLSImprimeCelula(snpProcesso("dtDistribuicao"), locLinha, 4, "C", 8, xlsFtTimesNewRoman, , , , , xlsNumData)
+                            Call supXLSImprimeCelula(snpProcesso("nrDistribuicao"), locLinha, 2, "D", 8, 0, , , , , 0)
+                            Call supXLSImprimeCelula(snpProcesso("dtInclusao"), locLinha, 3, "C", 8, 0, , , , , XL_FORMATO.XL_DATA2)
+                            Call supXLSImprimeCelula(snpProcesso("dtDistribuicao"), locLinha, 4, "C", 8, 0, , , , , XL_FORMATO.XL_DATA2)
 
                             ' optListar(1) (Autor/Apelante) selects party types 1 or 14;
                             ' optListar(0) (Réu/Apelado) selects types 2 or 15.
@@ -560,7 +560,7 @@ L1:
                                 glbSQL = glbSQL & " and (PessoaProcesso.inTipoPessoa = " & 2 & " or " & "PessoaProcesso.inTipoPessoa = " & 15 & ")"
                             End If
                             glbSQL = glbSQL & " and PessoaProcesso.inPrincipalPessoa = " & Chr(34) & "S" & Chr(34)
-                            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma, snpPessoaProcesso) Then
+                            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpPessoaProcesso) Then
                                 Exit Sub
                             End If
 
@@ -568,17 +568,17 @@ L1:
                             If snpPessoaProcesso![incliente].Value = "S" Then
                                 ' "(C)" in column 5 marks a principal party flagged inCliente =
                                 ' "S".
-                                Call supXLSImprimeCelula("(C)", locLinha, 5, "C", 8, xlsFtTimesNewRoman, , , , , xlsNumGeral)
+                                Call supXLSImprimeCelula("(C)", locLinha, 5, "C", 8, 0, , , , , 0)
                             End If
 
                             If Not snpPessoaProcesso.EOF Then
-                                Call supXLSImprimeCelula(ProcuraPessoa(snpPessoaProcesso.Fields("cdPessoa").Value), locLinha, 6, "E", 8, xlsFtTimesNewRoman, , , , , xlsNumTexto)
+                                Call supXLSImprimeCelula(ProcuraPessoa(snpPessoaProcesso.Fields("cdPessoa").Value), locLinha, 6, "E", 8, 0, , , , , 0)
                             End If
                             'fim alteração @periódica
 
                             snpPessoaProcesso.Close()
-                            Call supXLSImprimeCelula(snpProcesso("vlCausa"), locLinha, 7, "E", 8, xlsFtTimesNewRoman, , , , , xlsNumMoeda)
-                            Call supXLSImprimeCelula(decVlTotalCustas, locLinha, 8, "E", 8, xlsFtTimesNewRoman, , , , , xlsNumMoeda)
+                            Call supXLSImprimeCelula(snpProcesso("vlCausa"), locLinha, 7, "E", 8, 0, , , , , XL_FORMATO.XL_PADRAO2)
+                            Call supXLSImprimeCelula(decVlTotalCustas, locLinha, 8, "E", 8, 0, , , , , XL_FORMATO.XL_PADRAO2)
 
                             Call supXLSPulaLinha(1, locLinha)
 
@@ -590,12 +590,12 @@ L1:
                         Else
                             ' Analytic layout: four rows per process plus a blank row, and both
                             ' principal parties are printed.
-                            Call supXLSImprimeCelula(snpProcesso("cdProcesso"), locLinha, 1, "D", 8, xlsFtTimesNewRoman, , , , , xlsNumTexto)
-                            Call supXLSImprimeCelula(snpProcesso("nrDistribuicao"), locLinha, 2, "D", 8, xlsFtTimesNewRoman, , , , , xlsNumTexto)
+                            Call supXLSImprimeCelula(snpProcesso("cdProcesso"), locLinha, 1, "D", 8, 0, , , , , 0)
+                            Call supXLSImprimeCelula(snpProcesso("nrDistribuicao"), locLinha, 2, "D", 8, 0, , , , , 0)
                             glbSQL = "SELECT * from PessoaProcesso where cdProcesso = " & snpProcesso("cdProcesso").Value
                             glbSQL = glbSQL & " and PessoaProcesso.inPrincipalPessoa = " & Chr(34) & "S" & Chr(34)
 
-                            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma, snpPessoaProcesso) Then
+                            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpPessoaProcesso) Then
                                 Exit Sub
                             End If
 
@@ -620,37 +620,37 @@ L1:
                                 Loop
                             End If
                             snpPessoaProcesso.Close()
-                            Call supXLSImprimeCelula(locRua, locLinha, 3, "C", 8, xlsFtTimesNewRoman, , , , , xlsNumTexto)
+                            Call supXLSImprimeCelula(locRua, locLinha, 3, "C", 8, 0, , , , , 0)
                             ' The marker is cleared right after printing, so the next process
                             ' starts without "(C)".
                             locRua = ""
-                            Call supXLSImprimeCelula(locRu, locLinha, 4, "E", 8, xlsFtTimesNewRoman, , , , , xlsNumTexto)
+                            Call supXLSImprimeCelula(locRu, locLinha, 4, "E", 8, 0, , , , , 0)
                             ' Only "A" and "J" are mapped. Any other value leaves the cell empty,
                             ' as do unmapped procedure and status codes below.
                             If snpProcesso.Fields("inNatureza").Value = "A" Then
-                                Call supXLSImprimeCelula("Administrativo", locLinha, 5, "E", 8, xlsFtTimesNewRoman, , , , , xlsNumGeral)
+                                Call supXLSImprimeCelula("Administrativo", locLinha, 5, "E", 8, 0, , , , , 0)
                             ElseIf snpProcesso.Fields("inNatureza").Value = "J" Then
-                                Call supXLSImprimeCelula("Judicial", locLinha, 5, "E", 8, xlsFtTimesNewRoman, , , , , xlsNumGeral)
+                                Call supXLSImprimeCelula("Judicial", locLinha, 5, "E", 8, 0, , , , , 0)
                             End If
-                            Call supXLSImprimeCelula(snpProcesso("nrPasta"), locLinha, 6, "D", 8, xlsFtTimesNewRoman, , , , , xlsNumTexto)
-                            Call supXLSImprimeCelula(snpProcesso("vlCausa"), locLinha, 7, "D", 8, xlsFtTimesNewRoman, , , , , xlsNumMoeda)
+                            Call supXLSImprimeCelula(snpProcesso("nrPasta"), locLinha, 6, "D", 8, 0, , , , , 0)
+                            Call supXLSImprimeCelula(snpProcesso("vlCausa"), locLinha, 7, "D", 8, 0, , , , , XL_FORMATO.XL_PADRAO2)
                             Call supXLSPulaLinha(1, locLinha)
-                            Call supXLSImprimeCelula(locAutora, locLinha, 3, "C", 8, xlsFtTimesNewRoman, , , , , xlsNumTexto)
+                            Call supXLSImprimeCelula(locAutora, locLinha, 3, "C", 8, 0, , , , , 0)
                             locAutora = ""
-                            Call supXLSImprimeCelula(locAutor, locLinha, 4, "E", 8, xlsFtTimesNewRoman, , , , , xlsNumTexto)
+                            Call supXLSImprimeCelula(locAutor, locLinha, 4, "E", 8, 0, , , , , 0)
                             'tipo de procedimento
                             If snpProcesso("intipoprocedimento").Value = "1" Then
-                                Call supXLSImprimeCelula("Cautelar", locLinha, 5, "E", 8, xlsFtTimesNewRoman, , , , , xlsNumGeral)
+                                Call supXLSImprimeCelula("Cautelar", locLinha, 5, "E", 8, 0, , , , , 0)
                             ElseIf snpProcesso("intipoprocedimento").Value = "2" Then
-                                Call supXLSImprimeCelula("Especial", locLinha, 5, "E", 8, xlsFtTimesNewRoman, , , , , xlsNumGeral)
+                                Call supXLSImprimeCelula("Especial", locLinha, 5, "E", 8, 0, , , , , 0)
                             ElseIf snpProcesso("intipoprocedimento").Value = "3" Then
-                                Call supXLSImprimeCelula("Ordinário", locLinha, 5, "E", 8, xlsFtTimesNewRoman, , , , , xlsNumGeral)
+                                Call supXLSImprimeCelula("Ordinário", locLinha, 5, "E", 8, 0, , , , , 0)
                             ElseIf snpProcesso("intipoprocedimento").Value = "4" Then
-                                Call supXLSImprimeCelula("Rito Sumário", locLinha, 5, "E", 8, xlsFtTimesNewRoman, , , , , xlsNumGeral)
+                                Call supXLSImprimeCelula("Rito Sumário", locLinha, 5, "E", 8, 0, , , , , 0)
                             End If
                             'fim do tipo de procedimento
-                            Call supXLSImprimeCelula(snpProcesso("dtInclusao"), locLinha, 6, "D", 8, xlsFtTimesNewRoman, , , , , xlsNumData)
-                            Call supXLSImprimeCelula(decVlTotalCustas, locLinha, 7, "D", 8, xlsFtTimesNewRoman, , , , , xlsNumMoeda)
+                            Call supXLSImprimeCelula(snpProcesso("dtInclusao"), locLinha, 6, "D", 8, 0, , , , , XL_FORMATO.XL_DATA2)
+                            Call supXLSImprimeCelula(decVlTotalCustas, locLinha, 7, "D", 8, 0, , , , , XL_FORMATO.XL_PADRAO2)
 
                             Call supXLSPulaLinha(1, locLinha)
 
@@ -658,26 +658,26 @@ L1:
                             If Not IsNull(snpProcesso("cdOrgao")) Then
                                 ' Órgão, Vara and Fase cells are written only when their codes are
                                 ' set. The Vara lookup needs both Órgão and Vara.
-                                Call supXLSImprimeCelula(ProcuraOrgao(snpProcesso.Fields("cdOrgao").Value), locLinha, 4, "E", 8, xlsFtTimesNewRoman, , , , , xlsNumTexto)
+                                Call supXLSImprimeCelula(ProcuraOrgao(snpProcesso.Fields("cdOrgao").Value), locLinha, 4, "E", 8, 0, , , , , 0)
                             End If
                             If snpProcesso.Fields("inSituacaoProcesso").Value = "A" Then
-                                Call supXLSImprimeCelula("Ativo", locLinha, 5, "E", 8, xlsFtTimesNewRoman, , , , , xlsNumGeral)
+                                Call supXLSImprimeCelula("Ativo", locLinha, 5, "E", 8, 0, , , , , 0)
                             ElseIf snpProcesso.Fields("inSituacaoProcesso").Value = "B" Then
-                                Call supXLSImprimeCelula("Baixado", locLinha, 5, "E", 8, xlsFtTimesNewRoman, , , , , xlsNumGeral)
+                                Call supXLSImprimeCelula("Baixado", locLinha, 5, "E", 8, 0, , , , , 0)
                             End If
-                            Call supXLSImprimeCelula(snpProcesso("dtDistribuicao"), locLinha, 6, "D", 8, xlsFtTimesNewRoman, , , , , xlsNumData)
-                            Call supXLSImprimeCelula(snpProcesso("vlSucumbenciaCalculado"), locLinha, 7, "D", 8, xlsFtTimesNewRoman, , , , , xlsNumMoeda) '@periódica
+                            Call supXLSImprimeCelula(snpProcesso("dtDistribuicao"), locLinha, 6, "D", 8, 0, , , , , XL_FORMATO.XL_DATA2)
+                            Call supXLSImprimeCelula(snpProcesso("vlSucumbenciaCalculado"), locLinha, 7, "D", 8, 0, , , , , XL_FORMATO.XL_PADRAO2) '@periódica
 
                             Call supXLSPulaLinha(1, locLinha)
 
                             If Not IsNull(snpProcesso("cdOrgao")) And Not IsNull(snpProcesso("cdVara")) Then
-                                Call supXLSImprimeCelula(ProcuraVara(snpProcesso.Fields("cdOrgao").Value, snpProcesso.Fields("cdVara").Value), locLinha, 4, "E", 8, xlsFtTimesNewRoman, , , , , xlsNumTexto)
+                                Call supXLSImprimeCelula(ProcuraVara(snpProcesso.Fields("cdOrgao").Value, snpProcesso.Fields("cdVara").Value), locLinha, 4, "E", 8, 0, , , , , 0)
                             End If
                             If Not IsNull(snpProcesso("cdfase")) Then
-                                Call supXLSImprimeCelula(ProcuraFase(snpProcesso.Fields("cdfase").Value), locLinha, 5, "E", 8, xlsFtTimesNewRoman, , , , , xlsNumGeral)
+                                Call supXLSImprimeCelula(ProcuraFase(snpProcesso.Fields("cdfase").Value), locLinha, 5, "E", 8, 0, , , , , 0)
                                 Call supXLSAgrupaCelulas(locLinha, 6, locLinha, 5)
                             End If
-                            Call supXLSImprimeCelula(snpProcesso("vlSucumbenciaRecebido"), locLinha, 7, "D", 8, xlsFtTimesNewRoman, , , , , xlsNumMoeda) '@periódica
+                            Call supXLSImprimeCelula(snpProcesso("vlSucumbenciaRecebido"), locLinha, 7, "D", 8, 0, , , , , XL_FORMATO.XL_PADRAO2) '@periódica
 
                             Call supXLSPulaLinha(2, locLinha)
 
@@ -705,7 +705,7 @@ L1:
                         If locImprimiCabecalho = 1 Then
                             ' ImprimeCabecalho sets the flag to 2 once it reaches its title step,
                             ' so this runs only when the flag was left at 1.
-                            Call supXLSImprimeCelula("Processos por Advogado", locLinha, 1, "C", 10, xlsFtTimesNewRomanNegrito, , , , , xlsNumGeral)
+                            Call supXLSImprimeCelula("Processos por Advogado", locLinha, 1, "C", 10, XL_ESTILO.XL_NEGRITO, , , , , 0)
                             locImprimiCabecalho = 2
                         End If
 
@@ -726,9 +726,9 @@ L1:
                 ' block of zeros.
                 If optTipoRelatorio(1).Value Then
                     Call supXLSPulaLinha(1, locLinha)
-                    Call supXLSImprimeCelula("Total ", locLinha, 6, "D", 8, xlsFtTimesNewRomanNegrito, , , , , xlsNumGeral)
-                    Call supXLSImprimeCelula(locCusto, locLinha, 7, "D", 8, xlsFtTimesNewRoman, , , , , xlsNumMoeda)
-                    Call supXLSImprimeCelula(lociTotalCustas, locLinha, 8, "D", 8, xlsFtTimesNewRoman, , , , , xlsNumMoeda)
+                    Call supXLSImprimeCelula("Total ", locLinha, 6, "D", 8, XL_ESTILO.XL_NEGRITO, , , , , 0)
+                    Call supXLSImprimeCelula(locCusto, locLinha, 7, "D", 8, 0, , , , , XL_FORMATO.XL_PADRAO2)
+                    Call supXLSImprimeCelula(lociTotalCustas, locLinha, 8, "D", 8, 0, , , , , XL_FORMATO.XL_PADRAO2)
                     Call supXLSPulaLinha(2, locLinha)
                     'LOCAL
                     locCusto = 0
@@ -736,17 +736,17 @@ L1:
                     lociTotalCustas = 0
                 Else
                     'LOCAL
-                    Call supXLSImprimeCelula("Valor Total da Causa ", locLinha, 6, "D", 8, xlsFtTimesNewRomanNegrito, , , , , xlsNumGeral)
-                    Call supXLSImprimeCelula(locCusto, locLinha, 7, "D", 8, xlsFtTimesNewRoman, , , , , xlsNumMoeda)
+                    Call supXLSImprimeCelula("Valor Total da Causa ", locLinha, 6, "D", 8, XL_ESTILO.XL_NEGRITO, , , , , 0)
+                    Call supXLSImprimeCelula(locCusto, locLinha, 7, "D", 8, 0, , , , , XL_FORMATO.XL_PADRAO2)
                     Call supXLSPulaLinha(1, locLinha)
-                    Call supXLSImprimeCelula("Valor Total das Custas ", locLinha, 6, "D", 8, xlsFtTimesNewRomanNegrito, , , , , xlsNumGeral)
-                    Call supXLSImprimeCelula(lociTotalCustas, locLinha, 7, "D", 8, xlsFtTimesNewRoman, , , , , xlsNumMoeda)
+                    Call supXLSImprimeCelula("Valor Total das Custas ", locLinha, 6, "D", 8, XL_ESTILO.XL_NEGRITO, , , , , 0)
+                    Call supXLSImprimeCelula(lociTotalCustas, locLinha, 7, "D", 8, 0, , , , , XL_FORMATO.XL_PADRAO2)
                     Call supXLSPulaLinha(1, locLinha)
-                    Call supXLSImprimeCelula("Valor Total da Sucumbência Calculada ", locLinha, 6, "D", 8, xlsFtTimesNewRomanNegrito, , , , , xlsNumGeral)
-                    Call supXLSImprimeCelula(locSucumbencia, locLinha, 7, "D", 8, xlsFtTimesNewRoman, , , , , xlsNumMoeda)
+                    Call supXLSImprimeCelula("Valor Total da Sucumbência Calculada ", locLinha, 6, "D", 8, XL_ESTILO.XL_NEGRITO, , , , , 0)
+                    Call supXLSImprimeCelula(locSucumbencia, locLinha, 7, "D", 8, 0, , , , , XL_FORMATO.XL_PADRAO2)
                     Call supXLSPulaLinha(1, locLinha)
-                    Call supXLSImprimeCelula("Valor Total da Sucumbência Recebida ", locLinha, 6, "D", 8, xlsFtTimesNewRomanNegrito, , , , , xlsNumGeral)
-                    Call supXLSImprimeCelula(locSucumbenciaR, locLinha, 7, "D", 8, xlsFtTimesNewRoman, , , , , xlsNumMoeda)
+                    Call supXLSImprimeCelula("Valor Total da Sucumbência Recebida ", locLinha, 6, "D", 8, XL_ESTILO.XL_NEGRITO, , , , , 0)
+                    Call supXLSImprimeCelula(locSucumbenciaR, locLinha, 7, "D", 8, 0, , , , , XL_FORMATO.XL_PADRAO2)
                     Call supXLSPulaLinha(2, locLinha)
                     locCusto = 0
                     lociTotalCustas = 0
@@ -886,6 +886,50 @@ Form_Load_Erro:
         Exit Sub
 
 mskcdAdvogado_ClickButton_Erro:
+        VisualBasic6_Support.Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
+        Select Case supVerificaErro(Err)
+            Case 1
+                Resume
+            Case 2
+                Call supLimpaForm(Me)
+        End Select
+        Exit Sub
+
+    End Sub
+
+    Private Sub mskcdAdvogado_Leave()
+
+        Dim snpNmAdvogado As DAORecordset
+
+        On Error GoTo mskcdAdvogado_Leave_Erro
+
+        If Not supValidaCampo(mskcdAdvogado) Then
+            Exit Sub
+        End If
+
+        If mskcdAdvogado.Text <> "" Then
+            ' Only a person registered as a lawyer is accepted.
+            glbSQL = "SELECT Pessoa.nmPessoa FROM Pessoa INNER JOIN Advogado ON Pessoa.cdPessoa = Advogado.cdPessoa"
+            glbSQL = glbSQL & " WHERE Advogado.cdPessoa = " & CInt(Val(mskcdAdvogado.Text))
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpNmAdvogado) Then Exit Sub
+
+            If snpNmAdvogado.EOF Then
+                snpNmAdvogado.Close()
+                lblnmAdvogado.Caption = ""
+                supSMsgBox("Advogado não cadastrado!", vbExclamation)
+                supVoltaCampo(mskcdAdvogado)
+                Exit Sub
+            End If
+
+            lblnmAdvogado.Caption = snpNmAdvogado("nmPessoa").Value
+            snpNmAdvogado.Close()
+        Else
+            lblnmAdvogado.Caption = "Todos"
+        End If
+
+        Exit Sub
+
+mskcdAdvogado_Leave_Erro:
         VisualBasic6_Support.Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1
@@ -1154,7 +1198,7 @@ mskcdOrgao_Leave_Erro:
             glbSQL = "SELECT * FROM Processo INNER JOIN PessoaProcesso "
             glbSQL = glbSQL & "ON Processo.cdProcesso = PessoaProcesso.cdProcesso "
             glbSQL = glbSQL & "WHERE PessoaProcesso.cdPessoa = " & glbItemSelect
-            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma, snpProcesso) Then
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpProcesso) Then
                 VisualBasic6_Support.Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
                 Exit Sub
             End If
@@ -1245,7 +1289,7 @@ mskcdProcessoInicial_ClickButton_Erro:
             glbSQL = "SELECT * FROM Processo INNER JOIN PessoaProcesso "
             glbSQL = glbSQL & "ON Processo.cdProcesso = PessoaProcesso.cdProcesso "
             glbSQL = glbSQL & "WHERE PessoaProcesso.cdPessoa = " & glbItemSelect
-            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma, snpProcesso) Then
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpProcesso) Then
                 VisualBasic6_Support.Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
                 Exit Sub
             End If

@@ -148,80 +148,80 @@ Partial Class frmRelProntuarioPessoa
         '
         'mskcdPessoaInicial
         '
-        Me.mskcdPessoaInicial.Alignment = PrilaLio.BravoVexAlignment.mskLeftJustify
+        Me.mskcdPessoaInicial.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskcdPessoaInicial.Caption = "Pessoa Inicial:"
         Me.mskcdPessoaInicial.ConsiderNullAsZero = False
-        Me.mskcdPessoaInicial.DataType = PrilaLio.BravoVexDataType.mskInteiro
+        Me.mskcdPessoaInicial.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskcdPessoaInicial.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskcdPessoaInicial.HelpButton = True
         Me.mskcdPessoaInicial.Location = New System.Drawing.Point(15, 51)
         Me.mskcdPessoaInicial.Mask = "##############"
         Me.mskcdPessoaInicial.Name = "mskcdPessoaInicial"
-        Me.mskcdPessoaInicial.Scrollbars = PrilaLio.BravoVexScrollbars.mskHorizontal
+        Me.mskcdPessoaInicial.Scrollbars = PrilaLio.BravoVexScrollbars.Horizontal
         Me.mskcdPessoaInicial.Size = New System.Drawing.Size(208, 19)
         Me.mskcdPessoaInicial.TabIndex = 0
         Me.mskcdPessoaInicial.Text = ""
         '
         'mskcdPessoaFinal
         '
-        Me.mskcdPessoaFinal.Alignment = PrilaLio.BravoVexAlignment.mskLeftJustify
+        Me.mskcdPessoaFinal.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskcdPessoaFinal.Caption = "Pessoa Final:"
         Me.mskcdPessoaFinal.ConsiderNullAsZero = False
-        Me.mskcdPessoaFinal.DataType = PrilaLio.BravoVexDataType.mskInteiro
+        Me.mskcdPessoaFinal.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskcdPessoaFinal.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskcdPessoaFinal.HelpButton = True
         Me.mskcdPessoaFinal.Location = New System.Drawing.Point(19, 76)
         Me.mskcdPessoaFinal.Mask = "##############"
         Me.mskcdPessoaFinal.Name = "mskcdPessoaFinal"
-        Me.mskcdPessoaFinal.Scrollbars = PrilaLio.BravoVexScrollbars.mskHorizontal
+        Me.mskcdPessoaFinal.Scrollbars = PrilaLio.BravoVexScrollbars.Horizontal
         Me.mskcdPessoaFinal.Size = New System.Drawing.Size(204, 19)
         Me.mskcdPessoaFinal.TabIndex = 1
         Me.mskcdPessoaFinal.Text = ""
         '
         'mskcdAssunto
         '
-        Me.mskcdAssunto.Alignment = PrilaLio.BravoVexAlignment.mskLeftJustify
+        Me.mskcdAssunto.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskcdAssunto.Caption = "Assunto:"
         Me.mskcdAssunto.ConsiderNullAsZero = False
-        Me.mskcdAssunto.DataType = PrilaLio.BravoVexDataType.mskInteiro
+        Me.mskcdAssunto.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskcdAssunto.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskcdAssunto.HelpButton = True
         Me.mskcdAssunto.Location = New System.Drawing.Point(39, 259)
         Me.mskcdAssunto.Mask = "###"
         Me.mskcdAssunto.Name = "mskcdAssunto"
-        Me.mskcdAssunto.Scrollbars = PrilaLio.BravoVexScrollbars.mskHorizontal
+        Me.mskcdAssunto.Scrollbars = PrilaLio.BravoVexScrollbars.Horizontal
         Me.mskcdAssunto.Size = New System.Drawing.Size(101, 19)
         Me.mskcdAssunto.TabIndex = 6
         Me.mskcdAssunto.Text = ""
         '
         'mskCdTipoAcao
         '
-        Me.mskCdTipoAcao.Alignment = PrilaLio.BravoVexAlignment.mskLeftJustify
+        Me.mskCdTipoAcao.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskCdTipoAcao.Caption = "Tipo de Ação:"
         Me.mskCdTipoAcao.ConsiderNullAsZero = False
-        Me.mskCdTipoAcao.DataType = PrilaLio.BravoVexDataType.mskInteiro
+        Me.mskCdTipoAcao.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskCdTipoAcao.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskCdTipoAcao.HelpButton = True
         Me.mskCdTipoAcao.Location = New System.Drawing.Point(15, 235)
         Me.mskCdTipoAcao.Mask = "###"
         Me.mskCdTipoAcao.Name = "mskCdTipoAcao"
-        Me.mskCdTipoAcao.Scrollbars = PrilaLio.BravoVexScrollbars.mskHorizontal
+        Me.mskCdTipoAcao.Scrollbars = PrilaLio.BravoVexScrollbars.Horizontal
         Me.mskCdTipoAcao.Size = New System.Drawing.Size(125, 19)
         Me.mskCdTipoAcao.TabIndex = 5
         Me.mskCdTipoAcao.Text = ""
         '
         'mskCdArea
         '
-        Me.mskCdArea.Alignment = PrilaLio.BravoVexAlignment.mskLeftJustify
+        Me.mskCdArea.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskCdArea.Caption = "Área:"
         Me.mskCdArea.ConsiderNullAsZero = False
-        Me.mskCdArea.DataType = PrilaLio.BravoVexDataType.mskInteiro
+        Me.mskCdArea.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskCdArea.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskCdArea.HelpButton = True
         Me.mskCdArea.Location = New System.Drawing.Point(55, 211)
         Me.mskCdArea.Mask = "###"
         Me.mskCdArea.Name = "mskCdArea"
-        Me.mskCdArea.Scrollbars = PrilaLio.BravoVexScrollbars.mskHorizontal
+        Me.mskCdArea.Scrollbars = PrilaLio.BravoVexScrollbars.Horizontal
         Me.mskCdArea.Size = New System.Drawing.Size(85, 19)
         Me.mskCdArea.TabIndex = 4
         Me.mskCdArea.Text = ""

@@ -55,7 +55,7 @@ Friend Class frmRelProntuarioPessoa
             'se campo inicial esta vazio e codigo pessoa final foi digitado 
             '----------------------------------------------------------------------------------------
             If mskcdPessoaInicial.Text = "" And mskcdPessoaFinal.Text <> "" Then
-                supSMsgBox("Informe o código da pessoa inicial!", MB_EXCLAMACAO)
+                supSMsgBox("Informe o código da pessoa inicial!", vbExclamation)
                 supVoltaCampo(mskcdPessoaInicial)
                 Return False
             End If
@@ -64,7 +64,7 @@ Friend Class frmRelProntuarioPessoa
             'se campo inicial final vazio e codigo pessoa inicial foi digitado 
             '----------------------------------------------------------------------------------------
             If mskcdPessoaFinal.Text = "" And mskcdPessoaInicial.Text <> "" Then
-                supSMsgBox("Informe o código da pessoa final!", MB_EXCLAMACAO)
+                supSMsgBox("Informe o código da pessoa final!", vbExclamation)
                 supVoltaCampo(mskcdPessoaFinal)
                 Return False
             End If
@@ -73,7 +73,7 @@ Friend Class frmRelProntuarioPessoa
             'se campo inicial maior que final
             '----------------------------------------------------------------------------------------
             If Val(mskcdPessoaInicial.Text) > Val(mskcdPessoaFinal.Text) Then
-                supSMsgBox("Pessoa inicial não pode ser maior que pessoa final!", MB_EXCLAMACAO)
+                supSMsgBox("Pessoa inicial não pode ser maior que pessoa final!", vbExclamation)
                 supVoltaCampo(mskcdPessoaInicial)
                 Return False
             End If
@@ -126,7 +126,7 @@ Friend Class frmRelProntuarioPessoa
             Return True
 
         Catch ex As Exception
-            supSMsgBox(supRetornaErroTraduzido(Err), MB_ERRO)
+            supSMsgBox(supRetornaErroTraduzido(Err), vbCritical)
             Return False
         End Try
     End Function
@@ -162,7 +162,7 @@ Friend Class frmRelProntuarioPessoa
             'verifica se selecionou algum tipo de pessoa
             '----------------------------------------------------------------------------------------
             If locSelecionado = "" Then
-                supSMsgBox("Nenhum Tipo de Pessoa foi selecionado!", MB_EXCLAMACAO)
+                supSMsgBox("Nenhum Tipo de Pessoa foi selecionado!", vbExclamation)
                 supVoltaCampo(lstTipoPessoa)
                 Return False
             Else
@@ -190,7 +190,7 @@ Friend Class frmRelProntuarioPessoa
             Return True
 
         Catch ex As Exception
-            supSMsgBox(supRetornaErroTraduzido(Err), MB_ERRO)
+            supSMsgBox(supRetornaErroTraduzido(Err), vbCritical)
             Return False
         End Try
     End Function
@@ -198,11 +198,11 @@ Friend Class frmRelProntuarioPessoa
     Sub ImprimeCabecalho()
         Try
             'imprime titulo do relatorio
-            Call supXLSImprimeCelula("Prontuário da Pessoa", locLinha, 1, "C", 11, XL_NEGRITO + XL_BORDA)
+            Call supXLSImprimeCelula("Prontuário da Pessoa", locLinha, 1, "C", 11, XL_ESTILO.XL_NEGRITO)
             Call supXLSAgrupaCelulas(locLinha, 1, locLinha, 10)
             Call supXLSPulaLinha(4, locLinha)
         Catch ex As Exception
-            supSMsgBox(supRetornaErroTraduzido(Err), MB_ERRO)
+            supSMsgBox(supRetornaErroTraduzido(Err), vbCritical)
         End Try
     End Sub
 
@@ -240,7 +240,7 @@ Friend Class frmRelProntuarioPessoa
         '------------------------------------------------------------------------------------
         glbSQL = "SELECT * FROM TipoPessoa ORDER BY dsTipoPessoa"
         ' On failure the list stays empty.
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, DET_SnapShot, glbPlataforma, snpTipoPessoa) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpTipoPessoa) Then
             Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
             Exit Sub
         End If
@@ -268,50 +268,50 @@ Friend Class frmRelProntuarioPessoa
         '------------------------------------------------------------------------------------
 
         'imprime o titulo do 1º bloco de dados, no caso sobre dados da pessoa
-        Call supXLSImprimeCelula("1 - Dados da Pessoa", locLinha, 1, "E", 10, XL_NEGRITO)
+        Call supXLSImprimeCelula("1 - Dados da Pessoa", locLinha, 1, "E", 10, XL_ESTILO.XL_NEGRITO)
         Call supXLSAgrupaCelulas(locLinha, 1, locLinha, 9)
-        Call supXLSPintaCelulas(locLinha, 1, locLinha, 9, XL_CINZA_05)
+        Call supXLSPintaCelulas(locLinha, 1, locLinha, 9, enuIndiceCores.CINZA_25)
         Call supXLSPulaLinha(2, locLinha)
 
         'imprime nome da pessoa
-        Call supXLSImprimeCelula("Nome: ", locLinha, 1, "D", 10, XL_NEGRITO)
+        Call supXLSImprimeCelula("Nome: ", locLinha, 1, "D", 10, XL_ESTILO.XL_NEGRITO)
         Call supXLSImprimeCelula(snpPessoa("cdPessoa").Value & " - " & ProcuraPessoa(snpPessoa("cdPessoa").Value), locLinha, 2, "E", 10)
         Call supXLSPulaLinha(1, locLinha)
 
         'imprime data de nascimento da pessoa
-        Call supXLSImprimeCelula("Nascto./Abertura: ", locLinha, 1, "D", 10, XL_NEGRITO)
-        Call supXLSImprimeCelula(snpPessoa("dtNascimento"), locLinha, 2, "E", 10, XL_NENHUM_ESTILO, "", XL_INDICE_AUTO, XL_INDICE_AUTO, "", XL_FORMATO_DATA)
+        Call supXLSImprimeCelula("Nascto./Abertura: ", locLinha, 1, "D", 10, XL_ESTILO.XL_NEGRITO)
+        Call supXLSImprimeCelula(snpPessoa("dtNascimento"), locLinha, 2, "E", 10, 0, "", 0, 0, "", XL_FORMATO.XL_DATA2)
         Call supXLSPulaLinha(1, locLinha)
 
         'imprime cpf/cnpj da pessoa
-        Call supXLSImprimeCelula("CPF/CNPJ: ", locLinha, 1, "D", 10, XL_NEGRITO)
+        Call supXLSImprimeCelula("CPF/CNPJ: ", locLinha, 1, "D", 10, XL_ESTILO.XL_NEGRITO)
         ' Only "F" takes the 11-digit CPF mask, and every other value takes the 14-digit CNPJ
         ' mask. Example: 12345678901 becomes 123.456.789-01, and 12345678000195 becomes
         ' 12.345.678/0001-95.
         If snpPessoa!inNaturezaJuridica.Value = "F" Then
-            Call supXLSImprimeCelula(VB6Methods.Format6(snpPessoa("nrCnpjCpf").Value, "@@@.@@@.@@@\-@@"), locLinha, 2, "E", 10, XL_NENHUM_ESTILO)
+            Call supXLSImprimeCelula(VB6Methods.Format6(snpPessoa("nrCnpjCpf").Value, "@@@.@@@.@@@\-@@"), locLinha, 2, "E", 10, 0)
         Else
-            Call supXLSImprimeCelula(VB6Methods.Format6(snpPessoa("nrCnpjCpf").Value, "@@.@@@.@@@/@@@@-@@"), locLinha, 2, "E", 10, XL_NENHUM_ESTILO)
+            Call supXLSImprimeCelula(VB6Methods.Format6(snpPessoa("nrCnpjCpf").Value, "@@.@@@.@@@/@@@@-@@"), locLinha, 2, "E", 10, 0)
         End If
 
         Call supXLSPulaLinha(1, locLinha)
 
         'imprime contribuinte global
-        Call supXLSImprimeCelula("Contribuinte Global: ", locLinha, 1, "D", 10, XL_NEGRITO)
+        Call supXLSImprimeCelula("Contribuinte Global: ", locLinha, 1, "D", 10, XL_ESTILO.XL_NEGRITO)
         Call supXLSImprimeCelula(snpPessoa("nrContribuinteGlobal"), locLinha, 2, "E", 10)
         Call supXLSPulaLinha(1, locLinha)
 
         'imprime identidade
-        Call supXLSImprimeCelula("Identidade: ", locLinha, 1, "D", 10, XL_NEGRITO)
+        Call supXLSImprimeCelula("Identidade: ", locLinha, 1, "D", 10, XL_ESTILO.XL_NEGRITO)
         Call supXLSImprimeCelula(snpPessoa("nrIdentidade").Value & "   " & snpPessoa("nmOrgaoIdentidade").Value & " " & snpPessoa("sgEstadoIdentidade").Value, locLinha, 2, "E", 10)
         Call supXLSPulaLinha(1, locLinha)
 
         'imprime titulo eleitoral
-        Call supXLSImprimeCelula("Título Eleitoral: ", locLinha, 1, "D", 10, XL_NEGRITO)
+        Call supXLSImprimeCelula("Título Eleitoral: ", locLinha, 1, "D", 10, XL_ESTILO.XL_NEGRITO)
         Call supXLSImprimeCelula(snpPessoa("nrTituloEleitoral"), locLinha, 2, "E", 10)
-        Call supXLSImprimeCelula(" Zona: ", locLinha, 3, "D", 10, XL_NEGRITO)
+        Call supXLSImprimeCelula(" Zona: ", locLinha, 3, "D", 10, XL_ESTILO.XL_NEGRITO)
         Call supXLSImprimeCelula(snpPessoa("nrZonaEleitoral"), locLinha, 4, "E", 10)
-        Call supXLSImprimeCelula(" Seção: ", locLinha, 5, "D", 10, XL_NEGRITO)
+        Call supXLSImprimeCelula(" Seção: ", locLinha, 5, "D", 10, XL_ESTILO.XL_NEGRITO)
         Call supXLSImprimeCelula(snpPessoa("nrSecaoEleitoral"), locLinha, 6, "E", 10)
         Call supXLSPulaLinha(1, locLinha)
 
@@ -359,7 +359,7 @@ Trata_Erro:
         ' found is printed. A person without one gets no address rows and no phones.
         glbSQL = glbSQL & " AND " & "inTipoEndereco = " & Chr(34) & "1" & Chr(34)
 
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, DET_SnapShot, glbPlataforma, snpEndereco) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpEndereco) Then
             Exit Sub
         End If
 
@@ -390,15 +390,15 @@ Trata_Erro:
                 glbSQL = glbSQL & " AND PosicaoLogradouro.cdlogradouro = " & snpEndereco("CdLogradouro").Value
                 glbSQL = glbSQL & " AND PosicaoLogradouro.nrsegmento = " & snpEndereco("nrSegmento").Value
 
-                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, DET_SnapShot, glbPlataforma, snpEnderecoExtra) Then
+                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpEnderecoExtra) Then
                     Exit Sub
                 End If
 
-                Call supXLSImprimeCelula("E-mail: ", locLinha, 1, "D", 10, XL_NEGRITO)
+                Call supXLSImprimeCelula("E-mail: ", locLinha, 1, "D", 10, XL_ESTILO.XL_NEGRITO)
                 Call supXLSImprimeCelula(snpEndereco("dsEmail"), locLinha, 2, "E", 10)
                 Call supXLSPulaLinha(1, locLinha)
 
-                Call supXLSImprimeCelula("Logradouro: ", locLinha, 1, "D", 10, XL_NEGRITO)
+                Call supXLSImprimeCelula("Logradouro: ", locLinha, 1, "D", 10, XL_ESTILO.XL_NEGRITO)
                 Call supXLSImprimeCelula(snpEnderecoExtra("nmLogradouro").Value & "   " & snpEndereco("nrImovel").Value, locLinha, 2, "E", 10)
 
                 Call supXLSPulaLinha(1, locLinha)
@@ -406,22 +406,22 @@ Trata_Erro:
                 snpEnderecoExtra.Close()
 
             Else
-                Call supXLSImprimeCelula("E-mail: ", locLinha, 1, "D", 10, XL_NEGRITO)
+                Call supXLSImprimeCelula("E-mail: ", locLinha, 1, "D", 10, XL_ESTILO.XL_NEGRITO)
                 Call supXLSImprimeCelula(snpEndereco("dsEmail"), locLinha, 2, "E", 10)
                 Call supXLSPulaLinha(1, locLinha)
 
-                Call supXLSImprimeCelula("Logradouro: ", locLinha, 1, "D", 10, XL_NEGRITO)
+                Call supXLSImprimeCelula("Logradouro: ", locLinha, 1, "D", 10, XL_ESTILO.XL_NEGRITO)
                 Call supXLSImprimeCelula(snpEndereco("dsLogradouro"), locLinha, 2, "E", 10)
                 Call supXLSPulaLinha(1, locLinha)
             End If
 
             'imprime complemento da pessoa
-            Call supXLSImprimeCelula("Complemento: ", locLinha, 1, "D", 10, XL_NEGRITO)
+            Call supXLSImprimeCelula("Complemento: ", locLinha, 1, "D", 10, XL_ESTILO.XL_NEGRITO)
             Call supXLSImprimeCelula(snpEndereco("dsComplemento"), locLinha, 2, "E", 10)
             Call supXLSPulaLinha(1, locLinha)
 
             'imprime cidade uf
-            Call supXLSImprimeCelula("Cidade/UF: ", locLinha, 1, "D", 10, XL_NEGRITO)
+            Call supXLSImprimeCelula("Cidade/UF: ", locLinha, 1, "D", 10, XL_ESTILO.XL_NEGRITO)
             Call supXLSImprimeCelula(snpEndereco("nmMunicipio").Value & "/" & snpEndereco("sgUF").Value, locLinha, 2, "E", 10)
             Call supXLSPulaLinha(1, locLinha)
 
@@ -431,17 +431,17 @@ Trata_Erro:
             locLinhaEnder = locLinha - 9
 
             'inclui telefone residencial da pessoa
-            Call supXLSImprimeCelula("Telefone residencial: ", locLinhaEnder, 7, "D", 10, XL_NEGRITO)
+            Call supXLSImprimeCelula("Telefone residencial: ", locLinhaEnder, 7, "D", 10, XL_ESTILO.XL_NEGRITO)
             Call supXLSImprimeCelula(snpEndereco("nrTelefoneResidencial"), locLinhaEnder, 8, "E", 10)
             Call supXLSPulaLinha(1, locLinhaEnder)
 
             'inclui telefone comercial da pessoa
-            Call supXLSImprimeCelula("Telefone comercial: ", locLinhaEnder, 7, "D", 10, XL_NEGRITO)
+            Call supXLSImprimeCelula("Telefone comercial: ", locLinhaEnder, 7, "D", 10, XL_ESTILO.XL_NEGRITO)
             Call supXLSImprimeCelula(snpEndereco("nrTelefoneComercial"), locLinhaEnder, 8, "E", 10)
             Call supXLSPulaLinha(1, locLinhaEnder)
 
             'inclui telefone celular da pessoa
-            Call supXLSImprimeCelula("Telefone celular: ", locLinhaEnder, 7, "D", 10, XL_NEGRITO)
+            Call supXLSImprimeCelula("Telefone celular: ", locLinhaEnder, 7, "D", 10, XL_ESTILO.XL_NEGRITO)
             Call supXLSImprimeCelula(snpEndereco("nrTelefoneCelular"), locLinhaEnder, 8, "E", 10)
             ' Only the main row counter takes the two-row gap. locLinhaEnder is dropped after the
             ' phones, so the phone column never pushes later rows down.
@@ -494,29 +494,29 @@ Trata_Erro:
         If loccdPessoa <> snpPessoa("cdPessoa").Value Then
 
             'imprime o titulo do segundo bloco de dados, no caso sobre dados do processo
-            Call supXLSImprimeCelula("2 - Dados do(s) Processo(s)", locLinha, 1, "E", 10, XL_NEGRITO)
+            Call supXLSImprimeCelula("2 - Dados do(s) Processo(s)", locLinha, 1, "E", 10, XL_ESTILO.XL_NEGRITO)
             Call supXLSAgrupaCelulas(locLinha, 1, locLinha, 9)
-            Call supXLSPintaCelulas(locLinha, 1, locLinha, 9, XL_CINZA_05)
+            Call supXLSPintaCelulas(locLinha, 1, locLinha, 9, enuIndiceCores.CINZA_25)
             Call supXLSPulaLinha(2, locLinha)
 
         End If
 
         'Imprime código do processo
-        Call supXLSImprimeCelula("Código do Processo: ", locLinha, 1, "D", 10, XL_NEGRITO)
+        Call supXLSImprimeCelula("Código do Processo: ", locLinha, 1, "D", 10, XL_ESTILO.XL_NEGRITO)
         Call supXLSImprimeCelula(snpProcesso("cdProcesso"), locLinha, 2, "E", 10)
         Call supXLSPulaLinha(1, locLinha)
 
         'imprime nome da area a quais os dados se referem 
-        Call supXLSImprimeCelula("Área: ", locLinha, 1, "D", 10, XL_NEGRITO)
+        Call supXLSImprimeCelula("Área: ", locLinha, 1, "D", 10, XL_ESTILO.XL_NEGRITO)
         ' The label row is written even when cdarea is null. This keeps the left column at a fixed
         ' row count, which the offset taken before the right-hand column relies on.
         If IsNull(snpProcesso("cdarea")) = False Then
-            Call supXLSImprimeCelula(ProcuraArea(snpProcesso("cdarea").Value), locLinha, 2, "E", 10, XL_NENHUM_ESTILO)
+            Call supXLSImprimeCelula(ProcuraArea(snpProcesso("cdarea").Value), locLinha, 2, "E", 10, 0)
         End If
         Call supXLSPulaLinha(1, locLinha)
 
         'imprime nome da tipo de acao a quais os dados se referem 
-        Call supXLSImprimeCelula("Tipo de Ação: ", locLinha, 1, "D", 10, XL_NEGRITO)
+        Call supXLSImprimeCelula("Tipo de Ação: ", locLinha, 1, "D", 10, XL_ESTILO.XL_NEGRITO)
         If IsNull(snpProcesso("cdarea")) = False And IsNull(snpProcesso("cdtipoacao")) = False Then
             Call supXLSImprimeCelula(ProcuraTipoAcao(snpProcesso("cdarea").Value, snpProcesso("cdtipoacao").Value), locLinha, 2, "E", 10)
         End If
@@ -524,28 +524,28 @@ Trata_Erro:
 
 
         'DESCRICAO DO ASSUNTO
-        Call supXLSImprimeCelula("Assunto: ", locLinha, 1, "D", 10, XL_NEGRITO)
+        Call supXLSImprimeCelula("Assunto: ", locLinha, 1, "D", 10, XL_ESTILO.XL_NEGRITO)
         If IsNull(snpProcesso("cdarea")) = False And IsNull(snpProcesso("cdtipoacao")) = False And IsNull(snpProcesso("cdassunto")) = False Then
-            Call supXLSImprimeCelula(ProcuraAssunto(snpProcesso("cdarea").Value, snpProcesso("cdtipoacao").Value, snpProcesso("cdassunto").Value), locLinha, 2, "E", 10, XL_NENHUM_ESTILO)
+            Call supXLSImprimeCelula(ProcuraAssunto(snpProcesso("cdarea").Value, snpProcesso("cdtipoacao").Value, snpProcesso("cdassunto").Value), locLinha, 2, "E", 10, 0)
         End If
         Call supXLSPulaLinha(1, locLinha)
 
         'DESCRICAO DO ORGAO
-        Call supXLSImprimeCelula("Órgão: ", locLinha, 1, "D", 10, XL_NEGRITO)
+        Call supXLSImprimeCelula("Órgão: ", locLinha, 1, "D", 10, XL_ESTILO.XL_NEGRITO)
         If IsNull(snpProcesso("cdOrgao")) = False Then
-            Call supXLSImprimeCelula(ProcuraOrgao(snpProcesso("cdOrgao").Value), locLinha, 2, "E", 10, XL_NENHUM_ESTILO)
+            Call supXLSImprimeCelula(ProcuraOrgao(snpProcesso("cdOrgao").Value), locLinha, 2, "E", 10, 0)
         End If
         Call supXLSPulaLinha(1, locLinha)
 
         'DESCRICAO DA VARA
-        Call supXLSImprimeCelula("Vara: ", locLinha, 1, "D", 10, XL_NEGRITO)
+        Call supXLSImprimeCelula("Vara: ", locLinha, 1, "D", 10, XL_ESTILO.XL_NEGRITO)
         If IsNull(snpProcesso("cdOrgao")) = False And IsNull(snpProcesso("cdVara")) = False Then
-            Call supXLSImprimeCelula(ProcuraVara(snpProcesso("cdOrgao").Value, snpProcesso("cdVara").Value), locLinha, 2, "E", 10, XL_NENHUM_ESTILO)
+            Call supXLSImprimeCelula(ProcuraVara(snpProcesso("cdOrgao").Value, snpProcesso("cdVara").Value), locLinha, 2, "E", 10, 0)
         End If
         Call supXLSPulaLinha(1, locLinha)
 
         'NATUREZA
-        Call supXLSImprimeCelula("Natureza: ", locLinha, 1, "D", 10, XL_NEGRITO)
+        Call supXLSImprimeCelula("Natureza: ", locLinha, 1, "D", 10, XL_ESTILO.XL_NEGRITO)
         ' Values other than "A" and "J" leave the cell empty but still use the row.
         If snpProcesso!inNatureza.Value = "A" Then
             Call supXLSImprimeCelula("Administrativo", locLinha, 2, "E", 10)
@@ -555,26 +555,26 @@ Trata_Erro:
         Call supXLSPulaLinha(1, locLinha)
 
         'PROCEDIMENTO
-        Call supXLSImprimeCelula("Procedimento: ", locLinha, 1, "D", 10, XL_NEGRITO)
+        Call supXLSImprimeCelula("Procedimento: ", locLinha, 1, "D", 10, XL_ESTILO.XL_NEGRITO)
         ' The code is compared as text, and values outside "1" to "4" leave the cell empty.
         If snpProcesso!intipoprocedimento.Value = "1" Then
-            Call supXLSImprimeCelula("Cautelar", locLinha, 2, "E", 10, XL_NENHUM_ESTILO)
+            Call supXLSImprimeCelula("Cautelar", locLinha, 2, "E", 10, 0)
         ElseIf snpProcesso!intipoprocedimento.Value = "2" Then
-            Call supXLSImprimeCelula("Especial", locLinha, 2, "E", 10, XL_NENHUM_ESTILO)
+            Call supXLSImprimeCelula("Especial", locLinha, 2, "E", 10, 0)
         ElseIf snpProcesso!intipoprocedimento.Value = "3" Then
-            Call supXLSImprimeCelula("Ordinário", locLinha, 2, "E", 10, XL_NENHUM_ESTILO)
+            Call supXLSImprimeCelula("Ordinário", locLinha, 2, "E", 10, 0)
         ElseIf snpProcesso!intipoprocedimento.Value = "4" Then
-            Call supXLSImprimeCelula("Rito Sumário", locLinha, 2, "E", 10, XL_NENHUM_ESTILO)
+            Call supXLSImprimeCelula("Rito Sumário", locLinha, 2, "E", 10, 0)
         End If
         Call supXLSPulaLinha(1, locLinha)
 
         'SITUACAO
-        Call supXLSImprimeCelula("Situação: ", locLinha, 1, "D", 10, XL_NEGRITO)
+        Call supXLSImprimeCelula("Situação: ", locLinha, 1, "D", 10, XL_ESTILO.XL_NEGRITO)
         ' Any value other than "A", including an empty string, prints "Baixado".
         If snpProcesso!inSituacaoProcesso.Value = "A" Then
-            Call supXLSImprimeCelula("Ativo", locLinha, 2, "E", 10, XL_NENHUM_ESTILO)
+            Call supXLSImprimeCelula("Ativo", locLinha, 2, "E", 10, 0)
         Else
-            Call supXLSImprimeCelula("Baixado", locLinha, 2, "E", 10, XL_NENHUM_ESTILO)
+            Call supXLSImprimeCelula("Baixado", locLinha, 2, "E", 10, 0)
         End If
         Call supXLSPulaLinha(1, locLinha)
 
@@ -586,7 +586,7 @@ Trata_Erro:
 
         ' Only principal parties are read, ordered by type code, so type 1 prints before 2, with
         ' 14 and 15 after them. Types other than 1, 2, 14 and 15 print nothing and add no row.
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, DET_SnapShot, glbPlataforma, snppessoaProcessoAutorReu) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snppessoaProcessoAutorReu) Then
             Exit Sub
         End If
 
@@ -600,7 +600,7 @@ Trata_Erro:
             '--------------------------------------------------------------------------------------------------------
             If snppessoaProcessoAutorReu!inTipoPessoa.Value = 1 Or snppessoaProcessoAutorReu!inTipoPessoa.Value = 14 Then
 
-                Call supXLSImprimeCelula("Autor/Apelante Principal: ", locLinha, 1, "D", 10, XL_NEGRITO)
+                Call supXLSImprimeCelula("Autor/Apelante Principal: ", locLinha, 1, "D", 10, XL_ESTILO.XL_NEGRITO)
                 ' The "(C) " mark depends on the process flag incliente, not on the person, and
                 ' only the autor line carries it.
                 If snpProcesso!incliente.Value = "S" Then
@@ -615,7 +615,7 @@ Trata_Erro:
                 'reu/apelado
                 '--------------------------------------------------------------------------------------------------------
             ElseIf snppessoaProcessoAutorReu!inTipoPessoa.Value = 2 Or snppessoaProcessoAutorReu!inTipoPessoa.Value = 15 Then
-                Call supXLSImprimeCelula("Réu/Apelado Principal: ", locLinha, 1, "D", 10, XL_NEGRITO)
+                Call supXLSImprimeCelula("Réu/Apelado Principal: ", locLinha, 1, "D", 10, XL_ESTILO.XL_NEGRITO)
                 Call supXLSImprimeCelula(ProcuraPessoa(snppessoaProcessoAutorReu("cdPessoa").Value), locLinha, 2, "E", 10)
                 Call supXLSPulaLinha(1, locLinha)
             End If
@@ -631,35 +631,35 @@ Trata_Erro:
         loclinhaProc = locLinha - 11
 
         'NUMERO DA DISTRIBUICAO
-        Call supXLSImprimeCelula("Número Distribuição: ", loclinhaProc, 7, "D", 10, XL_NEGRITO)
+        Call supXLSImprimeCelula("Número Distribuição: ", loclinhaProc, 7, "D", 10, XL_ESTILO.XL_NEGRITO)
         Call supXLSImprimeCelula(snpProcesso("nrDistribuicao"), loclinhaProc, 8, "E", 10)
         Call supXLSPulaLinha(1, loclinhaProc)
 
         'DATA DE DISTRIBUICAO
-        Call supXLSImprimeCelula("Data de Distribuição: ", loclinhaProc, 7, "D", 10, XL_NEGRITO)
-        Call supXLSImprimeCelula(snpProcesso("dtDistribuicao"), loclinhaProc, 8, "E", 10, XL_NENHUM_ESTILO, "", XL_INDICE_AUTO, XL_INDICE_AUTO, "", XL_FORMATO_DATA)
+        Call supXLSImprimeCelula("Data de Distribuição: ", loclinhaProc, 7, "D", 10, XL_ESTILO.XL_NEGRITO)
+        Call supXLSImprimeCelula(snpProcesso("dtDistribuicao"), loclinhaProc, 8, "E", 10, 0, "", 0, 0, "", XL_FORMATO.XL_DATA2)
         Call supXLSPulaLinha(1, loclinhaProc)
 
         'DATA DE INCLUSAO
-        Call supXLSImprimeCelula("Data de Inclusão: ", loclinhaProc, 7, "D", 10, XL_NEGRITO)
-        Call supXLSImprimeCelula(snpProcesso("dtInclusao"), loclinhaProc, 8, "E", 10, XL_NENHUM_ESTILO, "", XL_INDICE_AUTO, XL_INDICE_AUTO, "", XL_FORMATO_DATA)
+        Call supXLSImprimeCelula("Data de Inclusão: ", loclinhaProc, 7, "D", 10, XL_ESTILO.XL_NEGRITO)
+        Call supXLSImprimeCelula(snpProcesso("dtInclusao"), loclinhaProc, 8, "E", 10, 0, "", 0, 0, "", XL_FORMATO.XL_DATA2)
         Call supXLSPulaLinha(1, loclinhaProc)
 
         'NUMERO DA PASTA
-        Call supXLSImprimeCelula("Número da Pasta: ", loclinhaProc, 7, "D", 10, XL_NEGRITO)
+        Call supXLSImprimeCelula("Número da Pasta: ", loclinhaProc, 7, "D", 10, XL_ESTILO.XL_NEGRITO)
         Call supXLSImprimeCelula(snpProcesso("nrPasta"), loclinhaProc, 8, "E", 10)
         Call supXLSPulaLinha(1, loclinhaProc)
 
         '------------------------------------------------------------------------------------------------------------
         'imprime a situacao do processo no TJ
         '------------------------------------------------------------------------------------------------------------
-        Call supXLSImprimeCelula("Situação no TJ: ", loclinhaProc, 7, "D", 10, XL_NEGRITO)
+        Call supXLSImprimeCelula("Situação no TJ: ", loclinhaProc, 7, "D", 10, XL_ESTILO.XL_NEGRITO)
 
         ' Values other than "S" and "N" leave the cell empty but still use the row.
         If snpProcesso!inRejeitadoTJ.Value = "S" Then
-            Call supXLSImprimeCelula("Rejeitado", loclinhaProc, 8, "E", 10, XL_NENHUM_ESTILO)
+            Call supXLSImprimeCelula("Rejeitado", loclinhaProc, 8, "E", 10, 0)
         ElseIf snpProcesso!inRejeitadoTJ.Value = "N" Then
-            Call supXLSImprimeCelula("Aceito", loclinhaProc, 8, "E", 10, XL_NENHUM_ESTILO)
+            Call supXLSImprimeCelula("Aceito", loclinhaProc, 8, "E", 10, 0)
         End If
         Call supXLSPulaLinha(1, loclinhaProc)
 
@@ -671,29 +671,29 @@ Trata_Erro:
 
         ' When the person holds more than one role in this process, only the first row is printed.
         ' This fills the class-level snpTipoPessoa, not the local one in MontaListBoxTipoPessoa.
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, DET_SnapShot, glbPlataforma, snpTipoPessoa) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpTipoPessoa) Then
             Exit Sub
         End If
 
-        Call supXLSImprimeCelula("Tipo de Pessoa: ", loclinhaProc, 7, "D", 10, XL_NEGRITO)
+        Call supXLSImprimeCelula("Tipo de Pessoa: ", loclinhaProc, 7, "D", 10, XL_ESTILO.XL_NEGRITO)
         Call supXLSImprimeCelula(snpTipoPessoa("dsTipoPessoa"), loclinhaProc, 8, "E", 10)
         Call supXLSPulaLinha(1, loclinhaProc)
 
         'VALOR DA CAUSA
-        Call supXLSImprimeCelula("Valor da Causa: ", loclinhaProc, 7, "D", 10, XL_NEGRITO)
+        Call supXLSImprimeCelula("Valor da Causa: ", loclinhaProc, 7, "D", 10, XL_ESTILO.XL_NEGRITO)
         Call supXLSImprimeCelula(FormatCurrency(snpProcesso("vlCausa").Value), loclinhaProc, 8, "E", 10)
         Call supXLSPulaLinha(1, loclinhaProc)
 
 
         'VALOR DA CUSTA
-        Call supXLSImprimeCelula("Valor das Custas: ", loclinhaProc, 7, "D", 10, XL_NEGRITO)
+        Call supXLSImprimeCelula("Valor das Custas: ", loclinhaProc, 7, "D", 10, XL_ESTILO.XL_NEGRITO)
 
         'SQL PEGANDO CADA CUSTA
         glbSQL = "SELECT * FROM Custas "
         glbSQL = glbSQL & "WHERE cdProcesso = " & snpProcesso("cdProcesso").Value
 
         'CRIA SNAPSHOT REFERENTE A SQL ACIMA
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, DET_SnapShot, glbPlataforma, snpCusta) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpCusta) Then
             Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
             Exit Sub
         End If
@@ -719,11 +719,11 @@ Trata_Erro:
         Call supXLSPulaLinha(1, loclinhaProc)
 
         'IMPRIME O VALOR DA SUCUMBENCIA CALCULADA E RECEBIDA
-        Call supXLSImprimeCelula("Sucumb. Calculada: ", loclinhaProc, 7, "D", 10, XL_NEGRITO)
+        Call supXLSImprimeCelula("Sucumb. Calculada: ", loclinhaProc, 7, "D", 10, XL_ESTILO.XL_NEGRITO)
         Call supXLSImprimeCelula(FormatCurrency(snpProcesso("vlSucumbenciaCalculado").Value), loclinhaProc, 8, "E", 10)
         Call supXLSPulaLinha(1, loclinhaProc)
 
-        Call supXLSImprimeCelula("Sucumb. Recebida: ", loclinhaProc, 7, "D", 10, XL_NEGRITO)
+        Call supXLSImprimeCelula("Sucumb. Recebida: ", loclinhaProc, 7, "D", 10, XL_ESTILO.XL_NEGRITO)
         Call supXLSImprimeCelula(FormatCurrency(snpProcesso("vlSucumbenciaRecebido").Value), loclinhaProc, 8, "E", 10)
         Call supXLSPulaLinha(1, loclinhaProc)
 
@@ -732,7 +732,7 @@ Trata_Erro:
         'imprime a observacao se estiver marcado ok
         '--------------------------------------------------------------------------------------------------------
         If chImprimeObservacao.Value = VBRUN.CheckBoxConstants.vbChecked Then
-            Call supXLSImprimeCelula("Observação: ", locLinha, 1, "D", 10, XL_NEGRITO, "", XL_INDICE_AUTO, XL_INDICE_AUTO, "S")
+            Call supXLSImprimeCelula("Observação: ", locLinha, 1, "D", 10, XL_ESTILO.XL_NEGRITO, "", 0, 0, "S")
             '--------------------------------------------------------------------------------------------------------
             'separa o campo da tabela em varios subistrings para poder ser impresso em varias celulas
             '--------------------------------------------------------------------------------------------------------
@@ -760,7 +760,7 @@ Trata_Erro:
                     ' The leading apostrophe keeps Excel from reading the text as a number or
                     ' formula. Carriage returns are removed, leaving line feeds as the in-cell
                     ' line breaks.
-                    Call supXLSImprimeCelula("'" & Replace(Mid(locObservacao, 1, locNumeroIndice), Chr(13), ""), locLinha, 2, "J", 10, XL_NENHUM_ESTILO, "", XL_INDICE_AUTO, XL_INDICE_AUTO, "S", , , True)
+                    Call supXLSImprimeCelula("'" & Replace(Mid(locObservacao, 1, locNumeroIndice), Chr(13), ""), locLinha, 2, "J", 10, 0, "", 0, 0, "S", , , True)
 
                     ' Column 2 is set to 95 before the row height is fitted. The final column
                     ' setup in sbbButtonBar_Imprime later sets it back to 15.
@@ -836,13 +836,13 @@ Trata_Erro:
         glbSQL = glbSQL & locWHERE
 
         'Cria Snapshot
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, DET_SnapShot, glbPlataforma, snpPessoaProcesso) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpPessoaProcesso) Then
             Exit Sub
         End If
 
         'se não encotrou registro informa o usuario e sai
         If snpPessoaProcesso.EOF Then
-            supSMsgBox("Não há informações com os filtros selecionados!", MB_EXCLAMACAO)
+            supSMsgBox("Não há informações com os filtros selecionados!", vbExclamation)
             supLimpaForm(Me)
             Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
             snpPessoaProcesso.Close()
@@ -920,14 +920,14 @@ Trata_Erro:
                 glbSQL = "SELECT * FROM Pessoa "
                 glbSQL = glbSQL & " WHERE cdpessoa = " & snpPessoaProcesso("cdPessoa").Value
 
-                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, DET_SnapShot, glbPlataforma, snpPessoa) Then
+                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpPessoa) Then
                     Exit Sub
                 End If
 
                 ' An empty result here ends the export for every remaining person, and the
                 ' workbook is not finalised.
                 If snpPessoa.EOF Then
-                    supSMsgBox("Não há Pessoas cadastradas com os filtros selecionados!", MB_EXCLAMACAO)
+                    supSMsgBox("Não há Pessoas cadastradas com os filtros selecionados!", vbExclamation)
                     supLimpaForm(Me)
                     Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
                     snpPessoa.Close()
@@ -950,7 +950,7 @@ Trata_Erro:
 
                 glbSQL = glbSQL & " ORDER BY Processo.cdprocesso "
 
-                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, DET_SnapShot, glbPlataforma, snpProcesso) Then
+                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpProcesso) Then
                     Exit Sub
                 End If
 
@@ -1152,7 +1152,7 @@ Trata_Erro:
 
             'se não achou na matriz e foi informado algum caracter
             If lblArea.Caption = "" Then
-                supSMsgBox("Área não cadastrada!", MB_EXCLAMACAO)
+                supSMsgBox("Área não cadastrada!", vbExclamation)
                 supVoltaCampo(mskCdArea)
             End If
 
@@ -1281,7 +1281,7 @@ Trata_Erro:
 
             'se não achou na matriz e foi informado algum caracter
             If lblAssunto.Caption = "" Then
-                supSMsgBox("Assunto não cadastrado!", MB_EXCLAMACAO)
+                supSMsgBox("Assunto não cadastrado!", vbExclamation)
                 supVoltaCampo(mskcdAssunto)
             End If
         End If
@@ -1346,7 +1346,7 @@ Trata_Erro:
             If Len(mskcdPessoaFinal.Text) > 7 Then
                 glbSQL = "SELECT cdPessoa FROM Pessoa WHERE cdPessoa = " & mskcdPessoaFinal.Text
 
-                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, DET_SnapShot, glbPlataforma, rsConsulta) Then
+                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, rsConsulta) Then
                     Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
                     Exit Sub
                 End If
@@ -1368,7 +1368,7 @@ Trata_Erro:
                         rsConsulta.Close()
                     End If
                 Else
-                    supSMsgBox("CPF/CNPJ não encontrado!", MB_EXCLAMACAO)
+                    supSMsgBox("CPF/CNPJ não encontrado!", vbExclamation)
                     supVoltaCampo(mskcdPessoaFinal)
                     Exit Sub
                 End If
@@ -1378,7 +1378,7 @@ Trata_Erro:
 
             'alerta se nao encontrou pessoa 
             If lblnaPessoaFinal.Caption = "" And mskcdPessoaFinal.Text <> "" Then
-                supSMsgBox("Pessoa não cadastrada!", MB_EXCLAMACAO)
+                supSMsgBox("Pessoa não cadastrada!", vbExclamation)
                 Call supVoltaCampo(mskcdPessoaFinal)
             End If
 
@@ -1462,7 +1462,7 @@ Trata_Erro:
             If Len(mskcdPessoaInicial.Text) > 7 Then
                 glbSQL = "SELECT cdPessoa FROM Pessoa WHERE cdPessoa = " & mskcdPessoaInicial.Text
 
-                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, DET_SnapShot, glbPlataforma, rsConsulta) Then
+                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, rsConsulta) Then
                     Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
                     Exit Sub
                 End If
@@ -1484,7 +1484,7 @@ Trata_Erro:
                         rsConsulta.Close()
                     End If
                 Else
-                    supSMsgBox("CPF/CNPJ não encontrado!", MB_EXCLAMACAO)
+                    supSMsgBox("CPF/CNPJ não encontrado!", vbExclamation)
                     supVoltaCampo(mskcdPessoaInicial)
                     Exit Sub
                 End If
@@ -1495,7 +1495,7 @@ Trata_Erro:
 
             'alerta se nao encontrou pessoa 
             If lblnaPessoaInicial.Caption = "" And mskcdPessoaInicial.Text <> "" Then
-                supSMsgBox("Pessoa não cadastrada!", MB_EXCLAMACAO)
+                supSMsgBox("Pessoa não cadastrada!", vbExclamation)
                 Call supVoltaCampo(mskcdPessoaInicial)
                 Exit Sub
             End If
@@ -1586,7 +1586,7 @@ Trata_Erro:
 
             'se não achou na matriz e foi informado algum caracter
             If lblTipoAcao.Caption = "" Then
-                supSMsgBox("Tipo de Ação não cadastrado!", MB_EXCLAMACAO)
+                supSMsgBox("Tipo de Ação não cadastrado!", vbExclamation)
                 supVoltaCampo(mskCdTipoAcao)
             End If
         End If

@@ -39,9 +39,9 @@ Inherits PrilaLio.SUForm
         Dim snpCertidoes As DAORecordset
         ' If the query fails, the cursor is restored and the section is left without printing its
         ' banner.
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, MULTIPLOS_USUARIOS, glbPlataforma, snpCertidoes) Then Screen6.MousePointer = MousePointerConstants.vbDefault : Exit Sub
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpCertidoes) Then Screen6.MousePointer = MousePointerConstants.vbDefault : Exit Sub
         Call supXLSPulaLinha(2, locLinha)
-        Call supXLSImprimeCelula("Endereço do Imóvel ", locLinha, 1, "E", 10, XL_NEGRITO)
+        Call supXLSImprimeCelula("Endereço do Imóvel ", locLinha, 1, "E", 10, XL_ESTILO.XL_NEGRITO)
         Call supXLSAgrupaCelulas(locLinha, 1, locLinha, 13)
         Call supXLSPintaCelulas(locLinha, 1, locLinha, 1)
         Call supXLSPulaLinha(2, locLinha)
@@ -57,17 +57,17 @@ Inherits PrilaLio.SUForm
                 ' The join returns one row per linked debt certificate, so one property can
                 ' repeat, and the ORDER BY puts its rows next to each other.
                 If parTipoCadastro <> snpCertidoes("cdTipoCadastro").Value Or parNrCadastro <> snpCertidoes("nrCadastro").Value Then
-                    Call supXLSImprimeCelula("Cadastro:", locLinha, 1, "D", 10, XL_NEGRITO)
+                    Call supXLSImprimeCelula("Cadastro:", locLinha, 1, "D", 10, XL_ESTILO.XL_NEGRITO)
                     Call supXLSAgrupaCelulas(locLinha, 1, locLinha, 2)
                     Call supXLSImprimeCelula(snpCertidoes("nrCadastro").Value & " - " & snpCertidoes("naTipoCadastro").Value, locLinha, 4, "E", 10)
                     Call supXLSAgrupaCelulas(locLinha, 3, locLinha, 11)
                     Call supXLSPulaLinha(1, locLinha)
-                    Call supXLSImprimeCelula("Proprietário:", locLinha, 1, "D", 10, XL_NEGRITO)
+                    Call supXLSImprimeCelula("Proprietário:", locLinha, 1, "D", 10, XL_ESTILO.XL_NEGRITO)
                     Call supXLSAgrupaCelulas(locLinha, 1, locLinha, 2)
                     Call supXLSImprimeCelula(snpCertidoes("nmProprietRazao"), locLinha, 4, "E", 10)
                     Call supXLSAgrupaCelulas(locLinha, 3, locLinha, 11)
                     Call supXLSPulaLinha(1, locLinha)
-                    Call supXLSImprimeCelula("Endereço:", locLinha, 1, "D", 10, XL_NEGRITO)
+                    Call supXLSImprimeCelula("Endereço:", locLinha, 1, "D", 10, XL_ESTILO.XL_NEGRITO)
                     Call supXLSAgrupaCelulas(locLinha, 1, locLinha, 2)
                     ' The address is built as street,number - neighbourhood - city, with each name
                     ' looked up by its code under the property's municipality.
@@ -134,23 +134,23 @@ subImprimeEnderImovelCadastroErr:
             Dim lnqDtoCertidao = Controlador.ObterPeloId(lnqIdCertidao.Keys)
 
             Call supXLSPulaLinha(2, locLinha)
-            Call supXLSImprimeCelula("Certidões do Processo", locLinha, 1, "E", 10, XL_NEGRITO)
+            Call supXLSImprimeCelula("Certidões do Processo", locLinha, 1, "E", 10, XL_ESTILO.XL_NEGRITO)
             Call supXLSAgrupaCelulas(locLinha, 1, locLinha, 13)
             Call supXLSPintaCelulas(locLinha, 1, locLinha, 1)
             Call supXLSPulaLinha(2, locLinha)
 
             If lnqDtoCertidao.Count > 0 Then
-                Call supXLSImprimeCelula("Ano", locLinha, 1, "D", 10, XL_NEGRITO)
-                Call supXLSImprimeCelula("Número", locLinha, 2, "D", 10, XL_NEGRITO)
-                Call supXLSImprimeCelula("Dt.Emissão", locLinha, 3, "C", 10, XL_NEGRITO)
-                Call supXLSImprimeCelula("Processo", locLinha, 4, "D", 10, XL_NEGRITO)
-                Call supXLSImprimeCelula("Nome do Titular da Certidão", locLinha, 5, "E", 10, XL_NEGRITO)
+                Call supXLSImprimeCelula("Ano", locLinha, 1, "D", 10, XL_ESTILO.XL_NEGRITO)
+                Call supXLSImprimeCelula("Número", locLinha, 2, "D", 10, XL_ESTILO.XL_NEGRITO)
+                Call supXLSImprimeCelula("Dt.Emissão", locLinha, 3, "C", 10, XL_ESTILO.XL_NEGRITO)
+                Call supXLSImprimeCelula("Processo", locLinha, 4, "D", 10, XL_ESTILO.XL_NEGRITO)
+                Call supXLSImprimeCelula("Nome do Titular da Certidão", locLinha, 5, "E", 10, XL_ESTILO.XL_NEGRITO)
                 Call supXLSAgrupaCelulas(locLinha, 5, locLinha, 8)
-                Call supXLSImprimeCelula("Vl.Orig.", locLinha, 9, "D", 10, XL_NEGRITO)
-                Call supXLSImprimeCelula("Vl.Juro", locLinha, 10, "D", 10, XL_NEGRITO)
-                Call supXLSImprimeCelula("Vl.Multa", locLinha, 11, "D", 10, XL_NEGRITO)
-                Call supXLSImprimeCelula("Vl.Corr.", locLinha, 12, "D", 10, XL_NEGRITO)
-                Call supXLSImprimeCelula("Vl.Corrig.", locLinha, 13, "D", 10, XL_NEGRITO)
+                Call supXLSImprimeCelula("Vl.Orig.", locLinha, 9, "D", 10, XL_ESTILO.XL_NEGRITO)
+                Call supXLSImprimeCelula("Vl.Juro", locLinha, 10, "D", 10, XL_ESTILO.XL_NEGRITO)
+                Call supXLSImprimeCelula("Vl.Multa", locLinha, 11, "D", 10, XL_ESTILO.XL_NEGRITO)
+                Call supXLSImprimeCelula("Vl.Corr.", locLinha, 12, "D", 10, XL_ESTILO.XL_NEGRITO)
+                Call supXLSImprimeCelula("Vl.Corrig.", locLinha, 13, "D", 10, XL_ESTILO.XL_NEGRITO)
                 For Each lnqCertidao In lnqDtoCertidao
                     ' A subtotal is closed only when year or number changes, so items of one
                     ' certificate are summed together only when they arrive one after another.
@@ -188,7 +188,7 @@ subImprimeEnderImovelCadastroErr:
 
             ' The grand total lands on the row after the last subtotal, because
             ' subImprimeCertidao_ImprimeLinhaTotal moves locLinha down one row before returning.
-            Call supXLSImprimeCelula("Total Geral", locLinha, 8, "D", 10, XL_NEGRITO)
+            Call supXLSImprimeCelula("Total Geral", locLinha, 8, "D", 10, XL_ESTILO.XL_NEGRITO)
             Call supXLSImprimeCelula(parSomaDevlTributoOriginalTotal, locLinha, 9, "D", 8, 0, , , , , , "###,###,###,##0.00")
             Call supXLSImprimeCelula(parSomaDevlJuroTotal, locLinha, 10, "D", 8, 0, , , , , , "###,###,###,##0.00")
             Call supXLSImprimeCelula(parSomaDevlMultaTotal, locLinha, 11, "D", 8, 0, , , , , , "###,###,###,##0.00")
@@ -221,12 +221,12 @@ subImprimeEnderImovelCadastroErr:
     Private Sub subImprimeCertidao_ImprimeLinhaTotal(ByVal parDataAnoCertidao As Short, ByVal parNrCertidao As Integer, ByVal parSalvaLinha As Integer, ByVal pardtEmissao As String, ByVal parnmPessoa As String, _
                                                      ByRef parSomaDevlTributoOriginal As Decimal, ByRef parSomaDevlJuro As Decimal, ByRef parSomaDevlMulta As Decimal, ByRef parSomaDevlCorrecao As Decimal, ByRef parSomaDevlTributo As Decimal)
         Call supXLSImprimeCelula(parDataAnoCertidao, parSalvaLinha, 1, "D", 8)
-        Call supXLSImprimeCelula(parNrCertidao, parSalvaLinha, 2, "D", 8, 0, , , , , XL_FMT_INTEIRO_SEM_PONTO)
-        Call supXLSImprimeCelula(pardtEmissao, parSalvaLinha, 3, "C", 8, , , , , , XL_FMT_DATA_EXTENSO)
+        Call supXLSImprimeCelula(parNrCertidao, parSalvaLinha, 2, "D", 8, 0, , , , , XL_FORMATO.XL_NUMERO_SIMPLES)
+        Call supXLSImprimeCelula(pardtEmissao, parSalvaLinha, 3, "C", 8, , , , , , XL_FORMATO.XL_DATA_EXTENSO)
         ' The process column is filled only when the initial and final process fields hold the
         ' same text, meaning the report covers a single process.
         If mskcdProcessoInicial.Text = mskcdProcessoFinal.Text Then
-            Call supXLSImprimeCelula(mskcdProcessoInicial.Text, parSalvaLinha, 4, "D", 8, 0, , , , , XL_FMT_INTEIRO_SEM_PONTO)
+            Call supXLSImprimeCelula(mskcdProcessoInicial.Text, parSalvaLinha, 4, "D", 8, 0, , , , , XL_FORMATO.XL_NUMERO_SIMPLES)
         End If
         Call supXLSImprimeCelula(parnmPessoa, parSalvaLinha, 5, "E", 8)
         Call supXLSAgrupaCelulas(parSalvaLinha, 5, parSalvaLinha, 8)

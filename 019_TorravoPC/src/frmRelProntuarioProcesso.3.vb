@@ -51,7 +51,7 @@ Partial Friend Class frmRelProntuarioProcesso
         glbSQL &= "WHERE cdProcesso = " & snpProcesso("cdProcesso").Value
 
         ' If the query fails, nothing is written and locLinha is unchanged.
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.CloneRecordset, glbPlataforma, snpCustasProcesso) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpCustasProcesso) Then
             Screen6.MousePointer = MousePointerConstants.vbDefault
             Exit Sub
         End If
@@ -59,22 +59,22 @@ Partial Friend Class frmRelProntuarioProcesso
         ' Section header: two blank rows, a title merged across columns 1 to 13 with its first
         ' cell shaded, then two more blank rows.
         Call supXLSPulaLinha(2, locLinha)
-        Call supXLSImprimeCelula("Custas do Processo", locLinha, 1, "E", 10, XL_ESTILO.XL_DADOS)
+        Call supXLSImprimeCelula("Custas do Processo", locLinha, 1, "E", 10, 0)
         Call supXLSAgrupaCelulas(locLinha, 1, locLinha, 13)
-        Call supXLSPintaCelulas(locLinha, 1, locLinha, 1, enuIndiceCores.Cinza)
+        Call supXLSPintaCelulas(locLinha, 1, locLinha, 1, enuIndiceCores.CINZA_25)
         Call supXLSPulaLinha(2, locLinha)
 
         If Not snpCustasProcesso.EOF Then
-            Call supXLSImprimeCelula("Tipo de Custas", locLinha, 1, "E", 10, XL_ESTILO.XL_DADOS)
+            Call supXLSImprimeCelula("Tipo de Custas", locLinha, 1, "E", 10, 0)
             Call supXLSAgrupaCelulas(locLinha, 1, locLinha, 3)
-            Call supXLSImprimeCelula("Valor", locLinha, 5, "D", 10, XL_ESTILO.XL_DADOS)
+            Call supXLSImprimeCelula("Valor", locLinha, 5, "D", 10, 0)
             Call supXLSAgrupaCelulas(locLinha, 5, locLinha, 7)
             Call supXLSPulaLinha(1, locLinha)
 
             Do While Not snpCustasProcesso.EOF
-                Call supXLSImprimeCelula(ProcuraTipoCustas(snpCustasProcesso("cdTipoCustas").Value), locLinha, 1, "E", 10, XL_ESTILO.XL_LINHAS)
+                Call supXLSImprimeCelula(ProcuraTipoCustas(snpCustasProcesso("cdTipoCustas").Value), locLinha, 1, "E", 10, 0)
                 Call supXLSAgrupaCelulas(locLinha, 1, locLinha, 3)
-                Call supXLSImprimeCelula(FormatCurrency(snpCustasProcesso("vldasCustas").Value), locLinha, 5, "D", 10, XL_ESTILO.XL_LINHAS)
+                Call supXLSImprimeCelula(FormatCurrency(snpCustasProcesso("vldasCustas").Value), locLinha, 5, "D", 10, 0)
                 Call supXLSAgrupaCelulas(locLinha, 5, locLinha, 7)
                 ' The total adds the raw column values, not the formatted text.
                 vlTotal = vlTotal + (snpCustasProcesso("vldasCustas").Value)
@@ -83,13 +83,13 @@ Partial Friend Class frmRelProntuarioProcesso
                 Call supXLSPulaLinha(1, locLinha)
             Loop
 
-            Call supXLSImprimeCelula("Total das Custas: " & Space(1), locLinha, 1, "D", 10, XL_ESTILO.XL_DADOS)
+            Call supXLSImprimeCelula("Total das Custas: " & Space(1), locLinha, 1, "D", 10, 0)
             Call supXLSAgrupaCelulas(locLinha, 1, locLinha, 4)
-            Call supXLSImprimeCelula(FormatCurrency(vlTotal), locLinha, 5, "D", 10, XL_ESTILO.XL_LINHAS)
+            Call supXLSImprimeCelula(FormatCurrency(vlTotal), locLinha, 5, "D", 10, 0)
             Call supXLSAgrupaCelulas(locLinha, 5, locLinha, 7)
             Call supXLSPulaLinha(1, locLinha)
         Else
-            Call supXLSImprimeCelula("Não foram registradas custas para este processo!", locLinha, 1, "E", 10, XL_ESTILO.XL_LINHAS)
+            Call supXLSImprimeCelula("Não foram registradas custas para este processo!", locLinha, 1, "E", 10, 0)
             Call supXLSAgrupaCelulas(locLinha, 1, locLinha, 6)
             Call supXLSPulaLinha(1, locLinha)
         End If
@@ -142,56 +142,56 @@ TrataErro:
 
         glbSQL = glbSQL & " ORDER BY PessoaProcesso.inTipoPessoa, PessoaProcesso.inPrincipalPessoa DESC"
 
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.CloneRecordset, glbPlataforma, snpPessoasProcesso) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpPessoasProcesso) Then
             Screen6.MousePointer = MousePointerConstants.vbDefault
             Exit Function
         End If
 
         Call supXLSPulaLinha(2, locLinha)
-        Call supXLSImprimeCelula("Pessoas Envolvidas", locLinha, 1, "E", 10, XL_ESTILO.XL_DADOS)
+        Call supXLSImprimeCelula("Pessoas Envolvidas", locLinha, 1, "E", 10, 0)
         Call supXLSAgrupaCelulas(locLinha, 1, locLinha, 13)
-        Call supXLSPintaCelulas(locLinha, 1, locLinha, 1, enuIndiceCores.Cinza)
+        Call supXLSPintaCelulas(locLinha, 1, locLinha, 1, enuIndiceCores.CINZA_25)
         Call supXLSPulaLinha(2, locLinha)
 
         If Not snpPessoasProcesso.EOF Then
-            Call supXLSImprimeCelula("Nome", locLinha, 1, "E", 10, XL_ESTILO.XL_DADOS)
+            Call supXLSImprimeCelula("Nome", locLinha, 1, "E", 10, 0)
             Call supXLSAgrupaCelulas(locLinha, 1, locLinha, 4)
 
-            Call supXLSImprimeCelula("Tipo de Pessoa", locLinha, 5, "E", 10, XL_ESTILO.XL_DADOS)
+            Call supXLSImprimeCelula("Tipo de Pessoa", locLinha, 5, "E", 10, 0)
             Call supXLSAgrupaCelulas(locLinha, 5, locLinha, 8)
 
-            Call supXLSImprimeCelula("CPF/CNPJ", locLinha, 9, "E", 10, XL_ESTILO.XL_DADOS)
+            Call supXLSImprimeCelula("CPF/CNPJ", locLinha, 9, "E", 10, 0)
 
 
-            Call supXLSImprimeCelula("Nascimento/Abertura", locLinha, 11, "E", 10, XL_ESTILO.XL_DADOS)
+            Call supXLSImprimeCelula("Nascimento/Abertura", locLinha, 11, "E", 10, 0)
             Call supXLSPulaLinha(1, locLinha)
 
             Do While Not snpPessoasProcesso.EOF
                 ' Clients are marked with a "(C)" prefix before the name.
                 If snpPessoasProcesso("inCliente").Value = "S" Then
-                    Call supXLSImprimeCelula("(C) " & ProcuraPessoa(snpPessoasProcesso("cdPessoa").Value), locLinha, 1, "E", 10, XL_ESTILO.XL_LINHAS)
+                    Call supXLSImprimeCelula("(C) " & ProcuraPessoa(snpPessoasProcesso("cdPessoa").Value), locLinha, 1, "E", 10, 0)
                 Else
-                    Call supXLSImprimeCelula(ProcuraPessoa(snpPessoasProcesso("cdPessoa").Value), locLinha, 1, "E", 10, XL_ESTILO.XL_LINHAS)
+                    Call supXLSImprimeCelula(ProcuraPessoa(snpPessoasProcesso("cdPessoa").Value), locLinha, 1, "E", 10, 0)
                 End If
 
                 Call supXLSAgrupaCelulas(locLinha, 1, locLinha, 4)
-                Call supXLSImprimeCelula(Trim(snpPessoasProcesso("dsTipoPessoa").Value), locLinha, 5, "E", 10, XL_ESTILO.XL_LINHAS)
+                Call supXLSImprimeCelula(Trim(snpPessoasProcesso("dsTipoPessoa").Value), locLinha, 5, "E", 10, 0)
                 Call supXLSAgrupaCelulas(locLinha, 5, locLinha, 8)
 
                 ' "F" uses the 11-digit CPF mask, and any other nature uses the 14-digit CNPJ
                 ' mask.
                 If snpPessoasProcesso("inNaturezaJuridica").Value = "F" Then
-                    Call supXLSImprimeCelula(VB6Methods.Format6(snpPessoasProcesso("nrCnpjCpf").Value, "@@@.@@@.@@@\-@@"), locLinha, 9, "E", 10, XL_ESTILO.XL_LINHAS)
+                    Call supXLSImprimeCelula(VB6Methods.Format6(snpPessoasProcesso("nrCnpjCpf").Value, "@@@.@@@.@@@\-@@"), locLinha, 9, "E", 10, 0)
                 Else
-                    Call supXLSImprimeCelula(VB6Methods.Format6(snpPessoasProcesso("nrCnpjCpf").Value, "@@.@@@.@@@/@@@@-@@"), locLinha, 9, "E", 10, XL_ESTILO.XL_LINHAS)
+                    Call supXLSImprimeCelula(VB6Methods.Format6(snpPessoasProcesso("nrCnpjCpf").Value, "@@.@@@.@@@/@@@@-@@"), locLinha, 9, "E", 10, 0)
                 End If
 
-                Call supXLSImprimeCelula(VB6Methods.Format6(snpPessoasProcesso("dtNascimento").Value, "dd/mm/yyyy"), locLinha, 11, "E", 10, XL_ESTILO.XL_LINHAS, , , , , 17)
+                Call supXLSImprimeCelula(VB6Methods.Format6(snpPessoasProcesso("dtNascimento").Value, "dd/mm/yyyy"), locLinha, 11, "E", 10, 0, , , , , 17)
                 Call snpPessoasProcesso.MoveNext()
                 Call supXLSPulaLinha(1, locLinha)
             Loop
         Else
-            Call supXLSImprimeCelula("Não existem pessoas envolvidas neste processo!", locLinha, 1, "E", 10, XL_ESTILO.XL_LINHAS)
+            Call supXLSImprimeCelula("Não existem pessoas envolvidas neste processo!", locLinha, 1, "E", 10, 0)
             Call supXLSAgrupaCelulas(locLinha, 1, locLinha, 6)
             Call supXLSPulaLinha(1, locLinha)
         End If

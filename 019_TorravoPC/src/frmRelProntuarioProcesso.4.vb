@@ -18,7 +18,7 @@ Partial Friend Class frmRelProntuarioProcesso
         glbSQL &= " (cdProcessoPrincipal = " & snpProcesso.Fields("cdProcesso").Value & ")"
         glbSQL &= " OR (cdProcessoJuntado = " & snpProcesso.Fields("cdProcesso").Value & ")"
 
-        If Not LannoLia.supCreateRecordset(glbSQL, 0, LannoLia.glbDataBase, LannoLia.glbDataBaseODBC, LannoLia.TipoRecordset.snpDynaset, LannoLia.glbPlataforma, rsJuntada) Then Exit Function
+        If Not LannoLia.supCreateRecordset(glbSQL, 0, LannoLia.glbDataBase, LannoLia.glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, LannoLia.glbPlataforma, rsJuntada) Then Exit Function
 
         Do While Not rsJuntada.EOF
             ' A row naming this process as main is not checked again as joined.

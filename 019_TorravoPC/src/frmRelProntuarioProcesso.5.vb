@@ -5,7 +5,7 @@ Imports VBLibrary.VBRUN
 Imports VisualBasic6_Support
 
 Partial Class frmRelProntuarioProcesso
-    Inherits SUForm
+    Inherits PrilaLio.SUForm
 
 
 #Region "Funções"
@@ -36,116 +36,116 @@ Partial Class frmRelProntuarioProcesso
         'Processos
         '******************************************
         supXLSPulaLinha(1, locLinha)
-        supXLSImprimeCelula("Informações Gerais", locLinha, 1, "E", 10, XL_ESTILO.xlNegrito,  ,  , crNone,  ,  ,  ,  , False)
+        supXLSImprimeCelula("Informações Gerais", locLinha, 1, "E", 10, XL_ESTILO.XL_NEGRITO,  ,  , 0,  ,  ,  ,  , False)
         ' The heading is merged across columns 1 to 13, the full width used by both data columns
         ' below.
         supXLSAgrupaCelulas(locLinha, 1, locLinha, 13)
-        supXLSPintaCelulas(locLinha, 1, locLinha, 1, crCornflowerBlue)
+        supXLSPintaCelulas(locLinha, 1, locLinha, 1, enuIndiceCores.AZUL_CEU)
 
         supXLSPulaLinha(2, locLinha)
-        supXLSImprimeCelula("Código: ", locLinha, 1, "D", 10, XL_ESTILO.xlNegrito,  ,  , crNone,  ,  ,  ,  , False)
+        supXLSImprimeCelula("Código: ", locLinha, 1, "D", 10, XL_ESTILO.XL_NEGRITO,  ,  , 0,  ,  ,  ,  , False)
         supXLSAgrupaCelulas(locLinha, 1, locLinha, 3)
         ' The displayed code is cdProcesso followed by whatever suffix funRetornaTipoJuntada
         ' returns.
-        supXLSImprimeCelula(Me.snpProcesso.Item("cdProcesso").Value & funRetornaTipoJuntada(), locLinha, 4, "E", 10, XL_ESTILO.xlNormal,  ,  , crNone,  ,  ,  ,  , False)
+        supXLSImprimeCelula(Me.snpProcesso.Item("cdProcesso").Value & funRetornaTipoJuntada(), locLinha, 4, "E", 10, 0,  ,  , 0,  ,  ,  ,  , False)
 
         supXLSPulaLinha(1, locLinha)
-        supXLSImprimeCelula("Processo Origem: ", locLinha, 1, "D", 10, XL_ESTILO.xlNegrito,  ,  , crNone,  ,  ,  ,  , False)
+        supXLSImprimeCelula("Processo Origem: ", locLinha, 1, "D", 10, XL_ESTILO.XL_NEGRITO,  ,  , 0,  ,  ,  ,  , False)
         supXLSAgrupaCelulas(locLinha, 1, locLinha, 3)
-        supXLSImprimeCelula(Me.snpProcesso.Item("cdprocessoorigem"), locLinha, 4, "E", 10, XL_ESTILO.xlNormal,  ,  , crNone,  ,  ,  ,  , False)
+        supXLSImprimeCelula(Me.snpProcesso.Item("cdprocessoorigem"), locLinha, 4, "E", 10, 0,  ,  , 0,  ,  ,  ,  , False)
 
         supXLSPulaLinha(1, locLinha)
-        supXLSImprimeCelula("Área: ", locLinha, 1, "D", 10, XL_ESTILO.xlNegrito,  ,  , crNone,  ,  ,  ,  , False)
+        supXLSImprimeCelula("Área: ", locLinha, 1, "D", 10, XL_ESTILO.XL_NEGRITO,  ,  , 0,  ,  ,  ,  , False)
         supXLSAgrupaCelulas(locLinha, 1, locLinha, 3)
-        If IsNull(Me.snpProcesso.Item("cdarea")) = False Then supXLSImprimeCelula(ProcuraArea(Me.snpProcesso.Item("cdarea").Value), locLinha, 4, "E", 10, XL_ESTILO.xlNormal,  ,  , crNone,  ,  ,  ,  , False)
+        If IsNull(Me.snpProcesso.Item("cdarea")) = False Then supXLSImprimeCelula(ProcuraArea(Me.snpProcesso.Item("cdarea").Value), locLinha, 4, "E", 10, 0,  ,  , 0,  ,  ,  ,  , False)
 
         supXLSPulaLinha(1, locLinha)
-        supXLSImprimeCelula("Tipo de Ação: ", locLinha, 1, "D", 10, XL_ESTILO.xlNegrito,  ,  , crNone,  ,  ,  ,  , False)
+        supXLSImprimeCelula("Tipo de Ação: ", locLinha, 1, "D", 10, XL_ESTILO.XL_NEGRITO,  ,  , 0,  ,  ,  ,  , False)
         supXLSAgrupaCelulas(locLinha, 1, locLinha, 3)
         ' The type of action is looked up under its area, so it stays blank unless both codes are
         ' present.
-        If IsNull(Me.snpProcesso.Item("cdarea")) = False And IsNull(Me.snpProcesso.Item("cdtipoacao")) = False Then supXLSImprimeCelula(ProcuraTipoAcao(Me.snpProcesso.Item("cdarea").Value, Me.snpProcesso.Item("cdtipoacao").Value), locLinha, 4, "E", 10, XL_ESTILO.xlNormal,  ,  , crNone,  ,  ,  ,  , False)
+        If IsNull(Me.snpProcesso.Item("cdarea")) = False And IsNull(Me.snpProcesso.Item("cdtipoacao")) = False Then supXLSImprimeCelula(ProcuraTipoAcao(Me.snpProcesso.Item("cdarea").Value, Me.snpProcesso.Item("cdtipoacao").Value), locLinha, 4, "E", 10, 0,  ,  , 0,  ,  ,  ,  , False)
 
         supXLSPulaLinha(1, locLinha)
-        supXLSImprimeCelula("Assunto: ", locLinha, 1, "D", 10, XL_ESTILO.xlNegrito,  ,  , crNone,  ,  ,  ,  , False)
+        supXLSImprimeCelula("Assunto: ", locLinha, 1, "D", 10, XL_ESTILO.XL_NEGRITO,  ,  , 0,  ,  ,  ,  , False)
         supXLSAgrupaCelulas(locLinha, 1, locLinha, 3)
         ' The subject needs area, type and subject codes, so any Null among them leaves the cell
         ' blank.
-        If IsNull(Me.snpProcesso.Item("cdarea")) = False And IsNull(Me.snpProcesso.Item("cdtipoacao")) = False And IsNull(Me.snpProcesso.Item("cdassunto")) = False Then supXLSImprimeCelula(ProcuraAssunto(Me.snpProcesso.Item("cdarea").Value, Me.snpProcesso.Item("cdtipoacao").Value, Me.snpProcesso.Item("cdassunto").Value), locLinha, 4, "E", 10, XL_ESTILO.xlNormal,  ,  , crNone,  ,  ,  ,  , False)
+        If IsNull(Me.snpProcesso.Item("cdarea")) = False And IsNull(Me.snpProcesso.Item("cdtipoacao")) = False And IsNull(Me.snpProcesso.Item("cdassunto")) = False Then supXLSImprimeCelula(ProcuraAssunto(Me.snpProcesso.Item("cdarea").Value, Me.snpProcesso.Item("cdtipoacao").Value, Me.snpProcesso.Item("cdassunto").Value), locLinha, 4, "E", 10, 0,  ,  , 0,  ,  ,  ,  , False)
 
         supXLSPulaLinha(1, locLinha)
-        supXLSImprimeCelula("Órgão: ", locLinha, 1, "D", 10, XL_ESTILO.xlNegrito,  ,  , crNone,  ,  ,  ,  , False)
+        supXLSImprimeCelula("Órgão: ", locLinha, 1, "D", 10, XL_ESTILO.XL_NEGRITO,  ,  , 0,  ,  ,  ,  , False)
         supXLSAgrupaCelulas(locLinha, 1, locLinha, 3)
-        If IsNull(Me.snpProcesso.Item("cdOrgao")) = False Then supXLSImprimeCelula(ProcuraOrgao(Me.snpProcesso.Item("cdOrgao").Value), locLinha, 4, "E", 10, XL_ESTILO.xlNormal,  ,  , crNone,  ,  ,  ,  , False)
+        If IsNull(Me.snpProcesso.Item("cdOrgao")) = False Then supXLSImprimeCelula(ProcuraOrgao(Me.snpProcesso.Item("cdOrgao").Value), locLinha, 4, "E", 10, 0,  ,  , 0,  ,  ,  ,  , False)
 
         supXLSPulaLinha(1, locLinha)
-        supXLSImprimeCelula("Vara: ", locLinha, 1, "D", 10, XL_ESTILO.xlNegrito,  ,  , crNone,  ,  ,  ,  , False)
+        supXLSImprimeCelula("Vara: ", locLinha, 1, "D", 10, XL_ESTILO.XL_NEGRITO,  ,  , 0,  ,  ,  ,  , False)
         supXLSAgrupaCelulas(locLinha, 1, locLinha, 3)
         ' The court division is looked up under its court, so both codes must be present.
-        If IsNull(Me.snpProcesso.Item("cdOrgao")) = False And IsNull(Me.snpProcesso.Item("cdVara")) = False Then supXLSImprimeCelula(ProcuraVara(Me.snpProcesso.Item("cdOrgao").Value, Me.snpProcesso.Item("cdVara").Value), locLinha, 4, "E", 10, XL_ESTILO.xlNormal,  ,  , crNone,  ,  ,  ,  , False)
+        If IsNull(Me.snpProcesso.Item("cdOrgao")) = False And IsNull(Me.snpProcesso.Item("cdVara")) = False Then supXLSImprimeCelula(ProcuraVara(Me.snpProcesso.Item("cdOrgao").Value, Me.snpProcesso.Item("cdVara").Value), locLinha, 4, "E", 10, 0,  ,  , 0,  ,  ,  ,  , False)
 
         supXLSPulaLinha(1, locLinha)
-        supXLSImprimeCelula("Natureza: ", locLinha, 1, "D", 10, XL_ESTILO.xlNegrito,  ,  , crNone,  ,  ,  ,  , False)
+        supXLSImprimeCelula("Natureza: ", locLinha, 1, "D", 10, XL_ESTILO.XL_NEGRITO,  ,  , 0,  ,  ,  ,  , False)
         supXLSAgrupaCelulas(locLinha, 1, locLinha, 3)
         ' Only "A" and "J" are mapped; any other value leaves the cell blank.
         If Me.snpProcesso.Item("inNatureza").Value = "A" Then
-            supXLSImprimeCelula("Administrativo", locLinha, 4, "E", 10, XL_ESTILO.xlNormal,  ,  , crNone,  ,  ,  ,  , False)
+            supXLSImprimeCelula("Administrativo", locLinha, 4, "E", 10, 0,  ,  , 0,  ,  ,  ,  , False)
         ElseIf Me.snpProcesso.Item("inNatureza").Value = "J" Then
-            supXLSImprimeCelula("Judicial", locLinha, 4, "E", 10, XL_ESTILO.xlNormal,  ,  , crNone,  ,  ,  ,  , False)
+            supXLSImprimeCelula("Judicial", locLinha, 4, "E", 10, 0,  ,  , 0,  ,  ,  ,  , False)
         End If
 
         supXLSPulaLinha(1, locLinha)
-        supXLSImprimeCelula("Procedimento: ", locLinha, 1, "D", 10, XL_ESTILO.xlNegrito,  ,  , crNone,  ,  ,  ,  , False)
+        supXLSImprimeCelula("Procedimento: ", locLinha, 1, "D", 10, XL_ESTILO.XL_NEGRITO,  ,  , 0,  ,  ,  ,  , False)
         supXLSAgrupaCelulas(locLinha, 1, locLinha, 3)
         ' Codes 1 to 4 are mapped; any other value leaves the cell blank.
         If Me.snpProcesso.Item("intipoprocedimento").Value = 1 Then
-            supXLSImprimeCelula("Cautelar", locLinha, 4, "E", 10, XL_ESTILO.xlNormal,  ,  , crNone,  ,  ,  ,  , False)
+            supXLSImprimeCelula("Cautelar", locLinha, 4, "E", 10, 0,  ,  , 0,  ,  ,  ,  , False)
         ElseIf Me.snpProcesso.Item("intipoprocedimento").Value = 2 Then
-            supXLSImprimeCelula("Especial", locLinha, 4, "E", 10, XL_ESTILO.xlNormal,  ,  , crNone,  ,  ,  ,  , False)
+            supXLSImprimeCelula("Especial", locLinha, 4, "E", 10, 0,  ,  , 0,  ,  ,  ,  , False)
         ElseIf Me.snpProcesso.Item("intipoprocedimento").Value = 3 Then
-            supXLSImprimeCelula("Ordinário", locLinha, 4, "E", 10, XL_ESTILO.xlNormal,  ,  , crNone,  ,  ,  ,  , False)
+            supXLSImprimeCelula("Ordinário", locLinha, 4, "E", 10, 0,  ,  , 0,  ,  ,  ,  , False)
         ElseIf Me.snpProcesso.Item("intipoprocedimento").Value = 4 Then
-            supXLSImprimeCelula("Rito Sumário", locLinha, 4, "E", 10, XL_ESTILO.xlNormal,  ,  , crNone,  ,  ,  ,  , False)
+            supXLSImprimeCelula("Rito Sumário", locLinha, 4, "E", 10, 0,  ,  , 0,  ,  ,  ,  , False)
         End If
 
         supXLSPulaLinha(1, locLinha)
-        supXLSImprimeCelula("Julgamento: ", locLinha, 1, "D", 10, XL_ESTILO.xlNegrito,  ,  , crNone,  ,  ,  ,  , False)
+        supXLSImprimeCelula("Julgamento: ", locLinha, 1, "D", 10, XL_ESTILO.XL_NEGRITO,  ,  , 0,  ,  ,  ,  , False)
         supXLSAgrupaCelulas(locLinha, 1, locLinha, 3)
         ' Codes 1 to 5 are mapped; a Null or unmapped code leaves the cell blank.
         If IsNull(Me.snpProcesso.Item("cdjulgamento")) = False Then
             If Me.snpProcesso.Item("cdjulgamento").Value = 1 Then
-                supXLSImprimeCelula("Acordo", locLinha, 4, "E", 10, XL_ESTILO.xlNormal,  ,  , crNone,  ,  ,  ,  , False)
+                supXLSImprimeCelula("Acordo", locLinha, 4, "E", 10, 0,  ,  , 0,  ,  ,  ,  , False)
             End If
             If Me.snpProcesso.Item("cdjulgamento").Value = 2 Then
-                supXLSImprimeCelula("Procedente", locLinha, 4, "E", 10, XL_ESTILO.xlNormal,  ,  , crNone,  ,  ,  ,  , False)
+                supXLSImprimeCelula("Procedente", locLinha, 4, "E", 10, 0,  ,  , 0,  ,  ,  ,  , False)
             End If
             If Me.snpProcesso.Item("cdjulgamento").Value = 3 Then
-                supXLSImprimeCelula("Parcialmente Procedente", locLinha, 4, "E", 10, XL_ESTILO.xlNormal,  ,  , crNone,  ,  ,  ,  , False)
+                supXLSImprimeCelula("Parcialmente Procedente", locLinha, 4, "E", 10, 0,  ,  , 0,  ,  ,  ,  , False)
             End If
             If Me.snpProcesso.Item("cdjulgamento").Value = 4 Then
-                supXLSImprimeCelula("Improcedente", locLinha, 4, "E", 10, XL_ESTILO.xlNormal,  ,  , crNone,  ,  ,  ,  , False)
+                supXLSImprimeCelula("Improcedente", locLinha, 4, "E", 10, 0,  ,  , 0,  ,  ,  ,  , False)
             End If
             If Me.snpProcesso.Item("cdjulgamento").Value = 5 Then
-                supXLSImprimeCelula("Extinção sem Julgamento do Mérito", locLinha, 4, "E", 10, XL_ESTILO.xlNormal,  ,  , crNone,  ,  ,  ,  , False)
+                supXLSImprimeCelula("Extinção sem Julgamento do Mérito", locLinha, 4, "E", 10, 0,  ,  , 0,  ,  ,  ,  , False)
             End If
         End If
 
         supXLSPulaLinha(1, locLinha)
-        supXLSImprimeCelula("Situação: ", locLinha, 1, "D", 10, XL_ESTILO.xlNegrito,  ,  , crNone,  ,  ,  ,  , False)
+        supXLSImprimeCelula("Situação: ", locLinha, 1, "D", 10, XL_ESTILO.XL_NEGRITO,  ,  , 0,  ,  ,  ,  , False)
         supXLSAgrupaCelulas(locLinha, 1, locLinha, 3)
         If Me.snpProcesso.Item("inSituacaoProcesso").Value = "A" Then
-            supXLSImprimeCelula("Ativo", locLinha, 4, "E", 10, XL_ESTILO.xlNormal,  ,  , crNone,  ,  ,  ,  , False)
+            supXLSImprimeCelula("Ativo", locLinha, 4, "E", 10, 0,  ,  , 0,  ,  ,  ,  , False)
         ElseIf Me.snpProcesso.Item("inSituacaoProcesso").Value = "B" Then
-            supXLSImprimeCelula("Baixado", locLinha, 4, "E", 10, XL_ESTILO.xlNormal,  ,  , crNone,  ,  ,  ,  , False)
+            supXLSImprimeCelula("Baixado", locLinha, 4, "E", 10, 0,  ,  , 0,  ,  ,  ,  , False)
         End If
 
         supXLSPulaLinha(1, locLinha)
-        supXLSImprimeCelula("Situação no TJ: ", locLinha, 1, "D", 10, XL_ESTILO.xlNegrito,  ,  , crNone,  ,  ,  ,  , False)
+        supXLSImprimeCelula("Situação no TJ: ", locLinha, 1, "D", 10, XL_ESTILO.XL_NEGRITO,  ,  , 0,  ,  ,  ,  , False)
         supXLSAgrupaCelulas(locLinha, 1, locLinha, 3)
         If Me.snpProcesso.Item("inRejeitadoTJ").Value = "S" Then
-            supXLSImprimeCelula("Rejeitado", locLinha, 4, "E", 10, XL_ESTILO.xlNormal,  ,  , crNone,  ,  ,  ,  , False)
+            supXLSImprimeCelula("Rejeitado", locLinha, 4, "E", 10, 0,  ,  , 0,  ,  ,  ,  , False)
         ElseIf Me.snpProcesso.Item("inRejeitadoTJ").Value = "N" Then
-            supXLSImprimeCelula("Aceito", locLinha, 4, "E", 10, XL_ESTILO.xlNormal,  ,  , crNone,  ,  ,  ,  , False)
+            supXLSImprimeCelula("Aceito", locLinha, 4, "E", 10, 0,  ,  , 0,  ,  ,  ,  , False)
         End If
 
         '------------------------------
@@ -157,48 +157,48 @@ Partial Class frmRelProntuarioProcesso
         ' removing a left-hand row changes this offset.
         loclinhaProc = locLinha - 11
 
-        supXLSImprimeCelula("Número da Distribuição: ", loclinhaProc, 10, "D", 10, XL_ESTILO.xlNegrito,  ,  , crNone,  ,  ,  ,  , False)
-        supXLSImprimeCelula(Me.snpProcesso.Item("nrDistribuicao"), loclinhaProc, 11, "E", 10, XL_ESTILO.xlNormal,  ,  , crNone,  ,  ,  ,  , False)
+        supXLSImprimeCelula("Número da Distribuição: ", loclinhaProc, 10, "D", 10, XL_ESTILO.XL_NEGRITO,  ,  , 0,  ,  ,  ,  , False)
+        supXLSImprimeCelula(Me.snpProcesso.Item("nrDistribuicao"), loclinhaProc, 11, "E", 10, 0,  ,  , 0,  ,  ,  ,  , False)
 
         supXLSPulaLinha(1, loclinhaProc)
-        supXLSImprimeCelula("Data de Distribuição: ", loclinhaProc, 10, "D", 10, XL_ESTILO.xlNegrito,  ,  , crNone,  ,  ,  ,  , False)
-        supXLSImprimeCelula(Me.snpProcesso.Item("dtDistribuicao"), loclinhaProc, 11, "E", 10, XL_ESTILO.xlNormal,  ,  , crNone,  , crXLDataDefault,  ,  , False)
+        supXLSImprimeCelula("Data de Distribuição: ", loclinhaProc, 10, "D", 10, XL_ESTILO.XL_NEGRITO,  ,  , 0,  ,  ,  ,  , False)
+        supXLSImprimeCelula(Me.snpProcesso.Item("dtDistribuicao"), loclinhaProc, 11, "E", 10, 0,  ,  , 0,  , XL_FORMATO.XL_DATA2,  ,  , False)
 
         supXLSPulaLinha(1, loclinhaProc)
-        supXLSImprimeCelula("Data de Inclusão: ", loclinhaProc, 10, "D", 10, XL_ESTILO.xlNegrito,  ,  , crNone,  ,  ,  ,  , False)
-        supXLSImprimeCelula(Me.snpProcesso.Item("dtInclusao"), loclinhaProc, 11, "E", 10, XL_ESTILO.xlNormal,  ,  , crNone,  , crXLDataDefault,  ,  , False)
+        supXLSImprimeCelula("Data de Inclusão: ", loclinhaProc, 10, "D", 10, XL_ESTILO.XL_NEGRITO,  ,  , 0,  ,  ,  ,  , False)
+        supXLSImprimeCelula(Me.snpProcesso.Item("dtInclusao"), loclinhaProc, 11, "E", 10, 0,  ,  , 0,  , XL_FORMATO.XL_DATA2,  ,  , False)
 
         supXLSPulaLinha(1, loclinhaProc)
-        supXLSImprimeCelula("Número de Folhas: ", loclinhaProc, 10, "D", 10, XL_ESTILO.xlNegrito,  ,  , crNone,  ,  ,  ,  , False)
-        supXLSImprimeCelula(Me.snpProcesso.Item("nrfolhas"), loclinhaProc, 11, "E", 10, XL_ESTILO.xlNormal,  ,  , crNone,  ,  ,  ,  , False)
+        supXLSImprimeCelula("Número de Folhas: ", loclinhaProc, 10, "D", 10, XL_ESTILO.XL_NEGRITO,  ,  , 0,  ,  ,  ,  , False)
+        supXLSImprimeCelula(Me.snpProcesso.Item("nrfolhas"), loclinhaProc, 11, "E", 10, 0,  ,  , 0,  ,  ,  ,  , False)
 
         supXLSPulaLinha(1, loclinhaProc)
-        supXLSImprimeCelula("Número de Volumes: ", loclinhaProc, 10, "D", 10, XL_ESTILO.xlNegrito,  ,  , crNone,  ,  ,  ,  , False)
-        supXLSImprimeCelula(Me.snpProcesso.Item("nrvolumes"), loclinhaProc, 11, "E", 10, XL_ESTILO.xlNormal,  ,  , crNone,  ,  ,  ,  , False)
+        supXLSImprimeCelula("Número de Volumes: ", loclinhaProc, 10, "D", 10, XL_ESTILO.XL_NEGRITO,  ,  , 0,  ,  ,  ,  , False)
+        supXLSImprimeCelula(Me.snpProcesso.Item("nrvolumes"), loclinhaProc, 11, "E", 10, 0,  ,  , 0,  ,  ,  ,  , False)
 
         supXLSPulaLinha(1, loclinhaProc)
-        supXLSImprimeCelula("Número da Pasta: ", loclinhaProc, 10, "D", 10, XL_ESTILO.xlNegrito,  ,  , crNone,  ,  ,  ,  , False)
-        supXLSImprimeCelula(Me.snpProcesso.Item("nrPasta"), loclinhaProc, 11, "E", 10, XL_ESTILO.xlNormal,  ,  , crNone,  ,  ,  ,  , False)
+        supXLSImprimeCelula("Número da Pasta: ", loclinhaProc, 10, "D", 10, XL_ESTILO.XL_NEGRITO,  ,  , 0,  ,  ,  ,  , False)
+        supXLSImprimeCelula(Me.snpProcesso.Item("nrPasta"), loclinhaProc, 11, "E", 10, 0,  ,  , 0,  ,  ,  ,  , False)
 
         supXLSPulaLinha(1, loclinhaProc)
-        supXLSImprimeCelula("Valor da Causa: ", loclinhaProc, 10, "D", 10, XL_ESTILO.xlNegrito,  ,  , crNone,  ,  ,  ,  , False)
-        supXLSImprimeCelula(FormatCurrency(Me.snpProcesso.Item("vlCausa").Value), loclinhaProc, 11, "E", 10, XL_ESTILO.xlNormal,  ,  , crNone,  ,  ,  ,  , False)
+        supXLSImprimeCelula("Valor da Causa: ", loclinhaProc, 10, "D", 10, XL_ESTILO.XL_NEGRITO,  ,  , 0,  ,  ,  ,  , False)
+        supXLSImprimeCelula(FormatCurrency(Me.snpProcesso.Item("vlCausa").Value), loclinhaProc, 11, "E", 10, 0,  ,  , 0,  ,  ,  ,  , False)
 
         supXLSPulaLinha(1, loclinhaProc)
-        supXLSImprimeCelula("Sucumb. Calculada: ", loclinhaProc, 10, "D", 10, XL_ESTILO.xlNegrito,  ,  , crNone,  ,  ,  ,  , False)
-        supXLSImprimeCelula(FormatCurrency(Me.snpProcesso.Item("vlSucumbenciaCalculado").Value), loclinhaProc, 11, "E", 10, XL_ESTILO.xlNormal,  ,  , crNone,  ,  ,  ,  , False)
+        supXLSImprimeCelula("Sucumb. Calculada: ", loclinhaProc, 10, "D", 10, XL_ESTILO.XL_NEGRITO,  ,  , 0,  ,  ,  ,  , False)
+        supXLSImprimeCelula(FormatCurrency(Me.snpProcesso.Item("vlSucumbenciaCalculado").Value), loclinhaProc, 11, "E", 10, 0,  ,  , 0,  ,  ,  ,  , False)
 
         supXLSPulaLinha(1, loclinhaProc)
-        supXLSImprimeCelula("Sucumb. Recebida: ", loclinhaProc, 10, "D", 10, XL_ESTILO.xlNegrito,  ,  , crNone,  ,  ,  ,  , False)
-        supXLSImprimeCelula(FormatCurrency(Me.snpProcesso.Item("vlSucumbenciaRecebido").Value), loclinhaProc, 11, "E", 10, XL_ESTILO.xlNormal,  ,  , crNone,  ,  ,  ,  , False)
+        supXLSImprimeCelula("Sucumb. Recebida: ", loclinhaProc, 10, "D", 10, XL_ESTILO.XL_NEGRITO,  ,  , 0,  ,  ,  ,  , False)
+        supXLSImprimeCelula(FormatCurrency(Me.snpProcesso.Item("vlSucumbenciaRecebido").Value), loclinhaProc, 11, "E", 10, 0,  ,  , 0,  ,  ,  ,  , False)
 
         supXLSPulaLinha(1, loclinhaProc)
-        supXLSImprimeCelula("Valor das Custas: ", loclinhaProc, 10, "D", 10, XL_ESTILO.xlNegrito,  ,  , crNone,  ,  ,  ,  , False)
+        supXLSImprimeCelula("Valor das Custas: ", loclinhaProc, 10, "D", 10, XL_ESTILO.XL_NEGRITO,  ,  , 0,  ,  ,  ,  , False)
         'CALCULA CUSTAS
         glbSQL = "SELECT * FROM Custas "
         glbSQL = glbSQL & "WHERE cdProcesso = " & Me.snpProcesso.Item("cdProcesso").Value
         ' If the query fails, the function leaves with False and no cost value is printed.
-        If Not supCreateRecordset(glbSQL, DB_USA_CURSOR_CLIENTE, glbDatabase, glbDataBaseODBC, DB_OPEN_SNAPSHOT, glbPlataforma, rec) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, rec) Then
             Screen6.MousePointer = MousePointerConstants.vbDefault
             Exit Function
         End If
@@ -215,11 +215,11 @@ Partial Class frmRelProntuarioProcesso
         ' sheet is written.
         rec.Close()
         'apresenta custa
-        supXLSImprimeCelula(FormatCurrency(locValor), loclinhaProc, 11, "E", 10, XL_ESTILO.xlNormal,  ,  , crNone,  ,  ,  ,  , False)
+        supXLSImprimeCelula(FormatCurrency(locValor), loclinhaProc, 11, "E", 10, 0,  ,  , 0,  ,  ,  ,  , False)
 
         supXLSPulaLinha(1, loclinhaProc)
-        supXLSImprimeCelula("Número Envio ao TJ: ", loclinhaProc, 10, "D", 10, XL_ESTILO.xlNegrito,  ,  , crNone,  ,  ,  ,  , False)
-        supXLSImprimeCelula(Me.snpProcesso.Item("cdEnvio"), loclinhaProc, 11, "E", 10, XL_ESTILO.xlNormal,  ,  , crNone,  ,  ,  ,  , False)
+        supXLSImprimeCelula("Número Envio ao TJ: ", loclinhaProc, 10, "D", 10, XL_ESTILO.XL_NEGRITO,  ,  , 0,  ,  ,  ,  , False)
+        supXLSImprimeCelula(Me.snpProcesso.Item("cdEnvio"), loclinhaProc, 11, "E", 10, 0,  ,  , 0,  ,  ,  ,  , False)
 
         supXLSPulaLinha(1, loclinhaProc)
 
@@ -229,7 +229,7 @@ Partial Class frmRelProntuarioProcesso
         If Me.chImprimeObservacao.Value = 1 Then
             ' The notes go on locLinha, one row below the last row of both columns, because the
             ' right-hand column never advanced locLinha.
-            supXLSImprimeCelula("Observação: ", locLinha, 2, "D", 10, XL_ESTILO.xlNegrito,  ,  , crNone, "S",  ,  ,  , False)
+            supXLSImprimeCelula("Observação: ", locLinha, 2, "D", 10, XL_ESTILO.XL_NEGRITO,  ,  , 0, "S",  ,  ,  , False)
 
             If IsNull(Me.snpProcesso.Item("dsobservacao")) = False Then locTamanhoMaximo = Me.snpProcesso.Item("dsobservacao").Value
 
@@ -256,7 +256,7 @@ Partial Class frmRelProntuarioProcesso
                     supXLSAjustaColuna(3, 70)
                     ' The leading apostrophe makes Excel store the chunk as text. Removing vbCr
                     ' leaves only line feeds, which Excel treats as in-cell line breaks.
-                    supXLSImprimeCelula("'" & Replace(Mid(locTamanhoMaximo, 1, CInt(locMsgErro)), vbCr, ""), locLinha, 3, "J", 10, XL_ESTILO.xlNormal,  ,  , crNone, "S",  ,  , True)
+                    supXLSImprimeCelula("'" & Replace(Mid(locTamanhoMaximo, 1, CInt(locMsgErro)), vbCr, ""), locLinha, 3, "J", 10, 0,  ,  , 0, "S",  ,  , True)
                     supXLSAjustaColuna(2, 100)
                     ' The row height is fitted before the merge, because Excel does not autofit
                     ' rows from merged cells.
@@ -283,10 +283,10 @@ funErro:
         Screen6.MousePointer = MousePointerConstants.vbDefault
 
         Select Case supVerificaErro(Err)
-            Case ERRO_AVISO
+            Case 1
                 ' Resume runs the failing statement again, not the one after it.
                 Resume
-            Case ERRO_GRAVE
+            Case 2
                 ' After a serious error the form is cleared and the function returns False.
                 Call supLimpaForm(Me)
         End Select

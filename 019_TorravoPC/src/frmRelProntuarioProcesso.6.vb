@@ -24,7 +24,7 @@ Partial Friend Class frmRelProntuarioProcesso
         ' Default returned when Andamento has no rows for the process, because Max then yields
         ' Null.
         MaiorSequencia = 1
-        If supCreateRecordset(locAux, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenSnapshot, glbPlataforma) > 0 Then
+        If supCreateRecordset(locAux, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) > 0 Then
             ' A failed query raises 32000 so the shared handler below deals with it.
             Err.Raise(32000)
         End If
@@ -172,7 +172,7 @@ Trata_Erro:
 
                     glbSQL = "SELECT CdProcesso FROM Processo"
                     glbSQL = glbSQL & " WHERE cdProcesso = " & Val(mskcdProcessoFinal.Text)
-                    If (Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenSnapshot, glbPlataforma, snpProcesso)) = 0 Then
+                    If (Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpProcesso)) = 0 Then
                         If snpProcesso.EOF Then
                             snpProcesso.Close()
                             supSMsgBox("Processo não cadastrado!", vbExclamation)
@@ -224,7 +224,7 @@ Trata_Erro:
             ' Embedded double quotes are doubled inside the string literal, so 12"3 becomes
             ' "12""3".
             glbSQL = "Select * from Processo where nrDistribuicao = " & Chr(34) & Replace(mskNrDistribuicao.Text, Chr(34), Chr(34) & Chr(34)) & Chr(34)
-            If (Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenSnapshot, glbPlataforma, snpProcesso)) = 0 Then
+            If (Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpProcesso)) = 0 Then
                 If snpProcesso.EOF Then
                     snpProcesso.Close()
                     supSMsgBox("Número da Distribuição inexistente.", vbExclamation)
@@ -303,7 +303,7 @@ Trata_Erro:
                 If Not funFiltrosProcesso() Then
                     Exit Sub
                 End If
-                If (Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenSnapshot, glbPlataforma, snpPessoaProcesso)) <> 0 Then
+                If (Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpPessoaProcesso)) <> 0 Then
                     Exit Sub
                 End If
                 If snpPessoaProcesso.EOF Then
@@ -318,7 +318,7 @@ Trata_Erro:
                 Do While Not snpPessoaProcesso.EOF
                     glbSQL = "SELECT * FROM Processo "
                     glbSQL = glbSQL & " WHERE cdprocesso = " & snpPessoaProcesso("cdProcesso").Value
-                    If (Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenSnapshot, glbPlataforma, snpProcesso)) <> 0 Then
+                    If (Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpProcesso)) <> 0 Then
                         Exit Sub
                     End If
                     ' Each person row opens snpProcesso for one process and jumps into the shared
@@ -335,7 +335,7 @@ ProximaPessoa:
                 If Not funFiltrosProcesso() Then
                     Exit Sub
                 End If
-                If (Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenSnapshot, glbPlataforma, snpProcesso)) <> 0 Then
+                If (Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpProcesso)) <> 0 Then
                     Exit Sub
                 End If
                 If snpProcesso.EOF Then

@@ -149,7 +149,7 @@ Trata_Erro_Final:
             mskcdProcessoFinal.Text = mskcdProcessoInicial.Text
             glbSQL = "SELECT CdProcesso FROM Processo"
             glbSQL = glbSQL & " WHERE cdProcesso = " & Val(mskcdProcessoInicial.Text)
-            If (Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, STSERVER_SNAPSHOT, glbPlataforma, snpProcesso)) = 0 Then
+            If (Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpProcesso)) = 0 Then
                 If snpProcesso.EOF Then
                     snpProcesso.Close()
                     supSMsgBox("Processo não cadastrado!", vbExclamation)
@@ -279,7 +279,7 @@ Trata_Erro:
         glbSQL = "SELECT * FROM TipoPessoa ORDER BY dsTipoPessoa"
 
         ' If the query fails, the list stays empty.
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, STSERVER_SNAPSHOT, glbPlataforma, snpTipoPessoa) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpTipoPessoa) Then
             VisualBasic6_Support.Screen6.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
             Exit Sub
         End If

@@ -71,7 +71,7 @@ Partial Friend Class frmRelProntuarioProcesso
         Me.mskcdProcessoInicial.AutoRedraw = True
         Me.mskcdProcessoInicial.Caption = "Processo Inicial:"
         Me.mskcdProcessoInicial.ConsiderNullAsZero = False
-        Me.mskcdProcessoInicial.DataType = PrilaLio.BravoVexDataType.Int
+        Me.mskcdProcessoInicial.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskcdProcessoInicial.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskcdProcessoInicial.HelpButton = True
         Me.mskcdProcessoInicial.KeyPreview = True
@@ -88,7 +88,7 @@ Partial Friend Class frmRelProntuarioProcesso
         Me.mskcdProcessoFinal.AutoRedraw = True
         Me.mskcdProcessoFinal.Caption = "Processo Final:"
         Me.mskcdProcessoFinal.ConsiderNullAsZero = False
-        Me.mskcdProcessoFinal.DataType = PrilaLio.BravoVexDataType.Int
+        Me.mskcdProcessoFinal.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskcdProcessoFinal.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskcdProcessoFinal.HelpButton = True
         Me.mskcdProcessoFinal.KeyPreview = True
@@ -105,7 +105,7 @@ Partial Friend Class frmRelProntuarioProcesso
         Me.mskcdAssunto.AutoRedraw = True
         Me.mskcdAssunto.Caption = "Assunto:"
         Me.mskcdAssunto.ConsiderNullAsZero = False
-        Me.mskcdAssunto.DataType = PrilaLio.BravoVexDataType.Int
+        Me.mskcdAssunto.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskcdAssunto.DescriptionLength = 30
         Me.mskcdAssunto.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskcdAssunto.HelpButton = True
@@ -123,7 +123,7 @@ Partial Friend Class frmRelProntuarioProcesso
         Me.mskCdTipoAcao.AutoRedraw = True
         Me.mskCdTipoAcao.Caption = "Tipo de Ação:"
         Me.mskCdTipoAcao.ConsiderNullAsZero = False
-        Me.mskCdTipoAcao.DataType = PrilaLio.BravoVexDataType.Int
+        Me.mskCdTipoAcao.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskCdTipoAcao.DescriptionLength = 30
         Me.mskCdTipoAcao.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskCdTipoAcao.HelpButton = True
@@ -141,7 +141,7 @@ Partial Friend Class frmRelProntuarioProcesso
         Me.mskCdArea.AutoRedraw = True
         Me.mskCdArea.Caption = "Área:"
         Me.mskCdArea.ConsiderNullAsZero = False
-        Me.mskCdArea.DataType = PrilaLio.BravoVexDataType.Int
+        Me.mskCdArea.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskCdArea.DescriptionLength = 30
         Me.mskCdArea.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskCdArea.HelpButton = True
@@ -304,7 +304,7 @@ Partial Friend Class frmRelProntuarioProcesso
         Me.mskUltimosAndamentos.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskUltimosAndamentos.AutoRedraw = True
         Me.mskUltimosAndamentos.ConsiderNullAsZero = False
-        Me.mskUltimosAndamentos.DataType = PrilaLio.BravoVexDataType.Int
+        Me.mskUltimosAndamentos.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskUltimosAndamentos.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskUltimosAndamentos.KeyPreview = True
         Me.mskUltimosAndamentos.Location = New System.Drawing.Point(316, 96)
@@ -330,7 +330,7 @@ Partial Friend Class frmRelProntuarioProcesso
         Me.mskCdProcessoSelecionado.AutoRedraw = True
         Me.mskCdProcessoSelecionado.Caption = "Processo:"
         Me.mskCdProcessoSelecionado.ConsiderNullAsZero = False
-        Me.mskCdProcessoSelecionado.DataType = PrilaLio.BravoVexDataType.Int
+        Me.mskCdProcessoSelecionado.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskCdProcessoSelecionado.Enabled = False
         Me.mskCdProcessoSelecionado.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskCdProcessoSelecionado.KeyPreview = True

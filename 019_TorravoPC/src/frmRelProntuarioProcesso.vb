@@ -201,7 +201,7 @@ Partial Friend Class frmRelProntuarioProcesso
         Try
 
 
-            Call supXLSImprimeCelula("Prontuário do Processo", locLinha, 1, "C", 11, xlsBold)
+            Call supXLSImprimeCelula("Prontuário do Processo", locLinha, 1, "C", 11, XL_ESTILO.XL_NEGRITO)
             Call supXLSAgrupaCelulas(locLinha, 1, locLinha, 13)
             Call supXLSPulaLinha(3, locLinha)
 
@@ -226,14 +226,14 @@ Partial Friend Class frmRelProntuarioProcesso
 
         glbSQL = glbSQL & " ORDER BY nrSequencia DESC"
 
-        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.adOpenDynamic, glbPlataforma, snpAndamento) > 0 Then
+        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpAndamento) > 0 Then
             ' Sends a failed query to Trata_Erro so it goes through the shared error handling.
             Err.Raise(32000)
         End If
 
         Call supXLSPulaLinha(2, locLinha)
 
-        Call supXLSImprimeCelula("Andamento do Processo", locLinha, 1, "E", 10, xlsBold)
+        Call supXLSImprimeCelula("Andamento do Processo", locLinha, 1, "E", 10, XL_ESTILO.XL_NEGRITO)
         Call supXLSAgrupaCelulas(locLinha, 1, locLinha, 13)
         Call supXLSPintaCelulas(locLinha, 1, locLinha, 1, 15)
 
@@ -242,13 +242,13 @@ Partial Friend Class frmRelProntuarioProcesso
         If Not snpAndamento.EOF Then
 
             ' The data rows below use the same merged ranges: 1-6, 7-8, 9-10 and 11.
-            Call supXLSImprimeCelula("Seqüência     Fase", locLinha, 1, "E", 10, xlsBold)
+            Call supXLSImprimeCelula("Seqüência     Fase", locLinha, 1, "E", 10, XL_ESTILO.XL_NEGRITO)
             Call supXLSAgrupaCelulas(locLinha, 1, locLinha, 6)
-            Call supXLSImprimeCelula("Início", locLinha, 7, "E", 10, xlsBold)
+            Call supXLSImprimeCelula("Início", locLinha, 7, "E", 10, XL_ESTILO.XL_NEGRITO)
             Call supXLSAgrupaCelulas(locLinha, 7, locLinha, 8)
-            Call supXLSImprimeCelula("Término", locLinha, 9, "E", 10, xlsBold)
+            Call supXLSImprimeCelula("Término", locLinha, 9, "E", 10, XL_ESTILO.XL_NEGRITO)
             Call supXLSAgrupaCelulas(locLinha, 9, locLinha, 10)
-            Call supXLSImprimeCelula("Prazo", locLinha, 11, "E", 10, xlsBold)
+            Call supXLSImprimeCelula("Prazo", locLinha, 11, "E", 10, XL_ESTILO.XL_NEGRITO)
 
             Call supXLSPulaLinha(1, locLinha)
             While Not snpAndamento.EOF
@@ -260,13 +260,13 @@ Partial Friend Class frmRelProntuarioProcesso
                                          Space(16) & _
                                          VB6Methods.Format6(snpAndamento("cdfase").Value, "00", 0, 0) & " - " & _
                                          ProcuraFase(snpAndamento("cdfase").Value), _
-                                         locLinha, 1, "E", 10, xlsNothing)
+                                         locLinha, 1, "E", 10, 0)
                 Call supXLSAgrupaCelulas(locLinha, 1, locLinha, 6)
-                Call supXLSImprimeCelula(snpAndamento("dtinicioFase"), locLinha, 7, "E", 10, xlsNothing, , , , , xlsFormatDateShort)
+                Call supXLSImprimeCelula(snpAndamento("dtinicioFase"), locLinha, 7, "E", 10, 0, , , , , XL_FORMATO.XL_DATA2)
                 Call supXLSAgrupaCelulas(locLinha, 7, locLinha, 8)
-                Call supXLSImprimeCelula(snpAndamento("dtTerminofase"), locLinha, 9, "E", 10, xlsNothing, , , , , xlsFormatDateShort)
+                Call supXLSImprimeCelula(snpAndamento("dtTerminofase"), locLinha, 9, "E", 10, 0, , , , , XL_FORMATO.XL_DATA2)
                 Call supXLSAgrupaCelulas(locLinha, 9, locLinha, 10)
-                Call supXLSImprimeCelula(snpAndamento("qtPrazoFase"), locLinha, 11, "E", 10, xlsNothing)
+                Call supXLSImprimeCelula(snpAndamento("qtPrazoFase"), locLinha, 11, "E", 10, 0)
 
                 ' Advance before moving down a row, so the next step goes on a new line.
                 snpAndamento.MoveNext()
@@ -275,7 +275,7 @@ Partial Friend Class frmRelProntuarioProcesso
             End While
 
         Else
-            Call supXLSImprimeCelula("Não foram registrados andamentos para este processo!", locLinha, 1, "E", 10, xlsNothing)
+            Call supXLSImprimeCelula("Não foram registrados andamentos para este processo!", locLinha, 1, "E", 10, 0)
             Call supXLSAgrupaCelulas(locLinha, 1, locLinha, 6)
             Call supXLSPulaLinha(1, locLinha)
         End If
@@ -349,7 +349,7 @@ Trata_Erro:
         ' If the query fails, the section is skipped without a message and the report continues.
         If supCreateRecordset(glbSQL, 0, _
                               glbDatabase, glbDataBaseODBC, _
-                              TipoRecordset.adOpenDynamic, glbPlataforma, _
+                              TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, _
                               snpTemp) > 0 Then
 
             VisualBasic6_Support.Screen6.MousePointer = 0
@@ -359,7 +359,7 @@ Trata_Erro:
         End If
 
         Call supXLSPulaLinha(2, locLinha)
-        Call supXLSImprimeCelula("Endereço de Correspondência - (Réu/Titular da CDA)", locLinha, 1, "E", 10, xlsBold)
+        Call supXLSImprimeCelula("Endereço de Correspondência - (Réu/Titular da CDA)", locLinha, 1, "E", 10, XL_ESTILO.XL_NEGRITO)
         Call supXLSAgrupaCelulas(locLinha, 1, locLinha, 13)
         Call supXLSPintaCelulas(locLinha, 1, locLinha, 1, 15)
 
@@ -375,19 +375,19 @@ Trata_Erro:
                                      ProcuraMunicipio(snpTemp("cdMunicipio").Value) & " - " & _
                                      snpTemp("sgUF").Value, _
                                      locLinha, 1, "E", 10, _
-                                     xlsNothing)
+                                     0)
 
             Call supXLSAgrupaCelulas(locLinha, 1, locLinha, 13)
 
             Call supXLSPulaLinha(1, locLinha)
-            Call supXLSImprimeCelula("CEP " & snpTemp("cdCep").Value, locLinha, 1, "E", 10, xlsNothing)
+            Call supXLSImprimeCelula("CEP " & snpTemp("cdCep").Value, locLinha, 1, "E", 10, 0)
             Call supXLSAgrupaCelulas(locLinha, 1, locLinha, 7)
             Call supXLSPulaLinha(1, locLinha)
-            Call supXLSImprimeCelula(snpTemp("dsComplemento"), locLinha, 1, "E", 10, xlsNothing)
+            Call supXLSImprimeCelula(snpTemp("dsComplemento"), locLinha, 1, "E", 10, 0)
             Call supXLSPulaLinha(1, locLinha)
 
         Else
-            Call supXLSImprimeCelula("Não existe endereço do correspondente!", locLinha, 1, "E", 10, xlsNothing)
+            Call supXLSImprimeCelula("Não existe endereço do correspondente!", locLinha, 1, "E", 10, 0)
             Call supXLSAgrupaCelulas(locLinha, 1, locLinha, 6)
             Call supXLSPulaLinha(1, locLinha)
         End If

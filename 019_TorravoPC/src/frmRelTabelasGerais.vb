@@ -121,7 +121,7 @@ Friend Class frmRelTabelasGerais
 		Screen6.MousePointer = VBRUN.MousePointerConstants.vbHourglass
 		
 		' On failure this returns without a message of its own and leaves the form as it is.
-		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.DyanSet_Type, glbPlataforma, snpRelatorio) Then
+		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpRelatorio) Then
 			Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 			Exit Sub
 		End If
@@ -129,7 +129,7 @@ Friend Class frmRelTabelasGerais
 		Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 		'Recordset Vazio
 		If snpRelatorio.EOF Then
-			supSMsgBox("A tabela " & cboTabelasGerais.get_List(cboTabelasGerais.ListIndex) & " está vazia!", MsgBoxStyle.Exclamation)
+			supSMsgBox("A tabela " & cboTabelasGerais.List(cboTabelasGerais.ListIndex) & " está vazia!", MsgBoxStyle.Exclamation)
 		Else
 			ImprimeTabela(locTituloGrafico)
 		End If
@@ -276,8 +276,8 @@ TrataErro:
 			'   *****************************************
 			'   *** Imprime corpo do Relatório
 			Do While snpRelatorio.EOF = False
-				Call supXLSImprimeCelula(snpRelatorio("cdarea"), locLinha, CShort(1), "C", CShort(8), Formato:=XL_FORMATO.TEXTO)
-				Call supXLSImprimeCelula(snpRelatorio("dsArea"), locLinha, CShort(2), "E", CShort(8), Formato:=XL_FORMATO.TEXTO)
+				Call supXLSImprimeCelula(snpRelatorio("cdarea"), locLinha, CShort(1), "C", CShort(8), parFormato:=0)
+				Call supXLSImprimeCelula(snpRelatorio("dsArea"), locLinha, CShort(2), "E", CShort(8), parFormato:=0)
 				
 				Call supXLSPulaLinha(1, locLinha)
 				
@@ -302,7 +302,7 @@ TrataErro:
 				
 				'   *** Reimprime Cabeçalho da Coluna
 				If locImprimiCabecalho = 1 Then
-					Call supXLSImprimeCelula(PARTITULOGRAFICO, locLinha, CShort(1), "C", CShort(10), Estilo:=XL_ESTILO.BOLD)
+					Call supXLSImprimeCelula(PARTITULOGRAFICO, locLinha, CShort(1), "C", CShort(10), parEstiloFonte:=XL_ESTILO.XL_NEGRITO)
 					
 					locImprimiCabecalho = 2
 				End If
@@ -334,8 +334,8 @@ TrataErro:
 				
 				'   *************************************************************
 				
-				Call supXLSImprimeCelula(snpRelatorio("cdassunto"), locLinha, CShort(1), "C", CShort(8), Formato:=XL_FORMATO.TEXTO)
-				Call supXLSImprimeCelula(snpRelatorio("dsAssunto"), locLinha, CShort(2), "E", CShort(8), Formato:=XL_FORMATO.TEXTO)
+				Call supXLSImprimeCelula(snpRelatorio("cdassunto"), locLinha, CShort(1), "C", CShort(8), parFormato:=0)
+				Call supXLSImprimeCelula(snpRelatorio("dsAssunto"), locLinha, CShort(2), "E", CShort(8), parFormato:=0)
 				
 				Call supXLSPulaLinha(1, locLinha)
 				
@@ -357,7 +357,7 @@ TrataErro:
 				
 				'   *** Reimprime Cabeçalho da Coluna
 				If locImprimiCabecalho = 1 Then
-					Call supXLSImprimeCelula(PARTITULOGRAFICO, locLinha, CShort(1), "C", CShort(10), Estilo:=XL_ESTILO.BOLD)
+					Call supXLSImprimeCelula(PARTITULOGRAFICO, locLinha, CShort(1), "C", CShort(10), parEstiloFonte:=XL_ESTILO.XL_NEGRITO)
 					
 					locImprimiCabecalho = 2
 				End If
@@ -379,8 +379,8 @@ TrataErro:
 			'   *** Imprime corpo do Relatório
 			
 			Do While snpRelatorio.EOF = False
-				Call supXLSImprimeCelula(snpRelatorio("cdfase"), locLinha, CShort(1), "C", CShort(8), Formato:=XL_FORMATO.TEXTO)
-				Call supXLSImprimeCelula(snpRelatorio("dsFase"), locLinha, CShort(2), "E", CShort(8), Formato:=XL_FORMATO.TEXTO)
+				Call supXLSImprimeCelula(snpRelatorio("cdfase"), locLinha, CShort(1), "C", CShort(8), parFormato:=0)
+				Call supXLSImprimeCelula(snpRelatorio("dsFase"), locLinha, CShort(2), "E", CShort(8), parFormato:=0)
 				
 				Call supXLSPulaLinha(1, locLinha)
 				
@@ -402,7 +402,7 @@ TrataErro:
 				
 				'   *** Reimprime Cabeçalho da Coluna
 				If locImprimiCabecalho = 1 Then
-					Call supXLSImprimeCelula(PARTITULOGRAFICO, locLinha, CShort(1), "C", CShort(10), Estilo:=XL_ESTILO.BOLD)
+					Call supXLSImprimeCelula(PARTITULOGRAFICO, locLinha, CShort(1), "C", CShort(10), parEstiloFonte:=XL_ESTILO.XL_NEGRITO)
 					
 					locImprimiCabecalho = 2
 				End If
@@ -421,23 +421,23 @@ TrataErro:
 			'   *** Imprime corpo do Relatório
 			
 			Do While snpRelatorio.EOF = False
-				Call supXLSImprimeCelula(snpRelatorio("cdOrgao"), locLinha, CShort(1), "C", CShort(8), Formato:=XL_FORMATO.TEXTO)
-				Call supXLSImprimeCelula(snpRelatorio("dsOrgao"), locLinha, CShort(2), "E", CShort(8), Formato:=XL_FORMATO.TEXTO)
+				Call supXLSImprimeCelula(snpRelatorio("cdOrgao"), locLinha, CShort(1), "C", CShort(8), parFormato:=0)
+				Call supXLSImprimeCelula(snpRelatorio("dsOrgao"), locLinha, CShort(2), "E", CShort(8), parFormato:=0)
 				
 				' An nrInstancia outside 1 to 4 leaves column 3 empty.
 				If snpRelatorio("nrInstancia").Value = 1 Then
-					Call supXLSImprimeCelula("1ª Instância", locLinha, CShort(3), "E", CShort(8), Formato:=XL_FORMATO.TEXTO)
+					Call supXLSImprimeCelula("1ª Instância", locLinha, CShort(3), "E", CShort(8), parFormato:=0)
 				ElseIf snpRelatorio("nrInstancia").Value = 2 Then 
-					Call supXLSImprimeCelula("2ª Instância", locLinha, CShort(3), "E", CShort(8), Formato:=XL_FORMATO.TEXTO)
+					Call supXLSImprimeCelula("2ª Instância", locLinha, CShort(3), "E", CShort(8), parFormato:=0)
 				ElseIf snpRelatorio("nrInstancia").Value = 3 Then 
-					Call supXLSImprimeCelula("3ª Instância", locLinha, CShort(3), "E", CShort(8), Formato:=XL_FORMATO.TEXTO)
+					Call supXLSImprimeCelula("3ª Instância", locLinha, CShort(3), "E", CShort(8), parFormato:=0)
 				ElseIf snpRelatorio("nrInstancia").Value = 4 Then 
-					Call supXLSImprimeCelula("Instância Especial", locLinha, CShort(3), "E", CShort(8), Formato:=XL_FORMATO.TEXTO)
+					Call supXLSImprimeCelula("Instância Especial", locLinha, CShort(3), "E", CShort(8), parFormato:=0)
 				End If
 				Call supXLSPulaLinha(1, locLinha)
 				
-				Call supXLSImprimeCelula(snpRelatorio("dsEmail"), locLinha, CShort(2), "E", CShort(8), Formato:=XL_FORMATO.TEXTO)
-				Call supXLSImprimeCelula(snpRelatorio("dsHomePage"), locLinha, CShort(3), "E", CShort(8), Formato:=XL_FORMATO.TEXTO)
+				Call supXLSImprimeCelula(snpRelatorio("dsEmail"), locLinha, CShort(2), "E", CShort(8), parFormato:=0)
+				Call supXLSImprimeCelula(snpRelatorio("dsHomePage"), locLinha, CShort(3), "E", CShort(8), parFormato:=0)
 				
 				' Each órgão takes three rows: the data row, the e-mail and home page row, and one
 				' blank row.
@@ -461,7 +461,7 @@ TrataErro:
 				
 				'   *** Reimprime Cabeçalho da Coluna
 				If locImprimiCabecalho = 1 Then
-					Call supXLSImprimeCelula(PARTITULOGRAFICO, locLinha, CShort(1), "C", CShort(10), Estilo:=XL_ESTILO.BOLD)
+					Call supXLSImprimeCelula(PARTITULOGRAFICO, locLinha, CShort(1), "C", CShort(10), parEstiloFonte:=XL_ESTILO.XL_NEGRITO)
 					
 					locImprimiCabecalho = 2
 				End If
@@ -490,10 +490,10 @@ TrataErro:
 				
 				'   *************************************************************
 				
-				Call supXLSImprimeCelula(snpRelatorio("cdtipoacao"), locLinha, CShort(1), "C", CShort(8), Formato:=XL_FORMATO.TEXTO)
-				Call supXLSImprimeCelula(snpRelatorio("dsTipoAcao"), locLinha, CShort(2), "E", CShort(8), Formato:=XL_FORMATO.TEXTO)
+				Call supXLSImprimeCelula(snpRelatorio("cdtipoacao"), locLinha, CShort(1), "C", CShort(8), parFormato:=0)
+				Call supXLSImprimeCelula(snpRelatorio("dsTipoAcao"), locLinha, CShort(2), "E", CShort(8), parFormato:=0)
 				' Formatted as a percentage rather than text, unlike the other cells.
-				Call supXLSImprimeCelula(snpRelatorio("pcSucumbencia"), locLinha, CShort(3), "C", CShort(8), Formato:=XL_FORMATO.PERCENTUAL)
+				Call supXLSImprimeCelula(snpRelatorio("pcSucumbencia"), locLinha, CShort(3), "C", CShort(8), parFormato:=XL_FORMATO.XL_PADRAO2)
 				
 				Call supXLSPulaLinha(1, locLinha)
 				
@@ -515,7 +515,7 @@ TrataErro:
 				
 				'   *** Reimprime Cabeçalho da Coluna
 				If locImprimiCabecalho = 1 Then
-					Call supXLSImprimeCelula(PARTITULOGRAFICO, locLinha, CShort(1), "C", CShort(10), Estilo:=XL_ESTILO.BOLD)
+					Call supXLSImprimeCelula(PARTITULOGRAFICO, locLinha, CShort(1), "C", CShort(10), parEstiloFonte:=XL_ESTILO.XL_NEGRITO)
 					
 					locImprimiCabecalho = 2
 				End If
@@ -537,8 +537,8 @@ TrataErro:
 			'   *** Imprime corpo do Relatório
 			
 			Do While snpRelatorio.EOF = False
-				Call supXLSImprimeCelula(snpRelatorio("cdTipoCustas"), locLinha, CShort(1), "C", CShort(8), Formato:=XL_FORMATO.TEXTO)
-				Call supXLSImprimeCelula(snpRelatorio("dsTipoCustas"), locLinha, CShort(2), "E", CShort(8), Formato:=XL_FORMATO.TEXTO)
+				Call supXLSImprimeCelula(snpRelatorio("cdTipoCustas"), locLinha, CShort(1), "C", CShort(8), parFormato:=0)
+				Call supXLSImprimeCelula(snpRelatorio("dsTipoCustas"), locLinha, CShort(2), "E", CShort(8), parFormato:=0)
 				
 				Call supXLSPulaLinha(1, locLinha)
 				
@@ -560,7 +560,7 @@ TrataErro:
 				
 				'   *** Reimprime Cabeçalho da Coluna
 				If locImprimiCabecalho = 1 Then
-					Call supXLSImprimeCelula(PARTITULOGRAFICO, locLinha, CShort(1), "C", CShort(10), Estilo:=XL_ESTILO.BOLD)
+					Call supXLSImprimeCelula(PARTITULOGRAFICO, locLinha, CShort(1), "C", CShort(10), parEstiloFonte:=XL_ESTILO.XL_NEGRITO)
 					
 					locImprimiCabecalho = 2
 				End If
@@ -586,9 +586,9 @@ TrataErro:
 				
 				'   *************************************************************
 				
-				Call supXLSImprimeCelula(snpRelatorio("cdVara"), locLinha, CShort(1), "C", CShort(8), Formato:=XL_FORMATO.TEXTO)
-				Call supXLSImprimeCelula(snpRelatorio("dsVara"), locLinha, CShort(2), "E", CShort(8), Formato:=XL_FORMATO.TEXTO)
-				Call supXLSImprimeCelula(snpRelatorio("dsEmail"), locLinha, CShort(3), "E", CShort(8), Formato:=XL_FORMATO.TEXTO)
+				Call supXLSImprimeCelula(snpRelatorio("cdVara"), locLinha, CShort(1), "C", CShort(8), parFormato:=0)
+				Call supXLSImprimeCelula(snpRelatorio("dsVara"), locLinha, CShort(2), "E", CShort(8), parFormato:=0)
+				Call supXLSImprimeCelula(snpRelatorio("dsEmail"), locLinha, CShort(3), "E", CShort(8), parFormato:=0)
 				Call supXLSPulaLinha(1, locLinha)
 				
 				'   *************************************************************
@@ -609,7 +609,7 @@ TrataErro:
 				
 				'   *** Reimprime Cabeçalho da Coluna
 				If locImprimiCabecalho = 1 Then
-					Call supXLSImprimeCelula(PARTITULOGRAFICO, locLinha, CShort(1), "C", CShort(10), Estilo:=XL_ESTILO.BOLD)
+					Call supXLSImprimeCelula(PARTITULOGRAFICO, locLinha, CShort(1), "C", CShort(10), parEstiloFonte:=XL_ESTILO.XL_NEGRITO)
 					
 					locImprimiCabecalho = 2
 				End If
@@ -670,7 +670,7 @@ TrataErro:
 		' A group change calls this without setting locImprimiCabecalho to 1, so the title repeats
 		' only at the top of a page.
 		If locImprimiCabecalho = 1 Then
-			Call supXLSImprimeCelula(PARTITULOGRAFICO, locLinha, CShort(1), "C", CShort(10), Estilo:=XL_ESTILO.BOLD)
+			Call supXLSImprimeCelula(PARTITULOGRAFICO, locLinha, CShort(1), "C", CShort(10), parEstiloFonte:=XL_ESTILO.XL_NEGRITO)
 			
 			locImprimiCabecalho = 2
 		End If
@@ -684,8 +684,8 @@ TrataErro:
 		If cboTabelasGerais.ListIndex = 0 Then 
 			'   *** Imprime Cabcalho da Coluna
 			
-			Call supXLSImprimeCelula("Código", locLinha, CShort(1), "C", CShort(10), Estilo:=XL_ESTILO.BOLD)
-			Call supXLSImprimeCelula("Descrição", locLinha, CShort(2), "E", CShort(10), Estilo:=XL_ESTILO.BOLD)
+			Call supXLSImprimeCelula("Código", locLinha, CShort(1), "C", CShort(10), parEstiloFonte:=XL_ESTILO.XL_NEGRITO)
+			Call supXLSImprimeCelula("Descrição", locLinha, CShort(2), "E", CShort(10), parEstiloFonte:=XL_ESTILO.XL_NEGRITO)
 			
 			Call supXLSPintaCelulas(locLinha, CShort(1), locLinha, CShort(5), enuIndiceCores.CINZA_25, CShort(0))
 			
@@ -701,8 +701,8 @@ TrataErro:
 			Call supXLSPulaLinha(2, locLinha)
 			
 			'   *** Imprime Cabcalho da Coluna
-			Call supXLSImprimeCelula("Código", locLinha, CShort(1), "C", CShort(10), Estilo:=XL_ESTILO.BOLD)
-			Call supXLSImprimeCelula("Descrição", locLinha, CShort(2), "E", CShort(10), Estilo:=XL_ESTILO.BOLD)
+			Call supXLSImprimeCelula("Código", locLinha, CShort(1), "C", CShort(10), parEstiloFonte:=XL_ESTILO.XL_NEGRITO)
+			Call supXLSImprimeCelula("Descrição", locLinha, CShort(2), "E", CShort(10), parEstiloFonte:=XL_ESTILO.XL_NEGRITO)
 			
 			
 			Call supXLSPintaCelulas(locLinha, CShort(1), locLinha, CShort(5), enuIndiceCores.CINZA_25, CShort(0))
@@ -710,20 +710,20 @@ TrataErro:
 		ElseIf cboTabelasGerais.ListIndex = 2 Then 
 			'   *** Imprime Cabcalho da Coluna
 			
-			Call supXLSImprimeCelula("Código", locLinha, CShort(1), "C", CShort(10), Estilo:=XL_ESTILO.BOLD)
-			Call supXLSImprimeCelula("Descrição", locLinha, CShort(2), "E", CShort(10), Estilo:=XL_ESTILO.BOLD)
+			Call supXLSImprimeCelula("Código", locLinha, CShort(1), "C", CShort(10), parEstiloFonte:=XL_ESTILO.XL_NEGRITO)
+			Call supXLSImprimeCelula("Descrição", locLinha, CShort(2), "E", CShort(10), parEstiloFonte:=XL_ESTILO.XL_NEGRITO)
 			
 			Call supXLSPintaCelulas(locLinha, CShort(1), locLinha, CShort(5), enuIndiceCores.CINZA_25, CShort(0))
 			
 		ElseIf cboTabelasGerais.ListIndex = 3 Then 
 			'   *** Imprime Cabcalho da Coluna
-			Call supXLSImprimeCelula("Código", locLinha, CShort(1), "C", CShort(10), Estilo:=XL_ESTILO.BOLD)
-			Call supXLSImprimeCelula("Descrição", locLinha, CShort(2), "E", CShort(10), Estilo:=XL_ESTILO.BOLD)
-			Call supXLSImprimeCelula("Nr. Instância", locLinha, CShort(3), "E", CShort(10), Estilo:=XL_ESTILO.BOLD)
+			Call supXLSImprimeCelula("Código", locLinha, CShort(1), "C", CShort(10), parEstiloFonte:=XL_ESTILO.XL_NEGRITO)
+			Call supXLSImprimeCelula("Descrição", locLinha, CShort(2), "E", CShort(10), parEstiloFonte:=XL_ESTILO.XL_NEGRITO)
+			Call supXLSImprimeCelula("Nr. Instância", locLinha, CShort(3), "E", CShort(10), parEstiloFonte:=XL_ESTILO.XL_NEGRITO)
 			Call supXLSPulaLinha(1, locLinha)
 			
-			Call supXLSImprimeCelula("E-mail", locLinha, CShort(2), "E", CShort(10), Estilo:=XL_ESTILO.BOLD)
-			Call supXLSImprimeCelula("Home Page", locLinha, CShort(3), "E", CShort(10), Estilo:=XL_ESTILO.BOLD)
+			Call supXLSImprimeCelula("E-mail", locLinha, CShort(2), "E", CShort(10), parEstiloFonte:=XL_ESTILO.XL_NEGRITO)
+			Call supXLSImprimeCelula("Home Page", locLinha, CShort(3), "E", CShort(10), parEstiloFonte:=XL_ESTILO.XL_NEGRITO)
 			
 			' Shades both header rows, because the e-mail header sits one row below the first
 			' header line.
@@ -736,16 +736,16 @@ TrataErro:
 			Call supXLSPulaLinha(1, locLinha)
 			
 			'   *** Imprime Cabcalho da Coluna
-			Call supXLSImprimeCelula("Código", locLinha, CShort(1), "C", CShort(10), Estilo:=XL_ESTILO.BOLD)
-			Call supXLSImprimeCelula("Descrição", locLinha, CShort(2), "E", CShort(10), Estilo:=XL_ESTILO.BOLD)
-			Call supXLSImprimeCelula("Perc. Sucumbência", locLinha, CShort(3), "C", CShort(10), Estilo:=XL_ESTILO.BOLD)
+			Call supXLSImprimeCelula("Código", locLinha, CShort(1), "C", CShort(10), parEstiloFonte:=XL_ESTILO.XL_NEGRITO)
+			Call supXLSImprimeCelula("Descrição", locLinha, CShort(2), "E", CShort(10), parEstiloFonte:=XL_ESTILO.XL_NEGRITO)
+			Call supXLSImprimeCelula("Perc. Sucumbência", locLinha, CShort(3), "C", CShort(10), parEstiloFonte:=XL_ESTILO.XL_NEGRITO)
 			
 			Call supXLSPintaCelulas(locLinha, CShort(1), locLinha, CShort(5), enuIndiceCores.CINZA_25, CShort(0))
 			
 		ElseIf cboTabelasGerais.ListIndex = 5 Then 
 			'   *** Imprime Cabcalho da Coluna
-			Call supXLSImprimeCelula("Código", locLinha, CShort(1), "C", CShort(10), Estilo:=XL_ESTILO.BOLD)
-			Call supXLSImprimeCelula("Descrição", locLinha, CShort(2), "E", CShort(10), Estilo:=XL_ESTILO.BOLD)
+			Call supXLSImprimeCelula("Código", locLinha, CShort(1), "C", CShort(10), parEstiloFonte:=XL_ESTILO.XL_NEGRITO)
+			Call supXLSImprimeCelula("Descrição", locLinha, CShort(2), "E", CShort(10), parEstiloFonte:=XL_ESTILO.XL_NEGRITO)
 			
 			Call supXLSPintaCelulas(locLinha, CShort(1), locLinha, CShort(5), enuIndiceCores.CINZA_25, CShort(0))
 			
@@ -756,9 +756,9 @@ TrataErro:
 			
 			Call supXLSPulaLinha(1, locLinha)
 			
-			Call supXLSImprimeCelula("Código", locLinha, CShort(1), "C", CShort(10), Estilo:=XL_ESTILO.BOLD)
-			Call supXLSImprimeCelula("Descrição", locLinha, CShort(2), "E", CShort(10), Estilo:=XL_ESTILO.BOLD)
-			Call supXLSImprimeCelula("E-mail", locLinha, CShort(3), "E", CShort(10), Estilo:=XL_ESTILO.BOLD)
+			Call supXLSImprimeCelula("Código", locLinha, CShort(1), "C", CShort(10), parEstiloFonte:=XL_ESTILO.XL_NEGRITO)
+			Call supXLSImprimeCelula("Descrição", locLinha, CShort(2), "E", CShort(10), parEstiloFonte:=XL_ESTILO.XL_NEGRITO)
+			Call supXLSImprimeCelula("E-mail", locLinha, CShort(3), "E", CShort(10), parEstiloFonte:=XL_ESTILO.XL_NEGRITO)
 			
 			Call supXLSPintaCelulas(locLinha, CShort(1), locLinha, CShort(5), enuIndiceCores.CINZA_25, CShort(0))
 			

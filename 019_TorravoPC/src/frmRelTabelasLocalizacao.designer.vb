@@ -41,11 +41,11 @@ Partial Class frmRelTabelasLocalizacao
         '
         'mskcdMunicipio
         '
-        Me.mskcdMunicipio.Alignment = PrilaLio.BravoVexAlignment.Esquerda
+        Me.mskcdMunicipio.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskcdMunicipio.AutoRedraw = True
         Me.mskcdMunicipio.Caption = "Município:"
         Me.mskcdMunicipio.ConsiderNullAsZero = False
-        Me.mskcdMunicipio.DataType = PrilaLio.BravoVexDataType.Texto
+        Me.mskcdMunicipio.DataType = PrilaLio.BravoVexDataType.Alphanumeric
         Me.mskcdMunicipio.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskcdMunicipio.HelpButton = True
         Me.mskcdMunicipio.KeyPreview = True

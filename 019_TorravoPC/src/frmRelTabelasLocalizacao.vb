@@ -201,7 +201,7 @@ TRATA_ERRO:
 
         ' On failure only the cursor is restored. The form keeps its selection so the user can try
         ' again.
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.Snapshot, glbPlataforma, snpRelatorio) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpRelatorio) Then
             VisualBasic6_Support.Screen6.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
             Exit Sub
         End If
@@ -396,8 +396,8 @@ TRATA_ERRO:
                     ImprimeCabecalho(locTituloGrafico)
                 End If
 
-                Call supXLSImprimeCelula(snpRelatorio("cdBairro"), locLinha, 1, "C", 8, , , , , , vbObdBorderTodos)
-                Call supXLSImprimeCelula(snpRelatorio("nmBairro"), locLinha, 2, "E", 8, , , , , , vbObdBorderTodos)
+                Call supXLSImprimeCelula(snpRelatorio("cdBairro"), locLinha, 1, "C", 8, , , , , , 0)
+                Call supXLSImprimeCelula(snpRelatorio("nmBairro"), locLinha, 2, "E", 8, , , , , , 0)
                 Call supXLSPulaLinha(1, locLinha)
 
                 ' Page-break lookahead: if the row nine lines ahead falls on a later page than the
@@ -416,7 +416,7 @@ TRATA_ERRO:
                 End If
 
                 If locImprimiCabecalho = 1 Then
-                    Call supXLSImprimeCelula(PARTITULOGRAFICO, locLinha, 1, "C", 10, vbObdNegrito)
+                    Call supXLSImprimeCelula(PARTITULOGRAFICO, locLinha, 1, "C", 10, XL_ESTILO.XL_NEGRITO)
                     locImprimiCabecalho = 2
                 End If
 
@@ -442,8 +442,8 @@ TRATA_ERRO:
                     ImprimeCabecalho(locTituloGrafico)
                 End If
 
-                Call supXLSImprimeCelula(snpRelatorio("CdLogradouro"), locLinha, 1, "C", 8, , , , , , vbObdBorderTodos)
-                Call supXLSImprimeCelula(snpRelatorio("naLogradouro"), locLinha, 2, "E", 8, , , , , , vbObdBorderTodos)
+                Call supXLSImprimeCelula(snpRelatorio("CdLogradouro"), locLinha, 1, "C", 8, , , , , , 0)
+                Call supXLSImprimeCelula(snpRelatorio("naLogradouro"), locLinha, 2, "E", 8, , , , , , 0)
                 Call supXLSPulaLinha(1, locLinha)
 
                 loctotPaginasAtual = Int(locLinha / glbnrLinhasPorPagina)
@@ -458,7 +458,7 @@ TRATA_ERRO:
                 End If
 
                 If locImprimiCabecalho = 1 Then
-                    Call supXLSImprimeCelula(PARTITULOGRAFICO, locLinha, 1, "C", 10, vbObdNegrito)
+                    Call supXLSImprimeCelula(PARTITULOGRAFICO, locLinha, 1, "C", 10, XL_ESTILO.XL_NEGRITO)
                     locImprimiCabecalho = 2
                 End If
 
@@ -477,10 +477,10 @@ TRATA_ERRO:
 
             Do While snpRelatorio.EOF = False
 
-                Call supXLSImprimeCelula(snpRelatorio("cdMunicipio"), locLinha, 1, "C", 8, , , , , , vbObdBorderTodos)
-                Call supXLSImprimeCelula(snpRelatorio("nmMunicipio"), locLinha, 2, "E", 8, , , , , , vbObdBorderTodos)
-                Call supXLSImprimeCelula(snpRelatorio("sgUF"), locLinha, 3, "C", 8, , , , , , vbObdBorderTodos)
-                Call supXLSImprimeCelula(snpRelatorio("cdMunicipioTJ"), locLinha, 4, "C", 8, , , , , , vbObdBorderTodos)
+                Call supXLSImprimeCelula(snpRelatorio("cdMunicipio"), locLinha, 1, "C", 8, , , , , , 0)
+                Call supXLSImprimeCelula(snpRelatorio("nmMunicipio"), locLinha, 2, "E", 8, , , , , , 0)
+                Call supXLSImprimeCelula(snpRelatorio("sgUF"), locLinha, 3, "C", 8, , , , , , 0)
+                Call supXLSImprimeCelula(snpRelatorio("cdMunicipioTJ"), locLinha, 4, "C", 8, , , , , , 0)
                 Call supXLSPulaLinha(1, locLinha)
 
                 loctotPaginasAtual = Int(locLinha / glbnrLinhasPorPagina)
@@ -495,7 +495,7 @@ TRATA_ERRO:
                 End If
 
                 If locImprimiCabecalho = 1 Then
-                    Call supXLSImprimeCelula(PARTITULOGRAFICO, locLinha, 1, "C", 10, vbObdNegrito)
+                    Call supXLSImprimeCelula(PARTITULOGRAFICO, locLinha, 1, "C", 10, XL_ESTILO.XL_NEGRITO)
                     locImprimiCabecalho = 2
                 End If
 
@@ -514,9 +514,9 @@ TRATA_ERRO:
         If cboTabelasLocalizacao.ListIndex = 3 Then
             Do While snpRelatorio.EOF = False
 
-                Call supXLSImprimeCelula(snpRelatorio("cdTpLogradouro"), locLinha, 1, "C", 8, , , , , , vbObdBorderTodos)
-                Call supXLSImprimeCelula(snpRelatorio("NmTpLogradouro"), locLinha, 2, "E", 8, , , , , , vbObdBorderTodos)
-                Call supXLSImprimeCelula(snpRelatorio("cdTpLogradouroTJ"), locLinha, 3, "C", 8, , , , , , vbObdBorderTodos)
+                Call supXLSImprimeCelula(snpRelatorio("cdTpLogradouro"), locLinha, 1, "C", 8, , , , , , 0)
+                Call supXLSImprimeCelula(snpRelatorio("NmTpLogradouro"), locLinha, 2, "E", 8, , , , , , 0)
+                Call supXLSImprimeCelula(snpRelatorio("cdTpLogradouroTJ"), locLinha, 3, "C", 8, , , , , , 0)
                 Call supXLSPulaLinha(1, locLinha)
 
                 loctotPaginasAtual = Int(locLinha / glbnrLinhasPorPagina)
@@ -531,7 +531,7 @@ TRATA_ERRO:
                 End If
 
                 If locImprimiCabecalho = 1 Then
-                    Call supXLSImprimeCelula(PARTITULOGRAFICO, locLinha, 1, "C", 10, vbObdNegrito)
+                    Call supXLSImprimeCelula(PARTITULOGRAFICO, locLinha, 1, "C", 10, XL_ESTILO.XL_NEGRITO)
                     locImprimiCabecalho = 2
                 End If
 
@@ -550,8 +550,8 @@ TRATA_ERRO:
 
             Do While snpRelatorio.EOF = False
 
-                Call supXLSImprimeCelula(snpRelatorio("sgUF"), locLinha, 1, "C", 8, , , , , , vbObdBorderTodos)
-                Call supXLSImprimeCelula(snpRelatorio("nmUF"), locLinha, 2, "E", 8, , , , , , vbObdBorderTodos)
+                Call supXLSImprimeCelula(snpRelatorio("sgUF"), locLinha, 1, "C", 8, , , , , , 0)
+                Call supXLSImprimeCelula(snpRelatorio("nmUF"), locLinha, 2, "E", 8, , , , , , 0)
                 Call supXLSPulaLinha(1, locLinha)
 
                 loctotPaginasAtual = Int(locLinha / glbnrLinhasPorPagina)
@@ -566,7 +566,7 @@ TRATA_ERRO:
                 End If
 
                 If locImprimiCabecalho = 1 Then
-                    Call supXLSImprimeCelula(PARTITULOGRAFICO, locLinha, 1, "C", 10, vbObdNegrito)
+                    Call supXLSImprimeCelula(PARTITULOGRAFICO, locLinha, 1, "C", 10, XL_ESTILO.XL_NEGRITO)
                     locImprimiCabecalho = 2
                 End If
 
@@ -627,7 +627,7 @@ TRATA_ERRO:
             End If
 
             If locImprimiCabecalho = 1 Then
-                Call supXLSImprimeCelula(PARTITULOGRAFICO, locLinha, 1, "C", 10, vbObdNegrito)
+                Call supXLSImprimeCelula(PARTITULOGRAFICO, locLinha, 1, "C", 10, XL_ESTILO.XL_NEGRITO)
                 locImprimiCabecalho = 2
             End If
 
@@ -641,35 +641,35 @@ TRATA_ERRO:
                 Call supXLSImprimeCelula("Município: " & snpRelatorio("cdMunicipio").Value & "  -  " & ProcuraMunicipio(snpRelatorio("cdMunicipio").Value), locLinha, 1, "E", 9)
                 Call supXLSAgrupaCelulas(locLinha, 1, locLinha, 5)
                 Call supXLSPulaLinha(1, locLinha)
-                Call supXLSImprimeCelula("Código", locLinha, 1, "C", 10, vbObdNegrito)
-                Call supXLSImprimeCelula("Descrição", locLinha, 2, "E", 10, vbObdNegrito)
-                Call supXLSPintaCelulas(locLinha, 1, locLinha, 5, vbObdCinza10)
+                Call supXLSImprimeCelula("Código", locLinha, 1, "C", 10, XL_ESTILO.XL_NEGRITO)
+                Call supXLSImprimeCelula("Descrição", locLinha, 2, "E", 10, XL_ESTILO.XL_NEGRITO)
+                Call supXLSPintaCelulas(locLinha, 1, locLinha, 5, enuIndiceCores.CINZA_25)
 
             ElseIf cboTabelasLocalizacao.ListIndex = 1 Then
                 Call supXLSImprimeCelula("Município: " & snpRelatorio("cdMunicipio").Value & "  -  " & ProcuraMunicipio(snpRelatorio("cdMunicipio").Value), locLinha, 1, "E", 9)
                 Call supXLSAgrupaCelulas(locLinha, 1, locLinha, 5)
                 Call supXLSPulaLinha(1, locLinha)
-                Call supXLSImprimeCelula("Código", locLinha, 1, "C", 10, vbObdNegrito)
-                Call supXLSImprimeCelula("Descrição", locLinha, 2, "E", 10, vbObdNegrito)
-                Call supXLSPintaCelulas(locLinha, 1, locLinha, 5, vbObdCinza10)
+                Call supXLSImprimeCelula("Código", locLinha, 1, "C", 10, XL_ESTILO.XL_NEGRITO)
+                Call supXLSImprimeCelula("Descrição", locLinha, 2, "E", 10, XL_ESTILO.XL_NEGRITO)
+                Call supXLSPintaCelulas(locLinha, 1, locLinha, 5, enuIndiceCores.CINZA_25)
 
             ElseIf cboTabelasLocalizacao.ListIndex = 2 Then
-                Call supXLSImprimeCelula("Código", locLinha, 1, "C", 10, vbObdNegrito)
-                Call supXLSImprimeCelula("Descrição", locLinha, 2, "E", 10, vbObdNegrito)
-                Call supXLSImprimeCelula("UF", locLinha, 3, "C", 10, vbObdNegrito)
-                Call supXLSImprimeCelula("Código do TJ", locLinha, 4, "C", 10, vbObdNegrito)
-                Call supXLSPintaCelulas(locLinha, 1, locLinha, 5, vbObdCinza10)
+                Call supXLSImprimeCelula("Código", locLinha, 1, "C", 10, XL_ESTILO.XL_NEGRITO)
+                Call supXLSImprimeCelula("Descrição", locLinha, 2, "E", 10, XL_ESTILO.XL_NEGRITO)
+                Call supXLSImprimeCelula("UF", locLinha, 3, "C", 10, XL_ESTILO.XL_NEGRITO)
+                Call supXLSImprimeCelula("Código do TJ", locLinha, 4, "C", 10, XL_ESTILO.XL_NEGRITO)
+                Call supXLSPintaCelulas(locLinha, 1, locLinha, 5, enuIndiceCores.CINZA_25)
 
             ElseIf cboTabelasLocalizacao.ListIndex = 3 Then
-                Call supXLSImprimeCelula("Código", locLinha, 1, "C", 10, vbObdNegrito)
-                Call supXLSImprimeCelula("Descrição", locLinha, 2, "E", 10, vbObdNegrito)
-                Call supXLSImprimeCelula("Código do TJ", locLinha, 3, "C", 10, vbObdNegrito)
-                Call supXLSPintaCelulas(locLinha, 1, locLinha, 5, vbObdCinza10)
+                Call supXLSImprimeCelula("Código", locLinha, 1, "C", 10, XL_ESTILO.XL_NEGRITO)
+                Call supXLSImprimeCelula("Descrição", locLinha, 2, "E", 10, XL_ESTILO.XL_NEGRITO)
+                Call supXLSImprimeCelula("Código do TJ", locLinha, 3, "C", 10, XL_ESTILO.XL_NEGRITO)
+                Call supXLSPintaCelulas(locLinha, 1, locLinha, 5, enuIndiceCores.CINZA_25)
 
             ElseIf cboTabelasLocalizacao.ListIndex = 4 Then
-                Call supXLSImprimeCelula("Sigla", locLinha, 1, "C", 10, vbObdNegrito)
-                Call supXLSImprimeCelula("Descrição", locLinha, 2, "E", 10, vbObdNegrito)
-                Call supXLSPintaCelulas(locLinha, 1, locLinha, 5, vbObdCinza10)
+                Call supXLSImprimeCelula("Sigla", locLinha, 1, "C", 10, XL_ESTILO.XL_NEGRITO)
+                Call supXLSImprimeCelula("Descrição", locLinha, 2, "E", 10, XL_ESTILO.XL_NEGRITO)
+                Call supXLSPintaCelulas(locLinha, 1, locLinha, 5, enuIndiceCores.CINZA_25)
             End If
 
             Call supXLSPulaLinha(2, locLinha)

@@ -195,7 +195,7 @@ Partial Class frmRelacaoCertidoes
         Me.mskNrCertidaoInicial.AutoRedraw = True
         Me.mskNrCertidaoInicial.Caption = "Número da Certidão Inicial:"
         Me.mskNrCertidaoInicial.ConsiderNullAsZero = False
-        Me.mskNrCertidaoInicial.DataType = PrilaLio.BravoVexDataType.Numerico
+        Me.mskNrCertidaoInicial.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskNrCertidaoInicial.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskNrCertidaoInicial.HelpButton = True
         Me.mskNrCertidaoInicial.KeyPreview = True
@@ -212,7 +212,7 @@ Partial Class frmRelacaoCertidoes
         Me.mskAnoCertidao.AutoRedraw = True
         Me.mskAnoCertidao.Caption = "Ano:"
         Me.mskAnoCertidao.ConsiderNullAsZero = False
-        Me.mskAnoCertidao.DataType = PrilaLio.BravoVexDataType.Numerico
+        Me.mskAnoCertidao.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskAnoCertidao.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskAnoCertidao.KeyPreview = True
         Me.mskAnoCertidao.Location = New System.Drawing.Point(108, 51)
@@ -228,7 +228,7 @@ Partial Class frmRelacaoCertidoes
         Me.mskNrCertidaoFinal.AutoRedraw = True
         Me.mskNrCertidaoFinal.Caption = "até:"
         Me.mskNrCertidaoFinal.ConsiderNullAsZero = False
-        Me.mskNrCertidaoFinal.DataType = PrilaLio.BravoVexDataType.Numerico
+        Me.mskNrCertidaoFinal.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskNrCertidaoFinal.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskNrCertidaoFinal.HelpButton = True
         Me.mskNrCertidaoFinal.KeyPreview = True
@@ -244,7 +244,7 @@ Partial Class frmRelacaoCertidoes
         Me.mskdtCertidaoInicial.AutoRedraw = True
         Me.mskdtCertidaoInicial.Caption = "Data Inicial:"
         Me.mskdtCertidaoInicial.ConsiderNullAsZero = False
-        Me.mskdtCertidaoInicial.DataType = PrilaLio.BravoVexDataType.Data
+        Me.mskdtCertidaoInicial.DataType = PrilaLio.BravoVexDataType.[Date]
         Me.mskdtCertidaoInicial.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskdtCertidaoInicial.KeyPreview = True
         Me.mskdtCertidaoInicial.Location = New System.Drawing.Point(76, 99)
@@ -259,7 +259,7 @@ Partial Class frmRelacaoCertidoes
         Me.mskdtCertidaoFinal.AutoRedraw = True
         Me.mskdtCertidaoFinal.Caption = "até:"
         Me.mskdtCertidaoFinal.ConsiderNullAsZero = False
-        Me.mskdtCertidaoFinal.DataType = PrilaLio.BravoVexDataType.Data
+        Me.mskdtCertidaoFinal.DataType = PrilaLio.BravoVexDataType.[Date]
         Me.mskdtCertidaoFinal.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskdtCertidaoFinal.KeyPreview = True
         Me.mskdtCertidaoFinal.Location = New System.Drawing.Point(225, 99)
@@ -275,7 +275,7 @@ Partial Class frmRelacaoCertidoes
         Me.mskCdPessoa.AutoRedraw = True
         Me.mskCdPessoa.Caption = "Pessoa:"
         Me.mskCdPessoa.ConsiderNullAsZero = False
-        Me.mskCdPessoa.DataType = PrilaLio.BravoVexDataType.Numerico
+        Me.mskCdPessoa.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskCdPessoa.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskCdPessoa.HelpButton = True
         Me.mskCdPessoa.KeyPreview = True
@@ -292,7 +292,7 @@ Partial Class frmRelacaoCertidoes
         Me.mskvlCertidaoInicial.AutoRedraw = True
         Me.mskvlCertidaoInicial.Caption = "Valor da Certidão:"
         Me.mskvlCertidaoInicial.ConsiderNullAsZero = False
-        Me.mskvlCertidaoInicial.DataType = PrilaLio.BravoVexDataType.Numerico
+        Me.mskvlCertidaoInicial.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskvlCertidaoInicial.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskvlCertidaoInicial.KeyPreview = True
         Me.mskvlCertidaoInicial.Location = New System.Drawing.Point(48, 191)
@@ -308,7 +308,7 @@ Partial Class frmRelacaoCertidoes
         Me.mskvlCertidaoFinal.AutoRedraw = True
         Me.mskvlCertidaoFinal.Caption = "até:"
         Me.mskvlCertidaoFinal.ConsiderNullAsZero = False
-        Me.mskvlCertidaoFinal.DataType = PrilaLio.BravoVexDataType.Numerico
+        Me.mskvlCertidaoFinal.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskvlCertidaoFinal.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskvlCertidaoFinal.KeyPreview = True
         Me.mskvlCertidaoFinal.Location = New System.Drawing.Point(231, 191)
@@ -364,7 +364,7 @@ Partial Class frmRelacaoCertidoes
         Me.mskContrGlobal.AutoRedraw = True
         Me.mskContrGlobal.Caption = "Contribuinte Global:"
         Me.mskContrGlobal.ConsiderNullAsZero = False
-        Me.mskContrGlobal.DataType = PrilaLio.BravoVexDataType.Numerico
+        Me.mskContrGlobal.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskContrGlobal.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskContrGlobal.HelpButton = True
         Me.mskContrGlobal.KeyPreview = True

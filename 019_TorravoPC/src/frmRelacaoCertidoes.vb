@@ -29,7 +29,6 @@ Partial Friend Class frmRelacaoCertidoes
 
     Public Sub New()
         MyBase.New()
-        InitializeComponent()
         AddHandler sbbButtonBar.Imprime, AddressOf sbbButtonBar_Imprime
     End Sub
 
@@ -41,31 +40,31 @@ Partial Friend Class frmRelacaoCertidoes
     ''' </summary>
     Public Sub ImprimeCabecalho()
         locLinha = locLinha + 1
-        modSUEXCEL.supXLSImprimeCelula("Relação de Certidões", locLinha, 1, "C", 10, XL_ESTILO.xlsNegrito)
+        modSUEXCEL.supXLSImprimeCelula("Relação de Certidões", locLinha, 1, "C", 10, XL_ESTILO.XL_NEGRITO)
         modSUEXCEL.supXLSAgrupaCelulas(locLinha, 1, locLinha, 13)
         modSUEXCEL.supXLSPulaLinha(3, locLinha)
-        modSUEXCEL.supXLSImprimeCelula("Ano", locLinha, 1, "E", 10, XL_ESTILO.xlsNegrito)
-        modSUEXCEL.supXLSImprimeCelula("Número", locLinha, 2, "D", 10, XL_ESTILO.xlsNegrito)
-        modSUEXCEL.supXLSImprimeCelula("Dt.Emissão", locLinha, 3, "C", 10, XL_ESTILO.xlsNegrito)
-        modSUEXCEL.supXLSImprimeCelula("Processo", locLinha, 4, "D", 10, XL_ESTILO.xlsNegrito)
-        modSUEXCEL.supXLSImprimeCelula("Nome do Titular da Certidão", locLinha, 5, "E", 10, XL_ESTILO.xlsNegrito)
+        modSUEXCEL.supXLSImprimeCelula("Ano", locLinha, 1, "E", 10, XL_ESTILO.XL_NEGRITO)
+        modSUEXCEL.supXLSImprimeCelula("Número", locLinha, 2, "D", 10, XL_ESTILO.XL_NEGRITO)
+        modSUEXCEL.supXLSImprimeCelula("Dt.Emissão", locLinha, 3, "C", 10, XL_ESTILO.XL_NEGRITO)
+        modSUEXCEL.supXLSImprimeCelula("Processo", locLinha, 4, "D", 10, XL_ESTILO.XL_NEGRITO)
+        modSUEXCEL.supXLSImprimeCelula("Nome do Titular da Certidão", locLinha, 5, "E", 10, XL_ESTILO.XL_NEGRITO)
         modSUEXCEL.supXLSAgrupaCelulas(locLinha, 5, locLinha, 8)
-        modSUEXCEL.supXLSImprimeCelula("Vl.Orig.", locLinha, 9, "D", 10, XL_ESTILO.xlsNegrito)
-        modSUEXCEL.supXLSImprimeCelula("Vl.Juro", locLinha, 10, "D", 10, XL_ESTILO.xlsNegrito)
-        modSUEXCEL.supXLSImprimeCelula("Vl.Multa", locLinha, 11, "D", 10, XL_ESTILO.xlsNegrito)
-        modSUEXCEL.supXLSImprimeCelula("Vl.Corr.", locLinha, 12, "D", 10, XL_ESTILO.xlsNegrito)
-        modSUEXCEL.supXLSImprimeCelula("Vl.Corrig.", locLinha, 13, "D", 10, XL_ESTILO.xlsNegrito)
+        modSUEXCEL.supXLSImprimeCelula("Vl.Orig.", locLinha, 9, "D", 10, XL_ESTILO.XL_NEGRITO)
+        modSUEXCEL.supXLSImprimeCelula("Vl.Juro", locLinha, 10, "D", 10, XL_ESTILO.XL_NEGRITO)
+        modSUEXCEL.supXLSImprimeCelula("Vl.Multa", locLinha, 11, "D", 10, XL_ESTILO.XL_NEGRITO)
+        modSUEXCEL.supXLSImprimeCelula("Vl.Corr.", locLinha, 12, "D", 10, XL_ESTILO.XL_NEGRITO)
+        modSUEXCEL.supXLSImprimeCelula("Vl.Corrig.", locLinha, 13, "D", 10, XL_ESTILO.XL_NEGRITO)
         modSUEXCEL.supXLSPintaCelulas(locLinha, 1, locLinha, 13)
         If (Me.optTipoRelatorio(0).Value = True) Then
             modSUEXCEL.supXLSPulaLinha(1, locLinha)
-            modSUEXCEL.supXLSImprimeCelula("Tipo Cadastro", locLinha, 1, "E", 10, XL_ESTILO.xlsNegrito)
+            modSUEXCEL.supXLSImprimeCelula("Tipo Cadastro", locLinha, 1, "E", 10, XL_ESTILO.XL_NEGRITO)
             modSUEXCEL.supXLSAgrupaCelulas(locLinha, 1, locLinha, 2)
-            modSUEXCEL.supXLSImprimeCelula("Número Cadastro", locLinha, 3, "D", 10, XL_ESTILO.xlsNegrito)
+            modSUEXCEL.supXLSImprimeCelula("Número Cadastro", locLinha, 3, "D", 10, XL_ESTILO.XL_NEGRITO)
             modSUEXCEL.supXLSAgrupaCelulas(locLinha, 3, locLinha, 4)
-            modSUEXCEL.supXLSImprimeCelula("Ano", locLinha, 5, "D", 10, XL_ESTILO.xlsNegrito)
-            modSUEXCEL.supXLSImprimeCelula("Dívida", locLinha, 6, "E", 10, XL_ESTILO.xlsNegrito)
-            modSUEXCEL.supXLSImprimeCelula("SubDív.", locLinha, 7, "D", 10, XL_ESTILO.xlsNegrito)
-            modSUEXCEL.supXLSImprimeCelula("Parcela", locLinha, 8, "D", 10, XL_ESTILO.xlsNegrito)
+            modSUEXCEL.supXLSImprimeCelula("Ano", locLinha, 5, "D", 10, XL_ESTILO.XL_NEGRITO)
+            modSUEXCEL.supXLSImprimeCelula("Dívida", locLinha, 6, "E", 10, XL_ESTILO.XL_NEGRITO)
+            modSUEXCEL.supXLSImprimeCelula("SubDív.", locLinha, 7, "D", 10, XL_ESTILO.XL_NEGRITO)
+            modSUEXCEL.supXLSImprimeCelula("Parcela", locLinha, 8, "D", 10, XL_ESTILO.XL_NEGRITO)
             modSUEXCEL.supXLSPintaCelulas(locLinha, 1, locLinha, 13)
         End If
         locLinha = locLinha + 1
@@ -201,7 +200,7 @@ Partial Friend Class frmRelacaoCertidoes
         Me.lblNmContrGlobal.Caption = ""
         Me.optTipoRelatorio(1).Value = True
         Me.optOrigem(2).Value = True
-        Me.sbbButtonBar.set_ButtonEnabled("Imprime", False)
+        Me.sbbButtonBar.ButtonEnabled("Imprime") = False
     End Sub
     ''' <summary>
     ''' Writes one certificate's summary line at locsalvalinha, the row saved for it, not at
@@ -211,23 +210,23 @@ Partial Friend Class frmRelacaoCertidoes
     ''' </summary>
     Private Sub sbbButtonBar_Imprime_ImprimeLinhaTotal(ByRef parDataAnoCertidao As Short, ByRef parNrCertidao As Integer)
         modSUEXCEL.supXLSImprimeCelula(parDataAnoCertidao, locsalvalinha, 1, "D", 8)
-        modSUEXCEL.supXLSImprimeCelula(parNrCertidao, locsalvalinha, 2, "D", 8, , , , , , XL_FORMATO.xlsEstiloNumeros2)
-        modSUEXCEL.supXLSImprimeCelula(locdtEmissao, locsalvalinha, 3, "C", 8, , , , , , XL_FORMATO.xlsEstiloData)
+        modSUEXCEL.supXLSImprimeCelula(parNrCertidao, locsalvalinha, 2, "D", 8, , , , , , XL_FORMATO.XL_NUMERO_SIMPLES)
+        modSUEXCEL.supXLSImprimeCelula(locdtEmissao, locsalvalinha, 3, "C", 8, , , , , , XL_FORMATO.XL_DATA2)
         ' A process code of 0 stands for a certificate with no process, because
         ' SomaDebitosCertidao maps a null cdProcesso to 0. It prints as an empty cell.
         If (Val(locCdProcesso) > 0) Then
-            modSUEXCEL.supXLSImprimeCelula(locCdProcesso, locsalvalinha, 4, "D", 8, , , , , , XL_FORMATO.xlsEstiloNumeros2)
+            modSUEXCEL.supXLSImprimeCelula(locCdProcesso, locsalvalinha, 4, "D", 8, , , , , , XL_FORMATO.XL_NUMERO_SIMPLES)
         Else
-            modSUEXCEL.supXLSImprimeCelula("", locsalvalinha, 4, "D", 8, , , , , , XL_FORMATO.xlsEstiloNumeros2)
+            modSUEXCEL.supXLSImprimeCelula("", locsalvalinha, 4, "D", 8, , , , , , XL_FORMATO.XL_NUMERO_SIMPLES)
         End If
-        modSUEXCEL.supXLSImprimeCelula(modPCPROJET.ProcuraPessoa(Me.loccdPessoa), locsalvalinha, 5, "E", 8, , , , , , XL_FORMATO.xlsEstiloTexto)
+        modSUEXCEL.supXLSImprimeCelula(modPCPROJET.ProcuraPessoa(Me.loccdPessoa), locsalvalinha, 5, "E", 8, , , , , , 0)
 
         modSUEXCEL.supXLSAgrupaCelulas(locsalvalinha, 5, locsalvalinha, 8)
-        modSUEXCEL.supXLSImprimeCelula(locSomaDevlTributoOriginal, locsalvalinha, 9, "D", 8, , , , , , XL_FORMATO.xlsEstiloNumeros3)
-        modSUEXCEL.supXLSImprimeCelula(locSomaDevlJuro, locsalvalinha, 10, "D", 8, , , , , , XL_FORMATO.xlsEstiloNumeros3)
-        modSUEXCEL.supXLSImprimeCelula(locSomaDevlMulta, locsalvalinha, 11, "D", 8, , , , , , XL_FORMATO.xlsEstiloNumeros3)
-        modSUEXCEL.supXLSImprimeCelula(locSomaDevlCorrecao, locsalvalinha, 12, "D", 8, , , , , , XL_FORMATO.xlsEstiloNumeros3)
-        modSUEXCEL.supXLSImprimeCelula(locSomaDevlTributo, locsalvalinha, 13, "D", 8, , , , , , XL_FORMATO.xlsEstiloNumeros3)
+        modSUEXCEL.supXLSImprimeCelula(locSomaDevlTributoOriginal, locsalvalinha, 9, "D", 8, , , , , , XL_FORMATO.XL_PADRAO2)
+        modSUEXCEL.supXLSImprimeCelula(locSomaDevlJuro, locsalvalinha, 10, "D", 8, , , , , , XL_FORMATO.XL_PADRAO2)
+        modSUEXCEL.supXLSImprimeCelula(locSomaDevlMulta, locsalvalinha, 11, "D", 8, , , , , , XL_FORMATO.XL_PADRAO2)
+        modSUEXCEL.supXLSImprimeCelula(locSomaDevlCorrecao, locsalvalinha, 12, "D", 8, , , , , , XL_FORMATO.XL_PADRAO2)
+        modSUEXCEL.supXLSImprimeCelula(locSomaDevlTributo, locsalvalinha, 13, "D", 8, , , , , , XL_FORMATO.XL_PADRAO2)
         ' The accumulators are zeroed here so the next certificate's totals start from zero.
         ' Printing before all its rows are summed splits one certificate's amounts across lines.
         locSomaDevlTributo = 0
@@ -264,30 +263,134 @@ Partial Friend Class frmRelacaoCertidoes
         ' cdTipoCadastro 1, 2 and 3 have their own labels. Any other value, including 0, prints as
         ' "Livre".
         If (snpCertidao.Item("cdTipoCadastro").Value = 1) Then
-            modSUEXCEL.supXLSImprimeCelula("Imobiliário", locLinha, 1, "E", 8, , "", , , , XL_FORMATO.xlsEstiloTexto)
+            modSUEXCEL.supXLSImprimeCelula("Imobiliário", locLinha, 1, "E", 8, , "", , , , 0)
         Else
             If (snpCertidao.Item("cdTipoCadastro").Value = 2) Then
-                modSUEXCEL.supXLSImprimeCelula("Estabelecimento (ISS)", locLinha, 1, "E", 8, , "", , , , XL_FORMATO.xlsEstiloTexto)
+                modSUEXCEL.supXLSImprimeCelula("Estabelecimento (ISS)", locLinha, 1, "E", 8, , "", , , , 0)
             Else
                 If (snpCertidao.Item("cdTipoCadastro").Value = 3) Then
-                    modSUEXCEL.supXLSImprimeCelula("Taxas Diversas", locLinha, 1, "E", 8, , "", , , , XL_FORMATO.xlsEstiloTexto)
+                    modSUEXCEL.supXLSImprimeCelula("Taxas Diversas", locLinha, 1, "E", 8, , "", , , , 0)
                 Else
-                    modSUEXCEL.supXLSImprimeCelula("Livre", locLinha, 1, "E", 8, , "", , , , XL_FORMATO.xlsEstiloTexto)
+                    modSUEXCEL.supXLSImprimeCelula("Livre", locLinha, 1, "E", 8, , "", , , , 0)
                 End If
             End If
         End If
         modSUEXCEL.supXLSAgrupaCelulas(locLinha, 1, locLinha, 2)
-        modSUEXCEL.supXLSImprimeCelula(snpCertidao.Item("nrCadastro"), locLinha, 3, "D", 8, , , , , , XL_FORMATO.xlsEstiloNumeros2)
+        modSUEXCEL.supXLSImprimeCelula(snpCertidao.Item("nrCadastro"), locLinha, 3, "D", 8, , , , , , XL_FORMATO.XL_NUMERO_SIMPLES)
         modSUEXCEL.supXLSAgrupaCelulas(locLinha, 3, locLinha, 4)
-        modSUEXCEL.supXLSImprimeCelula(snpCertidao.Item("dtAnoDebito"), locLinha, 5, "D", 8, , , , , , , CStr(XL_FORMATO.xlsEstiloNumeros2))
+        modSUEXCEL.supXLSImprimeCelula(snpCertidao.Item("dtAnoDebito"), locLinha, 5, "D", 8, , , , , , XL_FORMATO.XL_NUMERO_SIMPLES)
         modSUEXCEL.supXLSImprimeCelula(modPCPROJET.ProcuraDivida(snpCertidao.Item("cdTipoCadastro").Value, snpCertidao.Item("cdDivida").Value), locLinha, 6, "E", 8)
-        modSUEXCEL.supXLSImprimeCelula(snpCertidao.Item("cdSubDivida"), locLinha, 7, "D", 8, , , , , , XL_FORMATO.xlsEstiloNumeros2)
-        modSUEXCEL.supXLSImprimeCelula(snpCertidao.Item("nrParcela"), locLinha, 8, "D", 8, , , , , , XL_FORMATO.xlsEstiloNumeros2)
-        modSUEXCEL.supXLSImprimeCelula(snpCertidao.Item("SomaDeVLTRIBUTOORIGINAL"), locLinha, 9, "D", 8, , , , , , XL_FORMATO.xlsEstiloNumeros3)
-        modSUEXCEL.supXLSImprimeCelula(snpCertidao.Item("SomaDeVLJURO"), locLinha, 10, "D", 8, , , , , , XL_FORMATO.xlsEstiloNumeros3)
-        modSUEXCEL.supXLSImprimeCelula(snpCertidao.Item("SomaDeVLMULTA"), locLinha, 11, "D", 8, , , , , , XL_FORMATO.xlsEstiloNumeros3)
-        modSUEXCEL.supXLSImprimeCelula(snpCertidao.Item("SomaDeVLCORRECAO"), locLinha, 12, "D", 8, , , , , , XL_FORMATO.xlsEstiloNumeros3)
-        modSUEXCEL.supXLSImprimeCelula(snpCertidao.Item("SomaDevlTributo"), locLinha, 13, "D", 8, , , , , , XL_FORMATO.xlsEstiloNumeros3)
+        modSUEXCEL.supXLSImprimeCelula(snpCertidao.Item("cdSubDivida"), locLinha, 7, "D", 8, , , , , , XL_FORMATO.XL_NUMERO_SIMPLES)
+        modSUEXCEL.supXLSImprimeCelula(snpCertidao.Item("nrParcela"), locLinha, 8, "D", 8, , , , , , XL_FORMATO.XL_NUMERO_SIMPLES)
+        modSUEXCEL.supXLSImprimeCelula(snpCertidao.Item("SomaDeVLTRIBUTOORIGINAL"), locLinha, 9, "D", 8, , , , , , XL_FORMATO.XL_PADRAO2)
+        modSUEXCEL.supXLSImprimeCelula(snpCertidao.Item("SomaDeVLJURO"), locLinha, 10, "D", 8, , , , , , XL_FORMATO.XL_PADRAO2)
+        modSUEXCEL.supXLSImprimeCelula(snpCertidao.Item("SomaDeVLMULTA"), locLinha, 11, "D", 8, , , , , , XL_FORMATO.XL_PADRAO2)
+        modSUEXCEL.supXLSImprimeCelula(snpCertidao.Item("SomaDeVLCORRECAO"), locLinha, 12, "D", 8, , , , , , XL_FORMATO.XL_PADRAO2)
+        modSUEXCEL.supXLSImprimeCelula(snpCertidao.Item("SomaDevlTributo"), locLinha, 13, "D", 8, , , , , , XL_FORMATO.XL_PADRAO2)
+    End Sub
+    ''' <summary>
+    ''' One row per debit of each certificate that passes the filters, in certificate order. The
+    ''' certificate's summary line goes on the row saved before its debits; the analytical report
+    ''' also lists the debits under it.
+    ''' </summary>
+    Private Sub sbbButtonBar_Imprime()
+        Dim locDataAnoCertidao As Short
+        Dim locNrCertidao As Integer
+
+        On Error GoTo L0
+
+        VisualBasic6_Support.Screen6.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbHourglass
+
+        glbSQL = "SELECT Certidao.dtAnoCertidao, Certidao.nrCertidao, Certidao.dtEmissao, Certidao.cdProcesso, Certidao.cdPessoa,"
+        glbSQL = glbSQL & " DebitoCertidao.cdTipoCadastro, DebitoCertidao.nrCadastro, DebitoCertidao.dtAnoDebito,"
+        glbSQL = glbSQL & " DebitoCertidao.cdDivida, DebitoCertidao.cdSubDivida, DebitoCertidao.nrParcela,"
+        glbSQL = glbSQL & " SUM(TributoDebito.vlTributo) AS SomaDevlTributo, SUM(TributoDebito.vlTributoOriginal) AS SomaDeVLTRIBUTOORIGINAL,"
+        glbSQL = glbSQL & " SUM(TributoDebito.vlJuro) AS SomaDeVLJURO, SUM(TributoDebito.vlCorrecao) AS SomaDeVLCORRECAO,"
+        glbSQL = glbSQL & " SUM(TributoDebito.vlMulta) AS SomaDeVLMULTA"
+        glbSQL = glbSQL & " FROM (((Certidao INNER JOIN DebitoCertidao ON (Certidao.dtAnoCertidao = DebitoCertidao.dtAnoCertidao"
+        glbSQL = glbSQL & " AND Certidao.nrCertidao = DebitoCertidao.nrCertidao))"
+        glbSQL = glbSQL & " INNER JOIN TributoDebito ON (DebitoCertidao.dtAnoCertidao = TributoDebito.dtAnoCertidao"
+        glbSQL = glbSQL & " AND DebitoCertidao.nrCertidao = TributoDebito.nrCertidao AND DebitoCertidao.cdTipoCadastro = TributoDebito.cdTipoCadastro"
+        glbSQL = glbSQL & " AND DebitoCertidao.nrCadastro = TributoDebito.nrCadastro AND DebitoCertidao.dtAnoDebito = TributoDebito.dtAnoDebito"
+        glbSQL = glbSQL & " AND DebitoCertidao.cdDivida = TributoDebito.cdDivida AND DebitoCertidao.cdSubDivida = TributoDebito.cdSubDivida"
+        glbSQL = glbSQL & " AND DebitoCertidao.nrParcela = TributoDebito.nrParcela))"
+        glbSQL = glbSQL & " LEFT JOIN Processo ON Certidao.cdProcesso = Processo.cdProcesso)"
+        glbSQL = glbSQL & " LEFT JOIN Pessoa ON Certidao.cdPessoa = Pessoa.cdPessoa"
+        ' Every column that the HAVING filters of subFiltrosRelatorio name is grouped on.
+        glbSQL = glbSQL & " GROUP BY Certidao.dtAnoCertidao, Certidao.nrCertidao, Certidao.dtEmissao, Certidao.cdProcesso, Certidao.cdPessoa,"
+        glbSQL = glbSQL & " Certidao.inOrigemDados, DebitoCertidao.cdTipoCadastro, DebitoCertidao.nrCadastro, DebitoCertidao.dtAnoDebito,"
+        glbSQL = glbSQL & " DebitoCertidao.cdDivida, DebitoCertidao.cdSubDivida, DebitoCertidao.nrParcela, Pessoa.nrContribuinteGlobal,"
+        glbSQL = glbSQL & " Processo.nrDistribuicao, Processo.inRejeitadoTJ, Processo.cdEnvio"
+
+        locWHERE = ""
+        Call subFiltrosRelatorio()
+        glbSQL = glbSQL & locWHERE
+        glbSQL = glbSQL & " ORDER BY Certidao.dtAnoCertidao, Certidao.nrCertidao, DebitoCertidao.cdTipoCadastro, DebitoCertidao.nrCadastro,"
+        glbSQL = glbSQL & " DebitoCertidao.dtAnoDebito, DebitoCertidao.cdDivida, DebitoCertidao.cdSubDivida, DebitoCertidao.nrParcela"
+
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, 2, glbPlataforma, snpCertidao) Then
+            VisualBasic6_Support.Screen6.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
+            Exit Sub
+        End If
+
+        If snpCertidao.EOF Then
+            supSMsgBox("Não há Certidões cadastradas com os filtros selecionados!", MsgBoxStyle.Exclamation)
+            snpCertidao.Close()
+            VisualBasic6_Support.Screen6.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
+            Exit Sub
+        End If
+
+        ' ImprimeCabecalho starts one row below locLinha.
+        locLinha = 1
+        locParametro = "<@" & VBLibrary.VB6Methods.Format6(VERSAO_ATUAL, "@@@.@@.@@", 0, 0) & "@><@" & UCase(glbNmPrefeitura.Value) & "@><@" & VBLibrary.VB6Methods.Format6(glbCdUsuario, "000", 0, 0) & ".XLS@><@" & VBLibrary.VB6Methods.Format6(Now, "hh:mm", 0, 0) & "@><ME:01,00><MD:01,00><MS:02,00><MI:01,00><CS:01,00><CI:00,00><ORIENT:2>"
+        If glbIdImprimeLogoRelatorios Then locParametro = locParametro & "<LOGO>"
+
+        If modSUEXCEL.supXLSInicializaRelatorio(5, locParametro, False) Then
+            modSUEXCEL.glbCabecLinIni = 0
+            modSUEXCEL.glbCabecColIni = 0
+            modSUEXCEL.glbCabecColFim = 0
+            Call ImprimeCabecalho()
+
+            locSomaDevlTributo = 0
+            locSomaDevlTributoOriginal = 0
+            locSomaDevlJuro = 0
+            locSomaDevlCorrecao = 0
+            locSomaDevlMulta = 0
+
+            Do While Not snpCertidao.EOF
+                locDataAnoCertidao = snpCertidao.Item("dtAnoCertidao").Value
+                locNrCertidao = snpCertidao.Item("nrCertidao").Value
+                locsalvalinha = locLinha
+                ' The debits of one certificate are consecutive rows, by the ORDER BY.
+                Do While Not snpCertidao.EOF
+                    If snpCertidao.Item("dtAnoCertidao").Value <> locDataAnoCertidao Or snpCertidao.Item("nrCertidao").Value <> locNrCertidao Then Exit Do
+                    Call sbbButtonBar_Imprime_SomaDebitosCertidao(locDataAnoCertidao, locNrCertidao)
+                    If Me.optTipoRelatorio(0).Value = True Then
+                        Call sbbButtonBar_Imprime_ImprimeRegistro()
+                    End If
+                    snpCertidao.MoveNext()
+                Loop
+                Call sbbButtonBar_Imprime_ImprimeLinhaTotal(locDataAnoCertidao, locNrCertidao)
+            Loop
+            snpCertidao.Close()
+
+            Call modSUEXCEL.supXLSFinalizaRelatorio(glbQuebraPagina, "Relação de Certidões", glbNmPrefeitura.Value, False, True)
+        Else
+            snpCertidao.Close()
+        End If
+
+        VisualBasic6_Support.Screen6.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
+        Exit Sub
+
+L0:
+        VisualBasic6_Support.Screen6.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
+        Select Case supVerificaErro(Err)
+            Case 1
+                Resume
+            Case 2
+                Call supLimpaForm(Me)
+        End Select
+
     End Sub
     Private Sub sbbButtonBar_Limpa() Handles sbbButtonBar.Limpa
         On Error GoTo L0
@@ -349,7 +452,7 @@ L0:
 
     Private Sub mskAnoCertidao_Leave() Handles mskAnoCertidao.Leave
         ' Imprime is enabled whenever focus leaves the year field, even when the field is empty.
-        sbbButtonBar.set_ButtonEnabled("Imprime", True)
+        sbbButtonBar.ButtonEnabled("Imprime") = True
     End Sub
     Private Sub mskcdPessoa_ClickButton() Handles mskCdPessoa.ButtonClick
         On Error GoTo L0
@@ -389,7 +492,7 @@ L0:
             ' typed value. One is replaced by the stored cdPessoa.
             If (VBLibrary.VB6Methods.Len6(Me.mskCdPessoa.Text) > 7) Then
                 glbSQL = ("SELECT cdPessoa FROM Pessoa WHERE cdPessoa = " & Me.mskCdPessoa.Text)
-                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.DAOdbOpenSnapshot, glbPlataforma, objRecord) Then
+                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, objRecord) Then
                     VisualBasic6_Support.Screen6.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
                     Exit Sub
                 End If

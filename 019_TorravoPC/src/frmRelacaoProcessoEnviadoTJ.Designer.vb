@@ -178,17 +178,17 @@ Partial Class frmRelacaoProcessoEnviadoTJ
         '
         'mskcdEnvio
         '
-        Me.mskcdEnvio.Alignment = PrilaLio.BravoVexAlignment.toRightMid
+        Me.mskcdEnvio.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskcdEnvio.Caption = "Número do Envio:"
         Me.mskcdEnvio.ConsiderNullAsZero = False
-        Me.mskcdEnvio.DataType = PrilaLio.BravoVexDataType.toNumeric
+        Me.mskcdEnvio.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskcdEnvio.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskcdEnvio.HelpButton = True
         Me.mskcdEnvio.KeyPreview = True
         Me.mskcdEnvio.Location = New System.Drawing.Point(42, 97)
         Me.mskcdEnvio.Mask = "####"
         Me.mskcdEnvio.Name = "mskcdEnvio"
-        Me.mskcdEnvio.Scrollbars = PrilaLio.BravoVexScrollbars.toNone
+        Me.mskcdEnvio.Scrollbars = PrilaLio.BravoVexScrollbars.None
         Me.mskcdEnvio.Size = New System.Drawing.Size(153, 20)
         Me.mskcdEnvio.TabIndex = 0
         '

@@ -18,7 +18,7 @@ Imports TORRAVO.Utils
 ''' as the header.
 ''' </summary>
 Friend Class frmRelacaoProcessoEnviadoTJ
-    Inherits SUForm
+    Inherits PrilaLio.SUForm
 
 
     Dim snpProcessoEnviados As DAORecordset
@@ -79,24 +79,24 @@ Friend Class frmRelacaoProcessoEnviadoTJ
         ' The title line is printed only when the first record has both an organ and a division
         ' code; otherwise the column headings start three rows down.
         If IsNull(snpProcessoEnviados("cdOrgao")) = False And IsNull(snpProcessoEnviados("cdVara")) = False Then
-            Call LannoLia.modSUEXCEL.supXLSImprimeCelula("RELAÇÃO DE PROCESSOS DE EXECUÇÃO FISCAL ENVIADOS A(O) " & modPCPROJET.ProcuraVara(snpProcessoEnviados("cdOrgao").Value, snpProcessoEnviados("cdVara").Value) & " DA(O) " & modPCPROJET.ProcuraOrgao(snpProcessoEnviados("cdOrgao").Value), locLinha, 1, "E", 9, XL_ESTILO.xlCabecalhoSub, "", enuIndiceCores.Automatica, enuIndiceCores.Automatica, "", XL_FORMATO.xlGeral, "", False)
+            Call LannoLia.modSUEXCEL.supXLSImprimeCelula("RELAÇÃO DE PROCESSOS DE EXECUÇÃO FISCAL ENVIADOS A(O) " & modPCPROJET.ProcuraVara(snpProcessoEnviados("cdOrgao").Value, snpProcessoEnviados("cdVara").Value) & " DA(O) " & modPCPROJET.ProcuraOrgao(snpProcessoEnviados("cdOrgao").Value), locLinha, 1, "E", 9, XL_ESTILO.XL_NEGRITO, "", 0, 0, "", 0, "", False)
             Call LannoLia.modSUEXCEL.supXLSAgrupaCelulas(locLinha, 1, locLinha, 12)
             Call LannoLia.modSUEXCEL.supXLSPulaLinha(1, locLinha)
         End If
         ' Column layout shared with every data row: 1-2, 3-4, 5-7, 8-9, 10-11 and 12 alone.
-        Call LannoLia.modSUEXCEL.supXLSImprimeCelula("Número de Ordem", locLinha, 1, "C", 9, XL_ESTILO.xlCabecalhoSub, "", enuIndiceCores.Automatica, enuIndiceCores.Automatica, "", XL_FORMATO.xlGeral, "", False)
+        Call LannoLia.modSUEXCEL.supXLSImprimeCelula("Número de Ordem", locLinha, 1, "C", 9, XL_ESTILO.XL_NEGRITO, "", 0, 0, "", 0, "", False)
         Call LannoLia.modSUEXCEL.supXLSAgrupaCelulas(locLinha, 1, locLinha, 2)
-        Call LannoLia.modSUEXCEL.supXLSImprimeCelula("Número do CPF/CNPJ", locLinha, 3, "C", 9, XL_ESTILO.xlCabecalhoSub, "", enuIndiceCores.Automatica, enuIndiceCores.Automatica, "", XL_FORMATO.xlGeral, "", False)
+        Call LannoLia.modSUEXCEL.supXLSImprimeCelula("Número do CPF/CNPJ", locLinha, 3, "C", 9, XL_ESTILO.XL_NEGRITO, "", 0, 0, "", 0, "", False)
         Call LannoLia.modSUEXCEL.supXLSAgrupaCelulas(locLinha, 3, locLinha, 4)
-        Call LannoLia.modSUEXCEL.supXLSImprimeCelula("Nome e Endereço do Proprietário", locLinha, 5, "C", 9, XL_ESTILO.xlCabecalhoSub, "", enuIndiceCores.Automatica, enuIndiceCores.Automatica, "", XL_FORMATO.xlGeral, "", False)
+        Call LannoLia.modSUEXCEL.supXLSImprimeCelula("Nome e Endereço do Proprietário", locLinha, 5, "C", 9, XL_ESTILO.XL_NEGRITO, "", 0, 0, "", 0, "", False)
         Call LannoLia.modSUEXCEL.supXLSAgrupaCelulas(locLinha, 5, locLinha, 7)
-        Call LannoLia.modSUEXCEL.supXLSImprimeCelula("Número da Certidão", locLinha, 8, "C", 9, XL_ESTILO.xlCabecalhoSub, "", enuIndiceCores.Automatica, enuIndiceCores.Automatica, "", XL_FORMATO.xlGeral, "", False)
+        Call LannoLia.modSUEXCEL.supXLSImprimeCelula("Número da Certidão", locLinha, 8, "C", 9, XL_ESTILO.XL_NEGRITO, "", 0, 0, "", 0, "", False)
         Call LannoLia.modSUEXCEL.supXLSAgrupaCelulas(locLinha, 8, locLinha, 9)
-        Call LannoLia.modSUEXCEL.supXLSImprimeCelula("Valor Consolidado em R$", locLinha, 10, "C", 9, XL_ESTILO.xlCabecalhoSub, "", enuIndiceCores.Automatica, enuIndiceCores.Automatica, "", XL_FORMATO.xlGeral, "", False)
+        Call LannoLia.modSUEXCEL.supXLSImprimeCelula("Valor Consolidado em R$", locLinha, 10, "C", 9, XL_ESTILO.XL_NEGRITO, "", 0, 0, "", 0, "", False)
         Call LannoLia.modSUEXCEL.supXLSAgrupaCelulas(locLinha, 10, locLinha, 11)
-        Call LannoLia.modSUEXCEL.supXLSImprimeCelula("Observações", locLinha, 12, "C", 9, XL_ESTILO.xlCabecalhoSub, "", enuIndiceCores.Automatica, enuIndiceCores.Automatica, "", XL_FORMATO.xlGeral, "", False)
-        Call LannoLia.modSUEXCEL.supXLSPoeBordas(locLinha, 1, locLinha, 12, XL_BORDAEXTERNA.xlTodasBordas, 0, 0, XL_BORDAINTERNA.xlHorizontalVertical, 0, 0, enuIndiceCores.Automatica, enuIndiceCores.Automatica)
-        Call LannoLia.modSUEXCEL.supXLSPintaCelulas(locLinha, 1, locLinha, 12, enuIndiceCores.Cinza15, 0)
+        Call LannoLia.modSUEXCEL.supXLSImprimeCelula("Observações", locLinha, 12, "C", 9, XL_ESTILO.XL_NEGRITO, "", 0, 0, "", 0, "", False)
+        Call LannoLia.modSUEXCEL.supXLSPoeBordas(locLinha, 1, locLinha, 12, XL_BORDAEXTERNA.XL_BORDASUPERIORESQUERDADIREITAINFERIOR, 0, 0, XL_BORDAINTERNA.XL_BORDAINT_AMBAS, 0, 0, 0, 0)
+        Call LannoLia.modSUEXCEL.supXLSPintaCelulas(locLinha, 1, locLinha, 12, enuIndiceCores.CINZA_25, 0)
 
     End Sub
 
@@ -109,7 +109,6 @@ Friend Class frmRelacaoProcessoEnviadoTJ
         lblQuantProcessos.Caption = ""
         mskcdEnvio.Text = ""
         chkObservacao.Value = vbUnchecked
-        ' Item(0) is optEscolha_001, because InitializeComponents lists it first in the array.
         optEscolha.Item(0).Value = True
         cmbVara.Clear()
         sbbButtonBar.ButtonEnabled("Imprime") = False
@@ -292,22 +291,22 @@ Friend Class frmRelacaoProcessoEnviadoTJ
 
         'Coluna 1   
         If Val(locnrDistribuicao) > 1 Then
-            Call LannoLia.modSUEXCEL.supXLSImprimeCelula(VB.Format6(locnrDistribuicao, "@@@@.@@@.@@@@@@-@"), locLinha, 1, "D", 9, XL_ESTILO.xlNormal, "", enuIndiceCores.Automatica, enuIndiceCores.Automatica, "C", XL_FORMATO.xlGeral, "", False)
+            Call LannoLia.modSUEXCEL.supXLSImprimeCelula(VB.Format6(locnrDistribuicao, "@@@@.@@@.@@@@@@-@"), locLinha, 1, "D", 9, 0, "", 0, 0, "C", 0, "", False)
 
         Else
-            Call LannoLia.modSUEXCEL.supXLSImprimeCelula("'" & locnrDistribuicao, locLinha, 1, "D", 9, XL_ESTILO.xlNormal, "", enuIndiceCores.Automatica, enuIndiceCores.Automatica, "C", XL_FORMATO.xlGeral, "", False)
+            Call LannoLia.modSUEXCEL.supXLSImprimeCelula("'" & locnrDistribuicao, locLinha, 1, "D", 9, 0, "", 0, 0, "C", 0, "", False)
 
         End If
         Call LannoLia.modSUEXCEL.supXLSAgrupaCelulas(locLinha, 1, locLinha, 2)
         'Coluna 3
-        Call LannoLia.modSUEXCEL.supXLSImprimeCelula(locNrCadastro, locLinha, 3, "D", 9, XL_ESTILO.xlNormal, "", enuIndiceCores.Automatica, enuIndiceCores.Automatica, "C", XL_FORMATO.xlGeral, "", False)
+        Call LannoLia.modSUEXCEL.supXLSImprimeCelula(locNrCadastro, locLinha, 3, "D", 9, 0, "", 0, 0, "C", 0, "", False)
 
         Call LannoLia.modSUEXCEL.supXLSAgrupaCelulas(locLinha, 3, locLinha, 4)
         ' The complement line is added only when present, so no line starts with " - ".
         If locdsComplEndereco <> "" Then
-            Call LannoLia.modSUEXCEL.supXLSImprimeCelula(locnmProprietRazao & vbLf & locnaLogradouro & " - " & locnrImovel & vbLf & Trim(locdsComplEndereco) & " - " & locnmBairro & " - " & locnmMunicipio & " - " & locSgUf, locLinha, 5, "E", 9, XL_ESTILO.xlNormal, "", enuIndiceCores.Automatica, enuIndiceCores.Automatica, "C", XL_FORMATO.xlGeral, "", False)
+            Call LannoLia.modSUEXCEL.supXLSImprimeCelula(locnmProprietRazao & vbLf & locnaLogradouro & " - " & locnrImovel & vbLf & Trim(locdsComplEndereco) & " - " & locnmBairro & " - " & locnmMunicipio & " - " & locSgUf, locLinha, 5, "E", 9, 0, "", 0, 0, "C", 0, "", False)
         Else
-            Call LannoLia.modSUEXCEL.supXLSImprimeCelula(Trim(locnmProprietRazao) & vbLf & locnaLogradouro & " - " & locnrImovel & vbLf & locnmBairro & " - " & locnmMunicipio & " - " & locSgUf, locLinha, 5, "E", 9, XL_ESTILO.xlNormal, "", enuIndiceCores.Automatica, enuIndiceCores.Automatica, "C", XL_FORMATO.xlGeral, "", False)
+            Call LannoLia.modSUEXCEL.supXLSImprimeCelula(Trim(locnmProprietRazao) & vbLf & locnaLogradouro & " - " & locnrImovel & vbLf & locnmBairro & " - " & locnmMunicipio & " - " & locSgUf, locLinha, 5, "E", 9, 0, "", 0, 0, "C", 0, "", False)
         End If
         ' The height is set per row because the name and address cell holds line breaks.
         Call LannoLia.modSUEXCEL.supXLSAjustaLinha(locLinha, 38.25)
@@ -315,19 +314,19 @@ Friend Class frmRelacaoProcessoEnviadoTJ
         'Coluna 8
         If locContaNrCertidao = 0 Then
             ' Text format keeps number/year from being read by Excel as a date or fraction.
-            Call LannoLia.modSUEXCEL.supXLSImprimeCelula(locNrCertidao & "/" & LocDtAnoCertidao, locLinha, 8, "D", 9, XL_ESTILO.xlNormal, "", enuIndiceCores.Automatica, enuIndiceCores.Automatica, "C", XL_FORMATO.xlPersonalizado, "@", False)
+            Call LannoLia.modSUEXCEL.supXLSImprimeCelula(locNrCertidao & "/" & LocDtAnoCertidao, locLinha, 8, "D", 9, 0, "", 0, 0, "C", XL_FORMATO.XL_PERSONALIZADO, "@", False)
         Else
-            Call LannoLia.modSUEXCEL.supXLSImprimeCelula(locNrCertidao & "/" & LocDtAnoCertidao & " (+ " & locContaNrCertidao & ")", locLinha, 8, "D", 9, XL_ESTILO.xlNormal, "", enuIndiceCores.Automatica, enuIndiceCores.Automatica, "C", XL_FORMATO.xlTexto, "", False)
+            Call LannoLia.modSUEXCEL.supXLSImprimeCelula(locNrCertidao & "/" & LocDtAnoCertidao & " (+ " & locContaNrCertidao & ")", locLinha, 8, "D", 9, 0, "", 0, 0, "C", 0, "", False)
         End If
         Call LannoLia.modSUEXCEL.supXLSAgrupaCelulas(locLinha, 8, locLinha, 9)
         'Coluna 10
-        Call LannoLia.modSUEXCEL.supXLSImprimeCelula(locVlCausa, locLinha, 10, "D", 9, XL_ESTILO.xlNormal, "", enuIndiceCores.Automatica, enuIndiceCores.Automatica, "C", XL_FORMATO.xlValor2Dec, "", False)
+        Call LannoLia.modSUEXCEL.supXLSImprimeCelula(locVlCausa, locLinha, 10, "D", 9, 0, "", 0, 0, "C", XL_FORMATO.XL_PADRAO2, "", False)
         Call LannoLia.modSUEXCEL.supXLSAgrupaCelulas(locLinha, 10, locLinha, 11)
         'Coluna 12
         If chkObservacao.Value = vbChecked Then
-            Call LannoLia.modSUEXCEL.supXLSImprimeCelula("Processo: " & locCdProcesso, locLinha, 12, "E", 9, XL_ESTILO.xlNormal, "", enuIndiceCores.Automatica, enuIndiceCores.Automatica, "S", XL_FORMATO.xlArquivoTexto, "", False)
+            Call LannoLia.modSUEXCEL.supXLSImprimeCelula("Processo: " & locCdProcesso, locLinha, 12, "E", 9, 0, "", 0, 0, "S", 0, "", False)
         End If
-        Call LannoLia.modSUEXCEL.supXLSPoeBordas(locLinha, 1, locLinha, 12, XL_BORDAEXTERNA.xlTodasBordas, 0, 0, XL_BORDAINTERNA.xlHorizontalVertical, 0, 0, enuIndiceCores.Automatica, enuIndiceCores.Automatica)
+        Call LannoLia.modSUEXCEL.supXLSPoeBordas(locLinha, 1, locLinha, 12, XL_BORDAEXTERNA.XL_BORDASUPERIORESQUERDADIREITAINFERIOR, 0, 0, XL_BORDAINTERNA.XL_BORDAINT_AMBAS, 0, 0, 0, 0)
         Call LannoLia.modSUEXCEL.supXLSPulaLinha(1, locLinha)
         ' Reset so the next group counts from zero.
         locContaNrCertidao = 0
@@ -472,6 +471,73 @@ Cancelar:
 
             Case 2
                 Call LannoLia.modTALMERIA.supLimpaForm(Me)
+
+
+        End Select
+
+    End Sub
+
+    Private Sub mskcdEnvio_Leave()
+        On Error GoTo Cancelar
+
+        If Not TALMERIA.supValidaCampo(mskcdEnvio) Then Exit Sub
+
+        lblProcInicial.Caption = ""
+        lblProcFinal.Caption = ""
+        lblDtEnvio.Caption = ""
+        lblQuantProcessos.Caption = ""
+        cmbVara.Clear()
+        sbbButtonBar.ButtonEnabled("Imprime") = False
+
+        If Not TALMERIA.supCampoPreenchido(mskcdEnvio) Then Exit Sub
+
+        glbSQL = "SELECT cdInicialProcesso, cdFinalProcesso, dtEnvio, qtProcessos FROM Envio WHERE cdEnvio = " & CLng(Val(mskcdEnvio.Text))
+        If Not SUSQL.supCreateRecordset(glbSQL, 0, TALMERIA.glbDatabase, SUSQL.glbDataBaseODBC, 2, SUSQL.glbPlataforma, snpEnvio) Then Exit Sub
+        If snpEnvio.EOF Then
+            snpEnvio.Close()
+            Call TALMERIA.supSMsgBox("Envio não cadastrado!", 48)
+            Call TALMERIA.supVoltaCampo(mskcdEnvio)
+            Exit Sub
+        End If
+        lblProcInicial.Caption = snpEnvio("cdInicialProcesso").Value & ""
+        lblProcFinal.Caption = snpEnvio("cdFinalProcesso").Value & ""
+        lblDtEnvio.Caption = VB.Format6(snpEnvio("dtEnvio").Value, "dd/mm/yyyy", 0, 0)
+        lblQuantProcessos.Caption = snpEnvio("qtProcessos").Value & ""
+        snpEnvio.Close()
+
+        ' One entry for each court division of the shipment's lawsuits. ItemData holds the organ
+        ' code followed by the six-digit division code, as Imprime reads it back.
+        glbSQL = "SELECT DISTINCT cdOrgao, cdVara FROM Processo WHERE cdEnvio = " & CLng(Val(mskcdEnvio.Text))
+        glbSQL = glbSQL & " AND cdOrgao IS NOT NULL AND cdVara IS NOT NULL ORDER BY cdOrgao, cdVara"
+        If Not SUSQL.supCreateRecordset(glbSQL, 0, TALMERIA.glbDatabase, SUSQL.glbDataBaseODBC, 2, SUSQL.glbPlataforma, snpVara) Then Exit Sub
+        Do While Not snpVara.EOF
+            cmbVara.AddItem(modPCPROJET.ProcuraVara(snpVara("cdOrgao").Value, snpVara("cdVara").Value) & " - " & modPCPROJET.ProcuraOrgao(snpVara("cdOrgao").Value))
+            cmbVara.ItemData(cmbVara.NewIndex) = CInt(snpVara("cdOrgao").Value & VB.Format6(snpVara("cdVara").Value, "000000", 0, 0))
+            snpVara.MoveNext()
+        Loop
+        snpVara.Close()
+
+        If cmbVara.ListCount = 0 Then
+            Call TALMERIA.supSMsgBox("Não há processos com vara informada neste envio!", 48)
+            Call TALMERIA.supVoltaCampo(mskcdEnvio)
+            Exit Sub
+        End If
+        cmbVara.ListIndex = 0
+        sbbButtonBar.ButtonEnabled("Imprime") = True
+
+        Exit Sub
+
+Cancelar:
+        VisualBasic6_Support.Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
+
+        Select Case TALMERIA.supVerificaErro(Err)
+
+
+            Case 1
+                Resume
+
+            Case 2
+                Call TALMERIA.supLimpaForm(Me)
 
 
         End Select

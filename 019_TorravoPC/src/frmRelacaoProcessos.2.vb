@@ -25,7 +25,7 @@ Partial Friend Class frmRelacaoProcessos
                 Me.locImprimiCabecalho = 1
             End If
             If Me.locImprimiCabecalho = 1 Then
-                modSUEXCEL.supXLSImprimeCelula("Relação de Processos", Me.locLinha, 1, "C", 10, XL_ESTILO.XL_ESTILO_ROTULO)
+                modSUEXCEL.supXLSImprimeCelula("Relação de Processos", Me.locLinha, 1, "C", 10, XL_ESTILO.XL_NEGRITO)
                 Me.locImprimiCabecalho = 2
             End If
             'Incluido agrupamento de células, para ficar ok no pdf
@@ -84,23 +84,23 @@ Partial Friend Class frmRelacaoProcessos
             ' Option 1 gives a single title row. The other layout uses two rows, with Órgão and
             ' Vara merged over columns 4 to 5.
             If Me.optTipoRelatorio(1).Value = True Then
-                modSUEXCEL.supXLSImprimeCelula("Processo", Me.locLinha, 1, "C", 10, XL_ESTILO.XL_ESTILO_ROTULO)
-                modSUEXCEL.supXLSImprimeCelula("Número da Distribuição ", Me.locLinha, 2, "E", 10, XL_ESTILO.XL_ESTILO_ROTULO)
-                modSUEXCEL.supXLSImprimeCelula("Inclusão", Me.locLinha, 3, "E", 10, XL_ESTILO.XL_ESTILO_ROTULO)
-                modSUEXCEL.supXLSImprimeCelula("Distribuição", Me.locLinha, 4, "E", 10, XL_ESTILO.XL_ESTILO_ROTULO)
-                modSUEXCEL.supXLSImprimeCelula("Número da Pasta ", Me.locLinha, 5, "E", 10, XL_ESTILO.XL_ESTILO_ROTULO)
+                modSUEXCEL.supXLSImprimeCelula("Processo", Me.locLinha, 1, "C", 10, XL_ESTILO.XL_NEGRITO)
+                modSUEXCEL.supXLSImprimeCelula("Número da Distribuição ", Me.locLinha, 2, "E", 10, XL_ESTILO.XL_NEGRITO)
+                modSUEXCEL.supXLSImprimeCelula("Inclusão", Me.locLinha, 3, "E", 10, XL_ESTILO.XL_NEGRITO)
+                modSUEXCEL.supXLSImprimeCelula("Distribuição", Me.locLinha, 4, "E", 10, XL_ESTILO.XL_NEGRITO)
+                modSUEXCEL.supXLSImprimeCelula("Número da Pasta ", Me.locLinha, 5, "E", 10, XL_ESTILO.XL_NEGRITO)
                 ' An empty styled cell in column 6 keeps the title band continuous.
-                modSUEXCEL.supXLSImprimeCelula("", Me.locLinha, 6, "D", 10, XL_ESTILO.XL_ESTILO_ROTULO)
+                modSUEXCEL.supXLSImprimeCelula("", Me.locLinha, 6, "D", 10, XL_ESTILO.XL_NEGRITO)
                 ' The party column follows the listing choice: option 0 lists the defendant,
                 ' otherwise the plaintiff.
                 If (Me.optListar(0).Value = True) Then
-                    modSUEXCEL.supXLSImprimeCelula(" Réu/Apelado Principal", Me.locLinha, 7, "E", 10, XL_ESTILO.XL_ESTILO_ROTULO)
+                    modSUEXCEL.supXLSImprimeCelula(" Réu/Apelado Principal", Me.locLinha, 7, "E", 10, XL_ESTILO.XL_NEGRITO)
                 Else
-                    modSUEXCEL.supXLSImprimeCelula(" Autor/Apelante Principal", Me.locLinha, 7, "E", 10, XL_ESTILO.XL_ESTILO_ROTULO)
+                    modSUEXCEL.supXLSImprimeCelula(" Autor/Apelante Principal", Me.locLinha, 7, "E", 10, XL_ESTILO.XL_NEGRITO)
                 End If
                 If chkObservacao.Value = 1 Then
                     modSUEXCEL.supXLSPulaLinha(1, locLinha)
-                    modSUEXCEL.supXLSImprimeCelula(" Observação", Me.locLinha, 3, "E", 10, XL_ESTILO.XL_ESTILO_ROTULO)
+                    modSUEXCEL.supXLSImprimeCelula(" Observação", Me.locLinha, 3, "E", 10, XL_ESTILO.XL_NEGRITO)
                     modSUEXCEL.supXLSAgrupaCelulas(locLinha, 3, locLinha, 7)
                     ' The Observação row has been added, so shading starts one row up to cover
                     ' both title rows.
@@ -109,23 +109,23 @@ Partial Friend Class frmRelacaoProcessos
                     modSUEXCEL.supXLSPintaCelulas(locLinha, 1, locLinha, 7, 15)
                 End If
             Else
-                modSUEXCEL.supXLSImprimeCelula("Processo", Me.locLinha, 1, "C", 10, XL_ESTILO.XL_ESTILO_ROTULO)
-                modSUEXCEL.supXLSImprimeCelula("Número da Distribuição ", Me.locLinha, 2, "E", 10, XL_ESTILO.XL_ESTILO_ROTULO)
-                modSUEXCEL.supXLSImprimeCelula("Inclusão", Me.locLinha, 3, "E", 10, XL_ESTILO.XL_ESTILO_ROTULO)
-                modSUEXCEL.supXLSImprimeCelula(" Órgão", Me.locLinha, 4, "E", 10, XL_ESTILO.XL_ESTILO_ROTULO)
+                modSUEXCEL.supXLSImprimeCelula("Processo", Me.locLinha, 1, "C", 10, XL_ESTILO.XL_NEGRITO)
+                modSUEXCEL.supXLSImprimeCelula("Número da Distribuição ", Me.locLinha, 2, "E", 10, XL_ESTILO.XL_NEGRITO)
+                modSUEXCEL.supXLSImprimeCelula("Inclusão", Me.locLinha, 3, "E", 10, XL_ESTILO.XL_NEGRITO)
+                modSUEXCEL.supXLSImprimeCelula(" Órgão", Me.locLinha, 4, "E", 10, XL_ESTILO.XL_NEGRITO)
                 modSUEXCEL.supXLSAgrupaCelulas(locLinha, 4, locLinha, 5)
-                modSUEXCEL.supXLSImprimeCelula("", Me.locLinha, 6, "D", 10, XL_ESTILO.XL_ESTILO_ROTULO)
-                modSUEXCEL.supXLSImprimeCelula(" Autor Principal", Me.locLinha, 7, "E", 10, XL_ESTILO.XL_ESTILO_ROTULO)
+                modSUEXCEL.supXLSImprimeCelula("", Me.locLinha, 6, "D", 10, XL_ESTILO.XL_NEGRITO)
+                modSUEXCEL.supXLSImprimeCelula(" Autor Principal", Me.locLinha, 7, "E", 10, XL_ESTILO.XL_NEGRITO)
                 modSUEXCEL.supXLSPulaLinha(1, locLinha)
-                modSUEXCEL.supXLSImprimeCelula("Número da Pasta", Me.locLinha, 2, "E", 10, XL_ESTILO.XL_ESTILO_ROTULO)
-                modSUEXCEL.supXLSImprimeCelula("Distribuição", Me.locLinha, 3, "E", 10, XL_ESTILO.XL_ESTILO_ROTULO)
-                modSUEXCEL.supXLSImprimeCelula(" Vara", Me.locLinha, 4, "E", 10, XL_ESTILO.XL_ESTILO_ROTULO)
+                modSUEXCEL.supXLSImprimeCelula("Número da Pasta", Me.locLinha, 2, "E", 10, XL_ESTILO.XL_NEGRITO)
+                modSUEXCEL.supXLSImprimeCelula("Distribuição", Me.locLinha, 3, "E", 10, XL_ESTILO.XL_NEGRITO)
+                modSUEXCEL.supXLSImprimeCelula(" Vara", Me.locLinha, 4, "E", 10, XL_ESTILO.XL_NEGRITO)
                 modSUEXCEL.supXLSAgrupaCelulas(locLinha, 4, locLinha, 5)
-                modSUEXCEL.supXLSImprimeCelula("", Me.locLinha, 6, "D", 10, XL_ESTILO.XL_ESTILO_ROTULO)
-                modSUEXCEL.supXLSImprimeCelula(" Réu/Apelado Principal", Me.locLinha, 7, "E", 10, XL_ESTILO.XL_ESTILO_ROTULO)
+                modSUEXCEL.supXLSImprimeCelula("", Me.locLinha, 6, "D", 10, XL_ESTILO.XL_NEGRITO)
+                modSUEXCEL.supXLSImprimeCelula(" Réu/Apelado Principal", Me.locLinha, 7, "E", 10, XL_ESTILO.XL_NEGRITO)
                 If chkObservacao.Value = 1 Then
                     modSUEXCEL.supXLSPulaLinha(1, locLinha)
-                    modSUEXCEL.supXLSImprimeCelula(" Observação", Me.locLinha, 3, "E", 10, XL_ESTILO.XL_ESTILO_ROTULO)
+                    modSUEXCEL.supXLSImprimeCelula(" Observação", Me.locLinha, 3, "E", 10, XL_ESTILO.XL_NEGRITO)
                     modSUEXCEL.supXLSAgrupaCelulas(locLinha, 3, locLinha, 7)
                     ' Shading covers the two title rows plus the Observação row.
                     modSUEXCEL.supXLSPintaCelulas(locLinha - 2, 1, locLinha, 7, 15)

@@ -7,7 +7,7 @@ Imports VBLibrary
 Imports VisualBasic6_Support
 
 Partial Friend Class frmRelacaoProcessos
-	Inherits SUForm
+	Inherits PrilaLio.SUForm
 
 	Private Sub sbbButtonBar_Imprime() Handles sbbButtonBar.Imprime
 		On Error GoTo Erro_Frm_Imprime
@@ -73,7 +73,7 @@ Partial Friend Class frmRelacaoProcessos
 		glbSQL = glbSQL & locWHERE
 		Call subOrderByRelatorio()
 
-		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Forward, glbPlataforma, snpProcesso) Then
+		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpProcesso) Then
 			Exit Sub
 		End If
 
@@ -147,7 +147,7 @@ Partial Friend Class frmRelacaoProcessos
 					Else
 						glbSQL += " AND (PessoaProcesso.inTipoPessoa = " & 2 & " or PessoaProcesso.inTipoPessoa = " & 15 & ") And PessoaProcesso.inPrincipalPessoa = ""S"""
 					End If
-					If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Forward, glbPlataforma, snpPessoaAutor) Then Exit Sub
+					If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpPessoaAutor) Then Exit Sub
 					Call supXLSImprimeCelula(snpPessoaAutor("naPessoa"), locLinha, 7, "E", 8)
 					If snpPessoaAutor("incliente").Value = "S" Then
 						Call supXLSImprimeCelula("(C)", locLinha, 6, "C", 8)
@@ -182,7 +182,7 @@ Partial Friend Class frmRelacaoProcessos
 
 								' The leading apostrophe makes the spreadsheet keep the piece as
 								' text. Carriage returns are removed but line feeds stay.
-								Call supXLSImprimeCelula("'" & Replace(Mid(locObservacao2, 1, locFinalObs), Chr(13), ""), locLinha, 3, "J", 8, , , , , "S", XL_FORMATO.Texto, , True)
+								Call supXLSImprimeCelula("'" & Replace(Mid(locObservacao2, 1, locFinalObs), Chr(13), ""), locLinha, 3, "J", 8, , , , , "S", 0, , True)
 								' Column 3 is widened to 82 while the row height is fitted across
 								' merged columns 3 to 7. The final widths set after the loop
 								' narrow it again.
@@ -208,7 +208,7 @@ Partial Friend Class frmRelacaoProcessos
 				glbSQL += " OR PessoaProcesso.inTipoPessoa = " & 15 & ")"
 				glbSQL += " And PessoaProcesso.inPrincipalPessoa = ""S"""
 				glbSQL += " ORDER BY inTipoPessoa"
-				If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Forward, glbPlataforma, snpPessoaAutor) Then Exit Sub
+				If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpPessoaAutor) Then Exit Sub
 
 				' Rows come ordered by type (1, 2, 14, 15), so a type 14 name overwrites a type 1
 				' name and 15 overwrites 2. A "(C)" mark stays set if any row of that pair is a
@@ -277,7 +277,7 @@ Partial Friend Class frmRelacaoProcessos
 
 							If VB6Methods.Len6(locObservacao2) > 0 Then
 
-								Call supXLSImprimeCelula("'" & Replace(Mid(locObservacao2, 1, locFinalObs), Chr(13), ""), locLinha, 3, "J", 8, , , , , "S", XL_FORMATO.Texto, , True)
+								Call supXLSImprimeCelula("'" & Replace(Mid(locObservacao2, 1, locFinalObs), Chr(13), ""), locLinha, 3, "J", 8, , , , , "S", 0, , True)
 								Call supXLSAjustaColuna(3, 82)
 								Call supXLSAjustaLinha(locLinha)
 								Call supXLSAgrupaCelulas(locLinha, 3, locLinha, 7)
@@ -317,7 +317,7 @@ Partial Friend Class frmRelacaoProcessos
 			' Flag 1 is set at the start and after every page break. The title is printed once at
 			' the current row, then the flag goes to 2.
 			If locImprimiCabecalho = 1 Then
-				Call supXLSImprimeCelula("Relação de Processos", locLinha, 1, "C", 10, 1, , , , , XL_FORMATO.Texto)
+				Call supXLSImprimeCelula("Relação de Processos", locLinha, 1, "C", 10, 1, , , , , 0)
 				locImprimiCabecalho = 2
 			End If
 
@@ -327,9 +327,9 @@ Partial Friend Class frmRelacaoProcessos
 		Call supXLSPulaLinha(1, locLinha)
 		Call supXLSPulaLinha(1, locLinha)
 
-		Call supXLSImprimeCelula("TOTAL:", locLinha, 1, "E", 10, 1, , , , , XL_FORMATO.Texto)
+		Call supXLSImprimeCelula("TOTAL:", locLinha, 1, "E", 10, 1, , , , , 0)
 		' The total is the recordset's row count, read after the loop has reached the end.
-		Call supXLSImprimeCelula(snpProcesso.RecordCount, locLinha, 2, "E", 10, 1, , , , , XL_FORMATO.Texto)
+		Call supXLSImprimeCelula(snpProcesso.RecordCount, locLinha, 2, "E", 10, 1, , , , , 0)
 
 		snpProcesso.Close()
 

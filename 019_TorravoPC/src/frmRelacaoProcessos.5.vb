@@ -203,13 +203,13 @@ Erro_leavecdvara:
     Protected Overrides Sub InitializeComponents()
         ObjectIsInitializing = True
         InitializeComponent()
-        optTipoRelatorio = New VBLibrary.VB6ControlArray(Of PrilaLio.SUOptionButton)(optTipoRelatorio_001, optTipoRelatorio_000)
-        optIntervalo = New VBLibrary.VB6ControlArray(Of PrilaLio.SUOptionButton)(optIntervalo_002, optIntervalo_001, optIntervalo_000)
-        optIntervaloOrdem = New VBLibrary.VB6ControlArray(Of PrilaLio.SUOptionButton)(optIntervaloOrdem_001, optIntervaloOrdem_000)
-        optIntervaloPor = New VBLibrary.VB6ControlArray(Of PrilaLio.SUOptionButton)(optIntervaloPor_001, optIntervaloPor_000)
-        Label2 = New VBLibrary.VB6ControlArray(Of PrilaLio.SULabel)(Label2_000, Label2_001)
-        optIntervaloDtProc = New VBLibrary.VB6ControlArray(Of PrilaLio.SUOptionButton)(optIntervaloDtProc_003, optIntervaloDtProc_002, optIntervaloDtProc_001, optIntervaloDtProc_000)
-        optListar = New VBLibrary.VB6ControlArray(Of PrilaLio.SUOptionButton)(optListar_001, optListar_000)
+        optTipoRelatorio = New VBLibrary.VB6ControlArray(Of PrilaLio.SUOptionButton)(New PrilaLio.SUOptionButton() {optTipoRelatorio_001, optTipoRelatorio_000})
+        optIntervalo = New VBLibrary.VB6ControlArray(Of PrilaLio.SUOptionButton)(New PrilaLio.SUOptionButton() {optIntervalo_002, optIntervalo_001, optIntervalo_000})
+        optIntervaloOrdem = New VBLibrary.VB6ControlArray(Of PrilaLio.SUOptionButton)(New PrilaLio.SUOptionButton() {optIntervaloOrdem_001, optIntervaloOrdem_000})
+        optIntervaloPor = New VBLibrary.VB6ControlArray(Of PrilaLio.SUOptionButton)(New PrilaLio.SUOptionButton() {optIntervaloPor_001, optIntervaloPor_000})
+        Label2 = New VBLibrary.VB6ControlArray(Of PrilaLio.SULabel)(New PrilaLio.SULabel() {Label2_000, Label2_001})
+        optIntervaloDtProc = New VBLibrary.VB6ControlArray(Of PrilaLio.SUOptionButton)(New PrilaLio.SUOptionButton() {optIntervaloDtProc_003, optIntervaloDtProc_002, optIntervaloDtProc_001, optIntervaloDtProc_000})
+        optListar = New VBLibrary.VB6ControlArray(Of PrilaLio.SUOptionButton)(New PrilaLio.SUOptionButton() {optListar_001, optListar_000})
         ObjectIsInitializing = False
     End Sub
 

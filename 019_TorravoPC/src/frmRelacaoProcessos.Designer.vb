@@ -247,7 +247,7 @@ Partial Friend Class frmRelacaoProcessos
         '
         Me.mskAnoProcesso.Caption = "Ano do Processo:"
         Me.mskAnoProcesso.ConsiderNullAsZero = False
-        Me.mskAnoProcesso.DataType = PrilaLio.BravoVexDataType.DateTime
+        Me.mskAnoProcesso.DataType = PrilaLio.BravoVexDataType.[Date]
         Me.mskAnoProcesso.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskAnoProcesso.KeyPreview = True
         Me.mskAnoProcesso.Location = New System.Drawing.Point(7, 57)
@@ -296,7 +296,7 @@ Partial Friend Class frmRelacaoProcessos
         '
         'mskCdProcInicial
         '
-        Me.mskCdProcInicial.Alignment = PrilaLio.BravoVexAlignment.RightJustify
+        Me.mskCdProcInicial.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskCdProcInicial.Caption = "Inicial:"
         Me.mskCdProcInicial.ConsiderNullAsZero = False
         Me.mskCdProcInicial.DataType = PrilaLio.BravoVexDataType.Numeric
@@ -311,7 +311,7 @@ Partial Friend Class frmRelacaoProcessos
         '
         'mskCdProcFinal
         '
-        Me.mskCdProcFinal.Alignment = PrilaLio.BravoVexAlignment.RightJustify
+        Me.mskCdProcFinal.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskCdProcFinal.Caption = "Final:"
         Me.mskCdProcFinal.ConsiderNullAsZero = False
         Me.mskCdProcFinal.DataType = PrilaLio.BravoVexDataType.Numeric
@@ -431,7 +431,7 @@ Partial Friend Class frmRelacaoProcessos
         '
         Me.mskDtInclusaoInicial.Caption = "Inicial:"
         Me.mskDtInclusaoInicial.ConsiderNullAsZero = False
-        Me.mskDtInclusaoInicial.DataType = PrilaLio.BravoVexDataType.DateTime
+        Me.mskDtInclusaoInicial.DataType = PrilaLio.BravoVexDataType.[Date]
         Me.mskDtInclusaoInicial.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskDtInclusaoInicial.KeyPreview = True
         Me.mskDtInclusaoInicial.Location = New System.Drawing.Point(7, 20)
@@ -445,7 +445,7 @@ Partial Friend Class frmRelacaoProcessos
         '
         Me.mskDtInclusaoFinal.Caption = "Final:"
         Me.mskDtInclusaoFinal.ConsiderNullAsZero = False
-        Me.mskDtInclusaoFinal.DataType = PrilaLio.BravoVexDataType.DateTime
+        Me.mskDtInclusaoFinal.DataType = PrilaLio.BravoVexDataType.[Date]
         Me.mskDtInclusaoFinal.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskDtInclusaoFinal.KeyPreview = True
         Me.mskDtInclusaoFinal.Location = New System.Drawing.Point(11, 45)
@@ -643,7 +643,7 @@ Partial Friend Class frmRelacaoProcessos
         '
         'mskcdAssunto
         '
-        Me.mskcdAssunto.Alignment = PrilaLio.BravoVexAlignment.RightJustify
+        Me.mskcdAssunto.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskcdAssunto.Caption = "Assunto:"
         Me.mskcdAssunto.ConsiderNullAsZero = False
         Me.mskcdAssunto.DataType = PrilaLio.BravoVexDataType.Numeric
@@ -659,7 +659,7 @@ Partial Friend Class frmRelacaoProcessos
         '
         'mskCdTipoAcao
         '
-        Me.mskCdTipoAcao.Alignment = PrilaLio.BravoVexAlignment.RightJustify
+        Me.mskCdTipoAcao.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskCdTipoAcao.Caption = "Tipo de Ação:"
         Me.mskCdTipoAcao.ConsiderNullAsZero = False
         Me.mskCdTipoAcao.DataType = PrilaLio.BravoVexDataType.Numeric
@@ -675,7 +675,7 @@ Partial Friend Class frmRelacaoProcessos
         '
         'mskCdArea
         '
-        Me.mskCdArea.Alignment = PrilaLio.BravoVexAlignment.RightJustify
+        Me.mskCdArea.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskCdArea.Caption = "Área:"
         Me.mskCdArea.ConsiderNullAsZero = False
         Me.mskCdArea.DataType = PrilaLio.BravoVexDataType.Numeric
@@ -691,7 +691,7 @@ Partial Friend Class frmRelacaoProcessos
         '
         'mskcdVara
         '
-        Me.mskcdVara.Alignment = PrilaLio.BravoVexAlignment.RightJustify
+        Me.mskcdVara.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskcdVara.Caption = "Vara:"
         Me.mskcdVara.ConsiderNullAsZero = False
         Me.mskcdVara.DataType = PrilaLio.BravoVexDataType.Numeric
@@ -707,7 +707,7 @@ Partial Friend Class frmRelacaoProcessos
         '
         'mskcdOrgao
         '
-        Me.mskcdOrgao.Alignment = PrilaLio.BravoVexAlignment.RightJustify
+        Me.mskcdOrgao.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskcdOrgao.Caption = "Órgão:"
         Me.mskcdOrgao.ConsiderNullAsZero = False
         Me.mskcdOrgao.DataType = PrilaLio.BravoVexDataType.Numeric
@@ -723,7 +723,7 @@ Partial Friend Class frmRelacaoProcessos
         '
         'mskcdEnvio
         '
-        Me.mskcdEnvio.Alignment = PrilaLio.BravoVexAlignment.RightJustify
+        Me.mskcdEnvio.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskcdEnvio.Caption = "Número do Envio:"
         Me.mskcdEnvio.ConsiderNullAsZero = False
         Me.mskcdEnvio.DataType = PrilaLio.BravoVexDataType.Numeric
@@ -739,7 +739,7 @@ Partial Friend Class frmRelacaoProcessos
         '
         'mskCdPessoa
         '
-        Me.mskCdPessoa.Alignment = PrilaLio.BravoVexAlignment.RightJustify
+        Me.mskCdPessoa.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskCdPessoa.Caption = "Pessoa:"
         Me.mskCdPessoa.ConsiderNullAsZero = False
         Me.mskCdPessoa.DataType = PrilaLio.BravoVexDataType.Numeric

@@ -133,7 +133,7 @@ Partial Class frmSubstituicaoPessoas
         Me.mskCdPessoaSai.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskCdPessoaSai.Caption = "Pessoa que Sai:"
         Me.mskCdPessoaSai.ConsiderNullAsZero = False
-        Me.mskCdPessoaSai.DataType = PrilaLio.BravoVexDataType.anIntegerNumber
+        Me.mskCdPessoaSai.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskCdPessoaSai.DescriptionLength = 30
         Me.mskCdPessoaSai.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskCdPessoaSai.HelpButton = True
@@ -150,7 +150,7 @@ Partial Class frmSubstituicaoPessoas
         Me.mskCdPessoaFica.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskCdPessoaFica.Caption = "Pessoa que Fica:"
         Me.mskCdPessoaFica.ConsiderNullAsZero = False
-        Me.mskCdPessoaFica.DataType = PrilaLio.BravoVexDataType.anIntegerNumber
+        Me.mskCdPessoaFica.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskCdPessoaFica.DescriptionLength = 30
         Me.mskCdPessoaFica.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskCdPessoaFica.HelpButton = True

@@ -171,10 +171,10 @@ Friend Class frmSubstituicaoPessoas
             If optListarPorNome.Value = True Then
                 supXLSImprimeCelula("CNPJ/CPF", locLinha, 4, "E", 10, 1, "", 0, 0, "", 0, "", False, 0)
                 supXLSImprimeCelula("Nascimento/Abertura", locLinha, 5, "C", 10, 1, "", 0, 0, "", 0, "", False, 0)
-                supXLSPintaCelulas(locLinha, 1, locLinha, 5, enuIndiceCores.vbCinza, 0)
+                supXLSPintaCelulas(locLinha, 1, locLinha, 5, enuIndiceCores.CINZA_25, 0)
             Else
                 supXLSImprimeCelula("Nascimento/Abertura", locLinha, 4, "C", 10, 1, "", 0, 0, "", 0, "", False, 0)
-                supXLSPintaCelulas(locLinha, 1, locLinha, 4, enuIndiceCores.vbCinza, 0)
+                supXLSPintaCelulas(locLinha, 1, locLinha, 4, enuIndiceCores.CINZA_25, 0)
             End If
             supXLSPulaLinha(1, locLinha)
         Catch objError As System.Exception

@@ -68,7 +68,7 @@ Partial Class frmTipoAcao
         '
         'mskdssucumbencia
         '
-        Me.mskdssucumbencia.Alignment = PrilaLio.BravoVexAlignment.su_AlignRight
+        Me.mskdssucumbencia.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskdssucumbencia.Caption = "% Sucumbência:"
         Me.mskdssucumbencia.ConsiderNullAsZero = False
         Me.mskdssucumbencia.DataType = PrilaLio.BravoVexDataType.Numeric
@@ -76,14 +76,14 @@ Partial Class frmTipoAcao
         Me.mskdssucumbencia.Location = New System.Drawing.Point(8, 115)
         Me.mskdssucumbencia.Mask = "##"
         Me.mskdssucumbencia.Name = "mskdssucumbencia"
-        Me.mskdssucumbencia.Scrollbars = PrilaLio.BravoVexScrollbars.ssbNone
+        Me.mskdssucumbencia.Scrollbars = PrilaLio.BravoVexScrollbars.None
         Me.mskdssucumbencia.Size = New System.Drawing.Size(113, 19)
         Me.mskdssucumbencia.TabIndex = 3
         Me.mskdssucumbencia.Text = ""
         '
         'mskCdTipo
         '
-        Me.mskCdTipo.Alignment = PrilaLio.BravoVexAlignment.su_AlignRight
+        Me.mskCdTipo.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskCdTipo.Caption = "Código:"
         Me.mskCdTipo.ConsiderNullAsZero = False
         Me.mskCdTipo.DataType = PrilaLio.BravoVexDataType.Numeric
@@ -92,14 +92,14 @@ Partial Class frmTipoAcao
         Me.mskCdTipo.Location = New System.Drawing.Point(52, 67)
         Me.mskCdTipo.Mask = "###"
         Me.mskCdTipo.Name = "mskCdTipo"
-        Me.mskCdTipo.Scrollbars = PrilaLio.BravoVexScrollbars.ssbNone
+        Me.mskCdTipo.Scrollbars = PrilaLio.BravoVexScrollbars.None
         Me.mskCdTipo.Size = New System.Drawing.Size(93, 19)
         Me.mskCdTipo.TabIndex = 1
         Me.mskCdTipo.Text = ""
         '
         'mskCdArea
         '
-        Me.mskCdArea.Alignment = PrilaLio.BravoVexAlignment.su_AlignRight
+        Me.mskCdArea.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskCdArea.Caption = "Área:"
         Me.mskCdArea.ConsiderNullAsZero = False
         Me.mskCdArea.DataType = PrilaLio.BravoVexDataType.Numeric
@@ -109,7 +109,7 @@ Partial Class frmTipoAcao
         Me.mskCdArea.Location = New System.Drawing.Point(60, 43)
         Me.mskCdArea.Mask = "###"
         Me.mskCdArea.Name = "mskCdArea"
-        Me.mskCdArea.Scrollbars = PrilaLio.BravoVexScrollbars.ssbNone
+        Me.mskCdArea.Scrollbars = PrilaLio.BravoVexScrollbars.None
         Me.mskCdArea.Size = New System.Drawing.Size(423, 19)
         Me.mskCdArea.TabIndex = 0
         Me.mskCdArea.Text = ""
@@ -166,7 +166,7 @@ Partial Class frmTipoAcao
         '
         'mskcdClasseSAJ
         '
-        Me.mskcdClasseSAJ.Alignment = PrilaLio.BravoVexAlignment.su_AlignRight
+        Me.mskcdClasseSAJ.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskcdClasseSAJ.Caption = "Código TJ:"
         Me.mskcdClasseSAJ.ConsiderNullAsZero = False
         Me.mskcdClasseSAJ.DataType = PrilaLio.BravoVexDataType.Numeric
@@ -176,7 +176,7 @@ Partial Class frmTipoAcao
         Me.mskcdClasseSAJ.Location = New System.Drawing.Point(36, 140)
         Me.mskcdClasseSAJ.Mask = "#######0"
         Me.mskcdClasseSAJ.Name = "mskcdClasseSAJ"
-        Me.mskcdClasseSAJ.Scrollbars = PrilaLio.BravoVexScrollbars.ssbNone
+        Me.mskcdClasseSAJ.Scrollbars = PrilaLio.BravoVexScrollbars.None
         Me.mskcdClasseSAJ.Size = New System.Drawing.Size(483, 19)
         Me.mskcdClasseSAJ.TabIndex = 4
         Me.mskcdClasseSAJ.Text = ""

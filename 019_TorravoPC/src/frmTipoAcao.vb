@@ -52,13 +52,13 @@ Trata_Erro:
         Else
             glbSQL = "Select * from SAJ_Classe where cdClasseSAJ = " & mskcdClasseSAJ.Text
             ' snpArea is reused here for the class lookup and is closed on both branches.
-            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.snp_PadRaiz, glbPlataforma, snpArea) Then
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpArea) Then
                 Exit Sub
             End If
             If Not snpArea.EOF Then
                 mskcdClasseSAJ.Description = snpArea("nmClasseSAJ").Value
             Else
-                Call supSMsgBox("Código TJ não cadastrado.", MB_ICONEXCLAMATION)
+                Call supSMsgBox("Código TJ não cadastrado.", vbExclamation)
                 Call supVoltaCampo(mskcdClasseSAJ)
                 snpArea.Close()
                 Exit Sub
@@ -90,11 +90,11 @@ Trata_Erro:
         glbSQL = glbSQL & " where cdAreaExecucaoFiscal = " & Val(mskCdArea.Text)
         glbSQL = glbSQL & " AND cdTipoAcaoExecucaoFiscal = " & Val(mskCdTipo.Text)
         ' With no target recordset, the result is read from glbSnapShot.
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.snp_PadRaiz, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) Then
             GoTo Trata_Erro
         End If
         If Not glbSnapShot.EOF Then
-            supSMsgBox("Exclusão não permitida. O tipo de ação está sendo utilizado na funcionalidade Customização do Sistema.", MB_ICONEXCLAMATION)
+            supSMsgBox("Exclusão não permitida. O tipo de ação está sendo utilizado na funcionalidade Customização do Sistema.", vbExclamation)
             supVoltaCampo(sbbButtonBar)
             VisualBasic6_Support.Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
             Exit Sub
@@ -108,7 +108,7 @@ Trata_Erro:
         'Se o registro foi excluído por outro usuário
         If ProcuraTipoAcao(mskCdArea.Text, mskCdTipo.Text) = "" Then
             ' The row vanished between loading and deleting, so nothing is deleted or logged.
-            supSMsgBox("M1227 - Registro foi excluído por outro usuário!", MB_ICONEXCLAMATION)
+            supSMsgBox("M1227 - Registro foi excluído por outro usuário!", vbExclamation)
         Else
 
             'Inicio de Transação
@@ -129,7 +129,7 @@ Trata_Erro:
             glbSQL = glbSQL & "CdArea = " & mskCdArea.Text
             glbSQL = glbSQL & " AND CdTipoAcao = " & mskCdTipo.Text
             ' A result greater than zero means the DELETE failed, and it is rolled back.
-            If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.snp_Executa, glbPlataforma) > 0 Then
+            If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) > 0 Then
                 supRollback()
             Else
                 supCommitTrans()
@@ -254,7 +254,7 @@ Trata_Erro:
 
             'Executa a transação de Inclusão ou Alteração do Tipo de Ação
 
-            If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.snp_Executa, glbPlataforma) > 0 Then
+            If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) > 0 Then
                 ' A result greater than zero counts as failure, so nothing is committed.
                 supRollback()
             Else
@@ -264,7 +264,7 @@ Trata_Erro:
 
         ' Tells the user the code was reassigned by the loop above.
         If locMsg <> "" Then
-            supSMsgBox(locMsg, MB_ICONINFORMATION)
+            supSMsgBox(locMsg, vbInformation)
         End If
 
         supLimpaForm(Me)
@@ -322,7 +322,7 @@ Trata_Erro:
                 Call supLimpaForm(Me)
         End Select
     End Sub
-    Private Sub frmTipoAcao_Shown(sender As System.Object, e As System.EventArgs)
+    Private Sub frmTipoAcao_Shown(sender As System.Object, e As System.EventArgs) Handles Me.Shown
         ' Without court integration, the form is shortened by 25 pixels to hide the class field,
         ' the field is disabled, and the form is re-centred.
         If Not glfPossuiIntegracaoSAJ Then
@@ -392,7 +392,7 @@ Trata_Erro:
 
         mskCdArea.Description = ProcuraArea(mskCdArea.Text)
         If mskCdArea.Description = "" Then
-            Call supSMsgBox("Área não cadastrada.", MB_ICONEXCLAMATION)
+            Call supSMsgBox("Área não cadastrada.", vbExclamation)
             Call supVoltaCampo(mskCdArea)
             Exit Sub
         End If
@@ -469,7 +469,7 @@ Trata_Erro:
             glbSQL = glbSQL & " AND cdTipoAcao = " & mskCdTipo.Text
             ' A result greater than zero is treated as a query failure and sent to the handler as
             ' error 32000.
-            If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.snp_PadRaiz, glbPlataforma) > 0 Then
+            If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) > 0 Then
                 Err.Raise(32000)
             End If
 
@@ -512,7 +512,7 @@ Trata_Erro:
         ' False otherwise.
         procuraIntegridade = True
         glbSQL = "SELECT CDSUBASSUNTO FROM " & PNMTABELA & " WHERE CDASSUNTO = " & PASSUNTO & " AND CDSUBASSUNTO = " & PSUBASSUNTO
-        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.snp_PadRaiz, glbPlataforma) > 0 Then
+        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) > 0 Then
             Err.Raise(32000)
         End If
 
@@ -540,7 +540,7 @@ Trata_Erro:
         Dim locSQL As String
         locSQL = "Select Max(cdTipoAcao) as MaxCdTipoAcao from TipoAcao where cdArea = " & mskCdArea.Text
         ProxSequencia = 1
-        If supCreateRecordset(locSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.snp_PadRaiz, glbPlataforma) > 0 Then
+        If supCreateRecordset(locSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) > 0 Then
             Err.Raise(32000)
         End If
         If Not IsNull(glbSnapShot("MaxcdTipoAcao")) Then

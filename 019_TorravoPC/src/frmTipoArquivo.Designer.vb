@@ -60,10 +60,10 @@ Partial Class frmTipoArquivo
         '
         'mskcdArquivo
         '
-        Me.mskcdArquivo.Alignment = PrilaLio.BravoVexAlignment.R
+        Me.mskcdArquivo.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskcdArquivo.Caption = "Código:"
         Me.mskcdArquivo.ConsiderNullAsZero = false
-        Me.mskcdArquivo.DataType = PrilaLio.BravoVexDataType.Int15
+        Me.mskcdArquivo.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskcdArquivo.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0,Byte))
         Me.mskcdArquivo.HelpButton = true
         Me.mskcdArquivo.Location = New System.Drawing.Point(36, 46)

@@ -83,7 +83,7 @@ Partial Friend Class frmTipoArquivo
         glbSQL = "Select * from TipoArquivo where cdArquivo=" & Val(mskcdArquivo.Text)
         ' The row is read again inside the transaction, so a delete by another user since the
         ' lookup is caught before anything is logged or removed.
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenDynaset, glbPlataforma, snpTipoArquivo) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpTipoArquivo) Then
             supRollback()
             GoTo DeuErro
         Else
@@ -123,7 +123,7 @@ Partial Friend Class frmTipoArquivo
             glbSQL = "Delete from TipoArquivo where cdArquivo = " & Val(mskcdArquivo.Text)
             ' Val returns the leading number of the text, or 0 when there is none. The "##" mask
             ' allows at most two digits, so the key is 0 to 99. Example: "07" becomes 7.
-            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.dbExecute, glbPlataforma) Then
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
                 supRollback()
                 GoTo DeuErro
             End If
@@ -226,7 +226,7 @@ ExclusaoErr:
             '****************************************************************
             ' VERIFICAR CODIGO INEXISTENTE _______________________________\
             glbSQL = "Select * from TipoArquivo where cdArquivo=" & Val(mskcdArquivo.Text)
-            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenDynaset, glbPlataforma, snpAux) Then
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpAux) Then
                 supRollback() ' Aborta transação
                 GoTo DeuErro
             Else
@@ -237,7 +237,7 @@ ExclusaoErr:
                 If Not snpAux.EOF Then
                     ' INCREMENTAR MASCARADO O CODIGO___________________\
                     glbSQL = "Select cdArquivo from TipoArquivo order by cdArquivo"
-                    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenDynaset, glbPlataforma, snpTipoArquivo) Then
+                    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpTipoArquivo) Then
                         supRollback() ' Aborta transação
                         GoTo DeuErro
                     Else
@@ -281,7 +281,7 @@ ExclusaoErr:
             glbSQL = glbSQL & ", " & Chr(34) & Trim(UCase(supDuplicaAspas(mskExtensao.Text))) & Chr(34)
             glbSQL = glbSQL & ")"
 
-            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.dbExecute, glbPlataforma) Then
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
                 supRollback() ' Aborta transação
                 GoTo DeuErro
             End If
@@ -307,7 +307,7 @@ ExclusaoErr:
             glbSQL = glbSQL & " WHERE "
             glbSQL = glbSQL & "cdArquivo = " & Val(mskcdArquivo.Text)
 
-            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.dbExecute, glbPlataforma) Then
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
                 supRollback() ' Aborta transação
                 GoTo DeuErro
             End If
@@ -542,7 +542,7 @@ Form_ErrorHandler:
 
         ' VERIFICAR EXISTENCIA NO CADASTRO ___________________________\
         glbSQL = "Select * from TipoArquivo where cdArquivo = " & Val(mskcdArquivo.Text)
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenDynaset, glbPlataforma, snpTipoArquivo) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpTipoArquivo) Then
             Exit Sub
         End If
 

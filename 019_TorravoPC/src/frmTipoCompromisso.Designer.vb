@@ -58,11 +58,11 @@ Partial Class frmTipoCompromisso
         '
         'mskcdCompromisso
         '
-        Me.mskcdCompromisso.Alignment = PrilaLio.BravoVexAlignment.taRightJustify
+        Me.mskcdCompromisso.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskcdCompromisso.AutoRedraw = True
         Me.mskcdCompromisso.Caption = "Código:"
         Me.mskcdCompromisso.ConsiderNullAsZero = False
-        Me.mskcdCompromisso.DataType = PrilaLio.BravoVexDataType.taNumeric
+        Me.mskcdCompromisso.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskcdCompromisso.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskcdCompromisso.HelpButton = True
         Me.mskcdCompromisso.KeyPreview = True

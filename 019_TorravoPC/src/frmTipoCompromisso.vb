@@ -74,7 +74,7 @@ Trata_Erro:
 		glbSQL = "Select * from TipoCompromisso where cdTipoCompromisso = " & locTipoCompromisso
 		glbSQL = glbSQL & " AND cdCompromisso = " & mskcdCompromisso.Text
 		
-		If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, SNP_TYPE_SNAPSHOT, glbPlataforma, snpTipoCompromisso) > 0 Then
+		If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpTipoCompromisso) > 0 Then
 			'limpa o form em caso de erro
 			supLimpaForm(Me)
 			Exit Sub
@@ -157,7 +157,7 @@ Trata_Erro:
 		glbSQL = glbSQL & locTipoCompromisso
 		glbSQL = glbSQL & " AND cdCompromisso = " & mskcdCompromisso.Text
 		
-		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, SNP_TYPE_COMMAND, glbPlataforma) Then
+		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
 			supRollback()
 		Else
 			supCommitTrans()
@@ -263,7 +263,7 @@ Trata_Erro:
             End If
             glbSQL = locSql
 
-            If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, SNP_TYPE_COMMAND, glbPlataforma) > 0 Then
+            If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) > 0 Then
                 supRollback()
             Else
                 supCommitTrans()
@@ -399,7 +399,7 @@ Trata_Erro:
 		locSQL = "Select Max(cdCompromisso) as MaxCdCompromisso from TipoCompromisso "
 		ProxSequencia = 1
 		locSQL = locSQL & " WHERE cdTipoCompromisso = " & locTipoCompromisso
-		If supCreateRecordset(locSQL, 0, glbDatabase, glbDataBaseODBC, SNP_TYPE_SNAPSHOT, glbPlataforma) > 0 Then
+		If supCreateRecordset(locSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) > 0 Then
 			Call Err.Raise(32000)
 		End If
 		If Not IsNull(glbSnapShot("MaxCdCompromisso")) Then

@@ -72,7 +72,7 @@ Friend Class frmTipoCustas
             'Exclui Tipo de Custas
             glbSQL = "DELETE FROM TipoCustas WHERE CdTipoCustas = " & Val(mskCdTipoCustas.Text)
 
-            locResult = supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.Dynaset, glbPlataforma)
+            locResult = supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma)
             If locResult > 0 Then
                 Call supRollback()
             Else
@@ -200,7 +200,7 @@ L1:
             glbSQL = locSQLSAVE
             ' A result above zero means the statement failed. The transaction is then rolled back,
             ' so the log entry is not kept either.
-            locResult = supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.Dynaset, glbPlataforma)
+            locResult = supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma)
 
             If locResult > 0 Then
                 Call supRollback()
@@ -383,7 +383,7 @@ L0:
 
         glbSQL = "Select * from TipoCustas where cdTipoCustas=" & Val(mskCdTipoCustas.Text)
 
-        locResult = supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.Snapshot, glbPlataforma, snpTipoCustas)
+        locResult = supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpTipoCustas)
 
         If locResult > 0 Then
             supLimpaForm(Me)
@@ -439,7 +439,7 @@ L0:
 
         ProxSequencia = 1
 
-        locResult = supCreateRecordset(locSql, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.Snapshot, glbPlataforma)
+        locResult = supCreateRecordset(locSql, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma)
         If locResult > 0 Then
             ' A failed query is turned into an error so the shared handler below deals with it.
             Err.Raise(32000)

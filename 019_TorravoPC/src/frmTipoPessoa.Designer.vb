@@ -55,7 +55,7 @@ Partial Class frmTipoPessoa
         Me.mskinTipoPessoa.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskinTipoPessoa.Caption = "Código:"
         Me.mskinTipoPessoa.ConsiderNullAsZero = False
-        Me.mskinTipoPessoa.DataType = PrilaLio.BravoVexDataType.Integer
+        Me.mskinTipoPessoa.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskinTipoPessoa.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskinTipoPessoa.HelpButton = True
         Me.mskinTipoPessoa.Location = New System.Drawing.Point(36, 46)

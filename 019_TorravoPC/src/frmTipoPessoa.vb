@@ -27,7 +27,7 @@ Friend Class frmTipoPessoa
         supBeginTrans()
 
         glbSQL = "Select * from TipoPessoa where intipoPessoa=" & mskinTipoPessoa.Text
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.DbOpenDynamic, glbPlataforma, snpTipoPessoa) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpTipoPessoa) Then
             Call supRollback()
             GoTo Sair
         End If
@@ -49,7 +49,7 @@ Friend Class frmTipoPessoa
         End If
 
         glbSQL = "Delete from TipoPessoa where inTipoPessoa = " & mskinTipoPessoa.Text
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.DbExecSQLDirect, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             Call supRollback()
             GoTo Sair
         End If
@@ -94,13 +94,13 @@ TrataErro:
         Screen6.MousePointer = 11
         If Not locAlterou Then
             glbSQL = "Select * from TipoPessoa where inTipoPessoa=" & mskinTipoPessoa.Text
-            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.DbOpenDynamic, glbPlataforma, snpTipoPessoa) Then Call supRollback() : GoTo Sair
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpTipoPessoa) Then Call supRollback() : GoTo Sair
             ' If the proposed code is already taken, the code is replaced by the highest stored
             ' code plus one. For example, with 51..53 stored and 53 on screen, the row is saved as
             ' 54 and the user is told.
             If snpTipoPessoa.EOF = False Then
                 glbSQL = "Select inTipoPessoa from TipoPessoa order by inTipoPessoa"
-                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.DbOpenDynamic, glbPlataforma, Me.snpTipoPessoa) Then Call supRollback() : GoTo Sair
+                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_DYNAMIC, glbPlataforma, Me.snpTipoPessoa) Then Call supRollback() : GoTo Sair
                 If Me.snpTipoPessoa.EOF = False Then
                     Me.snpTipoPessoa.MoveLast(0)
                     If (Me.snpTipoPessoa("inTipoPessoa").Value + 1 <> Val(mskinTipoPessoa.Text)) Then
@@ -127,7 +127,7 @@ TrataErro:
             glbSQL = glbSQL & ", " & Chr(34) & supDuplicaAspas(mskdsTipoPessoa.Text) & Chr(34)
             glbSQL = glbSQL & ")"
 
-            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.DbExecSQLDirect, glbPlataforma) Then
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
                 Call supRollback() : GoTo Sair
             End If
         Else
@@ -142,7 +142,7 @@ TrataErro:
             glbSQL = glbSQL & " WHERE "
             glbSQL = glbSQL & "intipoPessoa = " & mskinTipoPessoa.Text
 
-            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.DbExecSQLDirect, glbPlataforma) Then
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
                 Call supRollback()
                 GoTo Sair
             End If
@@ -216,7 +216,7 @@ TrataErro:
         mskinTipoPessoa.Enabled = True
         If mskinTipoPessoa.Text = "" Then
             glbSQL = "Select MAX(inTipoPessoa) AS MaxTipoPessoa from TipoPessoa"
-            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.DbOpenDynamic, glbPlataforma, snpTipoPessoa) Then Exit Function
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpTipoPessoa) Then Exit Function
             If snpTipoPessoa.EOF Then
                 ProxSequencia = 1
             ElseIf snpTipoPessoa("MaxTipoPessoa").Value < 51 Then
@@ -294,7 +294,7 @@ TrataErro:
         Screen6.MousePointer = 11
 
         glbSQL = "Select * from TipoPessoa where inTipoPessoa = " & mskinTipoPessoa.Text
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.DbOpenDynamic, glbPlataforma, snpTipoPessoa) Then Exit Sub
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpTipoPessoa) Then Exit Sub
         If snpTipoPessoa.EOF = False Then
             mskdsTipoPessoa.Text = snpTipoPessoa("dsTipoPessoa").Value
             locAlterou = True

@@ -53,7 +53,7 @@ Partial Class frmTipoPrefixoPasta
         Me.mskcdTipoPrefixoPasta.Alignment = PrilaLio.BravoVexAlignment.Center
         Me.mskcdTipoPrefixoPasta.Caption = "Código:"
         Me.mskcdTipoPrefixoPasta.ConsiderNullAsZero = False
-        Me.mskcdTipoPrefixoPasta.DataType = PrilaLio.BravoVexDataType.Number
+        Me.mskcdTipoPrefixoPasta.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskcdTipoPrefixoPasta.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskcdTipoPrefixoPasta.HelpButton = True
         Me.mskcdTipoPrefixoPasta.Location = New System.Drawing.Point(36, 46)

@@ -36,7 +36,7 @@ Friend Class frmTipoPrefixoPasta
         supBeginTrans()
 
         glbSQL = "DELETE FROM TipoPrefixoPasta WHERE cdTipoPrefixoPasta = " & mskcdTipoPrefixoPasta.Text
-        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, TipoRecordset.UltimaPlataforma, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
 
             supRollback() 'Desfaz Transação de Banco
         Else
@@ -121,7 +121,7 @@ Erro_sbbButtonBar_Exclui:
             glbSQL = glbSQL & mskcdTipoPrefixoPasta.Text
             glbSQL = glbSQL & ", """ & supDuplicaAspas(mskdsTipoPrefixoPasta.Text) & """"
             glbSQL = glbSQL & ")"
-            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.UltimaPlataforma, glbPlataforma) Then
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
 
                 supRollback() 'Desfaz Transação de Banco
                 GoTo Continua
@@ -131,7 +131,7 @@ Erro_sbbButtonBar_Exclui:
             glbSQL = glbSQL & "dsTipoPrefixoPasta = """ & supDuplicaAspas(mskdsTipoPrefixoPasta.Text) & """"
             glbSQL = glbSQL & " WHERE "
             glbSQL = glbSQL & "cdTipoPrefixoPasta = " & mskcdTipoPrefixoPasta.Text
-            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.UltimaPlataforma, glbPlataforma) Then
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
 
                 supRollback() 'Desfaz Transação de Banco
                 GoTo Continua

@@ -42,7 +42,7 @@ Partial Class frmTpDiversaPetIntermediaria
         '
         Me.msktpDiversa.Caption = "Tipo Diversa:"
         Me.msktpDiversa.ConsiderNullAsZero = False
-        Me.msktpDiversa.DataType = PrilaLio.BravoVexDataType.suInteger
+        Me.msktpDiversa.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.msktpDiversa.DescriptionLength = 22
         Me.msktpDiversa.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.msktpDiversa.HelpButton = True

@@ -50,8 +50,8 @@ LB_Erro:
         msktpDiversa.Clear()
         mskcdPetInt.Clear()
 
-        sbbButtonBar.set_ButtonEnabled("Grava", False)
-        sbbButtonBar.set_ButtonEnabled("Exclui", False)
+        sbbButtonBar.ButtonEnabled("Grava") = False
+        sbbButtonBar.ButtonEnabled("Exclui") = False
 
         If Not PrimeiraVez Then
             Call supVoltaCampo(msktpDiversa)
@@ -118,7 +118,7 @@ LB_Erro:
             Exit Sub
         End If
 
-        sbbButtonBar.set_ButtonEnabled("Grava", True)
+        sbbButtonBar.ButtonEnabled("Grava") = True
 
         Exit Sub
 
@@ -185,7 +185,7 @@ LB_Erro:
         ' the SQL as a plain integer.
         glbSQL = "SELECT nmTipoDiversa FROM SAJ_TipoDiversa WHERE cdTipoDiversa = " & Val(msktpDiversa.Text)
 
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) Then
             GoTo LB_Erro
         End If
 
@@ -212,15 +212,15 @@ LB_Erro:
         glbSQL = glbSQL & "     AND FD_FORMATADOCUMENTO.nrSequencia     = SAJTipoDiversa_FDFormataDocumento.nrSequencia"
         glbSQL = glbSQL & " WHERE cdTipoDiversa = " & Val(msktpDiversa.Text)
 
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) Then
             GoTo LB_Erro
         End If
 
         ' Exclui is enabled only when a link already exists for this type. Grava relies on that
         ' flag to send an UPDATE instead of an INSERT. Only the first linked document is shown.
         If glbSnapShot.EOF = False Then
-            sbbButtonBar.set_ButtonEnabled("Exclui", True)
-            sbbButtonBar.set_ButtonEnabled("Grava", True)
+            sbbButtonBar.ButtonEnabled("Exclui") = True
+            sbbButtonBar.ButtonEnabled("Grava") = True
             mskcdPetInt.Text = glbSnapShot!dsDocumento.Value
         End If
 
@@ -266,7 +266,7 @@ LB_Erro:
         ' This removes every link row for the type, not only the document shown.
         glbSQL = "DELETE FROM SAJTipoDiversa_FDFormataDocumento WHERE cdTipoDiversa = " & Val(msktpDiversa.Text)
 
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Execute, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo LB_Erro
         End If
 
@@ -316,7 +316,7 @@ LB_Erro:
         ' literal.
         glbSQL = glbSQL & " WHERE dsDocumento = '" & supDuplicaAspas(mskcdPetInt.Text) & "'"
 
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) Then
             GoTo LB_Erro
         End If
         
@@ -330,7 +330,7 @@ LB_Erro:
         Call supBeginTrans()
         
         ' Exclui being enabled means msktpDiversa_Leave found an existing link for this type.
-        If sbbButtonBar.get_ButtonEnabled("Exclui") Then
+        If sbbButtonBar.ButtonEnabled("Exclui") Then
         
             glbSQL = "UPDATE SAJTipoDiversa_FDFormataDocumento SET"
 
@@ -363,7 +363,7 @@ LB_Erro:
         
         End If
 
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Execute, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) Then
             GoTo LB_Erro
         End If
 

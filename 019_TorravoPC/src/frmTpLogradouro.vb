@@ -24,7 +24,7 @@ Partial Friend Class frmTpLogradouro
         ' Stays 1 when the table is empty, because Max returns Null then; otherwise it is the
         ' highest code + 1, e.g. 12 gives 13.
         ProxSequencia = 1
-        If supCreateRecordset(locSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma) > 0 Then
+        If supCreateRecordset(locSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) > 0 Then
             Err.Raise(32000)
         End If
         If Not IsNull(glbSnapShot("MaxcdTpLogradouro")) Then
@@ -75,7 +75,7 @@ TrataErro:
 
         ' The record is read again inside the transaction, so a row removed by someone else since
         ' it was loaded is caught here.
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma, snpTipoLograd) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpTipoLograd) Then
             supRollback()
             GoTo RotErro
         End If
@@ -96,7 +96,7 @@ TrataErro:
 
             glbSQL = "Delete from TipoLogradouro where cdTpLogradouro=" & mskCdTipoLograd.Text
 
-            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Table, glbPlataforma) Then
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
                 supRollback()
                 GoTo RotErro
             End If
@@ -187,7 +187,7 @@ TrataErro:
             If locAlterou = 0 Then
                 '*** Validando Código digitado.
                 glbSQL = "Select * from TipoLogradouro where cdTpLogradouro=" & mskCdTipoLograd.Text
-                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma, snpTemp) Then
+                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpTemp) Then
                     Call supRollback()
                     GoTo RotErro
                 Else
@@ -198,7 +198,7 @@ TrataErro:
                         ' last row of this ordered query holds the highest code, and the code is
                         ' moved to highest + 1; e.g. codes 1 to 7 exist and 5 was typed, so the
                         ' record is saved as 8.
-                        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma, snpTipoLograd) Then
+                        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpTipoLograd) Then
                             Call supRollback()
                             GoTo RotErro
                         End If
@@ -218,7 +218,7 @@ TrataErro:
             End If
 
             glbSQL = "Select * from TipoLogradouro where cdTpLogradouro=" & mskCdTipoLograd.Text
-            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma, snpTipoLograd) Then
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpTipoLograd) Then
                 Call supRollback()
                 GoTo RotErro
             End If
@@ -250,7 +250,7 @@ TrataErro:
 
                 glbSQL = glbSQL & ")"
 
-                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Table, glbPlataforma) Then
+                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
                     supRollback()
                     GoTo RotErro
                 End If
@@ -270,7 +270,7 @@ TrataErro:
 
                 glbSQL = glbSQL & " WHERE cdTpLogradouro = " & mskCdTipoLograd.Text
 
-                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Table, glbPlataforma) Then
+                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
                     supRollback()
                     GoTo RotErro
                 End If
@@ -453,7 +453,7 @@ TrataErro:
 
         glbSQL = "Select * from TipoLogradouro where cdTpLogradouro = " & mskCdTipoLograd.Text
 
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma, snpTipoLograd) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpTipoLograd) Then
             Exit Sub
         End If
 

@@ -46,7 +46,7 @@ Friend Class frmUnidadeFederacao
                  "where sgUF=""" & supDuplicaAspas(msksguf.Text) & """"
 
         If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC,
-                                  dbReadOnly, glbPlataforma, snpRecordset) Then
+                                  TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpRecordset) Then
             supRollback()
             GoTo sai_exclui
         End If
@@ -78,7 +78,7 @@ Friend Class frmUnidadeFederacao
                  "where sgUF=""" & supDuplicaAspas(msksguf.Text) & """"
 
         If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC,
-                                  dbExecuteSQL, glbPlataforma) Then
+                                  TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             supRollback()
             GoTo sai_exclui
         End If
@@ -143,7 +143,7 @@ trata_erro:
                      "where sgUF=""" & supDuplicaAspas(msksguf.Text) & """"
 
             If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC,
-                                      dbReadOnly, glbPlataforma, snpVerifica) Then
+                                      TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpVerifica) Then
                 supRollback()
                 GoTo sai_grava
             End If
@@ -165,7 +165,7 @@ trata_erro:
                  "where sgUF=""" & supDuplicaAspas(Trim(msksguf.Text)) & """"
 
         If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC,
-                                  dbReadOnly, glbPlataforma, snpMunicipio) Then
+                                  TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpMunicipio) Then
             supRollback()
             GoTo sai_grava
         End If
@@ -198,7 +198,7 @@ trata_erro:
             glbSQL = glbSQL & ")"
 
             If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC,
-                                      dbExecuteSQL, glbPlataforma) Then
+                                      TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
                 snpMunicipio.Close()
                 supRollback()
                 GoTo sai_grava
@@ -225,7 +225,7 @@ trata_erro:
             glbSQL = glbSQL & "sgUF = """ & supDuplicaAspas(msksguf.Text) & """"
 
             If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC,
-                                      dbExecuteSQL, glbPlataforma) Then
+                                      TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
                 snpMunicipio.Close()
                 supRollback()
                 GoTo sai_grava
@@ -447,7 +447,7 @@ trata_erro:
                  "where SgUF=""" & supDuplicaAspas(msksguf.Text) & """"
 
         If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC,
-                                  dbReadOnly, glbPlataforma, snpMunicipio) Then
+                                  TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpMunicipio) Then
             Screen6.MousePointer = MousePointerConstants.vbDefault
             Exit Sub
         End If

@@ -23,6 +23,7 @@ Partial Class frmVara
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container()
+        Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmVara))
         Me.imgEmail = New PrilaLio.SUImageList()
         Me.picEmailHabilitado = New PrilaLio.SUPictureBox()
@@ -92,7 +93,7 @@ Partial Class frmVara
         Me.mskcdServentiaTJ.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskcdServentiaTJ.Caption = "Código TJ:"
         Me.mskcdServentiaTJ.ConsiderNullAsZero = False
-        Me.mskcdServentiaTJ.DataType = PrilaLio.BravoVexDataType.Inteiro
+        Me.mskcdServentiaTJ.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskcdServentiaTJ.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskcdServentiaTJ.Location = New System.Drawing.Point(8, 115)
         Me.mskcdServentiaTJ.Mask = "######"
@@ -119,7 +120,7 @@ Partial Class frmVara
         Me.mskcdVara.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskcdVara.Caption = "Vara:"
         Me.mskcdVara.ConsiderNullAsZero = False
-        Me.mskcdVara.DataType = PrilaLio.BravoVexDataType.Inteiro
+        Me.mskcdVara.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskcdVara.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskcdVara.HelpButton = True
         Me.mskcdVara.Location = New System.Drawing.Point(32, 67)
@@ -135,7 +136,7 @@ Partial Class frmVara
         Me.mskcdOrgao.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskcdOrgao.Caption = "Órgão:"
         Me.mskcdOrgao.ConsiderNullAsZero = False
-        Me.mskcdOrgao.DataType = PrilaLio.BravoVexDataType.Inteiro
+        Me.mskcdOrgao.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskcdOrgao.DescriptionLength = 25
         Me.mskcdOrgao.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskcdOrgao.HelpButton = True
@@ -204,9 +205,9 @@ Partial Class frmVara
         Me.trgJuiz.HeaderBackColor = System.Drawing.SystemColors.InactiveCaption
         Me.trgJuiz.Layouts.Add(Me.trgJuiz_L01)
         Me.trgJuiz.Layouts.Add(Me.trgJuiz_L02)
-        Me.trgJuiz.LineInsertType = PrilaLio.SUGridLineInsertType.Bottom
+        Me.trgJuiz.LineInsertType = PrilaLio.SUGridLineInsertType.[Default]
         Me.trgJuiz.Location = New System.Drawing.Point(11, 182)
-        Me.trgJuiz.MarqueeStyle = PrilaLio.SUGridMarqueeStyle.HeaderDataRows
+        Me.trgJuiz.MarqueeStyle = PrilaLio.SUGridMarqueeStyle.Row
         Me.trgJuiz.Name = "trgJuiz"
         Me.trgJuiz.RemoveEmptyRowOnExit = True
         Me.trgJuiz.Size = New System.Drawing.Size(433, 70)
@@ -220,15 +221,15 @@ Partial Class frmVara
         'trgJuiz_L01C01
         '
         Me.trgJuiz_L01C01.Alignment = PrilaLio.SUGridAlignment.Right
-        Me.trgJuiz_L01C01.ColumnType = PrilaLio.SUGridColumnType.Text
-        Me.trgJuiz_L01C01.DataType = PrilaLio.SUGridColumnDataType.Inteiro
+        Me.trgJuiz_L01C01.ColumnType = PrilaLio.SUGridColumnType.Unbound
+        Me.trgJuiz_L01C01.DataType = PrilaLio.SUGridColumnDataType.Numeric
         Me.trgJuiz_L01C01.Editable = True
         Me.trgJuiz_L01C01.FetchAttributes = False
         Me.trgJuiz_L01C01.Field = ""
-        Me.trgJuiz_L01C01.FontStyle = PrilaLio.SUGridFontStyle.Regular
+        Me.trgJuiz_L01C01.FontStyle = PrilaLio.SUGridFontStyle.Normal
         Me.trgJuiz_L01C01.Header = "Código"
-        Me.trgJuiz_L01C01.HeaderAlign = PrilaLio.SUGridAlignment.Middle
-        Me.trgJuiz_L01C01.HeaderFontStyle = PrilaLio.SUGridFontStyle.Regular
+        Me.trgJuiz_L01C01.HeaderAlign = PrilaLio.SUGridAlignment.Center
+        Me.trgJuiz_L01C01.HeaderFontStyle = PrilaLio.SUGridFontStyle.Normal
         Me.trgJuiz_L01C01.HelpButton = True
         Me.trgJuiz_L01C01.HelpContextID = 0
         Me.trgJuiz_L01C01.LeaveIfEmpty = True
@@ -236,22 +237,22 @@ Partial Class frmVara
         Me.trgJuiz_L01C01.Length = 0
         Me.trgJuiz_L01C01.Mask = "#######"
         Me.trgJuiz_L01C01.Required = False
-        Me.trgJuiz_L01C01.VListType = PrilaLio.SUGridVListType.Normal
+        Me.trgJuiz_L01C01.VListType = PrilaLio.SUGridVListType.Text
         Me.trgJuiz_L01C01.Visible = True
         Me.trgJuiz_L01C01.Width = 12
         '
         'trgJuiz_L01C02
         '
         Me.trgJuiz_L01C02.Alignment = PrilaLio.SUGridAlignment.Left
-        Me.trgJuiz_L01C02.ColumnType = PrilaLio.SUGridColumnType.Text
-        Me.trgJuiz_L01C02.DataType = PrilaLio.SUGridColumnDataType.Inteiro
+        Me.trgJuiz_L01C02.ColumnType = PrilaLio.SUGridColumnType.Unbound
+        Me.trgJuiz_L01C02.DataType = PrilaLio.SUGridColumnDataType.Numeric
         Me.trgJuiz_L01C02.Editable = False
         Me.trgJuiz_L01C02.FetchAttributes = False
         Me.trgJuiz_L01C02.Field = ""
-        Me.trgJuiz_L01C02.FontStyle = PrilaLio.SUGridFontStyle.Regular
+        Me.trgJuiz_L01C02.FontStyle = PrilaLio.SUGridFontStyle.Normal
         Me.trgJuiz_L01C02.Header = "Nome do Magistrado"
-        Me.trgJuiz_L01C02.HeaderAlign = PrilaLio.SUGridAlignment.Middle
-        Me.trgJuiz_L01C02.HeaderFontStyle = PrilaLio.SUGridFontStyle.Regular
+        Me.trgJuiz_L01C02.HeaderAlign = PrilaLio.SUGridAlignment.Center
+        Me.trgJuiz_L01C02.HeaderFontStyle = PrilaLio.SUGridFontStyle.Normal
         Me.trgJuiz_L01C02.HelpButton = False
         Me.trgJuiz_L01C02.HelpContextID = 0
         Me.trgJuiz_L01C02.LeaveIfEmpty = False
@@ -259,7 +260,7 @@ Partial Class frmVara
         Me.trgJuiz_L01C02.Length = 5
         Me.trgJuiz_L01C02.Mask = "&&&&&"
         Me.trgJuiz_L01C02.Required = False
-        Me.trgJuiz_L01C02.VListType = PrilaLio.SUGridVListType.Normal
+        Me.trgJuiz_L01C02.VListType = PrilaLio.SUGridVListType.Text
         Me.trgJuiz_L01C02.Visible = True
         Me.trgJuiz_L01C02.Width = 18
         '
@@ -271,16 +272,16 @@ Partial Class frmVara
         '
         'trgJuiz_L02C01
         '
-        Me.trgJuiz_L02C01.Alignment = PrilaLio.SUGridAlignment.Middle
-        Me.trgJuiz_L02C01.ColumnType = PrilaLio.SUGridColumnType.Text
-        Me.trgJuiz_L02C01.DataType = PrilaLio.SUGridColumnDataType.Inteiro
+        Me.trgJuiz_L02C01.Alignment = PrilaLio.SUGridAlignment.Center
+        Me.trgJuiz_L02C01.ColumnType = PrilaLio.SUGridColumnType.Unbound
+        Me.trgJuiz_L02C01.DataType = PrilaLio.SUGridColumnDataType.Numeric
         Me.trgJuiz_L02C01.Editable = True
         Me.trgJuiz_L02C01.FetchAttributes = False
         Me.trgJuiz_L02C01.Field = ""
-        Me.trgJuiz_L02C01.FontStyle = PrilaLio.SUGridFontStyle.Regular
+        Me.trgJuiz_L02C01.FontStyle = PrilaLio.SUGridFontStyle.Normal
         Me.trgJuiz_L02C01.Header = "Órgão"
-        Me.trgJuiz_L02C01.HeaderAlign = PrilaLio.SUGridAlignment.Middle
-        Me.trgJuiz_L02C01.HeaderFontStyle = PrilaLio.SUGridFontStyle.Regular
+        Me.trgJuiz_L02C01.HeaderAlign = PrilaLio.SUGridAlignment.Center
+        Me.trgJuiz_L02C01.HeaderFontStyle = PrilaLio.SUGridFontStyle.Normal
         Me.trgJuiz_L02C01.HelpButton = True
         Me.trgJuiz_L02C01.HelpContextID = 0
         Me.trgJuiz_L02C01.LeaveIfEmpty = False
@@ -288,22 +289,22 @@ Partial Class frmVara
         Me.trgJuiz_L02C01.Length = 5
         Me.trgJuiz_L02C01.Mask = "##"
         Me.trgJuiz_L02C01.Required = False
-        Me.trgJuiz_L02C01.VListType = PrilaLio.SUGridVListType.Normal
+        Me.trgJuiz_L02C01.VListType = PrilaLio.SUGridVListType.Text
         Me.trgJuiz_L02C01.Visible = True
         Me.trgJuiz_L02C01.Width = 15
         '
         'trgJuiz_L02C02
         '
-        Me.trgJuiz_L02C02.Alignment = PrilaLio.SUGridAlignment.Middle
-        Me.trgJuiz_L02C02.ColumnType = PrilaLio.SUGridColumnType.Text
-        Me.trgJuiz_L02C02.DataType = PrilaLio.SUGridColumnDataType.Inteiro
+        Me.trgJuiz_L02C02.Alignment = PrilaLio.SUGridAlignment.Center
+        Me.trgJuiz_L02C02.ColumnType = PrilaLio.SUGridColumnType.Unbound
+        Me.trgJuiz_L02C02.DataType = PrilaLio.SUGridColumnDataType.Numeric
         Me.trgJuiz_L02C02.Editable = True
         Me.trgJuiz_L02C02.FetchAttributes = False
         Me.trgJuiz_L02C02.Field = ""
-        Me.trgJuiz_L02C02.FontStyle = PrilaLio.SUGridFontStyle.Regular
+        Me.trgJuiz_L02C02.FontStyle = PrilaLio.SUGridFontStyle.Normal
         Me.trgJuiz_L02C02.Header = "Vara"
-        Me.trgJuiz_L02C02.HeaderAlign = PrilaLio.SUGridAlignment.Middle
-        Me.trgJuiz_L02C02.HeaderFontStyle = PrilaLio.SUGridFontStyle.Regular
+        Me.trgJuiz_L02C02.HeaderAlign = PrilaLio.SUGridAlignment.Center
+        Me.trgJuiz_L02C02.HeaderFontStyle = PrilaLio.SUGridFontStyle.Normal
         Me.trgJuiz_L02C02.HelpButton = True
         Me.trgJuiz_L02C02.HelpContextID = 0
         Me.trgJuiz_L02C02.LeaveIfEmpty = False
@@ -311,22 +312,22 @@ Partial Class frmVara
         Me.trgJuiz_L02C02.Length = 5
         Me.trgJuiz_L02C02.Mask = "##"
         Me.trgJuiz_L02C02.Required = False
-        Me.trgJuiz_L02C02.VListType = PrilaLio.SUGridVListType.Normal
+        Me.trgJuiz_L02C02.VListType = PrilaLio.SUGridVListType.Text
         Me.trgJuiz_L02C02.Visible = True
         Me.trgJuiz_L02C02.Width = 15
         '
         'trgJuiz_L02C03
         '
-        Me.trgJuiz_L02C03.Alignment = PrilaLio.SUGridAlignment.Middle
-        Me.trgJuiz_L02C03.ColumnType = PrilaLio.SUGridColumnType.Text
-        Me.trgJuiz_L02C03.DataType = PrilaLio.SUGridColumnDataType.Texto
+        Me.trgJuiz_L02C03.Alignment = PrilaLio.SUGridAlignment.Center
+        Me.trgJuiz_L02C03.ColumnType = PrilaLio.SUGridColumnType.Unbound
+        Me.trgJuiz_L02C03.DataType = PrilaLio.SUGridColumnDataType.Alphanumeric
         Me.trgJuiz_L02C03.Editable = True
         Me.trgJuiz_L02C03.FetchAttributes = False
         Me.trgJuiz_L02C03.Field = ""
-        Me.trgJuiz_L02C03.FontStyle = PrilaLio.SUGridFontStyle.Regular
+        Me.trgJuiz_L02C03.FontStyle = PrilaLio.SUGridFontStyle.Normal
         Me.trgJuiz_L02C03.Header = "Pessoa"
-        Me.trgJuiz_L02C03.HeaderAlign = PrilaLio.SUGridAlignment.Middle
-        Me.trgJuiz_L02C03.HeaderFontStyle = PrilaLio.SUGridFontStyle.Regular
+        Me.trgJuiz_L02C03.HeaderAlign = PrilaLio.SUGridAlignment.Center
+        Me.trgJuiz_L02C03.HeaderFontStyle = PrilaLio.SUGridFontStyle.Normal
         Me.trgJuiz_L02C03.HelpButton = False
         Me.trgJuiz_L02C03.HelpContextID = 0
         Me.trgJuiz_L02C03.LeaveIfEmpty = False
@@ -334,7 +335,7 @@ Partial Class frmVara
         Me.trgJuiz_L02C03.Length = 5
         Me.trgJuiz_L02C03.Mask = "#"
         Me.trgJuiz_L02C03.Required = False
-        Me.trgJuiz_L02C03.VListType = PrilaLio.SUGridVListType.Normal
+        Me.trgJuiz_L02C03.VListType = PrilaLio.SUGridVListType.Text
         Me.trgJuiz_L02C03.Visible = True
         Me.trgJuiz_L02C03.Width = 15
         '
@@ -420,4 +421,5 @@ Partial Class frmVara
     Public WithEvents mskdsEmail As PrilaLio.BravoVex
     Public WithEvents Label4 As PrilaLio.SULabel
     Public WithEvents imgEmail_Control As System.Windows.Forms.ImageList
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
 End Class

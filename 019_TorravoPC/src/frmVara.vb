@@ -55,7 +55,7 @@ Friend Class frmVara
         glbSQL = "Select nmPessoa from Pessoa where cdPessoa =" & parPessoa
         ' Only persons with inJuiz = "S" are found. The literal is delimited with double quotes.
         glbSQL = glbSQL & " AND inJuiz = " & Chr(34) & "S" & Chr(34)
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.giSnapShot, glbPlataforma, snpPessoa) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpPessoa) Then
             ' If the query cannot be opened the function returns Nothing. The callers' = "" tests
             ' treat this the same as not found.
             Exit Function
@@ -156,7 +156,7 @@ ExcluiLinha_Error:
         glbSQL = glbSQL & " where cdOrgao =" & mskcdOrgao.Text
         glbSQL = glbSQL & " AND cdVara =" & mskcdVara.Text
         glbSQL = glbSQL & " order by cdOrgao"
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.giSnapShot, glbPlataforma, snpJuizVara) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpJuizVara) Then
             Exit Sub
         End If
         ' Grava is enabled even when no judges are found, so a division can be saved with only the
@@ -225,7 +225,7 @@ Carrega_TrueGrid_Error:
         funVerificaTJ = False
 
         glbSQL = "SELECT * FROM Vara WHERE " & "cdServentiaTJ = " & mskcdServentiaTJ.Text
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.giSnapShot, glbPlataforma, snpVara) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpVara) Then
             Exit Function
         End If
         ' Only the first matching row is compared with the orgao and vara on screen.
@@ -376,7 +376,7 @@ IncluiNovaLinha_Error:
             glbSQL = "Delete from JuizVara WHERE cdOrgao = " & mskcdOrgao.Text
             glbSQL = glbSQL _
                             & " AND cdVara = " & mskcdVara.Text
-            If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.giINSERTDELETE_SQL, glbPlataforma) > 0 Then
+            If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) > 0 Then
                 Call supRollback()
                 GoTo sbbButtonBar_Exclui_Fim
             End If
@@ -386,7 +386,7 @@ IncluiNovaLinha_Error:
                             & "cdOrgao = " & mskcdOrgao.Text
             glbSQL = glbSQL _
                             & " AND cdVara = " & mskcdVara.Text
-            If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.giINSERTDELETE_SQL, glbPlataforma) > 0 Then
+            If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) > 0 Then
                 Call supRollback()
                 GoTo sbbButtonBar_Exclui_Fim
             End If
@@ -526,14 +526,14 @@ sbbButtonBar_Exclui_Error:
         End If
         glbSQL = locSqlCapturado
         '*** GRAVA A INCLUSÃO/ALTERAÇÃO NA TABELA ***
-        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.giINSERTDELETE_SQL, glbPlataforma) > 0 Then
+        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_DYNASET, glbPlataforma) > 0 Then
             Call supRollback()
             GoTo sbbButtonBar_Grava_Fim
         End If
         'apaga os juízes da vara. Depois re-insere a partir do array.
         glbSQL = "Delete from JuizVara WHERE cdOrgao = " & mskcdOrgao.Text
         glbSQL = glbSQL & " AND cdVara = " & mskcdVara.Text
-        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.giINSERTDELETE_SQL, glbPlataforma) > 0 Then
+        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) > 0 Then
             Call supRollback()
             GoTo sbbButtonBar_Grava_Fim
         End If
@@ -558,7 +558,7 @@ sbbButtonBar_Exclui_Error:
             glbSQL = glbSQL & ")"
 
             '*** GRAVA A INCLUSÃO/ALTERAÇÃO NA TABELA ***
-            If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.giINSERTDELETE_SQL, glbPlataforma) > 0 Then
+            If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) > 0 Then
                 supRollback()
                 GoTo sbbButtonBar_Grava_Fim
             End If
@@ -958,7 +958,7 @@ mskcdVara_Enter_Error:
         glbSQL = glbSQL & " AND cdVara = " & mskcdVara.Text
 
         'Executa o SQL.
-        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.giSnapShot, glbPlataforma) > 0 Then
+        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) > 0 Then
             Err.Raise(32000)
         End If
 
@@ -1025,7 +1025,7 @@ mskcdVara_Leave_Error:
 
         Dim locSQL As String = "Select Max(cdVara) as MaxcdVara from Vara where cdOrgao = " & mskcdOrgao.Text
         ProxSequencia = 1  'passou pela rotina pela primeira vez
-        If supCreateRecordset(locSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.giSnapShot, glbPlataforma) > 0 Then
+        If supCreateRecordset(locSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) > 0 Then
             ' Raising 32000 routes a failed query into the error handler below.
             Err.Raise(32000)
         End If
@@ -1128,6 +1128,42 @@ trgJuiz_ClickButton_Error:
         '-----------------------------------------------------------------------------------
 
         Call IncluiNovaLinha()
+
+    End Sub
+#End Region
+
+#Region "Grid - Evento Fetch()"
+
+    Private Sub trgJuiz_Fetch(ByRef Row As Integer, ByRef col As Short, ByRef Value As String)
+        '-----------------------------------------------------------------------------------
+        ' EVENTO - trgJuiz_Fetch
+        ' DESCRIÇÃO --> Preenche as células do grid com a coleção locJuizVara
+        '-----------------------------------------------------------------------------------
+
+        On Error GoTo trgJuiz_Fetch_Error
+
+        Select Case col
+            Case 1
+                ' A blank row (code 0) shows an empty cell.
+                Value = If(locJuizVara(Row).cdPessoa = 0, "", CStr(locJuizVara(Row).cdPessoa))
+            Case 2
+                ' The name is read by the code, which the grid may have changed.
+                Value = If(locJuizVara(Row).cdPessoa = 0, "", funProcuraPessoa(CStr(locJuizVara(Row).cdPessoa)))
+        End Select
+
+        Exit Sub
+
+trgJuiz_Fetch_Error:
+
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
+        Select Case supVerificaErro(Err)
+            Case 1
+                Resume
+
+            Case 2
+                Call supLimpaForm(Me)
+                Exit Sub
+        End Select
 
     End Sub
 #End Region

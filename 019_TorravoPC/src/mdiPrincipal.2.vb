@@ -58,7 +58,7 @@ Partial Friend Class mdiPrincipal
     Private Sub mnuArqTabNivelSigilo_Click() Handles mnuArqTabNivelSigilo.Click
         On Error GoTo Err_mnuTabela_MotivoArquiva_Click
 
-        Dim objParametroSAJBLL As Global.IXRORA.Negocio.ParametroSAJBLL = New Global.IXRORA.Negocio.ParametroSAJBLL
+        Dim objParametroSAJBLL As ParametroSAJBLL = New ParametroSAJBLL
         Dim lbParametroNaoConfigurado As Boolean
 
         If objParametroSAJBLL.funPossuiIntegracaoTJE(lbParametroNaoConfigurado) = False Then
@@ -206,7 +206,7 @@ Err_mnuGeraCustaTaxaTJ_Click:
 
         If funPossuiIntegracaoSAJ() = False Then
 
-            Dim objParametroSAJBLL As Global.IXRORA.Negocio.ParametroSAJBLL = New Global.IXRORA.Negocio.ParametroSAJBLL
+            Dim objParametroSAJBLL As ParametroSAJBLL = New ParametroSAJBLL
             Dim lbParametroNaoConfigurado As Boolean
 
             If objParametroSAJBLL.funPossuiIntegracaoTJE(lbParametroNaoConfigurado) = False Then
@@ -509,7 +509,7 @@ Err_cmdConsultaCDA_Click:
         On Error GoTo Err_cmdAjuda_MouseDown
 
         If Button = vbLeftButton Then
-            ActiveControl.Value = True
+            CObj(ActiveControl).Value = True
         End If
 
         Exit Sub

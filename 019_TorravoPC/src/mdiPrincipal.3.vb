@@ -9,7 +9,7 @@ Imports VBLibrary.VBRUN
 Imports VisualBasic6_Support
 
 Partial Friend Class mdiPrincipal
-    Inherits SUMdiForm
+    Inherits PrilaLio.SUMdiForm
 
 
     ''' <summary>
@@ -168,7 +168,7 @@ TrataErro:
 
             ' If the recordset cannot be created, leave with parCancela still True. No message is
             ' shown here.
-            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.tpOPENFORWARDONLY, glbPlataforma, tlbTabela) Then Screen6.MousePointer = MousePointerConstants.vbDefault : Exit Sub
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, tlbTabela) Then Screen6.MousePointer = MousePointerConstants.vbDefault : Exit Sub
 
             ' A single row is enough to block the deletion, so only EOF is tested and no rows are
             ' counted.
@@ -185,7 +185,7 @@ TrataErro:
             glbSQL = "SELECT * FROM PROCESSOSFAVORITOS "
             glbSQL = glbSQL & " WHERE cdUsuario = " & CStr(parUsuario)
 
-            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.tpOPENFORWARDONLY, glbPlataforma, tlbTabela) Then Screen6.MousePointer = MousePointerConstants.vbDefault : Exit Sub
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, tlbTabela) Then Screen6.MousePointer = MousePointerConstants.vbDefault : Exit Sub
 
             If Not tlbTabela.EOF Then
                 supSMsgBox("Não é possível excluir o usuário. Existem vínculo deste usuário com um processo favorito!", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly)
@@ -349,13 +349,25 @@ TrataErro:
 
     End Sub
 
+    ''' <summary>hhctrl.ocx's command that opens a topic (dwData 0: the help file's default topic).</summary>
+    Private Const HH_DISPLAY_TOPIC As Integer = 0
+
+    ''' <summary>
+    ''' hhctrl.ocx's HtmlHelp for the one call the menu makes: Windows Forms opens the help file with
+    ''' the system's viewer. Returns 0, the handle HtmlHelp gives when it opens no window of its own.
+    ''' </summary>
+    Private Function HtmlHelp(ByVal hwndCaller As Integer, ByVal pszFile As String, ByVal uCommand As Integer, ByVal dwData As Integer) As Integer
+        System.Windows.Forms.Help.ShowHelp(Me, pszFile)
+        Return 0
+    End Function
+
     Private Sub mnuAjudaPCcetil_Click() Handles mnuAjudaPCcetil.Click
 
         On Error GoTo TrataErro
 
         ' HH_DISPLAY_TOPIC with 0 opens the default topic of the application's help file. The
         ' HtmlHelp result is kept in glbErro and not checked here.
-        glbErro = HtmlHelp(Me.hwnd, App6.HelpFile, HH_DISPLAY_TOPIC, 0)
+        glbErro = HtmlHelp(Me.Handle.ToInt32(), App6.HelpFile, HH_DISPLAY_TOPIC, 0)
 
         Exit Sub
 

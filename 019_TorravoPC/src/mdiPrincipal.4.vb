@@ -87,7 +87,7 @@ Erro:
 
         modRotinas.glbSQL = "Select nmUsuario, dsSenha from Usuario where cdUsuario = " & glbCdUsuario
 
-        If Not supCreateRecordset(modRotinas.glbSQL, 0, glbDatabase, glbDataBaseODBC, supBloqueioPessimista, glbPlataforma, reg) Then Exit Sub
+        If Not supCreateRecordset(modRotinas.glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, reg) Then Exit Sub
 
         If reg.EOF Then
             Call supSMsgBox("ERRO - Usuario Atual Não Encontrado", vbCritical)
@@ -405,7 +405,7 @@ Erro:
 
         On Error GoTo Erro1
 
-        If Not supCreateRecordset("Parametros", 0, glbDatabase, glbDataBaseODBC, supBloqueioPessimista, glbPlataforma, Reg) Then Exit Sub
+        If Not supCreateRecordset("Parametros", 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, Reg) Then Exit Sub
 
         supLePermissoesFuncao(mnuLicencaUso)
 
@@ -415,7 +415,7 @@ Erro:
 
         objSeguranca = Nothing
 
-        If Not supCreateRecordset("Parametros", 0, glbDatabase, glbDataBaseODBC, supBloqueioPessimista, glbPlataforma, oReg) Then Exit Sub
+        If Not supCreateRecordset("Parametros", 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, oReg) Then Exit Sub
 
         If Reg("NmPrefeitura").Value <> oReg("NmPrefeitura").Value Or
            Reg("NrSerie").Value <> oReg("NrSerie").Value Or

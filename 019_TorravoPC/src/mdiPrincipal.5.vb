@@ -632,7 +632,7 @@ Trata_Erro:
         glbSQL = "SELECT * from PessoaUsuario "
         glbSQL &= " WHERE cdUsuario = " & CStr(glbCdUsuario)
 
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Recordset, glbPlataforma, objRs2) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, objRs2) Then
             Exit Sub
         End If
 
@@ -640,7 +640,7 @@ Trata_Erro:
             glbSQL = "SELECT * from AgendaCustomizacao "
             glbSQL &= " WHERE cdPessoa = " & objRs2("cdPessoa").Value
 
-            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Recordset, glbPlataforma, objRs) Then
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, objRs) Then
                 Exit Sub
             End If
 

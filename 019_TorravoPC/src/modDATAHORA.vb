@@ -15,7 +15,7 @@ Module modDATAHORA
         'Qualquer erro - deixa data do microcomputador
         Try
 
-            If Not supCreateRecordset("select CONVERT(VARCHAR(10),GETDATE(),20) as dtServidor", dbFailOnError + dbSeeChanges, glbDatabase, glbDataBaseODBC, TipoRecordset.rsdkForwardOnly, glbPlataforma, rst) Then
+            If Not supCreateRecordset("select CONVERT(VARCHAR(10),GETDATE(),20) as dtServidor", 640, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, rst) Then
                 Exit Function
             End If
 
@@ -47,7 +47,7 @@ Module modDATAHORA
 
         txtSql = "select GETDATE() as dtServidor"
 
-        If Not supCreateRecordset(txtSql, dbFailOnError, glbDatabase, glbDataBaseODBC, TipoRecordset.rsdkForwardOnly, glbPlataforma, rst) Then
+        If Not supCreateRecordset(txtSql, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, rst) Then
             Exit Function
         End If
 
@@ -77,7 +77,7 @@ trata_erro:
 
         txtSql = "select CONVERT(VARCHAR(4),GETDATE(),20) as dtServidor"
 
-        If Not supCreateRecordset(txtSql, dbFailOnError, glbDatabase, glbDataBaseODBC, TipoRecordset.rsdkForwardOnly, glbPlataforma, rst) Then
+        If Not supCreateRecordset(txtSql, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, rst) Then
             Exit Function
         End If
 

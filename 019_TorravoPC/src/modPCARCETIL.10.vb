@@ -222,7 +222,7 @@ Partial Module modPCARCETIL
         glbSQL = glbSQL & " ELSE dbo.FUNFORMATACPFCNPJ(nrCNPJCPF, 1) END), '') AS nrCnpjCpfFormatado"
         glbSQL = glbSQL & " FROM Pessoa WHERE nrCNPJCPF = " & vtNrCnpjCpf.ToString(CultureInfo.InvariantCulture)
 
-        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.TP_DYNASET, glbPlataforma, vtCPFDuplicado) Then
+        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, vtCPFDuplicado) Then
 
             If Not vtCPFDuplicado.EOF Then
 
@@ -317,7 +317,7 @@ Partial Module modPCARCETIL
         glbSQL = glbSQL & ", ""M"""
         glbSQL = glbSQL & ")"
 
-        If supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.TP_SOMENTE_ESCRITA, glbPlataforma) = False Then
+        If supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) = False Then
 
             Exit Function
 
@@ -356,7 +356,7 @@ errotrata:
 
             glbSQL = "Select Top 1 * from " & parTabela & " with (TABLOCKX)"
 
-            If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.TP_SOMENTE_ESCRITA, glbPlataforma) = False Then
+            If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_DYNASET, glbPlataforma) = False Then
                 Exit Function
             End If
 
@@ -364,7 +364,7 @@ errotrata:
 
             glbSQL = "LOCK TABLE " & parTabela & " IN EXCLUSIVE MODE"
 
-            If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.TP_SOMENTE_ESCRITA, glbPlataforma) = False Then
+            If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_DYNASET, glbPlataforma) = False Then
                 Exit Function
             End If
 

@@ -56,7 +56,7 @@ Partial Module modPCARCETIL
             glbSQL = glbSQL & " cdTipoCadastro = " & Val(Trim(locRegDivida.cdTipoCadastro.Value))
 
             '     Tenta criar o recordset
-            If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.Consulta, glbPlataforma, y2) Then
+            If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, y2) Then
 
                 If y2.EOF = True Then
                     VB6FileMethods.FilePrintLine6(locNumArqLog, "ERRO - Tipo de Cadastro " & CStr(Val(Trim(locRegDivida.cdTipoCadastro.Value))) & " inexistente na tabela de TipoCadastro!")
@@ -75,7 +75,7 @@ Partial Module modPCARCETIL
                     glbSQL = glbSQL & " AND cdDivida = " & Val(Trim(locRegDivida.cdDivida.Value))
 
                     '        '     Tenta criar o recordset
-                    If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.Consulta, glbPlataforma, y1) Then
+                    If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, y1) Then
 
                         If y1.EOF = True Then
                             glbSQL = "INSERT INTO Divida (cdTipoCadastro, cdDivida, dsDivida,"
@@ -91,7 +91,7 @@ Partial Module modPCARCETIL
                             ' sets it, so a replace leaves that column as it is.
                             glbSQL = glbSQL & ", " & "null" & ")"
 
-                            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.Comando, glbPlataforma) Then
+                            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
                                 ' Each failure path closes y1 before jumping, because ERRO only
                                 ' sets the return value.
                                 y1.Close()
@@ -112,7 +112,7 @@ Partial Module modPCARCETIL
                                 glbSQL = glbSQL & " AND cdDivida = " & Val(Trim(locRegDivida.cdDivida.Value))
 
                                 '        '               Altera dados no Banco
-                                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.Comando, glbPlataforma) Then
+                                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
                                     y1.Close()
                                     GoTo ERRO
                                 End If
@@ -181,7 +181,7 @@ ERRO:
             glbSQL = "SELECT cdTipoCadastro FROM TipoCadastro WHERE cdTipoCadastro = " & Val(Trim(locRegTipoCadastro.cdTipoCadastro.Value))
 
             '     Tenta criar o recordset
-            If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.Consulta, glbPlataforma, y) Then
+            If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, y) Then
 
                 If y.EOF = True Then
                     glbSQL = "INSERT INTO TipoCadastro (cdTipoCadastro, dsTipoCadastro, naTipoCadastro)"
@@ -190,7 +190,7 @@ ERRO:
                     glbSQL = glbSQL & ", """ & supDuplicaAspas(Trim(locRegTipoCadastro.naTipoCadastro.Value)) & """"
                     glbSQL = glbSQL & ")"
 
-                    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.Comando, glbPlataforma) Then
+                    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
                         y.Close()
                         GoTo ERRO
                     End If
@@ -203,7 +203,7 @@ ERRO:
                         glbSQL = glbSQL & " WHERE cdTipoCadastro = " & Val(Trim(locRegTipoCadastro.cdTipoCadastro.Value))
 
                         '          '       Altera dados no Banco
-                        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.Comando, glbPlataforma) Then
+                        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
                             y.Close()
                             GoTo ERRO
                         End If
@@ -272,7 +272,7 @@ ERRO:
                 glbSQL = "SELECT cdMunicipio FROM Municipio WHERE cdMunicipio = " & Val(Trim(locRegLogradouro.cdMunicipio.Value))
 
                 '        Tenta criar o recordset
-                If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.Consulta, glbPlataforma, y2) Then
+                If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, y2) Then
 
                     ' A code that was given but is not in Municipio skips the street; it never
                     ' falls back to the default municipality.
@@ -315,7 +315,7 @@ ERRO:
             glbSQL = glbSQL & " AND cdLogradouro = " & Val(Trim(locRegLogradouro.CdLogradouro.Value))
 
             '     Tenta criar o recordset
-            If supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.Consulta, glbPlataforma, y1) Then
+            If supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, y1) Then
 
                 If y1.EOF = True Then
                     glbSQL = "INSERT INTO logradouro (cdMunicipio, cdLogradouro,"
@@ -327,7 +327,7 @@ ERRO:
                     glbSQL = glbSQL & ", """ & LannoLia.modTALMERIA.supDuplicaAspas(Trim(locRegLogradouro.nmAbreviado.Value)) & """"
                     glbSQL = glbSQL & ")"
 
-                    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.Comando, glbPlataforma) Then
+                    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
                         y1.Close()
                         GoTo ERRO
                     End If
@@ -343,7 +343,7 @@ ERRO:
                         glbSQL = glbSQL & " AND cdLogradouro = " & Val(Trim(locRegLogradouro.CdLogradouro.Value))
 
                         '           '       Altera dados no Banco
-                        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.Comando, glbPlataforma) Then
+                        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
                             y1.Close()
                             GoTo ERRO
                         End If
@@ -406,7 +406,7 @@ ERRO:
             glbSQL = "SELECT sgUf FROM UnidadeFederacao WHERE sgUf = """ & supDuplicaAspas(Trim(locRegMunicipio.sgUF.Value)) & """"
 
             '     Tenta criar o recordset
-            If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.Consulta, glbPlataforma, y2) Then
+            If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, y2) Then
 
                 ' UnidadeFederacao is only read here. A municipality whose UF is not already there
                 ' is logged and skipped.
@@ -423,7 +423,7 @@ ERRO:
                     glbSQL = "SELECT cdMunicipio FROM Municipio WHERE cdMunicipio = " & Val(Trim(locRegMunicipio.cdMunicipio.Value))
 
                     '        '     Tenta criar o recordset
-                    If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.Consulta, glbPlataforma, y1) Then
+                    If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, y1) Then
 
                         If y1.EOF = True Then
                             glbSQL = "INSERT INTO Municipio (cdMunicipio, nmMunicipio, sgUf, cdMunicipioTJ)"
@@ -435,7 +435,7 @@ ERRO:
                             glbSQL = glbSQL & ", " & "null"
                             glbSQL = glbSQL & ")"
 
-                            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.Comando, glbPlataforma) Then
+                            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
                                 y1.Close()
                                 GoTo ERRO
                             End If
@@ -449,7 +449,7 @@ ERRO:
                                 glbSQL = glbSQL & " WHERE cdMunicipio = " & Val(Trim(locRegMunicipio.cdMunicipio.Value))
 
                                 '          '       Altera dados no Banco
-                                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.Comando, glbPlataforma) Then
+                                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
                                     y1.Close()
                                     GoTo ERRO
                                 End If

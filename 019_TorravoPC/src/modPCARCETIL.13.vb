@@ -13,15 +13,11 @@ Imports Torravo.Utils.VBRun
 ''' The import functions read the current record from the module-level variables. locLinha, the
 ''' record structures and locNumArqLog (an open log file number) must be set before each call.
 ''' </summary>
-Module modPCARCETIL
+Partial Module modPCARCETIL
     Public glbDataBaseODBC_xxJALBENIA As VBLibrary.DAODatabase
 	
 	Private locNumArqLog As Short
 	Private locMunicipioPadrao As Integer
-	Private locLinha As String
-	Private locRegTipoLogradouro As typRegTipoLogradouro
-	Private locRegPosicaoLogradouro As typRegPosicaoLogradouro
-	Private locUFPadrao As VBLibrary.VB6FixedString
 
 	''' <summary>
 	''' Returns True whenever the record was processed, including when it was rejected and logged,
@@ -52,7 +48,7 @@ Module modPCARCETIL
 			If Val(Trim(locRegPosicaoLogradouro.cdMunicipio.Value)) > 0 Then
 				glbSQL = "SELECT cdMunicipio FROM Municipio " & "WHERE " & "cdMunicipio = " & Val(Trim(locRegPosicaoLogradouro.cdMunicipio.Value))
 
-				If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.dbUseODBC, _
+				If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_SNAPSHOT, _
 					glbPlataforma, rstMunicipio) Then
 					Exit Function
 				End If
@@ -84,7 +80,7 @@ Module modPCARCETIL
 			' another municipality is rejected.
 			glbSQL = glbSQL & " AND " & "cdBairro = " & Val(Trim(locRegPosicaoLogradouro.cdBairro.Value))
 
-			If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.dbUseODBC, _
+			If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_SNAPSHOT, _
 				glbPlataforma, rstBairro) Then
 				Exit Function
 			End If
@@ -101,7 +97,7 @@ Module modPCARCETIL
 			'Resultset de TipoLogradouro
 			glbSQL = "SELECT cdTpLogradouro FROM TipoLogradouro WHERE cdTpLogradouro = " & Val(Trim(locRegPosicaoLogradouro.CdTipoLogradouro.Value))
 
-			If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.dbUseODBC, _
+			If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_SNAPSHOT, _
 				glbPlataforma, rstTipoLogradouro) Then
 				Exit Function
 			End If
@@ -119,7 +115,7 @@ Module modPCARCETIL
 				glbSQL = "SELECT  " & "cdLogradouro " & "FROM Logradouro " & "WHERE " & "cdMunicipio = " & vCdMun
 				glbSQL = glbSQL & " AND " & "cdLogradouro = " & Val(Trim(locRegPosicaoLogradouro.CdLogradouro.Value))
 
-				If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.dbUseODBC, _
+				If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_SNAPSHOT, _
 					glbPlataforma, rstLogradouro) Then
 					Exit Function
 				End If
@@ -137,7 +133,7 @@ Module modPCARCETIL
 					glbSQL = glbSQL & " AND " & "cdLogradouro = " & Val(Trim(locRegPosicaoLogradouro.CdLogradouro.Value))
 					glbSQL = glbSQL & " AND " & "nrSegmento = " & Val(Trim(locRegPosicaoLogradouro.sqSegmento.Value))
 
-					If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.dbUseODBC, _
+					If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_SNAPSHOT, _
 						glbPlataforma, rstPosicaoLogradouro) Then
 						Exit Function
 					End If
@@ -160,7 +156,7 @@ Module modPCARCETIL
 						glbSQL = glbSQL & ", " & Val(Trim(locRegPosicaoLogradouro.cdBairro.Value))
 						glbSQL = glbSQL & ")"
 
-						If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.dbExecute, _
+						If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_EXECUTE, _
 							glbPlataforma) Then
 							rstPosicaoLogradouro.Close()
 							Exit Function
@@ -172,7 +168,7 @@ Module modPCARCETIL
 							glbSQL = "UPDATE PosicaoLogradouro SET cdTpLogradouro = " & Val(Trim(locRegPosicaoLogradouro.CdTipoLogradouro.Value)) & ", cdCep = " & Val(Trim(locRegPosicaoLogradouro.CEP.Value)) & ", dsSegmento = " & funSQLAjustaString(Trim(locRegPosicaoLogradouro.DsSegmento.Value)) & ", cdBairro = " & Val(Trim(locRegPosicaoLogradouro.cdBairro.Value))
 							glbSQL = glbSQL & " WHERE cdMunicipio = " & vCdMun & " AND CdLogradouro = " & Val(Trim(locRegPosicaoLogradouro.CdLogradouro.Value)) & " AND NrSegmento = " & Val(Trim(locRegPosicaoLogradouro.sqSegmento.Value))
 
-							If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.dbExecute, _
+							If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_EXECUTE, _
 								glbPlataforma) Then
 								rstPosicaoLogradouro.Close()
 								Exit Function
@@ -219,7 +215,7 @@ errGeral:
 		Else
             glbSQL = "SELECT cdTpLogradouro FROM TipoLogradouro WHERE cdTpLogradouro = " & Val(Trim(locRegTipoLogradouro.CdTipoLogradouro.Value))
 
-            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.dbUseODBC, _
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_SNAPSHOT, _
                 glbPlataforma, rstTipoLogradouro) Then
                 Exit Function
             End If
@@ -237,7 +233,7 @@ errGeral:
                 glbSQL = glbSQL & ", """ & supDuplicaAspas(Trim(locRegTipoLogradouro.nmAbreviado.Value)) & """"
                 glbSQL = glbSQL & ", null)"
 
-                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.dbExecute, _
+                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_EXECUTE, _
                     glbPlataforma) Then
                     rstTipoLogradouro.Close()
                     Exit Function
@@ -250,7 +246,7 @@ errGeral:
                     glbSQL = glbSQL & ", naTpLogradouro = """ & supDuplicaAspas(Trim(locRegTipoLogradouro.nmAbreviado.Value)) & """"
                     glbSQL = glbSQL & " WHERE cdTpLogradouro = " & Val(Trim(locRegTipoLogradouro.CdTipoLogradouro.Value))
 
-                    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.dbExecute, _
+                    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_EXECUTE, _
                         glbPlataforma) Then
                         rstTipoLogradouro.Close()
                         Exit Function

@@ -129,7 +129,7 @@ Partial Module modPCARCETIL
 		' The first failure is the only reason logged.
 		glbSQL = "SELECT cdTipoCadastro FROM TipoCadastro WHERE "
 		glbSQL = glbSQL & " cdTipoCadastro = " & Val(Trim(locRegTributo.cdTipoCadastro.Value))
-		If supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC_xxJALBENIA, LannoLia.TipoRecordset.dbOpenDynamic, glbPlataforma, rsTipoCadastro) Then
+		If supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, rsTipoCadastro) Then
 		Else
 			' A failed query returns False without writing to the log.
 			Exit Function
@@ -146,7 +146,7 @@ Partial Module modPCARCETIL
 		
 		glbSQL = "SELECT cdTipoTributo FROM TipoTributo WHERE "
 		glbSQL = glbSQL & " cdTipoTributo = " & funSQLAjustaString(Trim(locRegTributo.tpTributo.Value))
-		If supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC_xxJALBENIA, LannoLia.TipoRecordset.dbOpenDynamic, glbPlataforma, rsTipoTributo) Then
+		If supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, rsTipoTributo) Then
 		Else
 			Exit Function
 		End If
@@ -165,7 +165,7 @@ Partial Module modPCARCETIL
 		glbSQL = "SELECT cdTributo FROM Tributo WHERE "
 		glbSQL = glbSQL & " cdTipoCadastro = " & Val(Trim(locRegTributo.cdTipoCadastro.Value))
 		glbSQL = glbSQL & " AND cdTributo = " & Val(Trim(locRegTributo.cdTributo.Value))
-		If supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC_xxJALBENIA, LannoLia.TipoRecordset.dbOpenDynamic, glbPlataforma, rsTributo) Then
+		If supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, rsTributo) Then
 		Else
 			Exit Function
 		End If
@@ -181,7 +181,7 @@ Partial Module modPCARCETIL
 			glbSQL = glbSQL & ", " & funSQLAjustaString(Trim(locRegTributo.sgTributo.Value))
 			glbSQL = glbSQL & ", " & funSQLAjustaString(Trim(locRegTributo.tpTributo.Value))
 			glbSQL = glbSQL & ")"
-			If supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC_xxJALBENIA, LannoLia.TipoRecordset.dbExecute, glbPlataforma) Then
+			If supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
 			Else
 				' The open recordset is closed before leaving on a failed insert.
 				Call rsTributo.Close()
@@ -198,7 +198,7 @@ Partial Module modPCARCETIL
 				
 				glbSQL = glbSQL & " WHERE cdTipoCadastro = " & Val(Trim(locRegTributo.cdTipoCadastro.Value))
 				glbSQL = glbSQL & " AND cdTributo = " & Val(Trim(locRegTributo.cdTributo.Value))
-				If supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC_xxJALBENIA, LannoLia.TipoRecordset.dbExecute, glbPlataforma) Then
+				If supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
 				Else
 					Call rsTributo.Close()
 					Exit Function
@@ -249,7 +249,7 @@ Trata_Erro:
 		' The value is double-quoted with embedded double quotes doubled. The SELECT, INSERT
 		' and UPDATE all use the same quoting, so the key matches.
 		glbSQL = "SELECT sgUf FROM UnidadeFederacao WHERE sgUf = """ & Replace(Trim(locRegUF.sgUF.Value), """", """""") & """"
-		If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, LannoLia.TipoRecordset.dbOpenDynamic, glbPlataforma, rsUF) Then
+		If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, rsUF) Then
 		Else
 			Exit Function
 		End If
@@ -258,7 +258,7 @@ Trata_Erro:
 			glbSQL = "INSERT INTO UnidadeFederacao(sgUf, nmUf)"
 			glbSQL = glbSQL & " VALUES (""" & Replace(Trim(locRegUF.sgUF.Value), """", """""") & """"
 			glbSQL = glbSQL & ", """ & Replace(Trim(locRegUF.nmUF.Value), """", """""") & """)"
-			If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, LannoLia.TipoRecordset.dbExecute, glbPlataforma) Then
+			If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
 			Else
 				Call rsUF.Close()
 				Exit Function
@@ -269,7 +269,7 @@ Trata_Erro:
 			If pSubstitui Then
 				glbSQL = "UPDATE UnidadeFederacao SET nmUf = """ & Replace(Trim(locRegUF.nmUF.Value), """", """""") & """"
 				glbSQL = glbSQL & " WHERE sgUf = """ & Replace(Trim(locRegUF.sgUF.Value), """", """""") & """"
-				If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, LannoLia.TipoRecordset.dbExecute, glbPlataforma) Then
+				If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
 				Else
 					Call rsUF.Close()
 					Exit Function
@@ -322,7 +322,7 @@ Trata_Erro:
 		glbSQL = glbSQL & " ON (Logradouro.cdLogradouro = PosicaoLogradouro.cdLogradouro)"
 		glbSQL = glbSQL & " AND (Logradouro.cdMunicipio = PosicaoLogradouro.cdMunicipio)"
 		glbSQL = glbSQL & " WHERE (((PosicaoLogradouro.nrSegmento) Is Null))"
-		If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, LannoLia.TipoRecordset.dbOpenDynamic, glbPlataforma, rsLogradouro) Then
+		If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, rsLogradouro) Then
 		Else
 			Exit Sub
 		End If
@@ -335,7 +335,7 @@ Trata_Erro:
 		'*** SELECIONA O TIPO DE LOGRADOURO
 		glbSQL = "SELECT TOP 1 TipoLogradouro.cdTpLogradouro, TipoLogradouro.naTpLogradouro"
 		glbSQL = glbSQL & " From TipoLogradouro"
-		If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, LannoLia.TipoRecordset.dbOpenDynamic, glbPlataforma, rsTipoLogradouro) Then
+		If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, rsTipoLogradouro) Then
 		Else
 			Exit Sub
 		End If
@@ -364,7 +364,7 @@ Trata_Erro:
 				
 				glbSQL = "SELECT TOP 1 Bairro.cdMunicipio, Bairro.cdBairro, Bairro.nmBairro"
 				glbSQL = glbSQL & " FROM Bairro WHERE cdMunicipio = " & rsLogradouro("cdMunicipio").Value
-				If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, LannoLia.TipoRecordset.dbOpenDynamic, glbPlataforma, rsBairro) Then
+				If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, rsBairro) Then
 				Else
 					Exit Sub
 				End If
@@ -402,7 +402,7 @@ Trata_Erro:
 			glbSQL = glbSQL & ", """ & "Incluído pelo Programa de Importaçao"""
 			glbSQL = glbSQL & ", " & tCDBairro & ")"
 			
-			If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, LannoLia.TipoRecordset.dbExecute, glbPlataforma) Then
+			If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
 			Else
 				Call rsLogradouro.Close()
 				Exit Sub
@@ -443,7 +443,7 @@ Trata_Erro:
 		' The match is on the upper-cased name only, so a municipality with that name in any
 		' state is reused. ParUFPadrao is used only when a new municipality is inserted.
 		glbSQL = "SELECT cdMunicipio FROM Municipio WHERE UCASE(nmMunicipio) = """ & Replace(UCase(Trim(ParnmMunicipio)), """", """""") & """"
-		If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, LannoLia.TipoRecordset.dbOpenDynamic, glbPlataforma, rsMunicipio) Then
+		If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, rsMunicipio) Then
 		Else
 			Exit Function
 		End If
@@ -457,7 +457,7 @@ Trata_Erro:
 		Call rsMunicipio.Close()
 		
 		glbSQL = "select MAX(cdMunicipio) as MaiorMunicipio from Municipio"
-		If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, LannoLia.TipoRecordset.dbOpenDynamic, glbPlataforma, rsMunicipio) Then
+		If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, rsMunicipio) Then
 		Else
 			Exit Function
 		End If
@@ -475,7 +475,7 @@ Trata_Erro:
 		glbSQL = glbSQL & ", null)"
 		' If this insert fails, ParcdMunicipio already holds the new code while the function
 		' returns False. Callers must check the result before using the code.
-		If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, LannoLia.TipoRecordset.dbExecute, glbPlataforma) Then
+		If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
 		Else
 			Exit Function
 		End If
@@ -510,7 +510,7 @@ Trata_Erro:
 		glbSQL = glbSQL & " ON Municipio.cdMunicipio = ParametroSistema.cdMunicipioPadrao "
 		' This query reads glbDataBaseODBC, and with no recordset argument the rows come from
 		' glbSnapShot. An empty result returns "".
-		If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.dbOpenDynamic, glbPlataforma) = False Then
+		If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) = False Then
 			Exit Function
 		End If
 		

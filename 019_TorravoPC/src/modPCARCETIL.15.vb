@@ -10,7 +10,7 @@ Imports Proxies = DRAVIREL.Integracao.Proxies
 Imports PC.Versao
 Imports VBLibrary
 
-Module modPCARCETIL
+Partial Module modPCARCETIL
 
 
 #Region "Tipagem de Variaveis do Menu RetiraTipoLogradouro"

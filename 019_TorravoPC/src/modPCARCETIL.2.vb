@@ -38,7 +38,7 @@ Partial Module modPCARCETIL
         '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
         glbSQL = "SELECT * FROM OcorrenciaCertidao WHERE inMovimento = 'G'"
         If Not supCreateRecordset(glbSQL, 512, glbDatabase,
-                              glbDataBaseODBC_xxJALBENIA, TipoRecordset.Snapshot,
+                              glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_SNAPSHOT,
                               glbPlataforma, snpOcorrenciaCertidao) Then
             GoTo lblErro
         End If
@@ -51,7 +51,7 @@ Partial Module modPCARCETIL
             glbSQL = "UPDATE OcorrenciaCertidao SET inMovimento = 'M' " _
                      & "WHERE inMovimento = 'G'"
             If Not supCreateRecordset(glbSQL, 0, glbDatabase,
-                                  glbDataBaseODBC_xxJALBENIA, TipoRecordset.UpdatableQueryTable,
+                                  glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_EXECUTE,
                                   glbPlataforma) Then
                 GoTo lblErro
             End If
@@ -101,7 +101,7 @@ Partial Module modPCARCETIL
                      & "FROM OcorrenciaCertidao " _
                      & "WHERE inMovimento = 'G')"
             If Not supCreateRecordset(glbSQL, 0, glbDatabase,
-                                  glbDataBaseODBC_xxJALBENIA, TipoRecordset.UpdatableQueryTable,
+                                  glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_EXECUTE,
                                   glbPlataforma) Then
                 GoTo lblErro
             End If
@@ -112,13 +112,13 @@ Partial Module modPCARCETIL
             glbSQL = "UPDATE " & lognmBase & "ParametrosARcetil SET nrVersaoIntegracaoPC = (" _
                      & "SELECT nrVersaoIntegracaoAR + 1 FROM ParametroSistema)"
             If Not supCreateRecordset(glbSQL, 0, glbDatabase,
-                                  glbDataBaseODBC_xxJALBENIA, TipoRecordset.UpdatableQueryTable,
+                                  glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_EXECUTE,
                                   glbPlataforma) Then
                 GoTo lblErro
             End If
             glbSQL = "UPDATE ParametroSistema SET nrVersaoIntegracaoAR = nrVersaoIntegracaoAR + 1"
             If Not supCreateRecordset(glbSQL, 0, glbDatabase,
-                                  glbDataBaseODBC_xxJALBENIA, TipoRecordset.UpdatableQueryTable,
+                                  glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_EXECUTE,
                                   glbPlataforma) Then
                 GoTo lblErro
             End If
@@ -129,7 +129,7 @@ Partial Module modPCARCETIL
             glbSQL = "UPDATE OcorrenciaCertidao SET inMovimento = 'H' " _
                      & "WHERE inMovimento = 'G'"
             If Not supCreateRecordset(glbSQL, 0, glbDatabase,
-                                  glbDataBaseODBC_xxJALBENIA, TipoRecordset.UpdatableQueryTable,
+                                  glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_EXECUTE,
                                   glbPlataforma) Then
                 GoTo lblErro
             End If
@@ -141,7 +141,7 @@ Partial Module modPCARCETIL
             ''''''''''''''''''''''''''''''''''''''''''
             glbSQL = "DELETE FROM OcorrenciaCertidao WHERE inMovimento = 'G'"
             If Not supCreateRecordset(glbSQL, 0, glbDatabase,
-                                  glbDataBaseODBC_xxJALBENIA, TipoRecordset.UpdatableQueryTable,
+                                  glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_EXECUTE,
                                   glbPlataforma) Then
                 GoTo lblErro
             End If
@@ -160,7 +160,7 @@ Partial Module modPCARCETIL
         glbSQL = glbSQL & ", Null"
         glbSQL = glbSQL & ")"
         If Not supCreateRecordset(glbSQL, 0, glbDatabase,
-                              glbDataBaseODBC_xxJALBENIA, TipoRecordset.UpdatableQueryTable,
+                              glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_EXECUTE,
                               glbPlataforma) Then
             GoTo lblErro
         End If
@@ -231,7 +231,7 @@ lblErro:
         glbSQL = "Select Max(nrArquivo) as MaxnrArquivo from " _
                & "OcorrenciaCertidaoAtualizacao "
         If supCreateRecordset(glbSQL, 0, glbDatabase,
-                              glbDataBaseODBC_xxJALBENIA, TipoRecordset.Snapshot,
+                              glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_SNAPSHOT,
                               glbPlataforma, locRece) = True Then
             If Not locRece.EOF AndAlso Not IsNull(locRece("MaxnrArquivo")) Then
                 funProximaSequencia = locRece("MaxnrArquivo").Value + 1
@@ -255,7 +255,7 @@ lblErro:
 
         glbSQL = "select * from ParametroSistema"
         If Not supCreateRecordset(glbSQL, 0, glbDatabase,
-                              glbDataBaseODBC_xxJALBENIA, TipoRecordset.Snapshot,
+                              glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_SNAPSHOT,
                               glbPlataforma, rstTabelaCeparametroSistema) Then
             Exit Function
         End If
@@ -288,7 +288,7 @@ lblErro:
             glbSQL = "SELECT * FROM Municipio WHERE " _
                    & "cdMunicipio = " & CStr(locMunicipioPadrao)
             If Not supCreateRecordset(glbSQL, 0, glbDatabase,
-                                  glbDataBaseODBC_xxJALBENIA, TipoRecordset.Snapshot,
+                                  glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_SNAPSHOT,
                                   glbPlataforma, rsConsultaParametro) Then
                 Exit Function
             End If

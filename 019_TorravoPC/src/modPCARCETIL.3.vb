@@ -63,7 +63,7 @@ Partial Module modPCARCETIL
         glbSQL = funAlimentaDados(locRegRetorno.AnoCertidao, locRegRetorno.nrCertidao)
 
         'Cria o RecordSet
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, DAOSnapShot, glbPlataforma, rdmSQL) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, rdmSQL) Then
             ' This exits directly because rdmSQL was not opened, so the Close at the exit label
             ' must not run.
             glbRelatorioCancelado = True
@@ -92,7 +92,7 @@ Partial Module modPCARCETIL
                 glbSQL = glbSQL & " AND CertidaoLevantamento.nrCertidao = " & CInt(locRegRetorno.nrCertidao)
                 glbSQL = glbSQL & " AND CertidaoLevantamento.inTipoCertidao = " & Chr(39) & "A" & Chr(39)
 
-                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, DAOExecDirect, glbPlataforma) Then
+                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
                     glbRelatorioCancelado = True
                     GoTo subGeraRegDetalheSaida
                 End If
@@ -117,7 +117,7 @@ Partial Module modPCARCETIL
                 glbSQL = glbSQL & " AND Inscricao.dtAnoDocumento = " & CShort(locRegRetorno.AnoCertidao)
                 glbSQL = glbSQL & " AND Debito.stParcela = 2"
 
-                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, DAOExecDirect, glbPlataforma) Then
+                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
                     glbRelatorioCancelado = True
                     GoTo subGeraRegDetalheSaida
                 End If
@@ -144,7 +144,7 @@ Partial Module modPCARCETIL
                 glbSQL = glbSQL & " AND CertidaoLevantamento.nrCertidao = " & CInt(locRegRetorno.nrCertidao)
                 glbSQL = glbSQL & " AND CertidaoLevantamento.inTipoCertidao = " & Chr(39) & "A" & Chr(39) & ")"
 
-                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, DAOExecDirect, glbPlataforma) Then
+                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
                     glbRelatorioCancelado = True
                     GoTo subGeraRegDetalheSaida
                 End If
@@ -164,7 +164,7 @@ Partial Module modPCARCETIL
                 glbSQL = glbSQL & " WHERE CertidaoLevantamento.dtAnoCertidao = " & CShort(locRegRetorno.AnoCertidao)
                 glbSQL = glbSQL & " AND CertidaoLevantamento.nrCertidao = " & CInt(locRegRetorno.nrCertidao)
                 glbSQL = glbSQL & " AND CertidaoLevantamento.inTipoCertidao = " & Chr(39) & "A" & Chr(39)
-                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, DAOExecDirect, glbPlataforma) Then
+                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
                     glbRelatorioCancelado = True
                     GoTo subGeraRegDetalheSaida
                 End If
@@ -183,7 +183,7 @@ Partial Module modPCARCETIL
                 glbSQL = glbSQL & " AND Inscricao.dtAnoDocumento = " & CShort(locRegRetorno.AnoCertidao)
                 ' State 3 is used here because operation 4 does not move instalments back.
                 glbSQL = glbSQL & " AND Debito.stParcela = 3"
-                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, DAOExecDirect, glbPlataforma) Then
+                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
                     glbRelatorioCancelado = True
                     GoTo subGeraRegDetalheSaida
                 End If
@@ -208,7 +208,7 @@ Partial Module modPCARCETIL
                 glbSQL = glbSQL & " WHERE CertidaoLevantamento.dtAnoCertidao = " & CShort(locRegRetorno.AnoCertidao)
                 glbSQL = glbSQL & " AND CertidaoLevantamento.nrCertidao = " & CInt(locRegRetorno.nrCertidao)
                 glbSQL = glbSQL & " AND CertidaoLevantamento.inTipoCertidao = " & Chr(39) & "A" & Chr(39)
-                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, DAOExecDirect, glbPlataforma) Then
+                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
                     glbRelatorioCancelado = True
                     GoTo subGeraRegDetalheSaida
                 End If
@@ -228,7 +228,7 @@ Partial Module modPCARCETIL
                 glbSQL = glbSQL & " WHERE Inscricao.nrCertidao = " & CInt(locRegRetorno.nrCertidao)
                 glbSQL = glbSQL & " AND Inscricao.dtAnoDocumento = " & CShort(locRegRetorno.AnoCertidao)
                 glbSQL = glbSQL & " AND Debito.stParcela = 3"
-                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, DAOExecDirect, glbPlataforma) Then
+                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
                     glbRelatorioCancelado = True
                     GoTo subGeraRegDetalheSaida
                 End If
@@ -253,7 +253,7 @@ Partial Module modPCARCETIL
                 glbSQL = glbSQL & " AND CertidaoLevantamento.nrCertidao = " & CInt(locRegRetorno.nrCertidao)
                 glbSQL = glbSQL & " AND CertidaoLevantamento.inTipoCertidao = " & Chr(39) & "A" & Chr(39) & ")"
 
-                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, DAOExecDirect, glbPlataforma) Then
+                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
                     glbRelatorioCancelado = True
                     GoTo subGeraRegDetalheSaida
                 End If
@@ -375,7 +375,7 @@ subGeraRegDetalheSaida:
 		glbSQL = "SELECT NMPREFEITURA FROM PARAMETROS"
 		' The municipality name is wrapped in the same <@ @> markers used in the title. If
 		' PARAMETROS has no row, the title text stays empty.
-		If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, DAOSnapShot, glbPlataforma) Then
+		If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) Then
 			If Not (glbSnapShot.EOF) Then
 				locDescricaoTitulo = "<@" & UCase(glbSnapShot("NmPrefeitura").Value) & "@>"
 			End If
@@ -411,7 +411,7 @@ subGeraRegDetalheSaida:
 			' skipped.
 			glbSQL = "SELECT distinct(hostname) FROM master.dbo.sysprocesses WHERE hostname <> '' AND dbid = (select dbid from master.dbo.sysprocesses where spid = @@spid)"
 			' This uses glbDataBaseODBC, not the connection used for the updates.
-			If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, DAOSnapShot, glbPlataforma) Then
+			If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) Then
 				funVerificaUnicoUsuario = False
 				Exit Function
 			Else
@@ -420,7 +420,7 @@ subGeraRegDetalheSaida:
 			End If
 		ElseIf glbPlataforma = 3 Then
 			glbSQL = "SELECT * FROM V$SESSION WHERE USERNAME <> ' ' AND UPPER(STATUS) = 'INACTIVE' AND UPPER(SCHEMANAME) = '" & glbDataBaseODBC.Name & "'"
-			If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, DAOSnapShot, glbPlataforma) Then
+			If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) Then
 				funVerificaUnicoUsuario = False
 				Exit Function
 			Else

@@ -17,7 +17,7 @@ Partial Module modPCARCETIL
         ' and no other lookup runs.
         If ParCdExecutado > 0 Then
             glbSQL = "SELECT cdPessoa FROM Pessoa WHERE cdPessoa = " & ParCdExecutado
-            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.dbOpenDynaset, glbPlataforma, objOutrasPessoas) Then
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, objOutrasPessoas) Then
                 Exit Function
             End If
 
@@ -44,7 +44,7 @@ Partial Module modPCARCETIL
         If locinExeContrGlobal <> 0 Then
             If Val(ParnrContribuinteGlobal) <> 0 Then
                 glbSQL = "SELECT nrContribuinteGlobal, cdpessoa FROM Pessoa WHERE nrContribuinteGlobal = " & Chr(34) & Val(ParnrContribuinteGlobal) & Chr(34)
-                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.dbOpenDynaset, glbPlataforma, objOutrasPessoas) Then
+                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, objOutrasPessoas) Then
                     Exit Function
                 End If
 
@@ -62,7 +62,7 @@ Partial Module modPCARCETIL
         If locinExeCPFCNPJ <> 0 Then
             If parnrCnpjCpf > 0 Then
                 glbSQL = "SELECT cdPessoa FROM Pessoa WHERE nrCnpjCpf = " & parnrCnpjCpf
-                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.dbOpenDynaset, glbPlataforma, objOutrasPessoas) Then
+                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, objOutrasPessoas) Then
                     Exit Function
                 End If
 
@@ -82,7 +82,7 @@ Partial Module modPCARCETIL
             ' surrounding spaces.
             glbSQL = "SELECT cdPessoa FROM Pessoa WHERE UCASE(nmPessoa) = " & Chr(34) & Replace(UCase(Trim(ParnmExecutado)), Chr(34), Chr(34) & Chr(34)) & Chr(34)
 
-            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.dbOpenDynaset, glbPlataforma, objOutrasPessoas) Then
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, objOutrasPessoas) Then
                 Exit Function
             End If
 

@@ -52,7 +52,7 @@ Partial Module modPCARCETIL
         glbSQL = "SELECT cdTipoCadastro FROM TipoCadastro WHERE cdTipoCadastro = " & CDbl(Val(Trim(locRegCadastro.cdTipoCadastro.Value)))
         ' An EOF here goes to TrataErro with objRecDivida still open. The Else branch is the only
         ' path that closes it.
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, DbOpenForwardOnly, glbPlataforma, objRecDivida) Then Exit Function
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, objRecDivida) Then Exit Function
         If objRecDivida.EOF() Then
             locDescOcorrencia = locLOGCertidao & "Tipo de cadastro inexistente! ()" & Space(60 - VB6Methods.Len6("Tipo de cadastro inexistente! ()")) & "Certidão não importada!"
             GoTo TrataErro
@@ -91,7 +91,7 @@ Partial Module modPCARCETIL
             glbSQL = "SELECT  cdBairro FROM PosicaoLogradouro WHERE cdMunicipio = " & intMunicipio
             glbSQL = glbSQL & " AND cdLogradouro = " & CType(Val(Trim(locRegCadastro.CdLogradouro.Value)), String)
             glbSQL = glbSQL & " AND nrSegmento = " & CType(1, String)
-            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, DbOpenForwardOnly, glbPlataforma, objRecordset) Then Exit Function
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, objRecordset) Then Exit Function
             If Not objRecordset.EOF Then
                 intBairro = objRecordset("cdBairro").Value
                 VB6FileMethods.FilePrintLine6(locNumArqLog, locLOGCertidao & Space(60) & "Foi atribuído ao Bairro o código " & intBairro & " para o Município " & intMunicipio & ", logradouro " & Val(Trim(locRegCadastro.CdLogradouro.Value)))
@@ -123,7 +123,7 @@ Partial Module modPCARCETIL
 
         '-- Município
         glbSQL = "SELECT cdMunicipio FROM Municipio WHERE cdMunicipio = " & intMunicipio
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, DbOpenForwardOnly, glbPlataforma, objRecMunicipio) Then Exit Function
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, objRecMunicipio) Then Exit Function
         If objRecMunicipio.EOF() Then
             objRecMunicipio.Close()
             locDescOcorrencia = locLOGCertidao & "Município inexistente no Sistema! (" & intMunicipio & ")" & Space(60 - VB6Methods.Len6("Município inexistente no Sistema! (" & intMunicipio & ")")) & "Certidão não importada!"
@@ -137,7 +137,7 @@ Partial Module modPCARCETIL
             ' Only a nonzero street is looked up, and it must belong to the default municipality.
             glbSQL = "SELECT  cdLogradouro FROM Logradouro WHERE cdMunicipio = " & intMunicipio
             glbSQL = glbSQL & " AND cdLogradouro = " & Val(Trim(locRegCadastro.CdLogradouro.Value))
-            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, DbOpenForwardOnly, glbPlataforma, objRecLogradouro) Then Exit Function
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, objRecLogradouro) Then Exit Function
             If objRecLogradouro.EOF() Then
                 objRecLogradouro.Close()
                 locDescOcorrencia = locLOGCertidao & "Lograd. (" & Val(Trim(locRegCadastro.CdLogradouro.Value)) & ") inexistente para o Municipio (" & intMunicipio & ")" & Space(60 - VB6Methods.Len6("Lograd. (" & Val(Trim(locRegCadastro.CdLogradouro.Value)) & ") inexistente para o Municipio (" & intMunicipio & ")")) & "Certidão não importada!"
@@ -154,7 +154,7 @@ Partial Module modPCARCETIL
             ' derived above.
             glbSQL = "SELECT  cdBairro FROM Bairro WHERE cdMunicipio = " & intMunicipio
             glbSQL = glbSQL & " AND cdBairro = " & intBairro
-            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, DbOpenForwardOnly, glbPlataforma, objRecordsetCadastroMotivo) Then Exit Function
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, objRecordsetCadastroMotivo) Then Exit Function
             If objRecordsetCadastroMotivo.EOF() Then
                 objRecordsetCadastroMotivo.Close()
                 locDescOcorrencia = locLOGCertidao & "Bairro (" & intBairro & ") inexistente para o Município (" & intMunicipio & ")" & Space(60 - VB6Methods.Len6("Bairro (" & intBairro & ") inexistente para o Município (" & intMunicipio & ")")) & "Certidão não importada!"
@@ -170,7 +170,7 @@ Partial Module modPCARCETIL
         ' The registration key is type plus number, both compared as numbers after Val.
         glbSQL = glbSQL & " WHERE cdTipoCadastro = " & CType(Val(Trim(locRegCadastro.cdTipoCadastro.Value)), String)
         glbSQL = glbSQL & " AND nrCadastro = " & CType(Val(Trim(locRegCadastro.nrCadastro.Value)), String)
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, DbOpenForwardOnly, glbPlataforma, objRecCadastro) Then Exit Function
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, objRecCadastro) Then Exit Function
         ' A new registration is inserted. An existing one is rewritten only when
         ' locinAtuRegCadastro is set. Otherwise nothing is written, yet the record still counts as
         ' imported and returns True.
@@ -208,7 +208,7 @@ Partial Module modPCARCETIL
 
             ' Failures of the action queries are logged and reject the certificate, unlike the
             ' SELECT failures that exit silently.
-            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, DbExecuteSQL, glbPlataforma) Then
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
                 locDescOcorrencia = locLOGCertidao & "Erro ao gravar o Cadastro " & CType(Val(locRegCadastro.cdTipoCadastro.Value), String) & "/" & CType(Val(locRegCadastro.nrCadastro.Value), String) & Space(60 - VB6Methods.Len6("Erro ao gravar o Cadastro " & CType(Val(locRegCadastro.cdTipoCadastro.Value), String) & "/" & CType(Val(locRegCadastro.nrCadastro.Value), String))) & "Certidão não importada!"
                 GoTo TrataErro
             Else
@@ -255,7 +255,7 @@ Partial Module modPCARCETIL
                 glbSQL = glbSQL & " WHERE cdTipoCadastro = " & CType(Val(Trim(locRegCadastro.cdTipoCadastro.Value)), String)
                 glbSQL = glbSQL & " AND nrCadastro = " & CType(Val(Trim(locRegCadastro.nrCadastro.Value)), String)
 
-                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, DbExecuteSQL, glbPlataforma) Then
+                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
                     locDescOcorrencia = locLOGCertidao & "Erro ao atualizar o Cadastro " & CType(Val(locRegCadastro.cdTipoCadastro.Value), String) & "/" & CType(Val(locRegCadastro.nrCadastro.Value), String) & Space(60 - VB6Methods.Len6("Erro ao atualizar o Cadastro " & CType(Val(locRegCadastro.cdTipoCadastro.Value), String) & "/" & CType(Val(locRegCadastro.nrCadastro.Value), String))) & "Certidão não importada!"
                     GoTo TrataErro
                 Else
@@ -268,7 +268,7 @@ Partial Module modPCARCETIL
                         glbSQL = "SELECT nrCadastro FROM estabelecimento"
                         glbSQL = glbSQL & " WHERE cdTipoCadastro = " & CType(Val(Trim(locRegCadastro.cdTipoCadastro.Value)), String)
                         glbSQL = glbSQL & " AND nrCadastro = " & CType(Val(Trim(locRegCadastro.nrCadastro.Value)), String)
-                        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, DbOpenForwardOnly, glbPlataforma, objRecEstabelecimento) Then Exit Function
+                        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, objRecEstabelecimento) Then Exit Function
                         If objRecEstabelecimento.EOF() Then
                             objRecEstabelecimento.Close()
                             If Not funTrataRegCadastro_InsereEstabelecimento() Then GoTo TrataErro
@@ -290,7 +290,7 @@ Partial Module modPCARCETIL
                             glbSQL = glbSQL & " WHERE cdTipoCadastro = " & CType(Val(Trim(locRegCadastro.cdTipoCadastro.Value)), String)
                             glbSQL = glbSQL & " AND nrCadastro = " & CType(Val(Trim(locRegCadastro.nrCadastro.Value)), String)
 
-                            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, DbExecuteSQL, glbPlataforma) Then
+                            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
                                 locDescOcorrencia = locLOGCertidao & "Erro ao atualizar o Estabelecimento do Cadastro " & CType(Val(locRegCadastro.cdTipoCadastro.Value), String) & "/" & CType(Val(locRegCadastro.nrCadastro.Value), String) & Space(60 - VB6Methods.Len6("Erro ao atualizar o Estabelecimento do Cadastro " & CType(Val(locRegCadastro.cdTipoCadastro.Value), String) & "/" & CType(Val(locRegCadastro.nrCadastro.Value), String))) & "Certidão não importada!"
                                 GoTo TrataErro
                             End If
@@ -306,7 +306,7 @@ Partial Module modPCARCETIL
                         glbSQL = "SELECT nrCadastro FROM Imobiliario"
                         glbSQL = glbSQL & " WHERE cdTipoCadastro = " & CType(Val(Trim(locRegCadastro.cdTipoCadastro.Value)), String)
                         glbSQL = glbSQL & " AND nrCadastro = " & CType(Val(Trim(locRegCadastro.nrCadastro.Value)), String)
-                        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, DbOpenForwardOnly, glbPlataforma, objRecImobiliario) Then Exit Function
+                        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, objRecImobiliario) Then Exit Function
                         If objRecImobiliario.EOF() Then
                             objRecImobiliario.Close()
                             If Not funTrataRegCadastro_InsereImobiliario() Then GoTo TrataErro
@@ -323,7 +323,7 @@ Partial Module modPCARCETIL
                             glbSQL = glbSQL & " WHERE cdTipoCadastro = " & CType(Val(Trim(locRegCadastro.cdTipoCadastro.Value)), String)
                             glbSQL = glbSQL & "AND nrCadastro = " & CType(Val(Trim(locRegCadastro.nrCadastro.Value)), String)
 
-                            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, DbExecuteSQL, glbPlataforma) Then
+                            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
                                 locDescOcorrencia = locLOGCertidao & "Erro ao atualizar o Imobiliário do Cadastro " & CType(Val(locRegCadastro.cdTipoCadastro.Value), String) & "/" & CType(Val(locRegCadastro.nrCadastro.Value), String) & Space(60 - VB6Methods.Len6("Erro ao atualizar o Imobiliário do Cadastro " & CType(Val(locRegCadastro.cdTipoCadastro.Value), String) & "/" & CType(Val(locRegCadastro.nrCadastro.Value), String))) & "Certidão não importada!"
                                 GoTo TrataErro
                             End If

@@ -29,7 +29,7 @@ Private Function funTrataRegCadastro_InsereEstabelecimento() As Boolean
     glbSQL = glbSQL & ", " & If(Trim(locRegCadastro.inMicroEmpresa.Value) = "", """ """, """" & supDuplicaAspas(locRegCadastro.inMicroEmpresa.Value) & """")
     glbSQL = glbSQL & ")"
 
-    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.dbsSTANDARD, glbPlataforma) Then
+    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
         ' On failure, this only fills locDescOcorrencia and returns False. Writing the log line is
         ' left to the caller.
         locDescOcorrencia = locLOGCertidao & "Erro ao gravar o Estabelecimento do Cadastro " & Val(locRegCadastro.cdTipoCadastro.Value) & "/" & Val(locRegCadastro.nrCadastro.Value) & Space(60 - VB6Methods.Len6("Erro ao gravar o Estabelecimento do Cadastro " & Val(locRegCadastro.cdTipoCadastro.Value) & "/" & Val(locRegCadastro.nrCadastro.Value))) & "Certidão não importada!"
@@ -60,7 +60,7 @@ Private Function funTrataRegCadastro_InsereImobiliario() As Boolean
     glbSQL = glbSQL & ", " & If(Trim(locRegCadastro.nrLote.Value) = "", "Null", """" & supDuplicaAspas(Trim(locRegCadastro.nrLote.Value)) & """")
     glbSQL = glbSQL & ")"
 
-    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.dbsSTANDARD, glbPlataforma) Then
+    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
         ' Same contract as the establishment insert: the message is prepared here and the function
         ' returns False.
         locDescOcorrencia = locLOGCertidao & "Erro ao gravar o Imobiliário do Cadastro " & Val(locRegCadastro.cdTipoCadastro.Value) & "/" & Val(locRegCadastro.nrCadastro.Value) & Space(60 - VB6Methods.Len6("Erro ao gravar o Imobiliário do Cadastro " & Val(locRegCadastro.cdTipoCadastro.Value) & "/" & Val(locRegCadastro.nrCadastro.Value))) & "Certidão não importada!"
@@ -117,7 +117,7 @@ Function funTrataRegCertidao() As Boolean
         
         ' If the lookup fails, the function returns False without writing a log line or setting
         ' locOcorreuERRO.
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.dbsSNAPSHOT, glbPlataforma, rsCertidao) Then Exit Function
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, rsCertidao) Then Exit Function
         
         ' A certificate is a duplicate when the same year and number already exist.
         If Not rsCertidao.EOF Then
@@ -139,7 +139,7 @@ Function funTrataRegCertidao() As Boolean
             glbSQL = glbSQL & ", """ & supDuplicaAspas(locNmArquivo) & """"
             glbSQL = glbSQL & ")"
 
-             If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.dbsSTANDARD, glbPlataforma) Then
+             If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
                 'Escreva no log: Erro ao gravar na tabela de certidoes
                  locDescOcorrencia = locLOGCertidao & "Erro na gravação da Certidão! " & Space(60 - VB6Methods.Len6("Erro na gravação da Certidão! ")) & "Certidão não importada!"
             Else

@@ -131,7 +131,7 @@ Partial Module modPCARCETIL
         ' The code is compared as a number after Val, so "007" in the file matches code 7.
         glbSQL = glbSQL & " AND cdDivida = " & CStr(Val(Trim(locRegDebito.cdDivida.Value)))
         ' If the query cannot be opened, the function returns False without writing to the log.
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, RefreshOff, glbPlataforma, rdoTmp3) Then Exit Function
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, rdoTmp3) Then Exit Function
 
         If rdoTmp3.EOF Then
             rdoTmp3.Close()
@@ -155,7 +155,7 @@ Partial Module modPCARCETIL
         glbSQL = glbSQL & " AND cdSubDivida = " & CStr(Val(Trim(locRegDebito.cdSubDivida.Value)))
         glbSQL = glbSQL & " AND nrParcela = " & CStr(Val(Trim(locRegDebito.nrParcela.Value)))
 
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, RefreshOff, glbPlataforma, RdoRec) Then Exit Function
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, RdoRec) Then Exit Function
 
         If Not RdoRec.EOF Then
             RdoRec.Close()
@@ -223,7 +223,7 @@ Partial Module modPCARCETIL
         glbSQL = glbSQL & ")"
 
         ' The insert runs with RefreshOn and opens no recordset.
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, RefreshOn, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             locDescOcorrencia = locLOGCertidao & "Erro ao gravar Débito da Certidão! " & Space(60 - Len6("Erro ao gravar Débito da Certidão! ")) & "Certidão não importada!"
             FilePrintLine6(locNumArqLog, locDescOcorrencia)
             locOcorreuERRO = True

@@ -145,7 +145,7 @@ Partial Module modPCARCETIL
                  0, _
                  glbDatabase, _
                  glbDataBaseODBC_xxJALBENIA, _
-                 DB_OPEN_SNAPSHOT, _
+                 TipoRecordset.RECORDSET_SNAPSHOT, _
                  glbPlataforma, _
                  rs_rec_acao _
            ) Then
@@ -184,7 +184,7 @@ Partial Module modPCARCETIL
                   0, _
                   glbDatabase, _
                   glbDataBaseODBC_xxJALBENIA, _
-                  DB_OPEN_SNAPSHOT, _
+                  TipoRecordset.RECORDSET_SNAPSHOT, _
                   glbPlataforma, _
                   rs_rec_acao _
             ) Then
@@ -234,7 +234,7 @@ Partial Module modPCARCETIL
                  0, _
                  glbDatabase, _
                  glbDataBaseODBC_xxJALBENIA, _
-                 DB_OPEN_SNAPSHOT, _
+                 TipoRecordset.RECORDSET_SNAPSHOT, _
                  glbPlataforma, _
                  rs_exe_codigo _
             ) Then
@@ -330,7 +330,7 @@ Partial Module modPCARCETIL
                   0, _
                   glbDatabase, _
                   glbDataBaseODBC_xxJALBENIA, _
-                  DB_OPEN_DYNASET, _
+                  TipoRecordset.RECORDSET_DYNASET, _
                   glbPlataforma _
               ) Then
               locDescOcorrencia = "Erro Gravando Executado" & Space(60 - Len6("Erro Gravando Executado")) & "Certidão não importada!"
@@ -390,7 +390,7 @@ Partial Module modPCARCETIL
                      0, _
                      glbDatabase, _
                      glbDataBaseODBC_xxJALBENIA, _
-                     DB_OPEN_DYNASET, _
+                     TipoRecordset.RECORDSET_DYNASET, _
                      glbPlataforma _
                  ) Then
                  locDescOcorrencia = "Erro atualizando Executado!" & Space(60 - Len6("Erro atualizando Executado!")) & "Certidão não importada!"
@@ -410,7 +410,7 @@ Partial Module modPCARCETIL
                     0, _
                     glbDatabase, _
                     glbDataBaseODBC_xxJALBENIA, _
-                    DB_OPEN_SNAPSHOT, _
+                    TipoRecordset.RECORDSET_SNAPSHOT, _
                     glbPlataforma, _
                     rs_exe_endereco _
                 ) Then
@@ -463,7 +463,7 @@ Partial Module modPCARCETIL
                            0, _
                            glbDatabase, _
                            glbDataBaseODBC_xxJALBENIA, _
-                           DB_OPEN_DYNASET, _
+                           TipoRecordset.RECORDSET_DYNASET, _
                            glbPlataforma _
                        ) Then
                        locDescOcorrencia = "Erro Atualizando Executado! " & Space(60 - Len6("Erro Atualizando Executado! ")) & "Certidão não importada!"

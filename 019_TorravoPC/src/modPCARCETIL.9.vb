@@ -71,7 +71,7 @@ Partial Module modPCARCETIL
         glbSQL = glbSQL & ")"
 
         If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, _
-                              TipoRecordset.Snapshot, glbPlataforma) Then
+                              TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) Then
         Else
             locDescOcorrencia = "Erro Gravando Endereço do Executado!" & Space(60 - VB6Methods.Len6("Erro Gravando Endereço do Executado!")) & "Certidão não importada!"
             Exit Function
@@ -122,7 +122,7 @@ Partial Module modPCARCETIL
         glbSQL = glbSQL & " cdTipoCadastro = " & CStr(locCdTipoCadastro)
         glbSQL = glbSQL & " AND cdTributo = " & CStr(Val(Trim(locRegTributoDebito.cdTributo.Value)))
         If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, _
-                              TipoRecordset.Forward, glbPlataforma, rst) Then
+                              TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, rst) Then
         Else
             ' A failed query returns False with locDescOcorrencia still empty from above. Nothing
             ' is logged here, and locOcorreuERRO is not set.
@@ -156,7 +156,7 @@ Partial Module modPCARCETIL
         glbSQL = glbSQL & " AND cdTributo = " & CStr(Val(Trim(locRegTributoDebito.cdTributo.Value)))
 
         If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, _
-                              TipoRecordset.Forward, glbPlataforma, rst) Then
+                              TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, rst) Then
         Else
             Exit Function
         End If
@@ -198,7 +198,7 @@ Partial Module modPCARCETIL
         glbSQL = glbSQL & ")"
 
         If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, _
-                              TipoRecordset.Snapshot, glbPlataforma) Then
+                              TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) Then
         Else
             ' An insert failure writes straight to the log. It does not set locDescOcorrencia or
             ' locOcorreuERRO, unlike the validation failures that jump to the label below.

@@ -28,6 +28,13 @@ Partial Module modPCARCETIL
     Public glbRetornoAR As Boolean
     Public glbDatabaseODBCAR As DAODatabase
 
+    ''' <summary>
+    ''' OcorrenciaCertidao.inMovimento: "M" an occurrence written by funGravaOcorrenciaCertidao, "G" one
+    ''' put in the file for the AR, "H" one the AR has taken (modPCARCETIL.2).
+    ''' </summary>
+    Private Const ARCETIL_MOVMONTADO As String = "M"
+    Private Const ARCETIL_MOVGERADO As String = "G"
+
     Private Declare Ansi Function ShellExecuteForExplore Lib "shell32.dll" Alias "ShellExecuteA" (ByVal hwnd As Integer, ByVal lpOperation As String, ByVal lpFile As String, ByRef lpParameters As Integer, ByRef lpDirectory As Integer, ByVal nShowCmd As Integer) As Integer
 
     Private locnomeArqLOG As String = ""
@@ -204,7 +211,7 @@ Partial Module modPCARCETIL
                  "WHERE inMovimento = '" & ARCETIL_MOVMONTADO & "'"
 
         ' Rows promoted here stay in the generated state even if writing the file fails later.
-        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC_xxJALBENIA, dbOpenSnapshot, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             Exit Function
         End If
 
@@ -215,7 +222,7 @@ Partial Module modPCARCETIL
 
         glbSQL = glbSQL & " ORDER BY dtInclusao, dtAnoCertidao, nrCertidao "
 
-        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC_xxJALBENIA, dbOpenDynaset, glbPlataforma, snpOcorrenciaCertidao) Then
+        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpOcorrenciaCertidao) Then
             Exit Function
         End If
 
@@ -392,7 +399,7 @@ L1:
         glbSQL = glbSQL & " WHERE nrArquivo = " & Val(lngNumArquivo)
         ' Every row with that nrArquivo gets the same date. On failure the transaction is rolled
         ' back and the result stays False.
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, dbOpenSnapshot, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             Call supRollback()
             Exit Function
         End If
@@ -434,7 +441,7 @@ L1:
             glbSQL = "SELECT inRetornoAR, nrVersaoIntegracaoAR " & _
                      "FROM ParametroSistema"
 
-            If supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC_xxJALBENIA, dbOpenDynaset, glbPlataforma) Then
+            If supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) Then
 
                 ' An empty ParametroSistema and inRetornoAR = "N" both leave the result False.
                 ' glbRetornoAR is set only in the last branch.
@@ -460,7 +467,7 @@ L1:
                         glbSQL = "SELECT nrVersaoIntegracaoPC " & _
                                  "FROM ParametrosArcetil"
 
-                        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, dbOpenDynaset, glbPlataforma) Then
+                        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) Then
                             GoTo Finaliza
                         End If
 
@@ -489,7 +496,7 @@ L1:
                                    "AND OcorrenciaCertidaoARPC.nrCertidao = " & strBaseAR & "OcorrenciaCertidao.nrCertidao)"
 
                                 ' Atualizando as Ocorrencias para gerado
-                                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, dbOpenSnapshot, glbPlataforma) Then
+                                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
                                     GoTo Finaliza
                                 End If
 
@@ -613,7 +620,7 @@ Finaliza:
             glbSQL = "SELECT inRetornoAR " &
                  "FROM ParametroSistema"
 
-            If supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, dbOpenDynaset, glbPlataforma) Then
+            If supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) Then
 
                 If glbSnapShot.EOF Then
                     glbSnapShot.Close()

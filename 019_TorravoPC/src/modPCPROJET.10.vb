@@ -267,7 +267,7 @@ TrataErro:
         funVerificaRetornoAR = False
 
         If Not supCreateRecordset("ParametroSistema", 0, glbDatabase, _
-                               glbDataBaseODBC, TipoRecordset.ULTIMO_REGISTRO, glbPlataforma, _
+                               glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, _
                                dbAux) Then
             Exit Function
         End If
@@ -380,7 +380,7 @@ TrataErro:
 
         '** Chamado CR0233 **
         If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, _
-                              TipoRecordset.EXECUCAO_SQL, glbPlataforma) Then
+                              TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             Exit Function
         End If
 
@@ -404,7 +404,7 @@ TrataErro:
         glbSQL = glbSQL & " )"
 
         If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, _
-                              TipoRecordset.EXECUCAO_SQL, glbPlataforma) Then
+                              TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             Exit Function
         End If
 
@@ -421,7 +421,7 @@ TrataErro:
         glbSQL = glbSQL & " )"
 
         If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, _
-                              TipoRecordset.EXECUCAO_SQL, glbPlataforma) Then
+                              TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             Exit Function
         End If
 
@@ -430,14 +430,14 @@ TrataErro:
         glbSQL = "ALTER TABLE ParametroSistema ADD inRetornoAR CHAR(1) NULL"
 
         If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, _
-                              TipoRecordset.EXECUCAO_SQL, glbPlataforma) Then
+                              TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             Exit Function
         End If
 
         glbSQL = "UPDATE ParametroSistema SET inRetornoAR = ""S"""
 
         If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, _
-                              TipoRecordset.EXECUCAO_SQL, glbPlataforma) Then
+                              TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             Exit Function
         End If
 
@@ -450,7 +450,7 @@ TrataErro:
         End If
 
         If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, _
-                              TipoRecordset.EXECUCAO_SQL, glbPlataforma) Then
+                              TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             Exit Function
         End If
 
@@ -487,7 +487,7 @@ TrataErro:
         glbSQL = "ALTER TABLE Cadastro ADD nrDigitoCadastro smallint NULL"
 
         If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, _
-                              TipoRecordset.EXECUCAO_SQL, glbPlataforma) Then
+                              TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             Exit Function
         End If
 
@@ -495,7 +495,7 @@ TrataErro:
         glbSQL = "ALTER TABLE ParametroSistema ADD inDigitoCadastro char(1) NULL"
 
         If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, _
-                              TipoRecordset.EXECUCAO_SQL, glbPlataforma) Then
+                              TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             Exit Function
         End If
 
@@ -504,7 +504,7 @@ TrataErro:
         glbSQL = "UPDATE ParametroSistema SET inDigitoCadastro = ""N"""
 
         If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, _
-                              TipoRecordset.EXECUCAO_SQL, glbPlataforma) Then
+                              TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             Exit Function
         End If
 
@@ -610,7 +610,7 @@ TrataErro:
             glbSQL = glbSQL & ")"
 
             If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, _
-                TipoRecordset.EXECUCAO_SQL, glbPlataforma) Then
+                TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
                 Exit Function
             End If
 

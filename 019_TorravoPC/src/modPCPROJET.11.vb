@@ -30,7 +30,7 @@ Partial Module modPCPROJET
                  "                    WHERE   cdTipoDocumento = '002'"
         ' Every statement here goes through supCreateRecordset with the same arguments. Only its
         ' Boolean result is checked, and False skips all remaining steps.
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenSnapshot, glbPlataforma) Then GoTo funAlteraBase5040100_Erro
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then GoTo funAlteraBase5040100_Erro
 
 
         ' itmX is the nrQuery itself, 3 to 11. Every loop in this function relies on its Select
@@ -64,7 +64,7 @@ Partial Module modPCPROJET
             glbSQL = String.Format(" UPDATE  FD_FormataQuery " & vbCrLf & _
                                    "                        SET     dsQueryUsuario = '{0}'" & vbCrLf & _
                                    "                        WHERE nrQuery = {1}", nmNovoCampo, itmX)
-            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenSnapshot, glbPlataforma) Then GoTo funAlteraBase5040100_Erro
+            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) Then GoTo funAlteraBase5040100_Erro
         Next itmX
 
       
@@ -99,7 +99,7 @@ Partial Module modPCPROJET
                                    "                        SET     dsCampoUsuario = '{0}'" & vbCrLf & _
                                    "                        WHERE   nrQuery = 1" & vbCrLf & _
                                    "                                AND nrCampo = {1}", nmNovoCampo, nrCampo)
-            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenSnapshot, glbPlataforma) Then GoTo funAlteraBase5040100_Erro
+            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) Then GoTo funAlteraBase5040100_Erro
         Next
 
 
@@ -166,7 +166,7 @@ Partial Module modPCPROJET
                                    "                            '{2}'," & vbCrLf & _
                                    "                             {3}" & vbCrLf & _
                                    "                        )", itmX, nmCampo, nmNovoCampo, tpNovoCampo)
-            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenSnapshot, glbPlataforma) Then GoTo funAlteraBase5040100_Erro
+            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) Then GoTo funAlteraBase5040100_Erro
 
         Next
 
@@ -200,7 +200,7 @@ Partial Module modPCPROJET
                                        "                            SET     dsCampoUsuario = '{0}'" & vbCrLf & _
                                        "                            WHERE   nrQuery = 2" & vbCrLf & _
                                        "                                    AND nrCampo = {1}", nmNovoCampo, itmX)
-                If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenSnapshot, glbPlataforma) Then GoTo funAlteraBase5040100_Erro
+                If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) Then GoTo funAlteraBase5040100_Erro
             End If
 
         Next
@@ -252,7 +252,7 @@ Partial Module modPCPROJET
                                    "                        SET     dsCampoUsuario = '{0}'" & vbCrLf & _
                                    "                        WHERE   nrQuery = 3" & vbCrLf & _
                                    "                                AND nrCampo = {1}", nmNovoCampo, itmX)
-            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenSnapshot, glbPlataforma) Then GoTo funAlteraBase5040100_Erro
+            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) Then GoTo funAlteraBase5040100_Erro
 
         Next
 
@@ -284,7 +284,7 @@ Partial Module modPCPROJET
                                    "                            '{2}'," & vbCrLf & _
                                    "                            {3}" & vbCrLf & _
                                    "                        )", itmX, nmCampo, nmNovoCampo, tpNovoCampo)
-            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenSnapshot, glbPlataforma) Then GoTo funAlteraBase5040100_Erro
+            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) Then GoTo funAlteraBase5040100_Erro
 
         Next
 
@@ -331,7 +331,7 @@ Partial Module modPCPROJET
                                    "                        SET     dsCampoUsuario = '{0}'" & vbCrLf & _
                                    "                        WHERE   nrQuery = 4" & vbCrLf & _
                                    "                                AND nrCampo = {1}", nmNovoCampo, itmX)
-            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenSnapshot, glbPlataforma) Then GoTo funAlteraBase5040100_Erro
+            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) Then GoTo funAlteraBase5040100_Erro
 
         Next
 
@@ -350,7 +350,7 @@ Partial Module modPCPROJET
                  "                        3" & vbCrLf & _
                  "                    )"
         ' Same nrDigitoCadastro field as in query 3, here numbered 22 in query 4.
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenSnapshot, glbPlataforma) Then GoTo funAlteraBase5040100_Erro
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then GoTo funAlteraBase5040100_Erro
 
         'Imovel
         For itmX = 1 To 28
@@ -419,7 +419,7 @@ Partial Module modPCPROJET
                                    "                        SET     dsCampoUsuario = '{0}'" & vbCrLf & _
                                    "                        WHERE   nrQuery = 5  " & vbCrLf & _
                                    "                        AND     nrCampo = {1}", nmNovoCampo, itmX)
-            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenSnapshot, glbPlataforma) Then GoTo funAlteraBase5040100_Erro
+            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) Then GoTo funAlteraBase5040100_Erro
 
 
         Next
@@ -440,7 +440,7 @@ Partial Module modPCPROJET
                  "                        3" & vbCrLf & _
                  "                    )"
         ' Numbered 29, one past the 28 fields relabeled above.
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenSnapshot, glbPlataforma) Then GoTo funAlteraBase5040100_Erro
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then GoTo funAlteraBase5040100_Erro
 
 
         'Autores
@@ -467,7 +467,7 @@ Partial Module modPCPROJET
                                    "                        SET     dsCampoUsuario = '{0}'" & vbCrLf & _
                                    "                        WHERE   nrQuery = 6" & vbCrLf & _
                                    "                                AND nrCampo = {1}", nmNovoCampo, itmX)
-            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenSnapshot, glbPlataforma) Then GoTo funAlteraBase5040100_Erro
+            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) Then GoTo funAlteraBase5040100_Erro
 
         Next
 
@@ -535,7 +535,7 @@ Partial Module modPCPROJET
                                        "                            SET     dsCampoUsuario = '{0}'" & vbCrLf & _
                                        "                            WHERE   nrQuery = 7" & vbCrLf & _
                                        "                                    AND nrCampo = {1}", nmNovoCampo, itmX)
-                If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenSnapshot, glbPlataforma) Then GoTo funAlteraBase5040100_Erro
+                If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) Then GoTo funAlteraBase5040100_Erro
             End If
 
         Next
@@ -561,7 +561,7 @@ Partial Module modPCPROJET
                                    "                        SET     dsCampoUsuario = '{0}'" & vbCrLf & _
                                    "                        WHERE   nrQuery = 8" & vbCrLf & _
                                    "                                AND nrCampo = {1}", nmNovoCampo, itmX)
-            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenSnapshot, glbPlataforma) Then GoTo funAlteraBase5040100_Erro
+            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) Then GoTo funAlteraBase5040100_Erro
 
         Next
 
@@ -626,7 +626,7 @@ Partial Module modPCPROJET
                            "                        SET     dsCampoUsuario = '{0}'" & vbCrLf & _
                            "                        WHERE   nrQuery = 9" & vbCrLf & _
                           "                                AND nrCampo = {1}", nmNovoCampo, itmX)
-            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenSnapshot, glbPlataforma) Then GoTo funAlteraBase5040100_Erro
+            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) Then GoTo funAlteraBase5040100_Erro
 
         Next
 
@@ -659,7 +659,7 @@ Partial Module modPCPROJET
                                    "                        SET     dsCampoUsuario = '{0}'" & vbCrLf & _
                                    "                        WHERE   nrQuery = 10" & vbCrLf & _
                                    "                                AND nrCampo = {1}", nmNovoCampo, itmX)
-            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenSnapshot, glbPlataforma) Then GoTo funAlteraBase5040100_Erro
+            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) Then GoTo funAlteraBase5040100_Erro
 
         Next
 
@@ -732,7 +732,7 @@ Partial Module modPCPROJET
                                        "                            SET     dsCampoUsuario = '{0}'" & vbCrLf & _
                                        "                            WHERE   nrQuery = 11" & vbCrLf & _
                                        "                                    AND nrCampo = {1}", nmNovoCampo, itmX)
-                If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenSnapshot, glbPlataforma) Then GoTo funAlteraBase5040100_Erro
+                If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) Then GoTo funAlteraBase5040100_Erro
             End If
 
         Next
@@ -746,7 +746,7 @@ Partial Module modPCPROJET
         ' TipoPessoa must exist and hold its rows before the foreign key from PessoaProcesso is
         ' added below. CREATE TABLE has no existence check, so a second run of this step fails
         ' here at the latest.
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenSnapshot, glbPlataforma) Then GoTo funAlteraBase5040100_Erro
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then GoTo funAlteraBase5040100_Erro
         ' The role codes are itmX itself, 1 to 15. dsTipoPessoa is VARCHAR(20); the longest labels
         ' here, "Assistente Técnico" and "Oficial de Justiça", are 18 characters, so any new label
         ' must fit within 20.
@@ -792,7 +792,7 @@ Partial Module modPCPROJET
                                    "                            {0}," & vbCrLf & _
                                    "                            '{1}'" & vbCrLf & _
                                    "                        )", itmX, dsTipoPessoa)
-            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenSnapshot, glbPlataforma) Then GoTo funAlteraBase5040100_Erro
+            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) Then GoTo funAlteraBase5040100_Erro
         Next
         ' Platform 3 rebuilds the column through a temporary copy. On other platforms, a single
         ' ALTER COLUMN makes it NOT NULL.
@@ -800,37 +800,37 @@ Partial Module modPCPROJET
             ' Values must be copied to inTipoPessoaTEMP before inTipoPessoa is dropped. Reordering
             ' these steps would lose every row's role.
             glbSQL = "ALTER TABLE PessoaProcesso ADD inTipoPessoaTEMP SMALLINT"
-            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenSnapshot, glbPlataforma) Then GoTo funAlteraBase5040100_Erro
+            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then GoTo funAlteraBase5040100_Erro
 
             glbSQL = " UPDATE PessoaProcesso " & vbCrLf & _
                      "                        SET inTipoPessoaTEMP = inTipoPessoa"
-            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenSnapshot, glbPlataforma) Then GoTo funAlteraBase5040100_Erro
+            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then GoTo funAlteraBase5040100_Erro
 
             glbSQL = "ALTER TABLE PessoaProcesso DROP COLUMN inTipoPessoa"
-            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenSnapshot, glbPlataforma) Then GoTo funAlteraBase5040100_Erro
+            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then GoTo funAlteraBase5040100_Erro
 
             ' The column is re-added as nullable so it can be added to a table that already holds
             ' rows. NOT NULL is applied only after the values are copied back.
             glbSQL = "ALTER TABLE PessoaProcesso ADD inTipoPessoa SMALLINT"
-            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenSnapshot, glbPlataforma) Then GoTo funAlteraBase5040100_Erro
+            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then GoTo funAlteraBase5040100_Erro
 
             glbSQL = " UPDATE PessoaProcesso " & vbCrLf & _
                      "                        SET inTipoPessoa = inTipoPessoaTEMP"
-            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenSnapshot, glbPlataforma) Then GoTo funAlteraBase5040100_Erro
+            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then GoTo funAlteraBase5040100_Erro
 
             ' The temporary column is dropped only after its values are back in inTipoPessoa.
             glbSQL = "ALTER TABLE PessoaProcesso DROP COLUMN inTipoPessoaTEMP"
-            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenSnapshot, glbPlataforma) Then GoTo funAlteraBase5040100_Erro
+            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then GoTo funAlteraBase5040100_Erro
 
             ' This fails if any row had a null inTipoPessoa before the step, because the copy
             ' carries the nulls over.
             glbSQL = "ALTER TABLE PessoaProcesso MODIFY inTipoPessoa SMALLINT NOT NULL "
-            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenSnapshot, glbPlataforma) Then GoTo funAlteraBase5040100_Erro
+            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then GoTo funAlteraBase5040100_Erro
         Else
             ' The same precondition applies here: any existing null in inTipoPessoa makes this
             ' statement fail.
             glbSQL = "ALTER TABLE PessoaProcesso ALTER COLUMN inTipoPessoa SMALLINT NOT NULL"
-            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenSnapshot, glbPlataforma) Then GoTo funAlteraBase5040100_Erro
+            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then GoTo funAlteraBase5040100_Erro
         End If
 
         'FK para a tabela de tipo de pessoa
@@ -839,7 +839,7 @@ Partial Module modPCPROJET
         ' REFERENCES without a column list points at TipoPessoa's primary key, inTipoPessoa. Every
         ' existing PessoaProcesso.inTipoPessoa must be one of the codes 1 to 15 inserted above, or
         ' the constraint cannot be added.
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenSnapshot, glbPlataforma) Then GoTo funAlteraBase5040100_Erro
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then GoTo funAlteraBase5040100_Erro
 
 
         'ZF-24785 | FUNÇÃO CHAMADA: Rotina Ocorrência - Tipo de Cadastro e Pauta
@@ -847,26 +847,26 @@ Partial Module modPCPROJET
             glbSQL = " UPDATE  FD_FormataCampoQuery " & vbCrLf & _
                    "                        SET     nmCampo = 'naTipoCadastro'" & vbCrLf & _
                    "                        WHERE   CAST(nmCampo AS VARCHAR(100)) = 'cdTipoCadastro'"
-            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenSnapshot, glbPlataforma) Then GoTo funAlteraBase5040100_Erro
+            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then GoTo funAlteraBase5040100_Erro
 
             glbSQL = " UPDATE  FD_FormataCampoQuery " & vbCrLf & _
                    "                        SET     tpCampo = 10" & vbCrLf & _
                    "                        WHERE   CAST(nmCampo AS VARCHAR(100)) = 'cdTipoCadastro'"
 
-            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenSnapshot, glbPlataforma) Then GoTo funAlteraBase5040100_Erro
+            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then GoTo funAlteraBase5040100_Erro
 
         Else
             glbSQL = " UPDATE  FD_FormataCampoQuery " & vbCrLf & _
                    "                        SET     nmCampo = 'naTipoCadastro'" & vbCrLf & _
                    "                        WHERE   LCASE(nmCampo) = 'cdtipocadastro'"
-            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenSnapshot, glbPlataforma) Then GoTo funAlteraBase5040100_Erro
+            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then GoTo funAlteraBase5040100_Erro
 
             glbSQL = " UPDATE  FD_FormataCampoQuery " & vbCrLf & _
                    "                        SET     tpCampo = 10" & vbCrLf & _
                    "                        WHERE   LCASE(nmCampo) = 'cdtipocadastro'"
 
 
-            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenSnapshot, glbPlataforma) Then GoTo funAlteraBase5040100_Erro
+            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then GoTo funAlteraBase5040100_Erro
 
         End If
 

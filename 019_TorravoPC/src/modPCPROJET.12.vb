@@ -37,7 +37,7 @@ Partial Module modPCPROJET
         '================================================================================================================
         glbSQL = "ALTER TABLE Custas ADD dtTipoCustas DATE"
 
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.Modificacao, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
 
             GoTo Trata_Erro
 
@@ -46,7 +46,7 @@ Partial Module modPCPROJET
         'trazer todos os processos da tabela Custas 
         glbSQL = "SELECT DISTINCT cdProcesso FROM Custas"
 
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.MovePrimeiroProximo, glbPlataforma, rsImportaAtendimento) Then
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, rsImportaAtendimento) Then
 
             GoTo Trata_Erro
 
@@ -59,7 +59,7 @@ Partial Module modPCPROJET
             ' closed at the end of the pass.
             glbSQL = "SELECT dtInclusao FROM Processo WHERE cdProcesso = " & rsImportaAtendimento("cdProcesso").Value
 
-            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.MovePrimeiroProximo, glbPlataforma, rsVerificaProcesso) Then
+            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, rsVerificaProcesso) Then
 
                 GoTo Trata_Erro
 
@@ -90,7 +90,7 @@ Partial Module modPCPROJET
             ' becomes #03/05/2021#. Any time of day, including the one from Now, is dropped.
             glbSQL = "UPDATE Custas SET dtTipoCustas = #" & VB6Methods.Format6(dtInclusao, "MM/DD/YYYY", 0, 0) & "# WHERE cdProcesso = " & rsImportaAtendimento("cdProcesso").Value
 
-            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.Modificacao, glbPlataforma) Then
+            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
 
                 GoTo Trata_Erro
 
@@ -118,7 +118,7 @@ Partial Module modPCPROJET
 
         End If
 
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.Modificacao, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
 
             GoTo Trata_Erro
 
@@ -130,7 +130,7 @@ Partial Module modPCPROJET
         '================================================================================================================
         glbSQL = "ALTER TABLE DocumentoProcesso ADD dtGravaDoc DATE"
 
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.Modificacao, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
 
             GoTo Trata_Erro
 
@@ -139,7 +139,7 @@ Partial Module modPCPROJET
         'trazer todos os processos da tabela DocumentoProcesso
         glbSQL = "SELECT DISTINCT cdProcesso FROM DocumentoProcesso"
 
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.MovePrimeiroProximo, glbPlataforma, rsPercorreDocumentoProcesso) Then
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, rsPercorreDocumentoProcesso) Then
 
             GoTo Trata_Erro
 
@@ -150,7 +150,7 @@ Partial Module modPCPROJET
 
             glbSQL = "SELECT dtInclusao FROM Processo WHERE cdProcesso = " & rsPercorreDocumentoProcesso("cdProcesso").Value
 
-            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.MovePrimeiroProximo, glbPlataforma, rsVerificaProcesso) Then
+            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, rsVerificaProcesso) Then
 
                 GoTo Trata_Erro
 
@@ -178,7 +178,7 @@ Partial Module modPCPROJET
             ' at once.
             glbSQL = "UPDATE DocumentoProcesso SET dtGravaDoc = #" & VB6Methods.Format6(dtDocProcesso, "MM/DD/YYYY", 0, 0) & "# WHERE cdProcesso = " & rsPercorreDocumentoProcesso("cdProcesso").Value
 
-            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.Modificacao, glbPlataforma) Then
+            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
 
                 GoTo Trata_Erro
 
@@ -205,7 +205,7 @@ Partial Module modPCPROJET
 
         End If
 
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.Modificacao, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
 
             GoTo Trata_Erro
 
@@ -219,7 +219,7 @@ Partial Module modPCPROJET
                         CONSTRAINT I_TipoArquivo_PK PRIMARY KEY (cdArquivo)
                     )"
 
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.Modificacao, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
 
             GoTo Trata_Erro
 
@@ -229,7 +229,7 @@ Partial Module modPCPROJET
         'Criação do campo cdArquivo e Identificação
         glbSQL = "ALTER TABLE DocumentoProcesso ADD cdArquivo SMALLINT"
 
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.Modificacao, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
 
             GoTo Trata_Erro
 
@@ -239,7 +239,7 @@ Partial Module modPCPROJET
         glbSQL = "SELECT * " & _
                  "FROM DocumentoProcesso"
 
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.MovePrimeiroProximo, glbPlataforma, rsPercorreDocumentoProcesso) Then
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, rsPercorreDocumentoProcesso) Then
 
             GoTo Trata_Erro
 
@@ -293,7 +293,7 @@ Partial Module modPCPROJET
                             WHERE   dsArquivo = '" & strIdentTipoArquivo & "'"
 
                 ' The lookup is by name, so each format is inserted into TipoArquivo once.
-                If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.MovePrimeiroProximo, glbPlataforma, rsPercorreTipoArquivo) Then
+                If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, rsPercorreTipoArquivo) Then
 
                     GoTo Trata_Erro
 
@@ -319,7 +319,7 @@ Partial Module modPCPROJET
                                     '" & Trim(strExtTipoArquivo) & "'
                                 )"
 
-                    If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.Modificacao, glbPlataforma) Then
+                    If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
 
                         GoTo Trata_Erro
 
@@ -330,7 +330,7 @@ Partial Module modPCPROJET
                                 SET     cdArquivo = " & cdTipoArquivo & "
                                 WHERE   inTipoFormato = " & rsPercorreDocumentoProcesso("inTipoFormato").Value
 
-                    If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.Modificacao, glbPlataforma) Then
+                    If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
 
                         GoTo Trata_Erro
 
@@ -354,7 +354,7 @@ Partial Module modPCPROJET
 
         ' Added only after the loop has set cdArquivo from inserted TipoArquivo rows. With no
         ' column list, REFERENCES points at the TipoArquivo primary key, cdArquivo.
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.Modificacao, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
 
             GoTo Trata_Erro
 
@@ -365,7 +365,7 @@ Partial Module modPCPROJET
 
         ' Dropped only after cdArquivo holds the mapping, because the loop and the UPDATE above
         ' both read inTipoFormato.
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.Modificacao, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
 
             GoTo Trata_Erro
 

@@ -162,7 +162,7 @@ TrataErro:
         ' Val keeps only the leading numeric part of the text: "12abc" becomes 12 and "abc"
         ' becomes 0. Only a number reaches the SQL.
         glbSQL = "Select DSEMAIL FROM ORGAO WHERE CDORGAO = " & Val(PORGAO)
-        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.dbplOpenSnapshot, glbPlataforma) = -1 Then
+        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) = -1 Then
             If Not glbSnapShot.EOF And glbSnapShot("dsemail").Value <> "Null" Then
                 ProcuraEmailOrgao = glbSnapShot("dsEmail").Value
             End If
@@ -184,7 +184,7 @@ TrataErro:
         ' Both codes go through Val, so each condition compares against a number.
         glbSQL = "Select DSEMAIL FROM VARA WHERE CDORGAO = " & Val(PORGAO)
         glbSQL = glbSQL & " And CDVARA = " & Val(PVARA)
-        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.dbplOpenSnapshot, glbPlataforma) = -1 Then
+        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) = -1 Then
             If Not glbSnapShot.EOF And glbSnapShot("dsemail").Value <> "Null" Then
                 ProcuraEmailVara = glbSnapShot("dsEmail").Value
             End If
@@ -203,7 +203,7 @@ TrataErro:
         On Error GoTo TrataErro
         ProcuraHomePageOrgao = ""
         glbSQL = "Select DSHOMEPAGE FROM ORGAO WHERE CDORGAO = " & Val(PORGAO)
-        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.dbplOpenSnapshot, glbPlataforma) = -1 Then
+        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) = -1 Then
             If Not glbSnapShot.EOF And glbSnapShot("dshomepage").Value <> "Null" Then
                 ProcuraHomePageOrgao = glbSnapShot("dsHomePage").Value
             End If
@@ -224,7 +224,7 @@ TrataErro:
         ' Only 1, 2 and 3 map to ordinal instance labels. Any other stored value gives "Instância
         ' Especial".
         glbSQL = "Select nrInstancia FROM ORGAO WHERE CDORGAO = " & Val(PORGAO)
-        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.dbplOpenSnapshot, glbPlataforma) = -1 Then
+        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) = -1 Then
             If Not glbSnapShot.EOF Then
                 If glbSnapShot("nrInstancia").Value = 1 Then
                     ProcuraInstancia = "1ª Instância"
@@ -263,11 +263,11 @@ TrataErro:
         glbSQL = "ALTER TABLE Processo ADD COLUMN nrRetornoTJ Long"
         ' Not is bitwise, so the step passes only when the call returns -1 (True). Any other
         ' result goes to the handler.
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.dbplOpenForwardOnly, glbPlataforma) Then GoTo TrataErro
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then GoTo TrataErro
         ' Sets the new column to Null explicitly on every existing row before the change is
         ' reported as successful.
         glbSQL = "UPDATE Processo Set nrRetornoTJ = Null"
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.dbplOpenForwardOnly, glbPlataforma) Then GoTo TrataErro
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then GoTo TrataErro
 
         ' Reached only if both statements succeeded. A failure after the ALTER leaves the column
         ' added while the function still returns 0.

@@ -29,11 +29,11 @@ Partial Module modPCPROJET
         ' copies the old values across, so they are gone once dropped.
         glbSQL = "ALTER TABLE ParametroSistema DROP COLUMN inAgendaInicio"
 
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, VBRecordset, glbPlataforma) Then GoTo trata_erro
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then GoTo trata_erro
 
         glbSQL = "ALTER TABLE ParametroSistema DROP COLUMN qtDiasVerAgenda"
 
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, VBRecordset, glbPlataforma) Then GoTo trata_erro
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then GoTo trata_erro
 
         ' The primary key on cdPessoa plus the unique index on cdUsuario below make the link
         ' one-to-one: one user per person and one person per user.
@@ -44,11 +44,11 @@ Partial Module modPCPROJET
                         "                        CONSTRAINT FK_Pessoa_PessoaUsuario FOREIGN KEY (cdPessoa) REFERENCES Pessoa" & vbCrLf & _
                     "                    )"
 
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, VBRecordset, glbPlataforma) Then GoTo trata_erro
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then GoTo trata_erro
 
         glbSQL = "CREATE UNIQUE INDEX I_PessoaUsuario_cdUsuario ON PessoaUsuario (cdUsuario) "
 
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, VBRecordset, glbPlataforma) Then GoTo trata_erro
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then GoTo trata_erro
 
         ' Must be created before AgendaAutorizacao, whose foreign key references this table's key.
         glbSQL = " CREATE TABLE AgendaCustomizacao ( " & vbCrLf & _
@@ -61,7 +61,7 @@ Partial Module modPCPROJET
                         "                        CONSTRAINT FK_Pessoa_AgendaCustomizacao FOREIGN KEY(cdPessoa) REFERENCES Pessoa" & vbCrLf & _
                     "                    )"
 
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, VBRecordset, glbPlataforma) Then GoTo trata_erro
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then GoTo trata_erro
 
         ' cdPessoaAgenda references AgendaCustomizacao rather than Pessoa, so access to an agenda
         ' can only be granted once its owner has a customization row.
@@ -73,16 +73,16 @@ Partial Module modPCPROJET
                         "                        CONSTRAINT FK_Pessoa_AgendaAutoriz FOREIGN KEY(cdPessoaAutorizada) REFERENCES Pessoa, " & vbCrLf & _
                         "                        CONSTRAINT FK_AgendaCustom_AgendaAutoriz FOREIGN KEY(cdPessoaAgenda) REFERENCES AgendaCustomizacao)"
 
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, VBRecordset, glbPlataforma) Then GoTo trata_erro
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then GoTo trata_erro
 
 
         glbSQL = "CREATE INDEX I_AgendaAutorizacao_cdPessoaAg ON AgendaAutorizacao (cdPessoaAgenda)"
 
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, VBRecordset, glbPlataforma) Then GoTo trata_erro
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then GoTo trata_erro
 
         glbSQL = " CREATE INDEX I_AgendaAutorizacao_cdPessoaAu ON AgendaAutorizacao (cdPessoaAutorizada)"
 
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, VBRecordset, glbPlataforma) Then GoTo trata_erro
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then GoTo trata_erro
 
         ' Nullability is read first from Oracle's user_tab_columns, so each MODIFY runs only when
         ' the column is not already in the target state. Oracle rejects a MODIFY that leaves
@@ -93,7 +93,7 @@ Partial Module modPCPROJET
                     "                    WHERE   table_name='DOCUMENTOPROCESSO' " & vbCrLf & _
                             "                            AND COLUMN_NAME='SBDOCUMENTO' "
 
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.DAORecordset, glbPlataforma, octrlRegistro) Then GoTo trata_erro
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, octrlRegistro) Then GoTo trata_erro
 
         ' "Y" means the column currently allows nulls. Tightening to NOT NULL fails if any
         ' existing row already holds a null in that column.
@@ -101,7 +101,7 @@ Partial Module modPCPROJET
 
             glbSQL = "ALTER TABLE DocumentoProcesso MODIFY sbDocumento NOT NULL"
 
-            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, VBRecordset, glbPlataforma) Then GoTo trata_erro
+            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then GoTo trata_erro
 
         End If
 
@@ -110,13 +110,13 @@ Partial Module modPCPROJET
                     "                    WHERE   table_name='DOCUMENTOPROCESSO' " & vbCrLf & _
                             "                            AND COLUMN_NAME='DSDOCUMENTO' "
 
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.DAORecordset, glbPlataforma, octrlRegistro) Then GoTo trata_erro
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, octrlRegistro) Then GoTo trata_erro
 
         If octrlRegistro("NULLABLE").Value = "Y" Then
 
             glbSQL = "ALTER TABLE DocumentoProcesso MODIFY dsDocumento NOT NULL"
 
-            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, VBRecordset, glbPlataforma) Then GoTo trata_erro
+            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then GoTo trata_erro
 
         End If
 
@@ -125,13 +125,13 @@ Partial Module modPCPROJET
                     "                    WHERE   table_name='DOCUMENTOPROCESSO' " & vbCrLf & _
                             "                            AND COLUMN_NAME='INTIPOFORMATO' "
 
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.DAORecordset, glbPlataforma, octrlRegistro) Then GoTo trata_erro
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, octrlRegistro) Then GoTo trata_erro
 
         If octrlRegistro("NULLABLE").Value = "Y" Then
 
             glbSQL = "ALTER TABLE DocumentoProcesso MODIFY inTipoFormato NOT NULL"
 
-            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, VBRecordset, glbPlataforma) Then GoTo trata_erro
+            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then GoTo trata_erro
 
         End If
 
@@ -140,7 +140,7 @@ Partial Module modPCPROJET
                     "                    WHERE   table_name='DOCUMENTOPROCESSO' " & vbCrLf & _
                             "                            AND COLUMN_NAME='NRPAGINAINICIAL' "
 
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.DAORecordset, glbPlataforma, octrlRegistro) Then GoTo trata_erro
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, octrlRegistro) Then GoTo trata_erro
 
         ' The page-number columns go the other way: they are relaxed to NULL, and only while they
         ' still read "N".
@@ -148,7 +148,7 @@ Partial Module modPCPROJET
 
             glbSQL = "ALTER TABLE DocumentoProcesso MODIFY nrPaginaInicial NULL"
 
-            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, VBRecordset, glbPlataforma) Then GoTo trata_erro
+            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then GoTo trata_erro
 
         End If
 
@@ -157,13 +157,13 @@ Partial Module modPCPROJET
                     "                    WHERE   table_name='DOCUMENTOPROCESSO' " & vbCrLf & _
                             "                            AND COLUMN_NAME='NRPAGINAFINAL' "
 
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.DAORecordset, glbPlataforma, octrlRegistro) Then GoTo trata_erro
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, octrlRegistro) Then GoTo trata_erro
 
         If octrlRegistro("NULLABLE").Value = "N" Then
 
             glbSQL = "ALTER TABLE DocumentoProcesso MODIFY nrpaginaFinal NULL"
 
-            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, VBRecordset, glbPlataforma) Then GoTo trata_erro
+            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then GoTo trata_erro
 
         End If
 
@@ -205,17 +205,17 @@ trata_erro:
 
             glbSQL = "ALTER TABLE Pessoa ALTER COLUMN nrTituloEleitoral NUMERIC(22) NULL"
 
-            If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, VBRecordset, glbPlataforma) Then GoTo trata_erro
+            If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then GoTo trata_erro
 
             glbSQL = "ALTER TABLE Pessoa ALTER COLUMN nrPis NUMERIC(22) NULL"
 
-            If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, VBRecordset, glbPlataforma) Then GoTo trata_erro
+            If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then GoTo trata_erro
 
         End If
 
         glbSQL = "ALTER TABLE Vara ADD COLUMN dsEmail VARCHAR(50) NULL"
 
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, VBRecordset, glbPlataforma) Then GoTo trata_erro
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then GoTo trata_erro
 
         ' Each report row is inserted only when no row with that cdRelatorio exists, so settings
         ' already present are kept.
@@ -223,7 +223,7 @@ trata_erro:
 
             glbSQL = "SELECT * FROM ParametrosRelatorio WHERE cdRelatorio = " & CStr(i)
 
-            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.DAORecordset, glbPlataforma, odtrcParametros) Then GoTo trata_erro
+            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, odtrcParametros) Then GoTo trata_erro
 
             If odtrcParametros.EOF Then
 
@@ -329,7 +329,7 @@ trata_erro:
                 glbSQL = glbSQL & ")"
 
                 ' Closes the open recordset before leaving through the error path.
-                If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, VBRecordset, glbPlataforma) Then
+                If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) Then
                     odtrcParametros.Close()
                     GoTo trata_erro
                 End If
@@ -372,42 +372,42 @@ trata_erro:
         glbSQL = "UPDATE PessoaProcesso SET inTipoPessoa = " & Chr(34) & "11" & Chr(34)
         glbSQL = glbSQL & " WHERE inTipoPessoa = 10"
 
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, VBRecordset, glbPlataforma) Then GoTo trata_erro
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then GoTo trata_erro
 
         glbSQL = "UPDATE PessoaProcesso SET inTipoPessoa = " & Chr(34) & "10" & Chr(34)
         glbSQL = glbSQL & " WHERE inTipoPessoa = 9"
 
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, VBRecordset, glbPlataforma) Then GoTo trata_erro
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then GoTo trata_erro
 
         glbSQL = "UPDATE PessoaProcesso SET inTipoPessoa = " & Chr(34) & "9" & Chr(34)
         glbSQL = glbSQL & " WHERE inTipoPessoa = 8"
 
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, VBRecordset, glbPlataforma) Then GoTo trata_erro
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then GoTo trata_erro
 
         glbSQL = "UPDATE PessoaProcesso SET inTipoPessoa = " & Chr(34) & "8" & Chr(34)
         glbSQL = glbSQL & " WHERE inTipoPessoa = 7"
 
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, VBRecordset, glbPlataforma) Then GoTo trata_erro
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then GoTo trata_erro
 
         glbSQL = "UPDATE PessoaProcesso SET inTipoPessoa = " & Chr(34) & "7" & Chr(34)
         glbSQL = glbSQL & " WHERE inTipoPessoa = 6"
 
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, VBRecordset, glbPlataforma) Then GoTo trata_erro
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then GoTo trata_erro
 
         glbSQL = "UPDATE PessoaProcesso SET inTipoPessoa = " & Chr(34) & "6" & Chr(34)
         glbSQL = glbSQL & " WHERE inTipoPessoa = 5"
 
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, VBRecordset, glbPlataforma) Then GoTo trata_erro
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then GoTo trata_erro
 
         glbSQL = "UPDATE PessoaProcesso SET inTipoPessoa = " & Chr(34) & "5" & Chr(34)
         glbSQL = glbSQL & " WHERE inTipoPessoa = 4"
 
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, VBRecordset, glbPlataforma) Then GoTo trata_erro
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then GoTo trata_erro
 
         ' The column must exist before the UPDATE below fills it.
         glbSQL = "ALTER TABLE PessoaProcesso ADD COLUMN inCliente CHAR(1) NULL"
 
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, VBRecordset, glbPlataforma) Then GoTo trata_erro
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then GoTo trata_erro
 
         ' Only the principal person with role "1" is marked "S". All other rows keep inCliente
         ' null.
@@ -415,7 +415,7 @@ trata_erro:
         glbSQL = glbSQL & " WHERE inTipoPessoa = " & Chr(34) & "1" & Chr(34)
         glbSQL = glbSQL & " AND inPrincipalPessoa = " & Chr(34) & "S" & Chr(34)
 
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, VBRecordset, glbPlataforma) Then GoTo trata_erro
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then GoTo trata_erro
 
         ' Platform 3 takes the MODIFY form. The others take ALTER COLUMN, which has to restate the
         ' CHAR(1) type.
@@ -429,7 +429,7 @@ trata_erro:
 
         End If
 
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, VBRecordset, glbPlataforma) Then GoTo trata_erro
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then GoTo trata_erro
 
         funAlteraBase5020601 = True
 
@@ -463,23 +463,23 @@ trata_erro:
             glbSQL = glbSQL & " Where inNaturezaJuridica = " & Chr(34) & "F" & Chr(34)
             glbSQL = glbSQL & " And Length(nrCnpjCpf) > 11"
 
-            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, VBRecordset, glbPlataforma) Then GoTo trata_erro
+            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then GoTo trata_erro
 
             ' There is no WHERE clause, so nmPessoa and naPessoa are trimmed on every Pessoa row.
             glbSQL = "UPDATE Pessoa SET nmPessoa = TRIM(nmPessoa), "
             glbSQL = glbSQL & " naPessoa = TRIM(naPessoa) "
 
-            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, VBRecordset, glbPlataforma) Then GoTo trata_erro
+            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then GoTo trata_erro
 
         End If
 
         glbSQL = "ALTER TABLE Andamento ADD COLUMN dtAtoJuiz DATETIME NULL"
 
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, VBRecordset, glbPlataforma) Then GoTo trata_erro
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then GoTo trata_erro
 
         glbSQL = "ALTER TABLE Andamento ADD COLUMN inTipoAto SMALLINT NULL"
 
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, VBRecordset, glbPlataforma) Then GoTo trata_erro
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then GoTo trata_erro
 
         funAlteraBase5020701 = True
 
@@ -511,11 +511,11 @@ trata_erro:
 
         glbSQL = "ALTER TABLE Pessoa ADD COLUMN nrContribuinteGlobal CHAR(15) NULL"
 
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, VBRecordset, glbPlataforma) Then GoTo trata_erro
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then GoTo trata_erro
 
         glbSQL = "CREATE INDEX chContribuinteGlobal ON Pessoa (nrContribuinteGlobal)"
 
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, VBRecordset, glbPlataforma) Then GoTo trata_erro
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then GoTo trata_erro
 
         funAlteraBase5030200 = True
 

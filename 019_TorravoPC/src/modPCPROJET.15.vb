@@ -29,21 +29,21 @@ Public Function funAlteraBase5040500() As Short
              "(cdTipoCompromisso, cdCompromisso))"
     End If
     
-    If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma) Then
+    If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
         GoTo funAlteraBase5040500_Error
     End If
     
     glbSQL = "ALTER TABLE Agenda " & _
              "ADD COLUMN cdTipoCompromisso SMALLINT NULL"
 
-    If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma) Then
+    If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
         GoTo funAlteraBase5040500_Error
     End If
     
     glbSQL = "ALTER TABLE Agenda " & _
              "ADD COLUMN cdCompromisso SMALLINT NULL"
 
-    If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma) Then
+    If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
         GoTo funAlteraBase5040500_Error
     End If
 
@@ -54,14 +54,14 @@ Public Function funAlteraBase5040500() As Short
              "ADD Constraint FK_TipoCompromisso " & _
              "Foreign Key(cdTipoCompromisso, cdCompromisso) REFERENCES TipoCompromisso "
 
-    If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma) Then
+    If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
         GoTo funAlteraBase5040500_Error
     End If
     
     glbSQL = "ALTER TABLE Processo " & _
              "ADD cdJulgamento SMALLINT NULL"
 
-    If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma) Then
+    If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
         GoTo funAlteraBase5040500_Error
     End If
 
@@ -118,50 +118,50 @@ Public Function funAlteraBase5050100() As Short
                  "Constraint PK_IntegracaoARcetil PRIMARY KEY (cdProcesso, nrNossoNumero, dtEnvioBanco))"
     End If
 
-    If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma) Then
+    If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
         GoTo funAlteraBase5050100_Error
     End If
 
     ' Every column added here is nullable, so existing ParametroSistema rows need no backfill.
     glbSQL = "ALTER TABLE ParametroSistema ADD COLUMN cdAtosOficiaisJustica VARCHAR(12) NULL"
 
-    If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma) Then
+    If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
         GoTo funAlteraBase5050100_Error
     End If
 
     glbSQL = "ALTER TABLE ParametroSistema ADD COLUMN cdAtosEscDividaAtiva VARCHAR(12) NULL"
 
-    If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma) Then
+    If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
         GoTo funAlteraBase5050100_Error
     End If
 
     glbSQL = "ALTER TABLE ParametroSistema ADD COLUMN cdAtosDistribuidores1 VARCHAR(12) NULL"
 
-    If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma) Then
+    If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
         GoTo funAlteraBase5050100_Error
     End If
 
     glbSQL = "ALTER TABLE ParametroSistema ADD COLUMN cdCAARJ VARCHAR(12) NULL"
 
-    If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma) Then
+    If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
         GoTo funAlteraBase5050100_Error
     End If
 
     glbSQL = "ALTER TABLE ParametroSistema ADD COLUMN cdAtosDistribuidores2 VARCHAR(12) NULL"
 
-    If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma) Then
+    If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
         GoTo funAlteraBase5050100_Error
     End If
 
     glbSQL = "ALTER TABLE ParametroSistema ADD COLUMN nrContaCorrente VARCHAR(12) NULL"
 
-    If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma) Then
+    If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
         GoTo funAlteraBase5050100_Error
     End If
 
     glbSQL = "ALTER TABLE ParametroSistema ADD COLUMN cdTaxaJudiciaria VARCHAR(12) NULL"
 
-    If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma) Then
+    If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
         GoTo funAlteraBase5050100_Error
     End If
 
@@ -205,7 +205,7 @@ On Error GoTo funAlteraBase5040600_Error
                  "(cdUsuario, cdProcesso))"
     End If
     
-    If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma) Then
+    If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
         GoTo funAlteraBase5040600_Error
     End If
     
@@ -218,7 +218,7 @@ On Error GoTo funAlteraBase5040600_Error
                  "Constraint FK_ProcessosFavoritosUsuario " & _
                  "Foreign Key(cdUsuario) REFERENCES Usuario (cdUsuario)"
 
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo funAlteraBase5040600_Error
         End If
     End If
@@ -229,7 +229,7 @@ On Error GoTo funAlteraBase5040600_Error
              "Constraint FK_ProcessosFavoritosProcesso " & _
              "Foreign Key(cdProcesso) REFERENCES Processo "
 
-    If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma) Then
+    If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
         GoTo funAlteraBase5040600_Error
     End If
     
@@ -325,7 +325,7 @@ On Error GoTo funAlteraBase5040600_Error
     glbSQL = glbSQL & ", " & 0
     glbSQL = glbSQL & ")"
 
-    If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma) Then
+    If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) Then
         GoTo funAlteraBase5040600_Error
     End If
     
@@ -333,7 +333,7 @@ On Error GoTo funAlteraBase5040600_Error
     ' only after the backfill below.
     glbSQL = "ALTER TABLE Andamento ADD COLUMN dtUltimoMovimento DATE NULL"
     
-    If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma) Then
+    If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
         GoTo funAlteraBase5040600_Error
     End If
     
@@ -347,7 +347,7 @@ On Error GoTo funAlteraBase5040600_Error
     ' each case is used.
     glbSQL = "SELECT cdprocesso, dtinicioFase FROM Andamento ORDER BY cdProcesso, nrSequencia DESC"
     
-    If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.Dynaset, glbPlataforma, rsFase) Then
+    If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, rsFase) Then
         GoTo funAlteraBase5040600_Error
     End If
     
@@ -372,7 +372,7 @@ On Error GoTo funAlteraBase5040600_Error
                         
                 glbSQL = glbSQL & " WHERE cdProcesso = " & rsFase("cdProcesso").Value
                     
-                If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma) Then
+                If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
                     GoTo funAlteraBase5040600_Error
                 End If
                 
@@ -386,7 +386,7 @@ On Error GoTo funAlteraBase5040600_Error
             
             glbSQL = glbSQL & " WHERE cdProcesso = " & rsFase("cdProcesso").Value
             
-            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.Dynaset, glbPlataforma, rsProcesso) Then
+            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, rsProcesso) Then
                 GoTo funAlteraBase5040600_Error
             End If
             
@@ -404,7 +404,7 @@ On Error GoTo funAlteraBase5040600_Error
            
             glbSQL = glbSQL & " WHERE cdProcesso = " & rsFase("cdProcesso").Value
                
-            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma) Then
+            If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
                 GoTo funAlteraBase5040600_Error
             End If
             
@@ -434,7 +434,7 @@ FechaFase:
         glbSQL = "ALTER TABLE Andamento ALTER COLUMN dtUltimoMovimento DATE NOT NULL"
     End If
     
-    If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma) Then
+    If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
         GoTo funAlteraBase5040600_Error
     End If
 
@@ -442,7 +442,7 @@ FechaFase:
     glbSQL = "ALTER TABLE ParametroSistema " & _
              "ADD COLUMN inAnexaDocAutomaticamente CHAR(1)"
              
-    If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma) Then
+    If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
         GoTo funAlteraBase5040600_Error
     End If
     
@@ -462,14 +462,14 @@ FechaFase:
              "Constraint XP_ParametroFormulario PRIMARY KEY (cdTipoDocumento, nrDocumento, nrSequencia))"
     End If
     
-    If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma) Then
+    If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
         GoTo funAlteraBase5040600_Error
     End If
              
     glbSQL = "ALTER TABLE Advogado " & _
              "ADD COLUMN inProcurador CHAR(1) NULL"
              
-    If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma) Then
+    If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
         GoTo funAlteraBase5040600_Error
     End If
              
@@ -478,7 +478,7 @@ FechaFase:
     glbSQL = "UPDATE Advogado SET " & _
                 "inProcurador = " & Chr(34) & "N" & Chr(34)
                 
-    If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma) Then
+    If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
         GoTo funAlteraBase5040600_Error
     End If
     
@@ -489,7 +489,7 @@ FechaFase:
         glbSQL = "ALTER TABLE Advogado ALTER COLUMN inProcurador CHAR(1) NOT NULL"
     End If
     
-    If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma) Then
+    If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
         GoTo funAlteraBase5040600_Error
     End If
              

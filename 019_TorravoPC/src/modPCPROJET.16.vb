@@ -40,26 +40,26 @@ Partial Module modPCPROJET
         If glbPlataforma = 2 Then
             glbSQL = "sp_rename 'Tributos', 'TributoDebito'"
             If Not supCreateRecordset(glbSQL, 128, glbDatabase, _
-                                  glbDataBaseODBC, DB_EXECUTADIRETO, _
+                                  glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, _
                                   glbPlataforma) Then
                 GoTo Err_funAlteraBase5030300
             End If
             glbSQL = "sp_rename 'TipoTributo', 'Tributo'"
             If Not supCreateRecordset(glbSQL, 128, glbDatabase, _
-                                  glbDataBaseODBC, DB_EXECUTADIRETO, _
+                                  glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, _
                                   glbPlataforma) Then
                 GoTo Err_funAlteraBase5030300
             End If
         Else
             glbSQL = "RENAME Tributos TO TributoDebito"
             If Not supCreateRecordset(glbSQL, 128, glbDatabase, _
-                                  glbDataBaseODBC, DB_EXECUTADIRETO, _
+                                  glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, _
                                   glbPlataforma) Then
                 GoTo Err_funAlteraBase5030300
             End If
             glbSQL = "RENAME TipoTributo TO Tributo"
             If Not supCreateRecordset(glbSQL, 128, glbDatabase, _
-                                  glbDataBaseODBC, DB_EXECUTADIRETO, _
+                                  glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, _
                                   glbPlataforma) Then
                 GoTo Err_funAlteraBase5030300
             End If
@@ -75,7 +75,7 @@ Partial Module modPCPROJET
             glbSQL = glbSQL & "Constraint XPKTipoCadastro PRIMARY KEY (cdTipoCadastro))"
         End If
         If Not supCreateRecordset(glbSQL, 128, glbDatabase, _
-                              glbDataBaseODBC, DB_EXECUTADIRETO, _
+                              glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, _
                               glbPlataforma) Then
             GoTo Err_funAlteraBase5030300
         End If
@@ -111,11 +111,11 @@ Partial Module modPCPROJET
             glbSQL = glbSQL & "naTipoCadastro) "
             glbSQL = glbSQL & "VALUES ("
             glbSQL = glbSQL & nrTipoCadastro
-            glbSQL = glbSQL & ", " & Chr$(34) & dsTipoCadastro & Chr$(34)
-            glbSQL = glbSQL & ", " & Chr$(34) & dsTipoCadastro & Chr$(34)
+            glbSQL = glbSQL & ", " & Chr(34) & dsTipoCadastro & Chr(34)
+            glbSQL = glbSQL & ", " & Chr(34) & dsTipoCadastro & Chr(34)
             glbSQL = glbSQL & ")"
             If Not supCreateRecordset(glbSQL, 128, glbDatabase, _
-                                  glbDataBaseODBC, DB_EXECUTADIRETO, _
+                                  glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, _
                                   glbPlataforma) Then
                 GoTo Err_funAlteraBase5030300
             End If
@@ -133,7 +133,7 @@ Partial Module modPCPROJET
             glbSQL = glbSQL & "Constraint I_TipoTributo_PK PRIMARY KEY (cdTipoTributo))"
         End If
         If Not supCreateRecordset(glbSQL, 128, glbDatabase, _
-                              glbDataBaseODBC, DB_EXECUTADIRETO, _
+                              glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, _
                               glbPlataforma) Then
             GoTo Err_funAlteraBase5030300
         End If
@@ -192,12 +192,12 @@ Partial Module modPCPROJET
             glbSQL = glbSQL & "dsTipoTributo, "
             glbSQL = glbSQL & "naTipoTributo) "
             glbSQL = glbSQL & "VALUES ("
-            glbSQL = glbSQL & Chr$(34) & cdTipoTributo & Chr$(34)
-            glbSQL = glbSQL & ", " & Chr$(34) & dsTipoTributo & Chr$(34)
-            glbSQL = glbSQL & ", " & Chr$(34) & dsTipoTributo & Chr$(34)
+            glbSQL = glbSQL & Chr(34) & cdTipoTributo & Chr(34)
+            glbSQL = glbSQL & ", " & Chr(34) & dsTipoTributo & Chr(34)
+            glbSQL = glbSQL & ", " & Chr(34) & dsTipoTributo & Chr(34)
             glbSQL = glbSQL & ")"
             If Not supCreateRecordset(glbSQL, 128, glbDatabase, _
-                                  glbDataBaseODBC, DB_EXECUTADIRETO, _
+                                  glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, _
                                   glbPlataforma) Then
                 GoTo Err_funAlteraBase5030300
             End If
@@ -208,14 +208,14 @@ Partial Module modPCPROJET
         ' become NOT NULL only after the delete below leaves just the copied rows.
         glbSQL = "ALTER TABLE Tributo ADD cdTipoCadastro SMALLINT NULL"
         If Not supCreateRecordset(glbSQL, 128, glbDatabase, _
-                              glbDataBaseODBC, DB_EXECUTADIRETO, _
+                              glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, _
                               glbPlataforma) Then
             GoTo Err_funAlteraBase5030300
         End If
 
         glbSQL = "ALTER TABLE Tributo ADD cdTipoTributo CHAR(1) NULL"
         If Not supCreateRecordset(glbSQL, 128, glbDatabase, _
-                              glbDataBaseODBC, DB_EXECUTADIRETO, _
+                              glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, _
                               glbPlataforma) Then
             GoTo Err_funAlteraBase5030300
         End If
@@ -227,7 +227,7 @@ Partial Module modPCPROJET
         glbSQL = "SELECT distinct TributoDebito.cdtributo, TributoDebito.cdTipoCadastro, dsTributo, naTributo, sgTributo, tpTributo "
         glbSQL = glbSQL & "FROM TributoDebito INNER JOIN Tributo ON TributoDebito.cdTributo = Tributo.cdTributo "
         If Not supCreateRecordset(glbSQL, 128, glbDatabase, _
-                              glbDataBaseODBC, DB_FORWARD, _
+                              glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, _
                               glbPlataforma, _
                               TabTributo) Then
             GoTo Err_funAlteraBase5030300
@@ -246,17 +246,17 @@ Partial Module modPCPROJET
                 glbSQL = glbSQL & "VALUES ("
                 glbSQL = glbSQL & TabTributo!cdTipoCadastro.Value
                 glbSQL = glbSQL & (", " & TabTributo!cdTributo.Value)
-                glbSQL = glbSQL & ", " & Chr$(34) & Trim(supDuplicaAspas(TabTributo!tpTributo.Value)) & Chr$(34)
-                glbSQL = glbSQL & ", " & Chr$(34) & Trim(supDuplicaAspas(TabTributo!dsTributo.Value)) & Chr$(34)
-                glbSQL = glbSQL & ", " & Chr$(34) & Trim(supDuplicaAspas(TabTributo!naTributo.Value)) & Chr$(34)
-                glbSQL = glbSQL & ", " & Chr$(34) & Trim(supDuplicaAspas(TabTributo!sgTributo.Value)) & Chr$(34)
+                glbSQL = glbSQL & ", " & Chr(34) & Trim(supDuplicaAspas(TabTributo!tpTributo.Value)) & Chr(34)
+                glbSQL = glbSQL & ", " & Chr(34) & Trim(supDuplicaAspas(TabTributo!dsTributo.Value)) & Chr(34)
+                glbSQL = glbSQL & ", " & Chr(34) & Trim(supDuplicaAspas(TabTributo!naTributo.Value)) & Chr(34)
+                glbSQL = glbSQL & ", " & Chr(34) & Trim(supDuplicaAspas(TabTributo!sgTributo.Value)) & Chr(34)
                 ' The old tpTributo, trimmed, becomes cdTipoTributo. Each value must be one of the
                 ' nine letters inserted into TipoTributo, or the foreign key added later fails.
-                glbSQL = glbSQL & ", " & Chr$(34) & Trim(supDuplicaAspas(TabTributo!tpTributo.Value)) & Chr$(34)
+                glbSQL = glbSQL & ", " & Chr(34) & Trim(supDuplicaAspas(TabTributo!tpTributo.Value)) & Chr(34)
                 glbSQL = glbSQL & ")"
 
                 If Not supCreateRecordset(glbSQL, 128, glbDatabase, _
-                                      glbDataBaseODBC, DB_EXECUTADIRETO, _
+                                      glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, _
                                       glbPlataforma) Then
                     GoTo Err_funAlteraBase5030300
                 End If
@@ -271,7 +271,7 @@ Partial Module modPCPROJET
         '---- Exclui Tributos que não estão em TributoDebito
         glbSQL = "DELETE FROM Tributo where cdTipoCadastro is null"
         If Not supCreateRecordset(glbSQL, 128, glbDatabase, _
-                              glbDataBaseODBC, DB_EXECUTADIRETO, _
+                              glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, _
                               glbPlataforma) Then
             GoTo Err_funAlteraBase5030300
         End If
@@ -279,7 +279,7 @@ Partial Module modPCPROJET
         ' Dropped only after the copy, which read tpTributo for both tpTributo and cdTipoTributo.
         glbSQL = "ALTER TABLE Tributo DROP COLUMN tpTributo"
         If Not supCreateRecordset(glbSQL, 128, glbDatabase, _
-                              glbDataBaseODBC, DB_EXECUTADIRETO, _
+                              glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, _
                               glbPlataforma) Then
             GoTo Err_funAlteraBase5030300
         End If
@@ -290,28 +290,28 @@ Partial Module modPCPROJET
         If glbPlataforma = 3 Then
             glbSQL = "ALTER TABLE Tributo MODIFY cdTipoCadastro NOT NULL"
             If Not supCreateRecordset(glbSQL, 128, glbDatabase, _
-                                  glbDataBaseODBC, DB_EXECUTADIRETO, _
+                                  glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, _
                                   glbPlataforma) Then
                 GoTo Err_funAlteraBase5030300
             End If
 
             glbSQL = "ALTER TABLE Tributo MODIFY cdTipoTributo NOT NULL"
             If Not supCreateRecordset(glbSQL, 128, glbDatabase, _
-                                  glbDataBaseODBC, DB_EXECUTADIRETO, _
+                                  glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, _
                                   glbPlataforma) Then
                 GoTo Err_funAlteraBase5030300
             End If
         Else
             glbSQL = "ALTER TABLE Tributo ALTER COLUMN cdTipoCadastro SMALLINT NOT NULL"
             If Not supCreateRecordset(glbSQL, 128, glbDatabase, _
-                                  glbDataBaseODBC, DB_EXECUTADIRETO, _
+                                  glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, _
                                   glbPlataforma) Then
                 GoTo Err_funAlteraBase5030300
             End If
 
             glbSQL = "ALTER TABLE Tributo ALTER COLUMN cdTipoTributo CHAR(1) NOT NULL"
             If Not supCreateRecordset(glbSQL, 128, glbDatabase, _
-                                  glbDataBaseODBC, DB_EXECUTADIRETO, _
+                                  glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, _
                                   glbPlataforma) Then
                 GoTo Err_funAlteraBase5030300
             End If
@@ -324,28 +324,28 @@ Partial Module modPCPROJET
             glbSQL = glbSQL & "Constraint FK_TipoTributo_Tributo Foreign Key(cdTipoTributo) REFERENCES TipoTributo, "
             glbSQL = glbSQL & "Constraint FK_TipoCadastro_Tributo Foreign Key(cdTipoCadastro) References TipoCadastro"
             If Not supCreateRecordset(glbSQL, 128, glbDatabase, _
-                                  glbDataBaseODBC, DB_EXECUTADIRETO, _
+                                  glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, _
                                   glbPlataforma) Then
                 GoTo Err_funAlteraBase5030300
             End If
         Else
             glbSQL = "ALTER TABLE Tributo ADD Constraint I_Tributo_PK PRIMARY KEY (cdTipoCadastro, cdTributo) "
             If Not supCreateRecordset(glbSQL, 128, glbDatabase, _
-                                  glbDataBaseODBC, DB_EXECUTADIRETO, _
+                                  glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, _
                                   glbPlataforma) Then
                 GoTo Err_funAlteraBase5030300
             End If
 
             glbSQL = "ALTER TABLE Tributo ADD Constraint FK_TipoTributo_Tributo Foreign Key(cdTipoTributo) REFERENCES TipoTributo "
             If Not supCreateRecordset(glbSQL, 128, glbDatabase, _
-                                  glbDataBaseODBC, DB_EXECUTADIRETO, _
+                                  glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, _
                                   glbPlataforma) Then
                 GoTo Err_funAlteraBase5030300
             End If
 
             glbSQL = "ALTER TABLE Tributo ADD Constraint FK_TipoCadastro_Tributo Foreign Key(cdTipoCadastro) References TipoCadastro"
             If Not supCreateRecordset(glbSQL, 128, glbDatabase, _
-                                  glbDataBaseODBC, DB_EXECUTADIRETO, _
+                                  glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, _
                                   glbPlataforma) Then
                 GoTo Err_funAlteraBase5030300
             End If
@@ -354,14 +354,14 @@ Partial Module modPCPROJET
 
         glbSQL = "CREATE INDEX I_Tributo_TipoCadastro ON Tributo(cdTipoCadastro)"
         If Not supCreateRecordset(glbSQL, 128, glbDatabase, _
-                              glbDataBaseODBC, DB_EXECUTADIRETO, _
+                              glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, _
                               glbPlataforma) Then
             GoTo Err_funAlteraBase5030300
         End If
 
         glbSQL = "CREATE INDEX I_Tributo_TipoTributo ON Tributo(cdTipoTributo)"
         If Not supCreateRecordset(glbSQL, 128, glbDatabase, _
-                              glbDataBaseODBC, DB_EXECUTADIRETO, _
+                              glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, _
                               glbPlataforma) Then
             GoTo Err_funAlteraBase5030300
         End If
@@ -370,14 +370,14 @@ Partial Module modPCPROJET
 
         glbSQL = "ALTER TABLE Cadastro ADD Constraint FK_TipoCadastro_Cadastro Foreign Key(cdTipoCadastro) REFERENCES TipoCadastro "
         If Not supCreateRecordset(glbSQL, 128, glbDatabase, _
-                              glbDataBaseODBC, DB_EXECUTADIRETO, _
+                              glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, _
                               glbPlataforma) Then
             GoTo Err_funAlteraBase5030300
         End If
 
         glbSQL = "CREATE INDEX I_Cadastro_TipoCadastro ON Cadastro(cdTipoCadastro)"
         If Not supCreateRecordset(glbSQL, 128, glbDatabase, _
-                              glbDataBaseODBC, DB_EXECUTADIRETO, _
+                              glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, _
                               glbPlataforma) Then
             GoTo Err_funAlteraBase5030300
         End If
@@ -386,14 +386,14 @@ Partial Module modPCPROJET
 
         glbSQL = "ALTER TABLE Divida ADD Constraint FK_TipoCadastro_Divida Foreign Key(cdTipoCadastro) References TipoCadastro "
         If Not supCreateRecordset(glbSQL, 128, glbDatabase, _
-                              glbDataBaseODBC, DB_EXECUTADIRETO, _
+                              glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, _
                               glbPlataforma) Then
             GoTo Err_funAlteraBase5030300
         End If
 
         glbSQL = "CREATE INDEX I_Divida_TipoCadastro ON Divida(cdTipoCadastro)"
         If Not supCreateRecordset(glbSQL, 128, glbDatabase, _
-                              glbDataBaseODBC, DB_EXECUTADIRETO, _
+                              glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, _
                               glbPlataforma) Then
             GoTo Err_funAlteraBase5030300
         End If
@@ -411,28 +411,28 @@ Partial Module modPCPROJET
             glbSQL = glbSQL & "Constraint FK_Tributo_TributoDebito Foreign Key(cdTipoCadastro, cdTributo) REFERENCES Tributo, "
             glbSQL = glbSQL & "Constraint FK_DebitoCertidao_TributoDebit FOREIGN KEY (dtAnoCertidao, nrCertidao, cdTipoCadastro, nrCadastro, dtAnoDebito, cdDivida, cdSubDivida, nrParcela) References DebitoCertidao"
             If Not supCreateRecordset(glbSQL, 128, glbDatabase, _
-                                  glbDataBaseODBC, DB_EXECUTADIRETO, _
+                                  glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, _
                                   glbPlataforma) Then
                 GoTo Err_funAlteraBase5030300
             End If
         Else
             glbSQL = "ALTER TABLE TributoDebito ADD Constraint I_TributoDebito_PK PRIMARY KEY (dtAnoCertidao, nrCertidao, cdTipoCadastro, nrCadastro, dtAnoDebito, cdDivida, cdSubDivida, nrParcela, cdTributo) "
             If Not supCreateRecordset(glbSQL, 128, glbDatabase, _
-                                  glbDataBaseODBC, DB_EXECUTADIRETO, _
+                                  glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, _
                                   glbPlataforma) Then
                 GoTo Err_funAlteraBase5030300
             End If
 
             glbSQL = "ALTER TABLE TributoDebito ADD Constraint FK_Tributo_TributoDebito Foreign Key(cdTipoCadastro, cdTributo) REFERENCES Tributo "
             If Not supCreateRecordset(glbSQL, 128, glbDatabase, _
-                                  glbDataBaseODBC, DB_EXECUTADIRETO, _
+                                  glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, _
                                   glbPlataforma) Then
                 GoTo Err_funAlteraBase5030300
             End If
 
             glbSQL = "ALTER TABLE TributoDebito ADD Constraint FK_DebitoCertidao_TributoDebit FOREIGN KEY (dtAnoCertidao, nrCertidao, cdTipoCadastro, nrCadastro, dtAnoDebito, cdDivida, cdSubDivida, nrParcela) References DebitoCertidao"
             If Not supCreateRecordset(glbSQL, 128, glbDatabase, _
-                                  glbDataBaseODBC, DB_EXECUTADIRETO, _
+                                  glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, _
                                   glbPlataforma) Then
                 GoTo Err_funAlteraBase5030300
             End If
@@ -440,14 +440,14 @@ Partial Module modPCPROJET
 
         glbSQL = "CREATE INDEX I_TributoDebito_DebitoCertidao ON TributoDebito(dtAnoCertidao, nrCertidao, cdTipoCadastro, nrCadastro, dtAnoDebito, cdDivida, cdSubDivida, nrParcela)"
         If Not supCreateRecordset(glbSQL, 128, glbDatabase, _
-                              glbDataBaseODBC, DB_EXECUTADIRETO, _
+                              glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, _
                               glbPlataforma) Then
             GoTo Err_funAlteraBase5030300
         End If
 
         glbSQL = "CREATE INDEX I_TributoDebito_Tributo ON TributoDebito(cdTipoCadastro, cdTributo)"
         If Not supCreateRecordset(glbSQL, 128, glbDatabase, _
-                              glbDataBaseODBC, DB_EXECUTADIRETO, _
+                              glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, _
                               glbPlataforma) Then
             GoTo Err_funAlteraBase5030300
         End If
@@ -456,42 +456,42 @@ Partial Module modPCPROJET
 
         glbSQL = "ALTER TABLE Processo ADD COLUMN dtInclusao DATE NULL"
         If Not supCreateRecordset(glbSQL, 128, glbDatabase, _
-                              glbDataBaseODBC, DB_EXECUTADIRETO, _
+                              glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, _
                               glbPlataforma) Then
             GoTo Err_funAlteraBase5030300
         End If
 
         glbSQL = "UPDATE Processo SET dtInclusao = dtProtocolo"
         If Not supCreateRecordset(glbSQL, 128, glbDatabase, _
-                              glbDataBaseODBC, DB_EXECUTADIRETO, _
+                              glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, _
                               glbPlataforma) Then
             GoTo Err_funAlteraBase5030300
         End If
 
         glbSQL = "ALTER TABLE Processo DROP COLUMN dtprotocolo"
         If Not supCreateRecordset(glbSQL, 128, glbDatabase, _
-                              glbDataBaseODBC, DB_EXECUTADIRETO, _
+                              glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, _
                               glbPlataforma) Then
             GoTo Err_funAlteraBase5030300
         End If
 
         glbSQL = "ALTER TABLE Processo ADD COLUMN nrDistribuicao VARCHAR(25) NULL"
         If Not supCreateRecordset(glbSQL, 128, glbDatabase, _
-                              glbDataBaseODBC, DB_EXECUTADIRETO, _
+                              glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, _
                               glbPlataforma) Then
             GoTo Err_funAlteraBase5030300
         End If
 
         glbSQL = "UPDATE Processo SET nrDistribuicao = nrProcesso"
         If Not supCreateRecordset(glbSQL, 128, glbDatabase, _
-                              glbDataBaseODBC, DB_EXECUTADIRETO, _
+                              glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, _
                               glbPlataforma) Then
             GoTo Err_funAlteraBase5030300
         End If
 
         glbSQL = "ALTER TABLE Processo DROP COLUMN nrProcesso"
         If Not supCreateRecordset(glbSQL, 128, glbDatabase, _
-                              glbDataBaseODBC, DB_EXECUTADIRETO, _
+                              glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, _
                               glbPlataforma) Then
             GoTo Err_funAlteraBase5030300
         End If
@@ -499,7 +499,7 @@ Partial Module modPCPROJET
         ' New flag column; existing rows are left null.
         glbSQL = "ALTER TABLE Processo ADD COLUMN inRejeitadoGeracao char(1) NULL"
         If Not supCreateRecordset(glbSQL, 128, glbDatabase, _
-                              glbDataBaseODBC, DB_EXECUTADIRETO, _
+                              glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, _
                               glbPlataforma) Then
             GoTo Err_funAlteraBase5030300
         End If
@@ -511,50 +511,50 @@ Partial Module modPCPROJET
             ' name. The label update must therefore follow the rename, and it also relabels rows
             ' that already carried the new name. Here the comparison goes through CAST to
             ' VARCHAR(100), and case sensitivity follows the database collation.
-            glbSQL = "UPDATE FD_FormataCampoQuery SET nmCampo = " & Chr$(34) & "dtInclusao" & Chr$(34)
-            glbSQL = glbSQL & "WHERE CAST(nmCampo as VARCHAR(100)) = " & Chr$(34) & "dtProtocolo" & Chr$(34)
+            glbSQL = "UPDATE FD_FormataCampoQuery SET nmCampo = " & Chr(34) & "dtInclusao" & Chr(34)
+            glbSQL = glbSQL & "WHERE CAST(nmCampo as VARCHAR(100)) = " & Chr(34) & "dtProtocolo" & Chr(34)
             If Not supCreateRecordset(glbSQL, 128, glbDatabase, _
-                              glbDataBaseODBC, DB_EXECUTADIRETO, _
+                              glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, _
                               glbPlataforma) Then
                 GoTo Err_funAlteraBase5030300
             End If
 
-            glbSQL = "UPDATE FD_FormataCampoQuery SET dsCampoUsuario = " & Chr$(34) & "Data de Inclusão" & Chr$(34)
-            glbSQL = glbSQL & "WHERE CAST(nmCampo as VARCHAR(100)) = " & Chr$(34) & "dtInclusao" & Chr$(34)
+            glbSQL = "UPDATE FD_FormataCampoQuery SET dsCampoUsuario = " & Chr(34) & "Data de Inclusão" & Chr(34)
+            glbSQL = glbSQL & "WHERE CAST(nmCampo as VARCHAR(100)) = " & Chr(34) & "dtInclusao" & Chr(34)
             If Not supCreateRecordset(glbSQL, 128, glbDatabase, _
-                              glbDataBaseODBC, DB_EXECUTADIRETO, _
+                              glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, _
                               glbPlataforma) Then
                 GoTo Err_funAlteraBase5030300
             End If
 
-            glbSQL = "UPDATE FD_FormataCampoQuery SET nmCampo = " & Chr$(34) & "nrDistribuicao" & Chr$(34)
-            glbSQL = glbSQL & "WHERE CAST(nmCampo as VARCHAR(100)) = " & Chr$(34) & "nrprocesso" & Chr$(34)
+            glbSQL = "UPDATE FD_FormataCampoQuery SET nmCampo = " & Chr(34) & "nrDistribuicao" & Chr(34)
+            glbSQL = glbSQL & "WHERE CAST(nmCampo as VARCHAR(100)) = " & Chr(34) & "nrprocesso" & Chr(34)
             If Not supCreateRecordset(glbSQL, 128, glbDatabase, _
-                              glbDataBaseODBC, DB_EXECUTADIRETO, _
+                              glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, _
                               glbPlataforma) Then
                 GoTo Err_funAlteraBase5030300
             End If
 
-            glbSQL = "UPDATE FD_FormataCampoQuery SET dsCampoUsuario = " & Chr$(34) & "Número da Distribuição do Processo" & Chr$(34)
-            glbSQL = glbSQL & "WHERE CAST(nmCampo as VARCHAR(100)) = " & Chr$(34) & "nrDistribuicao" & Chr$(34)
+            glbSQL = "UPDATE FD_FormataCampoQuery SET dsCampoUsuario = " & Chr(34) & "Número da Distribuição do Processo" & Chr(34)
+            glbSQL = glbSQL & "WHERE CAST(nmCampo as VARCHAR(100)) = " & Chr(34) & "nrDistribuicao" & Chr(34)
             If Not supCreateRecordset(glbSQL, 128, glbDatabase, _
-                              glbDataBaseODBC, DB_EXECUTADIRETO, _
+                              glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, _
                               glbPlataforma) Then
                 GoTo Err_funAlteraBase5030300
             End If
 
-            glbSQL = "UPDATE FD_FormataCampoQuery SET nmCampo = " & Chr$(34) & "XX_NrDistribuicao" & Chr$(34)
-            glbSQL = glbSQL & "WHERE CAST(nmCampo as VARCHAR(100)) = " & Chr$(34) & "XX_NumeroProcesso" & Chr$(34)
+            glbSQL = "UPDATE FD_FormataCampoQuery SET nmCampo = " & Chr(34) & "XX_NrDistribuicao" & Chr(34)
+            glbSQL = glbSQL & "WHERE CAST(nmCampo as VARCHAR(100)) = " & Chr(34) & "XX_NumeroProcesso" & Chr(34)
             If Not supCreateRecordset(glbSQL, 128, glbDatabase, _
-                              glbDataBaseODBC, DB_EXECUTADIRETO, _
+                              glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, _
                               glbPlataforma) Then
                 GoTo Err_funAlteraBase5030300
             End If
 
-            glbSQL = "UPDATE FD_FormataCampoQuery SET dsCampoUsuario = " & Chr$(34) & "Número Distrib. do Processo (Código de Barras)" & Chr$(34)
-            glbSQL = glbSQL & "WHERE CAST(nmCampo as VARCHAR(100)) = " & Chr$(34) & "XX_NrDistribuicao" & Chr$(34)
+            glbSQL = "UPDATE FD_FormataCampoQuery SET dsCampoUsuario = " & Chr(34) & "Número Distrib. do Processo (Código de Barras)" & Chr(34)
+            glbSQL = glbSQL & "WHERE CAST(nmCampo as VARCHAR(100)) = " & Chr(34) & "XX_NrDistribuicao" & Chr(34)
             If Not supCreateRecordset(glbSQL, 128, glbDatabase, _
-                              glbDataBaseODBC, DB_EXECUTADIRETO, _
+                              glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, _
                               glbPlataforma) Then
                 GoTo Err_funAlteraBase5030300
             End If
@@ -562,50 +562,50 @@ Partial Module modPCPROJET
         Else
             ' LCASE folds the stored name, so the literals compared against must stay all
             ' lowercase or no row matches.
-            glbSQL = "UPDATE FD_FormataCampoQuery SET nmCampo = " & Chr$(34) & "dtInclusao" & Chr$(34)
-            glbSQL = glbSQL & " WHERE LCASE(nmCampo) = " & Chr$(34) & "dtprotocolo" & Chr$(34)
+            glbSQL = "UPDATE FD_FormataCampoQuery SET nmCampo = " & Chr(34) & "dtInclusao" & Chr(34)
+            glbSQL = glbSQL & " WHERE LCASE(nmCampo) = " & Chr(34) & "dtprotocolo" & Chr(34)
             If Not supCreateRecordset(glbSQL, 128, glbDatabase, _
-                              glbDataBaseODBC, DB_EXECUTADIRETO, _
+                              glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, _
                               glbPlataforma) Then
                 GoTo Err_funAlteraBase5030300
             End If
 
-            glbSQL = "UPDATE FD_FormataCampoQuery SET dsCampoUsuario = " & Chr$(34) & "Data de Inclusão" & Chr$(34)
-            glbSQL = glbSQL & " WHERE LCASE(nmCampo) = " & Chr$(34) & "dtinclusao" & Chr$(34)
+            glbSQL = "UPDATE FD_FormataCampoQuery SET dsCampoUsuario = " & Chr(34) & "Data de Inclusão" & Chr(34)
+            glbSQL = glbSQL & " WHERE LCASE(nmCampo) = " & Chr(34) & "dtinclusao" & Chr(34)
             If Not supCreateRecordset(glbSQL, 128, glbDatabase, _
-                              glbDataBaseODBC, DB_EXECUTADIRETO, _
+                              glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, _
                               glbPlataforma) Then
                 GoTo Err_funAlteraBase5030300
             End If
 
-            glbSQL = "UPDATE FD_FormataCampoQuery SET nmCampo = " & Chr$(34) & "nrDistribuicao" & Chr$(34)
-            glbSQL = glbSQL & " WHERE LCASE(nmCampo) = " & Chr$(34) & "nrprocesso" & Chr$(34)
+            glbSQL = "UPDATE FD_FormataCampoQuery SET nmCampo = " & Chr(34) & "nrDistribuicao" & Chr(34)
+            glbSQL = glbSQL & " WHERE LCASE(nmCampo) = " & Chr(34) & "nrprocesso" & Chr(34)
             If Not supCreateRecordset(glbSQL, 128, glbDatabase, _
-                              glbDataBaseODBC, DB_EXECUTADIRETO, _
+                              glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, _
                               glbPlataforma) Then
                 GoTo Err_funAlteraBase5030300
             End If
 
-            glbSQL = "UPDATE FD_FormataCampoQuery SET dsCampoUsuario = " & Chr$(34) & "Número da Distribuição do Processo" & Chr$(34)
-            glbSQL = glbSQL & " WHERE LCASE(nmCampo) = " & Chr$(34) & "nrdistribuicao" & Chr$(34)
+            glbSQL = "UPDATE FD_FormataCampoQuery SET dsCampoUsuario = " & Chr(34) & "Número da Distribuição do Processo" & Chr(34)
+            glbSQL = glbSQL & " WHERE LCASE(nmCampo) = " & Chr(34) & "nrdistribuicao" & Chr(34)
             If Not supCreateRecordset(glbSQL, 128, glbDatabase, _
-                              glbDataBaseODBC, DB_EXECUTADIRETO, _
+                              glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, _
                               glbPlataforma) Then
                 GoTo Err_funAlteraBase5030300
             End If
 
-            glbSQL = "UPDATE FD_FormataCampoQuery SET nmCampo = " & Chr$(34) & "XX_NrDistribuicao" & Chr$(34)
-            glbSQL = glbSQL & " WHERE LCASE(nmCampo) = " & Chr$(34) & "xx_numeroprocesso" & Chr$(34)
+            glbSQL = "UPDATE FD_FormataCampoQuery SET nmCampo = " & Chr(34) & "XX_NrDistribuicao" & Chr(34)
+            glbSQL = glbSQL & " WHERE LCASE(nmCampo) = " & Chr(34) & "xx_numeroprocesso" & Chr(34)
             If Not supCreateRecordset(glbSQL, 128, glbDatabase, _
-                              glbDataBaseODBC, DB_EXECUTADIRETO, _
+                              glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, _
                               glbPlataforma) Then
                 GoTo Err_funAlteraBase5030300
             End If
 
-            glbSQL = "UPDATE FD_FormataCampoQuery SET dsCampoUsuario = " & Chr$(34) & "Número Distrib. do Processo (Código de Barras)" & Chr$(34)
-            glbSQL = glbSQL & " WHERE LCASE(nmCampo) = " & Chr$(34) & "xx_nrdistribuicao" & Chr$(34)
+            glbSQL = "UPDATE FD_FormataCampoQuery SET dsCampoUsuario = " & Chr(34) & "Número Distrib. do Processo (Código de Barras)" & Chr(34)
+            glbSQL = glbSQL & " WHERE LCASE(nmCampo) = " & Chr(34) & "xx_nrdistribuicao" & Chr(34)
             If Not supCreateRecordset(glbSQL, 128, glbDatabase, _
-                              glbDataBaseODBC, DB_EXECUTADIRETO, _
+                              glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, _
                               glbPlataforma) Then
                 GoTo Err_funAlteraBase5030300
             End If
@@ -624,7 +624,7 @@ Partial Module modPCPROJET
         glbSQL = glbSQL & ", " & 10
         glbSQL = glbSQL & ")"
         If Not supCreateRecordset(glbSQL, 128, glbDatabase, _
-                              glbDataBaseODBC, DB_EXECUTADIRETO, _
+                              glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, _
                               glbPlataforma) Then
             GoTo Err_funAlteraBase5030300
         End If

@@ -24,7 +24,7 @@ Partial Module modPCPROJET
         Do
             glbSQL = "SELECT * FROM ParametrosRelatorio WHERE cdRelatorio = " & CStr(tmpCdRel)
 
-            If supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.ForwardOnly, glbPlataforma, tmpRst) Then
+            If supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, tmpRst) Then
                 ' A row is written only when the report code has none. Existing settings are never
                 ' overwritten, and a second run inserts nothing.
                 If tmpRst.EOF Then
@@ -133,7 +133,7 @@ Partial Module modPCPROJET
                     glbSQL = glbSQL & ", """""
                     glbSQL = glbSQL & ")"
 
-                    If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.DataDefinition, glbPlataforma) Then
+                    If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
                         ' The error handler does not close the recordset, so it is closed before
                         ' jumping there.
                         tmpRst.Close()

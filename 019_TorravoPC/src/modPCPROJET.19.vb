@@ -125,7 +125,7 @@ TrataErro:
         funProxCodArquivo = 1
 
         ' A result greater than zero means the query failed, and it is sent to the error handler.
-        If supCreateRecordset(strSelect, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenSnapshot, glbPlataforma) > 0 Then
+        If supCreateRecordset(strSelect, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) > 0 Then
             Err.Raise(32000)
         End If
 

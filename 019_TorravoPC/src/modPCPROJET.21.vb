@@ -172,7 +172,7 @@ trata_erro:
         ' recent query text.
         glbSQL = "SELECT DSTIPOACAO FROM TIPOACAO WHERE CDAREA = " & Val(PAREA) & " AND CDTIPOACAO = " & Val(PTIPOACAO)
         ' The snapshot is read and closed only when supCreateRecordset returns -1.
-        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma) = -1 Then
+        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) = -1 Then
             ' A NULL description makes CStr raise an error, which goes to the handler and leaves
             ' the result empty unless the error is retried.
             If Not (glbSnapShot.EOF) Then ProcuraTipoAcao = CStr(glbSnapShot("dsTipoAcao").Value)
@@ -201,7 +201,7 @@ trata_erro:
         procuraBairro = ""
 
         glbSQL = "SELECT NMBAIRRO FROM BAIRRO WHERE CDMUNICIPIO = " & Val(PMUNICIPIO) & " AND CDBAIRRO = " & Val(PBairro)
-        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma) = -1 Then
+        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) = -1 Then
             If Not (glbSnapShot.EOF) Then procuraBairro = CStr(glbSnapShot("nmBairro").Value)
             glbSnapShot.Close()
         End If
@@ -227,7 +227,7 @@ trata_erro:
         ProcuraVara = ""
 
         glbSQL = "SELECT DSVARA FROM VARA WHERE CDORGAO = " & Val(PORGAO) & " AND CDVARA = " & Val(PVARA)
-        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma) = -1 Then
+        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) = -1 Then
             If Not (glbSnapShot.EOF) Then ProcuraVara = CStr(glbSnapShot("dsVara").Value)
             glbSnapShot.Close()
         End If
@@ -248,7 +248,7 @@ trata_erro:
         ProcuraTipoCustas = ""
 
         glbSQL = "SELECT DSTIPOCUSTAS FROM TIPOCUSTAS WHERE CDTIPOCUSTAS = " & Val(PTIPOCUSTAS)
-        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma) = -1 Then
+        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) = -1 Then
             If Not (glbSnapShot.EOF) Then ProcuraTipoCustas = CStr(glbSnapShot("dsTipoCustas").Value)
             glbSnapShot.Close()
         End If
@@ -270,7 +270,7 @@ trata_erro:
         ProcuraTipoCadastro = ""
 
         glbSQL = "SELECT NATIPOCADASTRO FROM TIPOCADASTRO WHERE CDTIPOCADASTRO = " & Val(PTIPOCADASTRO)
-        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma) = -1 Then
+        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) = -1 Then
             If Not (glbSnapShot.EOF) Then ProcuraTipoCadastro = CStr(glbSnapShot("naTipoCadastro").Value)
             glbSnapShot.Close()
         End If
@@ -300,7 +300,7 @@ trata_erro:
 
         glbSQL = "SELECT dsCompromisso FROM Tipocompromisso WHERE cdTipoCompromisso = " & Val(parTipoCompromisso)
         glbSQL = glbSQL & " AND cdCompromisso = " & Val(parCompromisso)
-        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma) = -1 Then
+        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) = -1 Then
             If Not (glbSnapShot.EOF) Then ProcuraTipoCompromisso = CStr(glbSnapShot("dsCompromisso").Value)
             glbSnapShot.Close()
         End If
@@ -324,7 +324,7 @@ trata_erro:
         ' different keys. Any double quote inside the value is doubled before it is wrapped in
         ' quotes.
         glbSQL = "SELECT NATIPOTRIBUTO FROM TIPOTRIBUTO WHERE CDTIPOTRIBUTO = " & Chr(34) & Replace(PTIPOTRIBUTO, Chr(34), Chr(34) & Chr(34)) & Chr(34)
-        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma) = -1 Then
+        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) = -1 Then
             If Not (glbSnapShot.EOF) Then ProcuraTipoTributo = CStr(glbSnapShot("naTipoTributo").Value)
             glbSnapShot.Close()
         End If
@@ -346,7 +346,7 @@ trata_erro:
         ProcuraFase = ""
 
         glbSQL = "SELECT DSFASE FROM FASE WHERE CDFASE = " & Val(PFASE)
-        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma) = -1 Then
+        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) = -1 Then
             If Not (glbSnapShot.EOF) Then ProcuraFase = CStr(glbSnapShot("dsFase").Value)
             glbSnapShot.Close()
         End If
@@ -372,7 +372,7 @@ trata_erro:
 
         glbSQL = "SELECT DSDIVIDAREDUZ FROM DIVIDA WHERE CDDIVIDA = " & Val(PDIVIDA)
         glbSQL = glbSQL & " AND CDTIPOCADASTRO = " & Val(PTPCADASTRO)
-        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma) = -1 Then
+        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) = -1 Then
             If Not (glbSnapShot.EOF) Then ProcuraDivida = CStr(glbSnapShot("dsDividaReduz").Value)
             glbSnapShot.Close()
         End If
@@ -399,7 +399,7 @@ trata_erro:
 
         glbSQL = "SELECT DSTRIBUTO FROM Tributo WHERE CDTIPOCADASTRO = " & Val(PARTPCADASTRO)
         glbSQL = glbSQL & " AND CDTRIBUTO = " & Val(PTPTRIBUTO)
-        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma) = -1 Then
+        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) = -1 Then
             If Not (glbSnapShot.EOF) Then ProcuraTributo = CStr(glbSnapShot("dsTributo").Value)
             glbSnapShot.Close()
         End If
@@ -421,7 +421,7 @@ trata_erro:
         ProcuraOrgao = ""
 
         glbSQL = "SELECT DSORGAO FROM ORGAO WHERE CDORGAO = " & Val(PORGAO)
-        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma) = -1 Then
+        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) = -1 Then
             If Not (glbSnapShot.EOF) Then ProcuraOrgao = CStr(glbSnapShot("dsOrgao").Value)
             glbSnapShot.Close()
         End If
@@ -448,7 +448,7 @@ trata_erro:
         glbSQL = "SELECT DSASSUNTO FROM ASSUNTO WHERE CDAREA = " & Val(PAREA)
         glbSQL = glbSQL & " AND CDTIPOACAO = " & Val(PTIPOACAO)
         glbSQL = glbSQL & " AND CDASSUNTO = " & Val(PASSUNTO)
-        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma) = -1 Then
+        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) = -1 Then
             If Not (glbSnapShot.EOF) Then ProcuraAssunto = CStr(glbSnapShot("dsAssunto").Value)
             glbSnapShot.Close()
         End If

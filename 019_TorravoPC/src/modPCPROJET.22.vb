@@ -19,7 +19,7 @@ Partial Module modPCPROJET
         glbSQL = glbSQL & " AND nrDocumento = " & parnrDocumento
         glbSQL = glbSQL & " AND nrSequencia = " & parnrSequencia
 
-        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.tpRecsetSnapshot, glbPlataforma, rsDocumento) Then
+        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, rsDocumento) Then
             If Not rsDocumento.EOF Then
                 ProcuraDocumento = rsDocumento("dsDocumento").Value
             End If
@@ -54,7 +54,7 @@ End Function
         ' Without a recordset argument, the result is read from the shared glbSnapShot, as glbSQL
         ' is shared too. No other lookup may run between this call and Close, or it would replace
         ' the recordset being read.
-        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.tpRecsetSnapshot, glbPlataforma) Then
+        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) Then
             If Not glbSnapShot.EOF Then
                 ProcuraArea = glbSnapShot("dsArea").Value
             End If
@@ -83,7 +83,7 @@ TrataErro:
         glbSQL = glbSQL & " AND inTipoEndereco = " & Chr(34) & "1" & Chr(34)
 
 
-        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.tpRecsetSnapshot, glbPlataforma) Then
+        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) Then
             If Not glbSnapShot.EOF Then
                 If Not IsNull(glbSnapShot("dsEmail")) Then
                     ProcuraEmailPessoa = glbSnapShot("dsEmail").Value
@@ -113,7 +113,7 @@ TrataErro:
 
         glbSQL = "SELECT cdEnvio FROM ENVIO WHERE CDEnvio = " & Val(PNRENVIO)
 
-        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.tpRecsetSnapshot, glbPlataforma) Then
+        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) Then
             If Not glbSnapShot.EOF Then
                 ProcuraNrEnvio = glbSnapShot("cdEnvio").Value
             End If
@@ -138,7 +138,7 @@ TrataErro:
 
         glbSQL = "SELECT nmTipoDocumentoSAJ FROM SAJ_TipoDocumento WHERE cdTipoDocumentoSAJ = " & Val(parcdTipoDocumento)
 
-        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.tpRecsetSnapshot, glbPlataforma) Then
+        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) Then
             If Not glbSnapShot.EOF Then
                 ProcuraTipoDocumentoSAJ = glbSnapShot("nmTipoDocumentoSAJ").Value
             End If
@@ -198,7 +198,7 @@ sair:
 
         glbSQL = "SELECT naPessoa FROM PESSOA WHERE CDPESSOA = " & Val(PPESSOA)
 
-        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.tpRecsetSnapshot, glbPlataforma) Then
+        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) Then
             If Not glbSnapShot.EOF Then
                 ProcuraPessoa = glbSnapShot("naPessoa").Value
             End If
@@ -228,7 +228,7 @@ TrataErro:
         glbSQL = glbSQL & " WHERE cdMunicipio = " & Val(PMUNICIPIO)
         glbSQL = glbSQL & " AND cdLogradouro = " & Val(PLogradouro)
 
-        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.tpRecsetSnapshot, glbPlataforma) Then
+        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) Then
             If Not glbSnapShot.EOF Then
                 ProcuraLogradouro = glbSnapShot("naLogradouro").Value
             End If
@@ -254,7 +254,7 @@ TrataErro:
                  " from Processo" & _
                  " where cdProcesso =" & Val(parProcesso)
 
-        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.tpRecsetSnapshot, glbPlataforma, rsProcesso) Then
+        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, rsProcesso) Then
             If rsProcesso.EOF Then
                 funProcuraNrDistribuicao = ""
             Else
@@ -293,7 +293,7 @@ TrataErro:
                         0, _
                         glbDatabase, _
                         glbDataBaseODBC, _
-                        TipoRecordset.tpRecsetSnapshot, _
+                        TipoRecordset.RECORDSET_SNAPSHOT, _
                         glbPlataforma, _
                         rsProcesso) Then Exit Function
 
@@ -330,7 +330,7 @@ TrataErro:
                                   0, _
                                   glbDatabase, _
                                   glbDataBaseODBC, _
-                                  TipoRecordset.tpRecsetSnapshot, _
+                                  TipoRecordset.RECORDSET_SNAPSHOT, _
                                   glbPlataforma, _
                                   rsProcesso) Then
             Exit Function
@@ -367,7 +367,7 @@ TrataErro:
                  " from Processo" & _
                  " where cdProcesso =" & Val(parProcesso)
 
-        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.tpRecsetSnapshot, glbPlataforma, rsProcesso) Then
+        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, rsProcesso) Then
             If rsProcesso.EOF Then
                 funProcuraDTDistribuicao = ""
             Else
@@ -400,7 +400,7 @@ TrataErro:
         ' goes into the SQL without Val.
         glbSQL = "SELECT dsTipoPessoa FROM TipoPessoa WHERE inTipoPessoa = " & PPESSOA
 
-        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.tpRecsetSnapshot, glbPlataforma) Then
+        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) Then
             If Not glbSnapShot.EOF Then
                 ProcuraNmTipoPessoa = glbSnapShot("dsTipoPessoa").Value
             End If
@@ -427,7 +427,7 @@ TrataErro:
         ' naPessoa.
         glbSQL = "SELECT nmPessoa FROM PESSOA WHERE nrContribuinteGlobal = " & Chr(34) & supDuplicaAspas(PCONTRIBUINTE) & Chr(34)
 
-        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.tpRecsetSnapshot, glbPlataforma) Then
+        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) Then
             If Not glbSnapShot.EOF Then
                 ProcuraContribuinteGlobal = glbSnapShot("nmPessoa").Value
             End If
@@ -452,7 +452,7 @@ TrataErro:
 
         glbSQL = "SELECT nmUsuario FROM USUARIO WHERE CDUSUARIO = " & Val(PUSUARIO)
 
-        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.tpRecsetSnapshot, glbPlataforma) Then
+        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) Then
             If Not glbSnapShot.EOF Then
                 ProcuraUsuario = glbSnapShot("nmUsuario").Value
             End If
@@ -483,7 +483,7 @@ TrataErro:
 
         glbSQL = glbSQL & " AND CdTipoCadastro = " & Val(PTPCADASTRO)
 
-        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.tpRecsetSnapshot, glbPlataforma) Then
+        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) Then
             If Not glbSnapShot.EOF Then
                 ProcuraCadastro = glbSnapShot("nrCadastro").Value & "@" & glbSnapShot("nrDigitoCadastro").Value
             End If
@@ -507,7 +507,7 @@ TrataErro:
 
         glbSQL = "SELECT nmMunicipio FROM MUNICIPIO WHERE CDMUNICIPIO = " & Val(PMUNICIPIO)
 
-        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.tpRecsetSnapshot, glbPlataforma) Then
+        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) Then
             If Not glbSnapShot.EOF Then
                 ProcuraMunicipio = glbSnapShot("nmMunicipio").Value
             End If
@@ -531,7 +531,7 @@ TrataErro:
 
         glbSQL = "SELECT dsArquivo FROM TipoArquivo WHERE cdArquivo = " & Val(PARQUIVO)
 
-        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.tpRecsetSnapshot, glbPlataforma) Then
+        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) Then
             If Not glbSnapShot.EOF Then
                 ProcuraArquivo = glbSnapShot("dsArquivo").Value
             End If
@@ -557,7 +557,7 @@ TrataErro:
         ProcuraArquivoExtensao = ""
 
         glbSQL = "SELECT dsExtensao FROM TipoArquivo WHERE cdArquivo = " & Val(PARQUIVO)
-        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.tpRecsetSnapshot, glbPlataforma) Then
+        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) Then
             If Not glbSnapShot.EOF Then
                 ProcuraArquivoExtensao = glbSnapShot("dsExtensao").Value
             End If
@@ -584,7 +584,7 @@ TrataErro:
         ' number.
         glbSQL = "SELECT nmUF FROM UnidadeFederacao WHERE SgUF = " & Chr(34) & supDuplicaAspas(PSGUF) & Chr(34)
 
-        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.tpRecsetSnapshot, glbPlataforma) Then
+        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) Then
             If Not glbSnapShot.EOF Then
                 ProcuraSgUF = glbSnapShot("nmUF").Value
             End If

@@ -1956,4 +1956,25 @@ Trata_Erro:
 
     End Function
 
+    ''' <summary>
+    ''' The steps to 5.16.02.00 and 5.21.01.02. Their statements are not in the sources; the finished
+    ''' schema (019_TorravoPC/db, version 5.22.01.01) already holds what they changed. A base older than
+    ''' either step is not converted half-way: the step says so and the chain stops, as when any step
+    ''' fails.
+    ''' </summary>
+    Public Function funAlteraBase5160200() As Boolean
+        Return zzzPassoConversaoIndisponivel("5.16.02.00")
+    End Function
+
+    ''' <summary>See funAlteraBase5160200.</summary>
+    Public Function funAlteraBase5210102() As Boolean
+        Return zzzPassoConversaoIndisponivel("5.21.01.02")
+    End Function
+
+    Private Function zzzPassoConversaoIndisponivel(ByVal parVersao As String) As Boolean
+        modTALMERIA.supSMsgBox("A conversão da base de dados para a versão " & parVersao & " não está disponível nesta versão do sistema." & vbCrLf &
+                               "Utilize uma base de dados na versão 5.22.01.01.", vbCritical)
+        Return False
+    End Function
+
 End Module

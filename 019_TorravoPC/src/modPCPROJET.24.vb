@@ -21,7 +21,7 @@ Partial Module modPCPROJET
                               0, _
                               glbDatabase, _
                               glbDataBaseODBC, _
-                               TipoRecordset.Snapshot, _
+                               TipoRecordset.RECORDSET_SNAPSHOT, _
                                glbPlataforma, _
                                rdoQry) Then
 

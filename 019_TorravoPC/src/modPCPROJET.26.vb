@@ -370,10 +370,10 @@ FunImprimeRelatorio_Err:
             '       Aplicar este parametro de acordo com definição do usuario, Dupla custodia na hora de fazer uma Acao, padrão existir.
             modRotinas.glbGenericas.PropriedadeTemporaria("DuplaCustodiaAcao") = True
 
-            If Not LannoLia.modSUSQL.supCreateRecordset("SELECT * from PessoaUsuario WHERE cdUsuario = " & LannoLia.modTALMERIA.glbCdUsuario, 0, LannoLia.modTALMERIA.glbDatabase, LannoLia.modSUSQL.glbDataBaseODBC, LannoLia.TipoRecordset.AccessServerSide, LannoLia.modSUSQL.glbPlataforma, vcTabs) Then Exit Sub
+            If Not LannoLia.modSUSQL.supCreateRecordset("SELECT * from PessoaUsuario WHERE cdUsuario = " & LannoLia.modTALMERIA.glbCdUsuario, 0, LannoLia.modTALMERIA.glbDatabase, LannoLia.modSUSQL.glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, LannoLia.modSUSQL.glbPlataforma, vcTabs) Then Exit Sub
             If Not vcTabs.EOF Then
 
-                If Not LannoLia.modSUSQL.supCreateRecordset("Select * from AgendaCustomizacao WHERE cdPessoa = " & vcTabs("cdPessoa").Value, 0, LannoLia.modTALMERIA.glbDatabase, LannoLia.modSUSQL.glbDataBaseODBC, LannoLia.TipoRecordset.AccessServerSide, LannoLia.modSUSQL.glbPlataforma, vcRegistros) Then Exit Sub
+                If Not LannoLia.modSUSQL.supCreateRecordset("Select * from AgendaCustomizacao WHERE cdPessoa = " & vcTabs("cdPessoa").Value, 0, LannoLia.modTALMERIA.glbDatabase, LannoLia.modSUSQL.glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, LannoLia.modSUSQL.glbPlataforma, vcRegistros) Then Exit Sub
                 If Not vcRegistros.EOF Then
                     ' A value of "S" opens the appointments window at startup. vcRegistros is
                     ' closed only in this branch, where it was created.

@@ -15,6 +15,9 @@ Imports VisualBasic6_Support
 
 Partial Module modPCPROJET
 
+    ''' <summary>What supCreateRecordset returns when the statement ran (True).</summary>
+    Private Const MDB_OK As Integer = -1
+
     ''' <summary>
     ''' Returns nrVersao from the first ZERADA row. Returns 0 when the query fails or the table is
     ''' empty.
@@ -26,7 +29,7 @@ Partial Module modPCPROJET
         If supCreateRecordset(glbSQL, 128 _
                             , glbDatabase _
                             , glbDataBaseODBC _
-                            , CURSOR_FORWARD_ONLY _
+                            , TipoRecordset.RECORDSET_SNAPSHOT _
                             , glbPlataforma _
                             , glbRs) _
                            <> MDB_OK Then
@@ -59,7 +62,7 @@ Partial Module modPCPROJET
         If supCreateRecordset(glbSQL, 0 _
                             , glbDatabase _
                             , glbDataBaseODBC _
-                            , CURSOR_FORWARD_ONLY _
+                            , TipoRecordset.RECORDSET_SNAPSHOT _
                             , glbPlataforma _
                             , glbRs) _
                            <> MDB_OK Then
@@ -84,7 +87,7 @@ Partial Module modPCPROJET
 trataerro:
         If Err.Number <> 0 Then
             ' After the message the function returns whatever value was set before the error.
-            supSMsgBox(supRetornaErroTraduzido(Err, True), MB_ICONERROR)
+            supSMsgBox(supRetornaErroTraduzido(Err, True), vbCritical)
         End If
 
 
@@ -107,7 +110,7 @@ trataerro:
                             , 0 _
                             , glbDatabase _
                             , glbDataBaseODBC _
-                            , CURSOR_FORWARD_ONLY _
+                            , TipoRecordset.RECORDSET_SNAPSHOT _
                             , glbPlataforma _
                             , glbRs) _
                            <> MDB_OK Then
@@ -137,7 +140,7 @@ trataerro:
         Exit Function
 
 trataerro:
-        supSMsgBox(supRetornaErroTraduzido(Err, True), MB_ICONERROR)
+        supSMsgBox(supRetornaErroTraduzido(Err, True), vbCritical)
 
     End Function
 
@@ -162,7 +165,7 @@ trataerro:
         If supCreateRecordset(glbSQL, 128 _
                             , glbDatabase _
                             , glbDataBaseODBC _
-                            , CURSOR_FORWARD_ONLY _
+                            , TipoRecordset.RECORDSET_SNAPSHOT _
                             , glbPlataforma _
                             , glbRs) _
                            <> MDB_OK Then
@@ -210,7 +213,7 @@ trataerro:
                           , 0 _
                           , glbDatabase _
                           , glbDataBaseODBC _
-                          , CURSOR_FORWARD_ONLY _
+                          , TipoRecordset.RECORDSET_SNAPSHOT _
                           , glbPlataforma _
                           , ss) _
            <> MDB_OK Then GoTo PosEnd
@@ -255,7 +258,7 @@ PosEnd:
         If supCreateRecordset(glbSQL, 0 _
                             , glbDatabase _
                             , glbDataBaseODBC _
-                            , CURSOR_FORWARD_ONLY _
+                            , TipoRecordset.RECORDSET_SNAPSHOT _
                             , glbPlataforma) _
         <> MDB_OK Then
             GoTo L_Erro
@@ -298,7 +301,7 @@ PosEnd:
         If supCreateRecordset(glbSQL, 0 _
                         , glbDatabase _
                         , glbDataBaseODBC _
-                        , CURSOR_KEY_SET _
+                        , TipoRecordset.RECORDSET_DYNAMIC _
                         , glbPlataforma _
                         , ds _
                         ) _
@@ -350,7 +353,7 @@ PosEnd:
             If supCreateRecordset(glbSQL, 0 _
                             , glbDatabase _
                             , glbDataBaseODBC _
-                            , CURSOR_KEY_SET _
+                            , TipoRecordset.RECORDSET_DYNAMIC _
                             , glbPlataforma _
                             , ds _
                             ) _
@@ -394,7 +397,7 @@ PosEnd:
         GoTo L_Erro
 
 trataerro:
-        supSMsgBox(supRetornaErroTraduzido(Err, True), MB_ICONERROR)
+        supSMsgBox(supRetornaErroTraduzido(Err, True), vbCritical)
 L_Erro:
         ' Resume Next keeps cleanup going when no transaction is open or a file can't be deleted.
         On Error Resume Next
@@ -412,7 +415,7 @@ L_Erro:
         perguntaVisualizacao = perguntaVisualizacao & "Foi gerado um arquivo de LOG para verificação do ocorrido." & Chr(10)
         perguntaVisualizacao = perguntaVisualizacao & "Deseja abrir este arquivo agora?"
 
-        If supFMsgBox(perguntaVisualizacao, vbExclamation Or vbYesNo, 0) = MB_YES Then
+        If supFMsgBox(perguntaVisualizacao, vbExclamation Or vbYesNo, 0) = vbYes Then
 
             Screen6.MousePointer = VBRUN.MousePointerConstants.vbHourglass
             funChamaAplicativoAssociado(frm, App6.Path & "\IntegracaoSAJ\erros.log", 0)
@@ -429,7 +432,7 @@ L_Erro:
         Try
             funPeticionamentoInicialTJE = supExecutaShell(App6.Path & "\IntegracaoSAJ\IntegracaoSAJ.exe peticionar" & parcdProcessos, 0)
         Catch ex As Exception
-            supSMsgBox(supRetornaErroTraduzido(Err, True), MB_ICONERROR)
+            supSMsgBox(supRetornaErroTraduzido(Err, True), vbCritical)
             funPeticionamentoInicialTJE = 0
         End Try
     End Function
@@ -443,7 +446,7 @@ L_Erro:
         Try
             funPeticionamentoIntermediarioSAJ = supExecutaShell(App6.Path & "\IntegracaoSAJ\IntegracaoSAJ.exe petIntermediaria" & parcdPetIntermediariaSAJ, 0)
         Catch ex As Exception
-            supSMsgBox(supRetornaErroTraduzido(Err, True), MB_ICONERROR)
+            supSMsgBox(supRetornaErroTraduzido(Err, True), vbCritical)
             funPeticionamentoIntermediarioSAJ = 0
         End Try
     End Function
@@ -457,7 +460,7 @@ L_Erro:
             'Abre a Integração com SAJ responsável pela atualização dos dados dos processo cadastrados no PCSAJ_TJE, quando o CD baixado estiver atualizado
             funAtualizarDadosIntegracaoSAJ = CStr(supExecutaShell(App6.Path & "\IntegracaoSAJ\IntegracaoSAJ.exe dados" & ShellString, 0)) = "1"
         Catch ex As Exception
-            supSMsgBox(supRetornaErroTraduzido(Err, True), MB_ICONERROR)
+            supSMsgBox(supRetornaErroTraduzido(Err, True), vbCritical)
         End Try
 
     End Function
@@ -482,7 +485,7 @@ L_Erro:
             End Select
 
         Catch ex As Exception
-            supSMsgBox(supRetornaErroTraduzido(Err, True), MB_ICONERROR)
+            supSMsgBox(supRetornaErroTraduzido(Err, True), vbCritical)
             funPossuiIntegracaoSAJ = False
         End Try
 
@@ -505,7 +508,7 @@ L_Erro:
             End If
 
         Catch ex As Exception
-            supSMsgBox(supRetornaErroTraduzido(Err, True), MB_ICONERROR)
+            supSMsgBox(supRetornaErroTraduzido(Err, True), vbCritical)
             funPossuiIntegracaoAutomaticaSAJ = False
         End Try
 
@@ -528,7 +531,7 @@ L_Erro:
         If supCreateRecordset(sql, 0 _
                             , glbDatabase _
                             , glbDataBaseODBC _
-                            , CURSOR_FORWARD_ONLY _
+                            , TipoRecordset.RECORDSET_SNAPSHOT _
                             , glbPlataforma _
                             ) = MDB_OK Then
 
@@ -577,7 +580,7 @@ TrataErro:
         If supCreateRecordset(sql, 0 _
                             , glbDatabase _
                             , glbDataBaseODBC _
-                            , CURSOR_FORWARD_ONLY _
+                            , TipoRecordset.RECORDSET_SNAPSHOT _
                             , glbPlataforma _
                             ) = MDB_OK Then
 

@@ -34,7 +34,7 @@ Partial Module modPCPROJET
 
             ' A failed step ends the routine; tables already created stay, and the trigger steps
             ' are skipped.
-            If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, tpRecExecSQL, glbPlataforma) Then Exit Sub
+            If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then Exit Sub
 
             'Tabela LOG_SAJ_InconsistenciaIntegracaoSAJ
             glbSQL = "IF NOT EXISTS ("
@@ -48,13 +48,13 @@ Partial Module modPCPROJET
             glbSQL = glbSQL & "  dsFaseIntegracao VARCHAR(100) NULL, nrSequenciaDocumentoProcesso INT NULL);"
             glbSQL = glbSQL & " END;"
 
-            If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, tpRecExecSQL, glbPlataforma) Then Exit Sub
+            If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then Exit Sub
 
             'Trigger
             glbSQL = "IF OBJECT_ID ('TGR_LOG_SAJ_InconsistenciaIntegracaoSAJ', 'TR') IS NOT NULL  "
             glbSQL = glbSQL & " DROP TRIGGER TGR_LOG_SAJ_InconsistenciaIntegracaoSAJ;"
 
-            If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, tpRecExecSQL, glbPlataforma) Then Exit Sub
+            If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then Exit Sub
 
             glbSQL = "CREATE TRIGGER [dbo].[TGR_LOG_SAJ_InconsistenciaIntegracaoSAJ]"
             glbSQL = glbSQL & " ON [dbo].[InconsistenciaIntegracaoSAJ] FOR INSERT AS"
@@ -70,11 +70,11 @@ Partial Module modPCPROJET
             glbSQL = glbSQL & " dsFaseIntegracao,nrSequenciaDocumentoProcesso"
             glbSQL = glbSQL & " FROM inserted i END"
 
-            If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, tpRecExecSQL, glbPlataforma) Then Exit Sub
+            If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then Exit Sub
 
             glbSQL = "ALTER TABLE [dbo].[InconsistenciaIntegracaoSAJ] ENABLE TRIGGER [TGR_LOG_SAJ_InconsistenciaIntegracaoSAJ]"
 
-            If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, tpRecExecSQL, glbPlataforma) Then Exit Sub
+            If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then Exit Sub
 
         End If
 

@@ -34,33 +34,33 @@ Partial Module modPCPROJET
             ' The column is added nullable first because existing rows have no value for it.
             ' Adding it as NOT NULL directly would fail on a table that already has rows.
             glbSQL = "ALTER TABLE DEBITOCERTIDAO ADD COLUMN dtLancamento datetime"
-            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.prdRsSomenteLeitura, glbPlataforma) Then
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
                 Exit Function
             End If
             ' The column is filled before it is made NOT NULL. Any row whose dtVencimento is null
             ' makes the following ALTER fail.
             glbSQL = "UPDATE DEBITOCERTIDAO SET dtLancamento = dtVencimento"
-            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.prdRsSomenteLeitura, glbPlataforma) Then
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
                 Exit Function
             End If
             ' This only works after the UPDATE above has left no nulls in dtLancamento.
             glbSQL = "ALTER TABLE DEBITOCERTIDAO MODIFY dtLancamento datetime NOT NULL"
-            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.prdRsSomenteLeitura, glbPlataforma) Then
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
                 Exit Function
             End If
         Else
             ' This branch mirrors the platform 3 branch: add nullable, copy dtVencimento, then
             ' tighten.
             glbSQL = "ALTER TABLE DEBITOCERTIDAO ADD dtLancamento datetime"
-            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.prdRsSomenteLeitura, glbPlataforma) Then
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
                 Exit Function
             End If
             glbSQL = "UPDATE DEBITOCERTIDAO SET dtLancamento = dtVencimento"
-            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.prdRsSomenteLeitura, glbPlataforma) Then
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
                 Exit Function
             End If
             glbSQL = "ALTER TABLE DEBITOCERTIDAO ALTER COLUMN dtLancamento datetime NOT NULL"
-            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.prdRsSomenteLeitura, glbPlataforma) Then
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
                 Exit Function
             End If
         End If
@@ -70,37 +70,37 @@ Partial Module modPCPROJET
         ' existence check, so running the step twice inserts them again.
         glbSQL = "INSERT INTO FD_FORMATAQUERY (NRQUERY, NMQUERY, DSQUERYUSUARIO)"
         glbSQL = glbSQL & " VALUES (13, 'UsuarioLogado', 'Usuário Logado')"
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.prdRsSomenteLeitura, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             Exit Function
         End If
 
         glbSQL = "INSERT INTO FD_FORMATACAMPOQUERY(NRQUERY, NRCAMPO, NMCAMPO, DSCAMPOUSUARIO, TPCAMPO)"
         glbSQL = glbSQL & " VALUES (13, 1, 'cdUsuario', 'Usuário - Código', 4)"
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.prdRsSomenteLeitura, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             Exit Function
         End If
 
         glbSQL = "INSERT INTO FD_FORMATACAMPOQUERY(NRQUERY, NRCAMPO, NMCAMPO, DSCAMPOUSUARIO, TPCAMPO)"
         glbSQL = glbSQL & " VALUES (13, 2, 'nmUsuario', 'Usuário - Nome', 10)"
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.prdRsSomenteLeitura, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             Exit Function
         End If
 
         glbSQL = "INSERT INTO FD_FORMATACAMPOQUERY(NRQUERY, NRCAMPO, NMCAMPO, DSCAMPOUSUARIO, TPCAMPO)"
         glbSQL = glbSQL & " VALUES (13, 3, 'nmCompletoUsuario', 'Usuário - Nome Completo', 10)"
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.prdRsSomenteLeitura, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             Exit Function
         End If
 
         glbSQL = "INSERT INTO FD_FORMATACAMPOQUERY(NRQUERY, NRCAMPO, NMCAMPO, DSCAMPOUSUARIO, TPCAMPO)"
         glbSQL = glbSQL & " VALUES (13, 4, 'nrCPFCGC', 'Usuário - CPF/CNPJ', 7)"
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.prdRsSomenteLeitura, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             Exit Function
         End If
 
         glbSQL = "INSERT INTO FD_FORMATACAMPOQUERY(NRQUERY, NRCAMPO, NMCAMPO, DSCAMPOUSUARIO, TPCAMPO)"
         glbSQL = glbSQL & " VALUES (13, 5, 'nrMatricula', 'Usuário - Matrícula', 10)"
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.prdRsSomenteLeitura, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             Exit Function
         End If
 
@@ -108,19 +108,19 @@ Partial Module modPCPROJET
         ' INMULTIPLOSREGISTROS 0.
         glbSQL = "INSERT INTO FD_FORMATADOCUMENTOQUERY(CDTIPODOCUMENTO, NRDOCUMENTO, NRQUERY, INMULTIPLOSREGISTROS)"
         glbSQL = glbSQL & " VALUES (1, 1, 13, 0)"
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.prdRsSomenteLeitura, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             Exit Function
         End If
 
         glbSQL = "INSERT INTO FD_FORMATADOCUMENTOQUERY(CDTIPODOCUMENTO, NRDOCUMENTO, NRQUERY, INMULTIPLOSREGISTROS)"
         glbSQL = glbSQL & " VALUES (2, 1, 13, 0)"
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.prdRsSomenteLeitura, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             Exit Function
         End If
 
         glbSQL = "INSERT INTO FD_FORMATADOCUMENTOQUERY(CDTIPODOCUMENTO, NRDOCUMENTO, NRQUERY, INMULTIPLOSREGISTROS)"
         glbSQL = glbSQL & " VALUES (4, 1, 13, 0)"
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.prdRsSomenteLeitura, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             Exit Function
         End If
 
@@ -128,31 +128,31 @@ Partial Module modPCPROJET
         ' this step.
         glbSQL = "INSERT INTO FD_FORMATACAMPOQUERY(NRQUERY, NRCAMPO, NMCAMPO, DSCAMPOUSUARIO, TPCAMPO)"
         glbSQL = glbSQL & " VALUES (2, 11, 'vlOriginal', 'CDA - Valor Original', 5)"
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.prdRsSomenteLeitura, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             Exit Function
         End If
 
         glbSQL = "INSERT INTO FD_FORMATACAMPOQUERY(NRQUERY, NRCAMPO, NMCAMPO, DSCAMPOUSUARIO, TPCAMPO)"
         glbSQL = glbSQL & " VALUES (2, 12, 'vlJuro', 'CDA - Valor do Juro', 5)"
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.prdRsSomenteLeitura, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             Exit Function
         End If
 
         glbSQL = "INSERT INTO FD_FORMATACAMPOQUERY(NRQUERY, NRCAMPO, NMCAMPO, DSCAMPOUSUARIO, TPCAMPO)"
         glbSQL = glbSQL & " VALUES (2, 13, 'vlMulta', 'CDA - Valor da Multa', 5)"
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.prdRsSomenteLeitura, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             Exit Function
         End If
 
         glbSQL = "INSERT INTO FD_FORMATACAMPOQUERY(NRQUERY, NRCAMPO, NMCAMPO, DSCAMPOUSUARIO, TPCAMPO)"
         glbSQL = glbSQL & " VALUES (2, 14, 'vlCorrecao', 'CDA - Valor da Correção', 5)"
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.prdRsSomenteLeitura, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             Exit Function
         End If
 
         glbSQL = "INSERT INTO FD_FORMATACAMPOQUERY(NRQUERY, NRCAMPO, NMCAMPO, DSCAMPOUSUARIO, TPCAMPO)"
         glbSQL = glbSQL & " VALUES (2, 15, 'vlCorrigido', 'CDA - Valor Corrigido', 5)"
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.prdRsSomenteLeitura, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             Exit Function
         End If
 
@@ -185,7 +185,7 @@ L0001:
 
         glbSQL = "INSERT INTO FD_FORMATACAMPOQUERY(NRQUERY, NRCAMPO, NMCAMPO, DSCAMPOUSUARIO, TPCAMPO)"
         glbSQL = glbSQL & " VALUES (3, 25, 'dtLancamento', 'Data de Lançamento do Débito', 8)"
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.prdRsSomenteLeitura, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             Exit Function
         End If
 
@@ -214,19 +214,19 @@ L0001:
         ' dtVencimento is added with no NOT NULL, so existing AcordoValores rows keep a null
         ' value.
         glbSQL = "ALTER TABLE AcordoValores ADD dtVencimento DATE"
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.prdRsSomenteLeitura, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo L0001
         End If
 
         ' Both ParametroSistema columns are nullable, so existing parameter rows stay valid
         ' without a fill.
         glbSQL = "ALTER TABLE ParametroSistema ADD cdContaFundPerj VARCHAR(17) NULL"
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.prdRsSomenteLeitura, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo L0001
         End If
 
         glbSQL = "ALTER TABLE ParametroSistema ADD nrParcelasAcordo SMALLINT NULL"
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.prdRsSomenteLeitura, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo L0001
         End If
 
@@ -253,71 +253,71 @@ L0001:
         On Error GoTo L0001
 
         glbSQL = "ALTER TABLE ParametroSistema ADD nrContaCorrenteTJERJ VARCHAR(10)"
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.prdRsSomenteLeitura, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo L0001
         End If
 
         glbSQL = "ALTER TABLE ParametroSistema ADD nrContaCorrenteCAARJ VARCHAR(10)"
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.prdRsSomenteLeitura, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo L0001
         End If
 
         glbSQL = "ALTER TABLE ParametroSistema ADD nrContaCorrenteFUNPERJ VARCHAR(10)"
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.prdRsSomenteLeitura, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo L0001
         End If
 
         glbSQL = "ALTER TABLE ParametroSistema ADD nrContaCorrenteFUNDPERJ VARCHAR(10)"
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.prdRsSomenteLeitura, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo L0001
         End If
 
         ' cdContaFunPerj is VARCHAR(10). The cdContaFundPerj added by funAlteraBase5060105 is
         ' VARCHAR(17).
         glbSQL = "ALTER TABLE ParametroSistema ADD cdContaFunPerj VARCHAR(10)"
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.prdRsSomenteLeitura, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo L0001
         End If
 
         glbSQL = "ALTER TABLE AcordoValores ADD nrSequencialGeracao SMALLINT"
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.prdRsSomenteLeitura, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo L0001
         End If
 
         glbSQL = "ALTER TABLE AcordoValores ADD dtMovimentoBoleto DATE"
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.prdRsSomenteLeitura, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo L0001
         End If
 
         ' The MONEY columns are nullable and stay null here. Code summing them must allow for null
         ' on rows that predate this step.
         glbSQL = "ALTER TABLE AcordoValores ADD vlTotalBoletoBancario MONEY"
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.prdRsSomenteLeitura, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo L0001
         End If
 
         glbSQL = "ALTER TABLE AcordoValores ADD VlDevidoTJERJ MONEY"
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.prdRsSomenteLeitura, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo L0001
         End If
 
         glbSQL = "ALTER TABLE AcordoValores ADD VlDevidoCAAARJ MONEY"
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.prdRsSomenteLeitura, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo L0001
         End If
 
         glbSQL = "ALTER TABLE AcordoValores ADD VlDevidoFUNDPERJ MONEY"
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.prdRsSomenteLeitura, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo L0001
         End If
 
         glbSQL = "ALTER TABLE AcordoValores ADD VlFUNPERJ MONEY"
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.prdRsSomenteLeitura, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo L0001
         End If
 
         glbSQL = "ALTER TABLE AcordoValores ADD VlFUNDPERJ MONEY"
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.prdRsSomenteLeitura, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo L0001
         End If
 
@@ -344,44 +344,44 @@ L0001:
         On Error GoTo L0001
 
         glbSQL = "ALTER TABLE ParametroSistema add column inAtuRegTabAcessoria VARCHAR(1)"
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.prdRsSomenteLeitura, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo L0001
         End If
 
         glbSQL = "ALTER TABLE ParametroSistema add column inExeContrGlobal VARCHAR(1)"
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.prdRsSomenteLeitura, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo L0001
         End If
 
         glbSQL = "ALTER TABLE ParametroSistema add column inExeCPFCNPJ VARCHAR(1)"
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.prdRsSomenteLeitura, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo L0001
         End If
 
         glbSQL = "ALTER TABLE ParametroSistema add column inExeNome VARCHAR(1)"
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.prdRsSomenteLeitura, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo L0001
         End If
 
         glbSQL = "ALTER TABLE ParametroSistema add column inMantemExecutado VARCHAR(1)"
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.prdRsSomenteLeitura, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo L0001
         End If
 
         glbSQL = "ALTER TABLE ParametroSistema add column inAtuRegCadastro VARCHAR(1)"
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.prdRsSomenteLeitura, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo L0001
         End If
 
         ' Of the ParametroSistema columns added in this step, nrVersaoIntegracaoAR is the only
         ' numeric one. The UPDATE below sets it to 1.
         glbSQL = "ALTER TABLE ParametroSistema add column nrVersaoIntegracaoAR LONG"
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.prdRsSomenteLeitura, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo L0001
         End If
 
         glbSQL = "ALTER TABLE Certidao add column nmArqImportacao VARCHAR(30)"
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.prdRsSomenteLeitura, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo L0001
         End If
 
@@ -395,7 +395,7 @@ L0001:
         glbSQL = glbSQL & "inMantemExecutado = 'S', "
         glbSQL = glbSQL & "inAtuRegCadastro = 'S', "
         glbSQL = glbSQL & "nrVersaoIntegracaoAR = 1"
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.prdRsSomenteLeitura, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo L0001
         End If
 
@@ -404,14 +404,14 @@ L0001:
         ' the COMPLETA result.
         glbSQL = "UPDATE Certidao SET "
         glbSQL = glbSQL & "nmArqImportacao = 'CERT' & CSTR(COMPLETA(nrArqImportacao, '0000')) & '.TXT'"
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.prdRsSomenteLeitura, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo L0001
         End If
 
         ' After this drop the step cannot simply be rerun, because the UPDATE above would name a
         ' column that no longer exists.
         glbSQL = "ALTER TABLE Certidao drop column nrArqImportacao"
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.prdRsSomenteLeitura, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo L0001
         End If
 
@@ -435,14 +435,14 @@ L0001:
 
         ' dtAnoExercicio is added nullable and filled by the next statement.
         glbSQL = "ALTER TABLE Processo add column dtAnoExercicio SMALLINT"
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.prdRsSomenteLeitura, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo L0001
         End If
 
         ' YEAR keeps only the year of dtinclusao, and rows with a null dtinclusao stay null.
         ' SMALLINT holds every year up to 32767.
         glbSQL = "UPDATE Processo SET dtAnoExercicio = YEAR(dtinclusao)"
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.prdRsSomenteLeitura, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo L0001
         End If
 

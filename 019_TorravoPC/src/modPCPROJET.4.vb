@@ -18,77 +18,77 @@ Partial Module modPCPROJET
     glbSQL = "INSERT INTO FD_FormataCampoQuery"
     glbSQL = glbSQL & " (nrQuery, nrCampo, nmCampo, dsCampoUsuario, tpCampo)"
     glbSQL = glbSQL & " VALUES (14, 16, 'cdMunicipio', 'Pessoa - Município - Código', 4)"
-    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Execute, glbPlataforma) Then
+    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
       Exit Function
     End If
 
     glbSQL = "INSERT INTO FD_FormataCampoQuery"
     glbSQL = glbSQL & " (nrQuery, nrCampo, nmCampo, dsCampoUsuario, tpCampo)"
     glbSQL = glbSQL & " VALUES (14, 17, 'nmMunicipio', 'Pessoa - Município - Descrição', 10)"
-    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Execute, glbPlataforma) Then
+    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
       Exit Function
     End If
 
     glbSQL = "INSERT INTO FD_FormataCampoQuery"
     glbSQL = glbSQL & " (nrQuery, nrCampo, nmCampo, dsCampoUsuario, tpCampo)"
     glbSQL = glbSQL & " VALUES (14, 18, 'cdLogradouro', 'Pessoa - Logradouro - Código', 4)"
-    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Execute, glbPlataforma) Then
+    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
       Exit Function
     End If
 
     glbSQL = "INSERT INTO FD_FormataCampoQuery"
     glbSQL = glbSQL & " (nrQuery, nrCampo, nmCampo, dsCampoUsuario, tpCampo)"
     glbSQL = glbSQL & " VALUES (14, 19, 'dsLogradouro', 'Pessoa - Logradouro - Descrição', 10)"
-    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Execute, glbPlataforma) Then
+    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
       Exit Function
     End If
 
     glbSQL = "INSERT INTO FD_FormataCampoQuery"
     glbSQL = glbSQL & " (nrQuery, nrCampo, nmCampo, dsCampoUsuario, tpCampo)"
     glbSQL = glbSQL & " VALUES (14, 20, 'dsBairro', 'Pessoa - Bairro - Descrição', 10)"
-    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Execute, glbPlataforma) Then
+    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
       Exit Function
     End If
 
     glbSQL = "INSERT INTO FD_FormataCampoQuery"
     glbSQL = glbSQL & " (nrQuery, nrCampo, nmCampo, dsCampoUsuario, tpCampo)"
     glbSQL = glbSQL & " VALUES (14, 21, 'cdCEP', 'Pessoa - CEP - Código', 4)"
-    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Execute, glbPlataforma) Then
+    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
       Exit Function
     End If
 
     glbSQL = "INSERT INTO FD_FormataCampoQuery"
     glbSQL = glbSQL & " (nrQuery, nrCampo, nmCampo, dsCampoUsuario, tpCampo)"
     glbSQL = glbSQL & " VALUES (14, 22, 'nrTelefoneResidencial', 'Pessoa - Telefone Residencial - Número', 4)"
-    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Execute, glbPlataforma) Then
+    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
       Exit Function
     End If
 
     glbSQL = "INSERT INTO FD_FormataCampoQuery"
     glbSQL = glbSQL & " (nrQuery, nrCampo, nmCampo, dsCampoUsuario, tpCampo)"
     glbSQL = glbSQL & " VALUES (14, 23, 'nrTelefoneComercial', 'Pessoa - Telefone Comercial - Número', 4)"
-    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Execute, glbPlataforma) Then
+    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
       Exit Function
     End If
 
     glbSQL = "INSERT INTO FD_FormataCampoQuery"
     glbSQL = glbSQL & " (nrQuery, nrCampo, nmCampo, dsCampoUsuario, tpCampo)"
     glbSQL = glbSQL & " VALUES (14, 24, 'nrFax', 'Pessoa - Fax - Número', 4)"
-    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Execute, glbPlataforma) Then
+    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
       Exit Function
     End If
 
     glbSQL = "INSERT INTO FD_FormataCampoQuery"
     glbSQL = glbSQL & " (nrQuery, nrCampo, nmCampo, dsCampoUsuario, tpCampo)"
     glbSQL = glbSQL & " VALUES (14, 25, 'nrTelefoneCelular', 'Pessoa - Telefone Celular - Número', 4)"
-    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Execute, glbPlataforma) Then
+    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
       Exit Function
     End If
 
     glbSQL = "INSERT INTO FD_FormataCampoQuery"
     glbSQL = glbSQL & " (nrQuery, nrCampo, nmCampo, dsCampoUsuario, tpCampo)"
     glbSQL = glbSQL & " VALUES (14, 26, 'dsEmail', 'Pessoa - E-mail - Descrição', 10)"
-    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Execute, glbPlataforma) Then
+    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
       Exit Function
     End If
 
@@ -123,13 +123,13 @@ funAlteraBase5140102_Err:
     ' The column is added nullable, so existing rows hold NULL until the update below. The update
     ' is a separate call because it could not reference the new column within the same batch.
     glbSQL = "ALTER TABLE ParametroSistema ADD COLUMN idImprimeLogo SMALLINT"
-    If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.Execute, glbPlataforma) Then
+    If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
       Exit Function
     End If
 
     ' With no WHERE clause, every ParametroSistema row is set to 0.
     glbSQL = "UPDATE ParametroSistema Set idImprimeLogo = 0"
-    If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.Execute, glbPlataforma) Then
+    If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
       Exit Function
     End If
 
@@ -171,7 +171,7 @@ funAlteraBase5110201_Err:
     glbSQL = glbSQL & "ALTER TABLE Estabelecimento DROP CONSTRAINT FK_Cadastro_Estabelecimento;"
     glbSQL = glbSQL & "ALTER TABLE Imobiliario DROP CONSTRAINT FK_Cadastro_Imobiliario;"
     glbSQL = glbSQL & "ALTER TABLE TributoDebito DROP CONSTRAINT FK_DebitoCertidao_TributoDebit;"
-    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Execute, glbPlataforma) Then
+    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
       Exit Function
     End If
 
@@ -180,18 +180,18 @@ funAlteraBase5110201_Err:
     glbSQL = glbSQL & "ALTER TABLE Imobiliario DROP CONSTRAINT I_Imobiliario_PK;"
     glbSQL = glbSQL & "ALTER TABLE Cadastro DROP CONSTRAINT I_Cadastro_PK;"
     glbSQL = glbSQL & "ALTER TABLE TributoDebito DROP CONSTRAINT I_TributoDebito_PK;"
-    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Execute, glbPlataforma) Then
+    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
       Exit Function
     End If
 
     ' This index includes nrCadastro, so it has to go before that column can be dropped.
     glbSQL = "drop index I_DebitoCertidao_Cadastro on DebitoCertidao"
-    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Execute, glbPlataforma) Then
+    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
       Exit Function
     End If
 
     glbSQL = "drop index I_TributoDebito_DebitoCertidao on TributoDebito"
-    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Execute, glbPlataforma) Then
+    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
       Exit Function
     End If
 
@@ -199,117 +199,117 @@ funAlteraBase5110201_Err:
     ' before running it. A later statement in the same batch could not reference a column that
     ' does not exist yet.
     glbSQL = "alter table DebitoCertidao add nrCadastro_tmp float;"
-    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Execute, glbPlataforma) Then
+    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
       Exit Function
     End If
     ' The old values are saved in nrCadastro_tmp before nrCadastro is dropped. Reversing these two
     ' statements would lose every registration number.
     glbSQL = "update DebitoCertidao set nrCadastro_tmp = nrCadastro;"
     glbSQL = glbSQL & "alter table DebitoCertidao drop column nrCadastro;"
-    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Execute, glbPlataforma) Then
+    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
       Exit Function
     End If
     ' NOT NULL DEFAULT 0 lets the column be added to a table that already has rows. Primary key
     ' columns must be non-null. Every row holds 0 until the next call copies the saved values
     ' back.
     glbSQL = "alter table DebitoCertidao add nrCadastro float not null default 0;"
-    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Execute, glbPlataforma) Then
+    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
       Exit Function
     End If
     ' The round trip through nrCadastro_tmp keeps the column name nrCadastro, so the keys and
     ' indexes rebuilt below can name it unchanged.
     glbSQL = "update DebitoCertidao set nrCadastro = nrCadastro_tmp;"
     glbSQL = glbSQL & "alter table DebitoCertidao drop column nrCadastro_tmp;"
-    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Execute, glbPlataforma) Then
+    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
       Exit Function
     End If
 
     glbSQL = "alter table Estabelecimento add nrCadastro_tmp float;"
-    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Execute, glbPlataforma) Then
+    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
       Exit Function
     End If
     glbSQL = "update Estabelecimento set nrCadastro_tmp = nrCadastro;"
     glbSQL = glbSQL & "alter table Estabelecimento drop column nrCadastro;"
-    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Execute, glbPlataforma) Then
+    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
       Exit Function
     End If
     glbSQL = "alter table Estabelecimento add nrCadastro float not null default 0;"
-    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Execute, glbPlataforma) Then
+    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
       Exit Function
     End If
     glbSQL = "update Estabelecimento set nrCadastro = nrCadastro_tmp;"
     glbSQL = glbSQL & "alter table Estabelecimento drop column nrCadastro_tmp;"
-    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Execute, glbPlataforma) Then
+    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
       Exit Function
     End If
 
     glbSQL = "alter table Imobiliario add nrCadastro_tmp float;"
-    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Execute, glbPlataforma) Then
+    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
       Exit Function
     End If
     glbSQL = "update Imobiliario set nrCadastro_tmp = nrCadastro;"
     glbSQL = glbSQL & "alter table Imobiliario drop column nrCadastro;"
-    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Execute, glbPlataforma) Then
+    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
       Exit Function
     End If
     glbSQL = "alter table Imobiliario add nrCadastro float not null default 0;"
-    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Execute, glbPlataforma) Then
+    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
       Exit Function
     End If
     glbSQL = "update Imobiliario set nrCadastro = nrCadastro_tmp;"
     glbSQL = glbSQL & "alter table Imobiliario drop column nrCadastro_tmp;"
-    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Execute, glbPlataforma) Then
+    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
       Exit Function
     End If
 
     glbSQL = "alter table TributoDebito add nrCadastro_tmp float;"
-    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Execute, glbPlataforma) Then
+    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
       Exit Function
     End If
     glbSQL = "update TributoDebito set nrCadastro_tmp = nrCadastro;"
     glbSQL = glbSQL & "alter table TributoDebito drop column nrCadastro;"
-    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Execute, glbPlataforma) Then
+    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
       Exit Function
     End If
     glbSQL = "alter table TributoDebito add nrCadastro float;"
-    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Execute, glbPlataforma) Then
+    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
       Exit Function
     End If
     glbSQL = "update TributoDebito set nrCadastro = nrCadastro_tmp;"
     glbSQL = glbSQL & "alter table TributoDebito drop column nrCadastro_tmp;"
-    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Execute, glbPlataforma) Then
+    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
       Exit Function
     End If
 
     ' Cadastro is converted last, after the constraints on the other tables that referenced its
     ' key were dropped.
     glbSQL = "alter table Cadastro add nrCadastro_tmp float;"
-    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Execute, glbPlataforma) Then
+    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
       Exit Function
     End If
     glbSQL = "update Cadastro set nrCadastro_tmp = nrCadastro;"
     glbSQL = glbSQL & "alter table Cadastro drop column nrCadastro;"
-    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Execute, glbPlataforma) Then
+    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
       Exit Function
     End If
     glbSQL = "alter table Cadastro add nrCadastro float not null default 0;"
-    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Execute, glbPlataforma) Then
+    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
       Exit Function
     End If
     glbSQL = "update Cadastro set nrCadastro = nrCadastro_tmp;"
     glbSQL = glbSQL & "alter table Cadastro drop column nrCadastro_tmp;"
-    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Execute, glbPlataforma) Then
+    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
       Exit Function
     End If
 
     ' Indexes are rebuilt only after every table's nrCadastro has its new type.
     glbSQL = "create nonclustered index I_DebitoCertidao_Cadastro ON DebitoCertidao ( cdTipoCadastro ASC, nrCadastro ASC)"
-    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Execute, glbPlataforma) Then
+    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
       Exit Function
     End If
 
     glbSQL = "create nonclustered index I_TributoDebito_DebitoCertidao ON dbo.TributoDebito ( dtAnoCertidao ASC, nrCertidao ASC, cdTipoCadastro ASC, nrCadastro ASC, dtAnoDebito ASC, cdDivida ASC, cdSubDivida ASC, nrParcela ASC)"
-    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Execute, glbPlataforma) Then
+    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
       Exit Function
     End If
 
@@ -320,7 +320,7 @@ funAlteraBase5110201_Err:
     glbSQL = glbSQL & "alter table Estabelecimento add constraint I_Estabelecimento_PK primary key nonclustered ( cdTipoCadastro asc , nrCadastro asc );"
     glbSQL = glbSQL & "alter table Imobiliario add constraint I_Imobiliario_PK primary key nonclustered ( cdTipoCadastro asc , nrCadastro asc );"
     glbSQL = glbSQL & "alter table Cadastro add constraint I_Cadastro_PK primary key nonclustered ( cdTipoCadastro asc , nrCadastro asc );"
-    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Execute, glbPlataforma) Then
+    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
       Exit Function
     End If
 
@@ -331,7 +331,7 @@ funAlteraBase5110201_Err:
     glbSQL = glbSQL & "alter table DebitoCertidao add constraint FK_Divida_DebitoCertidao foreign key ( cdTipoCadastro , cdDivida ) references Divida ( cdTipoCadastro , cdDivida );"
     glbSQL = glbSQL & "alter table Estabelecimento add constraint FK_Cadastro_Estabelecimento foreign key ( cdTipoCadastro , nrCadastro ) references Cadastro ( cdTipoCadastro , nrCadastro );"
     glbSQL = glbSQL & "alter table Imobiliario add constraint FK_Cadastro_Imobiliario foreign key ( cdTipoCadastro , nrCadastro ) references Cadastro ( cdTipoCadastro , nrCadastro );"
-    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.Execute, glbPlataforma) Then
+    If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
       Exit Function
     End If
 
@@ -410,12 +410,12 @@ funAlteraBase5140100_Err:
     ' Widening to VARCHAR(150) keeps existing values. Each ALTER is sent separately, and no
     ' transaction is begun in this function.
     glbSQL = "ALTER TABLE Pessoa ALTER COLUMN nmPessoa VARCHAR(150)"
-    If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, TipoRecordset.Execute, glbPlataforma) Then
+    If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
       Exit Function
     End If
 
     glbSQL = "ALTER TABLE Cadastro ALTER COLUMN nmProprietRazao VARCHAR(150)"
-    If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, TipoRecordset.Execute, glbPlataforma) Then
+    If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
       Exit Function
     End If
 

@@ -42,7 +42,7 @@ Partial Module modPCPROJET
         ' NULL.
         glbSQL = glbSQL & vbLf & "INSERT INTO ParametroSAJ (inIntegracaoSAJ) VALUES ('N')"
 
-        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, dbOpenDynaset, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_DYNASET, glbPlataforma) Then
             GoTo trata_erro
         End If
 
@@ -56,7 +56,7 @@ Partial Module modPCPROJET
         glbSQL = glbSQL & vbLf
         glbSQL = glbSQL & vbLf & "ALTER TABLE SAJ_Foro ADD CONSTRAINT PK_SAJForo PRIMARY KEY (cdForoSAJ)"
 
-        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, dbOpenDynaset, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo trata_erro
         End If
 
@@ -67,7 +67,7 @@ Partial Module modPCPROJET
         glbSQL = glbSQL & vbLf
         glbSQL = glbSQL & vbLf & "ALTER TABLE SAJ_Competencia ADD CONSTRAINT PK_SAJCompetencia PRIMARY KEY (cdCompetenciaSAJ)"
 
-        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, dbOpenDynaset, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo trata_erro
         End If
 
@@ -78,7 +78,7 @@ Partial Module modPCPROJET
         glbSQL = glbSQL & vbLf
         glbSQL = glbSQL & vbLf & "ALTER TABLE SAJ_Classe ADD CONSTRAINT PK_SAJClasse PRIMARY KEY (cdClasseSAJ)"
 
-        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, dbOpenDynaset, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo trata_erro
         End If
 
@@ -89,7 +89,7 @@ Partial Module modPCPROJET
         glbSQL = glbSQL & vbLf
         glbSQL = glbSQL & vbLf & "ALTER TABLE SAJ_Assunto ADD CONSTRAINT PK_SAJAssunto PRIMARY KEY (cdAssuntoSAJ)"
 
-        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, dbOpenDynaset, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo trata_erro
         End If
 
@@ -108,7 +108,7 @@ Partial Module modPCPROJET
         glbSQL = glbSQL & vbLf & " FOREIGN KEY (cdClasseSAJ)"
         glbSQL = glbSQL & vbLf & " REFERENCES SAJ_Classe (cdClasseSAJ)"
 
-        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, dbOpenDynaset, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo trata_erro
         End If
 
@@ -125,7 +125,7 @@ Partial Module modPCPROJET
         glbSQL = glbSQL & vbLf & " FOREIGN KEY (cdCompetenciaSAJ)"
         glbSQL = glbSQL & vbLf & " REFERENCES SAJ_Competencia (cdCompetenciaSAJ)"
 
-        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, dbOpenDynaset, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo trata_erro
         End If
 
@@ -142,7 +142,7 @@ Partial Module modPCPROJET
         glbSQL = glbSQL & vbLf & " FOREIGN KEY (cdAssuntoSAJ)"
         glbSQL = glbSQL & vbLf & " REFERENCES SAJ_Assunto (cdAssuntoSAJ)"
 
-        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, dbOpenDynaset, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo trata_erro
         End If
 
@@ -154,7 +154,7 @@ Partial Module modPCPROJET
         glbSQL = glbSQL & vbLf & " FOREIGN KEY (cdForoSAJ) "
         glbSQL = glbSQL & vbLf & " REFERENCES SAJ_Foro (cdForoSAJ)"
 
-        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, dbOpenDynaset, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo trata_erro
         End If
 
@@ -164,7 +164,7 @@ Partial Module modPCPROJET
         glbSQL = glbSQL & vbLf & " FOREIGN KEY (cdCompetenciaSAJ) "
         glbSQL = glbSQL & vbLf & " REFERENCES SAJ_Competencia (cdCompetenciaSAJ)"
 
-        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, dbOpenDynaset, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo trata_erro
         End If
 
@@ -174,7 +174,7 @@ Partial Module modPCPROJET
         glbSQL = glbSQL & vbLf & " FOREIGN KEY (cdClasseSAJ) "
         glbSQL = glbSQL & vbLf & " REFERENCES SAJ_Classe (cdClasseSAJ)"
 
-        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, dbOpenDynaset, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo trata_erro
         End If
 
@@ -184,14 +184,14 @@ Partial Module modPCPROJET
         glbSQL = glbSQL & vbLf & " FOREIGN KEY (cdAssuntoSAJ) "
         glbSQL = glbSQL & vbLf & " REFERENCES SAJ_Assunto (cdAssuntoSAJ)"
 
-        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, dbOpenDynaset, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo trata_erro
         End If
 
         ' No constraint is added here; cdTipoDocumento is a plain nullable column.
         glbSQL = "ALTER TABLE DocumentoProcesso ADD cdTipoDocumento SMALLINT NULL"
 
-        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, dbOpenDynaset, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo trata_erro
         End If
 
@@ -211,7 +211,7 @@ Partial Module modPCPROJET
         glbSQL = glbSQL & vbLf & " FOREIGN KEY (cdProcesso) "
         glbSQL = glbSQL & vbLf & " REFERENCES Processo (cdProcesso)"
 
-        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, dbOpenDynaset, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo trata_erro
         End If
 
@@ -265,7 +265,7 @@ trata_erro:
         glbSQL = glbSQL & " (nrQuery, nrCampo, nmCampo, dsCampoUsuario, tpCampo)"
         glbSQL = glbSQL & " VALUES (14, 27, 'sgUF', 'Pessoa - UF - Sigla', 10)"
 
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, dbOpenDynaset, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             Exit Function
         End If
 
@@ -273,7 +273,7 @@ trata_erro:
         glbSQL = glbSQL & " (nrQuery, nrCampo, nmCampo, dsCampoUsuario, tpCampo)"
         glbSQL = glbSQL & " VALUES (14, 28, 'nrImovel', 'Pessoa - Número Imóvel', 4)"
 
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, dbOpenDynaset, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             Exit Function
         End If
 
@@ -287,7 +287,7 @@ trata_erro:
         glbSQL = glbSQL & ", " & 10
         glbSQL = glbSQL & ")"
 
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, dbOpenDynaset, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo trata_erro
         End If
 
@@ -322,7 +322,7 @@ trata_erro:
 
         strSQL = "ALTER TABLE InconsistenciaIntegracaoSAJ ALTER COLUMN dsMensagem VARCHAR(4000)"
 
-        If Not supCreateRecordset(strSQL, 512, glbDatabase, glbDataBaseODBC, dbOpenDynaset, glbPlataforma) Then
+        If Not supCreateRecordset(strSQL, 512, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo trata_erro
         End If
 
@@ -359,7 +359,7 @@ trata_erro:
                   & ",dsFatoGerador VARCHAR(250) NOT NULL" _
                   & ",CONSTRAINT PK_FundamentoLegalTributo PRIMARY KEY(idFundamentoLegalTributo))"
 
-        If Not supCreateRecordset(strSQL, 512, glbDatabase, glbDataBaseODBC, dbOpenDynaset, glbPlataforma) Then
+        If Not supCreateRecordset(strSQL, 512, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo trata_erro
         End If
 
@@ -369,7 +369,7 @@ trata_erro:
                   & " ADD CONSTRAINT FK_FundamentoLegalTributo_Tributo FOREIGN KEY (cdTipoCadastro, cdTributo)" _
                   & " REFERENCES Tributo(cdTipoCadastro, cdTributo)"
 
-        If Not supCreateRecordset(strSQL, 512, glbDatabase, glbDataBaseODBC, dbOpenDynaset, glbPlataforma) Then
+        If Not supCreateRecordset(strSQL, 512, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo trata_erro
         End If
 
@@ -378,7 +378,7 @@ trata_erro:
         strSQL = "ALTER TABLE FundamentoLegalTributo " _
                   & " ADD CONSTRAINT chUnique_01 UNIQUE (cdTipoCadastro, cdTributo, dtLancamentoAte)"
 
-        If Not supCreateRecordset(strSQL, 512, glbDatabase, glbDataBaseODBC, dbOpenDynaset, glbPlataforma) Then
+        If Not supCreateRecordset(strSQL, 512, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo trata_erro
         End If
 
@@ -391,7 +391,7 @@ trata_erro:
                   & ",dsFatoGeradorJuros VARCHAR(100) NOT NULL" _
                   & ",CONSTRAINT PK_FundamentoLegalAcrescimo PRIMARY KEY(idFundamentoLegalAcrescimo))"
 
-        If Not supCreateRecordset(strSQL, 512, glbDatabase, glbDataBaseODBC, dbOpenDynaset, glbPlataforma) Then
+        If Not supCreateRecordset(strSQL, 512, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo trata_erro
         End If
 
@@ -401,7 +401,7 @@ trata_erro:
         strSQL = "ALTER TABLE FundamentoLegalAcrescimo " _
                   & " ADD CONSTRAINT chUnique_02 UNIQUE (dtLancamentoAte)"
 
-        If Not supCreateRecordset(strSQL, 512, glbDatabase, glbDataBaseODBC, dbOpenDynaset, glbPlataforma) Then
+        If Not supCreateRecordset(strSQL, 512, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo trata_erro
         End If
 
@@ -412,14 +412,14 @@ trata_erro:
 
         ' The field rows and the document links below reuse query numbers 18 and 19, so changing
         ' one number means changing it everywhere.
-        If Not supCreateRecordset(strSQL, 512, glbDatabase, glbDataBaseODBC, dbOpenDynaset, glbPlataforma) Then
+        If Not supCreateRecordset(strSQL, 512, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo trata_erro
         End If
 
         strSQL = "INSERT INTO FD_FORMATAQUERY(NRQUERY, NMQUERY, DSQUERYUSUARIO) " _
                   & "VALUES(19, 'CDA_FUNDAMENTOLEGAL_ACRESCIMO', 'CDA - Fundamento Legal Acréscimos')"
 
-        If Not supCreateRecordset(strSQL, 512, glbDatabase, glbDataBaseODBC, dbOpenDynaset, glbPlataforma) Then
+        If Not supCreateRecordset(strSQL, 512, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo trata_erro
         End If
 
@@ -429,42 +429,42 @@ trata_erro:
 
         ' NMCAMPO repeats the column names of the new tables. In this module tpCampo 3 goes with
         ' the DATE column and 10 with the VARCHAR columns.
-        If Not supCreateRecordset(strSQL, 512, glbDatabase, glbDataBaseODBC, dbOpenDynaset, glbPlataforma) Then
+        If Not supCreateRecordset(strSQL, 512, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo trata_erro
         End If
 
         strSQL = "INSERT INTO FD_FORMATACAMPOQUERY(NRQUERY, NRCAMPO, NMCAMPO, DSCAMPOUSUARIO, TPCAMPO) " _
                   & "VALUES(18, 2, 'dsFatoGerador', 'Fato Gerador Tributo', 10)"
 
-        If Not supCreateRecordset(strSQL, 512, glbDatabase, glbDataBaseODBC, dbOpenDynaset, glbPlataforma) Then
+        If Not supCreateRecordset(strSQL, 512, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo trata_erro
         End If
 
         strSQL = "INSERT INTO FD_FORMATACAMPOQUERY(NRQUERY, NRCAMPO, NMCAMPO, DSCAMPOUSUARIO, TPCAMPO) " _
                   & "VALUES(19, 1, 'dtLancamentoAte', 'Lançamento até', 3)"
 
-        If Not supCreateRecordset(strSQL, 512, glbDatabase, glbDataBaseODBC, dbOpenDynaset, glbPlataforma) Then
+        If Not supCreateRecordset(strSQL, 512, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo trata_erro
         End If
 
         strSQL = "INSERT INTO FD_FORMATACAMPOQUERY(NRQUERY, NRCAMPO, NMCAMPO, DSCAMPOUSUARIO, TPCAMPO) " _
                   & "VALUES(19, 2, 'dsFatoGeradorCorrecao', 'Fato Gerador - Correção', 10)"
 
-        If Not supCreateRecordset(strSQL, 512, glbDatabase, glbDataBaseODBC, dbOpenDynaset, glbPlataforma) Then
+        If Not supCreateRecordset(strSQL, 512, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo trata_erro
         End If
 
         strSQL = "INSERT INTO FD_FORMATACAMPOQUERY(NRQUERY, NRCAMPO, NMCAMPO, DSCAMPOUSUARIO, TPCAMPO) " _
                   & "VALUES(19, 3, 'dsFatoGeradorMulta', 'Fato Gerador - Multa', 10)"
 
-        If Not supCreateRecordset(strSQL, 512, glbDatabase, glbDataBaseODBC, dbOpenDynaset, glbPlataforma) Then
+        If Not supCreateRecordset(strSQL, 512, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo trata_erro
         End If
 
         strSQL = "INSERT INTO FD_FORMATACAMPOQUERY(NRQUERY, NRCAMPO, NMCAMPO, DSCAMPOUSUARIO, TPCAMPO) " _
                   & "VALUES(19, 4, 'dsFatoGeradorJuros', 'Fato Gerador - Juros', 10) "
 
-        If Not supCreateRecordset(strSQL, 512, glbDatabase, glbDataBaseODBC, dbOpenDynaset, glbPlataforma) Then
+        If Not supCreateRecordset(strSQL, 512, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo trata_erro
         End If
 
@@ -474,14 +474,14 @@ trata_erro:
 
         ' INMULTIPLOSREGISTROS -1 equals the Visual Basic value of True. FundamentoLegalTributo
         ' can hold several rows per tax, one for each dtLancamentoAte.
-        If Not supCreateRecordset(strSQL, 512, glbDatabase, glbDataBaseODBC, dbOpenDynaset, glbPlataforma) Then
+        If Not supCreateRecordset(strSQL, 512, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo trata_erro
         End If
 
         strSQL = "INSERT INTO FD_FORMATADOCUMENTOQUERY(CDTIPODOCUMENTO, NRDOCUMENTO, NRQUERY, INMULTIPLOSREGISTROS) " _
                   & "VALUES(5, 1, 19, -1)"
 
-        If Not supCreateRecordset(strSQL, 512, glbDatabase, glbDataBaseODBC, dbOpenDynaset, glbPlataforma) Then
+        If Not supCreateRecordset(strSQL, 512, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo trata_erro
         End If
 

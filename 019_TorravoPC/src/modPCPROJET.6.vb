@@ -5,7 +5,6 @@ Imports System.Drawing.Imaging
 Imports LannoLia
 Imports VBLibrary
 Imports VBLibrary.VBRUN
-Imports Screen = VisualBasic6_Support.Screen6
 Partial Module modPCPROJET
 
     Public Function funAlteraBase5160302() As Boolean
@@ -21,7 +20,7 @@ Partial Module modPCPROJET
         ")" & vbLf & vbLf & _
         "ALTER TABLE TipoPrefixoPasta ADD CONSTRAINT PK_TipoPrefixoPasta PRIMARY KEY (cdTipoPrefixoPasta)"
 
-        If Not supCreateRecordset(sql, 512, glbDatabase, glbDataBaseODBC, TipoRecordset.ADODB_FORWARDONLY, glbPlataforma) Then GoTo Trata_Erro
+        If Not supCreateRecordset(sql, 512, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) Then GoTo Trata_Erro
 
         sql = "ALTER TABLE Processo " & _
                 "ADD vlPedidoCausa float " & _
@@ -31,14 +30,14 @@ Partial Module modPCPROJET
                 ", cdTipoPrefixoPasta integer " & _
                 ", nrSeqPasta float "
 
-        If Not supCreateRecordset(sql, 512, glbDatabase, glbDataBaseODBC, TipoRecordset.ADODB_FORWARDONLY, glbPlataforma) Then GoTo Trata_Erro
+        If Not supCreateRecordset(sql, 512, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then GoTo Trata_Erro
 
         ' Existing rows get NULL in the new columns, so five of them are set to 0 here.
         ' dtAtualizacao stays NULL. No foreign key is declared, so cdTipoPrefixoPasta = 0 needs no
         ' row in TipoPrefixoPasta.
         sql = " Update Processo set inProbabilidadePerda = 0, vlPedidoCausa = 0, vlEstimado = 0, nrSeqPasta = 0, cdTipoPrefixoPasta = 0 "
 
-        If Not supCreateRecordset(sql, 512, glbDatabase, glbDataBaseODBC, TipoRecordset.ADODB_FORWARDONLY, glbPlataforma) Then GoTo Trata_Erro
+        If Not supCreateRecordset(sql, 512, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then GoTo Trata_Erro
 
         supCommitTrans()
 
@@ -66,7 +65,7 @@ Trata_Erro:
 
         supRollback()
 
-        Screen.MousePointer = MousePointerConstants.vbDefault
+        Screen6.MousePointer = MousePointerConstants.vbDefault
 
         ' A result of 1 resumes at the statement that raised the error, and 2 also clears the
         ' form. Any other value falls through to Exit Function.
@@ -105,7 +104,7 @@ Trata_Erro:
 
         supRollback()
 
-        Screen.MousePointer = MousePointerConstants.vbDefault
+        Screen6.MousePointer = MousePointerConstants.vbDefault
 
         Select Case supVerificaErro(Err)
 
@@ -134,7 +133,7 @@ Trata_Erro:
 
         supRollback()
 
-        Screen.MousePointer = MousePointerConstants.vbDefault
+        Screen6.MousePointer = MousePointerConstants.vbDefault
 
         Select Case supVerificaErro(Err)
 
@@ -175,7 +174,7 @@ Trata_Erro:
 
         supRollback()
 
-        Screen.MousePointer = MousePointerConstants.vbDefault
+        Screen6.MousePointer = MousePointerConstants.vbDefault
 
         Select Case supVerificaErro(Err)
 
@@ -217,7 +216,7 @@ Trata_Erro:
 
         supRollback()
 
-        Screen.MousePointer = MousePointerConstants.vbDefault
+        Screen6.MousePointer = MousePointerConstants.vbDefault
 
         Select Case supVerificaErro(Err)
 
@@ -254,7 +253,7 @@ Trata_Erro:
 
         supRollback()
 
-        Screen.MousePointer = MousePointerConstants.vbDefault
+        Screen6.MousePointer = MousePointerConstants.vbDefault
 
         Select Case supVerificaErro(Err)
 
@@ -297,7 +296,7 @@ Trata_Erro:
 
         supRollback()
 
-        Screen.MousePointer = MousePointerConstants.vbDefault
+        Screen6.MousePointer = MousePointerConstants.vbDefault
 
         Select Case supVerificaErro(Err)
 
@@ -325,7 +324,7 @@ Trata_Erro:
 
         supRollback()
 
-        Screen.MousePointer = MousePointerConstants.vbDefault
+        Screen6.MousePointer = MousePointerConstants.vbDefault
 
         Select Case supVerificaErro(Err)
 
@@ -385,7 +384,7 @@ Trata_Erro:
 
         supRollback()
 
-        Screen.MousePointer = MousePointerConstants.vbDefault
+        Screen6.MousePointer = MousePointerConstants.vbDefault
 
         Select Case supVerificaErro(Err)
 
@@ -469,7 +468,7 @@ Trata_Erro:
 
         Catch ex As Exception
             supRollback()
-            Screen.MousePointer = MousePointerConstants.vbDefault
+            Screen6.MousePointer = MousePointerConstants.vbDefault
             ' Inside a Catch block, Err holds the caught exception, so this shows the message
             ' thrown above.
             supSMsgBox(Err.Description, vbCritical)
@@ -511,7 +510,7 @@ Trata_Erro:
 
             supRollback()
 
-            Screen.MousePointer = MousePointerConstants.vbDefault
+            Screen6.MousePointer = MousePointerConstants.vbDefault
 
             supSMsgBox(Err.Description, vbCritical)
 
@@ -531,7 +530,7 @@ Trata_Erro:
 
         supRollback()
 
-        Screen.MousePointer = MousePointerConstants.vbDefault
+        Screen6.MousePointer = MousePointerConstants.vbDefault
 
         Select Case supVerificaErro(Err)
 
@@ -559,7 +558,7 @@ Trata_Erro:
 
         supRollback()
 
-        Screen.MousePointer = MousePointerConstants.vbDefault
+        Screen6.MousePointer = MousePointerConstants.vbDefault
 
         Select Case supVerificaErro(Err)
 
@@ -587,7 +586,7 @@ Trata_Erro:
 
         supRollback()
 
-        Screen.MousePointer = MousePointerConstants.vbDefault
+        Screen6.MousePointer = MousePointerConstants.vbDefault
 
         Select Case supVerificaErro(Err)
 

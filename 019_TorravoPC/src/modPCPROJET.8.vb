@@ -27,26 +27,26 @@ Partial Module modPCPROJET
         glbSQL = glbSQL & " AND parent_object_id = OBJECT_ID(N'[dbo].[Cadastro]'))"
         glbSQL = glbSQL & " ALTER TABLE [dbo].[Cadastro] DROP CONSTRAINT [FK_Bairro_Cadastro]"
 
-        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.TS_RS_LEITURA, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) Then
             GoTo funAlteraBase5150102_Erro
         End If
 
         glbSQL = "IF  EXISTS (SELECT * FROM sys.foreign_keys WHERE object_id = OBJECT_ID(N'[dbo].[FK_Logradouro_Cadastro]')"
         glbSQL = glbSQL & " AND parent_object_id = OBJECT_ID(N'[dbo].[Cadastro]'))"
         glbSQL = glbSQL & " ALTER TABLE [dbo].[Cadastro] DROP CONSTRAINT [FK_Logradouro_Cadastro]"
-        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.TS_RS_LEITURA, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) Then
             GoTo funAlteraBase5150102_Erro
         End If
 
         glbSQL = "IF  EXISTS (SELECT * FROM sys.indexes WHERE object_id = OBJECT_ID(N'[dbo].[Cadastro]') AND name = N'I_Cadastro_Bairro')"
         glbSQL = glbSQL & " DROP INDEX [I_Cadastro_Bairro] ON [dbo].[Cadastro] WITH ( ONLINE = OFF )"
-        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.TS_RS_LEITURA, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) Then
             GoTo funAlteraBase5150102_Erro
         End If
 
         glbSQL = "IF  EXISTS (SELECT * FROM sys.indexes WHERE object_id = OBJECT_ID(N'[dbo].[Cadastro]') AND name = N'I_Cadastro_Logradouro')"
         glbSQL = glbSQL & " DROP INDEX [I_Cadastro_Logradouro] ON [dbo].[Cadastro] WITH ( ONLINE = OFF )"
-        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.TS_RS_LEITURA, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) Then
             GoTo funAlteraBase5150102_Erro
         End If
 
@@ -100,45 +100,45 @@ funAlteraBase5150102_Erro:
         glbSQL = "ALTER TABLE ParametroSAJ ADD cdFasePeticaoIntermediaria     SMALLINT NULL"
         ' These ALTER statements have no existence check, so running this step a second time
         ' raises an error at the first column that already exists.
-        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.TS_RS_LEITURA, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo funAlteraBase5150101_Erro
         End If
 
         glbSQL = "ALTER TABLE ParametroSAJ ADD cdFaseIntimacao          SMALLINT NULL"
-        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.TS_RS_LEITURA, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo funAlteraBase5150101_Erro
         End If
 
         glbSQL = "ALTER TABLE ParametroSAJ ADD cdProcuradorPadrao          INT NULL"
-        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.TS_RS_LEITURA, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo funAlteraBase5150101_Erro
         End If
 
         ' Because of the default, existing ParametroSAJ rows get 'N' for the new NOT NULL column.
         glbSQL = "ALTER TABLE ParametroSAJ ADD inSelecionarCertificadoPeticao CHAR(1) NOT NULL Default 'N'"
-        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.TS_RS_LEITURA, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo funAlteraBase5150101_Erro
         End If
 
         glbSQL = "ALTER TABLE ParametroSAJ ADD inSelecionarCertificadoCDA     CHAR(1) NOT NULL Default 'N'"
-        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.TS_RS_LEITURA, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo funAlteraBase5150101_Erro
         End If
 
         glbSQL = "ALTER TABLE ParametroSAJ ADD cdCompromisso SMALLINT NULL"
-        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.TS_RS_LEITURA, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo funAlteraBase5150101_Erro
         End If
 
         glbSQL = "ALTER TABLE ParametroSAJ ADD CONSTRAINT FK_ParamSAJ_FasePetIntermediaria"
         glbSQL = glbSQL & " FOREIGN KEY (cdFasePeticaoIntermediaria) REFERENCES Fase(cdFase)"
-        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.TS_RS_LEITURA, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo funAlteraBase5150101_Erro
         End If
 
         glbSQL = "ALTER TABLE ParametroSAJ ADD CONSTRAINT FK_ParamSAJ_FaseIntimacao"
         glbSQL = glbSQL & " FOREIGN KEY (cdFaseIntimacao) REFERENCES Fase(cdFase)"
-        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.TS_RS_LEITURA, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo funAlteraBase5150101_Erro
         End If
 
@@ -149,7 +149,7 @@ funAlteraBase5150102_Erro:
         glbSQL = glbSQL & "Primary Key(cdTipoDiversa)"
         glbSQL = glbSQL & ")"
 
-        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.TS_RS_LEITURA, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo funAlteraBase5150101_Erro
         End If
 
@@ -159,7 +159,7 @@ funAlteraBase5150102_Erro:
         glbSQL = glbSQL & "  PRIMARY KEY(cdTipoDocumentoSAJ)"
         glbSQL = glbSQL & ")"
 
-        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.TS_RS_LEITURA, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo funAlteraBase5150101_Erro
         End If
 
@@ -174,7 +174,7 @@ funAlteraBase5150102_Erro:
         glbSQL = glbSQL & "     FOREIGN KEY (cdTipoDiversa) REFERENCES SAJ_TipoDiversa(cdTipoDiversa)"
         glbSQL = glbSQL & ")"
 
-        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.TS_RS_LEITURA, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo funAlteraBase5150101_Erro
         End If
 
@@ -182,28 +182,28 @@ funAlteraBase5150102_Erro:
         ' will not alter a column that an index still depends on.
         glbSQL = "IF  EXISTS (SELECT * FROM sys.indexes WHERE object_id = OBJECT_ID(N'[dbo].[Processo]') AND name = N'I_Processo_Envio')"
         glbSQL = glbSQL & " DROP INDEX [I_Processo_Envio] ON [dbo].[Processo] WITH ( ONLINE = OFF )"
-        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.TS_RS_LEITURA, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo funAlteraBase5150101_Erro
         End If
 
         ' A primary key needs a NOT NULL column, so the type change and NOT NULL come before
         ' I_Envio_PK is added.
         glbSQL = "ALTER TABLE Envio ALTER COLUMN cdEnvio bigint NOT NULL"
-        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.TS_RS_LEITURA, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo funAlteraBase5150101_Erro
         End If
 
         ' FK_Envio_Processo and FK_SAJIntegracao_Envio reference Envio(cdEnvio), which needs this
         ' primary key to exist first.
         glbSQL = "ALTER TABLE Envio ADD CONSTRAINT I_Envio_PK PRIMARY KEY (cdEnvio)"
-        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.TS_RS_LEITURA, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo funAlteraBase5150101_Erro
         End If
 
         ' Processo.cdEnvio has to become bigint like Envio.cdEnvio before FK_Envio_Processo can be
         ' created, and it stays NULL so processes without a shipment remain valid.
         glbSQL = "ALTER TABLE Processo ALTER COLUMN cdEnvio bigint NULL"
-        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.TS_RS_LEITURA, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo funAlteraBase5150101_Erro
         End If
 
@@ -211,7 +211,7 @@ funAlteraBase5150102_Erro:
         ' row makes this statement fail and sends control to the handler.
         glbSQL = "ALTER TABLE [dbo].[Processo]  WITH CHECK ADD  CONSTRAINT [FK_Envio_Processo] FOREIGN KEY([cdEnvio])"
         glbSQL = glbSQL & " References [dbo].[Envio]([cdEnvio])"
-        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.TS_RS_LEITURA, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo funAlteraBase5150101_Erro
         End If
 
@@ -223,7 +223,7 @@ funAlteraBase5150102_Erro:
         glbSQL = glbSQL & "  cdStatusIntimacao SMALLINT  NULL,"
         glbSQL = glbSQL & "  PRIMARY KEY (cdIntegracaoSAJ)"
         glbSQL = glbSQL & ")"
-        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.TS_RS_LEITURA, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo funAlteraBase5150101_Erro
         End If
 
@@ -246,23 +246,23 @@ funAlteraBase5150102_Erro:
         glbSQL = glbSQL & "  CONSTRAINT FK_SAJIntegracao_TipoDiversa"
         glbSQL = glbSQL & "     FOREIGN KEY (cdTipoDiversa) REFERENCES SAJ_TipoDiversa(cdTipoDiversa)"
         glbSQL = glbSQL & ")"
-        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.TS_RS_LEITURA, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo funAlteraBase5150101_Erro
         End If
 
         glbSQL = "ALTER TABLE DocumentoProcesso ADD cdTipoDocumentoSAJ INT NULL"
-        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.TS_RS_LEITURA, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo funAlteraBase5150101_Erro
         End If
 
         glbSQL = "ALTER TABLE DocumentoProcesso ADD cdPetIntermediariaSAJ BIGINT NULL"
-        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.TS_RS_LEITURA, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo funAlteraBase5150101_Erro
         End If
 
         glbSQL = "ALTER TABLE DocumentoProcesso ADD CONSTRAINT FK_DocumentoProcesso_SAJTipoDocumento"
         glbSQL = glbSQL & " FOREIGN KEY (cdTipoDocumentoSAJ) REFERENCES SAJ_TipoDocumento(cdTipoDocumentoSAJ)"
-        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.TS_RS_LEITURA, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo funAlteraBase5150101_Erro
         End If
 
@@ -270,25 +270,25 @@ funAlteraBase5150102_Erro:
         ' table.
         glbSQL = "ALTER TABLE DocumentoProcesso ADD CONSTRAINT FK_DocumentoProcesso_SAJPetIntermediaria"
         glbSQL = glbSQL & " FOREIGN KEY (cdPetIntermediariaSAJ) REFERENCES SAJ_PetIntermediaria(cdPetIntermediariaSAJ)"
-        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.TS_RS_LEITURA, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo funAlteraBase5150101_Erro
         End If
 
         'InconsistenciaIntegracaoSAJ
         glbSQL = "ALTER TABLE InconsistenciaIntegracaoSAJ ADD dsFaseIntegracao VARCHAR(100) NULL"
-        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.TS_RS_LEITURA, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo funAlteraBase5150101_Erro
         End If
 
         glbSQL = "ALTER TABLE InconsistenciaIntegracaoSAJ ADD nrSequenciaDocumentoProcesso INT NULL"
-        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.TS_RS_LEITURA, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo funAlteraBase5150101_Erro
         End If
 
         ' With no WHERE clause, every inconsistency recorded before this upgrade is tagged as
         ' coming from the initial petition phase.
         glbSQL = "UPDATE InconsistenciaIntegracaoSAJ SET dsFaseIntegracao = 'Pet. Inicial'"
-        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.TS_RS_LEITURA, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo funAlteraBase5150101_Erro
         End If
 
@@ -302,7 +302,7 @@ funAlteraBase5150102_Erro:
         glbSQL = glbSQL & "   AND nrDistribuicao IS NOT NULL "
         glbSQL = glbSQL & "   AND inTipoAto = 5"
 
-        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.TS_RS_LEITURA, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo funAlteraBase5150101_Erro
         End If
 
@@ -335,7 +335,7 @@ funAlteraBase5150101_Erro:
         glbSQL = "UPDATE ZERADA SET nrVersao = " & VERSAO_ATUAL
         ' Not on the Boolean result gives False on success, and False compares equal to 0. So the
         ' function returns True only when the update succeeded.
-        If (Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.TS_RS_LEITURA, glbPlataforma)) = 0 Then
+        If (Not supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma)) = 0 Then
             funAteraTabelaZerada = True
         End If
 
@@ -391,23 +391,23 @@ funAlteraBase5120100_Erro:
         glbSQL = glbSQL & "    FOREIGN KEY (cdProcessoJuntado) REFERENCES Processo(cdProcesso) "
         glbSQL = glbSQL & " ) "
 
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.TS_RS_LEITURA, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo funAlteraBase5110200_Erro
         End If
 
         glbSQL = "ALTER TABLE ParametroSistema ADD COLUMN idAlteraNrDistribuicao SMALLINT"
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.TS_RS_LEITURA, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo funAlteraBase5110200_Erro
         End If
 
         glbSQL = "ALTER TABLE ParametroSistema ADD COLUMN idAlteraCamposProcesso SMALLINT"
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.TS_RS_LEITURA, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo funAlteraBase5110200_Erro
         End If
 
         ' With no WHERE clause, both flags start at 0 on every ParametroSistema row.
         glbSQL = "UPDATE ParametroSistema Set idAlteraNrDistribuicao = 0, idAlteraCamposProcesso = 0"
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.TS_RS_LEITURA, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo funAlteraBase5110200_Erro
         End If
 
@@ -442,7 +442,7 @@ funAlteraBase5110200_Erro:
 
         glbSQL = "ALTER TABLE AcordoValores add nrDistribuicao VARCHAR(25)"
 
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.TS_RS_LEITURA, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             GoTo funAlteraBase5090200_Erro
         End If
 
@@ -475,7 +475,7 @@ funAlteraBase5090200_Erro:
 
         ' The reading recordset stays open while each row is updated through a separate statement.
         ' The WHERE on dtAnoExercicio is null limits the work to rows still missing it.
-        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.TS_RS_ESCRITA, glbPlataforma, rds) Then
+        If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, rds) Then
             GoTo funAlteraBase5090201_Erro
         End If
 
@@ -487,7 +487,7 @@ funAlteraBase5090200_Erro:
                 ' The key restricts each UPDATE to the single process read in this iteration.
                 glbSQL = glbSQL & " WHERE cdProcesso = " & rds("cdProcesso").Value
 
-                If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.TS_RS_LEITURA, glbPlataforma) Then
+                If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
                     GoTo funAlteraBase5090201_Erro
                 End If
 

@@ -27,48 +27,48 @@ Partial Module modPCPROJET
 		glbSQL = glbSQL & " values('005', 'CDA - Certidão de Dívida Ativa', 'A', 5, 1)"
 		' This step and each one after it leave at the first failing statement, and the later
 		' inserts are not attempted.
-		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, Tipo_dbOpenDynaset, glbPlataforma) Then Exit Function
+		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then Exit Function
 
 		'Inclusão de uma query para o CDA
 		glbSQL = " INSERT INTO fd_formataquery(nrQuery, nmQuery, dsQueryUsuario)"
 		glbSQL = glbSQL & " values (14, 'CDA_CERTIDAO', 'CDA - Certidão de Dívida Ativa')"
-		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, Tipo_dbOpenDynaset, glbPlataforma) Then Exit Function
+		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then Exit Function
 
 		'Inclusão de uma query para o CDA
 		glbSQL = " INSERT INTO fd_formataquery(nrQuery, nmQuery, dsQueryUsuario)"
 		glbSQL = glbSQL & " values (15, 'CDA_DEBITOCERTIDAO', 'CDA - Débitos da Certidão')"
-		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, Tipo_dbOpenDynaset, glbPlataforma) Then Exit Function
+		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then Exit Function
 
 		'Inclusão de uma query para o CDA
 		glbSQL = " INSERT INTO fd_formataquery(nrQuery, nmQuery, dsQueryUsuario)"
 		glbSQL = glbSQL & " values (16, 'CDA_TRIBUTO', 'CDA - Tributos do Débito')"
-		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, Tipo_dbOpenDynaset, glbPlataforma) Then Exit Function
+		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then Exit Function
 
 		'Inclusão de uma query para o CDA
 		glbSQL = " INSERT INTO fd_formataquery(nrQuery, nmQuery, dsQueryUsuario)"
 		glbSQL = glbSQL & " values (17, 'CDA_CADASTRO', 'CDA - Cadastro do Imóvel ou Estabelecimento')"
-		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, Tipo_dbOpenDynaset, glbPlataforma) Then Exit Function
+		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then Exit Function
 
 		'Inclusão dos relacionamentos entre o Documento e a Query
 		glbSQL = " INSERT INTO fd_formatadocumentoquery(cdTipoDocumento, nrDocumento, nrQuery, " & "inMultiplosRegistros)"
 		' Type 5, document 1 links the new type to query 14. nrDocumento 1 must match the
 		' fd_formatadocumento row added at the end.
 		glbSQL = glbSQL & " values(5, 1, 14, 0)"
-		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, Tipo_dbOpenDynaset, glbPlataforma) Then Exit Function
+		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then Exit Function
 
 		glbSQL = " INSERT INTO fd_formatadocumentoquery(cdTipoDocumento, nrDocumento, nrQuery, " & "inMultiplosRegistros)"
 		' -1 is True in VB. Only the debt (15) and tax (16) queries get it in
 		' inMultiplosRegistros; the certificate (14) and register (17) queries get 0.
 		glbSQL = glbSQL & " values(5, 1, 15, -1)"
-		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, Tipo_dbOpenDynaset, glbPlataforma) Then Exit Function
+		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then Exit Function
 
 		glbSQL = " INSERT INTO fd_formatadocumentoquery(cdTipoDocumento, nrDocumento, nrQuery, " & "inMultiplosRegistros)"
 		glbSQL = glbSQL & " values(5, 1, 16, -1)"
-		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, Tipo_dbOpenDynaset, glbPlataforma) Then Exit Function
+		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then Exit Function
 
 		glbSQL = " INSERT INTO fd_formatadocumentoquery(cdTipoDocumento, nrDocumento, nrQuery, " & "inMultiplosRegistros)"
 		glbSQL = glbSQL & " values(5, 1, 17, 0)"
-		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, Tipo_dbOpenDynaset, glbPlataforma) Then Exit Function
+		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then Exit Function
 
 		'Inclusão dos registros referentes aos campos da query da CDA - Certidão
 		For intIndice1 As Short = 1 To 15
@@ -170,7 +170,7 @@ Partial Module modPCPROJET
 			' wTamanho is written to the tpCampo column.
 			glbSQL = glbSQL & ", " & wTamanho
 			glbSQL = glbSQL & ")"
-			If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, Tipo_dbOpenDynaset, glbPlataforma) Then Exit Function
+			If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then Exit Function
 		Next intIndice1
 
 		'Inclusão dos registros referentes aos campos da query da CDA - Débitos da Certidão
@@ -313,7 +313,7 @@ Partial Module modPCPROJET
 			glbSQL = glbSQL & ", """ & sCampo & """"
 			glbSQL = glbSQL & ", " & wTamanho
 			glbSQL = glbSQL & ")"
-			If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, Tipo_dbOpenDynaset, glbPlataforma) Then Exit Function
+			If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then Exit Function
 		Next intIndice1
 
 		'Inclusão dos registros referentes aos campos da query da CDA - Tributos do Débito
@@ -441,7 +441,7 @@ Partial Module modPCPROJET
 			glbSQL = glbSQL & ", """ & sCampo & """"
 			glbSQL = glbSQL & ", " & wTamanho
 			glbSQL = glbSQL & ")"
-			If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, Tipo_dbOpenDynaset, glbPlataforma) Then Exit Function
+			If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then Exit Function
 		Next intIndice1
 
 		'Inclusão dos registros referentes aos campos da query da CDA - Cadastro do Imóvel ou Estabelecim
@@ -604,7 +604,7 @@ Partial Module modPCPROJET
 			glbSQL = glbSQL & ", """ & sCampo & """"
 			glbSQL = glbSQL & ", " & wTamanho
 			glbSQL = glbSQL & ")"
-			If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, Tipo_dbOpenDynaset, glbPlataforma) Then Exit Function
+			If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then Exit Function
 		Next intIndice1
 
 		glbSQL = " insert into fd_formatadocumento(cdTipoDocumento, nrDocumento, nrSequencia, " & "dsDocumento, nmSubDiretorio, nmArquivoFisico, inTipoFormatacao, "
@@ -616,7 +616,7 @@ Partial Module modPCPROJET
 		' The value between # signs is a date literal read as month/day/year, so the fixed text is
 		' formatted with "mm/dd/yyyy" to keep day and month in that order.
 		glbSQL = glbSQL & "#" & VBLibrary.VB6Methods.Format6("11/16/2005", "mm/dd/yyyy", 0, 0) & "#, 0, '', 0, -1)"
-		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, Tipo_dbOpenDynaset, glbPlataforma) Then Exit Function
+		If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then Exit Function
 
 		'Neste ponto houve sucesso
 		funAlteraBase5070200 = True
@@ -657,22 +657,22 @@ funAlteraBase5070200_Erro:
 		glbSQL = "ALTER TABLE PARAMETROSISTEMA add nmLogin VARCHAR(20)"
 		' Each ALTER must run before the UPDATE of the same column, since the UPDATE cannot name a
 		' column that does not exist yet.
-		If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, Tipo_dbOpenDynaset, glbPlataforma) Then Exit Function
+		If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then Exit Function
 		glbSQL = "UPDATE PARAMETROSISTEMA SET nmLogin = null"
-		If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, Tipo_dbOpenDynaset, glbPlataforma) Then Exit Function
+		If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then Exit Function
 		glbSQL = "ALTER TABLE PARAMETROSISTEMA add nmSenha VARCHAR(20)"
-		If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, Tipo_dbOpenDynaset, glbPlataforma) Then Exit Function
+		If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then Exit Function
 		glbSQL = "UPDATE PARAMETROSISTEMA SET nmSenha = null"
-		If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, Tipo_dbOpenDynaset, glbPlataforma) Then Exit Function
+		If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then Exit Function
 		glbSQL = "ALTER TABLE PARAMETROSISTEMA add nmLink VARCHAR(255)"
-		If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, Tipo_dbOpenDynaset, glbPlataforma) Then Exit Function
+		If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then Exit Function
 		glbSQL = "UPDATE PARAMETROSISTEMA SET nmLink = null"
-		If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, Tipo_dbOpenDynaset, glbPlataforma) Then Exit Function
+		If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then Exit Function
 		glbSQL = "ALTER TABLE PARAMETROSISTEMA add inTpEnvioTJRJ SMALLINT"
-		If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, Tipo_dbOpenDynaset, glbPlataforma) Then Exit Function
+		If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then Exit Function
 		' Every existing row gets 1 here, while nmLogin, nmSenha and nmLink start as null.
 		glbSQL = "UPDATE PARAMETROSISTEMA SET inTpEnvioTJRJ = 1"
-		If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, Tipo_dbOpenDynaset, glbPlataforma) Then Exit Function
+		If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then Exit Function
 		'Fim Versao 5.10.01 DESF00001189
 
 		' Neste ponto houve sucesso na alteração da Base1
@@ -705,19 +705,19 @@ funAlteraBase5100101_Erro:
 
 		'Inicio Versao 5.10.02 DESF00001230
 		glbSQL = "Insert Into TipoTributo values ( 'Acréscimo(s/Jur/Mul/Corr)', 'Acrésc(s/Jr/Ml/Cor)','C')"
-		If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, Tipo_dbOpenDynaset, glbPlataforma) Then Exit Function
+		If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then Exit Function
 		glbSQL = "Insert Into TipoTributo values ('Acréscimo(s/Jur/Mul)', 'Acrésc(s/Jr/Ml)','E')"
-		If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, Tipo_dbOpenDynaset, glbPlataforma) Then Exit Function
+		If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then Exit Function
 		glbSQL = "Insert Into TipoTributo values ('Acréscimo(s/Jur/Corr)', 'Acrésc(s/Jr/Cor)','F')"
-		If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, Tipo_dbOpenDynaset, glbPlataforma) Then Exit Function
+		If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then Exit Function
 		glbSQL = "Insert Into TipoTributo values ('Acréscimo(s/Mul/Corr)','Acrésc(s/Ml/Cor)','G')"
-		If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, Tipo_dbOpenDynaset, glbPlataforma) Then Exit Function
+		If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then Exit Function
 		glbSQL = "Insert Into TipoTributo values ('Acréscimo(s/Juros)','Acrésc(s/Juros)','J')"
-		If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, Tipo_dbOpenDynaset, glbPlataforma) Then Exit Function
+		If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then Exit Function
 		glbSQL = "Insert Into TipoTributo values ('Acréscimo(s/Multa)','Acrésc(s/Multa)','K')"
-		If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, Tipo_dbOpenDynaset, glbPlataforma) Then Exit Function
+		If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then Exit Function
 		glbSQL = "Insert Into TipoTributo values ('Acréscimo(s/Correção)','Acrésc(s/Correção)','L')"
-		If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, Tipo_dbOpenDynaset, glbPlataforma) Then Exit Function
+		If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then Exit Function
 		'Fim Versao 5.10.02 DESF00001230
 
 		' Neste ponto houve sucesso na alteração da Base1

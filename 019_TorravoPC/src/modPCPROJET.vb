@@ -126,18 +126,18 @@ Partial Module modPCPROJET
         ' IdTipoJuntada sit together, so each label prints once per run of that type.
         glbSQL = glbSQL & " ORDER BY ProcessoJuntado, IdTipoJuntada, cdProcessoJuntado"
 
-        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.enuOpenStaticL, glbPlataforma, wrst) = -1 Then
+        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, wrst) = -1 Then
 
             ' When there are no links, nothing is written and the row counter is left unchanged.
             If Not wrst.EOF Then
                 Call supXLSPulaLinha(2, parNrLinha)
-                Call supXLSImprimeCelula("Juntada de Processos", parNrLinha, 1, "E", 10, XL_ESTILO.XL_DRBORDER, "", 0, 0, "", XL_FORMATO.XL_TEXTO)
+                Call supXLSImprimeCelula("Juntada de Processos", parNrLinha, 1, "E", 10, 0, "", 0, 0, "", 0)
                 ' The section title spans columns 1 to 13.
                 Call supXLSAgrupaCelulas(parNrLinha, 1, parNrLinha, 13)
                 Call supXLSPintaCelulas(parNrLinha, 1, parNrLinha, 1, 15)
                 Call supXLSPulaLinha(2, parNrLinha)
-                Call supXLSImprimeCelula("Número do Processo", parNrLinha, 4, "E", 10, XL_ESTILO.XL_DRBORDER, "", 0, 0, "", XL_FORMATO.XL_TEXTO)
-                Call supXLSImprimeCelula("Número da Distribuição", parNrLinha, 8, "E", 10, XL_ESTILO.XL_DRBORDER, "", 0, 0, "", XL_FORMATO.XL_TEXTO)
+                Call supXLSImprimeCelula("Número do Processo", parNrLinha, 4, "E", 10, 0, "", 0, 0, "", 0)
+                Call supXLSImprimeCelula("Número da Distribuição", parNrLinha, 8, "E", 10, 0, "", 0, 0, "", 0)
                 Call supXLSPulaLinha(1, parNrLinha)
 
                 vlTipoJuntada = ""
@@ -258,7 +258,7 @@ EdmERRADO:
 
         vlstSql = "SELECT CdProcessoPrincipal FROM ProcessosJuntados"
 
-        If supCreateRecordset(vlstSql & " WHERE CdProcessoJuntado = " & Val(parcdProcesso) & " AND IdTipoJuntada = 'AN'", 0, glbDatabase, glbDataBaseODBC, TipoRecordset.enuOpenStaticL, glbPlataforma, wrsProcessosAnexados) = -1 Then
+        If supCreateRecordset(vlstSql & " WHERE CdProcessoJuntado = " & Val(parcdProcesso) & " AND IdTipoJuntada = 'AN'", 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, wrsProcessosAnexados) = -1 Then
 
             If Not wrsProcessosAnexados.EOF Then
 
@@ -293,7 +293,7 @@ EdmERRADO:
 
         FunCriaFuncaoBancoSQL = False
 
-        If supCreateRecordset("SELECT name FROM sysobjects WHERE xtype = 'FN' AND name = 'FUNFORMATACPFCNPJ'", 0, glbDatabase, glbDataBaseODBC, TipoRecordset.enuOpenStaticL, glbPlataforma, wrst) = -1 Then
+        If supCreateRecordset("SELECT name FROM sysobjects WHERE xtype = 'FN' AND name = 'FUNFORMATACPFCNPJ'", 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, wrst) = -1 Then
 
             If wrst.EOF Then
                 ' @TIPO_DOC 1 pads to 14 digits: 191 becomes "00.000.000/0001-91". @TIPO_DOC 2
@@ -317,7 +317,7 @@ EdmERRADO:
                                      "         SET @RETORNO = SUBSTRING(@STDOCUMENTO,1,3) + '.' + SUBSTRING(@STDOCUMENTO,4,3) + '.' + SUBSTRING(@STDOCUMENTO,7,3) + '-' + SUBSTRING(@STDOCUMENTO,10,2)" & _
                                      "       END" & _
                                      "   RETURN @RETORNO" & _
-                                     " END", 512, glbDatabase, glbDataBaseODBC, TipoRecordset.enuOpenDynaset, glbPlataforma) = -1 Then
+                                     " END", 512, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) = -1 Then
 
                     Call wrst.Close()
                     FunCriaFuncaoBancoSQL = True
@@ -374,7 +374,7 @@ EdmERRADO:
 
         glbSQL = "ALTER TABLE ParametroSistema ADD COLUMN inUltimoOrder SMALLINT"
 
-        If supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.enuOpenDynaset, glbPlataforma) <> -1 Then GoTo EdmERRADO
+        If supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) <> -1 Then GoTo EdmERRADO
 
         funAlteraBase5050200 = -1
 
@@ -397,14 +397,14 @@ EdmERRADO:
 
         glbSQL = "ALTER TABLE ParametroSistema ADD COLUMN cdProcessoSP INTEGER"
         ' If a step fails, the following steps do not run. Steps already done are not undone.
-        If supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.enuOpenDynaset, glbPlataforma) <> -1 Then GoTo EdmERRADO
+        If supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) <> -1 Then GoTo EdmERRADO
 
         glbSQL = "ALTER TABLE Processo ADD COLUMN cdProcessoSP INTEGER"
-        If supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.enuOpenDynaset, glbPlataforma) <> -1 Then GoTo EdmERRADO
+        If supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) <> -1 Then GoTo EdmERRADO
 
         ' The UPDATE needs the ParametroSistema column added two steps above.
         glbSQL = "UPDATE ParametroSistema SET cdProcessoSP = " & 500001
-        If supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.enuOpenDynaset, glbPlataforma) <> -1 Then GoTo EdmERRADO
+        If supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) <> -1 Then GoTo EdmERRADO
 
         funAlteraBase5050300 = -1
 
@@ -435,10 +435,10 @@ EdmERRADO:
         ' glbPlataforma 3 takes MODIFY syntax. Every other value takes ALTER COLUMN.
         If glbPlataforma = 3 Then
             glbSQL = "ALTER TABLE AcordoValores MODIFY nrNossoNumero float NOT NULL"
-            If supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.enuOpenDynaset, glbPlataforma) <> -1 Then GoTo EdmERRADO
+            If supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) <> -1 Then GoTo EdmERRADO
         Else
             glbSQL = "ALTER TABLE AcordoValores ALTER COLUMN nrNossoNumero float NOT NULL"
-            If supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.enuOpenDynaset, glbPlataforma) <> -1 Then GoTo EdmERRADO
+            If supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) <> -1 Then GoTo EdmERRADO
         End If
 
         ' The key is added only after the column is made NOT NULL, because primary key columns
@@ -448,7 +448,7 @@ EdmERRADO:
         Else
             glbSQL = "ALTER TABLE AcordoValores ADD Constraint PK_IntegracaoARcetil PRIMARY KEY (cdProcesso, nrNossoNumero, dtEnvioBanco)"
         End If
-        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.enuOpenDynaset, glbPlataforma) <> -1 Then GoTo EdmERRADO
+        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) <> -1 Then GoTo EdmERRADO
 
         funAlteraBase5050400 = -1
 
@@ -479,10 +479,10 @@ EdmERRADO:
         ' COLUMN.
         If glbPlataforma = 3 Then
             glbSQL = "ALTER TABLE AcordoValores MODIFY nrNossoNumero VARCHAR(17) NOT NULL"
-            If supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.enuOpenDynaset, glbPlataforma) <> -1 Then GoTo EdmERRADO
+            If supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) <> -1 Then GoTo EdmERRADO
         Else
             glbSQL = "ALTER TABLE AcordoValores ALTER COLUMN nrNossoNumero VARCHAR(17) NOT NULL"
-            If supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.enuOpenDynaset, glbPlataforma) <> -1 Then GoTo EdmERRADO
+            If supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) <> -1 Then GoTo EdmERRADO
         End If
 
         If glbPlataforma = 2 Then
@@ -490,7 +490,7 @@ EdmERRADO:
         Else
             glbSQL = "ALTER TABLE AcordoValores ADD Constraint PK_IntegracaoARcetil PRIMARY KEY (cdProcesso, nrNossoNumero, dtEnvioBanco)"
         End If
-        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.enuOpenDynaset, glbPlataforma) <> -1 Then GoTo EdmERRADO
+        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) <> -1 Then GoTo EdmERRADO
 
         funAlteraBase5060101 = -1
 

@@ -1,0 +1,77 @@
+''' <summary>
+''' The program's hold on LannoLia: its start (glbRotinas.Inicializa), its clsGenericas and its SQL text, and
+''' the routines of the program that go through it (formatted documents, attached documents).
+''' </summary>
+Partial Module modRotinas
+
+    Public ReadOnly glbRotinas As New clsRotinas
+
+    Public Property glbGenericas As LannoLia.clsGenericas
+        Get
+            Return LannoLia.modTALMERIA.glbGenericas
+        End Get
+        Set(value As LannoLia.clsGenericas)
+            LannoLia.modTALMERIA.glbGenericas = value
+        End Set
+    End Property
+
+    Public Property glbSQL As String
+        Get
+            Return LannoLia.modTALMERIA.glbSQL
+        End Get
+        Set(value As String)
+            LannoLia.modTALMERIA.glbSQL = value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' Prints a formatted document (model parTipoDocumento/parDocumento, sequence parSequencia) through
+    ''' LannoLia's document formatting: parinSaida and parnmArquivoSaida say where it goes (0 the
+    ''' printer; 6 a copy into the folder given, to be attached to each process; 4 the file given, for
+    ''' the court), parinRepeticao "S" when the copies repeat per process.
+    ''' </summary>
+    Public Function funFormataDocumento(ByVal parTipoDocumento As Short, ByVal parDocumento As Short, ByVal parSequencia As Short,
+                                        ByVal parnmArquivoSaida As String, ByVal parinSaida As Short, ByVal parinRepeticao As String) As Boolean
+        Return LannoLia.modSUFDLIB.supInicializaImpressaoFormatacao(parTipoDocumento, parDocumento, parSequencia, parnmArquivoSaida, parinSaida,
+                                                                    String.Equals(parinRepeticao, "S", StringComparison.OrdinalIgnoreCase))
+    End Function
+
+    ''' <summary>
+    ''' Writes the attached document parSequencia of process parProcesso (DocumentoProcesso.sbDocumento)
+    ''' into parArquivo, which the caller then opens. False when the document is not found or cannot be
+    ''' written.
+    ''' </summary>
+    Public Function funLeArquivoDocumentoAnexo(ByVal parArquivo As String, ByVal parProcesso As Integer, ByVal parSequencia As Integer) As Boolean
+        Dim locDocumento As VBLibrary.DAORecordset = Nothing
+
+        glbSQL = "SELECT sbDocumento FROM DocumentoProcesso WHERE cdProcesso = " & parProcesso & " AND nrSequencia = " & parSequencia
+        If Not LannoLia.modSUSQL.supCreateRecordset(glbSQL, 0, LannoLia.modTALMERIA.glbDatabase, LannoLia.modSUSQL.glbDataBaseODBC,
+                                                    LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, LannoLia.modSUSQL.glbPlataforma, locDocumento) Then
+            Return False
+        End If
+
+        Try
+            If locDocumento.EOF Then
+                LannoLia.modTALMERIA.supSMsgBox("Documento não encontrado!", vbExclamation)
+                Return False
+            End If
+            Return LannoLia.modTALMERIA.supLeArquivoBanco(parArquivo, locDocumento("sbDocumento"))
+        Finally
+            locDocumento.Close()
+        End Try
+    End Function
+
+    Public NotInheritable Class clsRotinas
+
+        ''' <summary>
+        ''' Hands LannoLia the program's App, Forms and Screen objects, its code and its version.
+        ''' False when LannoLia does not know the code.
+        ''' </summary>
+        Public Function Inicializa(ByVal parSistema As String, ByVal parVersaoSistema As Integer) As Boolean
+            Call (New LannoLia.JalbeniaInfra.UtilitarioInfra).InicializaRotinas(parSistema, parVersaoSistema)
+            Return glbGenericas.CodigoIdentificadorSistema = parSistema
+        End Function
+
+    End Class
+
+End Module

@@ -1,0 +1,4 @@
+Friend Structure typCertidoesAjuizadas
+    Dim dtAnoCertidao As Short
+    Dim nrCertidao As Integer
+End Structure
