@@ -3,6 +3,7 @@ using System;
 using System.Collections;
 using System.Collections.Generic;
 using System.Data;
+using System.Data.Common;
 using System.Data.SqlClient;
 using System.Globalization;
 using System.Linq;
@@ -209,16 +210,30 @@ namespace Stimulsoft.Report.Dictionary
         }
 
         public string ConnectionString { get; set; }
+
+        internal virtual string SqlClientConnectionString { get { return ConnectionString; } }
     }
 
-    /// <summary>An ODBC connection of the report: its sources are read through SqlClient, which takes the program's
-    /// SERVER/DATABASE/UID/PWD connect strings.</summary>
+    /// <summary>An ODBC connection of the report (the program's DRIVER=...;SERVER=...;DATABASE=...;UID=...;PWD=... or
+    /// Trusted_Connection=...): its sources are read through SqlClient, which takes the same keys less the driver.</summary>
     public class StiOdbcDatabase : StiSqlDatabase
     {
         public StiOdbcDatabase(string name, string alias, string connectionString, bool promptUserNameAndPassword)
             : base(name, connectionString)
         {
             Alias = alias;
+        }
+
+        internal override string SqlClientConnectionString
+        {
+            get
+            {
+                var odbc = new DbConnectionStringBuilder(true) { ConnectionString = ConnectionString };
+                var sql = new SqlConnectionStringBuilder();
+                foreach (string key in odbc.Keys)
+                    if (!key.Equals("driver", StringComparison.OrdinalIgnoreCase)) sql[key] = odbc[key];
+                return sql.ConnectionString;
+            }
         }
     }
 
@@ -271,7 +286,7 @@ namespace Stimulsoft.Report.Dictionary
                 if (database == null)
                     throw new InvalidOperationException("Conexão \"" + NameInSource + "\" da fonte de dados \"" + Name + "\" não encontrada.");
 
-                using (var connection = new SqlConnection(database.ConnectionString))
+                using (var connection = new SqlConnection(database.SqlClientConnectionString))
                 using (var adapter = new SqlDataAdapter(report.Evaluate(SqlCommand), connection))
                 {
                     var table = new DataTable(Name);

@@ -1,7 +1,7 @@
 ' Stand-in for the Microsoft SOAP Toolkit 3.0 client (MSSOAP.SoapClient30, COM), which 019's frmGeraCustasTaxasTJ
 ' drives late-bound: MSSoapInit reads the service's WSDL (document/literal: its namespace, address, and each
 ' operation's soapAction and parameter names), ConnectorProperty("EndPointURL") sets where the calls go, and each
-' operation the program calls (LogarSistema) is posted as SOAP 1.1; a SOAP fault comes back as an error.
+' operation the program calls (LogarSistema, EnviarDados) is posted as SOAP 1.1; a SOAP fault comes back as an error.
 Imports System.Net
 Imports System.Runtime.InteropServices
 Imports System.Text
@@ -60,11 +60,16 @@ Public Class SoapClient30
         Return Chamar("LogarSistema", login, senha, codigoMunicipio)
     End Function
 
+    Public Function EnviarDados(ByVal ParamArray argumentos() As Object) As Object
+        Return Chamar("EnviarDados", argumentos)
+    End Function
+
     ' Posts the operation with its arguments under the WSDL's parameter names and gives back the text of the reply's
     ' first element.
     Private Function Chamar(ByVal operacao As String, ByVal ParamArray argumentos() As Object) As Object
         Dim descricao As Tuple(Of String, List(Of String)) = Nothing
         If Namespace_ Is Nothing OrElse Not Operacoes.TryGetValue(operacao, descricao) Then Throw New COMException("Operação não descrita pelo WSDL: " & operacao)
+        If argumentos.Length <> descricao.Item2.Count Then Throw New COMException(operacao & ": " & argumentos.Length & " argumentos, o WSDL descreve " & descricao.Item2.Count)
         Dim ns As XNamespace = Namespace_
         Dim envelope As New XElement(Soap + "Envelope", New XAttribute(XNamespace.Xmlns + "soap", Soap),
             New XElement(Soap + "Body", New XElement(ns + operacao,
