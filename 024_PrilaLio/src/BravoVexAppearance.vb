@@ -7,4 +7,6 @@ Imports VBLibrary
 Public Enum BravoVexAppearance
     <VB6Name("enuFlat")> Flat
     <VB6Name("enu3D")> [Default]
+    ' Other names that the forms give these values.
+    sum3D = [Default]
 End Enum

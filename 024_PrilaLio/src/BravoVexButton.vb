@@ -12,4 +12,17 @@ Public Enum BravoVexButton
     <VB6Name("enuPasta")> Folder
     <VB6Name("enuBinoculo")> Search
     <VB6Name("enuVB6")> LookUp
+    ' Other names that the forms give these values.
+    Nenhum = None
+    Workflow = Font
+    alHelpButton = Folder
+    Arquivo = Folder
+    Diretorio = Folder
+    File = Folder
+    Reticencias = Folder
+    suCommonDialog = Folder
+    SUFileRead = Folder
+    CPF = Search
+    sumbSearch = Search
+    [Shared] = LookUp
 End Enum

@@ -10,4 +10,28 @@ Public Enum BravoVexScrollbars
     <VB6Name("suAutomatic")> Automatic = 2
     <VB6Name("suBoth")> Both = 3
     <VB6Name("suNone")> None = 4
+    ' Other names that the forms give these values.
+    bravoVexScrollbarHorizontal = Horizontal
+    mskHorizontal = Horizontal
+    slTop = Horizontal
+    suHorizontal = Horizontal
+    suScrollBarHorizontal = Horizontal
+    Top = Horizontal
+    pgScrollbarsVertical = Vertical
+    Right = Vertical
+    sumsRight = Vertical
+    sumVertical = Vertical
+    suVertical = Vertical
+    Auto = Automatic
+    All = Both
+    seBoth = Both
+    Natural = None
+    NotValid = None
+    Padrao = None
+    ssbNone = None
+    SU_None = None
+    suDefault = None
+    suNone = None
+    toNone = None
+    VbSBNone = None
 End Enum

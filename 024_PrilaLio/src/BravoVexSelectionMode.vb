@@ -9,4 +9,7 @@ Public Enum BravoVexSelectionMode
     <VB6Name("suSelectIfNotMultiline")> IfNotMultiline
     <VB6Name("suSelectIfNotMultilineScrollable")> IfNotMultilineScrollable
     <VB6Name("suAlwaysSelect")> Always
+    ' Other names that the forms give these values.
+    None = Never
+    alAllText = Always
 End Enum

@@ -8,4 +8,8 @@ Public Enum BravoVexStringCase
     <VB6Name("enuNoCase")> None
     <VB6Name("enuLowerCase")> Lower
     <VB6Name("enuUpperCase")> Upper
+    ' Other names that the forms give these values.
+    MaskUpper = Upper
+    smCsMaiuscula = Upper
+    SUCapWord = Upper
 End Enum

@@ -428,7 +428,7 @@ Partial Public Class BravoVex
     <Browsable(False)>
     <EditorBrowsable(EditorBrowsableState.Never)>
     <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public ReadOnly Property TextBox As VB6TextBox
+    Public ReadOnly Property TextBox As VB6TextBox Implements ISUMask.TextBox
         Get
             Return txtNormal
         End Get

@@ -18,6 +18,10 @@ Public Interface ISUMask
     Property MaxLength As Integer
     Property Required As Boolean
     Property ThousandDelimiter As Boolean
+    ''' <summary>
+    ''' The text box that takes the typing (its SelStart and SelLength are where the caret is).
+    ''' </summary>
+    ReadOnly Property TextBox As VBLibrary.VB6TextBox
 
     Sub Clear()
 

@@ -11,6 +11,13 @@ Public Interface ISURichTextBox
     Property SelStart As Integer
     Property SelText As String
     Property SelUnderline As Boolean
+    ''' <summary>
+    ''' Position and size in twips, as VB6 gives them.
+    ''' </summary>
+    Property Top As Single
+    Property Height As Single
+    Property BorderStyle As VBLibrary.RichTextLib.BorderStyleConstants
+    ReadOnly Property Font As System.Drawing.Font
 
     Sub AppendText(ByVal text As String)
 

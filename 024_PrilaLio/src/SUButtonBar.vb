@@ -287,6 +287,16 @@ Partial Public Class SUButtonBar
 		Buttons(name)?.Execute()
 	End Sub
 
+	''' <summary>
+	''' Puts the focus on the button whose event is running, so the field that had it is left (and
+	''' validated) before the handler goes on.
+	''' </summary>
+	Public Sub ButtonFocus()
+		For Each button As SUButtonBarButton In Buttons
+			If button.IsExecuting AndAlso button.Control.CanFocus Then button.Control.Focus()
+		Next
+	End Sub
+
 	Public Function ButtonExists(button As String) As Boolean
 		Return Buttons(button) IsNot Nothing
 	End Function

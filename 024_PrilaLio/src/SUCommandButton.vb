@@ -54,4 +54,10 @@ Public Class SUCommandButton
             MyBase.Visible = value
         End Set
     End Property
+
+    Private ReadOnly Property ISUCommandButton_Top As Single Implements ISUCommandButton.Top
+        Get
+            Return MyBase.Top
+        End Get
+    End Property
 End Class

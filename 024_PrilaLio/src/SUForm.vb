@@ -85,12 +85,75 @@ Public Class SUForm
         End Get
     End Property
 
+    Private Property ISUForm_Caption As String Implements ISUForm.Caption
+        Get
+            Return MyBase.Caption
+        End Get
+        Set(value As String)
+            MyBase.Caption = value
+        End Set
+    End Property
+
+    Private Property ISUForm_Left As Single Implements ISUForm.Left
+        Get
+            Return MyBase.Left
+        End Get
+        Set(value As Single)
+            MyBase.Left = value
+        End Set
+    End Property
+
+    Private Property ISUForm_Top As Single Implements ISUForm.Top
+        Get
+            Return MyBase.Top
+        End Get
+        Set(value As Single)
+            MyBase.Top = value
+        End Set
+    End Property
+
+    Private Property ISUForm_Width As Single Implements ISUForm.Width
+        Get
+            Return MyBase.Width
+        End Get
+        Set(value As Single)
+            MyBase.Width = value
+        End Set
+    End Property
+
+    Private Property ISUForm_Height As Single Implements ISUForm.Height
+        Get
+            Return MyBase.Height
+        End Get
+        Set(value As Single)
+            MyBase.Height = value
+        End Set
+    End Property
+
+    Private ReadOnly Property ISUForm_ScaleWidth As Single Implements ISUForm.ScaleWidth
+        Get
+            Return MyBase.ScaleWidth
+        End Get
+    End Property
+
 #End Region
 
 #Region "Métodos Ocultos"
 
     Private Sub ISUForm_BeginInvoke(method As System.Action) Implements ISUForm.BeginInvoke
         MyBase.BeginInvoke(method)
+    End Sub
+
+    Private Sub ISUForm_Hide() Implements ISUForm.Hide
+        MyBase.Hide()
+    End Sub
+
+    Private Sub ISUForm_PopupMenu(menu As ISUMenu) Implements ISUForm.PopupMenu
+        MyBase.PopupMenu(CType(menu, System.Windows.Forms.ToolStripMenuItem))
+    End Sub
+
+    Private Sub ISUForm_Show(modal As Integer) Implements ISUForm.Show
+        MyBase.Show(modal)
     End Sub
 
 #End Region

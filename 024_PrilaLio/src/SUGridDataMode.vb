@@ -7,4 +7,9 @@ Imports VBLibrary
 Public Enum SUGridDataMode
     <VB6Name("FonteDados")> Linked
     <VB6Name("SemVinculo")> None
+    ' Other names that the forms give these values.
+    AutoPopulate = Linked
+    DataTable = Linked
+    DataSource = None
+    suArray = None
 End Enum

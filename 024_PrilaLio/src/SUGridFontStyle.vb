@@ -15,4 +15,13 @@ Public Enum SUGridFontStyle
     <VB6Name("SublinhadoBold")> UnderlineBold
     <VB6Name("SublinhadoItalico")> UnderlineItalic
     <VB6Name("SublinhadoBoldItalico")> UnderlineBoldItalic
+    ' Other names that the forms give these values.
+    REGULAR = Normal
+    suFontRegular = Normal
+    SUGridFontRegular = Normal
+    pgFontStyleBold = Bold
+    suFontBold = Bold
+    SUGridFontStyleBold = Bold
+    ugrdFontStyleBold = Bold
+    pgFontStyleUnderline = Underline
 End Enum

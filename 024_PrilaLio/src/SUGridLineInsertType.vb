@@ -7,4 +7,38 @@ Imports VBLibrary
 Public Enum SUGridLineInsertType
     <VB6Name("suPadrao")> [Default]
     <VB6Name("suSomenteTAB")> TabOnly
+    ' Other names that the forms give these values.
+    AFTER_LAST_LINE = [Default]
+    AfterFocused = [Default]
+    Append = [Default]
+    AtBeginning = [Default]
+    BeforeCurrentLine = [Default]
+    Below = [Default]
+    Bottom = [Default]
+    Current = [Default]
+    [End] = [Default]
+    gitAddAtEnd = [Default]
+    GridLineAppend = [Default]
+    InsertAtTheEnd = [Default]
+    InsertBeforeCurrent = [Default]
+    InsertBottom = [Default]
+    Last = [Default]
+    pgInsertAfter = [Default]
+    sgiAutoInsert = [Default]
+    Standard = [Default]
+    SUAppend = [Default]
+    suFromBottom = [Default]
+    SUGridAppend = [Default]
+    suGridInsertAtEnd = [Default]
+    SUGridLineInsertAfterCurrent = [Default]
+    suLineInsertEnd = [Default]
+    trBottom = [Default]
+    ugrdLineInsertDefined = [Default]
+    VbLIEndOfGrid = [Default]
+    Invisible = TabOnly
+    No = TabOnly
+    None = TabOnly
+    suGridInsertNever = TabOnly
+    suGridLineInsertClear = TabOnly
+    VGRID_INSERT_NONE = TabOnly
 End Enum

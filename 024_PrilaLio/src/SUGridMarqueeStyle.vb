@@ -11,4 +11,17 @@ Public Enum SUGridMarqueeStyle
     <VB6Name("LinhaIluminada")> Row
     <VB6Name("LinCelIluminadas")> RowAndCell
     <VB6Name("Nenhum")> None
+    ' Other names that the forms give these values.
+    DottedCellBorder = Dashed
+    DottedRow = Dashed
+    WholeRowDotted = Dashed
+    Solid = Border
+    SUGridSolid = Border
+    HighlightCell = Cell
+    MarqueeHighlightCell = Cell
+    HeaderDataRows = Row
+    suGridMarqueeRowMarquee = Row
+    RowColColumnRow = RowAndCell
+    HeaderInvisible = None
+    HeaderOnly = None
 End Enum

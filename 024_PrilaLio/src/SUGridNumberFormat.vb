@@ -7,4 +7,6 @@ Imports VBLibrary
 Public Enum SUGridNumberFormat
     <VB6Name("FNU_Americano")> enUS
     <VB6Name("FNU_Brasileiro")> ptBR
+    ' Other names that the forms give these values.
+    SUGridAmericano = enUS
 End Enum

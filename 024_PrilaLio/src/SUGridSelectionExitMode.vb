@@ -8,4 +8,8 @@ Public Enum SUGridSelectionExitMode
     <VB6Name("EscondeSelecao")> Hide
     <VB6Name("MantemSelecao")> Show
     <VB6Name("ZeraRowColumnIndex")> Clear
+    ' Other names that the forms give these values.
+    PressingEnter = Hide
+    NextRow = Show
+    First = Clear
 End Enum

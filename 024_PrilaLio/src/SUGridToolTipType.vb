@@ -10,4 +10,13 @@ Public Enum SUGridToolTipType
     <VB6Name("TTT_ColunaGrid")> Column
     <VB6Name("TTT_ColunaRecorset")> Recordset
     <VB6Name("TTT_FetchToolTipEvent")> FetchEvent
+    ' Other names that the forms give these values.
+    ttProprio = Text
+    GridEllipsis_Cte = Column
+    Show = Column
+    suCellText = Column
+    SUGridToolTipAlways = Column
+    suGridTooltipTruncated = Column
+    SUTipTip = Column
+    vbToolTipColumn = Column
 End Enum

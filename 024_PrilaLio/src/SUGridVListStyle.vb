@@ -14,4 +14,32 @@ Public Enum SUGridVListStyle
     <VB6Name("GVLS_VALIDATE")> Validate = 32
     <VB6Name("GVLS_CYCLE")> Cycle = 64
     <VB6Name("GVLS_SORTCOMBO")> Sorted = 128
+    ' Other names that the forms give these values.
+    AlwaysDefault = Text
+    sgVLDisabled = Text
+    sgVLTextOnly = Text
+    Standard = Text
+    ComboList = Combo
+    DropDown = Combo
+    Picture = Translate
+    sgVLPictureOnly = Translate
+    Checkbox = Translate Or Cycle
+End Enum
+
+''' <summary>
+''' Other names that the forms give the VList style, with SUGridVListStyle's values. A check box column shows the
+''' picture of its value and turns to the next value on a click; a key list stores the key and shows its text.
+''' </summary>
+Public Enum SUGridListStyle
+    SUCheckbox = SUGridVListStyle.Translate Or SUGridVListStyle.Cycle
+    SUListFirstImp = SUGridVListStyle.Combo Or SUGridVListStyle.Translate
+End Enum
+
+Public Enum SUGridItemComboListType
+    Standard = SUGridVListStyle.Text
+End Enum
+
+Public Enum VListStyleConstants
+    VbVLDefault = SUGridVListStyle.Text
+    VbVLDownBmpOnly = SUGridVListStyle.Translate
 End Enum

@@ -74,4 +74,22 @@ Public Class SULabel
         End Set
     End Property
 
+    Private Property ISULabel_Top As Single Implements ISULabel.Top
+        Get
+            Return MyBase.Top
+        End Get
+        Set(value As Single)
+            MyBase.Top = value
+        End Set
+    End Property
+
+    Private Property ISULabel_Height As Single Implements ISULabel.Height
+        Get
+            Return MyBase.Height
+        End Get
+        Set(value As Single)
+            MyBase.Height = value
+        End Set
+    End Property
+
 End Class

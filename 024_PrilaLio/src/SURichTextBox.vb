@@ -137,6 +137,39 @@ Public Class SURichTextBox
         End Set
     End Property
 
+    Private Property ISURichTextBox_Top As Single Implements ISURichTextBox.Top
+        Get
+            Return MyBase.Top
+        End Get
+        Set(value As Single)
+            MyBase.Top = value
+        End Set
+    End Property
+
+    Private Property ISURichTextBox_Height As Single Implements ISURichTextBox.Height
+        Get
+            Return MyBase.Height
+        End Get
+        Set(value As Single)
+            MyBase.Height = value
+        End Set
+    End Property
+
+    Private Property ISURichTextBox_BorderStyle As RichTextLib.BorderStyleConstants Implements ISURichTextBox.BorderStyle
+        Get
+            Return MyBase.BorderStyle
+        End Get
+        Set(value As RichTextLib.BorderStyleConstants)
+            MyBase.BorderStyle = value
+        End Set
+    End Property
+
+    Private ReadOnly Property ISURichTextBox_Font As Font Implements ISURichTextBox.Font
+        Get
+            Return MyBase.Font
+        End Get
+    End Property
+
     Private Property zzzSelStyle(style As FontStyle) As Boolean
         Get
             Return MyBase.SelectionFont IsNot Nothing AndAlso MyBase.SelectionFont.Style.HasFlag(style)

@@ -8,4 +8,6 @@ Public Enum SUStatusBarPanelAlignment
     <VB6Name("enuPanelLeft")> Left
     <VB6Name("enuPanelRight")> Right
     <VB6Name("enuPanelCenter")> Center
+    ' Other names that the forms give these values.
+    sbCenterAlign = Center
 End Enum

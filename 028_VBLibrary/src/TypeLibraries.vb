@@ -267,6 +267,10 @@ Namespace ActiveTransition
 End Namespace
 
 Namespace MSFlexGridLib
+    Public Enum AlignmentSettings
+        flexAlignLeftBottom = 2
+    End Enum
+
     Public Enum HighLightSettings
         flexHighlightNever = 0
         flexHighlightAlways = 1

@@ -91,6 +91,7 @@ Public Class VB6ImageList
     End Property
 
     Public Property MaskColor As Color = Color.Silver
+    Public Property BackColor As Color = SystemColors.Window
     Public Property UseMaskColor As Boolean
 
     Public ReadOnly Property ListImages As VB6ListImages
@@ -172,6 +173,13 @@ Public Class VB6ListImages
         Return New VB6ListImage(_imageList, _imageList.Images.Count - 1)
     End Function
 
+    ''' <summary>Takes a picture (1-based number or key) out of the list; the later ones move up.</summary>
+    Public Sub Remove(index As Object)
+        Dim i As Integer = Item(index).Index - 1
+        _imageList.Images.RemoveAt(i)
+        VB6ListImage.RemoveTag(_imageList, i)
+    End Sub
+
     Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
         Return Enumerable.Range(0, _imageList.Images.Count).Select(Function(i) New VB6ListImage(_imageList, i)).GetEnumerator()
     End Function
@@ -207,6 +215,32 @@ Public Class VB6ListImage
             Return _imageList.Images(_index)
         End Get
     End Property
+
+    ''' <summary>The tags of the pictures, by list and 0-based position (a ListImage is made anew on each reading).</summary>
+    Private Shared ReadOnly s_tags As New Runtime.CompilerServices.ConditionalWeakTable(Of ImageList, Dictionary(Of Integer, Object))()
+
+    Public Property Tag As Object
+        Get
+            Dim tags As Dictionary(Of Integer, Object) = Nothing
+            Dim value As Object = Nothing
+            If s_tags.TryGetValue(_imageList, tags) AndAlso tags.TryGetValue(_index, value) Then Return value
+            Return ""
+        End Get
+        Set(value As Object)
+            s_tags.GetOrCreateValue(_imageList)(_index) = value
+        End Set
+    End Property
+
+    Friend Shared Sub RemoveTag(imageList As ImageList, index As Integer)
+        Dim tags As Dictionary(Of Integer, Object) = Nothing
+        If Not s_tags.TryGetValue(imageList, tags) Then Return
+        Dim moved = tags.Where(Function(t) t.Key > index).ToList()
+        tags.Remove(index)
+        For Each t In moved
+            tags.Remove(t.Key)
+            tags(t.Key - 1) = t.Value
+        Next
+    End Sub
 
     ''' <summary>The picture, as an image to put on a control.</summary>
     Public Function ExtractIcon() As Image

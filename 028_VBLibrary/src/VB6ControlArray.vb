@@ -24,7 +24,7 @@ Public Class VB6ControlArray(Of T As Class)
     Private _name As String = ""
 
     ''' <summary>The elements; each one's Index is the number that ends its name (optX_002 is optX(2)).</summary>
-    Public Sub New(items As T())
+    Public Sub New(ParamArray items As T())
         Dim position As Short = 0
         For Each element In items
             Dim index As Short = position

@@ -23,6 +23,12 @@ Public Class VB6ControlCollection
                 If Not result.Contains(c) Then result.Add(c)
             Next
         End If
+        ' The components given this form as their ParentForm (timers, image lists) are among its controls too.
+        If container IsNot Nothing Then
+            For Each c In container.Components6
+                If Not result.Contains(c) Then result.Add(c)
+            Next
+        End If
         Return result
     End Function
 
@@ -103,6 +109,26 @@ Public Class VB6ControlCollection
     Public Sub Add(control As Control)
         _owner.Controls.Add(control)
     End Sub
+
+    ''' <summary>
+    ''' VB6 Add(ProgID, Name, Container): makes a control (or a Timer or other component) of the class that answers to
+    ''' the ProgID, gives it its name and puts it on the form, or in container.
+    ''' </summary>
+    Public Function Add(progId As String, name As String, Optional container As Object = Nothing) As Object
+        Dim item As Object = VB6Methods.CreateObject6(progId)
+        Dim ctrl = TryCast(item, Control)
+        If ctrl IsNot Nothing Then
+            ctrl.Name = name
+            CType(If(container, _owner), Control).Controls.Add(ctrl)
+        Else
+            Dim component = TryCast(item, IVB6HasParentForm)
+            If component IsNot Nothing Then
+                component.Name6 = name
+                component.ParentForm = TryCast(_owner, IVB6ComponentContainer)
+            End If
+        End If
+        Return item
+    End Function
 
     ''' <summary>Takes a control (by position, name or itself) off the form.</summary>
     Public Sub Remove(indexOrName As Object)

@@ -1333,6 +1333,18 @@ Public Class VB6CommandButton
         End Set
     End Property
 
+    Private _mousePointer As VBRUN.MousePointerConstants
+
+    Public Property MousePointer As VBRUN.MousePointerConstants
+        Get
+            Return _mousePointer
+        End Get
+        Set(value As VBRUN.MousePointerConstants)
+            _mousePointer = value
+            UseWaitCursor = value = VBRUN.MousePointerConstants.vbHourglass OrElse value = VBRUN.MousePointerConstants.vbArrowHourglass
+        End Set
+    End Property
+
     Private _picture As Image
 
     Public Property Picture As Image
@@ -2472,6 +2484,16 @@ Public Class VB6ProgressBar
         End Set
     End Property
 
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Property Align As VBRUN.AlignConstants
+        Get
+            Return VB6Utils.AlignGet(Me)
+        End Get
+        Set(value As VBRUN.AlignConstants)
+            VB6Utils.AlignSet(Me, value)
+        End Set
+    End Property
+
 #Region "VB6 control members"
 
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
@@ -3332,7 +3354,14 @@ End Class
 
 Public Class VB6RichTextBox
     Inherits RichTextBox
-    Implements IVB6Control
+    Implements IVB6Control, ISupportInitialize
+
+    ''' <summary>The designer brackets its settings with BeginInit and EndInit; nothing here waits for them.</summary>
+    Private Sub BeginInit() Implements ISupportInitialize.BeginInit
+    End Sub
+
+    Private Sub EndInit() Implements ISupportInitialize.EndInit
+    End Sub
 
     Public Event Change As VB6EventHandler
 
@@ -3406,6 +3435,34 @@ Public Class VB6RichTextBox
         End Get
         Set(value As String)
             SelectedText = value
+        End Set
+    End Property
+
+    ''' <summary>The colour of the selected text (or of what is typed next), as a VB6 colour number.</summary>
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Property SelColor As Integer
+        Get
+            Return VB6Support.ToOleColor6(SelectionColor)
+        End Get
+        Set(value As Integer)
+            SelectionColor = VB6Support.FromOleColor6(value)
+        End Set
+    End Property
+
+    <DefaultValue(VBRUN.OLEDragConstants.vbOLEDragManual)>
+    Public Property OLEDragMode As VBRUN.OLEDragConstants
+
+    Private _oleDropMode As VBRUN.OLEDropConstants
+
+    ''' <summary>Automatic: text dropped on the box goes in by itself.</summary>
+    <DefaultValue(VBRUN.OLEDropConstants.vbOLEDropNone)>
+    Public Property OLEDropMode As VBRUN.OLEDropConstants
+        Get
+            Return _oleDropMode
+        End Get
+        Set(value As VBRUN.OLEDropConstants)
+            _oleDropMode = value
+            EnableAutoDragDrop = value = VBRUN.OLEDropConstants.vbOLEDropAutomatic
         End Set
     End Property
 

@@ -301,8 +301,57 @@ Public Class VB6Form
     <DefaultValue(0), Category("Misc")>
     Public Property HelpContextID As Integer
 
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Property FontName As String
+        Get
+            Return Font.Name
+        End Get
+        Set(value As String)
+            Font = VB6Support.FontChangeName6(Font, value)
+        End Set
+    End Property
+
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Property FontSize As Single
+        Get
+            Return Font.SizeInPoints
+        End Get
+        Set(value As Single)
+            Font = VB6Support.FontChangeSize6(Font, value)
+        End Set
+    End Property
+
     <DefaultValue(""), Category("DDE")>
     Public Property LinkTopic As String = ""
+
+    <DefaultValue(0S), Category("DDE")>
+    Public Property LinkMode As Short
+
+    Private _mdiChild As Boolean
+
+    ''' <summary>VB6 MDIChild: the form shows inside the program's MDI form (the VB6MdiForm that is open).</summary>
+    <DefaultValue(False)>
+    Public Property MDIChild As Boolean
+        Get
+            Return _mdiChild
+        End Get
+        Set(value As Boolean)
+            _mdiChild = value
+            If value AndAlso MdiParent Is Nothing AndAlso Not IsMdiContainer Then
+                MdiParent = Application.OpenForms.OfType(Of VB6MdiForm)().FirstOrDefault()
+            ElseIf Not value AndAlso MdiParent IsNot Nothing Then
+                MdiParent = Nothing
+            End If
+        End Set
+    End Property
+
+    ''' <summary>The form's tool tip: the one that shows the controls' ToolTipText.</summary>
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public ReadOnly Property ToolTip1 As ToolTip
+        Get
+            Return TooltipControl
+        End Get
+    End Property
 
     Public Property MaxButton As Boolean
         Get

@@ -81,6 +81,32 @@ Public Class VB6App
 
     Public Property HelpFile As String = ""
 
+    ''' <summary>The program's file name without its extension.</summary>
+    Public ReadOnly Property EXEName As String
+        Get
+            Return IO.Path.GetFileNameWithoutExtension(Application.ExecutablePath)
+        End Get
+    End Property
+
+    Private _title As String
+
+    ''' <summary>The program's title (its file name until one is given).</summary>
+    Public Property Title As String
+        Get
+            Return If(_title, EXEName)
+        End Get
+        Set(value As String)
+            _title = value
+        End Set
+    End Property
+
+    ''' <summary>The program always starts on its own here (there is no COM to start it as an automation server).</summary>
+    Public ReadOnly Property StartMode As VBRUN.ApplicationStartConstants
+        Get
+            Return VBRUN.ApplicationStartConstants.vbSModeStandalone
+        End Get
+    End Property
+
     Public ReadOnly Property ThreadID As Integer
         Get
             Return Threading.Thread.CurrentThread.ManagedThreadId

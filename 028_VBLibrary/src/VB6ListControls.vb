@@ -89,6 +89,14 @@ Public Class VB6ComboBox
         End Set
     End Property
 
+    ''' <summary>The list and ItemData that the form had at design time, as the converter wrote them (the forms fill their lists at run time).</summary>
+    <Browsable(False), EditorBrowsable(EditorBrowsableState.Never)>
+    Public Property ItemDataValues As String
+
+    ''' <summary>The data format that the form had at design time, as the converter wrote it.</summary>
+    <Browsable(False), EditorBrowsable(EditorBrowsableState.Never)>
+    Public Property DataFormatValues As String
+
     ''' <summary>The selected entry (-1 for none).</summary>
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
     Public Property ListIndex As Integer
@@ -135,6 +143,14 @@ Public Class VB6ComboBox
     Protected Overrides Sub OnTextUpdate(e As EventArgs)
         MyBase.OnTextUpdate(e)
         RaiseEvent Change()
+    End Sub
+
+    ''' <summary>VB6 Scroll: the list was scrolled (here, by the mouse wheel over the box).</summary>
+    Public Event Scroll As VB6EventHandler
+
+    Protected Overrides Sub OnMouseWheel(e As MouseEventArgs)
+        MyBase.OnMouseWheel(e)
+        RaiseEvent Scroll()
     End Sub
 
     Protected Overrides Sub OnKeyPress(e As KeyPressEventArgs)
@@ -503,6 +519,10 @@ Public Class VB6ListBox
             e.Data = value
         End Set
     End Property
+
+    ''' <summary>The list and ItemData that the form had at design time, as the converter wrote them (the forms fill their lists at run time).</summary>
+    <Browsable(False), EditorBrowsable(EditorBrowsableState.Never)>
+    Public Property ItemDataValues As String
 
     ''' <summary>The selected entry (-1 for none).</summary>
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
@@ -1197,7 +1217,14 @@ End Class
 
 Public Class VB6FileListBox
     Inherits ListBox
-    Implements IVB6Control
+    Implements IVB6Control, ISupportInitialize
+
+    ''' <summary>The designer brackets its settings with BeginInit and EndInit; nothing here waits for them.</summary>
+    Private Sub BeginInit() Implements ISupportInitialize.BeginInit
+    End Sub
+
+    Private Sub EndInit() Implements ISupportInitialize.EndInit
+    End Sub
 
     Private _path As String = IO.Directory.GetCurrentDirectory()
     Private _pattern As String = "*.*"
@@ -1235,6 +1262,38 @@ Public Class VB6FileListBox
         End Set
     End Property
 
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public ReadOnly Property ListCount As Integer
+        Get
+            Return Items.Count
+        End Get
+    End Property
+
+    ''' <summary>Whether an entry is selected.</summary>
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Property Selected(index As Integer) As Boolean
+        Get
+            Return GetSelected(index)
+        End Get
+        Set(value As Boolean)
+            SetSelected(index, value)
+        End Set
+    End Property
+
+    Private _system As Boolean
+
+    ''' <summary>Whether the list shows the files marked as system files too.</summary>
+    <DefaultValue(False)>
+    Public Property System As Boolean
+        Get
+            Return _system
+        End Get
+        Set(value As Boolean)
+            _system = value
+            Refill()
+        End Set
+    End Property
+
     Public Shadows Sub Refresh()
         Refill()
         MyBase.Refresh()
@@ -1246,6 +1305,7 @@ Public Class VB6FileListBox
         Dim names As New List(Of String)()
         For Each p In _pattern.Split(";"c)
             For Each f In IO.Directory.GetFiles(_path, p.Trim())
+                If Not _system AndAlso (IO.File.GetAttributes(f) And IO.FileAttributes.System) <> 0 Then Continue For
                 names.Add(IO.Path.GetFileName(f))
             Next
         Next
@@ -1517,7 +1577,14 @@ End Class
 
 Public Class VB6DirListBox
     Inherits ListBox
-    Implements IVB6Control
+    Implements IVB6Control, ISupportInitialize
+
+    ''' <summary>The designer brackets its settings with BeginInit and EndInit; nothing here waits for them.</summary>
+    Private Sub BeginInit() Implements ISupportInitialize.BeginInit
+    End Sub
+
+    Private Sub EndInit() Implements ISupportInitialize.EndInit
+    End Sub
 
     Private _path As String = IO.Directory.GetCurrentDirectory()
 
@@ -1805,7 +1872,14 @@ End Class
 
 Public Class VB6DriveListBox
     Inherits ComboBox
-    Implements IVB6Control
+    Implements IVB6Control, ISupportInitialize
+
+    ''' <summary>The designer brackets its settings with BeginInit and EndInit; nothing here waits for them.</summary>
+    Private Sub BeginInit() Implements ISupportInitialize.BeginInit
+    End Sub
+
+    Private Sub EndInit() Implements ISupportInitialize.EndInit
+    End Sub
 
     Public Sub New()
         MyBase.New()

@@ -143,6 +143,30 @@ Public Class VB6MSFlexGrid
         End Set
     End Property
 
+    ''' <summary>Width of a column in twips.</summary>
+    Public Property ColWidth(index As Integer) As Single
+        Get
+            Return Columns(index).Width * VB6Utils.TwipsPerPixelX
+        End Get
+        Set(value As Single)
+            Columns(index).Width = Math.Max(Columns(index).MinimumWidth, CInt(value / VB6Utils.TwipsPerPixelX))
+        End Set
+    End Property
+
+    ''' <summary>Alignment of a column's cells: left, centre or right (value \ 3) and top, centre or bottom (value Mod 3).</summary>
+    Public Property ColAlignment(index As Integer) As MSFlexGridLib.AlignmentSettings
+        Get
+            Dim a As Integer = Columns(index).DefaultCellStyle.Alignment
+            If a = 0 Then a = DataGridViewContentAlignment.MiddleLeft
+            Dim row As Integer = If(a >= 256, 2, If(a >= 16, 1, 0))
+            Dim col As Integer = If((a >> (4 * row)) = 4, 2, (a >> (4 * row)) - 1)
+            Return CType(col * 3 + row, MSFlexGridLib.AlignmentSettings)
+        End Get
+        Set(value As MSFlexGridLib.AlignmentSettings)
+            Columns(index).DefaultCellStyle.Alignment = CType((1 << (value \ 3)) << (4 * (value Mod 3)), DataGridViewContentAlignment)
+        End Set
+    End Property
+
     Public Sub AddItem(item As String, Optional index As Object = Nothing)
         Dim values = item.Split(ControlChars.Tab)
         Dim at As Integer = If(index Is Nothing, RowCount, CInt(index))
@@ -161,6 +185,14 @@ End Class
 <VB6Object("MSComCtl2.MonthView")>
 Public Class VB6MonthView
     Inherits MonthCalendar
+    Implements ISupportInitialize
+
+    ''' <summary>The designer brackets its settings with BeginInit and EndInit; nothing here waits for them.</summary>
+    Private Sub BeginInit() Implements ISupportInitialize.BeginInit
+    End Sub
+
+    Private Sub EndInit() Implements ISupportInitialize.EndInit
+    End Sub
 
     Public Sub New()
         MyBase.New()
@@ -192,6 +224,13 @@ Public Class VB6MonthView
     Public ReadOnly Property Year As Integer
         Get
             Return Value.Year
+        End Get
+    End Property
+
+    ''' <summary>The weekday of the chosen date, 1 (Sunday) to 7 (Saturday).</summary>
+    Public ReadOnly Property DayOfWeek As Integer
+        Get
+            Return CInt(Value.DayOfWeek) + 1
         End Get
     End Property
 
@@ -266,6 +305,18 @@ Public Class VB6WebBrowser
         RaiseEvent ProgressChange(1, 1)
         RaiseEvent NavigateComplete2(Me, target)
     End Sub
+
+    Public Sub Navigate2(url As Object, Optional flags As Object = Nothing, Optional targetFrameName As Object = Nothing, Optional postData As Object = Nothing, Optional headers As Object = Nothing)
+        Navigate(CStr(url), flags, targetFrameName, postData, headers)
+    End Sub
+
+    ''' <summary>The document loaded last: its text (there is no page object model here).</summary>
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public ReadOnly Property Document6 As Object
+        Get
+            Return Document
+        End Get
+    End Property
 End Class
 
 Public Delegate Sub VB6BeforeNavigate2EventHandler(pDisp As Object, ByRef URL As Object, ByRef Flags As Object, ByRef TargetFrameName As Object, ByRef PostData As Object, ByRef Headers As Object, ByRef Cancel As Boolean)

@@ -130,7 +130,26 @@ Public Class VB6TreeView
         If e.Button = MouseButtons.Left Then SelectedNode = e.Node
     End Sub
 
+    ''' <summary>VB6 SingleSel: choosing a node expands it and collapses the branch of the node chosen before.</summary>
+    <DefaultValue(False)>
+    Public Property SingleSel As Boolean
+
+    Private _singleSelNode As TreeNode
+
     Protected Overrides Sub OnAfterSelect(e As TreeViewEventArgs)
+        If SingleSel AndAlso e.Node IsNot Nothing Then
+            Dim previous As TreeNode = _singleSelNode
+            Do While previous IsNot Nothing
+                Dim n As TreeNode = e.Node
+                Do While n IsNot Nothing AndAlso n IsNot previous
+                    n = n.Parent
+                Loop
+                If n Is Nothing Then previous.Collapse()
+                previous = previous.Parent
+            Loop
+            e.Node.Expand()
+        End If
+        _singleSelNode = e.Node
         MyBase.OnAfterSelect(e)
         Dim node = TryCast(e.Node, VB6Node)
         If node IsNot Nothing Then RaiseEvent NodeClick(node)

@@ -248,6 +248,9 @@ Public Class VB6UserControl
     <DefaultValue(0), Category("Misc")>
     Public Property HelpContextID As Integer
 
+    <DefaultValue(0), Category("Misc")>
+    Public Property WhatsThisHelpID As Integer
+
     <DefaultValue(""), Category("Misc")>
     Public Property ToolTipText As String
         Get

@@ -97,6 +97,14 @@ Public NotInheritable Class VB6Variant
         Return c.HasValue AndAlso c.Value <> 0
     End Operator
 
+    Public Shared Operator =(a As String, b As VB6Variant) As Boolean
+        Return b = a
+    End Operator
+
+    Public Shared Operator <>(a As String, b As VB6Variant) As Boolean
+        Return b <> a
+    End Operator
+
     Public Shared Operator =(a As VB6Variant, b As VB6Variant) As Boolean
         Dim c = Compare(a, b)
         Return c.HasValue AndAlso c.Value = 0
@@ -105,6 +113,15 @@ Public NotInheritable Class VB6Variant
     Public Shared Operator <>(a As VB6Variant, b As VB6Variant) As Boolean
         Dim c = Compare(a, b)
         Return c.HasValue AndAlso c.Value <> 0
+    End Operator
+
+    ''' <summary>VB6 &amp;: the variant's text joined to the text (Empty and Null give "").</summary>
+    Public Shared Operator &(a As VB6Variant, b As String) As String
+        Return If(a Is Nothing, "", a.ToString()) & b
+    End Operator
+
+    Public Shared Operator &(a As String, b As VB6Variant) As String
+        Return a & If(b Is Nothing, "", b.ToString())
     End Operator
 
 End Class

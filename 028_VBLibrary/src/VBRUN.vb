@@ -22,6 +22,11 @@ Public Module VBRUN
         vbCenter = 2
     End Enum
 
+    Public Enum ApplicationStartConstants
+        vbSModeStandalone = 0
+        vbSModeAutomation = 1
+    End Enum
+
     Public Enum BorderStyleConstants
         vbTransparent = 0
         vbBSSolid = 1
