@@ -6,7 +6,6 @@ Partial Public Class clrFormatacaoDocumento
     Inherits SUControlador
 
 #Region "Atributos"
-    Private Const SENHA_DOCUMENTO As String = "<senha-do-documento>"
 
     Public WithEvents rtbEditorHTML As ISURichTextBox
     Public WithEvents optFormatadorP_000 As ISUOptionButton

@@ -11,7 +11,6 @@ Imports SUAcessos
 Partial Public Class clrFormatacaoDocumento
     Inherits SUControlador
 
-    Private Const SENHA_DOCUMENTO As String = "<DOCUMENT_PASSWORD>"
 
 
     Private Function zzzCarregaQueries(Optional ByRef parControlador As clrInserirCampos = Nothing) As String

@@ -5,13 +5,11 @@ Imports PrilaLio
 Imports PrilaLio.generic
 Imports PrilaLio.enums
 Imports VBLibrary
-Imports VBLibrary.Constants
 Imports VBLibrary.Validacao
 
 Partial Public Class clrFormatacaoDocumento
    Inherits SUControlador
 
-   Private Const SENHA_DOCUMENTO As String = "<document-password>"
 
    Private Shared Function zzzConverteWordParaOpen(parTipo As Short, parNumero As Short, parSequencia As Short, parCaminho As String, ByRef parCampo As String) As Boolean
       Dim locNmArquivo As String

@@ -405,7 +405,7 @@ Partial Public Class clrGruposUsuarios
                 Me.optExpiraEm.Enabled = True
                 Me.mskNmCompletoUsuario.Enabled = Not glfLoginUnificado
                 ' Changing the password also needs permission on the save button.
-                Me.cmdSenha.Enabled = Not sbbButtonBar.Buttons(BOTAO_GRAVA).PermissionDenied AndAlso Not glfLoginUnificado
+                Me.cmdSenha.Enabled = Not CObj(sbbButtonBar.Buttons(BOTAO_GRAVA)).PermissionDenied AndAlso Not glfLoginUnificado
                 Me.mnuAlterarSenha.Enabled = Not glfLoginUnificado
                 Me.mnuDuplicarUsuario.Enabled = Not glfLoginUnificado
                 Me.mnuRemoverUsuario.Enabled = Not glfLoginUnificado

@@ -450,7 +450,7 @@ Partial Public Class clrGruposUsuarios
       If CDbl(mskcdUsuario.Text) = glbCdUsuario Then
         If supTemMDI() Then
           'atualiza nome do usuario no stb do MDI
-          glbMDI.stbMDI.UserName = mskNmUsuario.Text
+          CObj(glbMDI).stbMDI.UserName = mskNmUsuario.Text
         End If
       End If
 

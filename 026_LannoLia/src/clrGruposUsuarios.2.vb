@@ -41,23 +41,23 @@ Partial Public Class clrGruposUsuarios
         ' into its absolute value, so the CPF/CNPJ comparison below is made against the number as
         ' the user typed it.
         vlCPFCGCAnterior = Trim(If(
-            supIsNull(vlResultADO.FieldI("NrCPFCGC")),
+            supIsNull(vlResultADO.Fields("NrCPFCGC")),
             "",
-            If(vlResultADO.FieldI("NrCPFCGC").Value > 0, vlResultADO.FieldI("NrCPFCGC").Value, VB6Methods.Abs6(vlResultADO.FieldI("NrCPFCGC").Value))))
+            If(vlResultADO.Fields("NrCPFCGC").Value > 0, vlResultADO.Fields("NrCPFCGC").Value, VB6Methods.Abs6(vlResultADO.Fields("NrCPFCGC").Value))))
 
         'Grava o log na atualização do ítem
         vlLog = "Tipo de serviço: Alteração de usuário" & vbNewLine
         vlLog &= "Código do usuário: " & parDados.Fields("cdUsuario").AsString & vbNewLine
 
-        If Trim(vlResultADO.FieldI("nmUsuario").Value) <> parDados.Fields("nmUsuario").AsString Then
-            vlLog &= "Nome abreviado anterior: " & Trim(vlResultADO.FieldI("nmUsuario").Value) & vbNewLine
+        If Trim(vlResultADO.Fields("nmUsuario").Value) <> parDados.Fields("nmUsuario").AsString Then
+            vlLog &= "Nome abreviado anterior: " & Trim(vlResultADO.Fields("nmUsuario").Value) & vbNewLine
             vlLog &= "Novo nome abreviado: " & parDados.Fields("nmUsuario").AsString & vbNewLine
         Else
             vlLog &= "Nome abreviado do usuário: " & parDados.Fields("nmUsuario").AsString & vbNewLine
         End If
 
-        If Trim(vlResultADO.FieldI("nmCompletoUsuario").Value) <> parDados.Fields("nmCompletoUsuario").AsString Then
-            vlLog &= "Nome completo anterior: " & Trim(vlResultADO.FieldI("nmCompletoUsuario").Value) & vbNewLine
+        If Trim(vlResultADO.Fields("nmCompletoUsuario").Value) <> parDados.Fields("nmCompletoUsuario").AsString Then
+            vlLog &= "Nome completo anterior: " & Trim(vlResultADO.Fields("nmCompletoUsuario").Value) & vbNewLine
             vlLog &= "Novo nome completo: " & parDados.Fields("nmCompletoUsuario").AsString & vbNewLine
         End If
 
@@ -66,35 +66,35 @@ Partial Public Class clrGruposUsuarios
             vlLog &= "Novo CPF/CNPJ: " & parDados.Fields("nrCPFCGC").AsString & vbNewLine
         End If
 
-        If Trim(vlResultADO.FieldI("nrMatricula").Value & "") <> parDados.Fields("nrMatricula").AsString Then
-            vlLog &= "Matrícula anterior: " & Trim(vlResultADO.FieldI("NrMatricula").Value & "") & vbNewLine
+        If Trim(vlResultADO.Fields("nrMatricula").Value & "") <> parDados.Fields("nrMatricula").AsString Then
+            vlLog &= "Matrícula anterior: " & Trim(vlResultADO.Fields("NrMatricula").Value & "") & vbNewLine
             vlLog &= "Nova matrícula: " & parDados.Fields("nrMatricula").AsString & vbNewLine
         End If
 
         ' Appending "" turns a NULL column into an empty string, and Val makes that 0. So a NULL
         ' in the database counts as equal to a zero input.
-        If Val(vlResultADO.FieldI("inIntegradoGP").Value & "") <> parDados.Fields("inIntegradoGP").AsInteger Then
-            vlLog &= "Integração com o GP anterior: " & If(Val(vlResultADO.FieldI("inIntegradoGP").Value & "") <> 0, "Habilitada", "Desabilitada") & vbNewLine
+        If Val(vlResultADO.Fields("inIntegradoGP").Value & "") <> parDados.Fields("inIntegradoGP").AsInteger Then
+            vlLog &= "Integração com o GP anterior: " & If(Val(vlResultADO.Fields("inIntegradoGP").Value & "") <> 0, "Habilitada", "Desabilitada") & vbNewLine
             vlLog &= "Nova integração com o GP: " & If(parDados.Fields("inIntegradoGP").AsInteger <> 0, "Habilitada", "Desabilitada") & vbNewLine
         End If
 
-        If Val(vlResultADO.FieldI("cdEmpresaGP").Value & "") <> parDados.Fields("cdEmpresaGP").AsInteger Then
-            vlLog &= "Empresa GP anterior: " & Val(vlResultADO.FieldI("cdEmpresaGP").Value & "") & vbNewLine
+        If Val(vlResultADO.Fields("cdEmpresaGP").Value & "") <> parDados.Fields("cdEmpresaGP").AsInteger Then
+            vlLog &= "Empresa GP anterior: " & Val(vlResultADO.Fields("cdEmpresaGP").Value & "") & vbNewLine
             vlLog &= "Nova empresa GP: " & parDados.Fields("cdEmpresaGP").AsInteger & vbNewLine
         End If
 
-        If Val(vlResultADO.FieldI("cdMatriculaGP").Value & "") <> parDados.Fields("cdMatriculaGP").AsInteger Then
-            vlLog &= "Matrícula GP anterior: " & Val(vlResultADO.FieldI("cdMatriculaGP").Value & "") & vbNewLine
+        If Val(vlResultADO.Fields("cdMatriculaGP").Value & "") <> parDados.Fields("cdMatriculaGP").AsInteger Then
+            vlLog &= "Matrícula GP anterior: " & Val(vlResultADO.Fields("cdMatriculaGP").Value & "") & vbNewLine
             vlLog &= "Nova matrícula GP: " & parDados.Fields("cdMatriculaGP").AsInteger & vbNewLine
         End If
 
-        If Val(vlResultADO.FieldI("sqContratoGP").Value & "") <> parDados.Fields("sqContratoGP").AsShort Then
-            vlLog &= "Contrato GP anterior: " & Val(vlResultADO.FieldI("sqContratoGP").Value & "") & vbNewLine
+        If Val(vlResultADO.Fields("sqContratoGP").Value & "") <> parDados.Fields("sqContratoGP").AsShort Then
+            vlLog &= "Contrato GP anterior: " & Val(vlResultADO.Fields("sqContratoGP").Value & "") & vbNewLine
             vlLog &= "Novo contrato GP: " & parDados.Fields("sqContratoGP").AsShort & vbNewLine
         End If
 
-        If Val(vlResultADO.FieldI("cdAutorizador").Value & "") <> parDados.Fields("cdAutorizador").AsInteger Then
-            vlLog &= "Autorizador anterior: " & Val(vlResultADO.FieldI("cdAutorizador").Value & "") & vbNewLine
+        If Val(vlResultADO.Fields("cdAutorizador").Value & "") <> parDados.Fields("cdAutorizador").AsInteger Then
+            vlLog &= "Autorizador anterior: " & Val(vlResultADO.Fields("cdAutorizador").Value & "") & vbNewLine
             vlLog &= "Novo autorizador: " & parDados.Fields("cdAutorizador").AsInteger & vbNewLine
         End If
 
@@ -115,8 +115,8 @@ Partial Public Class clrGruposUsuarios
             ' in VB that compares equal to a stored NULL or empty value.
             vlStNmUsuarioIntegrado = supCriptografaXOR(parDados.Fields("nmUsuarioAcessoIntegrado").AsString, parDados.Fields("cdUsuario").AsString)
         End If
-        vlAlterouUsuarioIntegrado = vlResultADO.FieldI("nmUsuarioAcessoIntegrado").Value & "" <> vlStNmUsuarioIntegrado
-        vlAlterouSenha = vlResultADO.FieldI("dsSenha").Value & "" <> parDados.Fields("dsSenha").AsString
+        vlAlterouUsuarioIntegrado = vlResultADO.Fields("nmUsuarioAcessoIntegrado").Value & "" <> vlStNmUsuarioIntegrado
+        vlAlterouSenha = vlResultADO.Fields("dsSenha").Value & "" <> parDados.Fields("dsSenha").AsString
 
         If vlAlterouUsuarioIntegrado OrElse vlAlterouSenha Then
             vlLog = "Tipo de serviço: Alteração de usuário com nível de segurança elevado" & vbNewLine
@@ -127,7 +127,7 @@ Partial Public Class clrGruposUsuarios
             End If
             If vlAlterouUsuarioIntegrado Then
                 vlLog &= "Nome do usuário integrado anterior: " & If(
-                    supIsNull(vlResultADO.FieldI("nmUsuarioAcessoIntegrado")), "", supDescriptografaXOR(CStr(vlResultADO.FieldI("nmUsuarioAcessoIntegrado").Value), parDados.Fields("cdUsuario").AsString)) & vbNewLine
+                    supIsNull(vlResultADO.Fields("nmUsuarioAcessoIntegrado")), "", supDescriptografaXOR(CStr(vlResultADO.Fields("nmUsuarioAcessoIntegrado").Value), parDados.Fields("cdUsuario").AsString)) & vbNewLine
                 vlLog &= "Novo nome do usuário integrado: " & parDados.Fields("nmUsuarioAcessoIntegrado").AsString
             End If
 
@@ -218,7 +218,7 @@ Partial Public Class clrGruposUsuarios
                 DirectCast(parDados.Fields("sbImagem").AsObject, System.Drawing.Image).Save(vlNomeArquivo, System.Drawing.Imaging.ImageFormat.Jpeg)
 
                 vlResultADO.Edit()
-                supGravaArquivoBanco(vlNomeArquivo, vlResultADO.FieldI("sbImagem"))
+                supGravaArquivoBanco(vlNomeArquivo, vlResultADO.Fields("sbImagem"))
                 vlResultADO.Update(1, False)
                 supExcluiArquivo(vlNomeArquivo)
             End If

@@ -369,7 +369,7 @@ Mano:
       If Button <> 1 Then Exit Sub
       If tvwGruposUsuarios.SelectedItem Is Nothing Then Exit Sub
       If Left(tvwGruposUsuarios.SelectedItem.Key, 8) <> "Usuário:" Then Exit Sub
-      If sbbButtonBar.Buttons(BOTAO_GRAVA).PermissionDenied Then Exit Sub
+      If CObj(sbbButtonBar.Buttons(BOTAO_GRAVA)).PermissionDenied Then Exit Sub
       If sbbButtonBar.Buttons(BOTAO_GRAVA).Enabled Then Exit Sub
 
       With tvwGruposUsuarios

@@ -476,7 +476,7 @@ header_ValorNulo_ValorNumero_ValorString_ValorData_ValorBooleano:
                                 Case "Instr"
                                     parOperandos(lwInd - 7).Tipo = TipoItem.ValorString
                                     parOperandos(lwInd - 7).Valor = InStr(CStr(lwOperando1), _
-                                    CStr(lwOperando2), CInt(lwOperando3))
+                                    CStr(lwOperando2), CType(CInt(lwOperando3), CompareMethod))
                                 Case "Mid"
                                     parOperandos(lwInd - 7).Tipo = TipoItem.ValorString
                                     parOperandos(lwInd - 7).Valor = Mid(CStr(lwOperando1), CInt(lwOperando2), _
@@ -627,7 +627,7 @@ header_ValorNulo_ValorNumero_ValorString_ValorData_ValorBooleano:
                                     parOperandos(lwInd - 3).Valor = DateValue(CStr(lwOperando1))
                                 Case "Day"
                                     parOperandos(lwInd - 3).Tipo = TipoItem.ValorNumero
-                                    parOperandos(lwInd - 3).Valor = Day(CDate(lwOperando1))
+                                    parOperandos(lwInd - 3).Valor = DateAndTime.Day(CDate(lwOperando1))
                                 Case "Exp"
                                     parOperandos(lwInd - 3).Tipo = TipoItem.ValorString
                                     parOperandos(lwInd - 3).Valor = Math.Exp(CDbl(lwOperando1))

@@ -12,13 +12,13 @@ Imports System.Windows.Forms.DataVisualization.Charting
 <System.Runtime.InteropServices.ProgId("dorsaBex.clsImpressora")> _
 <VB6Object("dorsaBex.clsImpressora")> _
 Public Class clsImpressoraClass
-    Inherits clsImpressora
+    Implements clsImpressora
 
     ''' <summary>
     ''' Every member forwards straight to Printer6 and keeps no state of its own, so values always
     ''' reflect the printer currently assigned.
     ''' </summary>
-    Public Property ColorMode As Short
+    Public Property ColorMode As Short Implements clsImpressora.ColorMode
         Get
             Return Printer6.ColorMode
         End Get
@@ -26,7 +26,7 @@ Public Class clsImpressoraClass
             Printer6.ColorMode = value
         End Set
     End Property
-    Public Property Copies As Short
+    Public Property Copies As Short Implements clsImpressora.Copies
         Get
             Return Printer6.Copies
         End Get
@@ -34,7 +34,7 @@ Public Class clsImpressoraClass
             Printer6.Copies = value
         End Set
     End Property
-    Public Property CurrentX As Single
+    Public Property CurrentX As Single Implements clsImpressora.CurrentX
         Get
             Return Printer6.CurrentX
         End Get
@@ -42,7 +42,7 @@ Public Class clsImpressoraClass
             Printer6.CurrentX = value
         End Set
     End Property
-    Public Property CurrentY As Single
+    Public Property CurrentY As Single Implements clsImpressora.CurrentY
         Get
             Return Printer6.CurrentY
         End Get
@@ -54,7 +54,7 @@ Public Class clsImpressoraClass
     ''' The getter returns the live Printer6 object, not a copy, so changes made through it reach
     ''' this wrapper too.
     ''' </summary>
-    Public Property DefaultPrinter As Object
+    Public Property DefaultPrinter As Object Implements clsImpressora.DefaultPrinter
         Get
             Return Printer6
         End Get
@@ -64,12 +64,12 @@ Public Class clsImpressoraClass
             Printer6 = supRetornaImpressora(CType(value, VB6Printer))
         End Set
     End Property
-    Public ReadOnly Property DeviceName As String
+    Public ReadOnly Property DeviceName As String Implements clsImpressora.DeviceName
         Get
             Return Printer6.DeviceName
         End Get
     End Property
-    Public Property DrawMode As Short
+    Public Property DrawMode As Short Implements clsImpressora.DrawMode
         Get
             Return Printer6.DrawMode
         End Get
@@ -77,7 +77,7 @@ Public Class clsImpressoraClass
             Printer6.DrawMode = value
         End Set
     End Property
-    Public Property DrawStyle As Short
+    Public Property DrawStyle As Short Implements clsImpressora.DrawStyle
         Get
             Return Printer6.DrawStyle
         End Get
@@ -85,7 +85,7 @@ Public Class clsImpressoraClass
             Printer6.DrawStyle = value
         End Set
     End Property
-    Public Property DrawWidth As Short
+    Public Property DrawWidth As Short Implements clsImpressora.DrawWidth
         Get
             Return Printer6.DrawWidth
         End Get
@@ -93,12 +93,12 @@ Public Class clsImpressoraClass
             Printer6.DrawWidth = value
         End Set
     End Property
-    Public ReadOnly Property DriverName As String
+    Public ReadOnly Property DriverName As String Implements clsImpressora.DriverName
         Get
             Return Printer6.DriverName
         End Get
     End Property
-    Public Property Duplex As Short
+    Public Property Duplex As Short Implements clsImpressora.Duplex
         Get
             Return Printer6.Duplex
         End Get
@@ -110,7 +110,7 @@ Public Class clsImpressoraClass
     ''' Exposed as an OLE colour integer and converted on both get and set, so callers never handle
     ''' System.Drawing.Color here.
     ''' </summary>
-    Public Property FillColor As Integer
+    Public Property FillColor As Integer Implements clsImpressora.FillColor
         Get
             Return VB6Support.ToOleColor6(Printer6.FillColor)
         End Get
@@ -118,7 +118,7 @@ Public Class clsImpressoraClass
             Printer6.FillColor = VB6Support.FromOleColor6(value)
         End Set
     End Property
-    Public Property FillStyle As Short
+    Public Property FillStyle As Short Implements clsImpressora.FillStyle
         Get
             Return Printer6.FillStyle
         End Get
@@ -126,7 +126,7 @@ Public Class clsImpressoraClass
             Printer6.FillStyle = value
         End Set
     End Property
-    Public Property Font As Drawing.Font
+    Public Property Font As Drawing.Font Implements clsImpressora.Font
         Get
             Return Printer6.Font
         End Get
@@ -134,7 +134,7 @@ Public Class clsImpressoraClass
             Printer6.Font = value
         End Set
     End Property
-    Public Property FontBold As Boolean
+    Public Property FontBold As Boolean Implements clsImpressora.FontBold
         Get
             Return Printer6.FontBold
         End Get
@@ -142,12 +142,12 @@ Public Class clsImpressoraClass
             Printer6.FontBold = value
         End Set
     End Property
-    Public ReadOnly Property FontCount As Short
+    Public ReadOnly Property FontCount As Short Implements clsImpressora.FontCount
         Get
             Return Printer6.FontCount
         End Get
     End Property
-    Public Property FontItalic As Boolean
+    Public Property FontItalic As Boolean Implements clsImpressora.FontItalic
         Get
             Return Printer6.FontItalic
         End Get
@@ -155,7 +155,7 @@ Public Class clsImpressoraClass
             Printer6.FontItalic = value
         End Set
     End Property
-    Public Property FontName As String
+    Public Property FontName As String Implements clsImpressora.FontName
         Get
             Return Printer6.FontName
         End Get
@@ -163,12 +163,12 @@ Public Class clsImpressoraClass
             Printer6.FontName = value
         End Set
     End Property
-    Public ReadOnly Property Fonts(parIndice As Short) As String
+    Public ReadOnly Property Fonts(parIndice As Short) As String Implements clsImpressora.FontName
         Get
             Return Printer6.Fonts(parIndice)
         End Get
     End Property
-    Public Property FontSize As Single
+    Public Property FontSize As Single Implements clsImpressora.FontSize
         Get
             Return Printer6.FontSize
         End Get
@@ -176,7 +176,7 @@ Public Class clsImpressoraClass
             Printer6.FontSize = value
         End Set
     End Property
-    Public Property FontStrikethru As Boolean
+    Public Property FontStrikethru As Boolean Implements clsImpressora.FontStrikethru
         Get
             Return Printer6.FontStrikethru
         End Get
@@ -184,7 +184,7 @@ Public Class clsImpressoraClass
             Printer6.FontStrikethru = value
         End Set
     End Property
-    Public Property FontTransparent As Boolean
+    Public Property FontTransparent As Boolean Implements clsImpressora.FontTransparent
         Get
             Return Printer6.FontTransparent
         End Get
@@ -192,7 +192,7 @@ Public Class clsImpressoraClass
             Printer6.FontTransparent = value
         End Set
     End Property
-    Public Property FontUnderline As Boolean
+    Public Property FontUnderline As Boolean Implements clsImpressora.FontUnderline
         Get
             Return Printer6.FontUnderline
         End Get
@@ -204,7 +204,7 @@ Public Class clsImpressoraClass
     ''' Converted both ways like FillColor; Linha reads this property's underlying value when no
     ''' colour is given.
     ''' </summary>
-    Public Property ForeColor As Integer
+    Public Property ForeColor As Integer Implements clsImpressora.ForeColor
         Get
             Return VB6Support.ToOleColor6(Printer6.ForeColor)
         End Get
@@ -212,12 +212,12 @@ Public Class clsImpressoraClass
             Printer6.ForeColor = VB6Support.FromOleColor6(value)
         End Set
     End Property
-    Public ReadOnly Property hDC As Integer
+    Public ReadOnly Property hDC As Integer Implements clsImpressora.hDC
         Get
             Return Printer6.hDC
         End Get
     End Property
-    Public Property Height As Integer
+    Public Property Height As Integer Implements clsImpressora.Height
         Get
             Return Printer6.Height
         End Get
@@ -225,7 +225,7 @@ Public Class clsImpressoraClass
             Printer6.Height = value
         End Set
     End Property
-    Public Property Orientation As Short
+    Public Property Orientation As Short Implements clsImpressora.Orientation
         Get
             Return Printer6.Orientation
         End Get
@@ -233,12 +233,12 @@ Public Class clsImpressoraClass
             Printer6.Orientation = value
         End Set
     End Property
-    Public ReadOnly Property Page As Short
+    Public ReadOnly Property Page As Short Implements clsImpressora.Page
         Get
             Return Printer6.Page
         End Get
     End Property
-    Public Property PaperBin As Short
+    Public Property PaperBin As Short Implements clsImpressora.PaperBin
         Get
             Return Printer6.PaperBin
         End Get
@@ -250,7 +250,7 @@ Public Class clsImpressoraClass
             End If
         End Set
     End Property
-    Public Property PaperSize As Short
+    Public Property PaperSize As Short Implements clsImpressora.PaperSize
         Get
             Return Printer6.PaperSize
         End Get
@@ -262,12 +262,12 @@ Public Class clsImpressoraClass
             End If
         End Set
     End Property
-    Public ReadOnly Property Port As String
+    Public ReadOnly Property Port As String Implements clsImpressora.Port
         Get
             Return Printer6.Port
         End Get
     End Property
-    Public Property PrintQuality As Short
+    Public Property PrintQuality As Short Implements clsImpressora.PrintQuality
         Get
             Return Printer6.PrintQuality
         End Get
@@ -275,7 +275,7 @@ Public Class clsImpressoraClass
             Printer6.PrintQuality = value
         End Set
     End Property
-    Public Property RightToLeft As Boolean
+    Public Property RightToLeft As Boolean Implements clsImpressora.RightToLeft
         Get
             Return Printer6.RightToLeft
         End Get
@@ -283,7 +283,7 @@ Public Class clsImpressoraClass
             Printer6.RightToLeft = value
         End Set
     End Property
-    Public Property ScaleHeight As Single
+    Public Property ScaleHeight As Single Implements clsImpressora.ScaleHeight
         Get
             Return Printer6.ScaleHeight
         End Get
@@ -291,7 +291,7 @@ Public Class clsImpressoraClass
             Printer6.ScaleHeight = value
         End Set
     End Property
-    Public Property ScaleLeft As Single
+    Public Property ScaleLeft As Single Implements clsImpressora.ScaleLeft
         Get
             Return Printer6.ScaleLeft
         End Get
@@ -299,7 +299,7 @@ Public Class clsImpressoraClass
             Printer6.ScaleLeft = value
         End Set
     End Property
-    Public Property ScaleMode As Short
+    Public Property ScaleMode As Short Implements clsImpressora.ScaleMode
         Get
             Return Printer6.ScaleMode
         End Get
@@ -307,7 +307,7 @@ Public Class clsImpressoraClass
             Printer6.ScaleMode = value
         End Set
     End Property
-    Public Property ScaleTop As Single
+    Public Property ScaleTop As Single Implements clsImpressora.ScaleTop
         Get
             Return Printer6.ScaleTop
         End Get
@@ -315,7 +315,7 @@ Public Class clsImpressoraClass
             Printer6.ScaleTop = value
         End Set
     End Property
-    Public Property ScaleWidth As Single
+    Public Property ScaleWidth As Single Implements clsImpressora.ScaleWidth
         Get
             Return Printer6.ScaleWidth
         End Get
@@ -323,7 +323,7 @@ Public Class clsImpressoraClass
             Printer6.ScaleWidth = value
         End Set
     End Property
-    Public Property TrackDefault As Boolean
+    Public Property TrackDefault As Boolean Implements clsImpressora.TrackDefault
         Get
             Return Printer6.TrackDefault
         End Get
@@ -331,17 +331,17 @@ Public Class clsImpressoraClass
             Printer6.TrackDefault = value
         End Set
     End Property
-    Public ReadOnly Property TwipsPerPixelX As Single
+    Public ReadOnly Property TwipsPerPixelX As Single Implements clsImpressora.TwipsPerPixelX
         Get
             Return Printer6.TwipsPerPixelX
         End Get
     End Property
-    Public ReadOnly Property TwipsPerPixelY As Single
+    Public ReadOnly Property TwipsPerPixelY As Single Implements clsImpressora.TwipsPerPixelY
         Get
             Return Printer6.TwipsPerPixelY
         End Get
     End Property
-    Public Property Width As Integer
+    Public Property Width As Integer Implements clsImpressora.Width
         Get
             Return Printer6.Width
         End Get
@@ -349,7 +349,7 @@ Public Class clsImpressoraClass
             Printer6.Width = value
         End Set
     End Property
-    Public Property Zoom As Integer
+    Public Property Zoom As Integer Implements clsImpressora.Zoom
         Get
             Return Printer6.Zoom
         End Get
@@ -370,7 +370,7 @@ Public Class clsImpressoraClass
         End If
     End Sub
 
-    Public Sub EndDoc()
+    Public Sub EndDoc() Implements clsImpressora.EndDoc
         Printer6.EndDoc()
     End Sub
 
@@ -378,7 +378,7 @@ Public Class clsImpressoraClass
     ''' Defines a user coordinate system from the two corners, which changes ScaleLeft, ScaleTop,
     ''' ScaleWidth and ScaleHeight together.
     ''' </summary>
-    Public Sub Escala(X1 As Single, Y1 As Single, X2 As Single, Y2 As Single)
+    Public Sub Escala(X1 As Single, Y1 As Single, X2 As Single, Y2 As Single) Implements clsImpressora.Escala
         Printer6.Scale(X1, Y1, X2, Y2)
     End Sub
 
@@ -386,7 +386,7 @@ Public Class clsImpressoraClass
     ''' With parNovaLinhaDepois False the output position stays on the same line, so the next
     ''' Imprime call continues where this one ended.
     ''' </summary>
-    Public Sub Imprime(parConteudo As Object, Optional parNovaLinhaDepois As Boolean = True)
+    Public Sub Imprime(parConteudo As Object, Optional parNovaLinhaDepois As Boolean = True) Implements clsImpressora.Imprime
         If parNovaLinhaDepois Then
             Printer6.PrintLine(parConteudo)
         Else
@@ -397,7 +397,7 @@ Public Class clsImpressoraClass
     ''' <summary>
     ''' Cancels the current document, whereas EndDoc sends it to the printer.
     ''' </summary>
-    Public Sub KillDoc()
+    Public Sub KillDoc() Implements clsImpressora.KillDoc
         Printer6.KillDoc()
     End Sub
 
@@ -405,7 +405,7 @@ Public Class clsImpressoraClass
     ''' Same arguments and defaults as Linha, which does all the work; a change to one signature has
     ''' to be made to both.
     ''' </summary>
-    Public Sub Line(Step1 As Boolean, X1 As Single, Y1 As Single, Step2 As Boolean, X2 As Single, Y2 As Single, Optional Color As Integer = Integer.MinValue, Optional B As Boolean = False, Optional F As Boolean = False)
+    Public Sub Line(Step1 As Boolean, X1 As Single, Y1 As Single, Step2 As Boolean, X2 As Single, Y2 As Single, Optional Color As Integer = Integer.MinValue, Optional B As Boolean = False, Optional F As Boolean = False) Implements clsImpressora.Line
         Call Linha(Step1, X1, Y1, Step2, X2, Y2, Color, B, F)
     End Sub
 
@@ -413,7 +413,7 @@ Public Class clsImpressoraClass
     ''' Colour Integer.MinValue means "use the current ForeColor", so that exact value can never be
     ''' drawn as a real colour.
     ''' </summary>
-    Public Sub Linha(Step1 As Boolean, X1 As Single, Y1 As Single, Step2 As Boolean, X2 As Single, Y2 As Single, Optional Color As Integer = Integer.MinValue, Optional B As Boolean = False, Optional F As Boolean = False)
+    Public Sub Linha(Step1 As Boolean, X1 As Single, Y1 As Single, Step2 As Boolean, X2 As Single, Y2 As Single, Optional Color As Integer = Integer.MinValue, Optional B As Boolean = False, Optional F As Boolean = False) Implements clsImpressora.Linha
         Dim lCor As Integer
         If Color = Integer.MinValue Then
             ' ForeColor is converted to an OLE colour here so that both branches pass the same
@@ -452,7 +452,7 @@ Public Class clsImpressoraClass
         End If
     End Sub
 
-    Public Sub NewPage()
+    Public Sub NewPage() Implements clsImpressora.NewPage
         Printer6.NewPage()
     End Sub
 
@@ -461,7 +461,7 @@ Public Class clsImpressoraClass
     ''' one is found missing, it and every later argument are sent as REALvbSemValor, even if the
     ''' caller supplied them.
     ''' </summary>
-    Public Sub PaintPicture(Picture As Drawing.Image, X1 As Single, Y1 As Single, Optional Width1 As Object = "(Missing Value)" & vbVerticalTab & vbFormFeed, Optional Height1 As Object = "(Missing Value)" & vbVerticalTab & vbFormFeed, Optional X2 As Object = "(Missing Value)" & vbVerticalTab & vbFormFeed, Optional Y2 As Object = "(Missing Value)" & vbVerticalTab & vbFormFeed, Optional Width2 As Object = "(Missing Value)" & vbVerticalTab & vbFormFeed, Optional Height2 As Object = "(Missing Value)" & vbVerticalTab & vbFormFeed, Optional Opcode As Object = "(Missing Value)" & vbVerticalTab & vbFormFeed)
+    Public Sub PaintPicture(Picture As Drawing.Image, X1 As Single, Y1 As Single, Optional Width1 As Object = "(Missing Value)" & vbVerticalTab & vbFormFeed, Optional Height1 As Object = "(Missing Value)" & vbVerticalTab & vbFormFeed, Optional X2 As Object = "(Missing Value)" & vbVerticalTab & vbFormFeed, Optional Y2 As Object = "(Missing Value)" & vbVerticalTab & vbFormFeed, Optional Width2 As Object = "(Missing Value)" & vbVerticalTab & vbFormFeed, Optional Height2 As Object = "(Missing Value)" & vbVerticalTab & vbFormFeed, Optional Opcode As Object = "(Missing Value)" & vbVerticalTab & vbFormFeed) Implements clsImpressora.PaintPicture
         ' Passed as the opcode in every branch except the last, so the picture is drawn with this
         ' operation unless Opcode is given.
         Const REALvbSrcCopy As Integer = 13369376
@@ -494,7 +494,7 @@ Public Class clsImpressoraClass
     ''' [Step] makes X and Y offsets from the current position. Color goes through unchanged, as in
     ''' Circulo.
     ''' </summary>
-    Public Sub Ponto([Step] As Boolean, X As Single, Y As Single, Color As Integer)
+    Public Sub Ponto([Step] As Boolean, X As Single, Y As Single, Color As Integer) Implements clsImpressora.Ponto
         If [Step] Then
             Printer6.PSet(GraphicsOptions.Relative, X, Y, Color)
         Else
@@ -502,11 +502,11 @@ Public Class clsImpressoraClass
         End If
     End Sub
 
-    Public Function ScaleX(Width As Single, FromScale As VBLibrary.VBRUN.ScaleModeConstants, ToScale As VBLibrary.VBRUN.ScaleModeConstants) As Single
+    Public Function ScaleX(Width As Single, FromScale As VBLibrary.VBRUN.ScaleModeConstants, ToScale As VBLibrary.VBRUN.ScaleModeConstants) As Single Implements clsImpressora.ScaleX
         Return Printer6.ScaleX(Width, FromScale, ToScale)
     End Function
 
-    Public Function ScaleY(Height As Single, FromScale As VBLibrary.VBRUN.ScaleModeConstants, ToScale As VBLibrary.VBRUN.ScaleModeConstants) As Single
+    Public Function ScaleY(Height As Single, FromScale As VBLibrary.VBRUN.ScaleModeConstants, ToScale As VBLibrary.VBRUN.ScaleModeConstants) As Single Implements clsImpressora.ScaleY
         Return Printer6.ScaleY(Height, FromScale, ToScale)
     End Function
 
@@ -514,15 +514,15 @@ Public Class clsImpressoraClass
     ''' Replaces Printer6 in the same way as the DefaultPrinter setter, so all later calls go to the
     ''' printer found for parNome.
     ''' </summary>
-    Public Sub SetDefaultPrinterByName(parNome As String)
+    Public Sub SetDefaultPrinterByName(parNome As String) Implements clsImpressora.SetDefaultPrinterByName
         Printer6 = supRetornaImpressoraPorNome(parNome)
     End Sub
 
-    Public Function TextHeight(Str As String) As Single
+    Public Function TextHeight(Str As String) As Single Implements clsImpressora.TextHeight
         Return Printer6.TextHeight(Str)
     End Function
 
-    Public Function TextWidth(Str As String) As Single
+    Public Function TextWidth(Str As String) As Single Implements clsImpressora.TextWidth
         Return Printer6.TextWidth(Str)
     End Function
 

@@ -58,6 +58,10 @@ Friend Class clsImpressoraPDF
         End Set
     End Property
 
+    ' A PDF file has no printer to choose: the name is not used, as in the DefaultPrinter setter above.
+    Private Sub clsImpressora_SetDefaultPrinterByName(ByVal parNome As String) Implements clsImpressora.SetDefaultPrinterByName
+    End Sub
+
     Private ReadOnly Property clsImpressora_DeviceName As String Implements clsImpressora.DeviceName
         Get
             Return NOME_IMPRESSORA_PDF
@@ -566,7 +570,10 @@ Saida:
     ''' Sets the unit that CurrentX/Y, ScaleWidth/Height, text metrics and drawing coordinates are
     ''' converted from and to.
     ''' </summary>
-    Private WriteOnly Property clsImpressora_ScaleMode As Short Implements clsImpressora.ScaleMode
+    Private Property clsImpressora_ScaleMode As Short Implements clsImpressora.ScaleMode
+        Get
+            Return glfScaleMode
+        End Get
         Set(ByVal value As Short)
             glfScaleMode = CType(value, ScaleModeConstants)
         End Set

@@ -74,7 +74,7 @@ Public Class clsParametros
 
         End If
         If supTemMDI() Then
-            glbMDI.stbMDI.UserName = glbnmUsuario
+            CObj(glbMDI).stbMDI.UserName = glbnmUsuario
             ' Must run after the settings above are stored, because ConfiguraTimer reads the token
             ' and URL settings.
             Call clsNotificacaoGD.ConfiguraTimer()

@@ -30,7 +30,7 @@ Public Class clsProgramaExterno
             ' A form without this menu raises here. The empty Catch leaves lngMenu as Nothing,
             ' which the check below turns into False.
             Try
-                lngMenu = glbMDI.mnuProgramaExterno
+                lngMenu = CObj(glbMDI).mnuProgramaExterno
             Catch
             End Try
 
@@ -39,7 +39,7 @@ Public Class clsProgramaExterno
             End If
 
             Try
-                glbMDI.mnuProgramaExterno_001.Visible = False
+                CObj(glbMDI).mnuProgramaExterno_001.Visible = False
             Catch
             End Try
 
@@ -60,7 +60,7 @@ Public Class clsProgramaExterno
             End If
 
             Try
-                glbMDI.mnuProgramaExterno_001.Visible = True
+                CObj(glbMDI).mnuProgramaExterno_001.Visible = True
             Catch
             End Try
 

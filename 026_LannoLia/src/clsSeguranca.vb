@@ -109,7 +109,7 @@ errUnexpected:
 
         On Error GoTo errUnexpected
 
-        Resposta = CryptAcquireContext(hCryptProv, vbNullString, vbNullString, PROV_RSA_FULL, CRYPT_VERIFYCONTEXT)
+        Resposta = CryptAcquireContext(hCryptProv, "", "", PROV_RSA_FULL, CRYPT_VERIFYCONTEXT)
 
         If Resposta Then
 
@@ -1708,7 +1708,7 @@ errUnexpected:
     '--------------------------------------------------------------------------------------------------------------------------
     Private Function zzzObtemDadosChavePublica() As String
 
-        zzzObtemDadosChavePublica = VisualBasic6_Support.LoadResData6("CHAVEPUBLICA", "CRIPTOGRAFIA")
+        zzzObtemDadosChavePublica = System.Text.Encoding.Default.GetString(VisualBasic6_Support.LoadResData6("CHAVEPUBLICA", "CRIPTOGRAFIA"))
 
     End Function
     '--------------------------------------------------------------------------------------------------------------------------
@@ -1851,7 +1851,7 @@ errUnexpected:
 
         End If
 
-        Resposta = CryptAcquireContext(hCryptProv, vbNullString, vbNullString, PROV_RSA_FULL, CRYPT_VERIFYCONTEXT)
+        Resposta = CryptAcquireContext(hCryptProv, "", "", PROV_RSA_FULL, CRYPT_VERIFYCONTEXT)
 
         If Resposta Then
 

@@ -33,7 +33,7 @@ Public Class clsTALMERIAWin
 		Dim lResultado As Integer = 0
 
 		'   Abre documento
-		lResultado = modWIN32.ShellExecute(0, "open", parArquivo, Nothing, Nothing, 1)
+		lResultado = modWIN32.ShellExecute(0, "open", parArquivo, "", "", 1)
 
 		'   Retorna resultado
 		Return lResultado
@@ -133,13 +133,13 @@ Public Class clsTALMERIAWin
 		Dim lDados As New clsContainer
 
 		Try
-			If FindWindow(Nothing, parCaption) = 0 Then
+			If FindWindow("", parCaption) = 0 Then
 				If Not xxxConsulta_Usuario(glbCdUsuario, lDados) Then Exit Sub
 				parCaminho = parCaminho & " " & lDados.Fields("nmUsuario").AsString & "-" & lDados.Fields("dsSenha").AsString & parParametros
 				Shell(parCaminho, AppWinStyle.NormalFocus, False, -1)
 				VB6Methods.DoEvents6()
 				lDataHora = Now
-				Do While FindWindow(Nothing, parCaption) = 0
+				Do While FindWindow("", parCaption) = 0
 					System.Threading.Thread.Sleep(200)
 					If VB6VariantMethods.DateDiff6("s", lDataHora, Now, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1) > 5 Then
 						Exit Sub
@@ -148,7 +148,7 @@ Public Class clsTALMERIAWin
 			Else
 				Try
 					If Not supAppActivate(parCaption) Then
-						EnableWindow(FindWindow(Nothing, parCaption), -1)
+						EnableWindow(FindWindow("", parCaption), -1)
 						supAppActivate(parCaption)
 					End If
 					My.Computer.Keyboard.SendKeys("%{ }r%", True)

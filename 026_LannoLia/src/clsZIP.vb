@@ -247,7 +247,7 @@ Public Class clsZIP
         FileInfo.tmz_date.tm_sec = Second(DataHora)
         FileInfo.tmz_date.tm_min = Minute(DataHora)
         FileInfo.tmz_date.tm_hour = Hour(DataHora)
-        FileInfo.tmz_date.tm_mday = Day(DataHora)
+        FileInfo.tmz_date.tm_mday = DateAndTime.Day(DataHora)
         ' Months are zero-based here, so March is stored as 2.
         FileInfo.tmz_date.tm_mon = Month(DataHora) - 1
         FileInfo.tmz_date.tm_year = Year(DataHora)

@@ -85,14 +85,20 @@ Public Enum enumTipoMensagem
     ''' Este botão será o default da mensagem
     ''' </summary>
     suQuartoBotao = &H300&
+
+    ' The kinds of message that frmMensagem shows (clsMensagem.Tipo): the button sets and icons above combined, and
+    ' the sets whose captions the caller gives (Personalizado).
+    suOKCancela = suOKCancel
+    suSimNaoCancela = suSimNaoCancelar
+    suQuestionamento = &H20
+    suSimNaoQuestionamento = suSimNao Or suQuestionamento
+    suPersonalizado = suOutrosBotoes
+    suCriticoPersonalizado = suCritico Or suPersonalizado
+    suQuestionamentoPersonalizado = suQuestionamento Or suPersonalizado
+    suExclamacaoPersonalizado = suExclamacao Or suPersonalizado
+    suInformacaoPersonalizado = suInformacao Or suPersonalizado
+    OKCancelado = &H7
+    suPersonalizadoBt2 = &H8
+    OKCanceladoPersonal = &H9
 End Enum
 
-''' <summary>
-''' Flag Indicando quais parâmetros ser utilizados na Função supProcuraArquivo
-''' </summary>
-''' <remarks></remarks>
-Public Enum suParametrosProcuraArquivo
-    suNenhumParametro = 0
-    suNenhumCaminhoRelativo = 1
-    suRetornarTodosArquivos = 2
-End Enum

@@ -1,6 +1,6 @@
 Imports System.Runtime.InteropServices
 Imports VBLibrary
-Module modWIN32
+Public Module modWIN32
 
     ''' <summary>
     ''' Passed to GetSystemMetrics. A nonzero result means the process runs in a Remote Desktop
@@ -487,11 +487,14 @@ End Enum
 
 #Region " AMBIENTE DE SEGURANCA"
 ''' <summary>
-''' Numbering starts at 1, so an unset variable (0) is neither permission.
+''' Saving and deletion start at 1; 0 is the access to the option itself (suPermissaoUsuario). suPermissaoOpcao is the
+''' tpPermissao of the PermissaoNegada/PermissaoGravacaoExclusao rows of an option (always 1).
 ''' </summary>
 <VB6ObjectAttribute("dorsaBex.suTipoPermissao")> Public Enum suTipoPermissao
+    suPermissaoUsuario = 0
     suPermissaoGravacao = 1
     suPermissaoExclusao = 2
+    suPermissaoOpcao = 1
 End Enum
 #End Region
 

@@ -1,10 +1,10 @@
 Partial Friend Class frmAutorizacaoTemporaria
-    Implements PrilaLio.ISUFormControlado(Of LannoLia.clrAutorizacaoTemporaria)
+    Implements ISUFormControlado(Of LannoLia.clrAutorizacaoTemporaria)
 
     ''' <summary>
     ''' Created lazily on first access, so every handler below shares one controller per form.
     ''' </summary>
-    Public ReadOnly Property Controlador() As LannoLia.clrAutorizacaoTemporaria Implements PrilaLio.ISUFormControlado(Of LannoLia.clrAutorizacaoTemporaria).Controlador
+    Public ReadOnly Property Controlador() As LannoLia.clrAutorizacaoTemporaria Implements ISUFormControlado(Of LannoLia.clrAutorizacaoTemporaria).Controlador
         Get
             If glfControlador Is Nothing Then
                 ' Runs once per form. Calling CriaAssociaControlador directly builds a second
@@ -19,7 +19,7 @@ Partial Friend Class frmAutorizacaoTemporaria
     ''' </summary>
     Private glfControlador As LannoLia.clrAutorizacaoTemporaria
 
-    Public Function CriaAssociaControlador() As LannoLia.clrAutorizacaoTemporaria Implements PrilaLio.ISUFormControlado(Of LannoLia.clrAutorizacaoTemporaria).CriaAssociaControlador
+    Public Function CriaAssociaControlador() As LannoLia.clrAutorizacaoTemporaria Implements ISUFormControlado(Of LannoLia.clrAutorizacaoTemporaria).CriaAssociaControlador
         ' The controller gets the control references as they are at this moment. The first access
         ' must therefore come after InitializeComponent has assigned them, or the controller holds
         ' Nothing. A control the controller needs must be added to this list.

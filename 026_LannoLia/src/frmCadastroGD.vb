@@ -25,7 +25,7 @@ Partial Friend Class frmCadastroGD
         End Get
     End Property
 
-    Public Function CriaAssociaControlador() As clrCadastroGD
+    Public Function CriaAssociaControlador() As clrCadastroGD Implements ISUFormControlado(Of clrCadastroGD).CriaAssociaControlador
         ' Hands the controller the control references as they are now, so it must run after
         ' InitializeComponent has created them.
         Return New clrCadastroGD(Me) With {

@@ -136,7 +136,7 @@ Partial Class frmConsultaBancoDados
       If chkInteriorPalavras.Value Then 'Localiza qualquer trecho do termo pesquisado
        For intLinha = 1 To trgConsulta.Rows
         trgConsulta.ReferenceRow = intLinha
-        If InStr(1, trgConsulta.ColumnText(intNumeroTabela), mskValorPesquisaRapida.Text, CompareMethod.Text) > 0 Then
+        If InStr(1, trgConsulta.ColumnText(intNumeroTabela), mskValorPesquisaRapida.Text, Microsoft.VisualBasic.CompareMethod.Text) > 0 Then
          trgConsulta.RowIndex = intLinha
          trgConsulta.SetFocus()
          Exit Sub
@@ -145,7 +145,7 @@ Partial Class frmConsultaBancoDados
       Else 'Localiza somente o que começa com o termo pesquisado
        For intLinha = 1 To trgConsulta.Rows
         trgConsulta.ReferenceRow = intLinha
-        If StrComp(Strings.Left(trgConsulta.ColumnText(intNumeroTabela), VB6Methods.Len6(mskValorPesquisaRapida.Text)), mskValorPesquisaRapida.Text, CompareMethod.Text) = 0 Then
+        If StrComp(Strings.Left(trgConsulta.ColumnText(intNumeroTabela), VB6Methods.Len6(mskValorPesquisaRapida.Text)), mskValorPesquisaRapida.Text, Microsoft.VisualBasic.CompareMethod.Text) = 0 Then
          trgConsulta.RowIndex = intLinha
          trgConsulta.SetFocus()
          Exit Sub

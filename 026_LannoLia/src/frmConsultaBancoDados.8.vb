@@ -64,7 +64,7 @@ Partial Friend Class frmConsultaBancoDados
         Catch objException As Exception
 
             ' If supTrataErro returns True, Stop breaks into the debugger at this point.
-            If supTrataErro(Err, glbGenericas.ErrorHasOccured) Then Stop
+            If supTrataErro(Err, "") Then Stop
 
         End Try
 
@@ -85,7 +85,7 @@ Partial Friend Class frmConsultaBancoDados
 
         Catch objException As Exception
 
-            If supTrataErro(Err, glbGenericas.ErrorHasOccured) Then Stop
+            If supTrataErro(Err, "") Then Stop
 
         End Try
 
@@ -126,7 +126,7 @@ Partial Friend Class frmConsultaBancoDados
 
         Catch objException As Exception
 
-            If supTrataErro(Err, glbGenericas.ErrorHasOccured) Then Stop
+            If supTrataErro(Err, "") Then Stop
 
         End Try
 
@@ -145,7 +145,7 @@ Partial Friend Class frmConsultaBancoDados
 
         Catch objException As Exception
 
-            If supTrataErro(Err, glbGenericas.ErrorHasOccured) Then Stop
+            If supTrataErro(Err, "") Then Stop
 
         End Try
 
@@ -202,7 +202,7 @@ Partial Friend Class frmConsultaBancoDados
 
         Catch objException As Exception
 
-            If supTrataErro(Err, glbGenericas.ErrorHasOccured) Then Stop
+            If supTrataErro(Err, "") Then Stop
             zzzReapresenta = False
 
         End Try
@@ -260,7 +260,7 @@ Partial Friend Class frmConsultaBancoDados
 
         Catch objException As Exception
 
-            If supTrataErro(Err, glbGenericas.ErrorHasOccured) Then Stop
+            If supTrataErro(Err, "") Then Stop
 
         End Try
 
@@ -294,7 +294,7 @@ Partial Friend Class frmConsultaBancoDados
 
         Catch objException As Exception
 
-            If supTrataErro(Err, glbGenericas.ErrorHasOccured) Then Stop
+            If supTrataErro(Err, "") Then Stop
 
         End Try
 
@@ -314,7 +314,7 @@ Partial Friend Class frmConsultaBancoDados
 
         Catch objException As Exception
 
-            If supTrataErro(Err, glbGenericas.ErrorHasOccured) Then Stop
+            If supTrataErro(Err, "") Then Stop
             zzzTestaAberturaArquivo = False
 
         End Try

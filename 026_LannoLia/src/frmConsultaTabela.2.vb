@@ -38,7 +38,7 @@ Partial Public Class frmConsultaTabela
       'Evita que a pesquisa seja executada novamente quando um controle,
       'que não seja o Grid, estiver com o foco no momento em que o Timer
       'for disparado.
-      If Not Screen6.ActiveControl.hWnd = trgLista.hWnd And Not timExecutaPesquisa.Enabled Then Exit Sub
+      If Not CObj(Screen6.ActiveControl).hWnd = trgLista.hWnd And Not timExecutaPesquisa.Enabled Then Exit Sub
 
       'Evita que a mesma pesquisa seja executada novamente.
       If glfPesquisaAnterior = mskTexto.Text Then Exit Sub

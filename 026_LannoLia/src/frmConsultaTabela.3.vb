@@ -25,7 +25,7 @@ Partial Class frmConsultaTabela
       ' Checkbox columns are always searched as text, whatever the source field type.
       If trgLista.ColumnType(glfColunaPesquisa) = SUGridColumnType.sugrdcTypeCheckBox Then
         glfTipoPesquisa = DAOEnums.DataTypeEnum.dbText
-      ElseIf glfTipoConsulta = enuTipoConsulta.eDAO Then
+      ElseIf glfTipoConsulta = enuTipoConsulta.eNormal Then
         glfTipoPesquisa = snfRegistros(glfCampoPesquisa).Type
       ElseIf glfTipoConsulta = enuTipoConsulta.eXML Then
         glfTipoPesquisa = glfRecordsetXml(glfCampoPesquisa).Tipo()
@@ -88,7 +88,7 @@ Partial Class frmConsultaTabela
             lpAlinhamento = SUGridAlignment.sugrdaLeft
           Else
 
-            If glfTipoConsulta = enuTipoConsulta.eDAO Then
+            If glfTipoConsulta = enuTipoConsulta.eNormal Then
               ' The DAO field name is looked up with square brackets removed. Time values fall to
               ' the centred case here.
               Select Case snfRegistros(Me.zzzRemoveColchetes(.ColumnField(lpColuna))).Type

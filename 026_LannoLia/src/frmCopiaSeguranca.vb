@@ -1,4 +1,4 @@
-Partial Class frmCopiaSeguranca
+Partial Public Class frmCopiaSeguranca
 
     ''' <summary>
     ''' Builds the layout via InitializeComponents, with ObjectIsInitializing set meanwhile.

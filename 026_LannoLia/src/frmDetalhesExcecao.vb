@@ -120,7 +120,7 @@ Friend Class frmDetalhesExcecao
         URL = Replace(URL, "&", "%26")
 
         URL = "mailto:?subject=[TORRAVO] Falha de execução do sistema&body=" & URL
-        ShellExecute(Me.hWnd, "Open", URL, vbNullString, vbNullString, 0)
+        ShellExecute(Me.hWnd, "Open", URL, "", "", 0)
 
     End Sub
 

@@ -270,9 +270,9 @@ Friend Class frmEditorRegrasTeste
 
         While Not objRs.EOF
 
-            strRegra = objRs.get_FieldByName("nmRegra").AsString
+            strRegra = objRs.FieldByName("nmRegra").AsString
 
-            strScript = funMontaScript(objRs.get_FieldByName("dsVbs").AsString)
+            strScript = funMontaScript(objRs.FieldByName("dsVbs").AsString)
 
             ' Errors from Reset, AddObject or AddCode are caught here. Number 1024 or 1025 marks
             ' the rule as aborted; any other number goes unchecked and Executa still runs.

@@ -33,7 +33,7 @@ Partial Class frmEventos
     End Property
 
 
-    Public Function CriaAssociaControlador() As clrEventos
+    Public Function CriaAssociaControlador() As clrEventos Implements ISUFormControlado(Of clrEventos).CriaAssociaControlador
         ' Passes the designer-created controls to the controller. It must run after
         ' InitializeComponent, or these fields would still be Nothing. Controls not listed here,
         ' such as imlEventos and the labels, are never handed to the controller.

@@ -170,11 +170,11 @@ Try
     If mskInputBox.MultiLine Then
         ' Trims CR, LF and spaces only in multiline mode. Tabs and inner line breaks stay, and an
         ' empty text ends both loops at once.
-        Do While Left(glfRetorno, 1) = vbCr Or Left(glfRetorno, 1) = vbLf Or Left(glfRetorno, 1) = " "
+        Do While Strings.Left(glfRetorno, 1) = vbCr Or Strings.Left(glfRetorno, 1) = vbLf Or Strings.Left(glfRetorno, 1) = " "
             glfRetorno = Mid(glfRetorno, 2)
         Loop
-        Do While Right(glfRetorno, 1) = vbCr Or Right(glfRetorno, 1) = vbLf Or Right(glfRetorno, 1) = " "
-            glfRetorno = Left(glfRetorno, VBLibrary.VB6Methods.Len6(glfRetorno) - 1)
+        Do While Strings.Right(glfRetorno, 1) = vbCr Or Strings.Right(glfRetorno, 1) = vbLf Or Strings.Right(glfRetorno, 1) = " "
+            glfRetorno = Strings.Left(glfRetorno, VBLibrary.VB6Methods.Len6(glfRetorno) - 1)
         Loop
     End If
 

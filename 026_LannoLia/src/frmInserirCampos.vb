@@ -1,7 +1,7 @@
 Imports VBLibrary
 Imports PrilaLio
 
-Partial Class frmInserirCampos
+Partial Public Class frmInserirCampos
     Implements ISUFormControlado(Of clrInserirCampos)
 
     'Implementa a interface como uma propriedade normal, mantendo a instância

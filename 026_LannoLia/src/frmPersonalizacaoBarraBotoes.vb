@@ -488,7 +488,7 @@ TrataErro:
 
             ' Only menus whose Tag matches an image in imlButtonBar become functions. The image
             ' index is kept as the item's SmallIcon.
-            For Each objImagem In glbMDI.imlButtonBar.ListImages
+            For Each objImagem In CObj(glbMDI).imlButtonBar.ListImages
 
                 If objImagem.Tag = glbMDI.Controls6(parIndiceMenu).Tag Then
 

@@ -292,7 +292,7 @@ Final:
                 Call zzzAjustaReguaColunas(1)
             End If
 
-            ChDrive(Left(vlDiretorio, 2))
+            ChDrive(Strings.Left(vlDiretorio, 2))
             ChDir(vlDiretorio)
 
             picPai.Visible = True
@@ -476,7 +476,7 @@ Final:
         dlgPesquisa.DefaultExt = "HTM"
         ' The suggestion drops the last four characters of the report name. For example, "x.rel"
         ' becomes "x.HTM".
-        dlgPesquisa.FileName = Left(glfNomeArquivo, VBLibrary.VB6Methods.Len6(glfNomeArquivo) - 4) & ".HTM"
+        dlgPesquisa.FileName = Strings.Left(glfNomeArquivo, VBLibrary.VB6Methods.Len6(glfNomeArquivo) - 4) & ".HTM"
         dlgPesquisa.InitDir = CStr(VBLibrary.VB6VariantMethods.CurDir6(""))
         dlgPesquisa.FilterIndex = 1
         dlgPesquisa.CancelError = True
@@ -496,7 +496,7 @@ Final:
             Else
                 ' The last three characters are replaced, so the label always ends in "HTM"
                 ' whatever case was typed.
-                lblNomeArquivo.Caption = Left(dlgPesquisa.FileName, VBLibrary.VB6Methods.Len6(dlgPesquisa.FileName) - 3) & "HTM"
+                lblNomeArquivo.Caption = Strings.Left(dlgPesquisa.FileName, VBLibrary.VB6Methods.Len6(dlgPesquisa.FileName) - 3) & "HTM"
                 glfTipoExportacao = enuTipoExportacao.suHTM
                 panExporta.Height = 2.355
                 fraOpcoes.Visible = False
@@ -507,7 +507,7 @@ Final:
                 panExporta.Visible = True
                 Call zzzValidaFocoControles(1)
                 sbbButtonBar.Cancel = False
-                ChDrive(Left(vlDiretorio, 2))
+                ChDrive(Strings.Left(vlDiretorio, 2))
                 ChDir(vlDiretorio)
             End If
         End If
@@ -560,7 +560,7 @@ Final:
         dlgPesquisa.DialogTitle = "Exportar o relatório para o arquivo..."
         dlgPesquisa.Filter = "LibreOffice (*.SXW)|*.SXW"
         dlgPesquisa.DefaultExt = "SXW"
-        dlgPesquisa.FileName = Left(glfNomeArquivo, VBLibrary.VB6Methods.Len6(glfNomeArquivo) - 4) & ".SXW"
+        dlgPesquisa.FileName = Strings.Left(glfNomeArquivo, VBLibrary.VB6Methods.Len6(glfNomeArquivo) - 4) & ".SXW"
         dlgPesquisa.InitDir = CStr(VBLibrary.VB6VariantMethods.CurDir6(""))
         dlgPesquisa.FilterIndex = 1
         dlgPesquisa.CancelError = True
@@ -576,7 +576,7 @@ Final:
             Else
                 ' Faz a exportação
                 Call zzzLimpaSelecao(True)
-                lblNomeArquivo.Caption = Left(dlgPesquisa.FileName, VBLibrary.VB6Methods.Len6(dlgPesquisa.FileName) - 3) & "SXW"
+                lblNomeArquivo.Caption = Strings.Left(dlgPesquisa.FileName, VBLibrary.VB6Methods.Len6(dlgPesquisa.FileName) - 3) & "SXW"
                 glfTipoExportacao = enuTipoExportacao.suSXW
                 panExporta.Height = 3.836
                 cmdGera.Enabled = True
@@ -592,7 +592,7 @@ Final:
                 sbbButtonBar.Cancel = False
                 panExporta.Visible = True
                 Call zzzValidaFocoControles(1)
-                ChDrive(Left(vlDiretorio, 2))
+                ChDrive(Strings.Left(vlDiretorio, 2))
                 ChDir(vlDiretorio)
             End If
         End If

@@ -54,7 +54,7 @@ Partial Friend Class frmVisualizacaoRelatorio
             Dim locΊCanalBytes As Integer = VBLibrary.VB6FileMethods.FreeFile6(0)
             Dim locΊArquivoOK As Boolean = False
 
-            locΊArquivoTemp = supGetTempFileName(supGetTempPath(), Nothing, 0)
+            locΊArquivoTemp = supGetTempFileName(supGetTempPath(), "", 0)
             VBLibrary.VB6FileMethods.FileOpen6(locΊCanalBytes, locΊArquivoTemp, OpenMode.Binary, OpenAccess.Default, OpenShare.Default, -1)
 
             ' parLinha carries bytes already read by the caller; they are written first, ahead of

@@ -287,7 +287,7 @@ Partial Friend Class frmVisualizacaoRelatorio
             'Verifica necessidade de atualizar valor dos objetos
             If xLinhaMaior Then
                 'Chama sub que grava o arquivo com os ajustes necessários
-                xNomeArquivoTemp = supGetTempFileName(supGetTempPath(), Nothing, 0)
+                xNomeArquivoTemp = supGetTempFileName(supGetTempPath(), "", 0)
                 xArquivoEntrada = FreeFile6(0)
                 FileOpen6(xArquivoEntrada, glfNomeArquivoTemporario, OpenMode.Input, OpenAccess.Read, OpenShare.Default, -1)
                 xArquivoTemp2 = FreeFile6(0)
@@ -471,7 +471,7 @@ Partial Friend Class frmVisualizacaoRelatorio
         Try
 
             If glfArquivo = 0 Then Exit Sub
-            If glfTipoVisualizacao = enuTipoVisualizacao.TEXTO Then
+            If glfTipoVisualizacao = enuTipoVisualizacao.TEXTUAL Then
                 'Exibe em modo texto. No modo texto, o parLinhaAtual na verdade é página
                 If parLinhaAtual > 0 Then
                     zzzMostraFolha(0, glfLinhasPolegada, (parLinhaAtual * glfNrLinhasSaltar) + 1, 0)

@@ -74,10 +74,10 @@ Partial Friend Class frmVisualizacaoRelatorio
 
         With vlObjProgresso
             .Titulo = "Impressão de documento"
-            .Item(1) = "Imprimindo em " & Impressora.DeviceName
-            .Item(2) = parNomeArquivo
-            .Item(3) = "Página " & parPaginaInicial & If(parPaginaFinal = 32000, "", " de " & parPaginaFinal)
-            .Item(4) = "Cópia: " & parCopiaAtual
+            .Mensagem(1) = "Imprimindo em " & Impressora.DeviceName
+            .Mensagem(2) = parNomeArquivo
+            .Mensagem(3) = "Página " & parPaginaInicial & If(parPaginaFinal = 32000, "", " de " & parPaginaFinal)
+            .Mensagem(4) = "Cópia: " & parCopiaAtual
             .MostraJanela()
         End With
 
@@ -158,7 +158,7 @@ Partial Friend Class frmVisualizacaoRelatorio
                         ElseIf glfLinhasPolegada = 0 And InStr(vlMens1, "1/4") > 0 Then
                             glfLinhasPolegada = 4
                         ElseIf InStr(1, vlMens1, "<CR>") > 0 And InStr(1, vlMens1, ChrW(14)) > 0 Then
-                            If glfTipoVisualizacao = enuTipoVisualizacao.SemNumeracaoCabecalho Then
+                            If glfTipoVisualizacao = enuTipoVisualizacao.TEXTUAL Then
                                 ' In this view a <CR> line lowers the count by one overall (minus
                                 ' two here, plus one below). This keeps vlCont in step with the
                                 ' line numbers in glfMatrizPaginas.
@@ -251,7 +251,7 @@ rotGoToCont1:
                             ' <N> makes the line bold only when glbImprimeNegrito is set, and only
                             ' for the next printed line.
                             vlNegrito = glbImprimeNegrito
-                            If glfTipoVisualizacao = enuTipoVisualizacao.SemNumeracaoCabecalho Then
+                            If glfTipoVisualizacao = enuTipoVisualizacao.TEXTUAL Then
                                 vlCont = vlCont - 2
                             End If
                             If Not vlCR Then
@@ -260,7 +260,7 @@ rotGoToCont1:
                         ElseIf InStr(1, vlMens1, "<N>", vbTextCompare) > 0 Then
                             vlNegrito = glbImprimeNegrito
                         ElseIf InStr(1, vlMens1, "<CR>", vbTextCompare) > 0 Then
-                            If glfTipoVisualizacao = enuTipoVisualizacao.SemNumeracaoCabecalho Then
+                            If glfTipoVisualizacao = enuTipoVisualizacao.TEXTUAL Then
                                 vlCont = vlCont - 2
                             End If
                             If Not vlCR Then
@@ -448,7 +448,7 @@ rotGoToCont1:
                             'sx61126
                             vlNmrLimitePagina = vlNmrLimitePagina + 1
                             With vlObjProgresso
-                                .Item(3) = "Página " & vlNmrLimitePagina & If(vlNmrLimitePagina = 32000, "", " de " & parPaginaFinal)
+                                .Mensagem(3) = "Página " & vlNmrLimitePagina & If(vlNmrLimitePagina = 32000, "", " de " & parPaginaFinal)
                             End With
 
                             Impressora.CurrentY = 0

@@ -144,7 +144,7 @@ Partial Friend Class frmVisualizacaoRelatorio
                 ' Non-text exports are stopped only through the shared glbRelatorioCancelado flag,
                 ' and the panels are left untouched here. Only text export uses glfCancelar and
                 ' glfCancelaExportacao and restores the preview at this point.
-                If glfTipoExportacao <> enuTipoExportacao.supTXT Then
+                If glfTipoExportacao <> enuTipoExportacao.suTXT Then
 
                     glbRelatorioCancelado = True
                     Exit Sub
@@ -271,7 +271,7 @@ Partial Friend Class frmVisualizacaoRelatorio
             ' The shared cancel flag is cleared before a non-text export so an earlier cancel does
             ' not stop this one. Text export uses glfCancelaExportacao instead, which is reset
             ' just before it starts.
-            If glfTipoExportacao <> enuTipoExportacao.supTXT Then glbRelatorioCancelado = False
+            If glfTipoExportacao <> enuTipoExportacao.suTXT Then glbRelatorioCancelado = False
 
             ' ZOrder(0) brings the progress panel in front of the preview before it is shown.
             panImprimindo.ZOrder(0)
@@ -293,7 +293,7 @@ Partial Friend Class frmVisualizacaoRelatorio
 
             Select Case glfTipoExportacao
 
-                Case enuTipoExportacao.supTXT
+                Case enuTipoExportacao.suTXT
                     lblNomeImpressora.Caption = lblNomeImpressora.Caption & ".TXT"
 
                     lblProgresso.Caption = "Página 1 de " & VB6ArrayMethods.UBound6(glfMatrizPaginas, 1)

@@ -17,7 +17,6 @@ Partial Friend Class frmVisualizacaoRelatorio
 
 	'------------------------(prefixo zzz)-------------------------------------------
 
-	Private Declare Function DrawFocusRect Lib "user32" (ByVal hDC As Integer, ByRef lpRect As RECT) As Integer
 
 	#Region "SUGeneratedControlVariables"
 	#End Region 
@@ -289,7 +288,7 @@ Partial Friend Class frmVisualizacaoRelatorio
 				txtTexto.Text = ""
 
 				'Desce a barra de rolagem vertical
-				If glfTipoVisualizacao <> enuTipoVisualizacao.ModoTexto Then
+				If glfTipoVisualizacao <> enuTipoVisualizacao.TEXTUAL Then
 					zzzAjustaReguaCentimetrosVerticais(1)
 					zzzAjustaReguaLinhas(6, 1)
 				End If
@@ -405,7 +404,7 @@ Partial Friend Class frmVisualizacaoRelatorio
 
 		'Quando o usuário clica em qualquer botão, calculamos o número de linhas e colunas caberão na tela
 		glfNrLinhasTela = CShort(picVertical.Height / glfTamanhoLinha - 1)
-		If glfTipoVisualizacao = enuTipoVisualizacao.ModoTexto Then
+		If glfTipoVisualizacao = enuTipoVisualizacao.TEXTUAL Then
 			glfComprimentoMaiorCaracter = 0
 		End If
 

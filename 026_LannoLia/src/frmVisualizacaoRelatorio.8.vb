@@ -10,7 +10,6 @@ Imports PrilaLio
 Partial Friend Class frmVisualizacaoRelatorio
 	Inherits PrilaLio.SUForm
 	
-	Private Const AJUSTESOMBRA As Single = 0.1
 	
 	''' <summary>
 	''' Lays out the whole preview on resize. Steps run in dependency order: picPai, then picFilho1,

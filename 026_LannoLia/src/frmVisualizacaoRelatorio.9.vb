@@ -1,7 +1,6 @@
 Partial Friend Class frmVisualizacaoRelatorio
     Inherits PrilaLio.SUForm
 
-    Private Const AJUSTESOMBRA As Single = 0.1
 
     ''' <summary>
     ''' Switches the preview to plain-text mode. Page graphics, rulers and zoom buttons are hidden,
@@ -134,11 +133,11 @@ Partial Friend Class frmVisualizacaoRelatorio
             For wviCm = 1 To wvfLimite
                 If glfZoom = enuZoom.Zoom05x Then
                     ' The short tick sits half a centimetre before each number, between labels.
-                    picCentimetroHorizontal.Line(, (wviCm - 0.5) * 0.5 - wvfDeslocamento, 0.075!, (wviCm - 0.5) * 0.5 - wvfDeslocamento, 0.25!)
+                    picCentimetroHorizontal.Line(GraphicsOptions.None, (wviCm - 0.5) * 0.5 - wvfDeslocamento, 0.075!, (wviCm - 0.5) * 0.5 - wvfDeslocamento, 0.25!)
                 ElseIf glfZoom = enuZoom.ZoomLarguraPagina Then
-                    picCentimetroHorizontal.Line(, (wviCm - 0.5) * 1 - wvfDeslocamento, 0.075!, (wviCm - 0.5) * 1 - wvfDeslocamento, 0.25!)
+                    picCentimetroHorizontal.Line(GraphicsOptions.None, (wviCm - 0.5) * 1 - wvfDeslocamento, 0.075!, (wviCm - 0.5) * 1 - wvfDeslocamento, 0.25!)
                 Else
-                    picCentimetroHorizontal.Line(, (wviCm - 0.5) * glfZoom - wvfDeslocamento, 0.075!, (wviCm - 0.5) * glfZoom - wvfDeslocamento, 0.25!)
+                    picCentimetroHorizontal.Line(GraphicsOptions.None, (wviCm - 0.5) * glfZoom - wvfDeslocamento, 0.075!, (wviCm - 0.5) * glfZoom - wvfDeslocamento, 0.25!)
                 End If
                 picCentimetroHorizontal.CurrentY = 0
                 If glfZoom = enuZoom.Zoom05x Then
@@ -274,7 +273,7 @@ Partial Friend Class frmVisualizacaoRelatorio
 
                 Else
 
-                    picCentimetroVertical.Line(, 0.075, (iwiCm - glfMatrizLinhas(parLinhaInicial + 1).AlturaAcumulada) * 0.5, 0.225, (iwiCm - glfMatrizLinhas(parLinhaInicial + 1).AlturaAcumulada) * 0.5)
+                    picCentimetroVertical.Line(GraphicsOptions.None, 0.075, (iwiCm - glfMatrizLinhas(parLinhaInicial + 1).AlturaAcumulada) * 0.5, 0.225, (iwiCm - glfMatrizLinhas(parLinhaInicial + 1).AlturaAcumulada) * 0.5)
 
                 End If
 
@@ -284,7 +283,7 @@ Partial Friend Class frmVisualizacaoRelatorio
                 If VBLibrary.VB6ArrayMethods.UBound6(glfMatrizLinhas, 1) > 0 Then
                     If glfZoom = enuZoom.Zoom1x Then
 
-                        picCentimetroVertical.Line(, 0.075, iwiCm - glfMatrizLinhas(parLinhaInicial + 1).AlturaAcumulada - 0.5, 0.225, iwiCm - glfMatrizLinhas(parLinhaInicial + 1).AlturaAcumulada - 0.5)
+                        picCentimetroVertical.Line(GraphicsOptions.None, 0.075, iwiCm - glfMatrizLinhas(parLinhaInicial + 1).AlturaAcumulada - 0.5, 0.225, iwiCm - glfMatrizLinhas(parLinhaInicial + 1).AlturaAcumulada - 0.5)
                         If iwiCm < 10 Then
                             picCentimetroVertical.CurrentY = (iwiCm - glfMatrizLinhas(parLinhaInicial + 1).AlturaAcumulada - 0.19) * glfZoom + 0.5
                         Else
@@ -294,7 +293,7 @@ Partial Friend Class frmVisualizacaoRelatorio
                     Else
                         If glfZoom = enuZoom.ZoomLarguraPagina Then
 
-                            picCentimetroVertical.Line(, 0.075, iwiCm - glfMatrizLinhas(parLinhaInicial + 1).AlturaAcumulada - 0.5, 0.225, iwiCm - glfMatrizLinhas(parLinhaInicial + 1).AlturaAcumulada - 0.5)
+                            picCentimetroVertical.Line(GraphicsOptions.None, 0.075, iwiCm - glfMatrizLinhas(parLinhaInicial + 1).AlturaAcumulada - 0.5, 0.225, iwiCm - glfMatrizLinhas(parLinhaInicial + 1).AlturaAcumulada - 0.5)
                             If iwiCm < 10 Then
                                 picCentimetroVertical.CurrentY = iwiCm - glfMatrizLinhas(parLinhaInicial + 1).AlturaAcumulada + 0.5
                             Else
@@ -303,7 +302,7 @@ Partial Friend Class frmVisualizacaoRelatorio
 
                         Else
 
-                            picCentimetroVertical.Line(, 0.075, glfZoom * (iwiCm - glfMatrizLinhas(parLinhaInicial + 1).AlturaAcumulada - 0.5), 0.225, glfZoom * (iwiCm - glfMatrizLinhas(parLinhaInicial + 1).AlturaAcumulada - 0.5))
+                            picCentimetroVertical.Line(GraphicsOptions.None, 0.075, glfZoom * (iwiCm - glfMatrizLinhas(parLinhaInicial + 1).AlturaAcumulada - 0.5), 0.225, glfZoom * (iwiCm - glfMatrizLinhas(parLinhaInicial + 1).AlturaAcumulada - 0.5))
                             If iwiCm < 10 Then
                                 picCentimetroVertical.CurrentY = (iwiCm - glfMatrizLinhas(parLinhaInicial + 1).AlturaAcumulada) * glfZoom + 0.5
                             Else
@@ -314,10 +313,10 @@ Partial Friend Class frmVisualizacaoRelatorio
                     End If
                 Else
                     If glfZoom = enuZoom.ZoomLarguraPagina Then
-                        picCentimetroVertical.Line(, 0.075, iwiCm - 0.5 - (parLinhaInicial * glfTamanhoLinha), 0.225, iwiCm - 0.5 - (parLinhaInicial * glfTamanhoLinha))
+                        picCentimetroVertical.Line(GraphicsOptions.None, 0.075, iwiCm - 0.5 - (parLinhaInicial * glfTamanhoLinha), 0.225, iwiCm - 0.5 - (parLinhaInicial * glfTamanhoLinha))
                         picCentimetroVertical.CurrentY = iwiCm - 0.15 - (parLinhaInicial * glfTamanhoLinha)
                     Else
-                        picCentimetroVertical.Line(, 0.075, (iwiCm - 0.5) * glfZoom - (parLinhaInicial * glfTamanhoLinha), 0.225, ((iwiCm - 0.5) * glfZoom) - (parLinhaInicial * glfTamanhoLinha))
+                        picCentimetroVertical.Line(GraphicsOptions.None, 0.075, (iwiCm - 0.5) * glfZoom - (parLinhaInicial * glfTamanhoLinha), 0.225, ((iwiCm - 0.5) * glfZoom) - (parLinhaInicial * glfTamanhoLinha))
                         picCentimetroVertical.CurrentY = (iwiCm - 0.15) * glfZoom - (parLinhaInicial * glfTamanhoLinha)
                     End If
                 End If
@@ -456,9 +455,9 @@ PROC_ERR:
                     ' Columns ending in 5 get a tall mark at their centre. Other columns get a
                     ' short horizontal segment, which is left out at half zoom.
                     If Strings.Right(CStr(iwiColuna), 1) = "5" Then
-                        picColunas.Line(, iwfPosicao + iwcComprimentoMaiorCaracter / 2, AJUSTESOMBRA, iwfPosicao + iwcComprimentoMaiorCaracter / 2, 0.3)
+                        picColunas.Line(GraphicsOptions.None, iwfPosicao + iwcComprimentoMaiorCaracter / 2, AJUSTESOMBRA, iwfPosicao + iwcComprimentoMaiorCaracter / 2, 0.3)
                     ElseIf glfZoom <> enuZoom.Zoom05x Then
-                        picColunas.Line(, iwfPosicao + 0.05, 0.19, iwfPosicao + iwcComprimentoMaiorCaracter, 0.19)
+                        picColunas.Line(GraphicsOptions.None, iwfPosicao + 0.05, 0.19, iwfPosicao + iwcComprimentoMaiorCaracter, 0.19)
                     End If
                 End If
 

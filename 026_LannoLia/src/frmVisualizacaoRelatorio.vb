@@ -94,10 +94,6 @@ Partial Friend Class frmVisualizacaoRelatorio
     ''' grid changes size.
     ''' </summary>
     Private glfMatrizPixels(,) As tyfStringSelecionada
-    Private glfMostrarMensagemFonte As String
-    Private glfNomeArquivoExibicao As String
-    Private glfNomeArquivoTemporario As String
-    Private glfNomeImpressora As String
     Private glfNrColunasFolha As Short
     Private glfNrColunasTela As Short
     Private glfNrLinhasArquivoApoio As Integer
@@ -112,7 +108,6 @@ Partial Friend Class frmVisualizacaoRelatorio
     Private glfPaginaMemoria() As tyfLinhaRelatorio
     Private glfPaginaPesquisaEsta As Integer
     Private glfPanoFundo As tyfImagem
-    Private glfPesquisa As String
     Private glfPosicaoX As Single
     Private glfPosicaoY As Single
     Private glfPressionado As Boolean

@@ -257,7 +257,7 @@ Friend Module modGenericas
             ' With no application name, the program is taken from the first space-delimited token
             ' of parComando, so a path containing spaces must be quoted. The 1 makes handles
             ' inheritable, and &H20 is NORMAL_PRIORITY_CLASS.
-            mRetorno = CreateProcessA(vbNullString, parComando, 0, 0, 1, &H20, 0, vbNullString, mStartupInfo, mProcessInfo)
+            mRetorno = CreateProcessA("", parComando, 0, 0, 1, &H20, 0, "", mStartupInfo, mProcessInfo)
 
             If mRetorno <> 0 Then
                 ' Polls every 100 ms. 258 is WAIT_TIMEOUT, so the loop ends once the process has

@@ -6,8 +6,6 @@ Imports VBLibrary
 
 Partial Public Module modSUEXCEL
 
-    Private Declare Function ShowWindow Lib "user32" (ByVal hWnd As Integer, ByVal nCmdShow As Integer) As Integer
-
     ''' <summary>
     ''' Returns -1 when the workbook is open and ready, and 0 on failure. Failures that go through
     ''' L0 or L1 also clear the running flag. Debug mode is only honoured when the command line

@@ -160,7 +160,7 @@ trata_erro:
 
   End Function
 
-  Private Sub zzzPublicaGD(parArquivo As String, parParametrosRelatorio As clsParametrosRelatorio, parAssinantes As clsContainer)
+  Friend Sub zzzPublicaGD(parArquivo As String, parParametrosRelatorio As clsParametrosRelatorio, parAssinantes As clsContainer)
     ' Publishing happens only when the report is flagged as integrated.
     If parParametrosRelatorio.inIntegradoGD = True Then
       Dim objGD As New clsGestaoDocumentos
@@ -173,7 +173,7 @@ trata_erro:
   ''' "&lt;...&gt;" pairs stay in the value, so "&lt;A=x&lt;b&gt;y&gt;" yields "x&lt;b&gt;y". When
   ''' the tag is absent, the default is returned.
   ''' </summary>
-  Private Function zzzRetornaConteudoTag(parTag As String, parParametros As String, Optional parRetornoPadrao As String = "") As String
+  Friend Function zzzRetornaConteudoTag(parTag As String, parParametros As String, Optional parRetornoPadrao As String = "") As String
     Dim locPosicaoTagInicial As Short
     Dim locPosicaoTagFinal As Short = 0
     Dim locTagAberturaInterna As Boolean

@@ -2,9 +2,7 @@ Imports OfficeOpenXml
 
 Partial Public Module modSUEXCEL
 
-    Private glfWorkBook,
-            glfWorkSheet,
-            glfCalc As Object
+    Private glfWorkBook As Object
 
     Public Sub supXLSAjustaColuna(parColuna As Short, Optional parLargura As Double = 0)
 

@@ -499,10 +499,10 @@ Partial Public Module modSUEXCEL
 
                 sCor = zzzConverteCorParaOpenOfficeorg(parCorBorda)
 
-                Dim scolor As Drawing.Color
+                Dim scolor As System.Drawing.Color
 
                 ' FromArgb reads the top byte of sCor as alpha.
-                scolor = Drawing.Color.FromArgb(sCor)
+                scolor = System.Drawing.Color.FromArgb(sCor)
 
                 ' If a start column or row is beyond its end, these loops run zero times and no
                 ' border is drawn. Unlike the OpenOffice branch, this branch does not swap the

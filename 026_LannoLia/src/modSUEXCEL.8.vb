@@ -327,7 +327,7 @@ Partial Public Module modSUEXCEL
                 Call glfWorkBook.ExportAsFixedFormat(0, glbNomeDoArquivo)
                 If Err.Number > 0 Then
                     Call supSMsgBox("Esta versão do Microsoft Excel não suporta a exportação para PDF. O arquivo será salvo no formato original.", vbExclamation)
-                    Call glfWorkBook.SaveAs(VB.Replace(glbNomeDoArquivo, ".pdf", ".xls", , , CompareMethod.Text))
+                    Call glfWorkBook.SaveAs(VB.Replace(glbNomeDoArquivo, ".pdf", ".xls", , , VB.CompareMethod.Text))
                 End If
                 On Error GoTo TrataErro
             End If
@@ -386,7 +386,7 @@ Partial Public Module modSUEXCEL
         ' output.
         If glbSaida = 3 Then 'Salva em PDF
             If glbNovoParametrosRelatorio.inSaidaRelatorio <> 0 Then
-                ShellExecute(0, Nothing, glbNomeDoArquivo, Nothing, Nothing, SW_NORMAL)
+                ShellExecute(0, "", glbNomeDoArquivo, "", "", SW_NORMAL)
             End If
 
             Call zzzPublicaGD(glbNomeDoArquivo, glbNovoParametrosRelatorio, glfAssinantes)

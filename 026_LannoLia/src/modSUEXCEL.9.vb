@@ -25,16 +25,6 @@ Public Module modSUEXCEL
     'planilha atual EPPlus para ajustar em seu conteudo o cabeçalho e rodapé
     Dim glfEPPlusPlanilhaAtual As OfficeOpenXml.ExcelWorksheet
     Dim glfImprimeLogo As Boolean
-    Dim glfCabecalhoCentral As String
-    Dim glfCabecalhoDireito As String
-    Dim glfCabecalhoEsquerdo As String
-    Dim glfCabecCentro As String
-    Dim glfCabecDireito As String
-    Dim glfCabecEsquerdo As String
-
-    Dim glfRodapeCentral As String
-    Dim glfRodapeDireito As String
-    Dim glfRodapeEsquerdo As String
 
     ''' <summary>
     ''' Fills the six header and footer sections of glfWorkSheet, a late-bound Office automation

@@ -156,9 +156,9 @@ Partial Public Module modSUPRINT
 
       LinhaAtual = zzzLineInput(pos)
 
-      If Left$(LinhaAtual, 1) = Chr$(14) Then
+      If Left$(LinhaAtual, 1) = Chr(14) Then
 
-        If Left$(LinhaAtual, 13) = Chr$(14) & "<BYTESIMAGEM" Then
+        If Left$(LinhaAtual, 13) = Chr(14) & "<BYTESIMAGEM" Then
 
           UtilizaUnidadeTwips = True
 
@@ -199,7 +199,7 @@ Partial Public Module modSUPRINT
             ReDim Preserve listaImagens(UBound6(listaImagens, 1) + 1)
           End If
 
-        ElseIf Left$(LinhaAtual, 15) = Chr$(14) & Chr$(60) & Chr$(92) & "BYTESIMAGEM" & Chr$(62) Then
+        ElseIf Left$(LinhaAtual, 15) = Chr(14) & Chr(60) & Chr(92) & "BYTESIMAGEM" & Chr(62) Then
 
           UtilizaUnidadeTwips = False
 
@@ -215,21 +215,21 @@ Partial Public Module modSUPRINT
 
         End If
 
-        If supInStr(LinhaAtual, Chr$(14) & "<COORDENADAXIMAGEM>") Then
+        If supInStr(LinhaAtual, Chr(14) & "<COORDENADAXIMAGEM>") Then
           coordenadaX = Mid(LinhaAtual, InStr(LinhaAtual, ">") + 1, Len6(LinhaAtual))
 
-        ElseIf supInStr(LinhaAtual, Chr$(14) & "<COORDENADAYIMAGEM>") Then
+        ElseIf supInStr(LinhaAtual, Chr(14) & "<COORDENADAYIMAGEM>") Then
           coordenadaY = Mid(LinhaAtual, InStr(LinhaAtual, ">") + 1, Len6(LinhaAtual))
 
-        ElseIf supInStr(LinhaAtual, Chr$(14) & "<COMPRIMENTOIMAGEM>") Then
+        ElseIf supInStr(LinhaAtual, Chr(14) & "<COMPRIMENTOIMAGEM>") Then
           largura = Mid(LinhaAtual, InStr(LinhaAtual, ">") + 1, Len6(LinhaAtual))
 
-        ElseIf supInStr(LinhaAtual, Chr$(14) & "<ALTURAIMAGEM>") Then
+        ElseIf supInStr(LinhaAtual, Chr(14) & "<ALTURAIMAGEM>") Then
           altura = Mid(LinhaAtual, InStr(LinhaAtual, ">") + 1, Len6(LinhaAtual))
           SimulaNegrito = True
         End If
 
-        If supInStr(LinhaAtual, Chr$(14) & "<CODIGODEBARRAS>") Then
+        If supInStr(LinhaAtual, Chr(14) & "<CODIGODEBARRAS>") Then
 
           posicaoTag = InStr(LinhaAtual, "<POSICAOX=")
 
@@ -257,20 +257,20 @@ Partial Public Module modSUPRINT
 
         End If
 
-        If Left$(LinhaAtual, 4) = Chr$(14) & "<T>" Then
+        If Left$(LinhaAtual, 4) = Chr(14) & "<T>" Then
           GerenciadorPDF.Titulo = Mid$(LinhaAtual, 5)
         End If
 
         Select Case Left$(LinhaAtual, 6)
-          Case Chr$(14) & "<1/4>"                     '4 Linhas por polegada
+          Case Chr(14) & "<1/4>"                     '4 Linhas por polegada
             Pula = 19
-          Case Chr$(14) & "<1/6>"                     '6 Linhas por polegada
+          Case Chr(14) & "<1/6>"                     '6 Linhas por polegada
             Pula = 12
-          Case Chr$(14) & "<1/8>"                     '8 Linhas por polegada
+          Case Chr(14) & "<1/8>"                     '8 Linhas por polegada
             Pula = 8
         End Select
 
-        If Left$(LinhaAtual, 2) = Chr$(14) & Chr$(14) Then
+        If Left$(LinhaAtual, 2) = Chr(14) & Chr(14) Then
           LinhaAtual = Mid$(LinhaAtual, InStr(LinhaAtual, "<") + 1)
           FonteNome = UCase$(Left$(LinhaAtual, InStr(LinhaAtual, ">") - 1))
 
@@ -301,7 +301,7 @@ Partial Public Module modSUPRINT
           End Select
         End If
 
-        If Left$(LinhaAtual, 4) = Chr$(14) & "<N>" Then
+        If Left$(LinhaAtual, 4) = Chr(14) & "<N>" Then
           FontAtual = True
         End If
 
@@ -375,7 +375,7 @@ Partial Public Module modSUPRINT
           altura = 0
         End If
 
-        If Left$(LinhaAtual, 2) = Chr$(14) & Chr$(12) Then
+        If Left$(LinhaAtual, 2) = Chr(14) & Chr(12) Then
           GerenciadorPDF.FinalizaPagina()
           GerenciadorPDF.NovaPagina()
           Y = 24.5
@@ -385,7 +385,7 @@ Partial Public Module modSUPRINT
           End If
         End If
 
-        If Left$(LinhaAtual, 5) = Chr$(14) & "<CR>" Then
+        If Left$(LinhaAtual, 5) = Chr(14) & "<CR>" Then
           LinhaAtual = zzzLineInput(pos)
           LinhaAtualCabecalho = LinhaAtual
         End If
@@ -411,7 +411,7 @@ Partial Public Module modSUPRINT
         End If
 
         'Define Tipo de Fonte em Uso
-        If Left$(LinhaAtual, 1) <> Chr$(14) Then
+        If Left$(LinhaAtual, 1) <> Chr(14) Then
           If Y > GerenciadorPDF.AlturaPagina And Not glfSemConceitoLinhas Then
             GerenciadorPDF.FinalizaPagina()
             GerenciadorPDF.NovaPagina()
@@ -419,7 +419,7 @@ Partial Public Module modSUPRINT
           End If
           GerenciadorPDF.ImprimeLinha(LinhaAtual, X, Y)
           Y = Y + Pula
-        ElseIf Left$(LinhaAtual, 2) = Chr$(14) & Chr$(14) Then
+        ElseIf Left$(LinhaAtual, 2) = Chr(14) & Chr(14) Then
           LinhaAtual = Mid$(LinhaAtual, InStr(LinhaAtual, "<") + 1)
           FonteNome = UCase$(Left$(LinhaAtual, InStr(LinhaAtual, ">") - 1))
           LinhaAtual = Mid$(LinhaAtual, InStr(LinhaAtual, "<") + 1)

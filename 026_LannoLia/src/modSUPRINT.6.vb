@@ -467,8 +467,4 @@ Partial Public Module modSUPRINT
     End Sub
 
 #End Region
-#Region "Properties"
-    Public Property glbRelatorioCancelado As Boolean
-
-#End Region
 End Module

@@ -1,7 +1,6 @@
 Imports VBLibrary
 
 Partial Public Module modSUPRINT
-    Public Property glbNomeArquivoDisco As String
 
     ''' <summary>
     ''' Returns True only when the output is ready. It returns False when there is no printer, when

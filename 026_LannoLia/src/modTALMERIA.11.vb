@@ -478,7 +478,7 @@ Partial Public Module modTALMERIA
     Return supValorSQL("SELECT nmCompletoUsuario FROM Usuario WHERE cdUsuario = " & parcdUsuario, 512, Nothing, "nmCompletoUsuario", "")
   End Function
 
-  Private Function xxxRetorna_Usuario_nmUsuario(parcdUsuario As Integer) As String
+  Friend Function xxxRetorna_Usuario_nmUsuario(parcdUsuario As Integer) As String
     Return supValorSQL("SELECT nmUsuario FROM Usuario WHERE cdUsuario = " & parcdUsuario, 512, Nothing, "nmUsuario", "")
   End Function
 

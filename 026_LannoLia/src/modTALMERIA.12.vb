@@ -13,15 +13,6 @@ Partial Public Module modTALMERIA
     'Declaração das variáveis do módulo
 
     '-------------------------------------------------------------------------'
-    'Funções da API para verificar se já está em execução outra instância
-
-    Private Declare Function OpenMutex Lib "kernel32" Alias "OpenMutexA" (ByVal dwDesiredAccess As Integer, ByVal bInheritHandle As Integer, ByVal lpName As String) As Integer
-
-    '-------------------------------------------------------------------------'
-    'Funções da API para envio de mensagens através de serviços de terminal
-    Private Declare Function WTSSendMessage Lib "Wtsapi32" Alias "WTSSendMessageA" (ByVal hServer As Integer, ByVal SessionId As Integer, ByVal pTitle As String, ByVal TitleLength As Integer, ByVal pMessage As String, ByVal MessageLength As Integer, ByVal style As Integer, ByVal timeout As Integer, ByRef pResponse As Integer, ByVal bWait As Integer) As Integer
-
-    '-------------------------------------------------------------------------'
     Private Sub zzzConfiguraPermissoes()
 
         Dim lngCount As Integer

@@ -338,7 +338,7 @@ Partial Public Module modTALMERIA
             supAtribuiPropriedade("SenhaProxy", supDescriptografaXOR(Trim(supRetornaValorEntradaINI(parINI, "PROXY", "SENHA", "")), supRetornaProxyUsuario()))
 
             If UCase(Trim(supRetornaValorEntradaINI(parINI, "OPCOES", "ImplementacaoDAO", "DAO"))) = "ADO" Then
-                DAOFactory.Implementation = DAOFactory.DAOImplementation.DAO46
+                DAOFactory.Implementation = DAOFactory.DAOImplementation.ADO
             End If
 
             ' Aumenta o nível de segurança do protocolo quando se usa o .NET

@@ -189,7 +189,7 @@ Parametro_nao_encontrado:
         ' SiglaSistema, so both must stay in step.
         Return GetSetting("Jalbenia\" & Left(glbGenericas.SiglaSistema, 2), parSecao, parChave, parValorPadrao)
     End Function
-    Public Function supRetornaErroTraduzido(parErro, Optional parEmbuteCodigo As Boolean = False) As String
+    Public Function supRetornaErroTraduzido(parErro As Object, Optional parEmbuteCodigo As Boolean = False) As String
         Return TALMERIA.supRetornaErroTraduzido(parErro)
     End Function
     Public Function supRetornaGUID(Optional parRemoveCaracteresEspeciais As Boolean = False) As String
@@ -297,11 +297,11 @@ Parametro_nao_encontrado:
     ''' <summary>
     ''' Names are stored upper-cased. Both Nothing and an empty string give the default.
     ''' </summary>
-    Public Function supRetornaPropriedade(parNome As String, parValorPadrao) As Object
+    Public Function supRetornaPropriedade(parNome As String, parValorPadrao As Object) As Object
         supRetornaPropriedade = glfPropriedades(UCase(parNome))
         If supRetornaPropriedade Is Nothing OrElse (TypeOf supRetornaPropriedade Is String AndAlso supRetornaPropriedade = String.Empty) Then supRetornaPropriedade = parValorPadrao
     End Function
-    Public Function supRetornaPropriedadeUsuario(parUsuario As Integer, parNome As String, parValorPadrao) As Object
+    Public Function supRetornaPropriedadeUsuario(parUsuario As Integer, parNome As String, parValorPadrao As Object) As Object
         ' User-specific keys are "<name>_<user>", so "Tema" for user 7 reads "TEMA_7".
         Return supRetornaPropriedade(parNome & "_" & parUsuario, parValorPadrao)
     End Function

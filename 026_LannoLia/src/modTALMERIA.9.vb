@@ -5,8 +5,6 @@ Imports VBLibrary
 
 Partial Public Module modTALMERIA
 
-    Private WithEvents TALMERIA As ISULIB
-
 
     Public Sub supTornaLabelTransparente(parForm As Object)
 

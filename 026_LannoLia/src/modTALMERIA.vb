@@ -300,7 +300,7 @@ Partial Public Module modTALMERIA
         Try
             Dim lstrClass As String
 
-            lstrClass = vbNullString
+            lstrClass = ""
             ' A null class name makes FindWindow match on the caption alone. In development mode
             ' with parModulo set, the result is True even when no window is found.
             Return FindWindow(lstrClass,

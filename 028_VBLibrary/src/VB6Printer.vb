@@ -138,18 +138,32 @@ Public Class VB6Printer
         End Get
     End Property
 
-    ''' <summary>Width of the page in twips.</summary>
-    Public ReadOnly Property Width As Single
+    ''' <summary>Width of the page in twips; setting it (or Height) picks a custom paper of that size.</summary>
+    Public Property Width As Single
         Get
             Return PageArea.Width * 14.4F
         End Get
+        Set(value As Single)
+            SetPaperSize(value, Height)
+        End Set
     End Property
 
-    Public ReadOnly Property Height As Single
+    Public Property Height As Single
         Get
             Return PageArea.Height * 14.4F
         End Get
+        Set(value As Single)
+            SetPaperSize(Width, value)
+        End Set
     End Property
+
+    Private Sub SetPaperSize(widthTwips As Single, heightTwips As Single)
+        If _settings.DefaultPageSettings.Landscape Then
+            _settings.DefaultPageSettings.PaperSize = New PaperSize("Custom", CInt(heightTwips / 14.4F), CInt(widthTwips / 14.4F))
+        Else
+            _settings.DefaultPageSettings.PaperSize = New PaperSize("Custom", CInt(widthTwips / 14.4F), CInt(heightTwips / 14.4F))
+        End If
+    End Sub
 
     Public ReadOnly Property TwipsPerPixelX As Single
         Get

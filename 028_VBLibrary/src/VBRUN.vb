@@ -50,6 +50,11 @@ Public Module VBRUN
         vbWhite = &HFFFFFF
     End Enum
 
+    Public Enum SystemColorConstants
+        vbButtonShadow = &H80000010
+        vb3DHighlight = &H80000014
+    End Enum
+
     Public Enum ComboBoxConstants
         vbComboDropdown = 0
         vbComboSimple = 1

@@ -6,6 +6,7 @@ Public Module XmlExtensions
     ''' Any exception, including one from a missing file, malformed XML or a Nothing doc, yields
     ''' False.
     ''' </summary>
+    <System.Runtime.CompilerServices.Extension>
     Public Function TryLoad(doc As XmlDocument, filename As String) As Boolean
         Try
             doc.Load(filename)
@@ -15,6 +16,7 @@ Public Module XmlExtensions
         End Try
     End Function
 
+    <System.Runtime.CompilerServices.Extension>
     Public Function TryLoadXml(doc As XmlDocument, xml As String) As Boolean
         Try
             doc.LoadXml(xml)

@@ -53,6 +53,11 @@ namespace iTextSharp.text.pdf
         {
             return new PdfStamper(reader, os, append);
         }
+
+        public static PdfStamper CreateSignature(PdfReader reader, Stream os, char pdfVersion)
+        {
+            return new PdfStamper(reader, os, false);
+        }
     }
 
     public class PdfSignatureAppearance
@@ -76,6 +81,7 @@ namespace iTextSharp.text.pdf
         internal Stream Output { get; private set; }
         internal bool Append { get; private set; }
 
+        public DateTime SignDate { get; set; }
         public string Reason { get; set; }
         public string Contact { get; set; }
         public string Location { get; set; }

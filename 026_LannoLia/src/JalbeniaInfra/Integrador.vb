@@ -366,7 +366,7 @@ Public Class Integrador
 
         ' This writes through the same Item(1) that zzzRetornaVersao reads from, so read and write
         ' see the same table.
-        lfAmbiente.Item(1).Executa(lcComando)
+        lfAmbiente.BancoDados(1).Executa(lcComando)
 
     End Sub
 
@@ -389,7 +389,7 @@ Public Class Integrador
         ' given name.
         lcComando = String.Format("SELECT nrVersao FROM ParametrosIntegracao WHERE nmServico = ""{0}""", Replace(parDestino, """", """"""))
         Dim lrParmVersao As VBLibrary.DAORecordset
-        lrParmVersao = lfAmbiente.Item(1).Consulta(lcComando)
+        lrParmVersao = lfAmbiente.BancoDados(1).Consulta(lcComando)
 
         If Not lrParmVersao.EOF Then
             ' A null value is kept distinct from a missing row: null gives 0, no row leaves -1.
