@@ -586,7 +586,7 @@ Public Class ProcessoControlador
     ''' <remarks>Retornará null caso exista alguma exceção no mapeamento.</remarks>
     Private Shared Function RetornaDTOProcesso(locProcesso As IXRORA.Dominio.Processo) As DTOProcesso
         Try
-            ' Optional values map through If(x, Nothing) and the Informado flags. A blank
+            ' Optional values map through If(x, 0) and the Informado flags. A blank
             ' NumeroPasta becomes 0 and a missing TipoPrefixoPasta becomes String.Empty.
             Dim lDTOProcessoRetorno As DTOProcesso = New DTOProcesso() With
             {
@@ -594,16 +594,16 @@ Public Class ProcessoControlador
                 .Assunto = If(locProcesso.AssuntoInformado, locProcesso.Assunto.Codigo, Nothing),
                 .Codigo = locProcesso.Codigo,
                 .CodigoProcessoOrigem = If(locProcesso.ProcessoOrigemInformado, locProcesso.ProcessoOrigem.Codigo, Nothing),
-                .CodigoProcessoSP = If(locProcesso.CodigoProcessoSP, Nothing),
+                .CodigoProcessoSP = If(locProcesso.CodigoProcessoSP, 0),
                 .DataDistribuicao = locProcesso.DataDistribuicao,
                 .DataInclusao = locProcesso.DataInclusao,
                 .Natureza = locProcesso.Natureza,
                 .NivelSigilo = If(locProcesso.NivelSigiloInformado, locProcesso.NivelSigilo.Identificador, Nothing),
                 .NrDistribuicao = locProcesso.NumeroDistribuicao,
-                .NrFolhas = If(locProcesso.NumeroFolhas, Nothing),
+                .NrFolhas = If(locProcesso.NumeroFolhas, 0),
                 .NrPasta = If(String.IsNullOrWhiteSpace(locProcesso.NumeroPasta), 0, locProcesso.NumeroPasta),
-                .NrSequenciaPasta = If(locProcesso.NumeroSequenciaPasta, Nothing),
-                .NrVolumes = If(locProcesso.NumeroVolumes, Nothing),
+                .NrSequenciaPasta = If(locProcesso.NumeroSequenciaPasta, 0),
+                .NrVolumes = If(locProcesso.NumeroVolumes, 0),
                 .Observacao = locProcesso.Observacoes,
                 .Orgao = locProcesso.Orgao,
                 .PrefixoPasta = If(locProcesso.TipoPrefixoPasta, String.Empty),
@@ -612,8 +612,8 @@ Public Class ProcessoControlador
                 .Situacao = locProcesso.Situacao,
                 .TipoAcao = locProcesso.TipoAcao,
                 .ValorCausa = locProcesso.ValorCausa,
-                .ValorPedidoCausa = If(locProcesso.ValorPedidoCausa, Nothing),
-                .ValorEstimado = If(locProcesso.ValorEstimado, Nothing),
+                .ValorPedidoCausa = If(locProcesso.ValorPedidoCausa, 0),
+                .ValorEstimado = If(locProcesso.ValorEstimado, 0),
                 .ValorSucumbenciaCalculado = locProcesso.ValorSucumbenciaCalculado,
                 .ValorSucumbenciaRecebido = locProcesso.ValorSucumbenciaRecebido,
                 .Vara = If(locProcesso.VaraInformada, locProcesso.Vara.Codigo, Nothing),

@@ -130,7 +130,7 @@ Public Class CertidaoDividaAtivaServico : Implements ICertidaoDividaAtivaServico
             Dim sql As String = "SELECT ID, ANO, NUMERO, ARQUIVO_PDF FROM CERTIDAO_DIVIDA_ATIVA WHERE ID IN (" & String.Join(",", listaCDAIDs) & ")"
             Dim daoRecordset As VBLibrary.DAORecordset = Nothing
 
-            If Not supCreateRecordset(sql, 512, Nothing, glbDataBaseODBC, TipoRecordset.daoSnapshot, glbPlataforma, daoRecordset) Then
+            If Not supCreateRecordset(sql, 512, Nothing, glbDataBaseODBC, TipoRecordset.RECORDSET_DYNASET, glbPlataforma, daoRecordset) Then
                 If Err IsNot Nothing Then
                     Throw New Exception(String.Format("Ocorreu um problema ao consultar os arquivos das Certidões de Dívida Ativa.{0}Exceção: {1}", Environment.NewLine, Err.Description))
                 Else
@@ -1257,7 +1257,7 @@ Public Class CertidaoDividaAtivaServico : Implements ICertidaoDividaAtivaServico
 
             Dim daoRecordset As VBLibrary.DAORecordset = Nothing
 
-            If Not supCreateRecordset($"SELECT ARQUIVO_PDF FROM CERTIDAO_DIVIDA_ATIVA WHERE ID = {idCertidao}", 512, Nothing, glbDataBaseODBC, TipoRecordset.daoSnapshot, glbPlataforma, daoRecordset) Then
+            If Not supCreateRecordset($"SELECT ARQUIVO_PDF FROM CERTIDAO_DIVIDA_ATIVA WHERE ID = {idCertidao}", 512, Nothing, glbDataBaseODBC, TipoRecordset.RECORDSET_DYNASET, glbPlataforma, daoRecordset) Then
                 Throw New Exception("Não foi possível adicionar o arquivo PDF da Certidão de Dívida Ativa.")
             End If
 
@@ -1572,7 +1572,7 @@ Public Class CertidaoDividaAtivaServico : Implements ICertidaoDividaAtivaServico
 
             If Not supCreateRecordset($"SELECT ARQUIVO_PDF FROM CERTIDAO_DIVIDA_ATIVA 
                     WHERE ANO = {pCDA.Ano}
-                    AND NUMERO = {pCDA.Numero}", 512, Nothing, glbDataBaseODBC, TipoRecordset.daoSnapshot, glbPlataforma, daoRecordset) Then
+                    AND NUMERO = {pCDA.Numero}", 512, Nothing, glbDataBaseODBC, TipoRecordset.RECORDSET_DYNASET, glbPlataforma, daoRecordset) Then
 
                 Throw New Exception("Não foi possível adicionar o arquivo PDF da Certidão de Dívida Ativa.")
             End If
@@ -1671,7 +1671,7 @@ Public Class CertidaoDividaAtivaServico : Implements ICertidaoDividaAtivaServico
 
                 Dim daoRecordset As VBLibrary.DAORecordset = Nothing
 
-                If Not supCreateRecordset($"SELECT ARQUIVO_PDF FROM CERTIDAO_DIVIDA_ATIVA WHERE ANO = {pCDA.Ano} AND NUMERO = {pCDA.Numero}", 512, Nothing, glbDataBaseODBC, TipoRecordset.daoSnapshot, glbPlataforma, daoRecordset) Then
+                If Not supCreateRecordset($"SELECT ARQUIVO_PDF FROM CERTIDAO_DIVIDA_ATIVA WHERE ANO = {pCDA.Ano} AND NUMERO = {pCDA.Numero}", 512, Nothing, glbDataBaseODBC, TipoRecordset.RECORDSET_DYNASET, glbPlataforma, daoRecordset) Then
                     Throw New Exception("Não foi possível adicionar o arquivo PDF da Certidão de Dívida Ativa.")
                 End If
 

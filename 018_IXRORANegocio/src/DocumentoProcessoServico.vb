@@ -49,7 +49,7 @@ Namespace IXRORA.Negocio
             If documento Is Nothing Then Throw New Exception("Não foi possível adicionar o documento do processo pois os dados estão vazios.")
 
             Dim rs As DAORecordset = Nothing
-            If Not supCreateRecordset("SELECT * FROM DocumentoProcesso WHERE 1 = 0", 512, Nothing, glbDataBaseODBC, TipoRecordset.daoSnapshot, glbPlataforma, rs) Then
+            If Not supCreateRecordset("SELECT * FROM DocumentoProcesso WHERE 1 = 0", 512, Nothing, glbDataBaseODBC, TipoRecordset.RECORDSET_DYNASET, glbPlataforma, rs) Then
                 Throw New Exception("Não foi possível adicionar o documento do processo.")
             End If
 
@@ -74,7 +74,7 @@ Namespace IXRORA.Negocio
             For Each documento In documentos
                 Dim rs As DAORecordset = Nothing
                 If Not supCreateRecordset($"SELECT cdProcesso, nrSequencia, sbDocumento FROM DocumentoProcesso WHERE cdProcesso = {documento.Processo.Codigo} AND nrSequencia = {documento.Sequencia}",
-                                          512, Nothing, glbDataBaseODBC, TipoRecordset.daoSnapshot, glbPlataforma, rs) Then
+                                          512, Nothing, glbDataBaseODBC, TipoRecordset.RECORDSET_DYNASET, glbPlataforma, rs) Then
                     Throw New Exception("Não foi possível atualizar os documentos do processo.")
                 End If
 

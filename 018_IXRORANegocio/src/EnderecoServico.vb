@@ -132,7 +132,7 @@ Public Class EnderecoServico
     Public Function ObterPeloCodigo(pCodigoPessoa As Integer) As List(Of Endereco) Implements IEnderecoServico.ObterPeloCodigo
         Dim rsTelefone As VBLibrary.DAORecordset = Nothing
         glbSQL = $"SELECT * FROM Endereco WHERE Endereco.cdPessoa = {pCodigoPessoa}"
-        If Not supConsultaSQL(glbSQL, MontagemCursor, glbDatabase, rsTelefone) Then
+        If Not supConsultaSQL(glbSQL, 512, glbDatabase, rsTelefone) Then
             If String.IsNullOrWhiteSpace(Err.Description) Then
                 Throw New Exception("Ocorreu um problema desconhecido ao carregar os dados da tabela Endereco.")
             Else
@@ -219,7 +219,7 @@ Public Class EnderecoServico
                     ORDER BY E.inTipoEndereco"
 
         Dim rsEnderecos As VBLibrary.DAORecordset = Nothing
-        If Not supConsultaSQL(sqlEnderecos, crOpenDynaset, glbDataBaseODBC, rsEnderecos) Then
+        If Not supConsultaSQL(sqlEnderecos, 512, glbDataBaseODBC, rsEnderecos) Then
             Throw New Exception("Não foi possível carregar os endereços da pessoa.")
         End If
 

@@ -13,7 +13,7 @@ Namespace IXRORA.Negocio
             If envio Is Nothing Then Throw New Exception("Não foi possível registrar o envio pois os dados estão vazios.")
 
             Dim rs As DAORecordset = Nothing
-            If Not supCreateRecordset("SELECT * FROM Envio WHERE 1 = 0", 512, Nothing, glbDataBaseODBC, TipoRecordset.daoSnapshot, glbPlataforma, rs) Then
+            If Not supCreateRecordset("SELECT * FROM Envio WHERE 1 = 0", 512, Nothing, glbDataBaseODBC, TipoRecordset.RECORDSET_DYNASET, glbPlataforma, rs) Then
                 Throw New Exception("Não foi possível registrar o envio.")
             End If
 

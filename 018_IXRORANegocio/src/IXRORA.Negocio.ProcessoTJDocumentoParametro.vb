@@ -64,7 +64,7 @@ Namespace IXRORA.Negocio
 
             ' A failed write throws instead of returning False, so callers of Adicionar only ever
             ' receive True.
-            If Not supExecutaSQL(query, glbNumberTimeoutQuery, glbDatabase) Then
+            If Not supExecutaSQL(query, 512, glbDatabase) Then
                 Throw New System.Exception("Ocorreu um problema ao gravar consulta")
             End If
             Return True
@@ -82,7 +82,7 @@ Namespace IXRORA.Negocio
 
             Try
 
-                If Not supConsultaSQL(String.Format("SELECT * FROM ProcessoTJDocumentoParametro WHERE Documento = {0}", pDocumento), glbNumberTimeoutQuery, glbDataBaseODBC, raProcessoTJDocumento) Then
+                If Not supConsultaSQL(String.Format("SELECT * FROM ProcessoTJDocumentoParametro WHERE Documento = {0}", pDocumento), 512, glbDataBaseODBC, raProcessoTJDocumento) Then
                     Throw New System.Exception(String.Format("Erro ao buscar lista de parâmetros do documento. {0}", Err.Description))
                 End If
 
@@ -121,7 +121,7 @@ Namespace IXRORA.Negocio
             Dim ProcessoTJ As ProcessoTJDocumentoParametro = Nothing
 
             Try
-                If Not supConsultaSQL(String.Format("SELECT * FROM ProcessoTJDocumentoParametro WHERE Documento = {0} and Nome = '{1}'", pDocumento, supDuplicaApostrofo(pNome)), glbNumberTimeoutQuery, glbDataBaseODBC, raProcessoTJDocumento) Then
+                If Not supConsultaSQL(String.Format("SELECT * FROM ProcessoTJDocumentoParametro WHERE Documento = {0} and Nome = '{1}'", pDocumento, supDuplicaApostrofo(pNome)), 512, glbDataBaseODBC, raProcessoTJDocumento) Then
                     Throw New System.Exception(String.Format("Erro ao buscar dados do parâmetro do documento: {0}", Err.Description))
                 End If
 

@@ -102,7 +102,7 @@ Namespace IXRORA.Negocio
                      pProcessoTJ.DataHora.ConvertDateTimeToDatabaseFormat(),
                      VB6Methods.IIf6(VB6Methods.IsNothing6(pProcessoTJ.Pagina), "Null", pProcessoTJ.Pagina),
                      VB6Methods.IIf6(VB6Methods.IsNothing6(pProcessoTJ.DocumentoPai), "Null", pProcessoTJ.DocumentoPai)
-                    ), glbNumberTimeoutQuery, glbDatabase) Then
+                    ), 512, glbDatabase) Then
                     Throw New System.Exception("Ocorreu um problema ao gravar dados do documento.")
                 End If
                 Return True
@@ -131,7 +131,7 @@ Namespace IXRORA.Negocio
 	                Numero = '{0}'
                     AND DataHora >= Convert( Date, {1} )
                 ORDER BY
-	                Documento DESC, CONVERT( Int, IsNull( Pagina, 0 ) ) DESC", supDuplicaApostrofo(pNumero), pDtReferencia.ConvertDateTimeToDatabaseFormat), glbNumberTimeoutQuery, glbDataBaseODBC, raProcessoTJDocumento) Then
+	                Documento DESC, CONVERT( Int, IsNull( Pagina, 0 ) ) DESC", supDuplicaApostrofo(pNumero), pDtReferencia.ConvertDateTimeToDatabaseFormat), 512, glbDataBaseODBC, raProcessoTJDocumento) Then
                     Throw New System.Exception(String.Format("Erro ao buscar lista de documentos da última consulta. {0}", Err.Description))
                 End If
 
@@ -182,10 +182,10 @@ Namespace IXRORA.Negocio
 
                 Dim raProcessoTJ As DAORecordset = Nothing
                 If Not supCreateRecordset(String.Format("SELECT * FROM ProcessoTJDocumento WHERE Numero = '{0}' AND Documento = {1}", supDuplicaApostrofo(pProcessoTJ.Numero), pProcessoTJ.Documento), _
-                           glbNumberTimeoutQuery, _
+                           512, _
                            glbDatabase, _
                            glbDataBaseODBC, _
-                           TipoRecordset.DAO_dbOpenDynaset, _
+                           TipoRecordset.RECORDSET_DYNASET, _
                            glbPlataforma, _
                            raProcessoTJ) Then
                     Throw New System.Exception("Não foi possível carregar documento de processo consultado diretamente no TJ.")
@@ -248,7 +248,7 @@ Namespace IXRORA.Negocio
                VB6Methods.IIf6(VB6Methods.IsNothing6(pProcessoTJ.DocumentoPai), "Null", pProcessoTJ.DocumentoPai),
                supDuplicaApostrofo(pProcessoTJ.Numero),
                pProcessoTJ.Documento
-                ), glbNumberTimeoutQuery, glbDatabase) Then
+                ), 512, glbDatabase) Then
                 Throw New System.Exception("Ocorreu um problema ao gravar dados do documento.")
             End If
             Return True

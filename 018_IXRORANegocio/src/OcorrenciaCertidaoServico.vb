@@ -10,7 +10,7 @@ Namespace IXRORA.Negocio
         ''' </summary>
         Public Shared Sub Adicionar(ocorrencias As IEnumerable(Of OcorrenciaCertidao))
             Dim rs As DAORecordset = Nothing
-            If Not supCreateRecordset("SELECT * FROM OcorrenciaCertidao WHERE 1 = 0", 512, Nothing, glbDataBaseODBC, TipoRecordset.daoSnapshot, glbPlataforma, rs) Then
+            If Not supCreateRecordset("SELECT * FROM OcorrenciaCertidao WHERE 1 = 0", 512, Nothing, glbDataBaseODBC, TipoRecordset.RECORDSET_DYNASET, glbPlataforma, rs) Then
                 Throw New Exception("Não foi possível registrar as ocorrências das certidões.")
             End If
 

@@ -19,7 +19,7 @@ Public Class TipoPessoaServico
     ''' </summary>
     Public Function ObterPelaDescricao(pDescricaoTipoPessoa As String) As TipoPessoa Implements ITipoPessoaServico.ObterPelaDescricao
         Dim rsTipoPessoa As VBLibrary.DAORecordset = Nothing
-        If Not supConsultaSQL(Me.MontaConsultaSQL(TipoConsulta.PorDescricao, pDescricaoTipoPessoa), MontagemCursor + UsoIndex, glbDataBaseODBC, rsTipoPessoa) Then
+        If Not supConsultaSQL(Me.MontaConsultaSQL(TipoConsulta.PorDescricao, pDescricaoTipoPessoa), 512, glbDataBaseODBC, rsTipoPessoa) Then
             ' Err is the VB error object left by the failed query call. Its description goes into
             ' the message when it has one.
             If Err() IsNot Nothing AndAlso Not String.IsNullOrWhiteSpace(Err.Description) Then
@@ -34,7 +34,7 @@ Public Class TipoPessoaServico
 
     Public Function ObterPeloCodigo(pCodigoTipoPessoa As Integer) As TipoPessoa Implements ITipoPessoaServico.ObterPeloCodigo
         Dim rsTipoPessoa As VBLibrary.DAORecordset = Nothing
-        If Not supConsultaSQL(Me.MontaConsultaSQL(TipoConsulta.PorCodigo, pCodigoTipoPessoa.ToString), MontagemCursor + UsoIndex, glbDataBaseODBC, rsTipoPessoa) Then
+        If Not supConsultaSQL(Me.MontaConsultaSQL(TipoConsulta.PorCodigo, pCodigoTipoPessoa.ToString), 512, glbDataBaseODBC, rsTipoPessoa) Then
             If Err() IsNot Nothing AndAlso Not String.IsNullOrWhiteSpace(Err.Description) Then
                 Throw New Exception($"Ocorreu um problema ao buscar os dados do Tipo de Pessoa. Detalhes: {Err.Description}")
             Else

@@ -29,7 +29,7 @@ Public Class WebServiceSAJServico
         Dim strNmPrefeitura As String = String.Empty
         Dim strQuery As String = String.Empty
 
-        RespErro = supCreateRecordset("SELECT NmPrefeitura FROM Parametros", 0, glbDatabase, glbDataBaseODBC, TipoRecordset.taSoLeitura, glbPlataforma, rs)
+        RespErro = supCreateRecordset("SELECT NmPrefeitura FROM Parametros", 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, rs)
 
         If RespErro = 0 Then
             If Not rs.EOF Then
@@ -45,7 +45,7 @@ Public Class WebServiceSAJServico
                 ' Both XMLs go inside single-quoted SQL literals, so apostrophes in them must pass
                 ' through supDuplicaApostrofo first.
                 strQuery += " VALUES (" & pcodigoProcesso & "," & pcodigoEnvio & ", '" & supDuplicaApostrofo(pXMLEnvio) & "' , '" & supDuplicaApostrofo(pXMLResposta) & "' , getdate())"
-                RespErro = supCreateRecordset(strQuery, 0 + 512, glbDatabase, glbDataBaseODBC, TipoRecordset.taReadWrite, glbPlataforma, rs)
+                RespErro = supCreateRecordset(strQuery, 0 + 512, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma, rs)
 
             End If
 

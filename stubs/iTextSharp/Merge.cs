@@ -42,7 +42,7 @@ namespace iTextSharp.text
         }
     }
 
-    public class Document
+    public partial class Document
     {
         public Document(Rectangle pageSize)
         {
@@ -216,18 +216,19 @@ namespace iTextSharp.text.pdf
             return int.Parse(length, CultureInfo.InvariantCulture);
         }
 
-        private void AddPages(string reference, string mediaBox, string resources)
+        private void AddPages(string reference, string mediaBox, string resources, string rotate = null)
         {
             var node = Object(PdfSyntax.Number(reference)).Text;
             mediaBox = PdfSyntax.Entry(node, "MediaBox") ?? mediaBox;
             resources = PdfSyntax.Entry(node, "Resources") ?? resources;
+            rotate = PdfSyntax.Entry(node, "Rotate") ?? rotate;
             if (Regex.IsMatch(node, @"/Type\s*/Pages\b"))
             {
                 foreach (Match kid in PdfSyntax.Reference.Matches(PdfSyntax.Entry(node, "Kids")))
-                    AddPages(kid.Value, mediaBox, resources);
+                    AddPages(kid.Value, mediaBox, resources, rotate);
                 return;
             }
-            _pages.Add(new PdfImportedPageSource { MediaBox = mediaBox ?? "[0 0 595 842]", Resources = resources ?? "<< >>", Contents = PdfSyntax.Entry(node, "Contents") });
+            _pages.Add(new PdfImportedPageSource { MediaBox = mediaBox ?? "[0 0 595 842]", Resources = resources ?? "<< >>", Contents = PdfSyntax.Entry(node, "Contents"), Rotate = rotate });
         }
     }
 
@@ -236,6 +237,7 @@ namespace iTextSharp.text.pdf
         public string MediaBox { get; set; }
         public string Resources { get; set; }
         public string Contents { get; set; }
+        public string Rotate { get; set; }
     }
 
     public class PdfTemplate
@@ -268,7 +270,7 @@ namespace iTextSharp.text.pdf
         }
     }
 
-    public class PdfWriter
+    public partial class PdfWriter
     {
         private readonly Document _document;
         private readonly Stream _output;
@@ -330,10 +332,12 @@ namespace iTextSharp.text.pdf
 
         internal bool NewPage()
         {
-            if (_content.Length == 0) return false;
+            var size = _pageSize ?? _document.PageSize;
+            _pageSize = _document.PageSize;
+            if (_content.Length == 0 && !_pageUsed) return false;
+            _pageUsed = false;
             var content = PdfSyntax.Latin1.GetBytes(_content.ToString());
             var contents = Add(Stream("<< /Length " + content.Length + " >>", content));
-            var size = _document.PageSize;
             _pages.Add(Add(PdfSyntax.Latin1.GetBytes(string.Format(CultureInfo.InvariantCulture,
                 "<< /Type /Page /Parent 2 0 R /MediaBox [{0} {1} {2} {3}] /Resources << /XObject << {4} >> >> /Contents {5} 0 R >>",
                 size.Left, size.Bottom, size.Right, size.Top, string.Join(" ", _xObjects.Select(n => "/Xf" + n + " " + n + " 0 R")), contents))));
@@ -347,7 +351,7 @@ namespace iTextSharp.text.pdf
             NewPage();
             if (_pages.Count == 0)
                 throw new IOException("The document has no pages.");
-            _objects[0] = PdfSyntax.Latin1.GetBytes("<< /Type /Catalog /Pages 2 0 R >>");
+            _objects[0] = PdfSyntax.Latin1.GetBytes("<< /Type /Catalog /Pages 2 0 R" + Names() + " >>");
             _objects[1] = PdfSyntax.Latin1.GetBytes("<< /Type /Pages /Kids [" + string.Join(" ", _pages.Select(n => n + " 0 R")) + "] /Count " + _pages.Count + " >>");
 
             var output = new MemoryStream();
