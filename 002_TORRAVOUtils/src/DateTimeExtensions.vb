@@ -3,7 +3,7 @@ Imports System.Runtime.CompilerServices
 
 ''' <summary>
 ''' Dates as SQL literals for the statements the services build: quoted, month first (the
-''' connection runs SET LANGUAGE us_english), and NULL where a nullable date has no value.
+''' connection runs SET LANGUAGE us_english), and NULL where a nullable date has no value (or holds Date.MinValue, a blank date).
 ''' </summary>
 Public Module DateTimeExtensions
 
@@ -14,7 +14,8 @@ Public Module DateTimeExtensions
 
     <Extension()>
     Public Function ConvertDateTimeToDatabaseFormat(value As Date?) As String
-        Return If(value.HasValue, value.Value.ConvertDateTimeToDatabaseFormat(), "NULL")
+        ' The screens send a blank date as Date.MinValue (frmProcesso's PreencheDTOProcesso): no date either.
+        Return If(value.HasValue AndAlso value.Value <> Date.MinValue, value.Value.ConvertDateTimeToDatabaseFormat(), "NULL")
     End Function
 
     ''' <summary>

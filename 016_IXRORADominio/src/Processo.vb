@@ -25,7 +25,7 @@ Public Class Processo
     Public Property NumeroFolhas As Integer?
     Public Property NumeroVolumes As Integer?
     Public Property NumeroPasta As String
-    Public Property NumeroSequenciaPasta As Integer?
+    Public Property NumeroSequenciaPasta As Double?  ' nrSeqPasta is a float column
     Public Property TipoPrefixoPasta As Integer?
     Public Property Observacoes As String
     Public Property UF As String

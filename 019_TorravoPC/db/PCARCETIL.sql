@@ -1830,6 +1830,105 @@ GO
 INSERT INTO TipoPessoa (inTipoPessoa, dsTipoPessoa) VALUES (15, 'Apelado')
 GO
 
+-- The settings of the program's spreadsheet reports (cdRelatorio 1 to 12, supXLSInicializaRelatorio): 1 to 3 of the
+-- first base, 4 to 12 as steps 5020201, 5020501, 5030400 and 5040600 insert them (Courier New 8, file RelNNNN.xls).
+INSERT INTO ParametrosRelatorio (cdRelatorio, nmRelatorio, tmLinha, nrLinhasPagina, nrColunas, inImpressaoGrade, inUsaTrueGrid,
+    dsTituloPrincipal, nmFonteTitulo, tmFonteTitulo, inAlinhamentoTitulo, nrLinhasAposTitulo, dsCabecalho1, nmFonteCabecalho1,
+    tmFonteCabecalho1, inAlinhamentoCabecalho1, nrLinhasAposCabecalho1, dsCabecalho2, nmFonteCabecalho2, tmFonteCabecalho2,
+    inAlinhamentoCabecalho2, nrLinhasAposCabecalho2, nmFonteDados, tmFonteDados, inSaidaPadrao, dsNomeArquivo, inAcentuacao,
+    inVisualizacao, inSaidaCriptografada, inImprimeRodape, dsTextoFinal)
+VALUES (1, 'Relação de Processos', 0, 0, 0, 'N', 'N', 'Relação de Processos', 'Courier New', 8, 0, 0, ' ', ' ', 0, 0, 0, ' ', ' ', 0, 0, 0,
+    'Courier New', 8, 2, 'Rel0001.xls', 0, 0, 0, -1, '')
+GO
+INSERT INTO ParametrosRelatorio (cdRelatorio, nmRelatorio, tmLinha, nrLinhasPagina, nrColunas, inImpressaoGrade, inUsaTrueGrid,
+    dsTituloPrincipal, nmFonteTitulo, tmFonteTitulo, inAlinhamentoTitulo, nrLinhasAposTitulo, dsCabecalho1, nmFonteCabecalho1,
+    tmFonteCabecalho1, inAlinhamentoCabecalho1, nrLinhasAposCabecalho1, dsCabecalho2, nmFonteCabecalho2, tmFonteCabecalho2,
+    inAlinhamentoCabecalho2, nrLinhasAposCabecalho2, nmFonteDados, tmFonteDados, inSaidaPadrao, dsNomeArquivo, inAcentuacao,
+    inVisualizacao, inSaidaCriptografada, inImprimeRodape, dsTextoFinal)
+VALUES (2, 'Custas por Processo', 0, 0, 0, 'N', 'N', 'Custas por Processo', 'Courier New', 8, 0, 0, ' ', ' ', 0, 0, 0, ' ', ' ', 0, 0, 0,
+    'Courier New', 8, 2, 'Rel0002.xls', 0, 0, 0, -1, '')
+GO
+INSERT INTO ParametrosRelatorio (cdRelatorio, nmRelatorio, tmLinha, nrLinhasPagina, nrColunas, inImpressaoGrade, inUsaTrueGrid,
+    dsTituloPrincipal, nmFonteTitulo, tmFonteTitulo, inAlinhamentoTitulo, nrLinhasAposTitulo, dsCabecalho1, nmFonteCabecalho1,
+    tmFonteCabecalho1, inAlinhamentoCabecalho1, nrLinhasAposCabecalho1, dsCabecalho2, nmFonteCabecalho2, tmFonteCabecalho2,
+    inAlinhamentoCabecalho2, nrLinhasAposCabecalho2, nmFonteDados, tmFonteDados, inSaidaPadrao, dsNomeArquivo, inAcentuacao,
+    inVisualizacao, inSaidaCriptografada, inImprimeRodape, dsTextoFinal)
+VALUES (3, 'Relação de Processos Enviados ao TJ', 0, 0, 0, 'N', 'N', 'Relação de Processos Enviados ao TJ', 'Courier New', 8, 0, 0, ' ', ' ', 0, 0, 0, ' ', ' ', 0, 0, 0,
+    'Courier New', 8, 2, 'Rel0003.xls', 0, 0, 0, -1, '')
+GO
+INSERT INTO ParametrosRelatorio (cdRelatorio, nmRelatorio, tmLinha, nrLinhasPagina, nrColunas, inImpressaoGrade, inUsaTrueGrid,
+    dsTituloPrincipal, nmFonteTitulo, tmFonteTitulo, inAlinhamentoTitulo, nrLinhasAposTitulo, dsCabecalho1, nmFonteCabecalho1,
+    tmFonteCabecalho1, inAlinhamentoCabecalho1, nrLinhasAposCabecalho1, dsCabecalho2, nmFonteCabecalho2, tmFonteCabecalho2,
+    inAlinhamentoCabecalho2, nrLinhasAposCabecalho2, nmFonteDados, tmFonteDados, inSaidaPadrao, dsNomeArquivo, inAcentuacao,
+    inVisualizacao, inSaidaCriptografada, inImprimeRodape, dsTextoFinal)
+VALUES (4, 'Relacão de Processos por Advogado', 0, 0, 0, 'N', 'N', 'Relacão de Processos por Advogado', 'Courier New', 8, 0, 0, ' ', ' ', 0, 0, 0, ' ', ' ', 0, 0, 0,
+    'Courier New', 8, 2, 'Rel0004.xls', 0, 0, 0, -1, '')
+GO
+INSERT INTO ParametrosRelatorio (cdRelatorio, nmRelatorio, tmLinha, nrLinhasPagina, nrColunas, inImpressaoGrade, inUsaTrueGrid,
+    dsTituloPrincipal, nmFonteTitulo, tmFonteTitulo, inAlinhamentoTitulo, nrLinhasAposTitulo, dsCabecalho1, nmFonteCabecalho1,
+    tmFonteCabecalho1, inAlinhamentoCabecalho1, nrLinhasAposCabecalho1, dsCabecalho2, nmFonteCabecalho2, tmFonteCabecalho2,
+    inAlinhamentoCabecalho2, nrLinhasAposCabecalho2, nmFonteDados, tmFonteDados, inSaidaPadrao, dsNomeArquivo, inAcentuacao,
+    inVisualizacao, inSaidaCriptografada, inImprimeRodape, dsTextoFinal)
+VALUES (5, 'Custas por Processos', 0, 0, 0, 'N', 'N', 'Custas por Processos', 'Courier New', 8, 0, 0, ' ', ' ', 0, 0, 0, ' ', ' ', 0, 0, 0,
+    'Courier New', 8, 2, 'Rel0005.xls', 0, 0, 0, -1, '')
+GO
+INSERT INTO ParametrosRelatorio (cdRelatorio, nmRelatorio, tmLinha, nrLinhasPagina, nrColunas, inImpressaoGrade, inUsaTrueGrid,
+    dsTituloPrincipal, nmFonteTitulo, tmFonteTitulo, inAlinhamentoTitulo, nrLinhasAposTitulo, dsCabecalho1, nmFonteCabecalho1,
+    tmFonteCabecalho1, inAlinhamentoCabecalho1, nrLinhasAposCabecalho1, dsCabecalho2, nmFonteCabecalho2, tmFonteCabecalho2,
+    inAlinhamentoCabecalho2, nrLinhasAposCabecalho2, nmFonteDados, tmFonteDados, inSaidaPadrao, dsNomeArquivo, inAcentuacao,
+    inVisualizacao, inSaidaCriptografada, inImprimeRodape, dsTextoFinal)
+VALUES (6, 'Relacão de Pessoas', 0, 0, 0, 'N', 'N', 'Relacão de Pessoas', 'Courier New', 8, 0, 0, ' ', ' ', 0, 0, 0, ' ', ' ', 0, 0, 0,
+    'Courier New', 8, 2, 'Rel0006.xls', 0, 0, 0, -1, '')
+GO
+INSERT INTO ParametrosRelatorio (cdRelatorio, nmRelatorio, tmLinha, nrLinhasPagina, nrColunas, inImpressaoGrade, inUsaTrueGrid,
+    dsTituloPrincipal, nmFonteTitulo, tmFonteTitulo, inAlinhamentoTitulo, nrLinhasAposTitulo, dsCabecalho1, nmFonteCabecalho1,
+    tmFonteCabecalho1, inAlinhamentoCabecalho1, nrLinhasAposCabecalho1, dsCabecalho2, nmFonteCabecalho2, tmFonteCabecalho2,
+    inAlinhamentoCabecalho2, nrLinhasAposCabecalho2, nmFonteDados, tmFonteDados, inSaidaPadrao, dsNomeArquivo, inAcentuacao,
+    inVisualizacao, inSaidaCriptografada, inImprimeRodape, dsTextoFinal)
+VALUES (7, 'Relação de Tabelas Gerais', 0, 0, 0, 'N', 'N', 'Relação de Tabelas Gerais', 'Courier New', 8, 0, 0, ' ', ' ', 0, 0, 0, ' ', ' ', 0, 0, 0,
+    'Courier New', 8, 2, 'Rel0007.xls', 0, 0, 0, -1, '')
+GO
+INSERT INTO ParametrosRelatorio (cdRelatorio, nmRelatorio, tmLinha, nrLinhasPagina, nrColunas, inImpressaoGrade, inUsaTrueGrid,
+    dsTituloPrincipal, nmFonteTitulo, tmFonteTitulo, inAlinhamentoTitulo, nrLinhasAposTitulo, dsCabecalho1, nmFonteCabecalho1,
+    tmFonteCabecalho1, inAlinhamentoCabecalho1, nrLinhasAposCabecalho1, dsCabecalho2, nmFonteCabecalho2, tmFonteCabecalho2,
+    inAlinhamentoCabecalho2, nrLinhasAposCabecalho2, nmFonteDados, tmFonteDados, inSaidaPadrao, dsNomeArquivo, inAcentuacao,
+    inVisualizacao, inSaidaCriptografada, inImprimeRodape, dsTextoFinal)
+VALUES (8, 'Relação de Tabelas de Localização', 0, 0, 0, 'N', 'N', 'Relação de Tabelas de Localização', 'Courier New', 8, 0, 0, ' ', ' ', 0, 0, 0, ' ', ' ', 0, 0, 0,
+    'Courier New', 8, 2, 'Rel0008.xls', 0, 0, 0, -1, '')
+GO
+INSERT INTO ParametrosRelatorio (cdRelatorio, nmRelatorio, tmLinha, nrLinhasPagina, nrColunas, inImpressaoGrade, inUsaTrueGrid,
+    dsTituloPrincipal, nmFonteTitulo, tmFonteTitulo, inAlinhamentoTitulo, nrLinhasAposTitulo, dsCabecalho1, nmFonteCabecalho1,
+    tmFonteCabecalho1, inAlinhamentoCabecalho1, nrLinhasAposCabecalho1, dsCabecalho2, nmFonteCabecalho2, tmFonteCabecalho2,
+    inAlinhamentoCabecalho2, nrLinhasAposCabecalho2, nmFonteDados, tmFonteDados, inSaidaPadrao, dsNomeArquivo, inAcentuacao,
+    inVisualizacao, inSaidaCriptografada, inImprimeRodape, dsTextoFinal)
+VALUES (9, 'Prontuário da Pessoa', 0, 0, 0, 'N', 'N', 'Prontuário da Pessoa', 'Courier New', 8, 0, 0, ' ', ' ', 0, 0, 0, ' ', ' ', 0, 0, 0,
+    'Courier New', 8, 2, 'Rel0009.xls', 0, 0, 0, -1, '')
+GO
+INSERT INTO ParametrosRelatorio (cdRelatorio, nmRelatorio, tmLinha, nrLinhasPagina, nrColunas, inImpressaoGrade, inUsaTrueGrid,
+    dsTituloPrincipal, nmFonteTitulo, tmFonteTitulo, inAlinhamentoTitulo, nrLinhasAposTitulo, dsCabecalho1, nmFonteCabecalho1,
+    tmFonteCabecalho1, inAlinhamentoCabecalho1, nrLinhasAposCabecalho1, dsCabecalho2, nmFonteCabecalho2, tmFonteCabecalho2,
+    inAlinhamentoCabecalho2, nrLinhasAposCabecalho2, nmFonteDados, tmFonteDados, inSaidaPadrao, dsNomeArquivo, inAcentuacao,
+    inVisualizacao, inSaidaCriptografada, inImprimeRodape, dsTextoFinal)
+VALUES (10, 'Prontuário do Processo', 0, 0, 0, 'N', 'N', 'Prontuário do Processo', 'Courier New', 8, 0, 0, ' ', ' ', 0, 0, 0, ' ', ' ', 0, 0, 0,
+    'Courier New', 8, 2, 'Rel0010.xls', 0, 0, 0, -1, '')
+GO
+INSERT INTO ParametrosRelatorio (cdRelatorio, nmRelatorio, tmLinha, nrLinhasPagina, nrColunas, inImpressaoGrade, inUsaTrueGrid,
+    dsTituloPrincipal, nmFonteTitulo, tmFonteTitulo, inAlinhamentoTitulo, nrLinhasAposTitulo, dsCabecalho1, nmFonteCabecalho1,
+    tmFonteCabecalho1, inAlinhamentoCabecalho1, nrLinhasAposCabecalho1, dsCabecalho2, nmFonteCabecalho2, tmFonteCabecalho2,
+    inAlinhamentoCabecalho2, nrLinhasAposCabecalho2, nmFonteDados, tmFonteDados, inSaidaPadrao, dsNomeArquivo, inAcentuacao,
+    inVisualizacao, inSaidaCriptografada, inImprimeRodape, dsTextoFinal)
+VALUES (11, 'Agenda de Compromissos', 0, 0, 0, 'N', 'N', 'Agenda de Compromissos', 'Courier New', 8, 0, 0, ' ', ' ', 0, 0, 0, ' ', ' ', 0, 0, 0,
+    'Courier New', 8, 2, 'Rel0011.xls', 0, 0, 0, -1, '')
+GO
+INSERT INTO ParametrosRelatorio (cdRelatorio, nmRelatorio, tmLinha, nrLinhasPagina, nrColunas, inImpressaoGrade, inUsaTrueGrid,
+    dsTituloPrincipal, nmFonteTitulo, tmFonteTitulo, inAlinhamentoTitulo, nrLinhasAposTitulo, dsCabecalho1, nmFonteCabecalho1,
+    tmFonteCabecalho1, inAlinhamentoCabecalho1, nrLinhasAposCabecalho1, dsCabecalho2, nmFonteCabecalho2, tmFonteCabecalho2,
+    inAlinhamentoCabecalho2, nrLinhasAposCabecalho2, nmFonteDados, tmFonteDados, inSaidaPadrao, dsNomeArquivo, inAcentuacao,
+    inVisualizacao, inSaidaCriptografada, inImprimeRodape, dsTextoFinal)
+VALUES (12, 'Andamentos Processuais', 0, 0, 0, 'N', 'N', 'Andamentos Processuais', 'Courier New', 8, 0, 0, ' ', ' ', 0, 0, 0, ' ', ' ', 0, 0, 0,
+    'Courier New', 8, 2, 'Rel0012.xls', 0, 0, 0, -1, '')
+GO
+
 -- The sample processo that the IXRORA platform start (stubs/IXRORAHost, "IXRORAHost.exe 1") prints: processo 1
 -- at órgão 1, its document 1 (a one-line PDF, document kind 3, intermediate petition) and the pending (status 1,
 -- not yet sent) intermediate petition 1 on that document, with the petition kind its foreign key asks for.

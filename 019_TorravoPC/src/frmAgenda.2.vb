@@ -313,7 +313,7 @@ Trata_Erro:
 
         ' Deletion passes three checks in order: form-level permission, menu authorization, then
         ' the diary authorization below.
-        If supPermiteExclusao(Me, , True) = False Then Exit Sub
+        If supPermiteExclusao(Me, False, True) = False Then Exit Sub
 
         If supVerificaAutorizacao(sbbButtonBar.Menu, "Exclui") = False Then Exit Sub
 

@@ -799,7 +799,7 @@ ERRO:
         modSUFORMS.frmCaminhoArquivo.Show(1)
         ' The dialog closed through OK when cmdOk is its active control. Only then is the chosen
         ' path taken.
-        If modSUFORMS.frmCaminhoArquivo.ActiveControl.hwnd = modSUFORMS.frmCaminhoArquivo.cmdOk.hwnd Then
+        If modSUFORMS.frmCaminhoArquivo.ActiveControl Is modSUFORMS.frmCaminhoArquivo.cmdOk Then
             mskCaminhoArqImportacao.Text = Trim(modSUFORMS.frmCaminhoArquivo.dirDiretorio.Path) & "\" & modSUFORMS.frmCaminhoArquivo.filArquivo.FileName
             supVoltaCampo(Me.mskCaminhoArqImportacao)
             ' An empty file name reopens the dialog. The nested call unloads it, hence the Exit

@@ -343,6 +343,142 @@ funImportaReg2_SP_Erro:
 
     End Function
 
+    ''' <summary>
+    ''' Imports the RJ return file (retexecfiscal&lt;município TJ&gt;_&lt;envio&gt;.txt): the shipment that
+    ''' frmGeraExecucaoFiscal.funGeraRJ wrote, fixed-width and typed in column 1, with the court's answer in
+    ''' each process record (type 2): process code (2, 10), vara (20, 5), distribuição ddmmyyyy (25, 8),
+    ''' número da distribuição (65, 20), cartório (85, 5) and a rejection message (90, 100). A process with a
+    ''' message is rejected and logged with its certificates; the others go through funAtualizaRetornoDoTJ,
+    ''' and each of their certificates gets its occurrence. The trailer (type 9) must count the records of
+    ''' types 2, 3 and 4 (2, 6 each). Each process is applied in its own transaction.
+    ''' </summary>
+    Public Function funAtualizaReg_RJ() As Boolean
+
+        On Error GoTo funAtualizaReg_RJ_Erro
+
+        Dim snpCertidao As DAORecordset
+        Dim locQtRegistros(4) As Integer
+        Dim locTipo As Short
+        ' Lines read: 0 means an empty file.
+        Dim locContador As Double
+
+        If Not funAbreArquivoLOG() Then
+            funAtualizaReg_RJ = False
+            Exit Function
+        End If
+
+        locTipoLeiaute = Enum_Leiaute.RJ
+
+        locArqEntradaTJ = FreeFile6(0)
+        FileOpen6(locArqEntradaTJ, mskCaminhoArqImportacao.Text, OpenMode.Input, OpenAccess.Default, OpenShare.Default, -1)
+
+        Do While Not EOF6(locArqEntradaTJ)
+
+            ' Padded to the layout's width, so short lines read blank fields.
+            locLinha = FileLineInput6(locArqEntradaTJ) & locVazio
+            locContador = locContador + 1
+            locTpRegistro = Val(Strings.Left(locLinha, 1))
+
+            Select Case locTpRegistro
+                Case 2
+                    locQtRegistros(2) = locQtRegistros(2) + 1
+                    locCdProcesso = Val(Mid(locLinha, 2, 10))
+                    locdtInclusao = Mid(locLinha, 12, 8)
+                    locCdVara = Val(Mid(locLinha, 20, 5))
+                    locDtDistribuicao = Trim(Mid(locLinha, 25, 8))
+                    locVlCausa = Val(Mid(locLinha, 33, 15)) / 100
+                    locMoeda = Val(Mid(locLinha, 48, 2))
+                    locQtUfir = Val(Mid(locLinha, 50, 15))
+                    locnrDistribuicao = Trim(Mid(locLinha, 65, 20))
+                    locnrCartorio = Val(Mid(locLinha, 85, 5))
+                    locMensagem = Trim(Mid(locLinha, 90, 100))
+
+                    If locMensagem <> "" Then
+                        subGravaLOGRetornoTJ()
+                        locMensagemProblemasAtualizacao = True
+                        subAtualizaProcessoRejeitado()
+                    ElseIf Not funAtualizaRetornoDoTJ() Then
+                        locMensagemProblemasAtualizacao = True
+                        subAtualizaProcessoRejeitado()
+                    Else
+                        glbSQL = "SELECT dtAnoCertidao, nrCertidao FROM Certidao WHERE cdProcesso = " & locCdProcesso
+                        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpCertidao) Then
+                            funAtualizaReg_RJ = False
+                            Exit Function
+                        End If
+                        Do Until snpCertidao.EOF
+                            If Not funGravaOcorrenciaCertidao(Now, snpCertidao("dtAnoCertidao").Value, _
+                                                              snpCertidao("nrCertidao").Value, _
+                                                              Mid(locDtDistribuicao, 5, 4), _
+                                                              locCdProcesso, _
+                                                              Now, locnrDistribuicao, "", _
+                                                              ModRotinas.enuOcorrenciaCertidao.ProcessoIncluidoFase, _
+                                                              "Processo enviado para ajuizamento", "M", glbDataBaseODBC) Then
+                                snpCertidao.Close()
+                                funAtualizaReg_RJ = False
+                                Exit Function
+                            End If
+                            snpCertidao.MoveNext()
+                        Loop
+                        snpCertidao.Close()
+                    End If
+
+                Case 3, 4
+                    locQtRegistros(locTpRegistro) = locQtRegistros(locTpRegistro) + 1
+
+                Case 9
+                    For locTipo = 2 To 4
+                        If Val(Mid(locLinha, 2 + (locTipo - 2) * 6, 6)) <> locQtRegistros(locTipo) Then
+                            subGravaLOGQtdeRegInvalido(locTipo)
+                            locMensagemProblemasAtualizacao = True
+                        End If
+                    Next
+            End Select
+
+        Loop
+
+        FileClose6(locArqEntradaTJ)
+        FileClose6(locArquivoLOG)
+        If locContador > 0 Then
+            If Not locMensagemProblemasAtualizacao Then
+                lblSituacao.Caption = "Atualização ocorrida com sucesso!"
+                Kill(locnomeArqLOG)
+            Else
+                lblSituacao.Caption = "Problemas na Atualização!"
+                If supFMsgBox("ATENÇÃO! Ocorreram problemas no arquivo de retorno do TJ. Um arquivo de LOG foi gerado com o nome " & _
+                    locnomeArqLOG & " no diretório " & App6.Path & ". Deseja abrir este arquivo agora?", _
+                    vbQuestion + vbYesNo, 0) = vbYes Then
+                    Screen6.MousePointer = vbHourglass
+                    funChamaAplicativoAssociado(Me, locnomeArqLOG, 0)
+                    Screen6.MousePointer = vbDefault
+                End If
+            End If
+        Else
+            supSMsgBox("O arquivo " & Mid(mskCaminhoArqImportacao.Text, InStrRev(mskCaminhoArqImportacao.Text, "\") + 1) & _
+                       " que está no diretório " & App6.Path & " está vazio!", vbExclamation)
+            lblSituacao.Caption = "Problemas na Atualização!"
+            Kill(locnomeArqLOG)
+        End If
+
+        locnomeArqLOG = ""
+        locMensagemProblemasAtualizacao = False
+
+        funAtualizaReg_RJ = True
+
+        Exit Function
+
+funAtualizaReg_RJ_Erro:
+        FileClose6(locArqEntradaTJ)
+        FileClose6(locArquivoLOG)
+        Select Case supVerificaErro(Err)
+            Case 1
+                Resume
+            Case 2
+                Call supLimpaForm(Me)
+                Screen6.MousePointer = vbDefault
+        End Select
+    End Function
+
     Public Function funVerificaRetorno(ByVal parRetorno As Integer) As Boolean
 
         'Esta rotina visa impedir que um arquivo ja importado

@@ -196,7 +196,7 @@ Partial Friend Class frmConsultaProcessos
         picCustas.Visible = False
         picAndamentos.Visible = False
 
-        supTabDialog(picTabs, locTabItens, 1)
+        supTabDialog(picTabs, locTabItens, 1, 0, 0)
         ' Tag records the tab number just passed to supTabDialog. Keep both values the same.
         picTabs.Tag = 1
 
@@ -325,7 +325,7 @@ TrataErro:
         picArgumentos.Visible = True
         picConsulta.Visible = False
 
-        supTabDialog(picTabs, locTabItens, 1)
+        supTabDialog(picTabs, locTabItens, 1, 0, 0)
         picTabs.Tag = 1
 
         trgPessoaOutras.Enabled = False
@@ -387,7 +387,7 @@ TrataErro:
 tratarErro:
         ' This handler runs when Kill fails, such as when a matching file is still open. Cancel is
         ' never set, so the form still closes and the remaining files stay on disk.
-        supSMsgBox("Feche o(s) arquivo(s) aberto(s) que estão anexado(s) ao processo antes de fechar a tela Anexa documentos! ")
+        supSMsgBox("Feche o(s) arquivo(s) aberto(s) que estão anexado(s) ao processo antes de fechar a tela Anexa documentos! ", vbOKOnly)
 
         Exit Sub
 
@@ -457,7 +457,7 @@ TrataErro:
             'Mensagem de erro se o campo for vazio
             If lblArea.Caption = "" Then
 
-                supSMsgBox("Área não cadastrada!")
+                supSMsgBox("Área não cadastrada!", vbOKOnly)
                 supVoltaCampo(mskCdArea)
 
                 Exit Sub
@@ -607,7 +607,7 @@ ConsultaAssunto:
             'Mensagem de erro se o campo for vazio
             If lblAssunto.Caption = "" Then
 
-                supSMsgBox("Assunto não cadastrado!")
+                supSMsgBox("Assunto não cadastrado!", vbOKOnly)
                 supVoltaCampo(mskcdAssunto)
 
             End If

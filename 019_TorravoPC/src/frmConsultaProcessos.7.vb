@@ -127,7 +127,7 @@ TrataErro:
                 Do While snpLocal.EOF = False
                     Call supXLSImprimeCelula(ProcuraTipoCustas(snpLocal("cdTipoCustas").Value), locLinha, 1, "E", 10)
                     Call supXLSAgrupaCelulas(locLinha, 1, locLinha, 3)
-                    Call supXLSImprimeCelula(If(IsNull(snpProcesso("vldasCustas").Value) = False, FormatCurrency(snpLocal("vldasCustas").Value), ""), locLinha, 5, "D", 10)
+                    Call supXLSImprimeCelula(If(IsNull(snpLocal("vldasCustas").Value) = False, FormatCurrency(snpLocal("vldasCustas").Value), ""), locLinha, 5, "D", 10)
                     Call supXLSAgrupaCelulas(locLinha, 5, locLinha, 7)
                     ' The total adds up the same vldasCustas field that is printed in the row.
                     sglTotal = sglTotal + snpLocal("vldasCustas").Value

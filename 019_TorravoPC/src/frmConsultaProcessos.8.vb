@@ -35,7 +35,7 @@ Partial Class frmConsultaProcessos
 
         Dim certidoes = ControladorCDA.ConsultarCDAsVinculadasAoProcesso(snpProcesso("cdProcesso").Value)
         Dim idsCertidao = certidoes.Keys
-        Dim certidoesDTO = ControladorCDA.ObterPeloId(idsCertidao)
+        Dim certidoesDTO = If(idsCertidao.Count > 0, ControladorCDA.ObterPeloId(idsCertidao), Enumerable.Empty(Of DTOCertidaoDividaAtiva)())
 
 
         supXLSPulaLinha(2, locLinha)

@@ -75,11 +75,10 @@ Partial Friend Class frmConsultaProcessos
 	''' </summary>
 	Private locProcessosJuntados() As typProcessosJuntados
     ''' <summary>
-    ''' StringBuilder fields start as Nothing. Append or ToString before a New has run throws
-    ''' NullReferenceException.
+    ''' The conditions and the statement that the searches and the print build; each run clears them first.
     ''' </summary>
-    Private locCondicoes As StringBuilder
-	Private locSentenca As StringBuilder
+    Private locCondicoes As New StringBuilder
+	Private locSentenca As New StringBuilder
 
     ''' <summary>
     ''' Global. is needed for the same reason as _controlador: a bare PC would resolve to

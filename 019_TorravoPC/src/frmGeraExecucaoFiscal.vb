@@ -190,6 +190,353 @@ trata_erro:
         VB6FileMethods.FilePrintLine6(locNomeArquivoLog, locMensagemLog)
     End Sub
 
+    ''' <summary>
+    ''' Starts a shipment for funGeraSP and funGeraRJ: takes the next shipment number, clears the totals that
+    ''' cmdGrava_Click writes to Envio and opens the generation log (App6.Path\envioNNNNNN.log) that the two
+    ''' error helpers print to.
+    ''' </summary>
+    Private Sub subIniciaGeracao()
+        locproxcdEnvio = ProxSequencia()
+        locProcessoInicial = 0
+        locProcessoFinal = 0
+        locTotalProcessos = 0
+        locTotalExecutados = 0
+        locTotalCertidoes = 0
+        locTotalDividaAvulsa = 0
+        locContagemBarra = 0
+        locLOGErroGERADO = False
+
+        locPath = App6.Path & If(Strings.Right(App6.Path, 1) = "\", "", "\")
+        locnomeArqLOG = locPath & "envio" & Format6(locproxcdEnvio, "000000") & ".log"
+        locNomeArquivoLog = FreeFile6(0)
+        FileOpen6(locNomeArquivoLog, locnomeArqLOG, OpenMode.Output)
+        FilePrintLine6(locNomeArquivoLog, "ATENÇÃO: Os processos abaixo não foram gerados no envio " & locproxcdEnvio & " ao TJ")
+        FilePrintLine6(locNomeArquivoLog, "----------------------------------------------------------------------------------------------")
+        FilePrintLine6(locNomeArquivoLog, "")
+    End Sub
+
+    ''' <summary>
+    ''' Counts the generated process at locContador into the shipment's totals and its first and last codes.
+    ''' </summary>
+    Private Sub subContaProcessoGerado(ByVal parQtExecutados As Integer, ByVal parQtCertidoes As Integer, ByVal parQtDividaAvulsa As Integer)
+        Dim vcdProcesso As Integer = locProcesso(locContador).cdProcesso
+
+        If locProcessoInicial = 0 Or vcdProcesso < locProcessoInicial Then locProcessoInicial = vcdProcesso
+        If vcdProcesso > locProcessoFinal Then locProcessoFinal = vcdProcesso
+        locTotalProcessos = locTotalProcessos + 1
+        locTotalExecutados = locTotalExecutados + parQtExecutados
+        locTotalCertidoes = locTotalCertidoes + parQtCertidoes
+        locTotalDividaAvulsa = locTotalDividaAvulsa + parQtDividaAvulsa
+    End Sub
+
+    ''' <summary>
+    ''' RJ layout: App6.Path\execfiscal&lt;município TJ&gt;_&lt;envio&gt;.txt, one fixed-width record a line, its type in
+    ''' column 1 (position, length). 1 header: município TJ (2, 5), CNPJ do autor (7, 14), prefeitura (21, 60),
+    ''' ano do protocolo (81, 4), envio (85, 6), data ddmmyyyy (91, 8). 2 processo: código (2, 10), inclusão
+    ''' ddmmyyyy (12, 8), the court's vara (20, 5) and distribuição ddmmyyyy (25, 8) left blank, valor da
+    ''' causa em centavos (33, 15), moeda 01 = real (48, 2), UFIR (50, 15), the court's número da distribuição
+    ''' (65, 20), cartório (85, 5) and mensagem (90, 100) left blank: frmAtualizaEntradaTJ.funAtualizaReg_RJ
+    ''' reads them from the return file. 3 executado: processo (2, 10), nome (12, 60), CPF (72, 11), CNPJ
+    ''' (83, 14), RG (97, 10), órgão (107, 10), pai (117, 60), mãe (177, 60), nascimento (237, 8), naturalidade
+    ''' (245, 2), tipo de logradouro TJ (247, 3), logradouro (250, 60), número (310, 10), complemento (320, 30),
+    ''' bairro (350, 40), município TJ (390, 40), CEP (430, 8), UF (438, 2). 4 certidão: processo (2, 10),
+    ''' número (12, 10), ano (22, 4), valor em centavos (26, 15), natureza = dívida TJ (41, 3), inscrição
+    ''' (44, 20), devedor (64, 60), then the property: tipo de logradouro (124, 3), logradouro (127, 60), número
+    ''' (187, 10), complemento (197, 30), bairro (227, 40), município TJ (267, 40), UF (307, 2). 9 trailer:
+    ''' how many records of types 2, 3 and 4 (2, 6 each). A process without executado, address or certificate
+    ''' is not written: it goes to the log and is flagged rejected on generation.
+    ''' </summary>
+    Private Function funGeraRJ() As Boolean
+        On Error GoTo trata_erro
+
+        Dim vArquivo As Integer
+        Dim vRegistros As String
+        Dim vQtExecutados As Integer
+        Dim vQtCertidoes As Integer
+        Dim vQtDividaAvulsa As Integer
+        Dim vQtTipo2 As Integer
+        Dim vQtTipo3 As Integer
+        Dim vQtTipo4 As Integer
+        Dim vCPF As String
+        Dim vCNPJ As String
+
+        funGeraRJ = False
+
+        subMontaSQLMunicipioTJ()
+        subMontaSQLCNPJPrefeitura()
+        If snpMunicipioTJ.EOF Or snpCNPJPrefeitura.EOF Then
+            supSMsgBox("Falta Customizar o Município Padrão e o Autor Padrão!", vbExclamation)
+            snpMunicipioTJ.Close()
+            snpCNPJPrefeitura.Close()
+            Exit Function
+        End If
+
+        subIniciaGeracao()
+
+        locNomeArquivo = "execfiscal" & snpMunicipioTJ("cdMunicipioTJ").Value & "_" & Format6(locproxcdEnvio, "000") & ".txt"
+        locArquivoExecFiscal = locPath & locNomeArquivo
+        vArquivo = FreeFile6(0)
+        FileOpen6(vArquivo, locArquivoExecFiscal, OpenMode.Output)
+
+        FilePrintLine6(vArquivo, "1" & funFormata(snpMunicipioTJ("cdMunicipioTJ").Value, "N", 5) _
+                                 & funFormata(snpCNPJPrefeitura("nrCnpjCpf").Value, "N", 14) _
+                                 & funFormata(funProcuraPrefeitura(), "A", 60) _
+                                 & funFormata(cmbAnoProtocolo.Text, "N", 4) _
+                                 & funFormata(locproxcdEnvio, "N", 6) _
+                                 & Format6(Now, "ddmmyyyy"))
+
+        For locContador = 1 To VB6ArrayMethods.UBound6(locProcesso, 1)
+            If locProcesso(locContador).inSelecionado = True Then
+                locContagemBarra = locContagemBarra + 1
+                prgBarra.Value = locContagemBarra
+
+                subMontaSQLProcesso()
+                vRegistros = "2" & funFormata(snpProcesso("cdProcesso").Value, "N", 10) _
+                                 & Replace(locProcesso(locContador).dtInclusao, "/", "") _
+                                 & funFormata("", "N", 5) & funFormata("", "A", 8) _
+                                 & funFormata(Math.Round(CDbl(If(IsNull(snpProcesso("vlCausa")), 0, snpProcesso("vlCausa").Value)) * 100), "N", 15) _
+                                 & "01" & funFormata("", "N", 15) _
+                                 & funFormata("", "A", 20) & funFormata("", "N", 5) & funFormata("", "A", 100)
+
+                'Executados, todos, com o endereço
+                subMontaSQLProcesso_Endereco("2, 15", False)
+                vQtExecutados = 0
+                Do While Not snpProcesso_Pessoa_Endereco.EOF
+                    If IsNull(snpProcesso_Pessoa_Endereco("nmLogradouro")) Or IsNull(snpProcesso_Pessoa_Endereco("cdMunicipioTJ")) Then
+                        Exit Do
+                    End If
+                    If snpProcesso_Pessoa_Endereco("inNaturezaJuridica").Value & "" = "J" Then
+                        vCPF = ""
+                        vCNPJ = snpProcesso_Pessoa_Endereco("nrCnpjCpf").Value & ""
+                    Else
+                        vCPF = snpProcesso_Pessoa_Endereco("nrCnpjCpf").Value & ""
+                        vCNPJ = ""
+                    End If
+                    vRegistros = vRegistros & vbNewLine & "3" & funFormata(snpProcesso("cdProcesso").Value, "N", 10) _
+                        & funFormata(snpProcesso_Pessoa_Endereco("nmPessoa").Value, "A", 60) _
+                        & funFormata(vCPF, "N", 11) & funFormata(vCNPJ, "N", 14) _
+                        & funFormata(funFormataIdentidade(snpProcesso_Pessoa_Endereco("nrIdentidade").Value & ""), "N", 10) _
+                        & funFormata(snpProcesso_Pessoa_Endereco("nmOrgaoIdentidade").Value, "A", 10) _
+                        & funFormata(snpProcesso_Pessoa_Endereco("nmPai").Value, "A", 60) _
+                        & funFormata(snpProcesso_Pessoa_Endereco("nmMae").Value, "A", 60) _
+                        & funFormata(If(IsNull(snpProcesso_Pessoa_Endereco("dtNascimento")), "", Format6(snpProcesso_Pessoa_Endereco("dtNascimento").Value, "ddmmyyyy")), "A", 8) _
+                        & funFormata(snpProcesso_Pessoa_Endereco("sgEstadoNaturalidade").Value, "A", 2) _
+                        & funFormata(snpProcesso_Pessoa_Endereco("cdTpLogradouroTJ").Value, "N", 3) _
+                        & funFormata(snpProcesso_Pessoa_Endereco("nmLogradouro").Value, "A", 60) _
+                        & funFormata(snpProcesso_Pessoa_Endereco("nrImovel").Value, "A", 10) _
+                        & funFormata(snpProcesso_Pessoa_Endereco("dsComplemento").Value, "A", 30) _
+                        & funFormata(snpProcesso_Pessoa_Endereco("nmBairro").Value, "A", 40) _
+                        & funFormata(snpProcesso_Pessoa_Endereco("cdMunicipioTJ").Value, "A", 40) _
+                        & funFormata(snpProcesso_Pessoa_Endereco("cdCep").Value, "N", 8) _
+                        & funFormata(snpProcesso_Pessoa_Endereco("sgUf").Value, "A", 2)
+                    vQtExecutados = vQtExecutados + 1
+                    snpProcesso_Pessoa_Endereco.MoveNext()
+                Loop
+
+                ' Stopped before the end: that executado has no address.
+                If vQtExecutados = 0 Or Not snpProcesso_Pessoa_Endereco.EOF Then
+                    If snpProcesso_Pessoa_Endereco.EOF Then
+                        locMensagemLog = "Processo " & locProcesso(locContador).cdProcesso & ": não há executado no processo."
+                    Else
+                        locMensagemLog = "Processo " & locProcesso(locContador).cdProcesso & ": executado " & snpProcesso_Pessoa_Endereco("nmPessoa").Value & " sem endereço."
+                    End If
+                    snpProcesso_Pessoa_Endereco.Close()
+                    snpProcesso.Close()
+                    If Not funGeraRJ_DadosProcessoComErro() Then GoTo fecha_arquivos
+                    Continue For
+                End If
+                snpProcesso_Pessoa_Endereco.Close()
+
+                'Certidões, com o imóvel de cada inscrição
+                subMontaSQLProcesso_Certidao()
+                vQtCertidoes = 0
+                vQtDividaAvulsa = 0
+                Do While Not snpProcesso_Certidao.EOF
+                    subMontaSQLProcesso_Certidao_Imovel()
+                    vRegistros = vRegistros & vbNewLine & "4" & funFormata(snpProcesso("cdProcesso").Value, "N", 10) _
+                        & funFormata(snpProcesso_Certidao("nrCertidao").Value, "N", 10) _
+                        & funFormata(snpProcesso_Certidao("dtAnoCertidao").Value, "N", 4) _
+                        & funFormata(Math.Round(CDbl(snpProcesso_Certidao("vlrDebito").Value) * 100), "N", 15) _
+                        & funFormata(snpProcesso_Certidao("cdDividaTJ").Value, "N", 3) _
+                        & funFormata(snpProcesso_Certidao("nrCadastro").Value, "A", 20) _
+                        & funFormata(snpProcesso_Certidao("nmPessoa").Value, "A", 60)
+                    If Not snpProcesso_Certidao_Imovel.EOF Then
+                        vRegistros = vRegistros & funFormata(snpProcesso_Certidao_Imovel("cdTpLogradouroTJ").Value, "N", 3) _
+                            & funFormata(snpProcesso_Certidao_Imovel("nmLogradouro").Value, "A", 60) _
+                            & funFormata(snpProcesso_Certidao_Imovel("nrImovel").Value, "A", 10) _
+                            & funFormata(snpProcesso_Certidao_Imovel("dsComplEndereco").Value, "A", 30) _
+                            & funFormata(snpProcesso_Certidao_Imovel("nmBairro").Value, "A", 40) _
+                            & funFormata(snpProcesso_Certidao_Imovel("cdMunicipioTJ").Value, "A", 40) _
+                            & funFormata(snpProcesso_Certidao_Imovel("sgUf").Value, "A", 2)
+                    End If
+                    snpProcesso_Certidao_Imovel.Close()
+                    ' Debts of neither a property (1) nor an establishment (2) count as "dívida avulsa".
+                    If snpProcesso_Certidao("cdTipoCadastro").Value <> 1 And snpProcesso_Certidao("cdTipoCadastro").Value <> 2 Then
+                        vQtDividaAvulsa = vQtDividaAvulsa + 1
+                    End If
+                    vQtCertidoes = vQtCertidoes + 1
+                    snpProcesso_Certidao.MoveNext()
+                Loop
+                snpProcesso_Certidao.Close()
+                snpProcesso.Close()
+
+                If vQtCertidoes = 0 Then
+                    locMensagemLog = "Processo " & locProcesso(locContador).cdProcesso & ": não há certidão no processo."
+                    If Not funGeraRJ_DadosProcessoComErro() Then GoTo fecha_arquivos
+                    Continue For
+                End If
+
+                FilePrintLine6(vArquivo, vRegistros)
+                vQtTipo2 = vQtTipo2 + 1
+                vQtTipo3 = vQtTipo3 + vQtExecutados
+                vQtTipo4 = vQtTipo4 + vQtCertidoes
+                subContaProcessoGerado(vQtExecutados, vQtCertidoes, vQtDividaAvulsa)
+            End If
+        Next locContador
+
+        FilePrintLine6(vArquivo, "9" & funFormata(vQtTipo2, "N", 6) & funFormata(vQtTipo3, "N", 6) & funFormata(vQtTipo4, "N", 6))
+        locNomeArquivoGeradoMensagem = locNomeArquivoGeradoMensagem & ", " & locNomeArquivo
+        funGeraRJ = True
+
+fecha_arquivos:
+        FileClose6(vArquivo)
+        FileClose6(locNomeArquivoLog)
+        snpMunicipioTJ.Close()
+        snpCNPJPrefeitura.Close()
+        Exit Function
+
+trata_erro:
+        Screen6.MousePointer = MousePointerConstants.vbDefault
+        Select Case supVerificaErro(Err)
+            Case 1
+                Resume Next
+            Case 2
+                FileClose6(vArquivo)
+                FileClose6(locNomeArquivoLog)
+                supLimpaForm(Me)
+                Exit Function
+        End Select
+    End Function
+
+    ''' <summary>
+    ''' SP layout: App6.Path\exfiscal&lt;envio&gt;.txt, one line a process of bracketed fields, the first three as
+    ''' the court's exprod.txt return gives them back (frmAtualizaEntradaTJ.funAtualizaReg_SP): [ano e número da
+    ''' primeira certidão][código do processo SP][ano do protocolo][valor da causa, the sum of the
+    ''' certificates], then the principal executado [nome][CPF/CNPJ][RG][logradouro][número][complemento]
+    ''' [bairro][município TJ][CEP][UF] and [CNPJ do autor]. A process without SP code, certificate or
+    ''' executado is only logged.
+    ''' </summary>
+    Private Function funGeraSP() As Boolean
+        On Error GoTo trata_erro
+
+        Dim vArquivo As Integer
+        Dim vLinha As String
+        Dim vVlCausa As Double
+        Dim vQtCertidoes As Integer
+        Dim vQtDividaAvulsa As Integer
+
+        funGeraSP = False
+
+        subMontaSQLCNPJPrefeitura()
+        If snpCNPJPrefeitura.EOF Then
+            supSMsgBox("Falta Customizar o Autor Padrão!", vbExclamation)
+            snpCNPJPrefeitura.Close()
+            Exit Function
+        End If
+
+        subIniciaGeracao()
+
+        locNomeArquivo = "exfiscal" & Format6(locproxcdEnvio, "000000") & ".txt"
+        locArquivoExecFiscal = locPath & locNomeArquivo
+        vArquivo = FreeFile6(0)
+        FileOpen6(vArquivo, locArquivoExecFiscal, OpenMode.Output)
+
+        For locContador = 1 To VB6ArrayMethods.UBound6(locProcesso, 1)
+            If locProcesso(locContador).inSelecionado = True Then
+                locContagemBarra = locContagemBarra + 1
+                prgBarra.Value = locContagemBarra
+
+                subMontaSQLProcesso()
+                If IsNull(snpProcesso("cdProcessoSP")) Then
+                    locMensagemLog = "Processo " & locProcesso(locContador).cdProcesso & ": sem número de processo SP."
+                    snpProcesso.Close()
+                    funGeraSP_DadosProcessoComErro()
+                    Continue For
+                End If
+
+                subMontaSQLProcesso_Certidao()
+                If snpProcesso_Certidao.EOF Then
+                    locMensagemLog = "Processo " & locProcesso(locContador).cdProcesso & ": não há certidão no processo."
+                    snpProcesso_Certidao.Close()
+                    snpProcesso.Close()
+                    funGeraSP_DadosProcessoComErro()
+                    Continue For
+                End If
+                vLinha = "[" & snpProcesso_Certidao("dtAnoCertidao").Value & snpProcesso_Certidao("nrCertidao").Value & "]" _
+                       & "[" & snpProcesso("cdProcessoSP").Value & "][" & cmbAnoProtocolo.Text & "]"
+                vQtCertidoes = 0
+                vQtDividaAvulsa = 0
+                Do While Not snpProcesso_Certidao.EOF
+                    If snpProcesso_Certidao("cdTipoCadastro").Value <> 1 And snpProcesso_Certidao("cdTipoCadastro").Value <> 2 Then
+                        vQtDividaAvulsa = vQtDividaAvulsa + 1
+                    End If
+                    vQtCertidoes = vQtCertidoes + 1
+                    snpProcesso_Certidao.MoveNext()
+                Loop
+                snpProcesso_Certidao.Close()
+
+                subMontaSQLProcesso_Certidao_TJSP()
+                vVlCausa = 0
+                Do While Not snpProcesso_Certidao_TJSP.EOF
+                    vVlCausa = vVlCausa + CDbl(snpProcesso_Certidao_TJSP("vlrDebito").Value)
+                    snpProcesso_Certidao_TJSP.MoveNext()
+                Loop
+                snpProcesso_Certidao_TJSP.Close()
+
+                subMontaSQLProcesso_Endereco()
+                If snpProcesso_Pessoa_Endereco.EOF Then
+                    locMensagemLog = "Processo " & locProcesso(locContador).cdProcesso & ": não há executado principal no processo."
+                    snpProcesso_Pessoa_Endereco.Close()
+                    snpProcesso.Close()
+                    funGeraSP_DadosProcessoComErro()
+                    Continue For
+                End If
+                vLinha = vLinha & "[" & Format6(vVlCausa, "0.00") & "]" _
+                       & "[" & Trim(snpProcesso_Pessoa_Endereco("nmPessoa").Value & "") & "][" & snpProcesso_Pessoa_Endereco("nrCnpjCpf").Value & "]" _
+                       & "[" & funFormataIdentidade(snpProcesso_Pessoa_Endereco("nrIdentidade").Value & "") & "]" _
+                       & "[" & Trim(snpProcesso_Pessoa_Endereco("nmLogradouro").Value & "") & "][" & Trim(snpProcesso_Pessoa_Endereco("nrImovel").Value & "") & "]" _
+                       & "[" & Trim(snpProcesso_Pessoa_Endereco("dsComplemento").Value & "") & "][" & Trim(snpProcesso_Pessoa_Endereco("nmBairro").Value & "") & "]" _
+                       & "[" & snpProcesso_Pessoa_Endereco("cdMunicipioTJ").Value & "][" & snpProcesso_Pessoa_Endereco("cdCep").Value & "]" _
+                       & "[" & snpProcesso_Pessoa_Endereco("sgUf").Value & "][" & snpCNPJPrefeitura("nrCnpjCpf").Value & "]"
+                snpProcesso_Pessoa_Endereco.Close()
+                snpProcesso.Close()
+
+                FilePrintLine6(vArquivo, vLinha)
+                subContaProcessoGerado(1, vQtCertidoes, vQtDividaAvulsa)
+            End If
+        Next locContador
+
+        locNomeArquivoGeradoMensagem = locNomeArquivoGeradoMensagem & ", " & locNomeArquivo
+        funGeraSP = True
+
+        FileClose6(vArquivo)
+        FileClose6(locNomeArquivoLog)
+        snpCNPJPrefeitura.Close()
+        Exit Function
+
+trata_erro:
+        Screen6.MousePointer = MousePointerConstants.vbDefault
+        Select Case supVerificaErro(Err)
+            Case 1
+                Resume Next
+            Case 2
+                FileClose6(vArquivo)
+                FileClose6(locNomeArquivoLog)
+                supLimpaForm(Me)
+                Exit Function
+        End Select
+    End Function
+
     Public Function funFormata(ByVal texto As Object, ByRef formato As String, ByVal tamanho As Short, Optional ByVal emNulo As String = "") As String
         ' ----------------------------------------
         '   FUNÇÃO PRIVADA
@@ -800,7 +1147,7 @@ trata_erro:
 
         Dim vContadorTotal As Integer
 
-        If Not supPermiteGravacao(Me) Then
+        If Not supPermiteGravacao(Me, False, True) Then
             Exit Sub
         End If
 

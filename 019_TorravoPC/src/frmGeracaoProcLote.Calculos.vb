@@ -524,8 +524,8 @@ Erro_funVerificaPessoaOutras:
         supVoltaCampo(mskcdOrgao)
 
         ' If nothing is chosen in the lookup, the field keeps its value.
-        If Not String.IsNullOrEmpty(DirectCast(glbItemSelect, String)) Then
-            mskcdOrgao.Text = DirectCast(glbItemSelect, String)
+        If Not String.IsNullOrEmpty(CStr(glbItemSelect)) Then
+            mskcdOrgao.Text = CStr(glbItemSelect)
             ' Tab moves focus out, which fires Leave and fills the description.
             modRotinas.SendKeys("{Tab}", False)
         End If

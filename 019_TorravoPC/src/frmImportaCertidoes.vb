@@ -42,25 +42,25 @@ Private Sub txtCaminhoArqImportacao_ClickButton() Handles txtCaminhoArqImportaca
 	'--------------------------------------------------------------------------------------------------------------------------------------------
 	' CAMINHO DO ARQUIVO
 	'--------------------------------------------------------------------------------------------------------------------------------------------
-	Load6(frmCaminhoArquivo)
+	Load6(modSUFORMS.frmCaminhoArquivo)
 	' Lists only files with the expected prefix and extension. Length and date are checked later,
 	' on Leave.
-	CObj(frmCaminhoArquivo).filArquivo.Pattern = "Cert*.txt"
-	frmCaminhoArquivo.Caption = "Localização do arquivo de certidões"
-	CObj(frmCaminhoArquivo).lblArquivo.Enabled = True
-	CObj(frmCaminhoArquivo).filArquivo.Enabled = True
-	CObj(frmCaminhoArquivo).lblNmArquivo.Caption = ""
+	CObj(modSUFORMS.frmCaminhoArquivo).filArquivo.Pattern = "Cert*.txt"
+	modSUFORMS.frmCaminhoArquivo.Caption = "Localização do arquivo de certidões"
+	CObj(modSUFORMS.frmCaminhoArquivo).lblArquivo.Enabled = True
+	CObj(modSUFORMS.frmCaminhoArquivo).filArquivo.Enabled = True
+	CObj(modSUFORMS.frmCaminhoArquivo).lblNmArquivo.Caption = ""
 
 	' This is modal, so the lines below run only after the dialog closes.
-	frmCaminhoArquivo.Show(vbModal, Nothing)
+	modSUFORMS.frmCaminhoArquivo.Show(vbModal, Nothing)
 
 	' Read the dialog's values before Unload6 discards them. If no file was picked, the text ends
 	' in "\" and fails the name checks on Leave.
-	txtCaminhoArqImportacao.Text = Trim(CObj(frmCaminhoArquivo).dirDiretorio.Path) & "\" & CObj(frmCaminhoArquivo).filArquivo.FileName
+	txtCaminhoArqImportacao.Text = Trim(CObj(modSUFORMS.frmCaminhoArquivo).dirDiretorio.Path) & "\" & CObj(modSUFORMS.frmCaminhoArquivo).filArquivo.FileName
 
 	supVoltaCampo(txtCaminhoArqImportacao)
 
-	Unload6(frmCaminhoArquivo)
+	Unload6(modSUFORMS.frmCaminhoArquivo)
 End Sub
 
 '--------------------------------------------------------------------------------------------------------------------------------------------

@@ -73,7 +73,7 @@ Friend Class frmImportaTabelasAcessorias
 
         ' The modal dialog gives no result code. The path is accepted only when OK was the active
         ' control as the dialog closed.
-        If frmCaminhoArquivo.ActiveControl.hwnd = frmCaminhoArquivo.cmdOK.hwnd Then
+        If frmCaminhoArquivo.ActiveControl Is frmCaminhoArquivo.cmdOK Then
             ' The file name is always appended, because the file list is disabled and only a
             ' directory can be chosen.
             txtCaminhoArqImportacao.Text = Trim(frmCaminhoArquivo.dirDiretorio.Path) & "\TabAcess.txt"

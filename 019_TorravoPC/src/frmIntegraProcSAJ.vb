@@ -542,11 +542,11 @@ Err_tabDados_Click:
                 If Not supCampoPreenchidoTab(mskdtInclusaoInicial, tabDados, EnumAbas.Argumentos) Then
                     Exit Function
                 Else
-                    If Not supValidaData(mskdtInclusaoInicial) Then
+                    If Not supValidaData(mskdtInclusaoInicial, Nothing) Then
                         Exit Function
                     End If
 
-                    If Not supValidaData(mskdtInclusaoFinal) Then
+                    If Not supValidaData(mskdtInclusaoFinal, Nothing) Then
                         Exit Function
                     End If
 

@@ -498,8 +498,8 @@ TrataErro:
 
         Screen6.MousePointer = VBRUN.MousePointerConstants.vbHourglass
         funConsultaTabela("Envio")
-        If Not String.IsNullOrEmpty(DirectCast(glbItemSelect, String)) Then
-            msknrEnvio.Text = DirectCast(glbItemSelect, String)
+        If Not String.IsNullOrEmpty(CStr(glbItemSelect)) Then
+            msknrEnvio.Text = CStr(glbItemSelect)
         Else
             supVoltaCampo(msknrEnvio)
             Exit Sub

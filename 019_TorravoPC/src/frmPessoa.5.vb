@@ -34,7 +34,7 @@ Partial Class frmPessoa
 
         'verifica a permissão de gravação do usuário
 
-        If Not supPermiteGravacao(Me) Then
+        If Not supPermiteGravacao(Me, False, True) Then
             Exit Sub
         End If
 

@@ -88,7 +88,7 @@ Partial Friend Class frmProcesso
                         If Not locProcesso_Certidao(Row).IsOld Then
                             Select Case situacao
                                 Case SituacaoCertidaoDividaAtiva.Cancelada
-                                    supSMsgBox("Certidão de Dívida Ativa possui a situação Cancelada")
+                                    supSMsgBox("Certidão de Dívida Ativa possui a situação Cancelada", vbOKOnly)
                                     Cancel = True
                                     Exit Sub
                                 Case SituacaoCertidaoDividaAtiva.Quitada
@@ -364,7 +364,7 @@ goTratErro:
 
         ' Leaving is refused while Clients holds only one slot and that slot has no person.
         If VB6ArrayMethods.UBound6(locProcesso_PessoaClientes, 1) = 1 AndAlso Val(CStr(locProcesso_PessoaClientes(1).cdPessoa)) = 0 Then
-            supSMsgBox("É obrigatório informar no mínimo uma pessoa na grade Clientes.")
+            supSMsgBox("É obrigatório informar no mínimo uma pessoa na grade Clientes.", vbOKOnly)
             tabProcesso.Tab = 2
             trgPessoaClientes.ColumnIndex = 1
             trgPessoaClientes.RowIndex = 1
@@ -424,7 +424,7 @@ goTratErro:
                         End If
                     Else
                         'não encontrou
-                        supSMsgBox("CPF/CNPJ não cadastrado!")
+                        supSMsgBox("CPF/CNPJ não cadastrado!", vbOKOnly)
                         SendKeys("{HOME}", False)
                         Cancel = True
                         ' The recordset is closed before leaving on the not-found path, and
@@ -436,7 +436,7 @@ goTratErro:
                 Else
                     If funProcuranmPessoa(Value) = "" Then
                         'Não encontrou
-                        supSMsgBox("Código da pessoa não Cadastrado!")
+                        supSMsgBox("Código da pessoa não Cadastrado!", vbOKOnly)
                         Cancel = True
                         Exit Sub
                     End If
@@ -446,7 +446,7 @@ goTratErro:
                 For locContador = 1 To VB6ArrayMethods.UBound6(locProcesso_PessoaClientes, 1)
                     If locContador <> Row Then
                         If Trim(CStr(locProcesso_PessoaClientes(locContador).cdPessoa)) = Trim(Value) And (locContador <> Row) Then
-                            supSMsgBox("Código da pessoa já informado!")
+                            supSMsgBox("Código da pessoa já informado!", vbOKOnly)
                             Cancel = True
                             Exit Sub
                         End If
@@ -456,7 +456,7 @@ goTratErro:
                 'Verifica se a Pessoa já foi informada no grid "Outras Pessoas"
                 For locContador = 1 To VB6ArrayMethods.UBound6(locProcesso_PessoaOutras, 1)
                     If Trim(CStr(locProcesso_PessoaOutras(locContador).cdPessoa)) = Trim(Value) Then
-                        supSMsgBox("Código da pessoa já informado como Outras Pessoas!")
+                        supSMsgBox("Código da pessoa já informado como Outras Pessoas!", vbOKOnly)
                         Cancel = True
                         Exit Sub
                     End If
@@ -497,7 +497,7 @@ goTratErro:
             Case 3
                 'Verifica o tipo de pessoa digitado
                 If Value = "" Then
-                    supSMsgBox("Informe o Tipo de Pessoa!")
+                    supSMsgBox("Informe o Tipo de Pessoa!", vbOKOnly)
                     Cancel = True
                     Exit Sub
                 Else
@@ -507,7 +507,7 @@ goTratErro:
                         If locContador <> Row Then
                             If locProcesso_PessoaClientes(locContador).cdPessoa <> 0 Then
                                 If Trim(CStr(locProcesso_PessoaClientes(locContador).inTipoPessoa)) <> Trim(Value) And (locContador <> Row) Then
-                                    supSMsgBox("Cliente somente pode ser Autor/Apelante ou Réu/Apelado no mesmo Processo!")
+                                    supSMsgBox("Cliente somente pode ser Autor/Apelante ou Réu/Apelado no mesmo Processo!", vbOKOnly)
                                     Cancel = True
                                     Exit Sub
                                 End If

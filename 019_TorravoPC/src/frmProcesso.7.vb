@@ -345,10 +345,9 @@ L0:
         'Abre a consulta das areas
         funConsultaTabela("Area")
 
-        ' An empty selection leaves the field unchanged. DirectCast fails unless glbItemSelect
-        ' holds a String, and that error goes to L0.
-        If Not String.IsNullOrEmpty(DirectCast(glbItemSelect, String)) Then
-            mskCdArea.Text = DirectCast(glbItemSelect, String)
+        ' An empty selection leaves the field unchanged.
+        If Not String.IsNullOrEmpty(CStr(glbItemSelect)) Then
+            mskCdArea.Text = CStr(glbItemSelect)
             ' Tab moves focus out of the field, which fires mskCdArea_Leave to validate the code
             ' and fill in its description.
             SendKeys("{TAB}", False)

@@ -449,8 +449,8 @@ Cancelar:
 
         Call TALMERIA.supVoltaCampo(mskcdEnvio)
         ' An empty selection leaves the field unchanged.
-        If Not String.IsNullOrEmpty(DirectCast(TALMERIA.glbItemSelect, String)) Then
-            mskcdEnvio.Text = DirectCast(TALMERIA.glbItemSelect, String)
+        If Not String.IsNullOrEmpty(CStr(TALMERIA.glbItemSelect)) Then
+            mskcdEnvio.Text = CStr(TALMERIA.glbItemSelect)
             ' The TAB moves focus off the field as if the number had been typed, so its Leave
             ' event fires.
             modRotinas.SendKeys("{TAB}", False)

@@ -420,8 +420,8 @@ TrataErro:
 
         ' An empty selection means the lookup was closed without a choice. The TAB moves focus out
         ' of the code field, so its Leave handler loads the chosen record.
-        If Not String.IsNullOrEmpty(DirectCast(glbItemSelect, String)) Then
-            mskCdTipoLograd.Text = DirectCast(glbItemSelect, String)
+        If Not String.IsNullOrEmpty(CStr(glbItemSelect)) Then
+            mskCdTipoLograd.Text = CStr(glbItemSelect)
             Call SendKeys("{TAB}", False)
         End If
 

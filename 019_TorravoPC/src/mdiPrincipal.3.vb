@@ -399,7 +399,7 @@ TrataErro:
         Call supLog(mnuArqForCadastramento, "")
 
         ' Show(0, ...) opens the form modeless, so the main window stays usable while it is open.
-        frmFormatacaoDocumento.Show(0, Nothing)
+        modSUFORMS.frmFormatacaoDocumento.Show(0, Nothing)
 
         Exit Sub
 

@@ -63,22 +63,22 @@ Erro:
         arquivoIni = Dir6("ARCETIL.INI", FileAttribute.Normal)
 
         If arquivoIni = "" Then
-            Load6(frmCaminhoArquivo)
+            Load6(modSUFORMS.frmCaminhoArquivo)
 
-            frmCaminhoArquivo.filArquivo.Pattern = "CONSULTA.EXE"
-            frmCaminhoArquivo.Caption = "Localização do arquivo CONSULTA.EXE"
-            frmCaminhoArquivo.lblArquivo.Enabled = False
-            frmCaminhoArquivo.filArquivo.Enabled = False
-            frmCaminhoArquivo.lblNmArquivo.Caption = "CONSULTA.EXE"
+            modSUFORMS.frmCaminhoArquivo.filArquivo.Pattern = "CONSULTA.EXE"
+            modSUFORMS.frmCaminhoArquivo.Caption = "Localização do arquivo CONSULTA.EXE"
+            modSUFORMS.frmCaminhoArquivo.lblArquivo.Enabled = False
+            modSUFORMS.frmCaminhoArquivo.filArquivo.Enabled = False
+            modSUFORMS.frmCaminhoArquivo.lblNmArquivo.Caption = "CONSULTA.EXE"
 
-            frmCaminhoArquivo.Show(vbModal, Nothing)
+            modSUFORMS.frmCaminhoArquivo.Show(vbModal, Nothing)
 
-            If frmCaminhoArquivo.ActiveControl.hwnd = frmCaminhoArquivo.cmdOk.hwnd Then
-                IniPath = Trim(frmCaminhoArquivo.dirDiretorio.Path)
+            If modSUFORMS.frmCaminhoArquivo.ActiveControl Is modSUFORMS.frmCaminhoArquivo.cmdOk Then
+                IniPath = Trim(modSUFORMS.frmCaminhoArquivo.dirDiretorio.Path)
                 Retorno = WritePrivateProfileString("EXECUTAVEL", "PATH", IniPath, App6.Path & If(VB.Right(App6.Path, 1) = "\", "", "\") & "ARCETIL.INI")
             End If
 
-            Unload6(frmCaminhoArquivo)
+            Unload6(modSUFORMS.frmCaminhoArquivo)
         Else
             arquivoIni = Space(128)
             Retorno = GetPrivateProfileString("EXECUTAVEL", "PATH", "", arquivoIni, 128, App6.Path & "\ARCETIL.INI")
@@ -184,7 +184,7 @@ Erro:
 
         Call supLog(mnuDefinicaoRelatorio, "")
 
-        frmDefinicaoRelatorio.Show(vbModal, Nothing)
+        modSUFORMS.frmDefinicaoRelatorio.Show(vbModal, Nothing)
 
         Exit Sub
 
@@ -210,7 +210,7 @@ Erro:
         Call supLog(mnuEquivalenciaFontes, "")
 
         On Error Resume Next
-        frmEquivalenciaFontes.Show(vbModal, Nothing)
+        modSUFORMS.frmEquivalenciaFontes.Show(vbModal, Nothing)
 
         Exit Sub
 

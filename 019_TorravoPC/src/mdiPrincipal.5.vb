@@ -617,7 +617,7 @@ Trata_Erro:
         ' Cleared before the modal login and checked right after it closes.
         glbInformouSenha = 0
 
-        Call frmSenha.Show(vbModal)
+        Call modSUFORMS.frmSenha.Show(vbModal)
 
         VB6Methods.DoEvents6()
 
@@ -740,7 +740,7 @@ Trata_Erro:
 
         Call supLog(mnuVisualizacaoRelatorioXLS, "")
 
-        Call frmVisualizacaoRelatorioXLS.Show()
+        Call modSUFORMS.frmVisualizacaoRelatorioXLS.Show()
 
         Exit Sub
 Trata_Erro:

@@ -227,7 +227,7 @@ Partial Module modPCPROJET
                     glbTamanhoColunas = "12 55 24"
                     ' Only the wider lookups set the form width. The other cases leave the width
                     ' unchanged.
-                    CType(frmConsultaTabela, VB6Form).Width = 9000
+                    CType(modSUFORMS.frmConsultaTabela, VB6Form).Width = 9000
 
                 Case "Pessoa_Agenda"
                     glbTituloConsulta = "Pessoas que autorizaram a ver a agenda"
@@ -274,7 +274,7 @@ Partial Module modPCPROJET
                     glbRetorno = "cdPessoa"
                     glbTamanhoColunas = "8 50 12 22"
                     ' Width set for the four columns of this lookup.
-                    CType(frmConsultaTabela, VB6Form).Width = 8800
+                    CType(modSUFORMS.frmConsultaTabela, VB6Form).Width = 8800
 
                 Case "Pessoa_Usuario"
                     glbTituloConsulta = "Pessoa"
@@ -335,7 +335,7 @@ Partial Module modPCPROJET
                     glbRetorno = "cdProcesso"
                     glbTamanhoColunas = "9 24 55 20 20"
                     ' Width set for the five columns of this lookup.
-                    CType(frmConsultaTabela, VB6Form).Width = 13000
+                    CType(modSUFORMS.frmConsultaTabela, VB6Form).Width = 13000
 
                 Case "PosicaoLogradouro"
                     glbTituloConsulta = "Posição do Logradouro"
@@ -385,7 +385,7 @@ Partial Module modPCPROJET
                     glbNomeColunas = "[Processo] [Núm. da Distribuição] [Envolvimento] [Principal] [Área] [Tipo de Ação] [Assunto]"
                     glbTamanhoColunas = "9 26 16 7 30 30 30"
                     ' Width set for the seven columns of this lookup.
-                    CType(frmConsultaTabela, VB6Form).Width = 15000
+                    CType(modSUFORMS.frmConsultaTabela, VB6Form).Width = 15000
 
                 Case "Processo_Distribuicao"
                     glbTituloConsulta = "Processos X Distribuição"
@@ -426,7 +426,7 @@ Partial Module modPCPROJET
                     glbNomeColunas = "[Processo] [Núm. da Distribuição] [Pessoa] [Tipo Pessoa] [Área] [Tipo Ação] [Assunto]"
                     glbTamanhoColunas = "9 26 40 20 30 30 50"
                     ' Width set for the seven columns of this lookup.
-                    CType(frmConsultaTabela, VB6Form).Width = 12000
+                    CType(modSUFORMS.frmConsultaTabela, VB6Form).Width = 12000
 
                 Case "Procurador"
                     glbTituloConsulta = "Procurador"
@@ -714,7 +714,7 @@ Partial Module modPCPROJET
                     glbNomeColunas = "[Processo] [Núm. da Distribuição] [Ano Exercício] [Pessoa] [Tipo Pessoa] [Área] [Tipo Ação] [Assunto]"
                     glbTamanhoColunas = "9 26 15 40 20 30 30 50"
                     ' Width set for the eight columns of this lookup.
-                    CType(frmConsultaTabela, VB6Form).Width = 12000
+                    CType(modSUFORMS.frmConsultaTabela, VB6Form).Width = 12000
 
                 Case "DocumentoSAJ"
                     glbTituloConsulta = "Documento"

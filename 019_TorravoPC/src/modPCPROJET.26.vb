@@ -266,8 +266,8 @@ FunImprimeRelatorio_Err:
             Dim vsDirSistema, vsDirCDRive, vsArquivoInicializacao As String
 
             'Pega informações sobre o caminho do sistema
-            vsDirCDRive = Application.ExecutablePath.Substring(0, 2) 'Pega o Drive
-            vsDirSistema = Application.ExecutablePath.Remove(Application.ExecutablePath.LastIndexOf("\"))   ' Pega o Path
+            vsDirCDRive = IO.Path.GetPathRoot(Application.ExecutablePath).TrimEnd("\"c, "/"c) 'Pega o Drive
+            vsDirSistema = IO.Path.GetDirectoryName(Application.ExecutablePath)   ' Pega o Path
             ' The drive and folder are set to the executable's location, so the bare file name
             ' "PCCETIL.INI" passed when opening the database resolves there.
             ChDrive(vsDirCDRive)  'Atribui o drive

@@ -271,15 +271,15 @@ Partial Public Class BravoVex
         End If
     End Sub
 
-    Private Sub UserControl_MouseDown(ByRef Button As Short, ByRef Shift As Short, ByRef X As Single, ByRef Y As Single) Handles Me.MouseDown
+    Private Sub UserControl_MouseDown(ByRef Button As Short, ByRef Shift As Short, ByRef X As Single, ByRef Y As Single) Handles MyBase.MouseDown
         VB6MouseEventDispatcher.Raise(Me, "MouseDown", Button, Shift, X, Y)
     End Sub
 
-    Private Sub UserControl_MouseMove(ByRef Button As Short, ByRef Shift As Short, ByRef X As Single, ByRef Y As Single) Handles Me.MouseMove
+    Private Sub UserControl_MouseMove(ByRef Button As Short, ByRef Shift As Short, ByRef X As Single, ByRef Y As Single) Handles MyBase.MouseMove
         VB6MouseEventDispatcher.Raise(Me, "MouseMove", Button, Shift, X, Y)
     End Sub
 
-    Private Sub UserControl_MouseUp(ByRef Button As Short, ByRef Shift As Short, ByRef X As Single, ByRef Y As Single) Handles Me.MouseUp
+    Private Sub UserControl_MouseUp(ByRef Button As Short, ByRef Shift As Short, ByRef X As Single, ByRef Y As Single) Handles MyBase.MouseUp
         VB6MouseEventDispatcher.Raise(Me, "MouseUp", Button, Shift, X, Y)
     End Sub
 

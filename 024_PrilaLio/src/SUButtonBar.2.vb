@@ -313,7 +313,7 @@ Public Class SUButtonBarButtons
             Return Me.Item(index)
         End Get
     End Property
-    Private ReadOnly Property ISUItem(key As String) As ISUControl
+    Private ReadOnly Property ISUItem(key As String) As ISUControl Implements ISUCollection(Of ISUControl).Item
         Get
             Return Me.Item(key)
         End Get

@@ -499,7 +499,8 @@ Partial Public Class SUButtonBar
 	End Sub
 
 	Private Sub m_parentForm_FormClosing(sender As Object, e As FormClosingEventArgs) Handles m_parentForm.FormClosing
-		If Buttons.Count = 0 Then Exit Sub
+		' A bar thrown away with its form's first build (VB6Form.ObjectIsInitializing) asks nothing.
+		If IsDisposed OrElse Buttons.Count = 0 Then Exit Sub
 		' Buttons is indexed from 1 here. The question is asked only when the first button is an
 		' enabled, visible "Grava".
 		Dim button As SUButtonBarButton = Buttons(1)

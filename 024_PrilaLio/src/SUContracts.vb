@@ -13,6 +13,7 @@ Public Interface ISUCollection(Of T)
     Inherits System.Collections.IList
     ' Delimita uma coletânea clássica do VB6!
     Default ReadOnly Property Item(index%) As T
+    Default ReadOnly Property Item(key$) As T
 End Interface
 
 Public Interface ISUButtonBar

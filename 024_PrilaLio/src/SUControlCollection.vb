@@ -57,7 +57,7 @@ Friend NotInheritable Class SUControlCollection
     ''' <summary>
     ''' Key lookup is handed to the wrapped collection and is not part of IList.
     ''' </summary>
-    Public ReadOnly Property Item(key As String) As Object
+    Public ReadOnly Property Item(key As String) As Object Implements ISUCollection(Of Object).Item
         Get
             Return _controls(key)
         End Get

@@ -13,4 +13,11 @@ Public Class SUGridColumns
 		End Get
 	End Property
 
+	''' <summary>A column by its field name, ignoring case.</summary>
+	Private ReadOnly Property ISUCollection_Item(ByVal key As String) As SUGridColumn Implements ISUCollection(Of SUGridColumn).Item
+		Get
+			Return Find(Function(c) String.Equals(c.Field, key, StringComparison.OrdinalIgnoreCase))
+		End Get
+	End Property
+
 End Class

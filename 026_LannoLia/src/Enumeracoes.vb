@@ -365,11 +365,14 @@ Public Enum enuJanelaSistema
     mnuAutorizacaoTemporaria = suJanelaAutorizacaoTemporaria
 End Enum
 
-''' <summary>How frmProgramasExternos opens: the list, with "more", or to add one.</summary>
+''' <summary>
+''' How frmProgramasExternos opens: the list with its "Adicionar novo..." node (suPadrao, which the menu's Adicionar
+''' opens as suAdiciona), or the programs past the menu's ten (suMais).
+''' </summary>
 Public Enum enuTipoJanela
     suPadrao = 0
     suMais
-    suAdiciona
+    suAdiciona = suPadrao
 End Enum
 
 Public Enum enuModoAberturaZip

@@ -1939,7 +1939,7 @@ Public Class clsContainer
 		Select Case parTipoCampoSnapShot
 			Case DAOEnums.DataTypeEnum.AC_CHAR, DAOEnums.DataTypeEnum.AC_TEXT, DAOEnums.DataTypeEnum.AC_MEMO : Return enuContainerDataType.enuString
 			Case DAOEnums.DataTypeEnum.AC_BYTE, DAOEnums.DataTypeEnum.AC_INTEGER, DAOEnums.DataTypeEnum.AC_LONG, DAOEnums.DataTypeEnum.AC_COUNTER : Return enuContainerDataType.enuLong
-			Case DAOEnums.DataTypeEnum.AC_SINGLE, DAOEnums.DataTypeEnum.AC_DOUBLE, DAOEnums.DataTypeEnum.AC_NUMERIC, DAOEnums.DataTypeEnum.dbDecimal, DAOEnums.DataTypeEnum.AC_CURRENCY, DAOEnums.DataTypeEnum.AC_BIGBINARY, DAOEnums.DataTypeEnum.AC_BIGBIT : Return enuContainerDataType.enuCurrency
+			Case DAOEnums.DataTypeEnum.AC_SINGLE, DAOEnums.DataTypeEnum.AC_DOUBLE, DAOEnums.DataTypeEnum.AC_NUMERIC, DAOEnums.DataTypeEnum.dbDecimal, DAOEnums.DataTypeEnum.dbFloat, DAOEnums.DataTypeEnum.AC_CURRENCY, DAOEnums.DataTypeEnum.AC_BIGBINARY, DAOEnums.DataTypeEnum.AC_BIGBIT : Return enuContainerDataType.enuCurrency
 			Case DAOEnums.DataTypeEnum.AC_DATE, DAOEnums.DataTypeEnum.AC_DATETIME : Return enuContainerDataType.enuDate
 			Case DAOEnums.DataTypeEnum.AC_BOOLEAN : Return enuContainerDataType.enuBoolean
 			Case DAOEnums.DataTypeEnum.AC_TIME : Return enuContainerDataType.enuTime

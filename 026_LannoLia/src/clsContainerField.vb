@@ -209,6 +209,18 @@ Public Class clsContainerField
     End Property
 
     ''' <summary>
+    ''' Long (VB6's 32-bit integer) de acordo com o campo: the same value as AsInteger.
+    ''' </summary>
+    Public Property AsLong() As Integer
+        Get
+            Return AsInteger
+        End Get
+        Set(ByVal value As Integer)
+            AsInteger = value
+        End Set
+    End Property
+
+    ''' <summary>
     ''' Objeto de acordo com o campo.
     ''' </summary>
     Public Property AsObject() As Object

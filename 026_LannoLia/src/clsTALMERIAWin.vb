@@ -50,7 +50,7 @@ Public Class clsTALMERIAWin
 	''' <exclude />
 	Public Overridable Sub supAbreFormModal(parControlador As SUControlador, parMetodo As String, parPermiteFechar As Boolean) Implements ISULIB.supAbreFormModal
 
-		Dim lFormulario = DirectCast(DirectCast(parControlador.Form, SUForm), VB6Form)
+		Dim lFormulario = DirectCast(DirectCast(parControlador.Form, PrilaLio.SUForm), VB6Form)
 		lFormulario.Show(1, Nothing)
 
 	End Sub

@@ -264,7 +264,8 @@ Partial Friend Class frmVisualizacaoRelatorio
 
 	Private Sub picVertical_Resize() Handles picVertical.Resize
 
-		zzzResizeScroll()
+		' As in VB6, not for the size that the designer gives it (cmdMove is made after InitializeComponent).
+		If Not ObjectIsInitializing Then zzzResizeScroll()
 
 	End Sub
 

@@ -155,6 +155,14 @@ Partial Public Module modSUEXCEL
                     If blnEncontrou Then Exit For
                 Next
 
+                ' Excel merges over part of an earlier merged block; EPPlus refuses, so such blocks are unmerged first.
+                For Each lcfBloco As String In glfEPPlusPlanilhaAtual.MergedCells.Where(Function(m) m IsNot Nothing).ToList()
+                    Dim lcfEndereco As New OfficeOpenXml.ExcelAddress(lcfBloco)
+                    If lcfEndereco.Start.Row <= parLinhaFinal AndAlso lcfEndereco.End.Row >= parLinhaInicial AndAlso
+                       lcfEndereco.Start.Column <= parColunaFinal AndAlso lcfEndereco.End.Column >= parColunaInicial Then
+                        glfEPPlusPlanilhaAtual.Cells(lcfBloco).Merge = False
+                    End If
+                Next
                 glfEPPlusPlanilhaAtual.Cells(parLinhaInicial, parColunaInicial, parLinhaFinal, parColunaFinal).Merge = True
             End If
         End If

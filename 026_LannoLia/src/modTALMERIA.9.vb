@@ -15,7 +15,7 @@ Partial Public Module modTALMERIA
             'Se o parâmetro passado não for um form, encerra.
             If Not supTypeOfForm(parForm) Then Exit Sub
 
-            For I = 0 To parForm.Count - 1
+            For I = 0 To parForm.Controls6.Count - 1
 
                 If TypeOf parForm.Controls6(I) Is VB6Label Then
                     CType(parForm.Controls6(I), VB6Label).BackStyle = VB6BackStyleConstants.VB6Transparent

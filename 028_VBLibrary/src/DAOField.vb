@@ -8,7 +8,7 @@ Imports System.Runtime.InteropServices
 ''' <seealso href="https://docs.microsoft.com/en-us/office/client-developer/access/desktop-database-reference/field-object-dao" />
 <DebuggerDisplay("Name={Name}")>
 <DefaultProperty(NameOf(DAOField.Value))>
-<VB6Object("DAO.Field")>
+<VB6Object("DAO.Field", DefaultMember:="Value")>
 Public NotInheritable Class DAOField
     Inherits DAOObject
 

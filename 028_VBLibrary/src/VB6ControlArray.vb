@@ -12,6 +12,7 @@ Friend Interface IVB6ControlArray
     Sub UnloadElement(element As Object)
     Function ElementAt(index As Short) As Object
     Function Elements() As IEnumerable(Of Object)
+    Sub Rebind(current As IDictionary(Of String, Object))
 End Interface
 
 <VB6Object("VB.ControlArray", DefaultMember:="Item")>
@@ -135,6 +136,8 @@ Public Class VB6ControlArray(Of T As Class)
     End Sub
 
     Private Sub Join(element As T, eventName As String, target As Object, method As MethodInfo)
+        ' An element whose event the form handles with a procedure of its own (optX_002_Click) keeps that one alone.
+        If VB6EventJoiner.FindProcedure(target.GetType(), Nothing, ElementName(element) & "_" & eventName) IsNot Nothing Then Return
         Dim ev As EventInfo = VB6EventJoiner.FindEvent(element.GetType(), eventName)
         If ev Is Nothing Then Return
         Dim handler As [Delegate] = VB6EventJoiner.MakeHandler(ev.EventHandlerType, target, method, VB6Utils.GetControlIndex(element))
@@ -160,6 +163,18 @@ Public Class VB6ControlArray(Of T As Class)
     Private Function Elements() As IEnumerable(Of Object) Implements IVB6ControlArray.Elements
         Return _items.Values.Cast(Of Object)()
     End Function
+
+    ''' <summary>Each element whose name now belongs to another object of the form (a second build) is that object.</summary>
+    Private Sub Rebind(current As IDictionary(Of String, Object)) Implements IVB6ControlArray.Rebind
+        For Each index In _items.Keys.ToList()
+            Dim element As T = _items(index)
+            Dim replacement As Object = Nothing
+            If current.TryGetValue(ElementName(element), replacement) AndAlso replacement IsNot element AndAlso TypeOf replacement Is T Then
+                VB6ControlArrayRegistry.Remove(element)
+                Add(index, DirectCast(replacement, T))
+            End If
+        Next
+    End Sub
 
 End Class
 
@@ -334,7 +349,8 @@ Friend Module VB6EventJoiner
             For Each f In t.GetFields(BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.DeclaredOnly)
                 If f.FieldType.IsGenericType AndAlso f.FieldType.GetGenericTypeDefinition() Is GetType(VB6ControlArray(Of )) Then
                     Dim array = TryCast(f.GetValue(form), IVB6ControlArray)
-                    If array IsNot Nothing Then arrays.Add(Tuple.Create(f.Name, array))
+                    ' A WithEvents array is held in a field named with a leading "_" (_optX for optX).
+                    If array IsNot Nothing Then arrays.Add(Tuple.Create(If(f.Name.StartsWith("_"), f.Name.Substring(1), f.Name), array))
                 End If
             Next
             t = t.BaseType

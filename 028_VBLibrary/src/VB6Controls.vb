@@ -1004,12 +1004,16 @@ Public Class VB6OptionButton
         End Set
     End Property
 
-    ''' <summary>As in VB6, Click runs when the button becomes selected, by the user or by the program.</summary>
+    ''' <summary>
+    ''' As in VB6, Click runs when the button becomes selected, by the user or by the program; not for the value that
+    ''' the designer gives it (before it is on a form, or while its form is initializing).
+    ''' </summary>
     Public Shadows Event Click As VB6EventHandler
 
     Protected Overrides Sub OnCheckedChanged(e As EventArgs)
         MyBase.OnCheckedChanged(e)
-        If Checked Then OnClickEvent()
+        Dim form As Form = FindForm()
+        If Checked AndAlso form IsNot Nothing AndAlso Not (TypeOf form Is VB6Form AndAlso DirectCast(form, VB6Form).ObjectIsInitializing) Then OnClickEvent()
     End Sub
 
     Protected Overridable Sub OnClickEvent()
@@ -2749,7 +2753,7 @@ Public Class VB6HScrollBar
             Return CShort(Maximum - LargeChange + 1)
         End Get
         Set(value As Short)
-            Maximum = value + LargeChange - 1
+            Maximum = CInt(value) + LargeChange - 1
         End Set
     End Property
 
@@ -3060,7 +3064,7 @@ Public Class VB6VScrollBar
             Return CShort(Maximum - LargeChange + 1)
         End Get
         Set(value As Short)
-            Maximum = value + LargeChange - 1
+            Maximum = CInt(value) + LargeChange - 1
         End Set
     End Property
 

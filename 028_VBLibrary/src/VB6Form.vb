@@ -99,6 +99,7 @@ Public Class VB6Form
     Private Sub JoinEventProcedures()
         If _eventProceduresJoined Then Return
         _eventProceduresJoined = True
+        DropFirstBuild()
         For Each ev As EventInfo In GetType(VB6Form).GetEvents(BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.DeclaredOnly)
             Dim field As FieldInfo = GetType(VB6Form).GetField(ev.Name & "Event", BindingFlags.Instance Or BindingFlags.NonPublic)
             If field Is Nothing Then Continue For
@@ -109,6 +110,38 @@ Public Class VB6Form
             VB6EventJoiner.Join(Me, ev, Me, method, Nothing)
         Next
         VB6EventJoiner.JoinControlArrays(Me, GetType(VB6Form))
+    End Sub
+
+    ''' <summary>
+    ''' A designer form with no constructor of its own is built twice: this class's constructor runs InitializeComponents,
+    ''' then the constructor that the compiler gives a designer form runs InitializeComponent again, and the form's fields
+    ''' (so its Handles clauses) hold the second build. The first build's controls leave the form, and the control arrays
+    ''' that InitializeComponents made of them take the second build's elements of the same names.
+    ''' </summary>
+    Private Sub DropFirstBuild()
+        Dim current As New Dictionary(Of String, Object)()
+        Dim t As Type = [GetType]()
+        Do While t IsNot Nothing AndAlso t IsNot GetType(VB6Form)
+            For Each f In t.GetFields(BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.DeclaredOnly)
+                Dim value As Object = f.GetValue(Me)
+                Dim name As String = If(TryCast(value, Control)?.Name, TryCast(value, ToolStripItem)?.Name)
+                If Not String.IsNullOrEmpty(name) AndAlso Not current.ContainsKey(name) Then current(name) = value
+            Next
+            t = t.BaseType
+        Loop
+        Dim firstBuild = Controls.Cast(Of Control)().Where(Function(c) current.ContainsKey(c.Name) AndAlso current(c.Name) IsNot c).ToList()
+        If firstBuild.Count = 0 Then Return
+        For Each c In firstBuild
+            Controls.Remove(c)
+            c.Dispose()
+        Next
+        t = [GetType]()
+        Do While t IsNot Nothing AndAlso t IsNot GetType(VB6Form)
+            For Each f In t.GetFields(BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.DeclaredOnly)
+                TryCast(f.GetValue(Me), IVB6ControlArray)?.Rebind(current)
+            Next
+            t = t.BaseType
+        Loop
     End Sub
 
     Protected Overrides Sub OnLoad(e As EventArgs)
@@ -214,6 +247,20 @@ Public Class VB6Form
         If _loaded Then RaiseEvent Resize()
     End Sub
 
+    ''' <summary>
+    ''' Mono leaves the MDI window manager's SizeChanged handler on a form whose MdiParent goes back to Nothing, and
+    ''' the border style it sets next reaches that handler, which reads form.MdiParent (NullReferenceException). In
+    ''' that passage the form is neither an MDI child, nor top level, nor in a container: it is laid out, and the
+    ''' handlers are not run.
+    ''' </summary>
+    Protected Overrides Sub OnSizeChanged(e As EventArgs)
+        If MdiParent Is Nothing AndAlso Not TopLevel AndAlso Parent Is Nothing AndAlso Not IsMdiContainer Then
+            OnResize(e)
+            Return
+        End If
+        MyBase.OnSizeChanged(e)
+    End Sub
+
     Protected Overrides Sub OnClick(e As EventArgs)
         MyBase.OnClick(e)
         RaiseEvent Click()
@@ -280,8 +327,14 @@ Public Class VB6Form
     ''' <summary>VB6 Show: modal (1) waits until the form is hidden or unloaded.</summary>
     Public Overloads Sub Show(modal As Integer, Optional ownerForm As Object = Nothing)
         If modal <> 0 Then
+            ' Mono leaves the other forms disabled when a modal form hides itself instead of closing (Cancel in
+            ' QueryUnload, then Hide: the form stays loaded), so those enabled before are enabled again.
+            Dim habilitados = Application.OpenForms.Cast(Of Form)().Where(Function(f) f IsNot Me AndAlso f.Enabled).ToList()
             Dim owner = TryCast(ownerForm, IWin32Window)
             If owner IsNot Nothing Then ShowDialog(owner) Else ShowDialog()
+            For Each f In habilitados.Where(Function(x) Not x.IsDisposed)
+                f.Enabled = True
+            Next
         Else
             Dim owner = TryCast(ownerForm, Form)
             If owner IsNot Nothing AndAlso Not IsMdiChild Then Me.Owner = owner

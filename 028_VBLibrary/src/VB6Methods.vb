@@ -49,6 +49,7 @@ Partial Public Module VB6Methods
         number = VB6Support.UnwrapValue(number)
         If number Is Nothing Then number = 0
         If TypeOf number Is DBNull Then Err.Raise(94)
+        If TypeOf number Is Date Then Return CStr(number) ' VB6 Str gives a date as its text
         Return Str(number)
     End Function
 

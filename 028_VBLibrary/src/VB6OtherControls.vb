@@ -187,11 +187,15 @@ Public Class VB6MonthView
     Inherits MonthCalendar
     Implements ISupportInitialize
 
-    ''' <summary>The designer brackets its settings with BeginInit and EndInit; nothing here waits for them.</summary>
+    ''' <summary>The designer brackets its settings with BeginInit and EndInit; the date it sets raises no SelChange, as in VB6.</summary>
+    Private _inicializando As Boolean
+
     Private Sub BeginInit() Implements ISupportInitialize.BeginInit
+        _inicializando = True
     End Sub
 
     Private Sub EndInit() Implements ISupportInitialize.EndInit
+        _inicializando = False
     End Sub
 
     Public Sub New()
@@ -242,6 +246,7 @@ Public Class VB6MonthView
 
     Protected Overrides Sub OnDateChanged(drevent As DateRangeEventArgs)
         MyBase.OnDateChanged(drevent)
+        If _inicializando Then Return
         Dim cancel As Boolean = False
         RaiseEvent SelChange(drevent.Start, drevent.End, cancel)
         If cancel AndAlso _lastSelection <> Date.MinValue Then

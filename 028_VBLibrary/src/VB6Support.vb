@@ -11,7 +11,7 @@ Public Module VB6Support
     ''' VB6 OLE color to Color: &amp;H8000000n are the system colors (n = GetSysColor index), others are &amp;HBBGGRR.
     ''' </summary>
     Public Function FromOleColor6(oleColor As Object) As Color
-        Dim value As Integer = CInt(CLng(oleColor) And &HFFFFFFFFL)
+        Dim value As Integer = CInt(CLng(oleColor) << 32 >> 32) ' the low 32 bits, signed: &H80000014 as Integer or Long
         If (value And &H80000000) <> 0 Then
             Select Case value And &HFF
                 Case 0 : Return SystemColors.ScrollBar

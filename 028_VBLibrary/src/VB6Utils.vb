@@ -99,7 +99,7 @@ Public NotInheritable Class VB6Utils
     ''' <summary>Calls a handler with args; the values of its ByRef parameters come back in args.</summary>
     Friend Shared Sub InvokeHandler(handler As [Delegate], args() As Object)
         Try
-            handler.Method.Invoke(handler.Target, args)
+            handler.DynamicInvoke(args) ' also for compiled wrappers (the control-array joins), whose Method takes their closure first
         Catch ex As TargetInvocationException When ex.InnerException IsNot Nothing
             Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(ex.InnerException).Throw()
         End Try

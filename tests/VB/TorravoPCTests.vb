@@ -12,7 +12,7 @@ Imports Xunit
 ''' </summary>
 Public Class TorravoPCTests
 
-    Private Shared ReadOnly Programa As Assembly = Assembly.Load("TorravoPC")
+    Private Shared ReadOnly Programa As Assembly = Assembly.Load("PC")
 
     Private Shared Function Chama(modulo As String, rotina As String, ParamArray argumentos As Object()) As Object
         Dim tipo As Type = Programa.GetType("Torravo.PC." & modulo, True)

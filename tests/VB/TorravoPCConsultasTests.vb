@@ -1,0 +1,323 @@
+Imports System.Data.SqlClient
+Imports System.IO
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports LannoLia
+Imports OfficeOpenXml
+Imports Xunit
+
+''' <summary>
+''' What the Consultas, Relatórios and Gráficos tests share: the rows they save (processos, pessoas and their
+''' tables, codes 9300-9399, inclusion dates in March 1993 so that no other test's rows fall in their periods),
+''' the program's screens opened through mdiPrincipal's menu, the windows those screens show modally, and the
+''' spreadsheets they write.
+''' </summary>
+Friend Module TorravoPCApoioConsultas
+
+    Public Const PERIODO_INICIO As String = "01/03/1993"
+    Public Const PERIODO_FIM As String = "31/03/1993"
+
+    ''' <summary>
+    ''' The session's host, that also keeps the program's error reports (supTrataErro) among the messages instead of
+    ''' showing the error window; with Desktop False it is the program's host without a desktop (spreadsheets through
+    ''' EPPlus into the reports folder, as on this machine, which has neither Excel nor a printer).
+    ''' </summary>
+    Public Class HostDosTestes
+        Inherits TorravoPCSessao.Host
+
+        Public Desktop As Boolean = True
+
+        Public Overrides Function supAmbienteDesktop() As Boolean
+            Return Desktop
+        End Function
+
+        Public Overrides Function supTrataErro(parErr As Object) As Boolean
+            Mensagens.Add("ERRO: " & CStr(parErr.Description))
+            Return False
+        End Function
+    End Class
+
+    ''' <summary>Opens the session (TorravoPCSessao.Abre) and puts HostDosTestes in place of its host.</summary>
+    Public Function AbreSessao() As HostDosTestes
+        TorravoPCSessao.Abre()
+        Dim host As New HostDosTestes With {.Pasta = TorravoPCSessao.Sessao.Pasta}
+        host.Mensagens.AddRange(TorravoPCSessao.Sessao.Mensagens)
+        TorravoPCSessao.Sessao = host
+        modTALMERIA.supConfiguraTALMERIA(host)
+        Return host
+    End Function
+
+    ''' <summary>Runs a statement on the program's database; @p0, @p1 ... take the values.</summary>
+    Public Function Sql(comando As String, ParamArray valores As Object()) As Object
+        Dim porta As String = If(Environment.GetEnvironmentVariable("SQLSERVER_STUB_PORT"), "14330")
+        Using c As New SqlConnection("Server=127.0.0.1," & porta & ";Database=PCARCETIL;User ID=sa;Password=x;Pooling=false")
+            c.Open()
+            Using cmd As New SqlCommand(comando, c)
+                For i As Integer = 0 To valores.Length - 1
+                    cmd.Parameters.AddWithValue("@p" & i, If(valores(i), DBNull.Value))
+                Next
+                Return cmd.ExecuteScalar()
+            End Using
+        End Using
+    End Function
+
+    ''' <summary>Removes the rows of the tests (codes 9300-9399).</summary>
+    Public Sub Limpa()
+        For Each comando In {"DELETE FROM ProcessosFavoritos WHERE cdProcesso BETWEEN 9300 AND 9399",
+                             "DELETE FROM DocumentoProcesso WHERE cdProcesso BETWEEN 9300 AND 9399",
+                             "DELETE FROM Agenda WHERE cdAgenda BETWEEN 9300 AND 9399",
+                             "DELETE FROM AgendaCustomizacao WHERE cdPessoa BETWEEN 9300 AND 9399",
+                             "DELETE FROM PessoaUsuario WHERE cdPessoa BETWEEN 9300 AND 9399",
+                             "DELETE FROM Custas WHERE cdProcesso BETWEEN 9300 AND 9399",
+                             "DELETE FROM Andamento WHERE cdProcesso BETWEEN 9300 AND 9399",
+                             "DELETE FROM PessoaProcesso WHERE cdProcesso BETWEEN 9300 AND 9399",
+                             "DELETE FROM Processo WHERE cdProcesso BETWEEN 9300 AND 9399",
+                             "DELETE FROM Envio WHERE cdEnvio BETWEEN 9300 AND 9399",
+                             "DELETE FROM Advogado WHERE cdPessoa BETWEEN 9300 AND 9399",
+                             "DELETE FROM Endereco WHERE cdPessoa BETWEEN 9300 AND 9399",
+                             "DELETE FROM Pessoa WHERE cdPessoa BETWEEN 9300 AND 9399",
+                             "DELETE FROM Assunto WHERE cdArea BETWEEN 9300 AND 9399",
+                             "DELETE FROM TipoAcao WHERE cdArea BETWEEN 9300 AND 9399",
+                             "DELETE FROM Area WHERE cdArea BETWEEN 9300 AND 9399",
+                             "DELETE FROM Vara WHERE cdOrgao BETWEEN 9300 AND 9399",
+                             "DELETE FROM Orgao WHERE cdOrgao BETWEEN 9300 AND 9399",
+                             "DELETE FROM Fase WHERE cdFase BETWEEN 9300 AND 9399",
+                             "DELETE FROM TipoCustas WHERE cdTipoCustas BETWEEN 9300 AND 9399"}
+            Sql(comando)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Saves the rows the screens read: two areas, their kinds of action and subjects, a court with its vara, a
+    ''' phase, a kind of cost, three pessoas (author, defendant, the prosecutor's lawyer), processos 9301 and 9302
+    ''' (area 9301) and 9303 (area 9302) with their parties, andamentos and custas, and processo 9304 of nobody.
+    ''' </summary>
+    Public Sub Prepara()
+        Limpa()
+        Sql("INSERT INTO Area (cdArea, dsArea) VALUES (9301, 'Tributária 93'), (9302, 'Cível 93')")
+        Sql("INSERT INTO TipoAcao (cdArea, cdTipoAcao, dsTipoAcao, pcSucumbencia) VALUES (9301, 9301, 'Execução Fiscal 93', 10), (9302, 9302, 'Cobrança 93', 20)")
+        Sql("INSERT INTO Assunto (cdArea, cdTipoAcao, cdAssunto, dsAssunto) VALUES (9301, 9301, 9301, 'IPTU 93'), (9301, 9301, 9302, 'ISS 93'), (9302, 9302, 9301, 'Contrato 93')")
+        Sql("INSERT INTO Orgao (cdOrgao, dsOrgao, nrInstancia) VALUES (9301, 'Foro 93', 1)")
+        Sql("INSERT INTO Vara (cdOrgao, cdVara, dsVara) VALUES (9301, 9301, 'Vara 93')")
+        Sql("INSERT INTO Fase (cdFase, dsFase) VALUES (9301, 'Citação 93')")
+        Sql("INSERT INTO TipoCustas (cdTipoCustas, dsTipoCustas) VALUES (9301, 'Diligência 93')")
+        For Each p In {New With {.Cd = 9301, .Nome = "Ana Autora 93"}, New With {.Cd = 9302, .Nome = "Bruno Réu 93"}, New With {.Cd = 9303, .Nome = "Carla Procuradora 93"}}
+            Sql("INSERT INTO Pessoa (cdPessoa, nmPessoa, naPessoa, inNaturezaJuridica, nrCnpjCpf) VALUES (@p0, @p1, @p1, 'F', @p2)", p.Cd, p.Nome, 11122233300.0 + p.Cd)
+        Next
+        Sql("INSERT INTO Advogado (cdPessoa, nrOAB, sgUF, inProcurador) VALUES (9303, '9303', 'SP', 'S')")
+        Dim processos = {New With {.Cd = 9301, .Area = 9301, .Tipo = 9301, .Assunto = 9301, .Dia = 5, .Causa = 1000D, .Calc = 100D, .Rec = 50D},
+                         New With {.Cd = 9302, .Area = 9301, .Tipo = 9301, .Assunto = 9302, .Dia = 10, .Causa = 2000D, .Calc = 200D, .Rec = 150D},
+                         New With {.Cd = 9303, .Area = 9302, .Tipo = 9302, .Assunto = 9301, .Dia = 15, .Causa = 4000D, .Calc = 800D, .Rec = 400D},
+                         New With {.Cd = 9304, .Area = 9302, .Tipo = 9302, .Assunto = 9301, .Dia = 20, .Causa = 500D, .Calc = 100D, .Rec = 0D}}
+        For Each p In processos
+            Sql("INSERT INTO Processo (cdProcesso, cdOrgao, cdVara, nrDistribuicao, inNatureza, dtInclusao, dtDistribuicao, inSituacaoProcesso, " &
+                "vlSucumbenciaCalculado, vlSucumbenciaRecebido, inTipoProcedimento, vlCausa, cdFase, cdArea, cdTipoAcao, cdAssunto, nrPasta, " &
+                "dsObservacao, cdJulgamento, inProbabilidadePerda) VALUES (@p0, 9301, 9301, @p1, 'J', @p2, @p2, 'A', @p3, @p4, 3, @p5, 9301, @p6, @p7, @p8, @p9, @p10, 2, 0)",
+                p.Cd, "00" & p.Cd & "-93.1993.8.26.0100", New Date(1993, 3, p.Dia), p.Calc, p.Rec, p.Causa, p.Area, p.Tipo, p.Assunto, "P" & p.Cd, "Observação do processo " & p.Cd)
+        Next
+        For Each cd In {9301, 9302, 9303}
+            Sql("INSERT INTO PessoaProcesso (cdProcesso, cdPessoa, inPrincipalPessoa, inCliente, inTipoPessoa) VALUES (@p0, 9301, 'S', 'S', 1), (@p0, 9302, 'S', NULL, 2), (@p0, 9303, 'S', 'S', 3)", cd)
+            Sql("INSERT INTO Andamento (cdProcesso, nrSequencia, cdFase, dtInicioFase, dtTerminoFase, qtPrazoFase, dsTextoFase, dtUltimoMovimento) " &
+                "VALUES (@p0, 1, 9301, @p1, @p1, 15, @p2, @p1)", cd, New Date(1993, 3, 25), "Andamento do processo " & cd)
+            Sql("INSERT INTO Custas (cdProcesso, nrSequencia, vlDasCustas, cdTipoCustas, dtTipoCustas) VALUES (@p0, 1, @p1, 9301, @p2)", cd, cd - 9290D, New Date(1993, 3, 26))
+        Next
+    End Sub
+
+    ''' <summary>Opens a screen through its item of mdiPrincipal's menu, as the user does; returns it once it shows.</summary>
+    Public Function AbreTela(menu As String, nome As String) As Object
+        Dim opcao As ToolStripMenuItem = CallByName(TorravoPCSessao.Principal, menu, CallType.Get)
+        opcao.PerformClick()
+        Dim tela As Form = Nothing
+        Assert.True(TorravoPCSessao.Espera(Function()
+                                               tela = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = nome AndAlso f.Visible)
+                                               Return tela IsNot Nothing
+                                           End Function, 20), nome & ": " & Msgs())
+        Foco()
+        Return tela
+    End Function
+
+    ''' <summary>Gives the main window the X input focus (no window manager runs under Xvfb), so that Enter/Leave run.</summary>
+    Public Sub Foco()
+        Using p = Process.Start(New ProcessStartInfo("xdotool", "windowfocus --sync " & DirectCast(TorravoPCSessao.Principal, Form).Handle.ToInt64()) With {.UseShellExecute = False})
+            TorravoPCSessao.Espera(Function() p.HasExited, 10)
+        End Using
+        TorravoPCSessao.Espera(Function() Form.ActiveForm IsNot Nothing, 2)
+        TorravoPCSessao.Espera(Function() False, 0)
+    End Sub
+
+    ''' <summary>The messages the program gave since the count was taken.</summary>
+    Public Function Msgs(Optional desde As Integer = 0) As String
+        Return String.Join(" | ", TorravoPCSessao.Mensagens.Skip(desde))
+    End Function
+
+    ''' <summary>A private field or property of one of the program's objects.</summary>
+    Public Function Membro(objeto As Object, nome As String) As Object
+        Dim tipo As Type = objeto.GetType()
+        Do While tipo IsNot Nothing
+            Dim campo = tipo.GetField(nome, BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic)
+            If campo IsNot Nothing Then Return campo.GetValue(objeto)
+            Dim propriedade = tipo.GetProperty(nome, BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic)
+            If propriedade IsNot Nothing Then Return propriedade.GetValue(objeto)
+            tipo = tipo.BaseType
+        Loop
+        Throw New MissingMemberException(objeto.GetType().Name, nome)
+    End Function
+
+    ''' <summary>Calls a private method of one of the program's objects (an event handler of a screen).</summary>
+    Public Function Executa(objeto As Object, nome As String, ParamArray argumentos As Object()) As Object
+        Dim metodo = objeto.GetType().GetMethods(BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic).
+            First(Function(m) m.Name = nome AndAlso m.GetParameters().Length = argumentos.Length)
+        Return metodo.Invoke(objeto, argumentos)
+    End Function
+
+    ''' <summary>
+    ''' Runs acao (which shows a window modally) and, once a form named nome shows, hands it to naJanela (which reads
+    ''' it and closes it). Returns whether the window showed.
+    ''' </summary>
+    Public Function ComJanelaModal(nome As String, acao As Action, naJanela As Action(Of Form)) As Boolean
+        Dim mostrou As Boolean = False
+        Dim relogio As New Timer With {.Interval = 100}
+        AddHandler relogio.Tick, Sub()
+                                     Dim janela = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = nome AndAlso f.Visible)
+                                     If janela Is Nothing OrElse mostrou Then Return
+                                     mostrou = True
+                                     relogio.Stop()
+                                     naJanela(janela)
+                                 End Sub
+        relogio.Start()
+        Try
+            acao()
+            TorravoPCSessao.Espera(Function() mostrou, 5)
+        Finally
+            relogio.Stop()
+            relogio.Dispose()
+        End Try
+        Return mostrou
+    End Function
+
+    ''' <summary>The texts of the cells of a spreadsheet's first sheet, row by row (empty rows left out).</summary>
+    Public Function Planilha(arquivo As String) As List(Of String())
+        Dim linhas As New List(Of String())
+        Using pacote As New ExcelPackage(New FileInfo(arquivo))
+            Dim folha As ExcelWorksheet = pacote.Workbook.Worksheets(1)
+            If folha.Dimension Is Nothing Then Return linhas
+            For l As Integer = 1 To folha.Dimension.End.Row
+                Dim linha As New List(Of String)
+                For c As Integer = 1 To folha.Dimension.End.Column
+                    linha.Add(folha.Cells(l, c).Text)
+                Next
+                If linha.Any(Function(t) t <> "") Then linhas.Add(linha.ToArray())
+            Next
+        End Using
+        Return linhas
+    End Function
+
+End Module
+
+''' <summary>
+''' The Consultas of 019's main window behind the licence check (TorravoPCSessao), on rows the test saves (codes
+''' 9300-9399): Consulta de Processos, Consulta CDA, Compromissos, the attached documents, and the Módulo Consulta
+''' program. Each consulta runs with a filter that finds two rows and one that finds none.
+''' </summary>
+Public Class TorravoPCConsultasTests
+    Implements IDisposable
+
+    Public Sub New()
+        TorravoPCApoioConsultas.Prepara()
+        AbreSessao()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        TorravoPCSessao.Fecha()
+        TorravoPCApoioConsultas.Limpa()
+    End Sub
+
+    ''' <summary>Raises a button of a screen's button bar (SUButtonBar), as a click on it does.</summary>
+    Private Shared Sub Botao(tela As Object, nome As String)
+        tela.sbbButtonBar.Buttons(nome).Execute()
+        TorravoPCSessao.Espera(Function() False, 0)
+    End Sub
+
+    ''' <summary>Types into a field and leaves it as Tab does (its Leave, the next field's Enter).</summary>
+    Private Shared Sub Sai(campo As Object, texto As String)
+        campo.Focus()
+        TorravoPCSessao.Espera(Function() campo.ContainsFocus, 2)
+        campo.Text = texto
+        DirectCast(campo, Control).FindForm().SelectNextControl(campo, True, True, True, True)
+        TorravoPCSessao.Espera(Function() Not campo.ContainsFocus, 2)
+        TorravoPCSessao.Espera(Function() False, 0)
+    End Sub
+
+    <Fact>
+    Public Sub ConsultaDeProcessos()
+        Dim host = DirectCast(TorravoPCSessao.Sessao, HostDosTestes)
+        Dim tela As Object = AbreTela("mnuConProcesso", "frmConsultaProcessos")
+        Dim antes As Integer = TorravoPCSessao.Mensagens.Count
+
+        ' Leaving the start code above the end code is refused, and the cursor goes back to it.
+        tela.mskcdProcessoFinal.Text = "9301"
+        Sai(tela.mskcdProcessoInicial, "9302")
+        Assert.Equal("Processo inicial não pode ser maior que processo final!", Msgs(antes))
+        Assert.True(TorravoPCSessao.Espera(Function() tela.mskcdProcessoInicial.ContainsFocus, 2))
+
+        ' Processos 9301 to 9302: both are found; the first shows with its tabs, then the next one.
+        antes = TorravoPCSessao.Mensagens.Count
+        tela.mskcdProcessoInicial.Text = "9301"
+        tela.mskcdProcessoFinal.Text = "9302"
+        tela.cmdC.PerformClick()
+        Assert.True(Msgs(antes) = "", Msgs(antes))
+        Assert.Equal("2", CStr(tela.lblTotalProcessos.Caption))
+        Assert.Equal("3.000,00", CStr(tela.lblTotalVlCausa.Caption))
+        Assert.Equal("9301", CStr(tela.lblCdProcesso.Caption))
+        Assert.Equal("Tributária 93", CStr(tela.lblDsArea.Caption))
+        Assert.Equal("IPTU 93", CStr(tela.lblDsAssunto.Caption))
+        tela.cmdP.PerformClick()
+        Assert.True(tela.picPessoas.Visible)
+        Assert.Equal(2, CInt(tela.trgPessoaClientes.Rows))
+        Assert.Equal("Bruno Réu 93", CStr(Membro(tela, "locPessoaOutras")(1).naPessoa))
+        tela.cmdU.PerformClick()
+        Assert.True(tela.picCustas.Visible)
+        Assert.Equal("11,00", CStr(tela.lblTotalCustas.Caption))
+        tela.cmdN.PerformClick()
+        Assert.True(tela.picAndamentos.Visible)
+        Assert.Equal("Citação 93", CStr(tela.lblFaseAndamento.Caption))
+        tela.cmdProcessoPosterior.Focus()
+        tela.cmdProcessoPosterior.PerformClick()
+        Assert.Equal("9302", CStr(tela.lblCdProcesso.Caption))
+        Assert.Equal("ISS 93", CStr(tela.lblDsAssunto.Caption))
+
+        ' The shown processo becomes a favourite of the user; Favoritos consults the user's favourites.
+        tela.chkProcessosFavoritos.Value = 1
+        Assert.Equal(1, CInt(Sql("SELECT COUNT(*) FROM ProcessosFavoritos WHERE cdUsuario = 1 AND cdProcesso = 9302")))
+        Botao(tela, "Favoritos")
+        Assert.True(Msgs(antes) = "", Msgs(antes))
+        Assert.Equal(CStr(Sql("SELECT COUNT(*) FROM ProcessosFavoritos WHERE cdUsuario = 1")), CStr(tela.lblTotalProcessos.Caption))
+        Assert.Equal(1, CInt(tela.chkProcessosFavoritos.Value))
+
+        ' The print writes the shown processo's record to a spreadsheet.
+        host.Desktop = False
+        modGenericas.glbVbCommand = "#DESENVOLVIMENTO#" : host.Resposta = vbNo
+        AddHandler AppDomain.CurrentDomain.FirstChanceException, Sub(o, e) Console.WriteLine("DBG FC " & e.Exception.GetType().Name & ": " & e.Exception.Message & vbLf & Left(New Diagnostics.StackTrace(1, False).ToString(), 900))
+        Botao(tela, "Imprime")
+        host.Desktop = True
+        Assert.True(Msgs(antes) = "", Msgs(antes))
+        For Each nomeCampo In {"glfPlanilha", "glfExecucaoInterrompida", "glfRelatorioExecutando", "glbSaida", "glfMensagemExecucaoInterrompida"}
+            Dim fi = GetType(modSUEXCEL).GetField(nomeCampo, BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic)
+            Console.WriteLine("DBG " & nomeCampo & "=" & If(fi Is Nothing, "?", CStr(fi.GetValue(Nothing))))
+        Next
+        Console.WriteLine("DBG arq=" & modSUEXCEL.glbNomeDoArquivo & " files=" & String.Join(",", IO.Directory.GetFiles(host.Pasta, "*", IO.SearchOption.AllDirectories)))
+        Dim linhas = Planilha(modSUEXCEL.glbNomeDoArquivo)
+        Assert.Equal("Prontuário do Processo", linhas(0)(0))
+        Assert.Contains(linhas, Function(l) l.Contains("9302"))
+        Assert.Contains(linhas, Function(l) l.Any(Function(t) t.Contains("Bruno Réu 93")))
+
+        ' Processos 9305 to 9306: none; the program says so and goes back to the arguments.
+        Botao(tela, "Limpa")
+        tela.mskcdProcessoInicial.Text = "9305"
+        tela.mskcdProcessoFinal.Text = "9306"
+        tela.cmdC.PerformClick()
+        Assert.Equal("Não existe consulta para argumentos informados!", Msgs(antes))
+        Assert.True(tela.picArgumentos.Visible)
+    End Sub
+
+End Class

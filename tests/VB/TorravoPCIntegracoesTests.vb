@@ -1,0 +1,473 @@
+Imports System.Data.SqlClient
+Imports System.Diagnostics
+Imports System.IO
+Imports System.Net.Sockets
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports System.Xml.Linq
+Imports LannoLia
+Imports Xunit
+
+''' <summary>
+''' The replacements of the services that 019's integration screens reach (stubs/ARService, SAJService, TJService,
+''' TJCustas), on the ports of the program's settings (127.0.0.1:8731-8734), each with a data folder of its own.
+''' The tests stop and start the AR one again, so they run them themselves.
+''' </summary>
+Public Class SubstitutosIntegracoes
+    Implements IDisposable
+
+    Public ReadOnly Raiz As String = Path.GetFullPath(Path.Combine(Path.GetDirectoryName(GetType(SubstitutosIntegracoes).Assembly.Location), "..", "..", "..", ".."))
+    Public ReadOnly PastaAR As String = Pasta("AR")
+    Public ReadOnly PastaSAJ As String = Pasta("SAJ")
+    Public ReadOnly PastaTJ As String = Pasta("TJ")
+    Public ReadOnly PastaCustas As String = Pasta("Custas")
+    Private ReadOnly Servidores As New Dictionary(Of Integer, Process)
+
+    Public Sub New()
+        IniciaAR()
+        Inicia(8732, "stubs/SAJService/bin/Debug/SAJService.exe", PastaSAJ)
+        Inicia(8733, "stubs/TJService/bin/Debug/TJService.exe", PastaTJ)
+        Inicia(8734, "stubs/TJCustas/Servidor/bin/Debug/TJCustas.exe", PastaCustas)
+    End Sub
+
+    Private Shared Function Pasta(nome As String) As String
+        Return Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "TorravoPCIntegracoes" & nome & Guid.NewGuid().ToString("N").Substring(0, 8))).FullName
+    End Function
+
+    Public Sub IniciaAR()
+        Inicia(8731, "stubs/ARService/bin/Debug/ARService.exe", PastaAR)
+    End Sub
+
+    Public Sub ParaAR()
+        Para(8731)
+    End Sub
+
+    Private Sub Inicia(porta As Integer, exe As String, dados As String)
+        Dim processo As New Process With {.StartInfo = New ProcessStartInfo("mono", $"""{Path.Combine(Raiz, exe)}"" {porta} ""{dados}""") With {
+            .UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True}}
+        ' What the server writes goes to a log beside its data, so that a full pipe never stops it.
+        Dim log = Path.Combine(dados, "servidor.log")
+        Dim escreve As DataReceivedEventHandler = Sub(o, e)
+                                                     If e.Data IsNot Nothing Then
+                                                         SyncLock Servidores
+                                                             File.AppendAllText(log, e.Data & vbLf)
+                                                         End SyncLock
+                                                     End If
+                                                 End Sub
+        AddHandler processo.OutputDataReceived, escreve
+        AddHandler processo.ErrorDataReceived, escreve
+        processo.Start()
+        processo.BeginOutputReadLine()
+        processo.BeginErrorReadLine()
+        Servidores(porta) = processo
+        Dim fim = Now.AddSeconds(30)
+        Do
+            Try
+                Using cliente As New TcpClient("127.0.0.1", porta)
+                    Return
+                End Using
+            Catch ex As SocketException
+                If processo.HasExited OrElse Now > fim Then Throw New InvalidOperationException(exe & " não escuta na porta " & porta)
+                Threading.Thread.Sleep(100)
+            End Try
+        Loop
+    End Sub
+
+    Private Sub Para(porta As Integer)
+        Dim processo As Process = Nothing
+        If Not Servidores.TryGetValue(porta, processo) Then Return
+        If Not processo.HasExited Then
+            processo.Kill()
+            processo.WaitForExit(10000)
+        End If
+        Servidores.Remove(porta)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each porta In Servidores.Keys.ToList()
+            Para(porta)
+        Next
+        If Environment.GetEnvironmentVariable("DEPURA") IsNot Nothing Then Return
+        For Each dados In {PastaAR, PastaSAJ, PastaTJ, PastaCustas}
+            Try
+                Directory.Delete(dados, True)
+            Catch
+            End Try
+        Next
+    End Sub
+End Class
+
+''' <summary>
+''' 019's Integrações menu behind the licence check (TorravoPCSessao): the AR integration by files and through the AR
+''' replacement, the TJ files, and the SAJ and TJE petitions through their replacements. Codes 9400-9499.
+''' </summary>
+Public Class TorravoPCIntegracoesTests
+    Implements IDisposable, IClassFixture(Of SubstitutosIntegracoes)
+
+    Private ReadOnly Substitutos As SubstitutosIntegracoes
+    Private ReadOnly ParametrosAntes As New Dictionary(Of String, Object)
+
+    Public Sub New(substitutos As SubstitutosIntegracoes)
+        Me.Substitutos = substitutos
+        If Environment.GetEnvironmentVariable("DEPURA") IsNot Nothing Then AddHandler AppDomain.CurrentDomain.FirstChanceException, Sub(o, e)
+                                                                                                                                 Try
+                                                                                                                                     File.AppendAllText(Environment.GetEnvironmentVariable("DEPURA"), vbLf & "FIRSTCHANCE: " & e.Exception.GetType().Name & ": " & e.Exception.Message & vbLf & New StackTrace(1, True).ToString())
+                                                                                                                                 Catch
+                                                                                                                                 End Try
+                                                                                                                             End Sub
+        TorravoPCSessao.Abre()
+        LimpaLinhas()
+        Referencias()
+        Configura()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Try
+            LimpaLinhas()
+            Restaura()
+        Finally
+            TorravoPCSessao.Fecha()
+        End Try
+    End Sub
+
+#Region "Telas"
+
+    Private Const Todos As BindingFlags = BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.DeclaredOnly
+
+    ''' <summary>A control, field or property of one of the program's forms (Friend and Private ones too).</summary>
+    Private Shared Function Membro(alvo As Object, nome As String) As Object
+        Dim tipo As Type = alvo.GetType()
+        Do While tipo IsNot Nothing
+            Dim propriedade = tipo.GetProperty(nome, Todos)
+            If propriedade IsNot Nothing Then Return propriedade.GetValue(alvo)
+            Dim campo = tipo.GetField(nome, Todos)
+            If campo IsNot Nothing Then Return campo.GetValue(alvo)
+            tipo = tipo.BaseType
+        Loop
+        Throw New MissingMemberException(alvo.GetType().Name, nome)
+    End Function
+
+    ''' <summary>Runs a method of one of the program's forms (its event handlers are Private).</summary>
+    Private Shared Function Invoca(alvo As Object, nome As String, ParamArray argumentos As Object()) As Object
+        Dim tipo As Type = alvo.GetType()
+        Do While tipo IsNot Nothing
+            Dim metodo = tipo.GetMethods(Todos).FirstOrDefault(Function(m) m.Name = nome AndAlso m.GetParameters().Length = argumentos.Length)
+            If metodo IsNot Nothing Then Return metodo.Invoke(alvo, argumentos)
+            tipo = tipo.BaseType
+        Loop
+        Throw New MissingMethodException(alvo.GetType().Name, nome)
+    End Function
+
+    ''' <summary>The visible form of that type, once it shows (within 20 s).</summary>
+    Private Shared Function Tela(nome As String) As Form
+        Dim achada As Form = Nothing
+        Assert.True(TorravoPCSessao.Espera(Function()
+                                               achada = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.GetType().Name = nome AndAlso f.Visible)
+                                               Return achada IsNot Nothing
+                                           End Function, 20), nome & ": " & String.Join(" | ", TorravoPCSessao.Mensagens))
+        Return achada
+    End Function
+
+    ''' <summary>Opens a screen through its item of mdiPrincipal's menu.</summary>
+    Private Shared Function AbreMenu(menu As String, nome As String) As Form
+        DirectCast(Membro(TorravoPCSessao.Principal, menu), ToolStripMenuItem).PerformClick()
+        Return Tela(nome)
+    End Function
+
+    ''' <summary>Clicks the button of a screen's button bar with that text, as the mouse does.</summary>
+    Private Shared Sub Clica(tela As Form, botao As String, Optional barra As String = "sbbButtonBar")
+        Dim b = DirectCast(Membro(tela, barra), PrilaLio.SUButtonBar)
+        Assert.True(b.ButtonEnabled(botao), tela.Name & ": " & botao & " desabilitado")
+        tela.Activate()
+        b.Focus()
+        Application.DoEvents()
+        b.ButtonExecute(botao)
+        Application.DoEvents()
+    End Sub
+
+    Private ReadOnly Falhas As New List(Of Exception)
+
+    ''' <summary>
+    ''' A modal screen blocks the call that shows it: when the form of that type shows, acao runs on it from the
+    ''' message loop, and then the form is closed (unless acao closed it). Failures are kept in Falhas.
+    ''' </summary>
+    Private Sub AoAbrir(nome As String, acao As Action(Of Form))
+        Dim relogio As New Timer With {.Interval = 100}
+        AddHandler relogio.Tick, Sub()
+                                     Dim f = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(x) x.GetType().Name = nome AndAlso x.Visible)
+                                     If f Is Nothing Then Return
+                                     relogio.Stop()
+                                     relogio.Dispose()
+                                     Try
+                                         acao(f)
+                                     Catch ex As Exception
+                                         Falhas.Add(ex)
+                                     End Try
+                                     If Not f.IsDisposed AndAlso f.Visible Then f.Close()
+                                 End Sub
+        relogio.Start()
+    End Sub
+
+    Private Sub SemFalhas()
+        Assert.True(Falhas.Count = 0, String.Join(vbLf & vbLf, Falhas))
+    End Sub
+
+    Private Shared Sub Depura(texto As String)
+        If Environment.GetEnvironmentVariable("DEPURA") IsNot Nothing Then File.AppendAllText(Environment.GetEnvironmentVariable("DEPURA"), texto & vbLf)
+    End Sub
+
+    ''' <summary>The rows of a screen's clsGridData (LannoLia), field by field.</summary>
+    Private Shared Function LinhasGrade(grade As Object, ParamArray campos As String()) As List(Of Dictionary(Of String, Object))
+        Dim lista As New List(Of Dictionary(Of String, Object))
+        Dim dados = DirectCast(grade, clsGridData).Dados
+        dados.MoveFirst()
+        While Not dados.EOF
+            lista.Add(campos.ToDictionary(Function(c) c, Function(c) dados.FieldByName(c).Value))
+            dados.MoveNext()
+        End While
+        Return lista
+    End Function
+
+#End Region
+
+#Region "Banco"
+
+    Private Shared Function Conexao() As SqlConnection
+        Dim porta As String = If(Environment.GetEnvironmentVariable("SQLSERVER_STUB_PORT"), "14330")
+        Dim c As New SqlConnection($"Server=127.0.0.1,{porta};Database=PCARCETIL;User Id=sa;Password=;")
+        c.Open()
+        Return c
+    End Function
+
+    Private Shared Function Comando(c As SqlConnection, sql As String, valores As Object()) As SqlCommand
+        Dim cmd As New SqlCommand(sql, c)
+        For i = 0 To valores.Length - 1
+            cmd.Parameters.AddWithValue("@p" & i, If(valores(i), DBNull.Value))
+        Next
+        Return cmd
+    End Function
+
+    Private Shared Sub Executa(sql As String, ParamArray valores As Object())
+        Using c = Conexao(), cmd = Comando(c, sql, valores)
+            cmd.ExecuteNonQuery()
+        End Using
+    End Sub
+
+    Private Shared Function Valor(sql As String, ParamArray valores As Object()) As Object
+        Using c = Conexao(), cmd = Comando(c, sql, valores)
+            Dim v = cmd.ExecuteScalar()
+            Return If(TypeOf v Is DBNull, Nothing, v)
+        End Using
+    End Function
+
+    Private Shared Function Linhas(sql As String, ParamArray valores As Object()) As List(Of Dictionary(Of String, Object))
+        Dim lista As New List(Of Dictionary(Of String, Object))
+        Using c = Conexao(), cmd = Comando(c, sql, valores), leitor = cmd.ExecuteReader()
+            While leitor.Read()
+                Dim linha As New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase)
+                For i = 0 To leitor.FieldCount - 1
+                    linha(leitor.GetName(i)) = If(leitor.IsDBNull(i), Nothing, leitor.GetValue(i))
+                Next
+                lista.Add(linha)
+            End While
+        End Using
+        Return lista
+    End Function
+
+    ''' <summary>The rows of the tests' codes (9400-9499), from earlier runs or this one.</summary>
+    Private Shared Sub LimpaLinhas()
+        Executa("DELETE FROM CERTIDAO_DIVIDA_ATIVA_PROCESSO WHERE ID_PROCESSO_CDPROCESSO BETWEEN 9400 AND 9499 OR ID_CERTIDAO_DIVIDA_ATIVA IN (SELECT ID FROM CERTIDAO_DIVIDA_ATIVA WHERE NUMERO BETWEEN 9400 AND 9499)")
+        Executa("DELETE FROM CERTIDAO_DIVIDA_ATIVA_PESSOA WHERE ID_CERTIDAO_DIVIDA_ATIVA IN (SELECT ID FROM CERTIDAO_DIVIDA_ATIVA WHERE NUMERO BETWEEN 9400 AND 9499)")
+        Executa("DELETE FROM CERTIDAO_DIVIDA_ATIVA WHERE NUMERO BETWEEN 9400 AND 9499")
+        For Each tabela In {"PessoaProcesso", "Andamento", "DocumentoProcesso", "SAJ_PetIntermediaria", "SAJ_Integracao", "InconsistenciaIntegracaoSAJ", "Certidao", "Processo"}
+            Executa($"DELETE FROM {tabela} WHERE cdProcesso BETWEEN 9400 AND 9499")
+        Next
+        Executa("DELETE FROM Envio WHERE cdEnvio BETWEEN 9400 AND 9499")
+        Executa("DELETE FROM Endereco WHERE cdPessoa BETWEEN 9400 AND 9499")
+        Executa("DELETE FROM Advogado WHERE cdPessoa BETWEEN 9400 AND 9499")
+        Executa("DELETE FROM Pessoa WHERE cdPessoa BETWEEN 9400 AND 9499")
+        Executa("DELETE FROM Assunto WHERE cdArea BETWEEN 9400 AND 9499")
+        Executa("DELETE FROM TipoAcao WHERE cdArea BETWEEN 9400 AND 9499")
+        Executa("DELETE FROM Area WHERE cdArea BETWEEN 9400 AND 9499")
+        Executa("DELETE FROM Vara WHERE cdOrgao BETWEEN 9400 AND 9499")
+        Executa("DELETE FROM Orgao WHERE cdOrgao BETWEEN 9400 AND 9499")
+        Executa("DELETE FROM Fase WHERE cdFase BETWEEN 9400 AND 9499")
+        Executa("DELETE FROM Municipio WHERE cdMunicipio BETWEEN 9400 AND 9499")
+    End Sub
+
+    ''' <summary>
+    ''' The tables the integration screens read, with the tests' codes: the default municipality (Velvaren, RJ, the
+    ''' TJ's 941), the author (the prefeitura), an executado and a lawyer, the fiscal execution's area, type of action
+    ''' and subject, an órgão with its vara, a phase.
+    ''' </summary>
+    Private Shared Sub Referencias()
+        If CInt(Valor("SELECT COUNT(*) FROM UnidadeFederacao WHERE sgUf = 'RJ'")) = 0 Then Executa("INSERT INTO UnidadeFederacao (sgUf, nmUf) VALUES ('RJ', 'Rio de Janeiro')")
+        Executa("INSERT INTO Municipio (cdMunicipio, nmMunicipio, sgUf, cdMunicipioTJ) VALUES (9401, 'Velvaren', 'RJ', 941)")
+        Executa("INSERT INTO Pessoa (cdPessoa, nmPessoa, inNaturezaJuridica, nrCnpjCpf) VALUES (9401, 'Prefeitura Municipal de Velvaren', 'J', 12345678000199)")
+        Executa("INSERT INTO Pessoa (cdPessoa, nmPessoa, inNaturezaJuridica, nrCnpjCpf, nrIdentidade, nmOrgaoIdentidade, nmPai, nmMae, dtNascimento, sgEstadoNaturalidade) " &
+                "VALUES (9402, 'Ana Souza', 'F', 11122233344, '12.345.678-9', 'IFP', 'João Souza', 'Maria Souza', '1970-05-20', 'RJ')")
+        Executa("INSERT INTO Pessoa (cdPessoa, nmPessoa, inNaturezaJuridica, nrCnpjCpf) VALUES (9403, 'Paulo Procurador', 'F', 55566677788)")
+        Executa("INSERT INTO Advogado (cdPessoa, nrOAB, sgUF, inProcurador) VALUES (9403, '12345', 'RJ', 'S')")
+        Executa("INSERT INTO Endereco (cdPessoa, inTipoEndereco, cdMunicipio, inLocalExtra, dsComplemento, nrImovel, dsBairro, dsLogradouro, cdCep) " &
+                "VALUES (9402, 1, 9401, 'S', 'casa', '20', 'Centro', 'Rua B', 20000001)")
+        Executa("INSERT INTO Area (cdArea, dsArea) VALUES (9401, 'Fiscal')")
+        Executa("INSERT INTO TipoAcao (cdArea, cdTipoAcao, dsTipoAcao) VALUES (9401, 9401, 'Execução Fiscal')")
+        Executa("INSERT INTO Assunto (cdArea, cdTipoAcao, cdAssunto, dsAssunto) VALUES (9401, 9401, 9401, 'Dívida Ativa')")
+        Executa("INSERT INTO Orgao (cdOrgao, dsOrgao, nrInstancia) VALUES (9401, 'Fórum de Velvaren', 1)")
+        Executa("INSERT INTO Vara (cdOrgao, cdVara, dsVara, cdServentiaTJ) VALUES (9401, 1, '1ª Vara Cível', 9401)")
+        Executa("INSERT INTO Fase (cdFase, dsFase) VALUES (9401, 'Citação')")
+    End Sub
+
+    ''' <summary>
+    ''' The customisation the integration screens read (ParametroSistema): the AR exchange on (inRetornoAR, read by
+    ''' funVerificaRetornoAR as Main does after the login), the default municipality and author, the fiscal
+    ''' execution's area, type of action, subject and órgão, the next process and shipment codes in the tests' range.
+    ''' The row is put back as it was afterwards.
+    ''' </summary>
+    Private Sub Configura()
+        Dim linha = Linhas("SELECT * FROM ParametroSistema").FirstOrDefault()
+        If linha Is Nothing Then
+            Executa("INSERT INTO ParametroSistema (inRetornoAR) VALUES ('S')")
+        Else
+            For Each par In linha
+                ParametrosAntes(par.Key) = par.Value
+            Next
+        End If
+        Executa("UPDATE ParametroSistema SET inRetornoAR = 'S', cdMunicipioPadrao = 9401, cdPessoaAutorPadrao = 9401, cdAreaExecucaoFiscal = 9401, " &
+                "cdTipoAcaoExecucaoFiscal = 9401, cdAssuntoExecucaoFiscal = 9401, cdOrgaoExecucaoFiscal = 9401, cdProximoProcesso = 9450, cdProximoEnvio = 9401")
+        Assert.True(CBool(TorravoPCSessao.Chama("modPCPROJET", "funVerificaRetornoAR")))
+    End Sub
+
+    Private Sub Restaura()
+        If ParametrosAntes.Count = 0 Then
+            Executa("DELETE FROM ParametroSistema")
+        Else
+            Dim nomes = ParametrosAntes.Keys.ToList()
+            Executa("UPDATE ParametroSistema SET " & String.Join(", ", nomes.Select(Function(n, i) $"{n} = @p{i}")), nomes.Select(Function(n) ParametrosAntes(n)).ToArray())
+        End If
+        Executa("UPDATE PARAMETRO_SISTEMA SET VALOR = 'N' WHERE GRUPO = 1 AND CHAVE = 'VerificaVersaoCDAInicializacao'")
+    End Sub
+
+#End Region
+
+#Region "AR"
+
+    Private Shared Function CDAe(ano As Short, numero As Integer, versao As Integer, nome As String, cpf As String) As String
+        Return $"<CDAe Id=""{numero}""><DataGeracao>{ano}-03-01T00:00:00</DataGeracao><Ano>{ano}</Ano><Numero>{numero}</Numero><Situacao>0</Situacao>" &
+               $"<Dados><Versao Numero=""{versao}""><DataAtualizacao>{ano}-03-01T00:00:00</DataAtualizacao><AnoProcesso>0</AnoProcesso><NumeroProcesso>0</NumeroProcesso>" &
+               "<EnderecoCadastro><Logradouro>Rua A</Logradouro><Numero>10</Numero><Cep>20000000</Cep><Municipio>Velvaren</Municipio><Uf>RJ</Uf></EnderecoCadastro>" &
+               $"<PartePassiva><Pessoa><Tipo>F</Tipo><CpfCnpj><Cpf>{cpf}</Cpf></CpfCnpj><NomeRazaoSocial>{nome}</NomeRazaoSocial>" &
+               "<Endereco><Logradouro>Rua B</Logradouro><Numero>20</Numero><Bairro>Centro</Bairro><Cep>20000001</Cep><Municipio>Velvaren</Municipio><Uf>RJ</Uf></Endereco></Pessoa></PartePassiva>" &
+               $"<Lancamentos><Lancamento><CodigoTributo>1</CodigoTributo><Ano>{ano - 1}</Ano><DataLancamento>{ano - 1}-01-01T00:00:00</DataLancamento><DataVencimento>{ano - 1}-02-01T00:00:00</DataVencimento>" &
+               "<Valores><Principal><Valor>100</Valor><FundamentoLegal>Lei 1</FundamentoLegal></Principal><Juros><Valor>0</Valor></Juros>" &
+               "<Multa><Valor>0</Valor></Multa><Correcao><Valor>0</Valor></Correcao></Valores></Lancamento></Lancamentos></Versao></Dados></CDAe>"
+    End Function
+
+    ''' <summary>Writes the AR replacement's data file: CDAs (year, number, versions) and petitions.</summary>
+    Private Sub EscreveAR(certidoes As IEnumerable(Of XElement), Optional peticoes As IEnumerable(Of XElement) = Nothing)
+        Dim ar As New XElement("AR", certidoes, peticoes)
+        ar.Save(Path.Combine(Substitutos.PastaAR, "AR.xml"))
+    End Sub
+
+    Private Shared Function CDA(ano As Short, numero As Integer, nome As String, cpf As String, ParamArray versoes As Integer()) As XElement
+        Return New XElement("CDA", New XAttribute("Ano", ano), New XAttribute("Numero", numero), New XAttribute("Integrada", "false"),
+                            versoes.Select(Function(v) New XElement("Versao", New XAttribute("ID", numero * 10 + v), New XAttribute("NumeroVersao", v),
+                                                                   New XAttribute("Nome", nome), New XAttribute("Valor", "100"), New XAttribute("ValorUfir", "0"),
+                                                                   New XAttribute("DataGeracao", $"{ano}-03-01T00:00:00"), New XAttribute("DataAtualizacao", $"{ano}-03-01T00:00:00"),
+                                                                   New XAttribute("TipoCadastro", 1), New XAttribute("NumeroCadastro", numero), New XAttribute("Situacao", 1),
+                                                                   New XAttribute("FaseCobranca", 0), New XElement("XML", CDAe(ano, numero, v, nome, cpf)))))
+    End Function
+
+#End Region
+
+    <Fact>
+    Public Sub SincronizacaoDeCDAsNaInicializacaoAlcancaOARELevaAFalhaDeConexao()
+        ' A process of the program with a CDA of version 1; the AR holds version 2 of it.
+        Executa("INSERT INTO Processo (cdProcesso, dtInclusao, inSituacaoProcesso, vlCausa) VALUES (9401, @p0, 'A', 100)", Today)
+        Dim xml = CDAe(2024, 9401, 1, "Ana Souza", "11122233344")
+        Executa("INSERT INTO CERTIDAO_DIVIDA_ATIVA (ANO, NUMERO, XML_CDA, VALOR_TOTAL, DATA_GERACAO, DATA_ATUALIZACAO, SITUACAO, NR_VERSAO, INTEGRADO, TIPO_CADASTRO, NUMERO_CADASTRO) " &
+                "VALUES (2024, 9401, @p0, 100, '2024-03-01', '2024-03-01', 1, 1, 1, 1, 9401)", xml)
+        Executa("INSERT INTO CERTIDAO_DIVIDA_ATIVA_PROCESSO (ID_CERTIDAO_DIVIDA_ATIVA, ID_PROCESSO_CDPROCESSO) SELECT ID, 9401 FROM CERTIDAO_DIVIDA_ATIVA WHERE NUMERO = 9401")
+        EscreveAR({CDA(2024, 9401, "Ana Souza", "11122233344", 1, 2)})
+        Executa("UPDATE PARAMETRO_SISTEMA SET VALOR = 'S' WHERE GRUPO = 1 AND CHAVE = 'VerificaVersaoCDAInicializacao'")
+
+        ' The start's later step, as Main runs it after the login: asks, and shows the CDAs to update.
+        Chama("modPCPROJET", "subVerificaAtualizacaoCDA", True)
+        Dim consulta As Form = Nothing
+        Assert.True(TorravoPCSessao.Espera(Function()
+                                               consulta = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "frmConsultaCDA" AndAlso f.Visible)
+                                               Return consulta IsNot Nothing
+                                           End Function, 20), String.Join(" | ", TorravoPCSessao.Mensagens))
+        Assert.Contains("Existem certidões de dívida ativa pendentes de atualização. Deseja atualizar as mesmas?", TorravoPCSessao.Mensagens)
+        consulta.Close()
+
+        ' With the AR stopped, the step fails with the code's message, marked (Source) as the one Main shows and goes
+        ' on after; the menu's Sincronização de CDAs shows it.
+        TorravoPCSessao.Mensagens.Clear()
+        Substitutos.ParaAR()
+        Try
+            Dim falha = Assert.Throws(Of TargetInvocationException)(Sub() Chama("modPCPROJET", "subVerificaAtualizacaoCDA", True)).InnerException
+            Assert.Equal("O serviço GARMETIX AR - Integração não foi inicializado ou o endereço de acesso não está configurado corretamente.", falha.Message)
+            Assert.Contains("conexaoServidorAR", falha.Source)
+            DirectCast(Membro(TorravoPCSessao.Principal, "mnuSincronizaCDA"), ToolStripMenuItem).PerformClick()
+        Finally
+            Substitutos.IniciaAR()
+        End Try
+        Assert.Equal({"O serviço GARMETIX AR - Integração não foi inicializado ou o endereço de acesso não está configurado corretamente."}, TorravoPCSessao.Mensagens)
+        Assert.True(TorravoPCSessao.Principal.Visible)
+    End Sub
+
+    <Fact>
+    Public Sub CDAsDoARSaoImportadasEViramProcessosEmLote()
+        EscreveAR({CDA(2024, 9411, "Ana Souza", "11122233344", 1), CDA(2024, 9412, "Bruno Lima", "22233344455", 1)})
+
+        ' Consulta CDA > Importa: the CDAs the AR has not handed over yet.
+        Dim consulta = AbreMenu("mnuConsultaCDA", "frmConsultaCDA")
+        Clica(consulta, "Importa")
+        Dim importacao = Tela("frmImportacaoCDA")
+        Clica(importacao, "Solicita")
+        Dim grade = DirectCast(Membro(importacao, "_gridDataCDA"), clsGridData)
+        Assert.Equal({9411, 9412}, LinhasGrade(grade, "NUMERO").Select(Function(l) CInt(l("NUMERO"))))
+        grade.Dados.MoveFirst()
+        While Not grade.Dados.EOF
+            grade.Dados.FieldByName("SELECIONADO").AsBoolean = True
+            grade.Dados.MoveNext()
+        End While
+
+        ' Grava imports them and shows the result; the answer Yes opens the batch generation of processes, whose
+        ' result shows next.
+        Dim resultado As List(Of Dictionary(Of String, Object)) = Nothing
+        Dim gerados As List(Of Dictionary(Of String, Object)) = Nothing
+        AoAbrir("frmImportacaoResultado", Sub(f) resultado = LinhasGrade(Membro(f, "GridResultado"), "NUMERO", "EXCECAO"))
+        AoAbrir("frmGeracaoProcessosEmLote", Sub(f) Clica(f, "Gera"))
+        AoAbrir("frmGeracaoProcessosEmLoteResultado", Sub(f) gerados = Nothing)
+        If Environment.GetEnvironmentVariable("DEPURA") IsNot Nothing Then
+            Try
+                Dim tipo = TorravoPCSessao.Programa.GetType("Torravo.PC.frmGeracaoProcessosEmLote")
+                Dim g As Form = Activator.CreateInstance(tipo, New Object() {New List(Of Integer) From {1}})
+                Depura("criado")
+                Depura("parent: " & If(g.Parent Is Nothing, "-", g.Parent.GetType().Name) & " " & (g.Parent Is importacao.Parent) & " mdi " & (g.MdiParent IsNot Nothing) & " handle " & g.IsHandleCreated)
+                g.MdiParent = Nothing
+                Depura("mdi")
+                g.Show()
+                Depura("show")
+                g.Close()
+            Catch ex As Exception
+                Depura(ex.ToString())
+            End Try
+        End If
+        Clica(importacao, "Grava")
+        Depura("msgs: " & String.Join(" | ", TorravoPCSessao.Mensagens))
+        Depura("resultado: " & If(resultado Is Nothing, "-", String.Join(" ; ", resultado.Select(Function(l) String.Join(",", l.Values)))))
+        Depura("cdas: " & String.Join(" ; ", Linhas("SELECT ID, ANO, NUMERO FROM CERTIDAO_DIVIDA_ATIVA WHERE NUMERO BETWEEN 9400 AND 9499").Select(Function(l) String.Join(",", l.Values))))
+        Depura("procs: " & String.Join(" ; ", Linhas("SELECT cdProcesso, cdArea, vlCausa FROM Processo WHERE cdProcesso BETWEEN 9400 AND 9499").Select(Function(l) String.Join(",", l.Values))))
+        Depura(Substitutos.PastaAR)
+        SemFalhas()
+        Assert.True(resultado IsNot Nothing, String.Join(" | ", TorravoPCSessao.Mensagens))
+        Assert.All(resultado, Sub(l) Assert.True(String.IsNullOrEmpty(CStr(l("EXCECAO"))), CStr(l("EXCECAO"))))
+        Assert.Equal(2, CInt(Valor("SELECT COUNT(*) FROM CERTIDAO_DIVIDA_ATIVA WHERE ANO = 2024 AND NUMERO IN (9411, 9412)")))
+        Assert.Equal(2, XDocument.Load(Path.Combine(Substitutos.PastaAR, "AR.xml")).Root.Elements("CDA").Count(Function(c) CBool(c.Attribute("Integrada"))))
+        Console.WriteLine(String.Join(" | ", TorravoPCSessao.Mensagens))
+    End Sub
+
+End Class

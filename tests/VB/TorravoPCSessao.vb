@@ -1,0 +1,215 @@
+Imports System.Data.SqlClient
+Imports System.Globalization
+Imports System.IO
+Imports System.Reflection
+Imports System.Threading
+Imports System.Windows.Forms
+Imports LannoLia
+Imports VBLibrary
+Imports Xunit
+
+''' <summary>
+''' The session that 019's Sub Main (modPCPROJET.26) and its login leave, for tests that begin behind the licence
+''' check: the program's start, its PCCETIL.INI pointing at the SQL Server replacement (port SQLSERVER_STUB_PORT,
+''' 14330 by default), the database opened as Main opens it with the checks Main makes before and after the licence
+''' (funZerada, supAtualizacaoTabelasSuporte, funControleVersao), then what a passing licence check sets (the expiry
+''' date) and the login of ADMIN; no licence key is made. The program's modules and forms are
+''' Friend, so they are reached by name. Messages go to Mensagens instead of a modal box; questions get Resposta.
+''' </summary>
+Friend Module TorravoPCSessao
+
+    Public ReadOnly Programa As Assembly = Assembly.Load("PC")
+
+    ''' <summary>The program's desktop host, with the messages kept and the answers to questions given by the test.</summary>
+    Public Class Host
+        Inherits clsTALMERIAWin
+
+        Public Pasta As String
+        Public ReadOnly Mensagens As New List(Of String)
+        Public Resposta As Integer = vbYes
+
+        Public Overrides Function supCaminhoAplicacao() As String
+            Return Pasta
+        End Function
+
+        Public Overrides Sub supMsgBox(parMensagem As String, parEstilo As Integer, parTitulo As String)
+            Mensagens.Add(parMensagem)
+        End Sub
+
+        Public Overrides Sub supSMsgBox(parMsg As String, parOpcoes As Integer)
+            Mensagens.Add(parMsg)
+        End Sub
+
+        Public Overrides Function supFMsgBox(parMsg As String, parOpcoes As Integer, parOpcaoPadrao As Integer) As Integer
+            Mensagens.Add(parMsg)
+            Return Resposta
+        End Function
+    End Class
+
+    Public Sessao As Host
+
+    ''' <summary>
+    ''' Exceptions that escaped the program's event handlers. Without a handler Mono's Windows Forms ends the application
+    ''' on them (Application.Exit, whose closing main window then asks its exit question); kept here, tests check them.
+    ''' </summary>
+    Public ReadOnly Falhas As New List(Of Exception)
+    Private _falhasLigadas As Boolean
+
+    Public ReadOnly Property Mensagens As List(Of String)
+        Get
+            Return Sessao.Mensagens
+        End Get
+    End Property
+
+    ''' <summary>Calls a routine of one of the program's modules (modPCPROJET, modRotinas ...).</summary>
+    Public Function Chama(modulo As String, rotina As String, ParamArray argumentos As Object()) As Object
+        Dim tipo As Type = Programa.GetType("Torravo.PC." & modulo, True)
+        Return tipo.GetMethod(rotina, BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, argumentos)
+    End Function
+
+    Private Function Campo(modulo As String, nome As String) As Object
+        Dim tipo As Type = Programa.GetType("Torravo.PC." & modulo, True)
+        Dim membro = tipo.GetField(nome, BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Static)
+        If membro IsNot Nothing Then Return membro.GetValue(Nothing)
+        Return tipo.GetProperty(nome, BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
+    End Function
+
+    ''' <summary>The program's default instance of a form (My.Forms), as its menus and screens use it.</summary>
+    Public Function Formulario(nome As String) As Form
+        Dim projeto As Type = Programa.GetType("Torravo.PC.My.MyProject", True)
+        Dim formularios As Object = projeto.GetProperty("Forms", BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Static).GetValue(Nothing)
+        Return DirectCast(formularios.GetType().GetProperty(nome).GetValue(formularios), Form)
+    End Function
+
+    ''' <summary>The main window, as Main leaves it after the login.</summary>
+    Public ReadOnly Property Principal As Object
+        Get
+            Return Formulario("mdiPrincipal")
+        End Get
+    End Property
+
+    ''' <summary>An item of the main window's menus by its name (mnuArqTabArea ...), Public or Friend as the designer declares it.</summary>
+    Public Function Menu(nome As String) As ToolStripMenuItem
+        Dim mdi As Form = Formulario("mdiPrincipal")
+        Return DirectCast(mdi.GetType().GetProperty(nome, BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic).GetValue(mdi), ToolStripMenuItem)
+    End Function
+
+    ''' <summary>Opens the session: Main up to the licence check, what a passing check sets, Main after it, the login.</summary>
+    Public Sub Abre()
+        Thread.CurrentThread.CurrentCulture = New CultureInfo("pt-BR")
+        If Not _falhasLigadas Then
+            AddHandler Application.ThreadException, Sub(o, e) Falhas.Add(e.Exception)
+            _falhasLigadas = True
+        End If
+        Falhas.Clear()
+        Sessao = New Host With {.Pasta = Path.Combine(Path.GetTempPath(), "TorravoPC" & Guid.NewGuid().ToString("N").Substring(0, 8))}
+        Directory.CreateDirectory(Sessao.Pasta)
+        modTALMERIA.supConfiguraTALMERIA(Sessao)
+
+        ' Main, before the licence check.
+        Dim versao As Integer = CInt(Campo("modPCPROJET", "VERSAO_ATUAL"))
+        Assert.True(CBool(Campo("modRotinas", "glbRotinas").Inicializa("PCcetil", versao)))
+        modTALMERIA.glbGenericas.CodigoIdentificadorSistema = "PCcetil"
+        modTALMERIA.glbnmSistema = "GARMETIX PC - Procuradoria"
+        modTALMERIA.glbDiasPreservaLogSeguranca = 1
+
+        Dim porta As String = If(Environment.GetEnvironmentVariable("SQLSERVER_STUB_PORT"), "14330")
+        Dim ini As String = Path.Combine(Sessao.Pasta, "PCCETIL.INI")
+        File.WriteAllLines(ini, {"[DATABASE]", "PATH=" & Sessao.Pasta, "PLATAFORMA=2", "",
+                                 "[ODBC]", "DRIVER=SQL Server", "SERVER=127.0.0.1," & porta, "DATABASE=PCARCETIL", "UID=sa", "PWD=", "COMPAT=FALSE"})
+        Assert.True(modTALMERIA.supLePathSistema("", ini, False))
+        ' Main names the file beside the exe ("PCCETIL.INI"); a folder is written as the program writes it, with "\".
+        Assert.True(modSUSQL.supAbreBancoDadosODBC(ini.Replace("/", "\")))
+        modSUSQL.glbDataBaseODBC.QueryTimeout = 3600
+        Assert.Equal(CInt(Plataforma.SQLServer), CInt(modSUSQL.glbPlataforma))
+
+        Dim versaoZerada As Integer = 0
+        Dim argumentos As Object() = {versaoZerada}
+        Assert.True(CBool(Chama("modPCPROJET", "funZerada", argumentos)))
+        versaoZerada = CInt(argumentos(0))
+        Assert.True(modTALMERIA.supAtualizacaoTabelasSuporte(False))
+
+        ' Main, after the licence check: version control (the schema is current), the main window, the login.
+        Assert.NotEqual(0, CInt(Chama("modPCPROJET", "funControleVersao", True, versaoZerada)))
+        Dim mdi As Form = Formulario("mdiPrincipal")
+        modTALMERIA.glbGenericas.MDI = mdi
+        mdi.Show()
+        Dim autenticacao As New clsAutenticacao
+        Assert.True(autenticacao.Inicializa(modTALMERIA.glbDatabase))
+        Assert.True(autenticacao.Autentica("ADMIN", "admin"))
+        modTALMERIA.supOKSenha()
+        ' What a passing VerificaLicencaUsoChavePublica leaves that the screens read: the expiry date of the licence,
+        ' which every authorisation checks (supDataAtualExpirada). The login reads it again from Parametros, which
+        ' holds no licence here, so it is set after the login. The check itself is not run.
+        modTALMERIA.glbDtExpiracao = Format(Today.AddYears(1), "dd/MM/yyyy")
+        modTALMERIA.glbGenericas.PropriedadeTemporaria("VisualizacaoRelatorios") = True
+        modTALMERIA.glbGenericas.PropriedadeTemporaria("DuplaCustodiaAcao") = True
+        mdi.Enabled = True
+        Espera(Function() mdi.Visible, 5)
+    End Sub
+
+    ''' <summary>Runs the message loop until parCondicao holds or parSegundos pass; True when it held.</summary>
+    Public Function Espera(parCondicao As Func(Of Boolean), parSegundos As Integer) As Boolean
+        Dim fim As Date = Now.AddSeconds(parSegundos)
+        Do
+            Application.DoEvents()
+            If parCondicao() Then Return True
+            Thread.Sleep(20)
+        Loop While Now < fim
+        Return parCondicao()
+    End Function
+
+    ''' <summary>
+    ''' Closes a screen as its user does with the window's close box, answering parResposta ("Yes") to the question a
+    ''' message box may ask on the way (a button bar with Grava enabled asks whether to leave unsaved data). True when
+    ''' the screen is gone.
+    ''' </summary>
+    Public Function FechaTela(tela As Form, Optional parResposta As String = "Yes") As Boolean
+        Dim relogio As New System.Windows.Forms.Timer With {.Interval = 100}
+        AddHandler relogio.Tick,
+            Sub()
+                Dim caixa As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Visible AndAlso f.GetType().Name.Contains("MessageBox"))
+                Dim botao As Button = caixa?.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.Text.Replace("&", "") = parResposta)
+                If botao IsNot Nothing Then botao.PerformClick()
+            End Sub
+        relogio.Start()
+        Try
+            tela.Close()
+            Return Espera(Function() tela.IsDisposed OrElse Not tela.Visible, 10)
+        Finally
+            relogio.Stop()
+            relogio.Dispose()
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Leaves as the program leaves after a logout: the main window unloads without its exit question (no password
+    ''' given) and closes the workspace; LannoLia gets its session objects back for the next test.
+    ''' </summary>
+    Public Sub Fecha()
+        Dim protecaoTela As clsProtecaoTela = modTALMERIA.glbProtecaoTela
+        Dim hierarquiaMenus As clsHierarquiaMenus = modTALMERIA.glbHierarquiaMenus
+        Dim mdi As Form = Formulario("mdiPrincipal")
+        modTALMERIA.glbInformouSenha = 0
+        For Each janela As Form In Application.OpenForms.Cast(Of Form)().Reverse().ToList()
+            Try
+                If janela IsNot mdi Then janela.Hide()
+                VB6Methods.Unload6(janela)
+                janela.Dispose()
+            Catch
+            End Try
+        Next
+        ' The main window's unload closed the workspace and let go of LannoLia's session objects.
+        modTALMERIA.glbGenericas = New clsGenericas
+        modTALMERIA.glbHierarquiaMenus = hierarquiaMenus
+        modTALMERIA.glbProtecaoTela = protecaoTela
+        modSUSQL.glbWorkSpace = Nothing
+        Try
+            modSUSQL.glbDataBaseODBC.Close()
+        Catch
+        End Try
+        SqlConnection.ClearAllPools()
+        Directory.Delete(Sessao.Pasta, True)
+    End Sub
+
+End Module
