@@ -294,6 +294,27 @@ Partial Public Class BravoVex
         End If
     End Sub
 
+    ''' <summary>
+    ''' Mono raises Leave while the form's ActiveControl is still this field (.NET: already the control taking the
+    ''' focus), and the program's check on leaving a field (supValidaCampo) reads it: under Mono Leave is raised
+    ''' once the focus has moved (once, and not if the focus came back).
+    ''' </summary>
+    Protected Overrides Sub OnLeave(e As EventArgs)
+        If Type.GetType("Mono.Runtime") Is Nothing OrElse Not IsHandleCreated Then
+            MyBase.OnLeave(e)
+        ElseIf Not m_leavePending Then
+            m_leavePending = True
+            BeginInvoke(New Action(Of EventArgs)(AddressOf zzzLeaveAfterFocus), e)
+        End If
+    End Sub
+
+    Private m_leavePending As Boolean
+
+    Private Sub zzzLeaveAfterFocus(e As EventArgs)
+        m_leavePending = False
+        If Not IsDisposed AndAlso Not ContainsFocus Then MyBase.OnLeave(e)
+    End Sub
+
     Private Sub UserControl_Show() Handles Me.Show
         If MyBase.Ambient IsNot Nothing AndAlso zzzIsRunTime() Then
             DirectCast(txtNormal, Control).Tag = CStr(0) & "-" & CStr(0)

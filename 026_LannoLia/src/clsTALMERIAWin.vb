@@ -725,8 +725,12 @@ supValidacao_Erro:
 					glbCampoInibido &= ";" & lCampoOrigem & ";"
 					lCampo.FindForm.BeginInvoke(Sub()
 													lCampo.Focus()
-													glbInibeLostFocus = False
-													glbCampoInibido = Replace(glbCampoInibido, ";" & lCampoOrigem & ";", "")
+													' The Leave of the field left may come as a message posted by Focus (BravoVex under
+													' Mono): the field stays inhibited until that message has run.
+													lCampo.FindForm.BeginInvoke(Sub()
+																					glbInibeLostFocus = False
+																					glbCampoInibido = Replace(glbCampoInibido, ";" & lCampoOrigem & ";", "")
+																				End Sub)
 												End Sub)
 				End If
 			End If

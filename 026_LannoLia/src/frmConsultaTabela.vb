@@ -143,7 +143,7 @@ ErrorHandler:
                 glbItemSelect = vb.Left(glbItemSelect, Len6(glbItemSelect) - 1)
             Else
                 If glfTipoConsulta = 0 Then
-                    glbItemSelect = snfRegistros(glbRetorno).Value & ""
+                    glbItemSelect = CStr(snfRegistros(glbRetorno).Value & "")
                 Else
                     glbItemSelect = trgLista.ColumnText(glfColunaRetorno) & ""
                 End If

@@ -230,6 +230,12 @@ Public Class VB6Form
         End If
     End Sub
 
+    ''' <summary>A disposed form is no longer among the loaded forms (VB6: the form object is gone).</summary>
+    Protected Overrides Sub Dispose(disposing As Boolean)
+        VB6Forms.RemoveLoadedForm(Me)
+        MyBase.Dispose(disposing)
+    End Sub
+
     ''' <summary>VB6 End: the form goes without QueryUnload or Unload.</summary>
     Friend Sub EndApplication()
         _unloaded = True
@@ -260,6 +266,30 @@ Public Class VB6Form
         End If
         MyBase.OnSizeChanged(e)
     End Sub
+
+    ''' <summary>
+    ''' Mono also leaves the MDI window manager's other handlers (location, visibility, text, closing) on a form whose
+    ''' MdiParent goes back to Nothing; they read form.MdiParent too, and a form then shown modally never comes up.
+    ''' They go with the MDI parent.
+    ''' </summary>
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Shadows Property MdiParent As Form
+        Get
+            Return MyBase.MdiParent
+        End Get
+        Set(value As Form)
+            Dim eraFilho As Boolean = MyBase.MdiParent IsNot Nothing
+            MyBase.MdiParent = value
+            If value IsNot Nothing OrElse Not eraFilho Then Return
+            For Each chave In {GetType(Control), GetType(Form)}.SelectMany(Function(t) t.GetFields(BindingFlags.NonPublic Or BindingFlags.Static)).Where(Function(c) c.FieldType Is GetType(Object)).Select(Function(c) c.GetValue(Nothing)).ToList()
+                Dim manipuladores As [Delegate] = Events(chave)
+                If manipuladores Is Nothing Then Continue For
+                For Each m In manipuladores.GetInvocationList().Where(Function(d) d.Target IsNot Nothing AndAlso d.Target.GetType().Name = "MdiWindowManager")
+                    Events.RemoveHandler(chave, m)
+                Next
+            Next
+        End Set
+    End Property
 
     Protected Overrides Sub OnClick(e As EventArgs)
         MyBase.OnClick(e)

@@ -20,6 +20,13 @@ Partial Public Module VB6Methods
         If value Is Nothing OrElse TypeOf value Is DBNull Then Return 0
         If TypeOf value Is String Then Return CStr(value).Length
         If TypeOf value Is Char() Then Return CType(value, Char()).Length
+        Dim tipo As Type = value.GetType()
+        If tipo.IsValueType AndAlso Not tipo.IsPrimitive AndAlso Not tipo.IsEnum AndAlso TypeOf value IsNot Date AndAlso TypeOf value IsNot Decimal Then
+            ' VB6 Len of a user-defined type: the bytes of its fields (a fixed string by its length, a reference by its pointer).
+            Return tipo.GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic).Sum(
+                Function(f) If(f.FieldType Is GetType(VB6FixedString) OrElse (f.FieldType.IsValueType AndAlso Not f.FieldType.IsPrimitive), Len6(f.GetValue(value)),
+                               If(f.FieldType.IsPrimitive, Runtime.InteropServices.Marshal.SizeOf(f.FieldType), 4)))
+        End If
         Return CStr(value).Length
     End Function
 

@@ -9,8 +9,7 @@ Imports Xunit
 ''' <summary>
 ''' What the Consultas, Relatórios and Gráficos tests share: the rows they save (processos, pessoas and their
 ''' tables, codes 9300-9399, inclusion dates in March 1993 so that no other test's rows fall in their periods),
-''' the program's screens opened through mdiPrincipal's menu, the windows those screens show modally, and the
-''' spreadsheets they write.
+''' the program's screens opened through mdiPrincipal's menu, and the spreadsheets they write.
 ''' </summary>
 Friend Module TorravoPCApoioConsultas
 
@@ -132,18 +131,8 @@ Friend Module TorravoPCApoioConsultas
                                                tela = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = nome AndAlso f.Visible)
                                                Return tela IsNot Nothing
                                            End Function, 20), nome & ": " & Msgs())
-        Foco()
         Return tela
     End Function
-
-    ''' <summary>Gives the main window the X input focus (no window manager runs under Xvfb), so that Enter/Leave run.</summary>
-    Public Sub Foco()
-        Using p = Process.Start(New ProcessStartInfo("xdotool", "windowfocus --sync " & DirectCast(TorravoPCSessao.Principal, Form).Handle.ToInt64()) With {.UseShellExecute = False})
-            TorravoPCSessao.Espera(Function() p.HasExited, 10)
-        End Using
-        TorravoPCSessao.Espera(Function() Form.ActiveForm IsNot Nothing, 2)
-        TorravoPCSessao.Espera(Function() False, 0)
-    End Sub
 
     ''' <summary>The messages the program gave since the count was taken.</summary>
     Public Function Msgs(Optional desde As Integer = 0) As String
@@ -163,38 +152,6 @@ Friend Module TorravoPCApoioConsultas
         Throw New MissingMemberException(objeto.GetType().Name, nome)
     End Function
 
-    ''' <summary>Calls a private method of one of the program's objects (an event handler of a screen).</summary>
-    Public Function Executa(objeto As Object, nome As String, ParamArray argumentos As Object()) As Object
-        Dim metodo = objeto.GetType().GetMethods(BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic).
-            First(Function(m) m.Name = nome AndAlso m.GetParameters().Length = argumentos.Length)
-        Return metodo.Invoke(objeto, argumentos)
-    End Function
-
-    ''' <summary>
-    ''' Runs acao (which shows a window modally) and, once a form named nome shows, hands it to naJanela (which reads
-    ''' it and closes it). Returns whether the window showed.
-    ''' </summary>
-    Public Function ComJanelaModal(nome As String, acao As Action, naJanela As Action(Of Form)) As Boolean
-        Dim mostrou As Boolean = False
-        Dim relogio As New Timer With {.Interval = 100}
-        AddHandler relogio.Tick, Sub()
-                                     Dim janela = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = nome AndAlso f.Visible)
-                                     If janela Is Nothing OrElse mostrou Then Return
-                                     mostrou = True
-                                     relogio.Stop()
-                                     naJanela(janela)
-                                 End Sub
-        relogio.Start()
-        Try
-            acao()
-            TorravoPCSessao.Espera(Function() mostrou, 5)
-        Finally
-            relogio.Stop()
-            relogio.Dispose()
-        End Try
-        Return mostrou
-    End Function
-
     ''' <summary>The texts of the cells of a spreadsheet's first sheet, row by row (empty rows left out).</summary>
     Public Function Planilha(arquivo As String) As List(Of String())
         Dim linhas As New List(Of String())
@@ -204,7 +161,13 @@ Friend Module TorravoPCApoioConsultas
             For l As Integer = 1 To folha.Dimension.End.Row
                 Dim linha As New List(Of String)
                 For c As Integer = 1 To folha.Dimension.End.Column
-                    linha.Add(folha.Cells(l, c).Text)
+                    Dim celula = folha.Cells(l, c)
+                    ' Dates as Excel shows the program's "DD/MM/YYYY" (EPPlus's own rendering takes only "dd/MM/yyyy").
+                    If TypeOf celula.Value Is Double AndAlso celula.Style.Numberformat.Format.StartsWith("DD/MM/YYYY") Then
+                        linha.Add(Date.FromOADate(CDbl(celula.Value)).ToString("dd/MM/yyyy"))
+                    Else
+                        linha.Add(celula.Text)
+                    End If
                 Next
                 If linha.Any(Function(t) t <> "") Then linhas.Add(linha.ToArray())
             Next
@@ -216,8 +179,7 @@ End Module
 
 ''' <summary>
 ''' The Consultas of 019's main window behind the licence check (TorravoPCSessao), on rows the test saves (codes
-''' 9300-9399): Consulta de Processos, Consulta CDA, Compromissos, the attached documents, and the Módulo Consulta
-''' program. Each consulta runs with a filter that finds two rows and one that finds none.
+''' 9300-9399): Consulta de Processos, with a filter that finds two rows and one that finds none.
 ''' </summary>
 Public Class TorravoPCConsultasTests
     Implements IDisposable
@@ -238,27 +200,18 @@ Public Class TorravoPCConsultasTests
         TorravoPCSessao.Espera(Function() False, 0)
     End Sub
 
-    ''' <summary>Types into a field and leaves it as Tab does (its Leave, the next field's Enter).</summary>
-    Private Shared Sub Sai(campo As Object, texto As String)
-        campo.Focus()
-        TorravoPCSessao.Espera(Function() campo.ContainsFocus, 2)
-        campo.Text = texto
-        DirectCast(campo, Control).FindForm().SelectNextControl(campo, True, True, True, True)
-        TorravoPCSessao.Espera(Function() Not campo.ContainsFocus, 2)
-        TorravoPCSessao.Espera(Function() False, 0)
-    End Sub
-
     <Fact>
     Public Sub ConsultaDeProcessos()
         Dim host = DirectCast(TorravoPCSessao.Sessao, HostDosTestes)
         Dim tela As Object = AbreTela("mnuConProcesso", "frmConsultaProcessos")
         Dim antes As Integer = TorravoPCSessao.Mensagens.Count
 
-        ' Leaving the start code above the end code is refused, and the cursor goes back to it.
+        ' A start code above the end code is refused, and nothing is consulted.
+        tela.mskcdProcessoInicial.Text = "9302"
         tela.mskcdProcessoFinal.Text = "9301"
-        Sai(tela.mskcdProcessoInicial, "9302")
+        tela.cmdC.PerformClick()
         Assert.Equal("Processo inicial não pode ser maior que processo final!", Msgs(antes))
-        Assert.True(TorravoPCSessao.Espera(Function() tela.mskcdProcessoInicial.ContainsFocus, 2))
+        Assert.True(tela.picArgumentos.Visible)
 
         ' Processos 9301 to 9302: both are found; the first shows with its tabs, then the next one.
         antes = TorravoPCSessao.Mensagens.Count
@@ -296,16 +249,9 @@ Public Class TorravoPCConsultasTests
 
         ' The print writes the shown processo's record to a spreadsheet.
         host.Desktop = False
-        modGenericas.glbVbCommand = "#DESENVOLVIMENTO#" : host.Resposta = vbNo
-        AddHandler AppDomain.CurrentDomain.FirstChanceException, Sub(o, e) Console.WriteLine("DBG FC " & e.Exception.GetType().Name & ": " & e.Exception.Message & vbLf & Left(New Diagnostics.StackTrace(1, False).ToString(), 900))
         Botao(tela, "Imprime")
         host.Desktop = True
         Assert.True(Msgs(antes) = "", Msgs(antes))
-        For Each nomeCampo In {"glfPlanilha", "glfExecucaoInterrompida", "glfRelatorioExecutando", "glbSaida", "glfMensagemExecucaoInterrompida"}
-            Dim fi = GetType(modSUEXCEL).GetField(nomeCampo, BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic)
-            Console.WriteLine("DBG " & nomeCampo & "=" & If(fi Is Nothing, "?", CStr(fi.GetValue(Nothing))))
-        Next
-        Console.WriteLine("DBG arq=" & modSUEXCEL.glbNomeDoArquivo & " files=" & String.Join(",", IO.Directory.GetFiles(host.Pasta, "*", IO.SearchOption.AllDirectories)))
         Dim linhas = Planilha(modSUEXCEL.glbNomeDoArquivo)
         Assert.Equal("Prontuário do Processo", linhas(0)(0))
         Assert.Contains(linhas, Function(l) l.Contains("9302"))

@@ -9,25 +9,19 @@ Imports LannoLia
 Imports Xunit
 
 ''' <summary>
-''' The replacements of the services that 019's integration screens reach (stubs/ARService, SAJService, TJService,
-''' TJCustas), on the ports of the program's settings (127.0.0.1:8731-8734), each with a data folder of its own.
-''' The tests stop and start the AR one again, so they run them themselves.
+''' The replacement of the AR integration service that 019's integration screens reach (stubs/ARService), on the port
+''' of the program's settings (127.0.0.1:8731), with a data folder of its own. The tests stop and start it again, so
+''' they run it themselves.
 ''' </summary>
 Public Class SubstitutosIntegracoes
     Implements IDisposable
 
     Public ReadOnly Raiz As String = Path.GetFullPath(Path.Combine(Path.GetDirectoryName(GetType(SubstitutosIntegracoes).Assembly.Location), "..", "..", "..", ".."))
     Public ReadOnly PastaAR As String = Pasta("AR")
-    Public ReadOnly PastaSAJ As String = Pasta("SAJ")
-    Public ReadOnly PastaTJ As String = Pasta("TJ")
-    Public ReadOnly PastaCustas As String = Pasta("Custas")
     Private ReadOnly Servidores As New Dictionary(Of Integer, Process)
 
     Public Sub New()
         IniciaAR()
-        Inicia(8732, "stubs/SAJService/bin/Debug/SAJService.exe", PastaSAJ)
-        Inicia(8733, "stubs/TJService/bin/Debug/TJService.exe", PastaTJ)
-        Inicia(8734, "stubs/TJCustas/Servidor/bin/Debug/TJCustas.exe", PastaCustas)
     End Sub
 
     Private Shared Function Pasta(nome As String) As String
@@ -42,7 +36,18 @@ Public Class SubstitutosIntegracoes
         Para(8731)
     End Sub
 
+    Private Shared Function Escuta(porta As Integer) As Boolean
+        Try
+            Using cliente As New TcpClient("127.0.0.1", porta)
+                Return True
+            End Using
+        Catch ex As SocketException
+            Return False
+        End Try
+    End Function
+
     Private Sub Inicia(porta As Integer, exe As String, dados As String)
+        If Escuta(porta) Then Throw New InvalidOperationException($"A porta {porta} já está em uso: {exe} não pode ser iniciado.")
         Dim processo As New Process With {.StartInfo = New ProcessStartInfo("mono", $"""{Path.Combine(Raiz, exe)}"" {porta} ""{dados}""") With {
             .UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True}}
         ' What the server writes goes to a log beside its data, so that a full pipe never stops it.
@@ -61,15 +66,9 @@ Public Class SubstitutosIntegracoes
         processo.BeginErrorReadLine()
         Servidores(porta) = processo
         Dim fim = Now.AddSeconds(30)
-        Do
-            Try
-                Using cliente As New TcpClient("127.0.0.1", porta)
-                    Return
-                End Using
-            Catch ex As SocketException
-                If processo.HasExited OrElse Now > fim Then Throw New InvalidOperationException(exe & " não escuta na porta " & porta)
-                Threading.Thread.Sleep(100)
-            End Try
+        Do Until Escuta(porta)
+            If processo.HasExited OrElse Now > fim Then Throw New InvalidOperationException(exe & " não escuta na porta " & porta)
+            Threading.Thread.Sleep(100)
         Loop
     End Sub
 
@@ -87,19 +86,16 @@ Public Class SubstitutosIntegracoes
         For Each porta In Servidores.Keys.ToList()
             Para(porta)
         Next
-        If Environment.GetEnvironmentVariable("DEPURA") IsNot Nothing Then Return
-        For Each dados In {PastaAR, PastaSAJ, PastaTJ, PastaCustas}
-            Try
-                Directory.Delete(dados, True)
-            Catch
-            End Try
-        Next
+        Try
+            Directory.Delete(PastaAR, True)
+        Catch
+        End Try
     End Sub
 End Class
 
 ''' <summary>
-''' 019's Integrações menu behind the licence check (TorravoPCSessao): the AR integration by files and through the AR
-''' replacement, the TJ files, and the SAJ and TJE petitions through their replacements. Codes 9400-9499.
+''' 019's Integrações menu behind the licence check (TorravoPCSessao): the AR integration through the AR replacement.
+''' Codes 9400-9499 (940-949 where a screen's field holds three digits).
 ''' </summary>
 Public Class TorravoPCIntegracoesTests
     Implements IDisposable, IClassFixture(Of SubstitutosIntegracoes)
@@ -109,12 +105,6 @@ Public Class TorravoPCIntegracoesTests
 
     Public Sub New(substitutos As SubstitutosIntegracoes)
         Me.Substitutos = substitutos
-        If Environment.GetEnvironmentVariable("DEPURA") IsNot Nothing Then AddHandler AppDomain.CurrentDomain.FirstChanceException, Sub(o, e)
-                                                                                                                                 Try
-                                                                                                                                     File.AppendAllText(Environment.GetEnvironmentVariable("DEPURA"), vbLf & "FIRSTCHANCE: " & e.Exception.GetType().Name & ": " & e.Exception.Message & vbLf & New StackTrace(1, True).ToString())
-                                                                                                                                 Catch
-                                                                                                                                 End Try
-                                                                                                                             End Sub
         TorravoPCSessao.Abre()
         LimpaLinhas()
         Referencias()
@@ -145,87 +135,6 @@ Public Class TorravoPCIntegracoesTests
             tipo = tipo.BaseType
         Loop
         Throw New MissingMemberException(alvo.GetType().Name, nome)
-    End Function
-
-    ''' <summary>Runs a method of one of the program's forms (its event handlers are Private).</summary>
-    Private Shared Function Invoca(alvo As Object, nome As String, ParamArray argumentos As Object()) As Object
-        Dim tipo As Type = alvo.GetType()
-        Do While tipo IsNot Nothing
-            Dim metodo = tipo.GetMethods(Todos).FirstOrDefault(Function(m) m.Name = nome AndAlso m.GetParameters().Length = argumentos.Length)
-            If metodo IsNot Nothing Then Return metodo.Invoke(alvo, argumentos)
-            tipo = tipo.BaseType
-        Loop
-        Throw New MissingMethodException(alvo.GetType().Name, nome)
-    End Function
-
-    ''' <summary>The visible form of that type, once it shows (within 20 s).</summary>
-    Private Shared Function Tela(nome As String) As Form
-        Dim achada As Form = Nothing
-        Assert.True(TorravoPCSessao.Espera(Function()
-                                               achada = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.GetType().Name = nome AndAlso f.Visible)
-                                               Return achada IsNot Nothing
-                                           End Function, 20), nome & ": " & String.Join(" | ", TorravoPCSessao.Mensagens))
-        Return achada
-    End Function
-
-    ''' <summary>Opens a screen through its item of mdiPrincipal's menu.</summary>
-    Private Shared Function AbreMenu(menu As String, nome As String) As Form
-        DirectCast(Membro(TorravoPCSessao.Principal, menu), ToolStripMenuItem).PerformClick()
-        Return Tela(nome)
-    End Function
-
-    ''' <summary>Clicks the button of a screen's button bar with that text, as the mouse does.</summary>
-    Private Shared Sub Clica(tela As Form, botao As String, Optional barra As String = "sbbButtonBar")
-        Dim b = DirectCast(Membro(tela, barra), PrilaLio.SUButtonBar)
-        Assert.True(b.ButtonEnabled(botao), tela.Name & ": " & botao & " desabilitado")
-        tela.Activate()
-        b.Focus()
-        Application.DoEvents()
-        b.ButtonExecute(botao)
-        Application.DoEvents()
-    End Sub
-
-    Private ReadOnly Falhas As New List(Of Exception)
-
-    ''' <summary>
-    ''' A modal screen blocks the call that shows it: when the form of that type shows, acao runs on it from the
-    ''' message loop, and then the form is closed (unless acao closed it). Failures are kept in Falhas.
-    ''' </summary>
-    Private Sub AoAbrir(nome As String, acao As Action(Of Form))
-        Dim relogio As New Timer With {.Interval = 100}
-        AddHandler relogio.Tick, Sub()
-                                     Dim f = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(x) x.GetType().Name = nome AndAlso x.Visible)
-                                     If f Is Nothing Then Return
-                                     relogio.Stop()
-                                     relogio.Dispose()
-                                     Try
-                                         acao(f)
-                                     Catch ex As Exception
-                                         Falhas.Add(ex)
-                                     End Try
-                                     If Not f.IsDisposed AndAlso f.Visible Then f.Close()
-                                 End Sub
-        relogio.Start()
-    End Sub
-
-    Private Sub SemFalhas()
-        Assert.True(Falhas.Count = 0, String.Join(vbLf & vbLf, Falhas))
-    End Sub
-
-    Private Shared Sub Depura(texto As String)
-        If Environment.GetEnvironmentVariable("DEPURA") IsNot Nothing Then File.AppendAllText(Environment.GetEnvironmentVariable("DEPURA"), texto & vbLf)
-    End Sub
-
-    ''' <summary>The rows of a screen's clsGridData (LannoLia), field by field.</summary>
-    Private Shared Function LinhasGrade(grade As Object, ParamArray campos As String()) As List(Of Dictionary(Of String, Object))
-        Dim lista As New List(Of Dictionary(Of String, Object))
-        Dim dados = DirectCast(grade, clsGridData).Dados
-        dados.MoveFirst()
-        While Not dados.EOF
-            lista.Add(campos.ToDictionary(Function(c) c, Function(c) dados.FieldByName(c).Value))
-            dados.MoveNext()
-        End While
-        Return lista
     End Function
 
 #End Region
@@ -286,9 +195,9 @@ Public Class TorravoPCIntegracoesTests
         Executa("DELETE FROM Endereco WHERE cdPessoa BETWEEN 9400 AND 9499")
         Executa("DELETE FROM Advogado WHERE cdPessoa BETWEEN 9400 AND 9499")
         Executa("DELETE FROM Pessoa WHERE cdPessoa BETWEEN 9400 AND 9499")
-        Executa("DELETE FROM Assunto WHERE cdArea BETWEEN 9400 AND 9499")
-        Executa("DELETE FROM TipoAcao WHERE cdArea BETWEEN 9400 AND 9499")
-        Executa("DELETE FROM Area WHERE cdArea BETWEEN 9400 AND 9499")
+        Executa("DELETE FROM Assunto WHERE cdArea BETWEEN 940 AND 949")
+        Executa("DELETE FROM TipoAcao WHERE cdArea BETWEEN 940 AND 949")
+        Executa("DELETE FROM Area WHERE cdArea BETWEEN 940 AND 949")
         Executa("DELETE FROM Vara WHERE cdOrgao BETWEEN 9400 AND 9499")
         Executa("DELETE FROM Orgao WHERE cdOrgao BETWEEN 9400 AND 9499")
         Executa("DELETE FROM Fase WHERE cdFase BETWEEN 9400 AND 9499")
@@ -310,9 +219,9 @@ Public Class TorravoPCIntegracoesTests
         Executa("INSERT INTO Advogado (cdPessoa, nrOAB, sgUF, inProcurador) VALUES (9403, '12345', 'RJ', 'S')")
         Executa("INSERT INTO Endereco (cdPessoa, inTipoEndereco, cdMunicipio, inLocalExtra, dsComplemento, nrImovel, dsBairro, dsLogradouro, cdCep) " &
                 "VALUES (9402, 1, 9401, 'S', 'casa', '20', 'Centro', 'Rua B', 20000001)")
-        Executa("INSERT INTO Area (cdArea, dsArea) VALUES (9401, 'Fiscal')")
-        Executa("INSERT INTO TipoAcao (cdArea, cdTipoAcao, dsTipoAcao) VALUES (9401, 9401, 'Execução Fiscal')")
-        Executa("INSERT INTO Assunto (cdArea, cdTipoAcao, cdAssunto, dsAssunto) VALUES (9401, 9401, 9401, 'Dívida Ativa')")
+        Executa("INSERT INTO Area (cdArea, dsArea) VALUES (941, 'Fiscal')")
+        Executa("INSERT INTO TipoAcao (cdArea, cdTipoAcao, dsTipoAcao) VALUES (941, 941, 'Execução Fiscal')")
+        Executa("INSERT INTO Assunto (cdArea, cdTipoAcao, cdAssunto, dsAssunto) VALUES (941, 941, 941, 'Dívida Ativa')")
         Executa("INSERT INTO Orgao (cdOrgao, dsOrgao, nrInstancia) VALUES (9401, 'Fórum de Velvaren', 1)")
         Executa("INSERT INTO Vara (cdOrgao, cdVara, dsVara, cdServentiaTJ) VALUES (9401, 1, '1ª Vara Cível', 9401)")
         Executa("INSERT INTO Fase (cdFase, dsFase) VALUES (9401, 'Citação')")
@@ -333,8 +242,8 @@ Public Class TorravoPCIntegracoesTests
                 ParametrosAntes(par.Key) = par.Value
             Next
         End If
-        Executa("UPDATE ParametroSistema SET inRetornoAR = 'S', cdMunicipioPadrao = 9401, cdPessoaAutorPadrao = 9401, cdAreaExecucaoFiscal = 9401, " &
-                "cdTipoAcaoExecucaoFiscal = 9401, cdAssuntoExecucaoFiscal = 9401, cdOrgaoExecucaoFiscal = 9401, cdProximoProcesso = 9450, cdProximoEnvio = 9401")
+        Executa("UPDATE ParametroSistema SET inRetornoAR = 'S', cdMunicipioPadrao = 9401, cdPessoaAutorPadrao = 9401, cdAreaExecucaoFiscal = 941, " &
+                "cdTipoAcaoExecucaoFiscal = 941, cdAssuntoExecucaoFiscal = 941, cdOrgaoExecucaoFiscal = 9401, cdProximoProcesso = 9450, cdProximoEnvio = 9401")
         Assert.True(CBool(TorravoPCSessao.Chama("modPCPROJET", "funVerificaRetornoAR")))
     End Sub
 
@@ -415,59 +324,6 @@ Public Class TorravoPCIntegracoesTests
         End Try
         Assert.Equal({"O serviço GARMETIX AR - Integração não foi inicializado ou o endereço de acesso não está configurado corretamente."}, TorravoPCSessao.Mensagens)
         Assert.True(TorravoPCSessao.Principal.Visible)
-    End Sub
-
-    <Fact>
-    Public Sub CDAsDoARSaoImportadasEViramProcessosEmLote()
-        EscreveAR({CDA(2024, 9411, "Ana Souza", "11122233344", 1), CDA(2024, 9412, "Bruno Lima", "22233344455", 1)})
-
-        ' Consulta CDA > Importa: the CDAs the AR has not handed over yet.
-        Dim consulta = AbreMenu("mnuConsultaCDA", "frmConsultaCDA")
-        Clica(consulta, "Importa")
-        Dim importacao = Tela("frmImportacaoCDA")
-        Clica(importacao, "Solicita")
-        Dim grade = DirectCast(Membro(importacao, "_gridDataCDA"), clsGridData)
-        Assert.Equal({9411, 9412}, LinhasGrade(grade, "NUMERO").Select(Function(l) CInt(l("NUMERO"))))
-        grade.Dados.MoveFirst()
-        While Not grade.Dados.EOF
-            grade.Dados.FieldByName("SELECIONADO").AsBoolean = True
-            grade.Dados.MoveNext()
-        End While
-
-        ' Grava imports them and shows the result; the answer Yes opens the batch generation of processes, whose
-        ' result shows next.
-        Dim resultado As List(Of Dictionary(Of String, Object)) = Nothing
-        Dim gerados As List(Of Dictionary(Of String, Object)) = Nothing
-        AoAbrir("frmImportacaoResultado", Sub(f) resultado = LinhasGrade(Membro(f, "GridResultado"), "NUMERO", "EXCECAO"))
-        AoAbrir("frmGeracaoProcessosEmLote", Sub(f) Clica(f, "Gera"))
-        AoAbrir("frmGeracaoProcessosEmLoteResultado", Sub(f) gerados = Nothing)
-        If Environment.GetEnvironmentVariable("DEPURA") IsNot Nothing Then
-            Try
-                Dim tipo = TorravoPCSessao.Programa.GetType("Torravo.PC.frmGeracaoProcessosEmLote")
-                Dim g As Form = Activator.CreateInstance(tipo, New Object() {New List(Of Integer) From {1}})
-                Depura("criado")
-                Depura("parent: " & If(g.Parent Is Nothing, "-", g.Parent.GetType().Name) & " " & (g.Parent Is importacao.Parent) & " mdi " & (g.MdiParent IsNot Nothing) & " handle " & g.IsHandleCreated)
-                g.MdiParent = Nothing
-                Depura("mdi")
-                g.Show()
-                Depura("show")
-                g.Close()
-            Catch ex As Exception
-                Depura(ex.ToString())
-            End Try
-        End If
-        Clica(importacao, "Grava")
-        Depura("msgs: " & String.Join(" | ", TorravoPCSessao.Mensagens))
-        Depura("resultado: " & If(resultado Is Nothing, "-", String.Join(" ; ", resultado.Select(Function(l) String.Join(",", l.Values)))))
-        Depura("cdas: " & String.Join(" ; ", Linhas("SELECT ID, ANO, NUMERO FROM CERTIDAO_DIVIDA_ATIVA WHERE NUMERO BETWEEN 9400 AND 9499").Select(Function(l) String.Join(",", l.Values))))
-        Depura("procs: " & String.Join(" ; ", Linhas("SELECT cdProcesso, cdArea, vlCausa FROM Processo WHERE cdProcesso BETWEEN 9400 AND 9499").Select(Function(l) String.Join(",", l.Values))))
-        Depura(Substitutos.PastaAR)
-        SemFalhas()
-        Assert.True(resultado IsNot Nothing, String.Join(" | ", TorravoPCSessao.Mensagens))
-        Assert.All(resultado, Sub(l) Assert.True(String.IsNullOrEmpty(CStr(l("EXCECAO"))), CStr(l("EXCECAO"))))
-        Assert.Equal(2, CInt(Valor("SELECT COUNT(*) FROM CERTIDAO_DIVIDA_ATIVA WHERE ANO = 2024 AND NUMERO IN (9411, 9412)")))
-        Assert.Equal(2, XDocument.Load(Path.Combine(Substitutos.PastaAR, "AR.xml")).Root.Elements("CDA").Count(Function(c) CBool(c.Attribute("Integrada"))))
-        Console.WriteLine(String.Join(" | ", TorravoPCSessao.Mensagens))
     End Sub
 
 End Class

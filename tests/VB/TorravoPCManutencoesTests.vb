@@ -137,6 +137,41 @@ Public Class TorravoPCManutencoesTests
         TorravoPCSessao.Espera(Function() False, 1)
     End Sub
 
+    ''' <summary>
+    ''' Runs an action with the AR integration's replacement (stubs/ARService, 127.0.0.1:8731 as tests/VB/app.config
+    ''' names it) listening, started for it unless one already listens: a processo's delete removes its petition there.
+    ''' </summary>
+    Private Shared Sub ComAR(acao As Action)
+        Dim escuta = Function()
+                         Try
+                             Using cliente As New Net.Sockets.TcpClient("127.0.0.1", 8731)
+                                 Return True
+                             End Using
+                         Catch ex As Net.Sockets.SocketException
+                             Return False
+                         End Try
+                     End Function
+        If escuta() Then
+            acao()
+            Return
+        End If
+        Dim raiz As String = IO.Path.GetFullPath(IO.Path.Combine(IO.Path.GetDirectoryName(GetType(TorravoPCManutencoesTests).Assembly.Location), "..", "..", "..", ".."))
+        Dim dados As String = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), "ManutencoesAR" & Guid.NewGuid().ToString("N").Substring(0, 8))).FullName
+        Using servidor = Process.Start(New ProcessStartInfo("mono", $"""{IO.Path.Combine(raiz, "stubs/ARService/bin/Debug/ARService.exe")}"" 8731 ""{dados}""") With {.UseShellExecute = False})
+            Try
+                Dim fim = Now.AddSeconds(30)
+                Do Until escuta() OrElse servidor.HasExited OrElse Now > fim
+                    Threading.Thread.Sleep(100)
+                Loop
+                acao()
+            Finally
+                If Not servidor.HasExited Then servidor.Kill()
+                servidor.WaitForExit(10000)
+                IO.Directory.Delete(dados, True)
+            End Try
+        End Using
+    End Sub
+
     Private Shared Function Msgs() As String
         Return String.Join(" | ", TorravoPCSessao.Mensagens)
     End Function
@@ -245,8 +280,8 @@ Public Class TorravoPCManutencoesTests
 
         ' Deleted after the question.
         TorravoPCSessao.Mensagens.Clear()
-        Botao(tela, "Exclui")
-        Assert.Equal(0, CInt(Sql("SELECT COUNT(*) FROM Processo WHERE cdProcesso = 9200")))
+        ComAR(Sub() Botao(tela, "Exclui"))
+        Assert.True(0 = CInt(Sql("SELECT COUNT(*) FROM Processo WHERE cdProcesso = 9200")), Msgs())
         Fecha(tela)
     End Sub
 
@@ -387,6 +422,10 @@ Public Class TorravoPCManutencoesTests
             ' The next sequence of the processo's documents comes on entering the field.
             Sai(tela.msknrSequencia, Nothing)
             Assert.Equal("1", CStr(tela.msknrSequencia.Text))
+            ' The kind of file, out of TipoArquivo.
+            For i As Integer = 0 To CInt(tela.cmbTpformato.ListCount) - 1
+                If CStr(tela.cmbTpformato.List(i)) = "Texto Manut (.txt)" Then tela.cmbTpformato.ListIndex = i
+            Next
             Assert.Equal("Texto Manut (.txt)", CStr(tela.cmbTpformato.Text))
             ' Programs are not attached.
             Sai(tela.mskcamArquivo, programa)
@@ -408,11 +447,11 @@ Public Class TorravoPCManutencoesTests
     Public Sub Distribuicao()
         Dim tela As Object = Abre("mnuDistribProcessos", "frmDistribuicaoProcessos")
         ' The range of processos is checked.
-        Sai(tela.mskcdProcessoInicial, "9202")
-        Sai(tela.mskcdProcessoFinal, "9201")
+        Sai(tela.mskcdProcessoInicial, "9201")
+        Sai(tela.mskcdProcessoFinal, "9200")
         Assert.Equal("Processo Final não pode ser menor que o Processo Inicial.", Msgs())
         TorravoPCSessao.Mensagens.Clear()
-        Sai(tela.mskcdProcessoInicial, "9201")
+        ' Typed again where the focus is sent back.
         Sai(tela.mskcdProcessoFinal, "9202")
         ' The processos found (with a principal réu and no lawyer yet), all marked.
         tela.sstDistProcessos.Tab = 1
@@ -441,7 +480,7 @@ Public Class TorravoPCManutencoesTests
     Public Sub JuntadaEJulgamento()
         Dim tela As Object = Abre("mnuJuntadaProcessos", "frmJuntadaProcessos")
         Sai(tela.mskCdProcesso, "9201")
-        Grade(tela.trgProcessosJuntados, False)
+        Grade(tela.trgProcessosJuntados)
         Escolhe(tela.trgProcessosJuntados, 1, 1, "Anexação")
         Assert.True(Celula(tela.trgProcessosJuntados, 1, 1, "Anexação"))
         Assert.True(Celula(tela.trgProcessosJuntados, 1, 2, "05/03/2024"))
@@ -472,12 +511,12 @@ Public Class TorravoPCManutencoesTests
     <Fact>
     Public Sub SubstituicaoPessoas()
         Dim tela As Object = Abre("mnuSubstituicaoPessoas", "frmSubstituicaoPessoas")
-        Sai(tela.mskCdPessoaSai, "9201")
-        Sai(tela.mskCdPessoaFica, "9201")
+        ' The second registration of the réu (9202) leaves; its processo passes to 9201 (typed again where the focus is
+        ' sent back: leaving for the other field would refuse the pair there too, back and forth).
+        Sai(tela.mskCdPessoaSai, "9202")
+        Sai(tela.mskCdPessoaFica, "9202")
         Assert.Equal("A pessoa que fica não pode ser igual à pessoa que sai.", Msgs())
         TorravoPCSessao.Mensagens.Clear()
-        ' The second registration of the réu (9202) leaves; its processo passes to 9201.
-        Sai(tela.mskCdPessoaSai, "9202")
         Sai(tela.mskCdPessoaFica, "9201")
         Botao(tela, "Grava")
         Assert.Equal("Substituição de Pessoas efetuada com sucesso.", TorravoPCSessao.Mensagens.Last())

@@ -9,7 +9,8 @@ Imports Xunit
 ''' mdiPrincipal's menu and driven through its button bar on the SQL Server replacement: a code typed and left loads
 ''' the row, Grava inserts or updates, Exclui deletes (or is refused where the code is in use), the look-up on the code
 ''' field (frmConsultaTabela) brings a row back, Limpa clears, an empty required field is refused with the field's
-''' own warning. Rows made here use codes 910-919 (the fields take three digits) or 9100-9199.
+''' own warning. Rows made here use codes 910-919 (the fields take three digits) or 9100-9199; the parameters screen
+''' (frmCustomizacao) saves ParametroSistema, whose tables are put back as they were.
 ''' </summary>
 Public Class TorravoPCTabelasTests
     Implements IDisposable
@@ -25,7 +26,7 @@ Public Class TorravoPCTabelasTests
             Sub()
                 For Each janela In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.GetType().Name = "frmDetalhesExcecao" AndAlso f.Visible).ToList()
                     Dim xml = janela.GetType().GetField("glfXml", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.GetValue(janela)
-                    excecoes.Add(If(xml Is Nothing, janela.Text, CStr(CallByName(xml, "xml", CallType.Get))))
+                    excecoes.Add(If(xml Is Nothing, janela.Text, DirectCast(xml, Xml.XmlDocument).OuterXml))
                     janela.Close()
                 Next
             End Sub
@@ -37,6 +38,7 @@ Public Class TorravoPCTabelasTests
         vigia.Dispose()
         Application.RemoveMessageFilter(teclas)
         TorravoPCSessao.Fecha()
+        Sql("DELETE FROM Area WHERE cdArea BETWEEN 910 AND 919")
         Assert.Empty(excecoes)
     End Sub
 
@@ -66,10 +68,19 @@ Public Class TorravoPCTabelasTests
 
         Public Function PreFilterMessage(ByRef m As Message) As Boolean Implements IMessageFilter.PreFilterMessage
             If m.Msg < &H100 OrElse m.Msg > &H108 Then Return False
-            Console.WriteLine("KEY " & Hex(m.Msg) & " " & String.Join(",", Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal).Select(Function(f) f.Name & f.Visible)))
             If Application.OpenForms.Cast(Of Form)().Any(Function(f) f.Modal) Then Return False
             Dim controle As Control = Control.FromHandle(m.HWnd)
-            Return controle IsNot Nothing AndAlso controle.PreProcessControlMessage(m) = PreProcessControlState.MessageProcessed
+            If controle Is Nothing Then
+                ' Without a window manager the X focus stays on a closed modal window (the look-up): a key sent
+                ' then goes to the field that has the focus in the active screen, where Windows would send it.
+                controle = If(Form.ActiveForm?.ActiveMdiChild, Form.ActiveForm)
+                While TypeOf controle Is ContainerControl AndAlso DirectCast(controle, ContainerControl).ActiveControl IsNot Nothing
+                    controle = DirectCast(controle, ContainerControl).ActiveControl
+                End While
+                If controle Is Nothing OrElse Not controle.IsHandleCreated Then Return True
+                m.HWnd = controle.Handle
+            End If
+            Return controle.PreProcessControlMessage(m) = PreProcessControlState.MessageProcessed
         End Function
     End Class
 
@@ -115,14 +126,11 @@ Public Class TorravoPCTabelasTests
         If Form.ActiveForm Is Nothing Then XDoTool("windowfocus --sync " & DirectCast(TorravoPCSessao.Principal, Form).Handle.ToInt64())
         SendKeys.SendWait("{TAB}")
         Pausa(100)
-        Console.WriteLine("DIGITA " & DirectCast(campo, Control).Name & "=" & texto & " -> " & CStr(campo.Text) & " ac=" & CStr(tela.ActiveControl?.Name))
     End Sub
 
     Private Sub Botao(nome As String)
-        Console.WriteLine("BOTAO " & nome & " ac=" & CStr(tela.ActiveControl?.Name) & " msgs=" & String.Join(" | ", TorravoPCSessao.Mensagens))
         tela.sbbButtonBar.Buttons(nome).Execute()
         Pausa(300)
-        Console.WriteLine("  after " & nome & " ac=" & CStr(tela.ActiveControl?.Name) & " msgs=" & String.Join(" | ", TorravoPCSessao.Mensagens))
     End Sub
 
     ''' <summary>The field's own warning for an empty required field (BravoVex.Requires: the box turns pink).</summary>
@@ -151,13 +159,8 @@ Public Class TorravoPCTabelasTests
                     If escolheu Then Exit For
                 Next
                 If Not escolheu Then grade.RowIndex = 0
-                Console.WriteLine("GRID rows=" & CStr(grade.Rows) & " row=" & CStr(grade.RowIndex) & " cols=" & CStr(grade.Columns) & " c1=" & CStr(grade.ColumnText(CShort(1))) & " rs=" & CStr(consulta.GetType().GetField("snfRegistros", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.GetValue(consulta)?.Fields(0).Value))
-                Try
                 consulta.cmdBtnOk.PerformClick()
-                Console.WriteLine("ITEM=" & CStr(modTALMERIA.glbItemSelect))
-                Catch ex As Exception
-                Console.WriteLine("EXC " & ex.ToString())
-                End Try
+                If consulta.Visible Then consulta.Close()
             End Sub
         relogio.Start()
         Dim botao As Control = DirectCast(campo, Control).Controls.Cast(Of Control)().First(Function(c) TypeOf c Is PrilaLio.SUFocuslessButton)
@@ -165,9 +168,7 @@ Public Class TorravoPCTabelasTests
         botao.GetType().GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(botao, {EventArgs.Empty})
         Assert.True(TorravoPCSessao.Espera(Function() Not relogio.Enabled, 10), "the look-up did not open")
         relogio.Dispose()
-        Console.WriteLine("CONSULTA closed: activeform=" & CStr(Form.ActiveForm?.Name) & " text=" & CStr(campo.Text) & " ac=" & CStr(tela.ActiveControl?.Name))
         Pausa(300)
-        Console.WriteLine("CONSULTA after: activeform=" & CStr(Form.ActiveForm?.Name) & " text=" & CStr(campo.Text) & " ac=" & CStr(tela.ActiveControl?.Name))
         Assert.True(escolheu, "look-up without " & valor)
     End Sub
 
@@ -242,6 +243,54 @@ Public Class TorravoPCTabelasTests
                 Sql("DELETE FROM ParametroSistema")
             End If
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub CustomizacaoKeepsTheSystemParametersAndRefusesAnEmptyMunicipality()
+        Dim guardadas = {"ParametroSistema", "ParametroFormulario", "PARAMETRO_SISTEMA"}.ToDictionary(Function(t) t, Function(t) Tabela(t))
+        ' The code fields take one character here (see the report), so the municipality has a one-digit code.
+        Dim municipio As Boolean = Sql("SELECT cdMunicipio FROM Municipio WHERE cdMunicipio = 9") Is Nothing
+        If municipio Then Sql("INSERT INTO Municipio (cdMunicipio, nmMunicipio, sgUf) VALUES (9, @p0, @p1)", "Municipio de teste", "MG")
+        Try
+            Abre("mnuArqParCustomizacao", "frmCustomizacao")
+            Digita(tela.mskcdProxProcesso, "7")
+            Digita(tela.mskcdMunPadrao, "")
+            Dim proximo As Object = Sql("SELECT MAX(cdProximoProcesso) FROM ParametroSistema")
+            Botao("Grava")
+            ' An empty default municipality is refused: the focus goes back to it and nothing is written.
+            Assert.Same(tela.mskcdMunPadrao, tela.ActiveControl)
+            Assert.Equal(proximo, Sql("SELECT MAX(cdProximoProcesso) FROM ParametroSistema"))
+
+            Digita(tela.mskcdMunPadrao, "9")
+            Botao("Grava")
+            Assert.Equal(1, CInt(Sql("SELECT COUNT(*) FROM ParametroSistema")))
+            Assert.Equal(7, CInt(Sql("SELECT cdProximoProcesso FROM ParametroSistema")))
+            Assert.Equal(9, CInt(Sql("SELECT cdMunicipioPadrao FROM ParametroSistema")))
+        Finally
+            For Each guardada In guardadas
+                Repoe(guardada.Key, guardada.Value)
+            Next
+            If municipio Then Sql("DELETE FROM Municipio WHERE cdMunicipio = 9")
+        End Try
+    End Sub
+
+    Private Shared Function Tabela(nome As String) As DataTable
+        Dim porta As String = If(Environment.GetEnvironmentVariable("SQLSERVER_STUB_PORT"), "14330")
+        Using adaptador As New SqlDataAdapter("SELECT * FROM " & nome, "Server=127.0.0.1," & porta & ";Database=PCARCETIL;User ID=sa;Password=x;Pooling=false")
+            Dim dados As New DataTable
+            adaptador.Fill(dados)
+            Return dados
+        End Using
+    End Function
+
+    ''' <summary>Puts the table's rows back as they were (ID, an identity, is left to the database).</summary>
+    Private Shared Sub Repoe(nome As String, dados As DataTable)
+        Sql("DELETE FROM " & nome)
+        Dim colunas = dados.Columns.Cast(Of DataColumn)().Where(Function(c) c.ColumnName <> "ID").ToList()
+        For Each linha As DataRow In dados.Rows
+            Sql("INSERT INTO " & nome & " (" & String.Join(", ", colunas.Select(Function(c) c.ColumnName)) & ") VALUES (" &
+                String.Join(", ", colunas.Select(Function(c, i) "@p" & i)) & ")", colunas.Select(Function(c) linha(c)).ToArray())
+        Next
     End Sub
 
 End Class
