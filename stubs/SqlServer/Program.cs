@@ -36,7 +36,12 @@ sealed class Server
     {
         var f = FileOf(name);
         if (f == null) return false;
-        lock (_sessions) if (_sessions.Any(s => string.Equals(s.Database, name, StringComparison.OrdinalIgnoreCase))) throw new SqlError(3702, "Cannot drop database \"" + name + "\" because it is currently in use.");
+        // A connection that its client has just closed ends its session once the server reads the closed socket.
+        for (var until = DateTime.UtcNow.AddSeconds(2); ; Thread.Sleep(20))
+        {
+            lock (_sessions) if (!_sessions.Any(s => string.Equals(s.Database, name, StringComparison.OrdinalIgnoreCase))) break;
+            if (DateTime.UtcNow > until) throw new SqlError(3702, "Cannot drop database \"" + name + "\" because it is currently in use.");
+        }
         foreach (var x in new[] { f, f + "-wal", f + "-shm" }) File.Delete(x);
         return true;
     }
