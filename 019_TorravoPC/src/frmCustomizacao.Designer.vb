@@ -355,7 +355,7 @@ Partial Class frmCustomizacao
         Me.mskcdMunPadrao.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskcdMunPadrao.Caption = "Município Padrão:"
         Me.mskcdMunPadrao.ConsiderNullAsZero = False
-        Me.mskcdMunPadrao.DataType = PrilaLio.BravoVexDataType.Alphanumeric
+        Me.mskcdMunPadrao.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskcdMunPadrao.DescriptionLength = 35
         Me.mskcdMunPadrao.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskcdMunPadrao.HelpButton = True
@@ -372,7 +372,7 @@ Partial Class frmCustomizacao
         Me.mskcdProxProcesso.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskcdProxProcesso.Caption = "Próximo Código de Processo:"
         Me.mskcdProxProcesso.ConsiderNullAsZero = False
-        Me.mskcdProxProcesso.DataType = PrilaLio.BravoVexDataType.Alphanumeric
+        Me.mskcdProxProcesso.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskcdProxProcesso.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskcdProxProcesso.KeyPreview = True
         Me.mskcdProxProcesso.Location = New System.Drawing.Point(37, 52)
@@ -387,7 +387,7 @@ Partial Class frmCustomizacao
         Me.mskcdProxEnvio.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskcdProxEnvio.Caption = "Próximo Número de Envio:"
         Me.mskcdProxEnvio.ConsiderNullAsZero = False
-        Me.mskcdProxEnvio.DataType = PrilaLio.BravoVexDataType.Alphanumeric
+        Me.mskcdProxEnvio.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskcdProxEnvio.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskcdProxEnvio.KeyPreview = True
         Me.mskcdProxEnvio.Location = New System.Drawing.Point(49, 79)
@@ -574,7 +574,7 @@ Partial Class frmCustomizacao
         Me.mskcdPessoa.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskcdPessoa.Caption = "Autor Padrão:"
         Me.mskcdPessoa.ConsiderNullAsZero = False
-        Me.mskcdPessoa.DataType = PrilaLio.BravoVexDataType.Alphanumeric
+        Me.mskcdPessoa.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskcdPessoa.DescriptionLength = 30
         Me.mskcdPessoa.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskcdPessoa.HelpButton = True
@@ -591,7 +591,7 @@ Partial Class frmCustomizacao
         Me.mskcdArea.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskcdArea.Caption = "Área:"
         Me.mskcdArea.ConsiderNullAsZero = False
-        Me.mskcdArea.DataType = PrilaLio.BravoVexDataType.Alphanumeric
+        Me.mskcdArea.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskcdArea.DescriptionLength = 40
         Me.mskcdArea.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskcdArea.HelpButton = True
@@ -608,7 +608,7 @@ Partial Class frmCustomizacao
         Me.mskcdTipoacao.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskcdTipoacao.Caption = "Tipo de Ação:"
         Me.mskcdTipoacao.ConsiderNullAsZero = False
-        Me.mskcdTipoacao.DataType = PrilaLio.BravoVexDataType.Alphanumeric
+        Me.mskcdTipoacao.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskcdTipoacao.DescriptionLength = 40
         Me.mskcdTipoacao.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskcdTipoacao.HelpButton = True
@@ -625,7 +625,7 @@ Partial Class frmCustomizacao
         Me.mskcdAssunto.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskcdAssunto.Caption = "Assunto:"
         Me.mskcdAssunto.ConsiderNullAsZero = False
-        Me.mskcdAssunto.DataType = PrilaLio.BravoVexDataType.Alphanumeric
+        Me.mskcdAssunto.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskcdAssunto.DescriptionLength = 40
         Me.mskcdAssunto.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskcdAssunto.HelpButton = True
@@ -1694,7 +1694,7 @@ Partial Class frmCustomizacao
         Me.mskTJEcdPessoa.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskTJEcdPessoa.Caption = "Pessoa:"
         Me.mskTJEcdPessoa.ConsiderNullAsZero = False
-        Me.mskTJEcdPessoa.DataType = PrilaLio.BravoVexDataType.Alphanumeric
+        Me.mskTJEcdPessoa.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskTJEcdPessoa.DescriptionLength = 35
         Me.mskTJEcdPessoa.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskTJEcdPessoa.HelpButton = True
@@ -1810,7 +1810,7 @@ Partial Class frmCustomizacao
         Me.mskTJETamanhoAnexo.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskTJETamanhoAnexo.Caption = "Tamanho do anexo (Megabytes):"
         Me.mskTJETamanhoAnexo.ConsiderNullAsZero = False
-        Me.mskTJETamanhoAnexo.DataType = PrilaLio.BravoVexDataType.Alphanumeric
+        Me.mskTJETamanhoAnexo.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskTJETamanhoAnexo.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskTJETamanhoAnexo.KeyPreview = True
         Me.mskTJETamanhoAnexo.Location = New System.Drawing.Point(27, 45)
@@ -1850,7 +1850,7 @@ Partial Class frmCustomizacao
         Me.mskTJEMotivoAusenteGRERJ.Alignment = PrilaLio.BravoVexAlignment.Left
         Me.mskTJEMotivoAusenteGRERJ.Caption = "Motivo GRERJ Ausente:"
         Me.mskTJEMotivoAusenteGRERJ.ConsiderNullAsZero = False
-        Me.mskTJEMotivoAusenteGRERJ.DataType = PrilaLio.BravoVexDataType.Alphanumeric
+        Me.mskTJEMotivoAusenteGRERJ.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskTJEMotivoAusenteGRERJ.DescriptionLength = 32
         Me.mskTJEMotivoAusenteGRERJ.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskTJEMotivoAusenteGRERJ.HelpButton = True

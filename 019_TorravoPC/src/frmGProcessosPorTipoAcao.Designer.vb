@@ -127,7 +127,7 @@ Partial Class frmGProcessosPorTipoAcao
         Me.mskCdArea.AutoRedraw = True
         Me.mskCdArea.Caption = "Área:"
         Me.mskCdArea.ConsiderNullAsZero = False
-        Me.mskCdArea.DataType = PrilaLio.BravoVexDataType.Alphanumeric
+        Me.mskCdArea.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskCdArea.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskCdArea.HelpButton = True
         Me.mskCdArea.KeyPreview = True

@@ -307,10 +307,10 @@ Friend Class frmRelAndamentosProcessuais
 		End If 
 		
 		
-		' Formatting to a date and converting back drops the time, so the cutoff is midnight today
+		' Today has no time, so the cutoff is midnight today
 		' minus N days. With 30 days, the cutoff is the serial for today minus 30, and with 0 it
 		' is today.
-		locData = VB6Support.DateToDouble6(VB6Methods.CDate6(VB6Methods.Format6(Now, "MM/DD/YYYY", 0, 0))) - Val(mskSelecionarUltimosAndamentos.Text)
+		locData = VB6Support.DateToDouble6(Today) - Val(mskSelecionarUltimosAndamentos.Text)
 		
 		' DISTINCT collapses the one-row-per-person and one-row-per-step join back to one row per
 		' case.

@@ -45,7 +45,7 @@ Partial Class frmRelTabelasLocalizacao
         Me.mskcdMunicipio.AutoRedraw = True
         Me.mskcdMunicipio.Caption = "Município:"
         Me.mskcdMunicipio.ConsiderNullAsZero = False
-        Me.mskcdMunicipio.DataType = PrilaLio.BravoVexDataType.Alphanumeric
+        Me.mskcdMunicipio.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskcdMunicipio.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskcdMunicipio.HelpButton = True
         Me.mskcdMunicipio.KeyPreview = True

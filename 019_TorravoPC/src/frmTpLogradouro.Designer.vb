@@ -76,7 +76,7 @@ Partial Class frmTpLogradouro
         Me.mskCdTipoLograd.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskCdTipoLograd.Caption = "Código:"
         Me.mskCdTipoLograd.ConsiderNullAsZero = False
-        Me.mskCdTipoLograd.DataType = PrilaLio.BravoVexDataType.Alphanumeric
+        Me.mskCdTipoLograd.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskCdTipoLograd.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskCdTipoLograd.HelpButton = True
         Me.mskCdTipoLograd.Location = New System.Drawing.Point(72, 43)
@@ -92,7 +92,7 @@ Partial Class frmTpLogradouro
         Me.mskcdTpLogTJ.Alignment = PrilaLio.BravoVexAlignment.Right
         Me.mskcdTpLogTJ.Caption = "Código TJ:"
         Me.mskcdTpLogTJ.ConsiderNullAsZero = False
-        Me.mskcdTpLogTJ.DataType = PrilaLio.BravoVexDataType.Alphanumeric
+        Me.mskcdTpLogTJ.DataType = PrilaLio.BravoVexDataType.Numeric
         Me.mskcdTpLogTJ.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskcdTpLogTJ.Location = New System.Drawing.Point(56, 115)
         Me.mskcdTpLogTJ.Mask = "##"

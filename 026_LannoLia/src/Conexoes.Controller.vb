@@ -412,12 +412,10 @@ Public Class clrConexoes
   Friend Sub MostraJanela()
     Try
       'Janela de consulta é sempre não-modal e deve possibilitar a consulta de diversas tabelas
-      'Assim, deverá liberar as classes associadas. Desta forma, não pode ser declarada como modal
+      'Desta forma, não pode ser declarada como modal
       If supAmbienteDesktop() Then
         CObj(Form).Show(VBRUN.FormShowConstants.Modeless)
       End If
-
-      glfConexoes = Nothing
     Catch
       If supTrataErro(Err, "") Then
         Stop

@@ -789,6 +789,9 @@ Public Class clsConsultaBancoDados
             ' Queries are indexed from 1 to NumeroConsultas; element 0 is not used by
             ' InvocaConsulta.
             VB6ArrayMethods.Redim6(glfConsulta, 0, Value)
+            For i As Integer = 0 To Value
+                glfConsulta(i).InitializeUDT()
+            Next
         End Set
     End Property
     Public Property NumeroRegistros(parConsulta As Short) As Integer

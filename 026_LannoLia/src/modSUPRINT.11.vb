@@ -149,6 +149,13 @@ TrataErro:
 
     End Sub
 
+    ''' <summary>The value of the tag "&lt;parTag=value&gt;" into parValor; True when parParametros holds the tag.</summary>
+    Private Function zzzRetornaConteudoTag(parTag As String, parParametros As String, ByRef parValor As String) As Boolean
+        If InStr(1, parParametros, "<" & parTag & "=", CompareMethod.Text) = 0 Then Return False
+        parValor = modSUEXCEL.zzzRetornaConteudoTag(parTag, parParametros)
+        Return True
+    End Function
+
     Sub supVerificaCancelamento()
 
         Try

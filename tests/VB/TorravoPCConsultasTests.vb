@@ -62,7 +62,12 @@ Friend Module TorravoPCApoioConsultas
 
     ''' <summary>Removes the rows of the tests (codes 9300-9399).</summary>
     Public Sub Limpa()
-        For Each comando In {"DELETE FROM ProcessosFavoritos WHERE cdProcesso BETWEEN 9300 AND 9399",
+        For Each comando In {"DELETE FROM CERTIDAO_DIVIDA_ATIVA_PROCESSO WHERE ID_CERTIDAO_DIVIDA_ATIVA IN (SELECT ID FROM CERTIDAO_DIVIDA_ATIVA WHERE ANO = 1993 AND NUMERO BETWEEN 9300 AND 9399)",
+                             "DELETE FROM CERTIDAO_DIVIDA_ATIVA WHERE ANO = 1993 AND NUMERO BETWEEN 9300 AND 9399",
+                             "DELETE FROM TributoDebito WHERE dtAnoCertidao = 1993 AND nrCertidao BETWEEN 9300 AND 9399",
+                             "DELETE FROM DebitoCertidao WHERE dtAnoCertidao = 1993 AND nrCertidao BETWEEN 9300 AND 9399",
+                             "DELETE FROM Certidao WHERE dtAnoCertidao = 1993 AND nrCertidao BETWEEN 9300 AND 9399",
+                             "DELETE FROM ProcessosFavoritos WHERE cdProcesso BETWEEN 9300 AND 9399",
                              "DELETE FROM DocumentoProcesso WHERE cdProcesso BETWEEN 9300 AND 9399",
                              "DELETE FROM Agenda WHERE cdAgenda BETWEEN 9300 AND 9399",
                              "DELETE FROM AgendaCustomizacao WHERE cdPessoa BETWEEN 9300 AND 9399",
@@ -124,7 +129,7 @@ Friend Module TorravoPCApoioConsultas
 
     ''' <summary>Opens a screen through its item of mdiPrincipal's menu, as the user does; returns it once it shows.</summary>
     Public Function AbreTela(menu As String, nome As String) As Object
-        Dim opcao As ToolStripMenuItem = CallByName(TorravoPCSessao.Principal, menu, CallType.Get)
+        Dim opcao As ToolStripMenuItem = Membro(TorravoPCSessao.Principal, menu)
         opcao.PerformClick()
         Dim tela As Form = Nothing
         Assert.True(TorravoPCSessao.Espera(Function()
@@ -179,7 +184,8 @@ End Module
 
 ''' <summary>
 ''' The Consultas of 019's main window behind the licence check (TorravoPCSessao), on rows the test saves (codes
-''' 9300-9399): Consulta de Processos, with a filter that finds two rows and one that finds none.
+''' 9300-9399): Consulta de Processos (and its Documentos Anexados), Compromissos and Consulta CDA, each with a
+''' filter that finds two rows and one that finds none.
 ''' </summary>
 Public Class TorravoPCConsultasTests
     Implements IDisposable
@@ -264,6 +270,145 @@ Public Class TorravoPCConsultasTests
         tela.cmdC.PerformClick()
         Assert.Equal("Não existe consulta para argumentos informados!", Msgs(antes))
         Assert.True(tela.picArgumentos.Visible)
+    End Sub
+
+    <Fact>
+    Public Sub ConsultaDeCompromissos()
+        ' The user ADMIN (1) is the pessoa 9301 for the time of the test, its diary shows five days.
+        Dim anterior As Object = Sql("SELECT cdPessoa FROM PessoaUsuario WHERE cdUsuario = 1")
+        Sql("DELETE FROM PessoaUsuario WHERE cdUsuario = 1")
+        Try
+            Sql("INSERT INTO PessoaUsuario (cdPessoa, cdUsuario) VALUES (9301, 1)")
+            Sql("INSERT INTO AgendaCustomizacao (inAgendaInicio, cdPessoa, qtDiasVerAgenda, inSelecionaAgenda, qtHorasAntecede) VALUES ('N', 9301, 5, 'P', @p0)", New Date(1900, 1, 1, 1, 0, 0))
+            For Each a In {New With {.Cd = 9301, .Dia = 1, .Ds = "Audiência 93", .Baixado = "N"}, New With {.Cd = 9302, .Dia = 2, .Ds = "Prazo 93", .Baixado = "N"},
+                           New With {.Cd = 9303, .Dia = 1, .Ds = "Baixado 93", .Baixado = "S"}, New With {.Cd = 9304, .Dia = 10, .Ds = "Longe 93", .Baixado = "N"}}
+                Sql("INSERT INTO Agenda (cdAgenda, dtCompromisso, dsCompromisso, cdPessoa, inTipoCompromisso, cdProcesso, inBaixado) VALUES (@p0, @p1, @p2, 9301, 'P', 9301, @p3)",
+                    a.Cd, Today.AddDays(a.Dia).AddHours(10), a.Ds, a.Baixado)
+            Next
+
+            ' The two open appointments of the next five days show, under the pessoa's line.
+            Dim tela As Object = AbreTela("mnuConCompromissos", "frmConsCompromissos")
+            TorravoPCSessao.Espera(Function() False, 0)
+            Dim agenda As Object = Membro(tela, "locAgenda")
+            Assert.Equal(3, CInt(tela.trgAgenda.Rows))
+            Assert.Equal("Pessoa", CStr(agenda(1).tpfetch))
+            Assert.Equal({"Audiência 93", "Prazo 93"}, {CStr(agenda(2).dsCompromisso), CStr(agenda(3).dsCompromisso)})
+            Assert.Equal(Today.AddDays(1).ToString("dd/MM/yyyy"), CStr(agenda(2).dtCompromisso))
+
+            ' Once they are done, Atualiza finds none: only the empty row.
+            Sql("UPDATE Agenda SET inBaixado = 'S' WHERE cdAgenda BETWEEN 9301 AND 9304")
+            tela.cmdAtualiza_Click()
+            Assert.Equal(1, CInt(tela.trgAgenda.Rows))
+            Assert.Null(CStr(Membro(tela, "locAgenda")(1).tpfetch))
+
+            ' Without the diary's customization the program refuses, and closes the window.
+            Dim antes As Integer = TorravoPCSessao.Mensagens.Count
+            Sql("DELETE FROM AgendaCustomizacao WHERE cdPessoa = 9301")
+            tela.cmdAtualiza_Click()
+            TorravoPCSessao.Espera(Function() False, 0)
+            Assert.StartsWith("Para se ter acesso a esta função, é necessário que a Agenda do usuário logado Ana Autora 93 seja customizada.", Msgs(antes))
+            Assert.False(CBool(tela.Visible))
+        Finally
+            Sql("DELETE FROM PessoaUsuario WHERE cdUsuario = 1")
+            If anterior IsNot Nothing Then Sql("INSERT INTO PessoaUsuario (cdPessoa, cdUsuario) VALUES (@p0, 1)", anterior)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub DocumentosAnexados()
+        For Each d In {New With {.Seq = 1, .Ds = "Petição inicial 93"}, New With {.Seq = 2, .Ds = "Certidão 93"}}
+            Sql("INSERT INTO DocumentoProcesso (cdProcesso, nrSequencia, dsDocumento, sbDocumento, dtGravaDoc, cdTipoDocumento) VALUES (9301, @p0, @p1, @p2, @p3, 1)",
+                d.Seq, d.Ds, New Byte() {37, 80, 68, 70}, New Date(1993, 3, 27))
+        Next
+        Dim tela As Object = AbreTela("mnuConProcesso", "frmConsultaProcessos")
+        tela.mskcdProcessoInicial.Text = "9301"
+        tela.mskcdProcessoFinal.Text = "9302"
+        tela.cmdC.PerformClick()
+        Assert.Equal("9301", CStr(tela.lblCdProcesso.Caption))
+        Assert.True(CBool(tela.picDocAnexado.Enabled))
+
+        ' The documents of processo 9301 list in the modal window, each as a PDF with its description.
+        Dim documentos As Object = Nothing
+        Dim linhas As Integer = 0
+        Dim relogio As New Timer With {.Interval = 100}
+        AddHandler relogio.Tick, Sub()
+                                     Dim f = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.GetType().Name = "frmConsultaDocAnexado" AndAlso x.Visible)
+                                     If f Is Nothing Then Return
+                                     relogio.Stop()
+                                     documentos = Membro(f, "locDocumentos")
+                                     linhas = CInt(CallByName(Membro(f, "trgSeqDocumentos"), "Rows", CallType.Get))
+                                     f.Close()
+                                 End Sub
+        relogio.Start()
+        Try
+            tela.GetType().GetMethod("picDocAnexado_Click", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(tela, Nothing)
+        Finally
+            relogio.Stop()
+            relogio.Dispose()
+        End Try
+        Assert.Equal(2, linhas)
+        Assert.Equal({"Petição inicial 93", "Certidão 93"}, {CStr(documentos(1).dsDocumento), CStr(documentos(2).dsDocumento)})
+        Assert.Equal("PDF (.pdf)", CStr(documentos(2).dsArquivo))
+
+        ' Processo 9302 has none: its documents can't be opened.
+        tela.cmdProcessoPosterior.Focus()
+        tela.cmdProcessoPosterior.PerformClick()
+        Assert.Equal("9302", CStr(tela.lblCdProcesso.Caption))
+        Assert.False(CBool(tela.picDocAnexado.Enabled))
+    End Sub
+
+    <Fact>
+    Public Sub ConsultaDeCDAs()
+        ' CDAs 1993/9301 (linked to processo 9301) and 1993/9302, of two debtors, saved as the import saves them.
+        For Each c In {New With {.Nr = 9301, .Nome = "Ana Autora 93", .Valor = 150D}, New With {.Nr = 9302, .Nome = "Bruno Réu 93", .Valor = 250D}}
+            Dim xml = $"<CDAe Id=""{c.Nr}""><DataGeracao>1993-03-01T00:00:00</DataGeracao><Ano>1993</Ano><Numero>{c.Nr}</Numero><Situacao>0</Situacao>" &
+                      "<Dados><Versao Numero=""1""><DataAtualizacao>1993-03-01T00:00:00</DataAtualizacao><AnoProcesso>0</AnoProcesso><NumeroProcesso>0</NumeroProcesso>" &
+                      $"<PartePassiva><Pessoa><Tipo>F</Tipo><CpfCnpj><Cpf>{11122233300L + c.Nr}</Cpf></CpfCnpj><NomeRazaoSocial>{c.Nome}</NomeRazaoSocial></Pessoa></PartePassiva>" &
+                      "</Versao></Dados></CDAe>"
+            Sql("INSERT INTO CERTIDAO_DIVIDA_ATIVA (ANO, NUMERO, XML_CDA, VALOR_TOTAL, DATA_GERACAO, DATA_ATUALIZACAO, SITUACAO, NR_VERSAO, INTEGRADO, TIPO_CADASTRO, NUMERO_CADASTRO) " &
+                "VALUES (1993, @p0, @p1, @p2, '1993-03-01', '1993-03-01', 1, 1, 1, 1, @p0)", c.Nr, xml, c.Valor)
+        Next
+        Sql("INSERT INTO CERTIDAO_DIVIDA_ATIVA_PROCESSO (ID_CERTIDAO_DIVIDA_ATIVA, ID_PROCESSO_CDPROCESSO) SELECT ID, 9301 FROM CERTIDAO_DIVIDA_ATIVA WHERE ANO = 1993 AND NUMERO = 9301")
+
+        ' Certidões 1993/9301 to 1993/9302: both, with their debtors, count and total.
+        Dim tela As Object = AbreTela("mnuConsultaCDA", "frmConsultaCDA")
+        Dim antes As Integer = TorravoPCSessao.Mensagens.Count
+        tela.mskdtAnoInicial.Text = "1993"
+        tela.msknrCertidaoInicial.Text = "9301"
+        tela.mskdtAnoFinal.Text = "1993"
+        tela.msknrCertidaoFinal.Text = "9302"
+        Botao(tela, "Consulta")
+        Assert.True(Msgs(antes) = "", Msgs(antes))
+        Dim dados = DirectCast(Membro(tela, "_gridDataCDA"), clsGridData).Dados
+        Dim nomes As New List(Of String)
+        dados.MoveFirst()
+        While Not dados.EOF
+            nomes.Add(dados.FieldByName("NUMERO").AsInteger & " " & dados.FieldByName("NOME").AsString)
+            dados.MoveNext()
+        End While
+        Assert.Equal({"9301 Ana Autora 93", "9302 Bruno Réu 93"}, nomes.OrderBy(Function(n) n))
+        Assert.Equal("2", CStr(tela.mskqtdCDA.Text).Trim())
+        Assert.Equal("400,00", CStr(tela.mskvlTotalCDA.Text).Trim())
+
+        ' Excluding needs a certidão chosen; the one linked to processo 9301 is refused, and stays.
+        Botao(tela, "Exclui")
+        Assert.Equal("Selecione pelo menos uma Certidão de Dívida Ativa.", Msgs(antes))
+        antes = TorravoPCSessao.Mensagens.Count
+        dados.MoveFirst()
+        While Not dados.EOF
+            dados.FieldByName("SELECIONADO").Value = (dados.FieldByName("NUMERO").AsInteger = 9301)
+            dados.MoveNext()
+        End While
+        Botao(tela, "Exclui")
+        Assert.Equal("Não foi possível excluir a Certidão de Dívida Ativa 1993/9301 pois a mesma está vinculada ao Processo 9301.", Msgs(antes))
+        Assert.Equal(1, CInt(Sql("SELECT COUNT(*) FROM CERTIDAO_DIVIDA_ATIVA WHERE ANO = 1993 AND NUMERO = 9301")))
+
+        ' Certidões 1993/9303 to 1993/9304: none; the program says so.
+        antes = TorravoPCSessao.Mensagens.Count
+        tela.msknrCertidaoInicial.Text = "9303"
+        tela.msknrCertidaoFinal.Text = "9304"
+        Botao(tela, "Consulta")
+        Assert.Equal("Não há dados a serem consultados.", Msgs(antes))
     End Sub
 
 End Class
