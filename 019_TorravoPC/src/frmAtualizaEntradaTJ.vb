@@ -304,13 +304,7 @@ funAbreArquivoLOG_Erro:
                 Kill(locnomeArqLOG)
             Else
                 lblSituacao.Caption = "Problemas na Atualização!"
-                If supFMsgBox("ATENÇÃO! Ocorreram problemas no arquivo de retorno do TJ. Um arquivo de LOG foi gerado com o nome " & _
-                    locnomeArqLOG & " no diretório " & App6.Path & ". Deseja abrir este arquivo agora?", _
-                    vbQuestion + vbYesNo, 0) = vbYes Then
-                    Screen6.MousePointer = vbHourglass
-                    funChamaAplicativoAssociado(Me, locnomeArqLOG, 0)
-                    Screen6.MousePointer = vbDefault
-                End If
+                subPerguntaAbreLOG()
                 FileClose6(locArqEntradaTJ)
                 FileClose6(locArquivoLOG)
             End If
@@ -342,6 +336,17 @@ funImportaReg2_SP_Erro:
         End Select
 
     End Function
+
+    ''' <summary>Asks whether to open the log of the TJ return's problems, and opens it with its associated program.</summary>
+    Private Sub subPerguntaAbreLOG()
+        If supFMsgBox("ATENÇÃO! Ocorreram problemas no arquivo de retorno do TJ. Um arquivo de LOG foi gerado com o nome " & _
+            locnomeArqLOG & " no diretório " & App6.Path & ". Deseja abrir este arquivo agora?", _
+            vbQuestion + vbYesNo, 0) = vbYes Then
+            Screen6.MousePointer = vbHourglass
+            funChamaAplicativoAssociado(Me, locnomeArqLOG, 0)
+            Screen6.MousePointer = vbDefault
+        End If
+    End Sub
 
     ''' <summary>
     ''' Imports the RJ return file (retexecfiscal&lt;município TJ&gt;_&lt;envio&gt;.txt): the shipment that
@@ -445,13 +450,7 @@ funImportaReg2_SP_Erro:
                 Kill(locnomeArqLOG)
             Else
                 lblSituacao.Caption = "Problemas na Atualização!"
-                If supFMsgBox("ATENÇÃO! Ocorreram problemas no arquivo de retorno do TJ. Um arquivo de LOG foi gerado com o nome " & _
-                    locnomeArqLOG & " no diretório " & App6.Path & ". Deseja abrir este arquivo agora?", _
-                    vbQuestion + vbYesNo, 0) = vbYes Then
-                    Screen6.MousePointer = vbHourglass
-                    funChamaAplicativoAssociado(Me, locnomeArqLOG, 0)
-                    Screen6.MousePointer = vbDefault
-                End If
+                subPerguntaAbreLOG()
             End If
         Else
             supSMsgBox("O arquivo " & Mid(mskCaminhoArqImportacao.Text, InStrRev(mskCaminhoArqImportacao.Text, "\") + 1) & _

@@ -36,7 +36,7 @@ Public Class SubstitutosIntegracoes
         Para(8731)
     End Sub
 
-    Private Shared Function Escuta(porta As Integer) As Boolean
+    Public Shared Function Escuta(porta As Integer) As Boolean
         Try
             Using cliente As New TcpClient("127.0.0.1", porta)
                 Return True

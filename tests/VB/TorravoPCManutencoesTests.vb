@@ -142,33 +142,12 @@ Public Class TorravoPCManutencoesTests
     ''' names it) listening, started for it unless one already listens: a processo's delete removes its petition there.
     ''' </summary>
     Private Shared Sub ComAR(acao As Action)
-        Dim escuta = Function()
-                         Try
-                             Using cliente As New Net.Sockets.TcpClient("127.0.0.1", 8731)
-                                 Return True
-                             End Using
-                         Catch ex As Net.Sockets.SocketException
-                             Return False
-                         End Try
-                     End Function
-        If escuta() Then
+        If SubstitutosIntegracoes.Escuta(8731) Then
             acao()
             Return
         End If
-        Dim raiz As String = IO.Path.GetFullPath(IO.Path.Combine(IO.Path.GetDirectoryName(GetType(TorravoPCManutencoesTests).Assembly.Location), "..", "..", "..", ".."))
-        Dim dados As String = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), "ManutencoesAR" & Guid.NewGuid().ToString("N").Substring(0, 8))).FullName
-        Using servidor = Process.Start(New ProcessStartInfo("mono", $"""{IO.Path.Combine(raiz, "stubs/ARService/bin/Debug/ARService.exe")}"" 8731 ""{dados}""") With {.UseShellExecute = False})
-            Try
-                Dim fim = Now.AddSeconds(30)
-                Do Until escuta() OrElse servidor.HasExited OrElse Now > fim
-                    Threading.Thread.Sleep(100)
-                Loop
-                acao()
-            Finally
-                If Not servidor.HasExited Then servidor.Kill()
-                servidor.WaitForExit(10000)
-                IO.Directory.Delete(dados, True)
-            End Try
+        Using substitutos As New SubstitutosIntegracoes
+            acao()
         End Using
     End Sub
 
