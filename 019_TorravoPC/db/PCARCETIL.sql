@@ -1216,7 +1216,7 @@ CREATE TABLE Andamento (
     nrFolhasDO          FLOAT         NULL,
     dtAtoJuiz           DATETIME      NULL,
     inTipoAto           SMALLINT      NULL,
-    dtUltimoMovimento   DATETIME      NOT NULL,
+    dtUltimoMovimento   DATETIME      NULL,
     PRIMARY KEY (cdProcesso, nrSequencia)
 )
 GO

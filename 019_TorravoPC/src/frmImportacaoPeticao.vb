@@ -472,7 +472,7 @@ Partial Class frmImportacaoPeticao
                 Throw New Exception("Selecione pelo menos um Processo para importar.")
             End If
 
-            Dim formPeticaoDetalhes As Form = New frmImportacaoPeticaoDetalhes(idsSelecionados)
+            Dim formPeticaoDetalhes As New frmImportacaoPeticaoDetalhes(idsSelecionados)
             ' The form is detached from any MDI parent before ShowDialog, since an MDI child
             ' cannot be shown modally.
             formPeticaoDetalhes.MdiParent = Nothing

@@ -60,6 +60,13 @@ Public Class frmImportacaoPeticaoDetalhes
         IdsPeticoes = pIdsPeticoes
     End Sub
 
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub InitializeComponents()
+        MyBase.ObjectIsInitializing = True
+        InitializeComponent()
+        MyBase.ObjectIsInitializing = False
+    End Sub
+
 #End Region
 
 

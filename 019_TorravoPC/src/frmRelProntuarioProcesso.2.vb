@@ -131,7 +131,7 @@ subImprimeEnderImovelCadastroErr:
             Dim parSomaDevlTributoTotal As Double = 0
 
             Dim lnqIdCertidao = Controlador.ConsultarCDAsVinculadasAoProcesso(snpProcesso("cdProcesso").Value)
-            Dim lnqDtoCertidao = Controlador.ObterPeloId(lnqIdCertidao.Keys)
+            Dim lnqDtoCertidao = If(lnqIdCertidao.Count > 0, Controlador.ObterPeloId(lnqIdCertidao.Keys), New List(Of IXRORA.Controlador.DTOCertidaoDividaAtiva))
 
             Call supXLSPulaLinha(2, locLinha)
             Call supXLSImprimeCelula("Certidões do Processo", locLinha, 1, "E", 10, XL_ESTILO.XL_NEGRITO)

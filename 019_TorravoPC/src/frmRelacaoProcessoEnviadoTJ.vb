@@ -192,10 +192,10 @@ Friend Class frmRelacaoProcessoEnviadoTJ
                         Do While Not snpProcessoEnviados.EOF
 
                             locTotalCertidoes = CertidaoDividaAtivaControlador.ConsultarCDAsVinculadasAoProcesso(snpProcessoEnviados("cdProcesso").Value)
-                            Dim CertidoesDivida = CertidaoDividaAtivaControlador.ObterPeloId(locTotalCertidoes)
+                            Dim CertidoesDivida = CertidaoDividaAtivaControlador.ObterPeloId(locTotalCertidoes.Keys)
                             For Each item In CertidoesDivida
-                                locNrCertidao = item.Numero
-                                LocDtAnoCertidao = item.Ano
+                                If locNrCertidao = 0 Then locNrCertidao = item.Numero
+                                If LocDtAnoCertidao = 0 Then LocDtAnoCertidao = item.Ano
                                 ' A new distribution number means the previous group is complete,
                                 ' so it is printed before the fields below are overwritten. This
                                 ' runs only inside the certificate loop, so a process with no
@@ -477,7 +477,7 @@ Cancelar:
 
     End Sub
 
-    Private Sub mskcdEnvio_Leave()
+    Private Sub mskcdEnvio_Leave() Handles mskcdEnvio.Leave
         On Error GoTo Cancelar
 
         If Not TALMERIA.supValidaCampo(mskcdEnvio) Then Exit Sub
@@ -551,7 +551,6 @@ Cancelar:
         optEscolha = New VB6ControlArray(Of SUOptionButton)(New SUOptionButton() {optEscolha_001, optEscolha_000})
         Label1 = New VB6ControlArray(Of SULabel)(New SULabel() {Label1_004, Label1_005, Label1_006, Label1_007})
         MyBase.ObjectIsInitializing = False
-        AddHandler mskcdEnvio.Leave, AddressOf mskcdEnvio_Leave
     End Sub
 
 End Class

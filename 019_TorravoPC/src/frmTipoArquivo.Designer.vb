@@ -19,7 +19,7 @@ Partial Class frmTipoArquivo
 
     Friend WithEvents mskdsArquivo As PrilaLio.BravoVex
     Friend WithEvents mskcdArquivo As PrilaLio.BravoVex
-    Friend WithEvents sbbButtonBar As PrilaLio.SUButtonBar
+    Public WithEvents sbbButtonBar As PrilaLio.SUButtonBar
     Friend WithEvents sbbButtonBar_B01 As PrilaLio.SUButtonBarButton
     Friend WithEvents sbbButtonBar_B02 As PrilaLio.SUButtonBarButton
     Friend WithEvents sbbButtonBar_B03 As PrilaLio.SUButtonBarButton

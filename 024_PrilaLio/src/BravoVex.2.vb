@@ -297,22 +297,39 @@ Partial Public Class BravoVex
     ''' <summary>
     ''' Mono raises Leave while the form's ActiveControl is still this field (.NET: already the control taking the
     ''' focus), and the program's check on leaving a field (supValidaCampo) reads it: under Mono Leave is raised
-    ''' once the focus has moved (once, and not if the focus came back).
+    ''' once the focus has moved (once, and not if the focus came back). A field of the same form taking the focus
+    ''' then raises its Enter after that Leave, as .NET does (its Enter may read what the Leave set).
     ''' </summary>
     Protected Overrides Sub OnLeave(e As EventArgs)
         If Type.GetType("Mono.Runtime") Is Nothing OrElse Not IsHandleCreated Then
             MyBase.OnLeave(e)
         ElseIf Not m_leavePending Then
             m_leavePending = True
+            s_leavesPending.Add(Me)
             BeginInvoke(New Action(Of EventArgs)(AddressOf zzzLeaveAfterFocus), e)
         End If
     End Sub
 
     Private m_leavePending As Boolean
+    Private Shared ReadOnly s_leavesPending As New List(Of BravoVex)
 
     Private Sub zzzLeaveAfterFocus(e As EventArgs)
         m_leavePending = False
+        s_leavesPending.Remove(Me)
         If Not IsDisposed AndAlso Not ContainsFocus Then MyBase.OnLeave(e)
+    End Sub
+
+    Protected Overrides Sub OnEnter(e As EventArgs)
+        s_leavesPending.RemoveAll(Function(c) c.IsDisposed)
+        If IsHandleCreated AndAlso s_leavesPending.Exists(Function(c) c.FindForm() Is FindForm()) Then
+            BeginInvoke(New Action(Of EventArgs)(AddressOf zzzEnterAfterLeave), e)
+        Else
+            MyBase.OnEnter(e)
+        End If
+    End Sub
+
+    Private Sub zzzEnterAfterLeave(e As EventArgs)
+        If Not IsDisposed Then MyBase.OnEnter(e)
     End Sub
 
     Private Sub UserControl_Show() Handles Me.Show

@@ -177,6 +177,9 @@ Public Class clsTALMERIAWin
 				If parSQL = "" Then
 					If glbSuporteVB6 IsNot Nothing Then
 						parSQL = glbSuporteVB6.VariavelSQL
+					Else
+						' A .NET host keeps its lookup's SQL in this same glbSQL.
+						parSQL = glbSQL
 					End If
 				End If
 				glbSQL = parSQL

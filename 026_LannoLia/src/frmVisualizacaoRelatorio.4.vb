@@ -535,12 +535,12 @@ Partial Friend Class frmVisualizacaoRelatorio
 
             Me.hsbHorizontal.Enabled = Me.hsbHorizontal.Max > 0
 
-            ' The form is shown again modeless (0) when it is an MDI child and modal (1)
-            ' otherwise.
+            ' The form is shown again modeless (0) when it is an MDI child or still in its modal loop
+            ' (Hide does not end it here), and modal (1) otherwise.
             If Me.MDIChild Then
                 Show(0, Nothing)
             Else
-                Show(1, Nothing)
+                Show(If(Modal, 0, 1), Nothing)
             End If
 
         Catch exVBNET As Exception

@@ -37,7 +37,7 @@ Public Class VB6ControlCollection
             result.Add(c)
             Dim strip = TryCast(c, ToolStrip)
             If strip IsNot Nothing Then AddItems(strip.Items, result)
-            If c.HasChildren AndAlso Not TypeOf c Is UserControl Then AddControls(c, result)
+            If c.HasChildren AndAlso (Not TypeOf c Is UserControl OrElse TypeOf c Is VB6PictureBox) Then AddControls(c, result)
         Next
     End Sub
 

@@ -149,6 +149,16 @@ Public Class VB6Form
         MyBase.OnLoad(e)
     End Sub
 
+    ''' <summary>A form unloaded in its own Load (VB6: Unload Me) is gone, as on Windows it is neither moved nor shown after
+    ''' Load (Mono's MDI manager and the Shown handlers fail on it).</summary>
+    Protected Overrides Sub OnLocationChanged(e As EventArgs)
+        If Not IsDisposed Then MyBase.OnLocationChanged(e)
+    End Sub
+
+    Protected Overrides Sub OnShown(e As EventArgs)
+        If Not IsDisposed Then MyBase.OnShown(e)
+    End Sub
+
     ''' <summary>VB6 Load: the form's Load event runs once, when the form is loaded (by Load6 or when first shown).</summary>
     Public Sub PerformLoad()
         If _loaded Then Return

@@ -11,26 +11,41 @@ Public Class VB6Printer
     Private ReadOnly _canvas As PageCanvas
     Private _pages As New List(Of List(Of Action(Of Graphics)))()
     Private _font As Font = New Font("Arial", 10)
+    ''' <summary>Where the print system lists no printer (Mono without CUPS printers) and the setting VB6_PRINT_FOLDER
+    ''' names a folder, the one printer there is: it prints each page to a PNG file in that folder, its Port (an A4
+    ''' page at 100 dots an inch). Without the setting there is no printer, as on such a machine.</summary>
+    Friend Const FilePrinterName As String = "Print to PNG"
+    Private ReadOnly Property PrintsToFile As Boolean
+        Get
+            Return _settings.PrinterName = "" AndAlso FilePrinterFolder() <> ""
+        End Get
+    End Property
+    Private _landscape As Boolean
 
     Public Sub New()
         _canvas = New PageCanvas(Me)
     End Sub
 
+    Friend Shared Function FilePrinterFolder() As String
+        If PrinterSettings.InstalledPrinters.Count > 0 Then Return ""
+        Return If(Environment.GetEnvironmentVariable("VB6_PRINT_FOLDER"), "")
+    End Function
+
     Friend Sub New(printerName As String)
         Me.New()
-        _settings.PrinterName = printerName
+        If Not PrintsToFile Then _settings.PrinterName = printerName
     End Sub
 
     ''' <summary>The printer that the program prints on from now on.</summary>
     Public Sub SetPrinterByName(printerName As String)
-        _settings.PrinterName = printerName
+        If Not PrintsToFile Then _settings.PrinterName = printerName
     End Sub
 
 #Region "Device"
 
     Public ReadOnly Property DeviceName As String
         Get
-            Return _settings.PrinterName
+            Return If(PrintsToFile, FilePrinterName, _settings.PrinterName)
         End Get
     End Property
 
@@ -42,7 +57,7 @@ Public Class VB6Printer
 
     Public ReadOnly Property Port As String
         Get
-            Return _settings.PrinterName
+            Return If(PrintsToFile, FilePrinterFolder(), _settings.PrinterName)
         End Get
     End Property
 
@@ -63,9 +78,10 @@ Public Class VB6Printer
 
     Public Property Orientation As Short
         Get
-            Return If(_settings.DefaultPageSettings.Landscape, 2S, 1S)
+            Return If(If(PrintsToFile, _landscape, _settings.DefaultPageSettings.Landscape), 2S, 1S)
         End Get
         Set(value As Short)
+            _landscape = (value = 2)
             _settings.DefaultPageSettings.Landscape = (value = 2)
         End Set
     End Property
@@ -112,7 +128,7 @@ Public Class VB6Printer
 
     Public Property PrintQuality As Short
         Get
-            Return CShort(_settings.DefaultPageSettings.PrinterResolution.X)
+            Return CShort(If(PrintsToFile, 100, _settings.DefaultPageSettings.PrinterResolution.X))
         End Get
         Set(value As Short)
             For Each res As PrinterResolution In _settings.PrinterResolutions
@@ -129,8 +145,8 @@ Public Class VB6Printer
     Friend ReadOnly Property PageArea As SizeF
         Get
             Try
-                Dim area As RectangleF = _settings.DefaultPageSettings.PrintableArea
-                If _settings.DefaultPageSettings.Landscape Then Return New SizeF(area.Height, area.Width)
+                Dim area As RectangleF = If(PrintsToFile, New RectangleF(0, 0, 827, 1169), _settings.DefaultPageSettings.PrintableArea)
+                If Orientation = 2 Then Return New SizeF(area.Height, area.Width)
                 Return area.Size
             Catch ex As InvalidPrinterException
                 Return New SizeF(827, 1169)
@@ -470,6 +486,23 @@ Public Class VB6Printer
         Dim pages = _pages
         KillDoc()
         If pages.Count = 0 Then Return
+        If PrintsToFile Then
+            IO.Directory.CreateDirectory(Port)
+            Dim stamp As String = Now.ToString("yyyyMMddHHmmssfff")
+            For page As Integer = 0 To pages.Count - 1
+                Using image As New Bitmap(CInt(PageArea.Width), CInt(PageArea.Height))
+                    image.SetResolution(100, 100)
+                    Using g As Graphics = Graphics.FromImage(image)
+                        g.Clear(Color.White)
+                        For Each action In pages(page)
+                            action(g)
+                        Next
+                    End Using
+                    image.Save(IO.Path.Combine(Port, stamp & "-" & (page + 1) & ".png"), Imaging.ImageFormat.Png)
+                End Using
+            Next
+            Return
+        End If
         Dim index As Integer = 0
         Using doc As New PrintDocument()
             doc.PrinterSettings = CType(_settings.Clone(), PrinterSettings)
@@ -545,23 +578,26 @@ End Class
 Public Class VB6Printers
     Implements IEnumerable(Of VB6Printer)
 
-    Private Function List() As List(Of VB6Printer)
-        Dim result As New List(Of VB6Printer)()
-        For Each name As String In PrinterSettings.InstalledPrinters
-            result.Add(New VB6Printer(name))
-        Next
+    ''' <summary>The names of the printers installed, or the one that prints to files where there is none.</summary>
+    Private Function Names() As List(Of String)
+        Dim result As List(Of String) = PrinterSettings.InstalledPrinters.Cast(Of String)().ToList()
+        If VB6Printer.FilePrinterFolder() <> "" Then result.Add(VB6Printer.FilePrinterName)
         Return result
+    End Function
+
+    Private Function List() As List(Of VB6Printer)
+        Return Names().Select(Function(name) New VB6Printer(name)).ToList()
     End Function
 
     Public ReadOnly Property Count As Integer
         Get
-            Return PrinterSettings.InstalledPrinters.Count
+            Return Names().Count
         End Get
     End Property
 
     Default Public ReadOnly Property Item(index As Integer) As VB6Printer
         Get
-            Return New VB6Printer(PrinterSettings.InstalledPrinters(index))
+            Return New VB6Printer(Names()(index))
         End Get
     End Property
 

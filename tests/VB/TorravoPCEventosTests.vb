@@ -4,9 +4,10 @@ Imports LannoLia
 Imports Xunit
 
 ''' <summary>
-''' Events of issue 20 joined to their handlers, behind the licence check (TorravoPCSessao), on rows of codes 9500-9599:
-''' frmConsultaBancoDados (026) printing a query's result through its button bar's Imprime, and frmImportaCertidoes'
-''' Grava refusing a certidões file of another layout version.
+''' Events of issue 20 joined to their handlers, behind the licence check (TorravoPCSessao), on rows of codes 9500-9699:
+''' frmConsultaBancoDados (026) printing a query's result through its button bar's Imprime, frmImportaCertidoes' Grava
+''' importing a certidões file (and refusing one of another layout version), and frmConsultaProcessos refusing a start
+''' code above the end code on leaving either field.
 ''' </summary>
 Public Class TorravoPCEventosTests
     Implements IDisposable
@@ -37,8 +38,27 @@ Public Class TorravoPCEventosTests
 
     Private Shared Sub Limpa()
         TorravoPCApoioConsultas.Sql("DELETE FROM TipoPrefixoPasta WHERE cdTipoPrefixoPasta BETWEEN 9500 AND 9599")
+        ' The importation gives the executado the next free code: it goes by the certidão's cdPessoa.
+        For Each tabela In {"Endereco", "Pessoa"}
+            TorravoPCApoioConsultas.Sql("DELETE FROM " & tabela & " WHERE cdPessoa IN (SELECT cdPessoa FROM Certidao WHERE dtAnoCertidao = 2026 AND nrCertidao BETWEEN 9600 AND 9699)")
+        Next
+        For Each tabela In {"TributoDebito", "DebitoCertidao", "OcorrenciaCertidao", "Certidao"}
+            TorravoPCApoioConsultas.Sql("DELETE FROM " & tabela & " WHERE dtAnoCertidao = 2026 AND nrCertidao BETWEEN 9600 AND 9699")
+        Next
+        TorravoPCApoioConsultas.Sql("DELETE FROM Cadastro WHERE cdTipoCadastro = 3 AND nrCadastro BETWEEN 9600 AND 9699")
+        TorravoPCApoioConsultas.Sql("DELETE FROM Divida WHERE cdTipoCadastro = 3 AND cdDivida BETWEEN 9600 AND 9699")
+        TorravoPCApoioConsultas.Sql("DELETE FROM Tributo WHERE cdTipoCadastro = 3 AND cdTributo BETWEEN 9600 AND 9699")
         TorravoPCApoioConsultas.Sql("DELETE FROM Municipio WHERE cdMunicipio BETWEEN 9500 AND 9599")
     End Sub
+
+    ''' <summary>A line of a fixed-width file: each value padded to the width that follows it.</summary>
+    Private Shared Function Registro(ParamArray campos As Object()) As String
+        Dim linha As New Text.StringBuilder
+        For i As Integer = 0 To campos.Length - 1 Step 2
+            linha.Append(CStr(campos(i)).PadRight(CInt(campos(i + 1))))
+        Next
+        Return linha.ToString()
+    End Function
 
     ''' <summary>
     ''' A modal screen blocks the call that shows it: when the form of that type shows, acao runs on it from the message
@@ -119,27 +139,90 @@ Public Class TorravoPCEventosTests
             _municipioAntes = If(TorravoPCApoioConsultas.Sql("SELECT cdMunicipioPadrao FROM ParametroSistema"), DBNull.Value)
             TorravoPCApoioConsultas.Sql("UPDATE ParametroSistema SET cdMunicipioPadrao = 9501")
         End If
-        ' No menu item opens the screen: it is opened as mdiPrincipal opens its neighbour, the importation of the
-        ' accessory tables (mnuIntegImpLocalizacao_Click), with the permissions of that option.
+        ' No menu item nor routine opens the screen: it is opened as mdiPrincipal opens its neighbour, the importation of
+        ' the accessory tables (mnuIntegImpLocalizacao_Click), with the permissions of that option, which its Form_Load
+        ' gives its buttons.
         Dim opcao As ToolStripMenuItem = TorravoPCSessao.Menu("mnuIntegImpLocalizacao")
         Assert.True(modTALMERIA.supVerificaAutorizacao(opcao, ""))
         modTALMERIA.supLePermissoesFuncao(opcao)
         Dim tela As Object = TorravoPCSessao.Formulario("frmImportaCertidoes")
         tela.Show()
         Assert.True(TorravoPCSessao.Espera(Function() tela.Visible, 10))
-        ' The screen has no Form_Load of its own: the permissions go to its buttons as its neighbours' Form_Load does.
-        modTALMERIA.supAtribuiPermissaoBotoes(tela)
 
         ' A file of another layout version (its header line "0" and the version) is refused with the program's message.
         Dim arquivo As String = Path.Combine(TorravoPCSessao.Sessao.Pasta, "Cert141226100000.txt")
         File.WriteAllLines(arquivo, {"00002", "1"})
         Dim antes As Integer = _host.Mensagens.Count
         tela.txtCaminhoArqImportacao.Text = arquivo
-        tela.sbbButtonBar_Grava()
+        tela.sbbButtonBar.Buttons("Importa").Execute()
+        TorravoPCSessao.Espera(Function() _host.Mensagens.Count > antes, 10)
         Assert.Equal("Versão do layout do aquivo (" & arquivo & ") está incompatível com o layout atual (0003) do Sistema de Procuradoria!",
                      TorravoPCApoioConsultas.Msgs(antes))
+
+        ' A file of the current layout: a block a certidão, its executado (1), the certidão (2), its cadastro (3), a
+        ' débito (4) and its tributo (5), on the tables of the AR (type of cadastro 3, dívida and tributo 9601).
+        TorravoPCApoioConsultas.Sql("INSERT INTO Divida (cdTipoCadastro, cdDivida, dsDivida) VALUES (3, 9601, 'Taxa 96')")
+        TorravoPCApoioConsultas.Sql("INSERT INTO Tributo (cdTipoCadastro, cdTributo, dsTributo, naTributo, sgTributo, cdTipoTributo) VALUES (3, 9601, 'Tributo 96', 'Trib 96', 'T96', 'T')")
+        arquivo = Path.Combine(TorravoPCSessao.Sessao.Pasta, "Cert141226100100.txt")
+        File.WriteAllLines(arquivo, {"00003",
+            Registro("1", 1, "Executado Noventa e Seis", 150, "Executado 96", 30, "F", 1, "96000000001", 14, "", 93, "1", 1, "1", 1, "", 108,
+                     "9501", 7, "", 50, "S", 1, "", 168, "Centro", 30, "Rua Noventa e Seis", 50, "", 23),
+            Registro("2", 1, "2026", 4, "9601", 7, "14/12/2026", 10),
+            Registro("3", 1, "3", 1, "9601", 15, "0", 1, "", 21, "Proprietário 96", 150, "", 51, "1", 1, "", 100),
+            Registro("4", 1, "2025", 4, "9601", 4, "0", 4, "1", 4, "10/01/2025", 10, "15/01/2025", 10, "1", 4, "2", 4, "9601", 7,
+                     "20/01/2025", 10, "1", 4, "05/01/2025", 10, "", 12),
+            Registro("5", 1, "9601", 4, "000000000012345", 15, "000000000010000", 15, "", 60)})
+        antes = _host.Mensagens.Count
+        _host.Resposta = vbNo
+        tela.txtCaminhoArqImportacao.Text = arquivo
+        tela.sbbButtonBar.Buttons("Importa").Execute()
+        TorravoPCSessao.Espera(Function() _host.Mensagens.Count > antes, 30)
+        Assert.Equal("Importação de Certidões finalizada!", TorravoPCApoioConsultas.Msgs(antes))
+        Assert.Equal("Cert141226100100.txt", TorravoPCApoioConsultas.Sql("SELECT nmArqImportacao FROM Certidao WHERE dtAnoCertidao = 2026 AND nrCertidao = 9601"))
+        Assert.Equal("Executado Noventa e Seis", TorravoPCApoioConsultas.Sql("SELECT nmPessoa FROM Pessoa WHERE cdPessoa = (SELECT cdPessoa FROM Certidao WHERE dtAnoCertidao = 2026 AND nrCertidao = 9601)"))
+        Assert.Equal("Rua Noventa e Seis", TorravoPCApoioConsultas.Sql("SELECT dsLogradouro FROM Endereco WHERE cdMunicipio = 9501 AND cdPessoa = (SELECT cdPessoa FROM Certidao WHERE dtAnoCertidao = 2026 AND nrCertidao = 9601)"))
+        Assert.Equal("Proprietário 96", TorravoPCApoioConsultas.Sql("SELECT nmProprietRazao FROM Cadastro WHERE cdTipoCadastro = 3 AND nrCadastro = 9601"))
+        Assert.Equal(9601, CInt(TorravoPCApoioConsultas.Sql("SELECT nrInscricao FROM DebitoCertidao WHERE dtAnoCertidao = 2026 AND nrCertidao = 9601 AND dtAnoDebito = 2025 AND cdDivida = 9601")))
+        Assert.Equal(123.45D, CDec(TorravoPCApoioConsultas.Sql("SELECT vlTributo FROM TributoDebito WHERE dtAnoCertidao = 2026 AND nrCertidao = 9601 AND cdTributo = 9601")))
         Assert.True(TorravoPCSessao.Falhas.Count = 0, String.Join(vbLf, TorravoPCSessao.Falhas))
         TorravoPCSessao.FechaTela(tela)
+    End Sub
+
+    <Fact>
+    Public Sub ConsultaProcessosRecusaFaixaInvertida()
+        Dim tela As Object = TorravoPCApoioConsultas.AbreTela("mnuConProcesso", "frmConsultaProcessos")
+        ' The field's validation (supValidaCampo) takes the active form: the main window gets the X input focus (there
+        ' is no window manager here).
+        Using xdotool = Process.Start(New ProcessStartInfo("xdotool", "windowfocus --sync " & DirectCast(TorravoPCSessao.Principal, Form).Handle.ToInt64()) With {.UseShellExecute = False})
+            TorravoPCSessao.Espera(Function() xdotool.HasExited, 10)
+        End Using
+        Dim mensagem As String = "Processo inicial não pode ser maior que processo final!"
+        ' A start code with no end code yet, and an end code above the start code, are taken without a word; an end code
+        ' below the start code is refused on leaving the end field, and a start code above the end code on leaving the
+        ' start field, each field getting the focus back.
+        Dim antes As Integer = _host.Mensagens.Count
+        Sai(tela.mskcdProcessoInicial, "9602", tela.mskNrDistribuicao)
+        Assert.Equal("", TorravoPCApoioConsultas.Msgs(antes))
+        Sai(tela.mskcdProcessoFinal, "9601", tela.mskNrDistribuicao)
+        Assert.Equal(mensagem, TorravoPCApoioConsultas.Msgs(antes))
+        Assert.True(DirectCast(tela.mskcdProcessoFinal, Control).ContainsFocus)
+        antes = _host.Mensagens.Count
+        Sai(tela.mskcdProcessoFinal, "9610", tela.mskNrDistribuicao)
+        Assert.Equal("", TorravoPCApoioConsultas.Msgs(antes))
+        Sai(tela.mskcdProcessoInicial, "9620", tela.mskNrDistribuicao)
+        Assert.Equal(mensagem, TorravoPCApoioConsultas.Msgs(antes))
+        Assert.True(DirectCast(tela.mskcdProcessoInicial, Control).ContainsFocus)
+        Assert.True(TorravoPCSessao.Falhas.Count = 0, String.Join(vbLf, TorravoPCSessao.Falhas))
+        TorravoPCSessao.FechaTela(tela)
+    End Sub
+
+    ''' <summary>Types the text into the field and moves the focus on to the next one, as the user leaves a field.</summary>
+    Private Shared Sub Sai(campo As Object, texto As String, proximo As Control)
+        DirectCast(campo, Control).Select()
+        TorravoPCSessao.Espera(Function() DirectCast(campo, Control).ContainsFocus, 1)
+        campo.Text = texto
+        proximo.Select()
+        TorravoPCSessao.Espera(Function() False, 1)
     End Sub
 
 End Class

@@ -95,13 +95,14 @@ End Class
 
 ''' <summary>
 ''' 019's Integrações menu behind the licence check (TorravoPCSessao): the AR integration through the AR replacement.
-''' Codes 9400-9499 (940-949 where a screen's field holds three digits).
+''' Codes 9400-9599 (940-959 where a screen's field holds three digits).
 ''' </summary>
 Public Class TorravoPCIntegracoesTests
     Implements IDisposable, IClassFixture(Of SubstitutosIntegracoes)
 
     Private ReadOnly Substitutos As SubstitutosIntegracoes
     Private ReadOnly ParametrosAntes As New Dictionary(Of String, Object)
+    Private ReadOnly Contexto As Threading.SynchronizationContext
 
     Public Sub New(substitutos As SubstitutosIntegracoes)
         Me.Substitutos = substitutos
@@ -109,6 +110,12 @@ Public Class TorravoPCIntegracoesTests
         LimpaLinhas()
         Referencias()
         Configura()
+        ' Mono's WCF client posts part of a call's work to the calling thread's SynchronizationContext; the program calls
+        ' the AR from the screen's thread, which waits for the answer without pumping messages, so now and then a call
+        ' stalls until its time-out. The screens' thread runs here without Windows Forms' context.
+        Contexto = Threading.SynchronizationContext.Current
+        WindowsFormsSynchronizationContext.AutoInstall = False
+        Threading.SynchronizationContext.SetSynchronizationContext(Nothing)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -117,6 +124,8 @@ Public Class TorravoPCIntegracoesTests
             Restaura()
         Finally
             TorravoPCSessao.Fecha()
+            WindowsFormsSynchronizationContext.AutoInstall = True
+            Threading.SynchronizationContext.SetSynchronizationContext(Contexto)
         End Try
     End Sub
 
@@ -135,6 +144,83 @@ Public Class TorravoPCIntegracoesTests
             tipo = tipo.BaseType
         Loop
         Throw New MissingMemberException(alvo.GetType().Name, nome)
+    End Function
+
+    ''' <summary>Runs a method of one of the program's forms (its event handlers are Private).</summary>
+    Private Shared Function Invoca(alvo As Object, nome As String, ParamArray argumentos As Object()) As Object
+        Dim tipo As Type = alvo.GetType()
+        Do While tipo IsNot Nothing
+            Dim metodo = tipo.GetMethods(Todos).FirstOrDefault(Function(m) m.Name = nome AndAlso m.GetParameters().Length = argumentos.Length)
+            If metodo IsNot Nothing Then Return metodo.Invoke(alvo, argumentos)
+            tipo = tipo.BaseType
+        Loop
+        Throw New MissingMethodException(alvo.GetType().Name, nome)
+    End Function
+
+    ''' <summary>The visible form of that type, once it shows (within 20 s).</summary>
+    Private Shared Function Tela(nome As String) As Form
+        Dim achada As Form = Nothing
+        Assert.True(TorravoPCSessao.Espera(Function()
+                                               achada = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.GetType().Name = nome AndAlso f.Visible)
+                                               Return achada IsNot Nothing
+                                           End Function, 20), nome & ": " & String.Join(" | ", TorravoPCSessao.Mensagens))
+        Return achada
+    End Function
+
+    ''' <summary>Opens a screen through its item of mdiPrincipal's menu.</summary>
+    Private Shared Function AbreMenu(menu As String, nome As String) As Form
+        DirectCast(Membro(TorravoPCSessao.Principal, menu), ToolStripMenuItem).PerformClick()
+        Return Tela(nome)
+    End Function
+
+    ''' <summary>Clicks the button of a screen's button bar with that text, as the mouse does.</summary>
+    Private Shared Sub Clica(tela As Form, botao As String, Optional barra As String = "sbbButtonBar")
+        Dim b = DirectCast(Membro(tela, barra), PrilaLio.SUButtonBar)
+        Assert.True(b.ButtonEnabled(botao), tela.Name & ": " & botao & " desabilitado")
+        tela.Activate()
+        b.Focus()
+        Application.DoEvents()
+        b.ButtonExecute(botao)
+        Application.DoEvents()
+    End Sub
+
+    Private ReadOnly Falhas As New List(Of Exception)
+
+    ''' <summary>
+    ''' A modal screen blocks the call that shows it: when the form of that type shows, acao runs on it from the
+    ''' message loop, and then the form is closed (unless acao closed it). Failures are kept in Falhas.
+    ''' </summary>
+    Private Sub AoAbrir(nome As String, acao As Action(Of Form))
+        Dim relogio As New Timer With {.Interval = 100}
+        AddHandler relogio.Tick, Sub()
+                                     Dim f = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(x) x.GetType().Name = nome AndAlso x.Visible)
+                                     If f Is Nothing Then Return
+                                     relogio.Stop()
+                                     relogio.Dispose()
+                                     Try
+                                         acao(f)
+                                     Catch ex As Exception
+                                         Falhas.Add(ex)
+                                     End Try
+                                     If Not f.IsDisposed AndAlso f.Visible Then f.Close()
+                                 End Sub
+        relogio.Start()
+    End Sub
+
+    Private Sub SemFalhas()
+        Assert.True(Falhas.Count = 0, String.Join(vbLf & vbLf, Falhas))
+    End Sub
+
+    ''' <summary>The rows of a screen's clsGridData (LannoLia), field by field.</summary>
+    Private Shared Function LinhasGrade(grade As Object, ParamArray campos As String()) As List(Of Dictionary(Of String, Object))
+        Dim lista As New List(Of Dictionary(Of String, Object))
+        Dim dados = DirectCast(grade, clsGridData).Dados
+        dados.MoveFirst()
+        While Not dados.EOF
+            lista.Add(campos.ToDictionary(Function(c) c, Function(c) dados.FieldByName(c).Value))
+            dados.MoveNext()
+        End While
+        Return lista
     End Function
 
 #End Region
@@ -183,25 +269,25 @@ Public Class TorravoPCIntegracoesTests
         Return lista
     End Function
 
-    ''' <summary>The rows of the tests' codes (9400-9499), from earlier runs or this one.</summary>
+    ''' <summary>The rows of the tests' codes (9400-9599), from earlier runs or this one.</summary>
     Private Shared Sub LimpaLinhas()
-        Executa("DELETE FROM CERTIDAO_DIVIDA_ATIVA_PROCESSO WHERE ID_PROCESSO_CDPROCESSO BETWEEN 9400 AND 9499 OR ID_CERTIDAO_DIVIDA_ATIVA IN (SELECT ID FROM CERTIDAO_DIVIDA_ATIVA WHERE NUMERO BETWEEN 9400 AND 9499)")
-        Executa("DELETE FROM CERTIDAO_DIVIDA_ATIVA_PESSOA WHERE ID_CERTIDAO_DIVIDA_ATIVA IN (SELECT ID FROM CERTIDAO_DIVIDA_ATIVA WHERE NUMERO BETWEEN 9400 AND 9499)")
-        Executa("DELETE FROM CERTIDAO_DIVIDA_ATIVA WHERE NUMERO BETWEEN 9400 AND 9499")
+        Executa("DELETE FROM CERTIDAO_DIVIDA_ATIVA_PROCESSO WHERE ID_PROCESSO_CDPROCESSO BETWEEN 9400 AND 9599 OR ID_CERTIDAO_DIVIDA_ATIVA IN (SELECT ID FROM CERTIDAO_DIVIDA_ATIVA WHERE NUMERO BETWEEN 9400 AND 9599)")
+        Executa("DELETE FROM CERTIDAO_DIVIDA_ATIVA_PESSOA WHERE ID_CERTIDAO_DIVIDA_ATIVA IN (SELECT ID FROM CERTIDAO_DIVIDA_ATIVA WHERE NUMERO BETWEEN 9400 AND 9599)")
+        Executa("DELETE FROM CERTIDAO_DIVIDA_ATIVA WHERE NUMERO BETWEEN 9400 AND 9599")
         For Each tabela In {"PessoaProcesso", "Andamento", "DocumentoProcesso", "SAJ_PetIntermediaria", "SAJ_Integracao", "InconsistenciaIntegracaoSAJ", "Certidao", "Processo"}
-            Executa($"DELETE FROM {tabela} WHERE cdProcesso BETWEEN 9400 AND 9499")
+            Executa($"DELETE FROM {tabela} WHERE cdProcesso BETWEEN 9400 AND 9599")
         Next
-        Executa("DELETE FROM Envio WHERE cdEnvio BETWEEN 9400 AND 9499")
-        Executa("DELETE FROM Endereco WHERE cdPessoa BETWEEN 9400 AND 9499")
-        Executa("DELETE FROM Advogado WHERE cdPessoa BETWEEN 9400 AND 9499")
-        Executa("DELETE FROM Pessoa WHERE cdPessoa BETWEEN 9400 AND 9499")
-        Executa("DELETE FROM Assunto WHERE cdArea BETWEEN 940 AND 949")
-        Executa("DELETE FROM TipoAcao WHERE cdArea BETWEEN 940 AND 949")
-        Executa("DELETE FROM Area WHERE cdArea BETWEEN 940 AND 949")
-        Executa("DELETE FROM Vara WHERE cdOrgao BETWEEN 9400 AND 9499")
-        Executa("DELETE FROM Orgao WHERE cdOrgao BETWEEN 9400 AND 9499")
-        Executa("DELETE FROM Fase WHERE cdFase BETWEEN 9400 AND 9499")
-        Executa("DELETE FROM Municipio WHERE cdMunicipio BETWEEN 9400 AND 9499")
+        Executa("DELETE FROM Envio WHERE cdEnvio BETWEEN 9400 AND 9599")
+        Executa("DELETE FROM Endereco WHERE cdPessoa BETWEEN 9400 AND 9599")
+        Executa("DELETE FROM Advogado WHERE cdPessoa BETWEEN 9400 AND 9599")
+        Executa("DELETE FROM Pessoa WHERE cdPessoa BETWEEN 9400 AND 9599")
+        Executa("DELETE FROM Assunto WHERE cdArea BETWEEN 940 AND 959")
+        Executa("DELETE FROM TipoAcao WHERE cdArea BETWEEN 940 AND 959")
+        Executa("DELETE FROM Area WHERE cdArea BETWEEN 940 AND 959")
+        Executa("DELETE FROM Vara WHERE cdOrgao BETWEEN 9400 AND 9599")
+        Executa("DELETE FROM Orgao WHERE cdOrgao BETWEEN 9400 AND 9599")
+        Executa("DELETE FROM Fase WHERE cdFase BETWEEN 9400 AND 9599")
+        Executa("DELETE FROM Municipio WHERE cdMunicipio BETWEEN 9400 AND 9599")
     End Sub
 
     ''' <summary>
@@ -287,6 +373,13 @@ Public Class TorravoPCIntegracoesTests
                                                                    New XAttribute("FaseCobranca", 0), New XElement("XML", CDAe(ano, numero, v, nome, cpf)))))
     End Function
 
+    Private Shared Function Peticao(numero As Integer, distribuicao As String, ParamArray certidoes As Integer()) As XElement
+        Return New XElement("Peticao", New XAttribute("ID", numero), New XAttribute("Ano", 2024), New XAttribute("Numero", numero),
+                            New XAttribute("NumeroProcessoDistribuicao", distribuicao), New XAttribute("Situacao", 1), New XAttribute("Integrada", "false"),
+                            New XElement("DataAjuizamento", "2024-04-01T00:00:00"),
+                            certidoes.Select(Function(c) New XElement("CDA", New XAttribute("Ano", 2024), New XAttribute("Numero", c))))
+    End Function
+
 #End Region
 
     <Fact>
@@ -324,6 +417,90 @@ Public Class TorravoPCIntegracoesTests
         End Try
         Assert.Equal({"O serviço GARMETIX AR - Integração não foi inicializado ou o endereço de acesso não está configurado corretamente."}, TorravoPCSessao.Mensagens)
         Assert.True(TorravoPCSessao.Principal.Visible)
+    End Sub
+
+
+    <Fact>
+    Public Sub CDAsDoARSaoImportadasEAbremAGeracaoDeProcessosEmLote()
+        Executa("INSERT INTO Pessoa (cdPessoa, nmPessoa, inNaturezaJuridica, nrCnpjCpf) VALUES (9501, 'Bruno Lima', 'F', 22233344455)")
+        EscreveAR({CDA(2024, 9511, "Ana Souza", "11122233344", 1), CDA(2024, 9512, "Bruno Lima", "22233344455", 1)})
+
+        ' Consulta CDA > Importa: the CDAs the AR has not handed over yet.
+        Dim consulta = AbreMenu("mnuConsultaCDA", "frmConsultaCDA")
+        Clica(consulta, "Importa")
+        Dim importacao = Tela("frmImportacaoCDA")
+        Clica(importacao, "Solicita")
+        Dim grade = DirectCast(Membro(importacao, "_gridDataCDA"), clsGridData)
+        Assert.Equal({9511, 9512}, LinhasGrade(grade, "NUMERO").Select(Function(l) CInt(l("NUMERO"))))
+        grade.Dados.MoveFirst()
+        While Not grade.Dados.EOF
+            grade.Dados.FieldByName("SELECIONADO").AsBoolean = True
+            grade.Dados.MoveNext()
+        End While
+
+        ' Grava imports them and shows the result; the answer Yes opens the batch generation of processes for the
+        ' CDAs imported (closed here without generating), and the list is asked again: the AR holds none left.
+        Dim resultado As List(Of Dictionary(Of String, Object)) = Nothing
+        Dim lote As Form = Nothing
+        AoAbrir("frmImportacaoResultado", Sub(f) resultado = LinhasGrade(Membro(f, "GridResultado"), "NUMERO", "EXCECAO"))
+        AoAbrir("frmGeracaoProcessosEmLote", Sub(f) lote = f)
+        Clica(importacao, "Grava")
+        SemFalhas()
+        Assert.Empty(TorravoPCSessao.Falhas)
+        Assert.All(resultado, Sub(l) Assert.True(String.IsNullOrEmpty(CStr(l("EXCECAO"))), CStr(l("EXCECAO"))))
+        Assert.Equal({"Deseja gerar lote de processos para as Certidões de Dívida Ativa Importadas?"}, TorravoPCSessao.Mensagens)
+        Assert.Equal({9511, 9512}, resultado.Select(Function(l) CInt(l("NUMERO"))))
+        Dim importadas = Linhas("SELECT ID, NUMERO, NR_VERSAO FROM CERTIDAO_DIVIDA_ATIVA WHERE ANO = 2024 AND NUMERO IN (9511, 9512) ORDER BY NUMERO")
+        Assert.Equal({9511, 9512}, importadas.Select(Function(l) CInt(l("NUMERO"))))
+        Assert.All(importadas, Sub(l) Assert.Equal(1, CInt(l("NR_VERSAO"))))
+        Assert.NotNull(lote)
+        Assert.Equal(importadas.Select(Function(l) CInt(l("ID"))), DirectCast(Membro(lote, "ListaIdsCertidoesDividaAtiva"), IEnumerable(Of Integer)))
+        Assert.Equal(2, XDocument.Load(Path.Combine(Substitutos.PastaAR, "AR.xml")).Root.Elements("CDA").Count(Function(c) CBool(c.Attribute("Integrada"))))
+        Assert.Empty(LinhasGrade(grade, "NUMERO"))
+    End Sub
+
+    <Fact>
+    Public Sub PeticoesDoARSaoImportadasComoProcessos()
+        ' Petition 9551 with a CDA; petition 9552 has the number of a process the program already holds.
+        Executa("INSERT INTO Processo (cdProcesso, dtInclusao, inSituacaoProcesso, vlCausa) VALUES (9552, @p0, 'A', 100)", Today)
+        EscreveAR({CDA(2024, 9521, "Ana Souza", "11122233344", 1)},
+                  {Peticao(9551, "0009551-10.2024.8.19.0001", 9521), Peticao(9552, "0009552-10.2024.8.19.0001")})
+
+        ' Importação de Petições > Solicita lists the petitions the AR has not handed over; Importar asks the process
+        ' data (Detalhes), Grava imports and shows the result.
+        Dim tela = AbreMenu("mnuImportaPeticoes", "frmImportacaoPeticao")
+        Clica(tela, "Solicita")
+        Dim grade = DirectCast(Membro(tela, "_gridDataPeticao"), clsGridData)
+        Assert.Equal({9551, 9552}, LinhasGrade(grade, "NUMERO").Select(Function(l) CInt(l("NUMERO"))))
+        grade.Dados.MoveFirst()
+        While Not grade.Dados.EOF
+            grade.Dados.FieldByName("SELECIONADO").AsBoolean = True
+            grade.Dados.MoveNext()
+        End While
+        Dim resultado As List(Of Dictionary(Of String, Object)) = Nothing
+        AoAbrir("frmImportacaoPeticaoDetalhes", Sub(f)
+                                                    For Each campo In {"mskArea", "mskTipoAcao", "mskAssunto"}
+                                                        DirectCast(Membro(f, campo), PrilaLio.BravoVex).Text = "941"
+                                                    Next
+                                                    DirectCast(Membro(f, "mskcdOrgao"), PrilaLio.BravoVex).Text = "9401"
+                                                    Invoca(f, "mskcdOrgao_Leave", f, EventArgs.Empty)
+                                                    AoAbrir("frmImportacaoPeticaoResultado", Sub(r) resultado = LinhasGrade(Membro(r, "GridResultado"), "NUMERO", "EXCECAO"))
+                                                    Invoca(f, "sbbButtonBar_Grava")
+                                                End Sub)
+        Clica(tela, "Importar")
+        SemFalhas()
+        Assert.Empty(TorravoPCSessao.Falhas)
+        Assert.True(resultado IsNot Nothing, String.Join(" | ", TorravoPCSessao.Mensagens))
+        Assert.Equal({9551, 9552}, resultado.Select(Function(l) CInt(l("NUMERO"))))
+        Assert.True(String.IsNullOrEmpty(CStr(resultado(0)("EXCECAO"))), CStr(resultado(0)("EXCECAO")))
+        Assert.Equal("Já existe um processo cadastrado com o número 9552.", CStr(resultado(1)("EXCECAO")))
+
+        ' Process 9551 holds the petition's distribution number, the CDA and its debtor; the AR marks it integrated
+        ' and lists only the other one.
+        Assert.Equal("0009551-10.2024.8.19.0001", CStr(Valor("SELECT nrDistribuicao FROM Processo WHERE cdProcesso = 9551")))
+        Assert.Equal(1, CInt(Valor("SELECT COUNT(*) FROM CERTIDAO_DIVIDA_ATIVA_PROCESSO p JOIN CERTIDAO_DIVIDA_ATIVA c ON c.ID = p.ID_CERTIDAO_DIVIDA_ATIVA WHERE p.ID_PROCESSO_CDPROCESSO = 9551 AND c.NUMERO = 9521")))
+        Assert.Equal(1, CInt(Valor("SELECT COUNT(*) FROM PessoaProcesso WHERE cdProcesso = 9551 AND cdPessoa = 9402")))
+        Assert.Equal({9552}, LinhasGrade(grade, "NUMERO").Select(Function(l) CInt(l("NUMERO"))))
     End Sub
 
 End Class

@@ -17,10 +17,55 @@ Public Class TorravoPCRelatoriosTests
         _host = AbreSessao()
     End Sub
 
+    Private _municipioPadrao As Object
+    Private _parametroInserido As Boolean
+
     Public Sub Dispose() Implements IDisposable.Dispose
         TorravoPCSessao.Fecha()
         TorravoPCApoioConsultas.Limpa()
+        If _parametroInserido Then Sql("DELETE FROM ParametroSistema")
+        If _municipioPadrao IsNot Nothing Then Sql("UPDATE ParametroSistema SET cdMunicipioPadrao = @p0", _municipioPadrao)
+        Sql("DELETE FROM Bairro WHERE cdMunicipio BETWEEN 9300 AND 9399")
+        Sql("DELETE FROM Municipio WHERE cdMunicipio BETWEEN 9300 AND 9399")
+        Sql("DELETE FROM Vara WHERE cdOrgao BETWEEN 930 AND 939")
+        Sql("DELETE FROM Orgao WHERE cdOrgao BETWEEN 930 AND 939")
     End Sub
+
+    ''' <summary>
+    ''' Types the text into the field and moves the focus on to the next control, as the user does; the main window
+    ''' gets the X input focus first (no window manager runs under Xvfb), so that the screen is the active form.
+    ''' </summary>
+    Private Shared Sub Digita(tela As Form, campo As Object, texto As String, proximo As Control)
+        Using p = Process.Start(New ProcessStartInfo("xdotool", "windowfocus --sync " & DirectCast(TorravoPCSessao.Principal, Form).Handle.ToInt64()) With {.UseShellExecute = False})
+            TorravoPCSessao.Espera(Function() p.HasExited, 10)
+        End Using
+        tela.Activate()
+        campo.Text = texto
+        campo.Focus()
+        TorravoPCSessao.Espera(Function() CBool(campo.ContainsFocus), 2)
+        proximo.Focus()
+        TorravoPCSessao.Espera(Function() proximo.Focused, 2)
+    End Sub
+
+    ''' <summary>CDA 1993/nr of the debtor, linked to the processo, as the import saves it.</summary>
+    Private Shared Sub Cda(nr As Integer, nome As String, processo As Integer)
+        Dim xml = $"<CDAe Id=""{nr}""><DataGeracao>1993-03-01T00:00:00</DataGeracao><Ano>1993</Ano><Numero>{nr}</Numero><Situacao>0</Situacao>" &
+                  "<Dados><Versao Numero=""1""><DataAtualizacao>1993-03-01T00:00:00</DataAtualizacao><AnoProcesso>0</AnoProcesso><NumeroProcesso>0</NumeroProcesso>" &
+                  $"<PartePassiva><Pessoa><Tipo>F</Tipo><CpfCnpj><Cpf>{11122233300L + nr}</Cpf></CpfCnpj><NomeRazaoSocial>{nome}</NomeRazaoSocial>" &
+                  "<Endereco><Logradouro>Rua 93</Logradouro><Numero>93</Numero><Bairro>Centro 93</Bairro><Municipio>Cidade 93</Municipio><Uf>SP</Uf></Endereco></Pessoa></PartePassiva>" &
+                  "</Versao></Dados></CDAe>"
+        Sql("INSERT INTO CERTIDAO_DIVIDA_ATIVA (ANO, NUMERO, XML_CDA, VALOR_TOTAL, DATA_GERACAO, DATA_ATUALIZACAO, SITUACAO, NR_VERSAO, INTEGRADO, TIPO_CADASTRO, NUMERO_CADASTRO) " &
+            "VALUES (1993, @p0, @p1, 100, '1993-03-01', '1993-03-01', 1, 1, 1, 1, @p0)", nr, xml)
+        Sql("INSERT INTO CERTIDAO_DIVIDA_ATIVA_PROCESSO (ID_CERTIDAO_DIVIDA_ATIVA, ID_PROCESSO_CDPROCESSO) SELECT ID, @p1 FROM CERTIDAO_DIVIDA_ATIVA WHERE ANO = 1993 AND NUMERO = @p0", nr, processo)
+    End Sub
+
+    ''' <summary>Presses Imprime and returns the program's messages (where nothing is to be printed, its refusal).</summary>
+    Private Function Recusa(tela As Object) As String
+        Dim antes As Integer = _host.Mensagens.Count
+        tela.sbbButtonBar.Buttons("Imprime").Execute()
+        TorravoPCSessao.Espera(Function() False, 0)
+        Return Msgs(antes)
+    End Function
 
     ''' <summary>Prints the report of the screen (its button bar's Imprime) and returns the rows of its spreadsheet.</summary>
     Private Function Imprime(tela As Object) As List(Of String())
@@ -103,6 +148,7 @@ Public Class TorravoPCRelatoriosTests
         ' Processos 9304 to 9305: the lawyer has none; the program says so.
         antes = _host.Mensagens.Count
         tela.optIntervaloDtProc(1).Value = True
+        TorravoPCSessao.Espera(Function() False, 0)
         tela.mskcdProcessoInicial.Text = "9304"
         tela.mskcdProcessoFinal.Text = "9305"
         tela.sbbButtonBar.Buttons("Imprime").Execute()
@@ -211,6 +257,152 @@ Public Class TorravoPCRelatoriosTests
         Dim linhas = Imprime(tela)
         Assert.Equal({"9301", "Tributária 93"}, Linha(linhas, "Tributária 93").Take(2).Select(Function(t) t.Trim()))
         Assert.Equal({"9302", "Cível 93"}, Linha(linhas, "Cível 93").Take(2).Select(Function(t) t.Trim()))
+    End Sub
+
+    <Fact>
+    Public Sub TabelasDeLocalizacao()
+        ' Bairros 9301 and 9302 of município 9301; município 9302 has none.
+        Sql("INSERT INTO Municipio (cdMunicipio, nmMunicipio, sgUf) VALUES (9301, 'Cidade 93', 'SP'), (9302, 'Vila 93', 'SP')")
+        Sql("INSERT INTO Bairro (cdMunicipio, cdBairro, nmBairro) VALUES (9301, 9302, 'Alto 93'), (9301, 9301, 'Centro 93')")
+        Dim tela As Object = AbreTela("mnuRelTabLocalizacao", "frmRelTabelasLocalizacao")
+        ' The bairros of município 9301, by name, under the heading of their município.
+        tela.cboTabelasLocalizacao.ListIndex = 0
+        tela.mskcdMunicipio.Text = "9301"
+        tela.optClassificacao(0).Value = True
+        Dim linhas = Imprime(tela)
+        Dim i As Integer = linhas.IndexOf(Linha(linhas, "Município: 9301  -  Cidade 93"))
+        Assert.Equal({"9302", "Alto 93"}, linhas(i + 2).Take(2).Select(Function(t) t.Trim()))
+        Assert.Equal({"9301", "Centro 93"}, linhas(i + 3).Take(2).Select(Function(t) t.Trim()))
+        ' Of município 9302, none; the program says so.
+        tela.cboTabelasLocalizacao.ListIndex = 0
+        tela.mskcdMunicipio.Text = "9302"
+        Assert.Equal("A tabela Bairro está vazia ou não existem Bairros com o Município selecionado!", Recusa(tela))
+    End Sub
+
+    <Fact>
+    Public Sub ProcessosEnviadosAoTJ()
+        ' Envio 9301 took processos 9301 and 9302 (Vara 93 of Foro 93, code 930), each with its CDA; the
+        ' customisation names the default município.
+        Sql("INSERT INTO Municipio (cdMunicipio, nmMunicipio, sgUf) VALUES (9301, 'Cidade 93', 'SP')")
+        _parametroInserido = CInt(Sql("SELECT COUNT(*) FROM ParametroSistema")) = 0
+        If _parametroInserido Then Sql("INSERT INTO ParametroSistema (cdMunicipioPadrao) VALUES (9301)") Else _municipioPadrao = If(Sql("SELECT cdMunicipioPadrao FROM ParametroSistema"), DBNull.Value)
+        Sql("UPDATE ParametroSistema SET cdMunicipioPadrao = 9301")
+        Sql("INSERT INTO Orgao (cdOrgao, dsOrgao, nrInstancia) VALUES (930, 'Foro 93', 1)")
+        Sql("INSERT INTO Vara (cdOrgao, cdVara, dsVara) VALUES (930, 9301, 'Vara 93')")
+        Sql("INSERT INTO Envio (cdEnvio, cdInicialProcesso, cdFinalProcesso, dtEnvio, qtDividaAvulsa, qtCertidoes, qtProcessos, qtExecutados, inDocumentosEmitidos) " &
+            "VALUES (9301, 9301, 9302, @p0, 0, 2, 2, 2, 'N')", New Date(1993, 3, 30))
+        For Each c In {New With {.Nr = 9301, .Nome = "Ana Autora 93"}, New With {.Nr = 9302, .Nome = "Bruno Réu 93"}}
+            Sql("UPDATE Processo SET cdOrgao = 930, cdEnvio = 9301, inRejeitadoTJ = 'N', nrDistribuicao = @p1 WHERE cdProcesso = @p0", c.Nr, "1993010000" & c.Nr)
+            Cda(c.Nr, c.Nome, c.Nr)
+        Next
+        Dim tela As Object = AbreTela("mnuRelProcEnviadosTJ", "frmRelacaoProcessoEnviadoTJ")
+        ' An envio nobody made is refused.
+        Dim antes As Integer = _host.Mensagens.Count
+        Digita(tela, tela.mskcdEnvio, "9399", tela.chkObservacao)
+        Assert.Equal("Envio não cadastrado!", Msgs(antes))
+        ' Envio 9301: its vara to choose, then one line a processo with its debtor, address, CDA and cause value.
+        Digita(tela, tela.mskcdEnvio, "9301", tela.chkObservacao)
+        Assert.Equal({"9301", "9302", "2"}, {CStr(tela.lblProcInicial.Caption), CStr(tela.lblProcFinal.Caption), CStr(tela.lblQuantProcessos.Caption)})
+        Assert.Equal("Vara 93 - Foro 93", CStr(tela.cmbVara.Text))
+        tela.chkObservacao.Value = 1
+        Dim linhas = Imprime(tela)
+        Linha(linhas, "RELAÇÃO DE PROCESSOS DE EXECUÇÃO FISCAL ENVIADOS A(O) Vara 93 DA(O) Foro 93")
+        Dim l = Linha(linhas, "Processo: 9301")
+        Assert.Equal({"111.222.426-01", "Ana Autora 93" & vbLf & "Rua 93 - 93" & vbLf & "Centro 93 - Cidade 93 - SP", "9301/1993", "1.000,00"}, {l(2), l(4), l(7), l(9).Trim()})
+        Dim m = Linha(linhas, "Processo: 9302")
+        Assert.Equal({"Bruno Réu 93", "9302/1993", "2.000,00"}, {m(4).Split(vbLf(0))(0), m(7), m(9).Trim()})
+        Assert.Equal("1993.010.000930-1", l(0))
+    End Sub
+
+    <Fact>
+    Public Sub ProntuarioDoProcesso()
+        Cda(9301, "Bruno Réu 93", 9301)
+        Dim tela As Object = AbreTela("mnuRelProntuarioProcesso", "frmRelProntuarioProcesso")
+        ' A start code without an end code is refused.
+        tela.mskcdProcessoInicial.Text = "9301"
+        Assert.Equal("Informe o código do processo final!", Recusa(tela))
+        ' Processos 9301 to 9302, all sections: each with its data, parties, CDAs (9301's one, 9302 none), custas and andamentos.
+        tela.mskcdProcessoFinal.Text = "9302"
+        Dim linhas = Imprime(tela)
+        Assert.Equal({"9301", "9302"}, linhas.Where(Function(l) l(0) = "Código: ").Select(Function(l) l(3)))
+        Assert.Equal({"009301-93.1993.8.26.0100", "009302-93.1993.8.26.0100"}, linhas.Where(Function(l) l(9) = "Número da Distribuição: ").Select(Function(l) l(10)))
+        Assert.Equal(2, linhas.Where(Function(l) l(0) = "Bruno Réu 93" AndAlso l(4) = "Réu" AndAlso l(8) = "111.222.426-02").Count())
+        Assert.Equal({"1993", "9301", "01/03/1993", "", "Bruno Réu 93"}, linhas.First(Function(l) l(0) = "1993").Take(5))
+        Assert.Single(linhas, Function(l) l(0) = "Não existem certidões para este processo!")
+        Assert.Equal({"R$ 11,00", "R$ 12,00"}, linhas.Where(Function(l) l(0) = "Diligência 93").Select(Function(l) l(4)))
+        Assert.Equal(2, linhas.Where(Function(l) l(0).EndsWith("9301 - Citação 93") AndAlso l(6) = "25/03/1993").Count())
+        ' Processo 9304 has no parties: nothing to print; the program says so.
+        tela.mskcdProcessoInicial.Text = "9304"
+        tela.mskcdProcessoFinal.Text = "9304"
+        Assert.Equal("Não há informações com os filtros selecionados!", Recusa(tela))
+    End Sub
+
+    <Fact>
+    Public Sub ProntuarioDaPessoa()
+        Dim tela As Object = AbreTela("mnuRelProntuarioPessoas", "frmRelProntuarioPessoa")
+        ' A start code without an end code is refused.
+        tela.mskcdPessoaInicial.Text = "9301"
+        Assert.Equal("Informe o código da pessoa final!", Recusa(tela))
+        ' Pessoas 9301 to 9302 of all kinds: each with its processos.
+        tela.mskcdPessoaFinal.Text = "9302"
+        Assert.Equal("Nenhum Tipo de Pessoa foi selecionado!", Recusa(tela))
+        tela.mskcdPessoaInicial.Text = "9301"
+        tela.mskcdPessoaFinal.Text = "9302"
+        tela.chTodos.Value = 1
+        Dim linhas = Imprime(tela)
+        Assert.Equal({"9301 - Ana Autora 93", "9302 - Bruno Réu 93"}, linhas.Where(Function(l) l(0) = "Nome: ").Select(Function(l) l(1)))
+        Assert.Equal({"9301", "9302", "9303", "9301", "9302", "9303"}, linhas.Where(Function(l) l(0) = "Código do Processo: ").Select(Function(l) l(1)))
+        Assert.Equal({"Autor", "Autor", "Autor", "Réu", "Réu", "Réu"}, linhas.Where(Function(l) l(6) = "Tipo de Pessoa: ").Select(Function(l) l(7)))
+        Assert.Equal({"R$ 1.000,00", "R$ 2.000,00", "R$ 4.000,00"}, linhas.Where(Function(l) l(6) = "Valor da Causa: ").Select(Function(l) l(7)).Take(3))
+        ' Pessoas 9304 to 9305: none; the program says so.
+        tela.mskcdPessoaInicial.Text = "9304"
+        tela.mskcdPessoaFinal.Text = "9305"
+        tela.chTodos.Value = 1
+        Assert.Equal("Não há informações com os filtros selecionados!", Recusa(tela))
+    End Sub
+
+    <Fact>
+    Public Sub RelacaoDePrecatorios()
+        ' The second database, PPA (PCCETIL.INI [BASEPPA] beside the program), with two precatórios of 1993 and one of 1994.
+        Dim porta As String = If(Environment.GetEnvironmentVariable("SQLSERVER_STUB_PORT"), "14330")
+        Dim ppa = Sub(comando As String, banco As String)
+                      Using c As New SqlClient.SqlConnection("Server=127.0.0.1," & porta & ";Database=" & banco & ";User ID=sa;Password=x;Pooling=false")
+                          c.Open()
+                          Call New SqlClient.SqlCommand(comando, c).ExecuteNonQuery()
+                      End Using
+                  End Sub
+        Dim ini As String = IO.Path.Combine(Application.StartupPath, "PCCETIL.INI")
+        Dim iniAntes As String = If(IO.File.Exists(ini), IO.File.ReadAllText(ini), Nothing)
+        Dim pdf As String = String.Format("{0}Impressoes\relacaoprecatorios_1993.pdf", AppDomain.CurrentDomain.BaseDirectory).Replace("\", "/")
+        Dim inicio As Date = Now.AddSeconds(-1)
+        Try : ppa("DROP DATABASE PPA", "master") : Catch ex As SqlClient.SqlException : End Try
+        ppa("CREATE DATABASE PPA", "master")
+        Try
+            ppa("CREATE TABLE Precatorio (nrPrecatorio INT, nrAnoOrcamento SMALLINT, nmCredor VARCHAR(60), dsNatureza VARCHAR(30), vlPrecatorio MONEY)", "PPA")
+            ppa("INSERT INTO Precatorio VALUES (9302, 1993, 'Bruno Réu 93', 'Alimentar', 2500.5), (9301, 1993, 'Ana Autora 93', 'Comum', 1000), (9303, 1994, 'Carla 94', 'Comum', 10)", "PPA")
+            Dim tela As Object = AbreTela("mnuRelPrecatorios", "frmRelPrecatorios")
+            tela.mskAno.Text = "1993"
+            ' Without the section the program refuses.
+            Assert.Equal("Os dados de conexão da base de dados PPA estão incompletos.", Recusa(tela))
+            ' The precatórios of 1993, by number, in the report's PDF (the viewer it then opens is not on this machine).
+            IO.File.WriteAllText(ini, iniAntes & vbLf & "[BASEPPA]" & vbLf & "DRIVER=SQL Server" & vbLf & "SERVER=127.0.0.1," & porta & vbLf & "DATABASE=PPA" & vbLf &
+                                  "UID=sa" & vbLf & "PWD=" & modSUCRYPTO.supCriptografaXOR("x", "sa") & vbLf)
+            IO.File.Delete(pdf)
+            Recusa(tela)
+            Dim textos = IO.File.ReadAllLines(pdf, Text.Encoding.GetEncoding(28591)).Where(Function(l) l.EndsWith(") Tj ET")).
+                Select(Function(l) l.Substring(l.IndexOf("("c) + 1, l.LastIndexOf(") Tj") - l.IndexOf("("c) - 1)).ToList()
+            Assert.Contains("Exercício 1993", textos)
+            Assert.Equal({"9301", "Ana Autora 93", "Comum", "1000,0000", "9302", "Bruno Réu 93", "Alimentar", "2500,5000"},
+                         textos.SkipWhile(Function(t) t <> "9301").Take(8))
+            Assert.DoesNotContain("Carla 94", textos)
+        Finally
+            If iniAntes Is Nothing Then IO.File.Delete(ini) Else IO.File.WriteAllText(ini, iniAntes)
+            SqlClient.SqlConnection.ClearAllPools()
+            ppa("DROP DATABASE PPA", "master")
+            For Each arquivo In IO.Directory.GetFiles(IO.Path.GetDirectoryName(pdf)).Concat(IO.Directory.GetFiles(Environment.CurrentDirectory, "stimulsoft*"))
+                If IO.File.GetLastWriteTime(arquivo) >= inicio AndAlso (arquivo.Contains("precatorios") OrElse arquivo.ToLower().Contains("stimulsoft")) Then IO.File.Delete(arquivo)
+            Next
+        End Try
     End Sub
 
 End Class

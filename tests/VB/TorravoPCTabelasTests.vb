@@ -9,9 +9,9 @@ Imports Xunit
 ''' mdiPrincipal's menu and driven through its button bar on the SQL Server replacement: a code typed and left loads
 ''' the row, Grava inserts or updates, Exclui deletes (or is refused where the code is in use), the look-up on the code
 ''' field (frmConsultaTabela) brings a row back, Limpa clears, an empty required field is refused with the field's
-''' own warning. Rows made here use codes 910-919 (the fields take three digits) or 9100-9199 and the states QA, QB,
-''' QM, QX; the parameters screen (frmCustomizacao) saves ParametroSistema, and Nível de Sigilo needs ParametroSAJ:
-''' those tables are put back as they were.
+''' own warning. Rows made here use codes 910-929 (the fields take three digits), 92-93 (two digits) or 9100-9299 and
+''' the states QA, QB, QM, QX; the parameters screen (frmCustomizacao) saves ParametroSistema, Nível de Sigilo needs
+''' ParametroSAJ and Customização da Agenda links ADMIN to a person in PessoaUsuario: those tables are put back.
 ''' </summary>
 Public Class TorravoPCTabelasTests
     Implements IDisposable
@@ -39,6 +39,21 @@ Public Class TorravoPCTabelasTests
         vigia.Dispose()
         Application.RemoveMessageFilter(teclas)
         TorravoPCSessao.Fecha()
+        Sql("DELETE FROM TipoPessoa WHERE inTipoPessoa BETWEEN 92 AND 93")
+        Sql("DELETE FROM TipoArquivo WHERE cdArquivo BETWEEN 92 AND 93")
+        Sql("DELETE FROM PosicaoLogradouro WHERE cdMunicipio = 9200")
+        Sql("DELETE FROM Logradouro WHERE cdMunicipio = 9200")
+        Sql("DELETE FROM Bairro WHERE cdMunicipio = 9200")
+        Sql("DELETE FROM Municipio WHERE cdMunicipio = 9200")
+        Sql("DELETE FROM TipoLogradouro WHERE cdTpLogradouro = 9200")
+        Sql("DELETE FROM SAJTipoDiversa_FDFormataDocumento WHERE cdTipoDiversa BETWEEN 9200 AND 9201")
+        Sql("DELETE FROM SAJ_TipoDiversa WHERE cdTipoDiversa BETWEEN 9200 AND 9201")
+        Sql("DELETE FROM FD_FormataDocumento WHERE cdTipoDocumento = 9200")
+        Sql("DELETE FROM PessoaUsuario WHERE cdPessoa BETWEEN 9200 AND 9212 OR cdUsuario BETWEEN 920 AND 921")
+        Sql("DELETE FROM Usuario WHERE CdUsuario BETWEEN 920 AND 921")
+        Sql("DELETE FROM AgendaAutorizacao WHERE cdPessoaAgenda BETWEEN 9210 AND 9212")
+        Sql("DELETE FROM AgendaCustomizacao WHERE cdPessoa BETWEEN 9210 AND 9212")
+        Sql("DELETE FROM Pessoa WHERE cdPessoa BETWEEN 9200 AND 9212")
         Sql("DELETE FROM TipoLogradouro WHERE cdTpLogradouro BETWEEN 9100 AND 9199")
         Sql("DELETE FROM NivelSigilo WHERE idNivelSigilo BETWEEN 910 AND 919")
         Sql("DELETE FROM TJE_NivelSigilo WHERE cdNivelSigiloTJE BETWEEN 910 AND 919")
@@ -145,8 +160,13 @@ Public Class TorravoPCTabelasTests
         Pausa(100)
     End Sub
 
+    ''' <summary>A control of the screen by its name, Public or Friend as its designer declares it.</summary>
+    Private Function Campo(nome As String) As Object
+        Return tela.GetType().GetProperty(nome, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic).GetValue(tela)
+    End Function
+
     Private Sub Botao(nome As String)
-        tela.sbbButtonBar.Buttons(nome).Execute()
+        Campo("sbbButtonBar").Buttons(nome).Execute()
         Pausa(300)
     End Sub
 
@@ -159,15 +179,20 @@ Public Class TorravoPCTabelasTests
     ''' Presses the field's look-up button; in the look-up (frmConsultaTabela, modal) picks the row whose column
     ''' holds the value and confirms it.
     ''' </summary>
-    Private Sub Consulta(campo As Object, valor As String)
+    Private Sub Consulta(campo As Object, valor As String, Optional pesquisa As String = Nothing)
         Dim escolheu As Boolean = False
+        Dim espera As Integer = 0
         Dim relogio As New Timer With {.Interval = 100}
         AddHandler relogio.Tick,
             Sub()
                 Dim consulta As Object = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "frmConsultaTabela" AndAlso f.Visible)
                 If consulta Is Nothing Then Exit Sub
-                relogio.Stop()
                 Dim grade As Object = consulta.trgLista
+                ' A look-up that searches the database ("@" in its SQL) lists rows once a text is typed.
+                If pesquisa IsNot Nothing AndAlso consulta.mskTexto.Text <> pesquisa Then consulta.mskTexto.Text = pesquisa
+                espera += 1
+                If pesquisa IsNot Nothing AndAlso CInt(grade.Rows) = 0 AndAlso espera < 50 Then Exit Sub
+                relogio.Stop()
                 For linha = 1 To CInt(grade.Rows)
                     grade.RowIndex = linha
                     For coluna As Short = 1 To CShort(grade.Columns)
@@ -248,8 +273,9 @@ Public Class TorravoPCTabelasTests
         Sql("INSERT INTO Area (cdArea, dsArea) VALUES (912, @p0)", "Area de teste")
         Abre("mnuArqTabTipo", "frmTipoAcao")
 
-        ' An empty description is refused.
+        ' Leaving the area proposes its next type; an empty description is refused.
         Digita(tela.mskCdArea, "912")
+        Assert.Equal("1", tela.mskCdTipo.Text)
         Digita(tela.mskCdTipo, "1")
         Botao("Grava")
         Assert.True(Obrigatorio(tela.mskdsTipoAcao))
@@ -764,6 +790,279 @@ Public Class TorravoPCTabelasTests
             Next
             If municipio Then Sql("DELETE FROM Municipio WHERE cdMunicipio = 9100")
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub LogradouroKeepsTheStreetsOfAMunicipalityWithTheirSegments()
+        Sql("DELETE FROM PosicaoLogradouro WHERE cdMunicipio = 9200")
+        Sql("DELETE FROM Logradouro WHERE cdMunicipio = 9200")
+        Sql("DELETE FROM Bairro WHERE cdMunicipio = 9200")
+        Sql("DELETE FROM Municipio WHERE cdMunicipio = 9200")
+        Sql("DELETE FROM TipoLogradouro WHERE cdTpLogradouro = 9200")
+        Sql("INSERT INTO Municipio (cdMunicipio, nmMunicipio, sgUf) VALUES (9200, @p0, 'MG')", "Cidade de teste")
+        Sql("INSERT INTO Bairro (cdMunicipio, cdBairro, nmBairro) VALUES (9200, 9200, @p0)", "Bairro de teste")
+        Sql("INSERT INTO TipoLogradouro (cdTpLogradouro, nmTpLogradouro, naTpLogradouro) VALUES (9200, @p0, 'Rt')", "Rua de teste")
+        Abre("mnuArqTabLocLogradouro", "frmLogradouro")
+
+        ' A municipality not registered is refused; leaving a registered one proposes the next street.
+        Dim mensagens = TorravoPCSessao.Mensagens.Count
+        Digita(tela.mskcdMunicipio, "9209")
+        Assert.Contains("Município não cadastrado!", NovaMensagem(mensagens))
+        Digita(tela.mskcdMunicipio, "9200")
+        Assert.Equal("1", tela.mskcdLogradouro.Text)
+
+        ' A street without a segment is refused with the program's message.
+        Digita(tela.mskcdLogradouro, "1")
+        Digita(tela.msknmLogradouro, "rua das flores")
+        Assert.Equal("Rua das flores", tela.msknaLogradouro.Text)
+        mensagens = TorravoPCSessao.Mensagens.Count
+        Botao("Grava")
+        Assert.Contains("M0030 - Falta informar ao menos uma Posição de Logradouro!", NovaMensagem(mensagens))
+        Assert.Null(Sql("SELECT nmLogradouro FROM Logradouro WHERE cdMunicipio = 9200 AND cdLogradouro = 1"))
+
+        Assert.True(Celula(tela.trgPosicaoLogradouro, 1, 3, "9200"))
+        Assert.True(Celula(tela.trgPosicaoLogradouro, 1, 6, "9200"))
+        Botao("Grava")
+        Assert.Equal("Rua das flores", Sql("SELECT nmLogradouro FROM Logradouro WHERE cdMunicipio = 9200 AND cdLogradouro = 1"))
+        Assert.Equal(9200, CInt(Sql("SELECT cdTpLogradouro FROM PosicaoLogradouro WHERE cdMunicipio = 9200 AND cdLogradouro = 1 AND nrSegmento = 1 AND cdBairro = 9200")))
+        Digita(tela.mskcdMunicipio, "9200")
+        Digita(tela.mskcdLogradouro, "2")
+        Digita(tela.msknmLogradouro, "Avenida de teste")
+        Assert.False(Celula(tela.trgPosicaoLogradouro, 1, 3, "9209"))
+        Assert.True(Celula(tela.trgPosicaoLogradouro, 1, 3, "9200"))
+        Assert.True(Celula(tela.trgPosicaoLogradouro, 1, 6, "9200"))
+        Botao("Grava")
+        Assert.Equal("Avenida de teste", Sql("SELECT nmLogradouro FROM Logradouro WHERE cdMunicipio = 9200 AND cdLogradouro = 2"))
+
+        ' The look-up of the municipality's streets brings the second back with its segments; Exclui deletes both.
+        Digita(tela.mskcdMunicipio, "9200")
+        Consulta(tela.mskcdLogradouro, "2")
+        Assert.Equal("Avenida de teste", tela.msknmLogradouro.Text)
+        Assert.Equal(1, CInt(tela.trgPosicaoLogradouro.Rows))
+        Botao("Exclui")
+        Assert.Null(Sql("SELECT nmLogradouro FROM Logradouro WHERE cdMunicipio = 9200 AND cdLogradouro = 2"))
+        Assert.Equal(0, CInt(Sql("SELECT COUNT(*) FROM PosicaoLogradouro WHERE cdMunicipio = 9200 AND cdLogradouro = 2")))
+    End Sub
+
+    ''' <summary>Raises a grid's CellValidate as its editing does; False when the screen refuses the value.</summary>
+    Private Shared Function Celula(grade As Object, linha As Integer, coluna As Short, valor As String) As Boolean
+        grade.RowIndex = linha
+        Dim argumentos As Object() = {linha, coluna, valor, False}
+        GetType(PrilaLio.SUGrid).GetMethod("OnCellValidate", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(grade, argumentos)
+        Pausa(50)
+        Return Not CBool(argumentos(3))
+    End Function
+
+    <Fact>
+    Public Sub TpDiversaPetIntermediariaLinksATypeToADocument()
+        Sql("DELETE FROM SAJTipoDiversa_FDFormataDocumento WHERE cdTipoDiversa BETWEEN 9200 AND 9201")
+        Sql("DELETE FROM SAJ_TipoDiversa WHERE cdTipoDiversa BETWEEN 9200 AND 9201")
+        Sql("DELETE FROM FD_FormataDocumento WHERE cdTipoDocumento = 9200")
+        Sql("INSERT INTO SAJ_TipoDiversa (cdTipoDiversa, nmTipoDiversa) VALUES (9200, @p0)", "Diversa de teste")
+        Sql("INSERT INTO SAJ_TipoDiversa (cdTipoDiversa, nmTipoDiversa) VALUES (9201, @p0)", "Outra diversa de teste")
+        Sql("INSERT INTO FD_FormataDocumento (cdTipoDocumento, nrDocumento, nrSequencia, dsDocumento) VALUES (9200, 9200, 1, @p0)", "Petição de teste")
+        Sql("INSERT INTO FD_FormataDocumento (cdTipoDocumento, nrDocumento, nrSequencia, dsDocumento) VALUES (9200, 9201, 1, @p0)", "Outra petição de teste")
+        Abre("mnuTpDiversaPetIntermediaria", "frmTpDiversaPetIntermediaria")
+        Dim leitura As String = "SELECT nrDocumento FROM SAJTipoDiversa_FDFormataDocumento WHERE cdTipoDiversa = @p0"
+
+        ' A type not registered is refused; an empty document is refused.
+        Dim mensagens = TorravoPCSessao.Mensagens.Count
+        Digita(tela.msktpDiversa, "9209")
+        Assert.Contains("Tipo Diversa não cadastrado.", NovaMensagem(mensagens))
+        Digita(tela.msktpDiversa, "9200")
+        Assert.Equal("Diversa de teste", tela.msktpDiversa.Description)
+        Botao("Grava")
+        Assert.True(Obrigatorio(tela.mskcdPetInt))
+        Assert.Null(Sql(leitura, 9200))
+
+        Digita(tela.mskcdPetInt, "Petição de teste")
+        Botao("Grava")
+        Assert.Equal(9200, CInt(Sql(leitura, 9200)))
+        Digita(tela.msktpDiversa, "9201")
+        Digita(tela.mskcdPetInt, "Petição de teste")
+        Botao("Grava")
+        Assert.Equal(9200, CInt(Sql(leitura, 9201)))
+
+        ' The look-up brings the first type back; left, it loads its document; Grava changes it.
+        Consulta(tela.msktpDiversa, "9200")
+        Assert.Equal("9200", tela.msktpDiversa.Text)
+        Digita(tela.msktpDiversa, "9200")
+        Assert.Equal("Petição de teste", tela.mskcdPetInt.Text)
+        Digita(tela.mskcdPetInt, "Outra petição de teste")
+        Botao("Grava")
+        Assert.Equal(9201, CInt(Sql(leitura, 9200)))
+        Assert.Equal(1, CInt(Sql("SELECT COUNT(*) FROM SAJTipoDiversa_FDFormataDocumento WHERE cdTipoDiversa = 9200")))
+
+        Digita(tela.msktpDiversa, "9201")
+        Botao("Exclui")
+        Assert.Null(Sql(leitura, 9201))
+    End Sub
+
+    <Fact>
+    Public Sub PessoaUsuarioLinksOnePersonToOneUser()
+        Sql("DELETE FROM PessoaUsuario WHERE cdPessoa BETWEEN 9200 AND 9201 OR cdUsuario BETWEEN 920 AND 921")
+        Sql("DELETE FROM Pessoa WHERE cdPessoa BETWEEN 9200 AND 9201")
+        Sql("DELETE FROM Usuario WHERE CdUsuario BETWEEN 920 AND 921")
+        Sql("INSERT INTO Pessoa (cdPessoa, nmPessoa, naPessoa) VALUES (9200, @p0, @p0)", "Pessoa de teste")
+        Sql("INSERT INTO Pessoa (cdPessoa, nmPessoa, naPessoa) VALUES (9201, @p0, @p0)", "Outra pessoa de teste")
+        Sql("INSERT INTO Usuario (CdUsuario, NmUsuario) VALUES (920, 'TESTE920')")
+        Sql("INSERT INTO Usuario (CdUsuario, NmUsuario) VALUES (921, 'TESTE921')")
+        Abre("mnuArqParPessoaUsuario", "frmPessoaUsuario")
+
+        ' A person not registered is refused; an empty user is refused.
+        Dim mensagens = TorravoPCSessao.Mensagens.Count
+        Digita(tela.mskcdPessoa, "9209")
+        Assert.Contains("Pessoa não cadastrada!", NovaMensagem(mensagens))
+        Digita(tela.mskcdPessoa, "9200")
+        Botao("Grava")
+        Assert.True(Obrigatorio(tela.mskcdUsuario))
+        Assert.Null(Sql("SELECT cdUsuario FROM PessoaUsuario WHERE cdPessoa = 9200"))
+
+        Digita(tela.mskcdUsuario, "920")
+        Botao("Grava")
+        Assert.Equal(920, CInt(Sql("SELECT cdUsuario FROM PessoaUsuario WHERE cdPessoa = 9200")))
+        ' A user already linked to another person is refused.
+        Digita(tela.mskcdPessoa, "9201")
+        Digita(tela.mskcdUsuario, "920")
+        mensagens = TorravoPCSessao.Mensagens.Count
+        Botao("Grava")
+        Assert.Contains("Vínculo não permitido. Usuário já está vinculado a uma pessoa!", NovaMensagem(mensagens))
+        Digita(tela.mskcdPessoa, "9201")
+        Digita(tela.mskcdUsuario, "921")
+        Botao("Grava")
+        Assert.Equal(921, CInt(Sql("SELECT cdUsuario FROM PessoaUsuario WHERE cdPessoa = 9201")))
+
+        ' The look-up brings the first person back with the user; Exclui deletes the second link.
+        Consulta(tela.mskcdPessoa, "9200", "Pessoa de teste")
+        Assert.Equal("920", tela.mskcdUsuario.Text)
+        Botao("Limpa")
+        Digita(tela.mskcdPessoa, "9201")
+        Assert.Equal("921", tela.mskcdUsuario.Text)
+        Botao("Exclui")
+        Assert.Null(Sql("SELECT cdUsuario FROM PessoaUsuario WHERE cdPessoa = 9201"))
+    End Sub
+
+    <Fact>
+    Public Sub CustomizacaoAgendaKeepsTheAgendaOfTheUsersPersonAndWhoMaySeeIt()
+        Dim vinculos As DataTable = Tabela("PessoaUsuario")
+        Dim usuario As Integer = CInt(Sql("SELECT CdUsuario FROM Usuario WHERE NmUsuario = 'ADMIN'"))
+        Sql("DELETE FROM AgendaAutorizacao WHERE cdPessoaAgenda BETWEEN 9210 AND 9212")
+        Sql("DELETE FROM AgendaCustomizacao WHERE cdPessoa BETWEEN 9210 AND 9212")
+        Sql("DELETE FROM Pessoa WHERE cdPessoa BETWEEN 9210 AND 9212")
+        For Each pessoa In {9210, 9211, 9212}
+            Sql("INSERT INTO Pessoa (cdPessoa, nmPessoa, naPessoa) VALUES (@p0, @p1, @p1)", pessoa, "Pessoa " & pessoa)
+        Next
+        Sql("DELETE FROM PessoaUsuario WHERE cdUsuario = @p0", usuario)
+        Try
+            ' Without a person linked to the user the menu refuses the screen.
+            Dim mensagens = TorravoPCSessao.Mensagens.Count
+            DirectCast(CallByName(TorravoPCSessao.Principal, "mnuArqParCustomizacaoAgenda", CallType.Get), ToolStripMenuItem).PerformClick()
+            Pausa(300)
+            Assert.Contains("esteja vinculado a uma pessoa", NovaMensagem(mensagens))
+
+            Sql("INSERT INTO PessoaUsuario (cdPessoa, cdUsuario) VALUES (9210, @p0)", usuario)
+            Abre("mnuArqParCustomizacaoAgenda", "frmCustomizacaoAgenda")
+            ' An empty number of days is refused; the owner cannot be given his own agenda.
+            Digita(tela.mskHrAlerta, "01:30")
+            Botao("Grava")
+            Assert.True(Obrigatorio(tela.mskqtdAgendaVer))
+            Assert.Null(Sql("SELECT qtDiasVerAgenda FROM AgendaCustomizacao WHERE cdPessoa = 9210"))
+            Digita(tela.mskqtdAgendaVer, "5")
+            mensagens = TorravoPCSessao.Mensagens.Count
+            Assert.False(Celula(tela.trgDisponibilizaAgenda, 1, 1, "9210"))
+            Assert.Contains("pertence a pessoa proprietária desta agenda", NovaMensagem(mensagens))
+
+            Assert.True(Celula(tela.trgDisponibilizaAgenda, 1, 1, "9211"))
+            Assert.True(Celula(tela.trgDisponibilizaAgenda, 1, 3, "Sim"))
+            GetType(PrilaLio.SUGrid).GetMethod("OnRowInsert", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(tela.trgDisponibilizaAgenda, {2})
+            Assert.True(Celula(tela.trgDisponibilizaAgenda, 2, 1, "9212"))
+            Botao("Grava")
+            Assert.Equal(5, CInt(Sql("SELECT qtDiasVerAgenda FROM AgendaCustomizacao WHERE cdPessoa = 9210")))
+            Assert.Equal("S", Sql("SELECT inManutencao FROM AgendaAutorizacao WHERE cdPessoaAgenda = 9210 AND cdPessoaAutorizada = 9211"))
+            Assert.Equal(2, CInt(Sql("SELECT COUNT(*) FROM AgendaAutorizacao WHERE cdPessoaAgenda = 9210")))
+
+            ' The screen reads them back; Exclui deletes the customisation and its authorisations.
+            Assert.Equal("5", tela.mskqtdAgendaVer.Text)
+            tela.trgDisponibilizaAgenda.RowIndex = 2
+            Assert.Equal("9212", Trim(CStr(tela.trgDisponibilizaAgenda.ColumnText(1))))
+            Botao("Exclui")
+            Assert.Null(Sql("SELECT qtDiasVerAgenda FROM AgendaCustomizacao WHERE cdPessoa = 9210"))
+            Assert.Equal(0, CInt(Sql("SELECT COUNT(*) FROM AgendaAutorizacao WHERE cdPessoaAgenda = 9210")))
+        Finally
+            Repoe("PessoaUsuario", vinculos)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TipoPessoaKeepsItsRowsAndLocksTheProgramsOwnTypes()
+        Sql("DELETE FROM TipoPessoa WHERE inTipoPessoa BETWEEN 92 AND 93")
+        Abre("mnuTipoPessoa", "frmTipoPessoa")
+
+        ' The types up to 50 are the program's own: neither saved nor deleted.
+        Digita(tela.mskinTipoPessoa, "1")
+        Assert.False(CBool(tela.sbbButtonBar.ButtonEnabled("Grava")))
+        Assert.False(CBool(tela.sbbButtonBar.ButtonEnabled("Exclui")))
+        Botao("Limpa")
+
+        ' An empty description is refused.
+        Digita(tela.mskinTipoPessoa, "92")
+        Botao("Grava")
+        Assert.True(Obrigatorio(tela.mskdsTipoPessoa))
+        Assert.Null(Sql("SELECT dsTipoPessoa FROM TipoPessoa WHERE inTipoPessoa = 92"))
+
+        Digita(tela.mskdsTipoPessoa, "cliente de teste")
+        Botao("Grava")
+        Assert.Equal("Cliente de teste", Sql("SELECT dsTipoPessoa FROM TipoPessoa WHERE inTipoPessoa = 92"))
+        Digita(tela.mskinTipoPessoa, "93")
+        Digita(tela.mskdsTipoPessoa, "Parte de teste")
+        Botao("Grava")
+        Assert.Equal("Parte de teste", Sql("SELECT dsTipoPessoa FROM TipoPessoa WHERE inTipoPessoa = 93"))
+
+        ' The look-up brings the first back; Grava updates it.
+        Consulta(tela.mskinTipoPessoa, "92")
+        Assert.Equal("Cliente de teste", tela.mskdsTipoPessoa.Text)
+        Digita(tela.mskdsTipoPessoa, "Cliente alterado")
+        Botao("Grava")
+        Assert.Equal("Cliente alterado", Sql("SELECT dsTipoPessoa FROM TipoPessoa WHERE inTipoPessoa = 92"))
+
+        Digita(tela.mskinTipoPessoa, "93")
+        Assert.Equal("Parte de teste", tela.mskdsTipoPessoa.Text)
+        Botao("Exclui")
+        Assert.Null(Sql("SELECT dsTipoPessoa FROM TipoPessoa WHERE inTipoPessoa = 93"))
+    End Sub
+
+    <Fact>
+    Public Sub TipoArquivoKeepsItsRowsAndRefusesAnEmptyExtension()
+        Sql("DELETE FROM TipoArquivo WHERE cdArquivo BETWEEN 92 AND 93")
+        Abre("mnuTipoArquivo", "frmTipoArquivo")
+
+        ' An empty extension is refused.
+        Digita(Campo("mskcdArquivo"), "92")
+        Digita(Campo("mskdsArquivo"), "planilha teste")
+        Botao("Grava")
+        Assert.True(Obrigatorio(Campo("mskExtensao")))
+        Assert.Null(Sql("SELECT dsArquivo FROM TipoArquivo WHERE cdArquivo = 92"))
+
+        Digita(Campo("mskExtensao"), "xls")
+        Botao("Grava")
+        Assert.Equal("XLS", Sql("SELECT dsExtensao FROM TipoArquivo WHERE cdArquivo = 92 AND dsArquivo = @p0", "Planilha teste"))
+        Digita(Campo("mskcdArquivo"), "93")
+        Digita(Campo("mskdsArquivo"), "Texto de teste")
+        Digita(Campo("mskExtensao"), "TXT")
+        Botao("Grava")
+        Assert.Equal("Texto de teste", Sql("SELECT dsArquivo FROM TipoArquivo WHERE cdArquivo = 93"))
+
+        ' The look-up brings the first back; Grava updates it.
+        Consulta(Campo("mskcdArquivo"), "92")
+        Assert.Equal("XLS", Campo("mskExtensao").Text)
+        Digita(Campo("mskExtensao"), "ods")
+        Botao("Grava")
+        Assert.Equal("ODS", Sql("SELECT dsExtensao FROM TipoArquivo WHERE cdArquivo = 92"))
+
+        Digita(Campo("mskcdArquivo"), "93")
+        Assert.Equal("Texto de teste", Campo("mskdsArquivo").Text)
+        Botao("Exclui")
+        Assert.Null(Sql("SELECT dsArquivo FROM TipoArquivo WHERE cdArquivo = 93"))
     End Sub
 
     Private Shared Function Tabela(nome As String) As DataTable
