@@ -212,6 +212,15 @@ Public Class TorravoPCIntegracoesTests
     End Sub
 
     ''' <summary>The rows of a screen's clsGridData (LannoLia), field by field.</summary>
+    ''' <summary>Ticks every row of a grid, as the user ticks each row's check box.</summary>
+    Private Shared Sub MarcaTodas(grade As clsGridData)
+        grade.Dados.MoveFirst()
+        While Not grade.Dados.EOF
+            grade.Dados.FieldByName("SELECIONADO").AsBoolean = True
+            grade.Dados.MoveNext()
+        End While
+    End Sub
+
     Private Shared Function LinhasGrade(grade As Object, ParamArray campos As String()) As List(Of Dictionary(Of String, Object))
         Dim lista As New List(Of Dictionary(Of String, Object))
         Dim dados = DirectCast(grade, clsGridData).Dados
@@ -432,11 +441,7 @@ Public Class TorravoPCIntegracoesTests
         Clica(importacao, "Solicita")
         Dim grade = DirectCast(Membro(importacao, "_gridDataCDA"), clsGridData)
         Assert.Equal({9511, 9512}, LinhasGrade(grade, "NUMERO").Select(Function(l) CInt(l("NUMERO"))))
-        grade.Dados.MoveFirst()
-        While Not grade.Dados.EOF
-            grade.Dados.FieldByName("SELECIONADO").AsBoolean = True
-            grade.Dados.MoveNext()
-        End While
+        MarcaTodas(grade)
 
         ' Grava imports them and shows the result; the answer Yes opens the batch generation of processes for the
         ' CDAs imported (closed here without generating), and the list is asked again: the AR holds none left.
@@ -472,11 +477,7 @@ Public Class TorravoPCIntegracoesTests
         Clica(tela, "Solicita")
         Dim grade = DirectCast(Membro(tela, "_gridDataPeticao"), clsGridData)
         Assert.Equal({9551, 9552}, LinhasGrade(grade, "NUMERO").Select(Function(l) CInt(l("NUMERO"))))
-        grade.Dados.MoveFirst()
-        While Not grade.Dados.EOF
-            grade.Dados.FieldByName("SELECIONADO").AsBoolean = True
-            grade.Dados.MoveNext()
-        End While
+        MarcaTodas(grade)
         Dim resultado As List(Of Dictionary(Of String, Object)) = Nothing
         AoAbrir("frmImportacaoPeticaoDetalhes", Sub(f)
                                                     For Each campo In {"mskArea", "mskTipoAcao", "mskAssunto"}
