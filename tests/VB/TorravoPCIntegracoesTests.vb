@@ -178,10 +178,23 @@ Public Class TorravoPCIntegracoesTests
         Dim b = DirectCast(Membro(tela, barra), PrilaLio.SUButtonBar)
         Assert.True(b.ButtonEnabled(botao), tela.Name & ": " & botao & " desabilitado")
         tela.Activate()
+        Foca(tela)
         b.Focus()
         Application.DoEvents()
         b.ButtonExecute(botao)
         Application.DoEvents()
+    End Sub
+
+    ''' <summary>
+    ''' Gives a modal screen shown from a timer the X input focus, as a click on it does (no window manager runs under
+    ''' Xvfb): the screens check the active form, and Mono closes no form while another modal one is active.
+    ''' </summary>
+    Private Shared Sub Foca(tela As Form)
+        If Form.ActiveForm Is tela OrElse Not tela.Modal Then Return
+        Using p = Process.Start(New ProcessStartInfo("xdotool", "windowfocus --sync " & tela.Handle.ToInt64()) With {.UseShellExecute = False})
+            TorravoPCSessao.Espera(Function() p.HasExited, 5)
+        End Using
+        TorravoPCSessao.Espera(Function() Form.ActiveForm Is tela, 2)
     End Sub
 
     Private ReadOnly Falhas As New List(Of Exception)
@@ -428,11 +441,13 @@ Public Class TorravoPCIntegracoesTests
         Assert.True(TorravoPCSessao.Principal.Visible)
     End Sub
 
-
     <Fact>
-    Public Sub CDAsDoARSaoImportadasEAbremAGeracaoDeProcessosEmLote()
+    Public Sub CDAsDoARSaoImportadasEGeramProcessosEmLote()
         Executa("INSERT INTO Pessoa (cdPessoa, nmPessoa, inNaturezaJuridica, nrCnpjCpf) VALUES (9501, 'Bruno Lima', 'F', 22233344455)")
-        EscreveAR({CDA(2024, 9511, "Ana Souza", "11122233344", 1), CDA(2024, 9512, "Bruno Lima", "22233344455", 1)})
+        ' Both in force at the AR (situação 0: normal), as a process may only take such CDAs.
+        Dim certidoes = {CDA(2024, 9511, "Ana Souza", "11122233344", 1), CDA(2024, 9512, "Bruno Lima", "22233344455", 1)}
+        certidoes.Elements("Versao").ToList().ForEach(Sub(v) v.SetAttributeValue("Situacao", 0))
+        EscreveAR(certidoes)
 
         ' Consulta CDA > Importa: the CDAs the AR has not handed over yet.
         Dim consulta = AbreMenu("mnuConsultaCDA", "frmConsultaCDA")
@@ -444,16 +459,31 @@ Public Class TorravoPCIntegracoesTests
         MarcaTodas(grade)
 
         ' Grava imports them and shows the result; the answer Yes opens the batch generation of processes for the
-        ' CDAs imported (closed here without generating), and the list is asked again: the AR holds none left.
+        ' CDAs imported, and the list is asked again: the AR holds none left. There Gera refuses a subject not of
+        ' the fiscal execution, then generates one process a CDA (the defaults: no grouping, Judicial, no órgão)
+        ' and shows them.
         Dim resultado As List(Of Dictionary(Of String, Object)) = Nothing
+        Dim gerados As List(Of Dictionary(Of String, Object)) = Nothing
         Dim lote As Form = Nothing
         AoAbrir("frmImportacaoResultado", Sub(f) resultado = LinhasGrade(Membro(f, "GridResultado"), "NUMERO", "EXCECAO"))
-        AoAbrir("frmGeracaoProcessosEmLote", Sub(f) lote = f)
+        AoAbrir("frmGeracaoProcessosEmLote", Sub(f)
+                                                 lote = f
+                                                 Dim assunto = DirectCast(Membro(f, "mskAssunto"), PrilaLio.BravoVex)
+                                                 assunto.Text = "942"
+                                                 Clica(f, "Gera")
+                                                 assunto.Text = "941"
+                                                 AoAbrir("frmGeracaoProcessosEmLoteResultado", Sub(r)
+                                                                                                  gerados = LinhasGrade(Membro(r, "GridResultado"), "PROCESSO", "NUMERO", "EXCECAO")
+                                                                                                  Foca(r)
+                                                                                              End Sub)
+                                                 Clica(f, "Gera")
+                                             End Sub)
         Clica(importacao, "Grava")
         SemFalhas()
         Assert.Empty(TorravoPCSessao.Falhas)
         Assert.All(resultado, Sub(l) Assert.True(String.IsNullOrEmpty(CStr(l("EXCECAO"))), CStr(l("EXCECAO"))))
-        Assert.Equal({"Deseja gerar lote de processos para as Certidões de Dívida Ativa Importadas?"}, TorravoPCSessao.Mensagens)
+        Assert.Equal({"Deseja gerar lote de processos para as Certidões de Dívida Ativa Importadas?",
+                      "Só é possível vincular certidões a processo de Execução Fiscal. Por favor, confira o Tipo de Ação, Área e Assunto informados."}, TorravoPCSessao.Mensagens)
         Assert.Equal({9511, 9512}, resultado.Select(Function(l) CInt(l("NUMERO"))))
         Dim importadas = Linhas("SELECT ID, NUMERO, NR_VERSAO FROM CERTIDAO_DIVIDA_ATIVA WHERE ANO = 2024 AND NUMERO IN (9511, 9512) ORDER BY NUMERO")
         Assert.Equal({9511, 9512}, importadas.Select(Function(l) CInt(l("NUMERO"))))
@@ -462,6 +492,19 @@ Public Class TorravoPCIntegracoesTests
         Assert.Equal(importadas.Select(Function(l) CInt(l("ID"))), DirectCast(Membro(lote, "ListaIdsCertidoesDividaAtiva"), IEnumerable(Of Integer)))
         Assert.Equal(2, XDocument.Load(Path.Combine(Substitutos.PastaAR, "AR.xml")).Root.Elements("CDA").Count(Function(c) CBool(c.Attribute("Integrada"))))
         Assert.Empty(LinhasGrade(grade, "NUMERO"))
+
+        ' The result lists a process a CDA, without failures; the processes hold the screen's area, type of action
+        ' and subject and are linked to their CDAs.
+        Assert.True(gerados IsNot Nothing, String.Join(" | ", TorravoPCSessao.Mensagens))
+        Assert.All(gerados, Sub(l) Assert.True(String.IsNullOrEmpty(CStr(l("EXCECAO"))), CStr(l("EXCECAO"))))
+        Dim vinculos = Linhas("SELECT p.ID_PROCESSO_CDPROCESSO AS PROCESSO, c.NUMERO FROM CERTIDAO_DIVIDA_ATIVA_PROCESSO p JOIN CERTIDAO_DIVIDA_ATIVA c ON c.ID = p.ID_CERTIDAO_DIVIDA_ATIVA " &
+                              "JOIN Processo x ON x.cdProcesso = p.ID_PROCESSO_CDPROCESSO AND x.cdArea = 941 AND x.cdTipoAcao = 941 AND x.cdAssunto = 941 WHERE c.NUMERO IN (9511, 9512) ORDER BY c.NUMERO")
+        Assert.Equal({9511, 9512}, vinculos.Select(Function(l) CInt(l("NUMERO"))))
+        Assert.Equal(2, vinculos.Select(Function(l) CInt(l("PROCESSO"))).Distinct().Count())
+        Assert.Equal(vinculos.Select(Function(l) $"{l("PROCESSO")}/{l("NUMERO")}"), gerados.Select(Function(l) $"{l("PROCESSO")}/{l("NUMERO")}").OrderBy(Function(t) t.Split("/"c)(1)))
+        ' The AR got their filing data: a petition a process (its number the process's), with its CDA.
+        Dim peticoes = XDocument.Load(Path.Combine(Substitutos.PastaAR, "AR.xml")).Root.Elements("Peticao")
+        Assert.Equal(vinculos.Select(Function(l) $"{l("PROCESSO")}/{l("NUMERO")}"), peticoes.Select(Function(e) $"{e.@Numero}/{e.<CDA>.@Numero}").OrderBy(Function(t) t.Split("/"c)(1)))
     End Sub
 
     <Fact>
