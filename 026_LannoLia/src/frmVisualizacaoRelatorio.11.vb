@@ -28,7 +28,7 @@ Partial Friend Class frmVisualizacaoRelatorio
                 parPagina = 0
             Else
                 locΊArquivoBin = VBLibrary.VB6FileMethods.FreeFile6(0)
-                VBLibrary.VB6FileMethods.FileOpen6(locΊArquivoBin, glfNomeArquivo, OpenMode.Input, OpenAccess.Read, OpenShare.Shared, -1)
+                VBLibrary.VB6FileMethods.FileOpen6(locΊArquivoBin, glfNomeArquivo, OpenMode.Input, OpenAccess.Read, OpenShare.Default, -1)
                 VBLibrary.VB6FileMethods.FileSeek6(locΊArquivoBin, 1)
                 locΊContador = 1
                 locΊAbriuImagem = False

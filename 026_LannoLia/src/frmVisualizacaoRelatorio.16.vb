@@ -61,7 +61,7 @@ Partial Friend Class frmVisualizacaoRelatorio
             locPagina = 1
 
             glfArquivo = FreeFile6(0)
-            FileOpen6(glfArquivo, parArquivo, OpenMode.Input, OpenAccess.Read, OpenShare.Shared, -1)
+            FileOpen6(glfArquivo, parArquivo, OpenMode.Input, OpenAccess.Read, OpenShare.Default, -1)
 
             Do While Not EOF6(glfArquivo)
                 VB6Methods.DoEvents6()
@@ -185,7 +185,7 @@ Partial Friend Class frmVisualizacaoRelatorio
 
             glfCancelaPesquisa = False
             locArquivo = FreeFile6(0)
-            FileOpen6(locArquivo, glfNomeArquivo, OpenMode.Input, OpenAccess.Read, OpenShare.Shared, -1)
+            FileOpen6(locArquivo, glfNomeArquivo, OpenMode.Input, OpenAccess.Read, OpenShare.Default, -1)
 
             Do While Not EOF6(locArquivo) And Not locAchou
                 VB6Methods.DoEvents6()

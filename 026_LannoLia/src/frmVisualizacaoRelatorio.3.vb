@@ -55,7 +55,7 @@ Partial Friend Class frmVisualizacaoRelatorio
         Me.MousePointer = VBRUN.MousePointerConstants.vbHourglass
 
         vlHandIni = VB6FileMethods.FreeFile6(0)
-        VB6FileMethods.FileOpen6(vlHandIni, parNomeArquivo, OpenMode.Input, OpenAccess.Read, OpenShare.Shared, -1)
+        VB6FileMethods.FileOpen6(vlHandIni, parNomeArquivo, OpenMode.Input, OpenAccess.Read, OpenShare.Default, -1)
         VB6FileMethods.FileSeek6(vlHandIni, 1)
 
         ' TextHeight, CurrentY, ScaleHeight and vlLinhasAcumuladas are all in this unit, so the

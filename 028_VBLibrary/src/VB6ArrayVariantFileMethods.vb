@@ -140,7 +140,10 @@ Public Module VB6FileMethods
         Return FreeFile()
     End Function
 
+    ''' <summary>VB6 Open: a file open For Input without a Lock clause may be opened For Input again (Mono's run-time
+    ''' locks it against every other open).</summary>
     Public Sub FileOpen6(fileNumber As Integer, fileName As String, mode As OpenMode, Optional access As OpenAccess = OpenAccess.Default, Optional share As OpenShare = OpenShare.Default, Optional recordLength As Integer = -1)
+        If mode = OpenMode.Input AndAlso share = OpenShare.Default Then share = OpenShare.LockWrite
         FileOpen(fileNumber, VB6Support.NativePath(fileName), mode, access, share, recordLength)
     End Sub
 
