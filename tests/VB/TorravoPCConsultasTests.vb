@@ -46,11 +46,16 @@ Friend Module TorravoPCApoioConsultas
         Return host
     End Function
 
+    Private Function Conexao() As SqlConnection
+        Dim porta As String = If(Environment.GetEnvironmentVariable("SQLSERVER_STUB_PORT"), "14330")
+        Dim c As New SqlConnection("Server=127.0.0.1," & porta & ";Database=PCARCETIL;User ID=sa;Password=x;Pooling=false")
+        c.Open()
+        Return c
+    End Function
+
     ''' <summary>Runs a statement on the program's database; @p0, @p1 ... take the values.</summary>
     Public Function Sql(comando As String, ParamArray valores As Object()) As Object
-        Dim porta As String = If(Environment.GetEnvironmentVariable("SQLSERVER_STUB_PORT"), "14330")
-        Using c As New SqlConnection("Server=127.0.0.1," & porta & ";Database=PCARCETIL;User ID=sa;Password=x;Pooling=false")
-            c.Open()
+        Using c = Conexao()
             Using cmd As New SqlCommand(comando, c)
                 For i As Integer = 0 To valores.Length - 1
                     cmd.Parameters.AddWithValue("@p" & i, If(valores(i), DBNull.Value))
@@ -59,6 +64,32 @@ Friend Module TorravoPCApoioConsultas
             End Using
         End Using
     End Function
+
+    ''' <summary>
+    ''' The customisation (ParametroSistema) before a test changes it, to put back with RestauraParametroSistema; where
+    ''' there is no row, an empty one is made for the test to change (and removed afterwards).
+    ''' </summary>
+    Public Function GuardaParametroSistema() As Dictionary(Of String, Object)
+        Dim antes As New Dictionary(Of String, Object)
+        Using c = Conexao(), cmd As New SqlCommand("SELECT * FROM ParametroSistema", c), leitor = cmd.ExecuteReader()
+            If leitor.Read() Then
+                For i = 0 To leitor.FieldCount - 1
+                    antes(leitor.GetName(i)) = If(leitor.IsDBNull(i), Nothing, leitor.GetValue(i))
+                Next
+            End If
+        End Using
+        If antes.Count = 0 Then Sql("INSERT INTO ParametroSistema (inRetornoAR) VALUES ('N')")
+        Return antes
+    End Function
+
+    Public Sub RestauraParametroSistema(antes As Dictionary(Of String, Object))
+        If antes.Count = 0 Then
+            Sql("DELETE FROM ParametroSistema")
+        Else
+            Dim nomes = antes.Keys.ToList()
+            Sql("UPDATE ParametroSistema SET " & String.Join(", ", nomes.Select(Function(n, i) $"{n} = @p{i}")), nomes.Select(Function(n) antes(n)).ToArray())
+        End If
+    End Sub
 
     ''' <summary>Removes the rows of the tests (codes 9300-9399).</summary>
     Public Sub Limpa()

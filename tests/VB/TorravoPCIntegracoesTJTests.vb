@@ -13,7 +13,7 @@ Public Class TorravoPCIntegracoesTJTests
     Implements IDisposable
 
     Private ReadOnly _host As HostDosTestes
-    Private ReadOnly ParametrosAntes As New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase)
+    Private ParametrosAntes As Dictionary(Of String, Object)
     ''' <summary>The program's folder (App6.Path), where the shipment, the return files and their logs are.</summary>
     Private ReadOnly Pasta As String = Path.GetDirectoryName(Application.ExecutablePath)
 
@@ -97,18 +97,7 @@ Public Class TorravoPCIntegracoesTJTests
 
     ''' <summary>The customisation the screens read (ParametroSistema), put back as it was afterwards.</summary>
     Private Sub Configura()
-        Dim porta As String = If(Environment.GetEnvironmentVariable("SQLSERVER_STUB_PORT"), "14330")
-        Using c As New SqlClient.SqlConnection("Server=127.0.0.1," & porta & ";Database=PCARCETIL;User ID=sa;Password=x;Pooling=false")
-            c.Open()
-            Using cmd As New SqlClient.SqlCommand("SELECT * FROM ParametroSistema", c), leitor = cmd.ExecuteReader()
-                If leitor.Read() Then
-                    For i = 0 To leitor.FieldCount - 1
-                        ParametrosAntes(leitor.GetName(i)) = If(leitor.IsDBNull(i), Nothing, leitor.GetValue(i))
-                    Next
-                End If
-            End Using
-        End Using
-        If ParametrosAntes.Count = 0 Then Sql("INSERT INTO ParametroSistema (inRetornoAR) VALUES ('N')")
+        ParametrosAntes = GuardaParametroSistema()
         Sql("UPDATE ParametroSistema SET inRetornoAR = 'S', cdMunicipioPadrao = 9401, cdPessoaAutorPadrao = 9401, cdAreaExecucaoFiscal = 941, cdTipoAcaoExecucaoFiscal = 941, " &
             "cdAssuntoExecucaoFiscal = 941, cdOrgaoExecucaoFiscal = 9401, cdProximoEnvio = 9401")
         ' The occurrences of the certidões are kept only with the AR exchange on, as Main reads it after the login.
@@ -116,12 +105,7 @@ Public Class TorravoPCIntegracoesTJTests
     End Sub
 
     Private Sub Restaura()
-        If ParametrosAntes.Count = 0 Then
-            Sql("DELETE FROM ParametroSistema")
-        Else
-            Dim nomes = ParametrosAntes.Keys.ToList()
-            Sql("UPDATE ParametroSistema SET " & String.Join(", ", nomes.Select(Function(n, i) $"{n} = @p{i}")), nomes.Select(Function(n) ParametrosAntes(n)).ToArray())
-        End If
+        RestauraParametroSistema(ParametrosAntes)
         TorravoPCSessao.Chama("modPCPROJET", "funVerificaRetornoAR")
     End Sub
 

@@ -101,7 +101,7 @@ Public Class TorravoPCIntegracoesTests
     Implements IDisposable, IClassFixture(Of SubstitutosIntegracoes)
 
     Private ReadOnly Substitutos As SubstitutosIntegracoes
-    Private ReadOnly ParametrosAntes As New Dictionary(Of String, Object)
+    Private ParametrosAntes As Dictionary(Of String, Object)
     Private ReadOnly Contexto As Threading.SynchronizationContext
 
     Public Sub New(substitutos As SubstitutosIntegracoes)
@@ -342,26 +342,14 @@ Public Class TorravoPCIntegracoesTests
     ''' The row is put back as it was afterwards.
     ''' </summary>
     Private Sub Configura()
-        Dim linha = Linhas("SELECT * FROM ParametroSistema").FirstOrDefault()
-        If linha Is Nothing Then
-            Executa("INSERT INTO ParametroSistema (inRetornoAR) VALUES ('S')")
-        Else
-            For Each par In linha
-                ParametrosAntes(par.Key) = par.Value
-            Next
-        End If
+        ParametrosAntes = GuardaParametroSistema()
         Executa("UPDATE ParametroSistema SET inRetornoAR = 'S', cdMunicipioPadrao = 9401, cdPessoaAutorPadrao = 9401, cdAreaExecucaoFiscal = 941, " &
                 "cdTipoAcaoExecucaoFiscal = 941, cdAssuntoExecucaoFiscal = 941, cdOrgaoExecucaoFiscal = 9401, cdProximoProcesso = 9450, cdProximoEnvio = 9401")
         Assert.True(CBool(TorravoPCSessao.Chama("modPCPROJET", "funVerificaRetornoAR")))
     End Sub
 
     Private Sub Restaura()
-        If ParametrosAntes.Count = 0 Then
-            Executa("DELETE FROM ParametroSistema")
-        Else
-            Dim nomes = ParametrosAntes.Keys.ToList()
-            Executa("UPDATE ParametroSistema SET " & String.Join(", ", nomes.Select(Function(n, i) $"{n} = @p{i}")), nomes.Select(Function(n) ParametrosAntes(n)).ToArray())
-        End If
+        RestauraParametroSistema(ParametrosAntes)
         Executa("UPDATE PARAMETRO_SISTEMA SET VALOR = 'N' WHERE GRUPO = 1 AND CHAVE = 'VerificaVersaoCDAInicializacao'")
     End Sub
 
