@@ -454,7 +454,7 @@ Err_mnuTpDiversaPetIntermediaria_Click:
 
         Try
             Select Case parEvento
-                Case "GARMETIX AR - Módulo Consulta"
+                Case "GOVBR AR - Módulo Consulta"
                     mnuConArrecadacao_Click()
                 Case "Visualização de Planilhas"
                     cmdVisualizacaoExcel_Click()

@@ -442,4 +442,32 @@ Public Class TorravoPCConsultasTests
         Assert.Equal("Não há dados a serem consultados.", Msgs(antes))
     End Sub
 
+    <Fact>
+    Public Sub ModuloConsulta()
+        ' The button bar's "Módulo Consulta", from the program's folder as the program starts: the module named by
+        ' ARCETIL.INI (the stand-in stubs/Consulta/CONSULTA.EXE) is started for the user of the session.
+        Dim pasta As String = Path.GetDirectoryName(Application.ExecutablePath)
+        Dim modulo As String = Path.GetFullPath(Path.Combine(Path.GetDirectoryName(GetType(TorravoPCConsultasTests).Assembly.Location), "..", "..", "..", "..", "stubs", "Consulta"))
+        Dim arquivos As String() = {Path.Combine(pasta, "ARCETIL.INI"), Path.Combine(pasta, "CONSULTA.LOG"), Path.Combine(pasta, "CONSULTA.EXE")}
+        Dim atual As String = Environment.CurrentDirectory
+        File.WriteAllLines(arquivos(0), {"[EXECUTAVEL]", "PATH=" & modulo})
+        Environment.CurrentDirectory = pasta
+        Try
+            Botao(TorravoPCSessao.Principal, "GOVBR AR - Módulo Consulta")
+            Assert.Equal({"ADMIN"}, File.ReadAllLines(arquivos(1)))
+
+            ' A copy of the module in the program's own folder is refused, and nothing is started.
+            File.Copy(Path.Combine(modulo, "CONSULTA.EXE"), arquivos(2))
+            Dim antes As Integer = TorravoPCSessao.Mensagens.Count
+            Botao(TorravoPCSessao.Principal, "GOVBR AR - Módulo Consulta")
+            Assert.StartsWith("Acesso negado!", Msgs(antes))
+            Assert.Single(File.ReadAllLines(arquivos(1)))
+        Finally
+            Environment.CurrentDirectory = atual
+            For Each arquivo In arquivos
+                File.Delete(arquivo)
+            Next
+        End Try
+    End Sub
+
 End Class
