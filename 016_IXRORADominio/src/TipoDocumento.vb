@@ -7,6 +7,10 @@ Public Enum TipoDocumento
     PeticionamentoInicial = 1
     CertidaoDividaAtiva = 2
     CDA = CertidaoDividaAtiva
+    ''' <summary>
+    ''' A CDA sent with the petição inicial to the SAJ, under its own name (DocumentoProcesso.dsDocumento).
+    ''' </summary>
+    DocumentoAnexo = CertidaoDividaAtiva
     PeticaoIntermediaria = 3
     PeticionamentoIntermediario = PeticaoIntermediaria
     ''' <summary>
@@ -14,7 +18,6 @@ Public Enum TipoDocumento
     ''' </summary>
     Acordo = PeticaoIntermediaria
     Anexo = 4
-    DocumentoAnexo = Anexo
     ''' <summary>
     ''' An attachment of a petição intermediária sent to the TJ.
     ''' </summary>

@@ -61,9 +61,9 @@ Public Class InconsistenciaIntegracaoSAJServico
                               ))
         Next
 
-        ' Each row ends with a comma plus the two-character line break from AppendLine, so
-        ' dropping 3 characters leaves the last row ending at its closing parenthesis.
-        sql.Remove(sql.Length - 3, 3)
+        ' Each row ends with a comma plus the line break from AppendLine, so dropping both
+        ' leaves the last row ending at its closing parenthesis.
+        sql.Remove(sql.Length - 1 - Environment.NewLine.Length, 1 + Environment.NewLine.Length)
         ' The helper reports failure through its return value, which is turned into an exception
         ' here.
         If Not LannoLia.supExecutaSQL(sql.ToString(), 512, LannoLia.glbDataBaseODBC) Then

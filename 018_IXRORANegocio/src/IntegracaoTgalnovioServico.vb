@@ -551,6 +551,7 @@ Public MustInherit Class IntegracaoTgalnovioServico
     Next
 
     Return DocumentoProcessoServico.CarregarDocumentosProcesso(Processo.Codigo, New List(Of TipoDocumento) From {
+                                                                TipoDocumento.PeticionamentoInicial,
                                                                 TipoDocumento.CertidaoDividaAtiva,
                                                                 TipoDocumento.GuiaCustasProcessuais
                                                                 })

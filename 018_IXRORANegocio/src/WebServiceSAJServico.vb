@@ -308,9 +308,9 @@ Public Class WebServiceSAJServico
                 ' change is only visible if enumerating documentos yields the same objects each
                 ' time.
                 For Each docProcessoArquivo As FileInfo In processoDiretorio.GetFiles()
-                    ' The backslashes are collapsed so the path can be compared with FullName.
-                    If docProcessoArquivo.FullName <> caminhoArquivoResposta.Replace("\\", "\") Then
-                        Dim seq = caminhosArquivosDocumentos.First(Function(x) x.Value = docProcessoArquivo.FullName).Key
+                    ' The paths are made full (separators as the system writes them) to compare with FullName.
+                    If docProcessoArquivo.FullName <> Path.GetFullPath(caminhoArquivoResposta) Then
+                        Dim seq = caminhosArquivosDocumentos.First(Function(x) Path.GetFullPath(x.Value) = docProcessoArquivo.FullName).Key
                         documentos.First(Function(x) x.Sequencia = seq).Documento = File.ReadAllBytes(docProcessoArquivo.FullName)
                     End If
                 Next

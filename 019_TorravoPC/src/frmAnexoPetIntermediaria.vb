@@ -80,10 +80,10 @@ Friend Class frmAnexoPetIntermediaria
 
                 lSnapShot!cdProcesso.Value = locCdProcesso
                 lSnapShot!nrSequencia.Value = locNrSequencia
-                ' Keeps only the name after the last backslash. For "C:\a\b.pdf", length 10 minus
-                ' position 5 leaves "b.pdf". Without a backslash InStrRev gives 0 and the whole
-                ' text is kept.
-                lSnapShot!dsDocumento.Value = Strings.Right(msknmArquivo.Text, VB6Methods.Len6(msknmArquivo.Text) - InStrRev(msknmArquivo.Text, "\"))
+                ' Keeps only the name after the last backslash (or slash, as paths are written on
+                ' Linux). For "C:\a\b.pdf", length 10 minus position 5 leaves "b.pdf". Without a
+                ' separator InStrRev gives 0 and the whole text is kept.
+                lSnapShot!dsDocumento.Value = Strings.Right(msknmArquivo.Text, VB6Methods.Len6(msknmArquivo.Text) - InStrRev(Replace(msknmArquivo.Text, "/", "\"), "\"))
                 lSnapShot!cdPetIntermediariaSAJ.Value = locCdPetIntermediariaSAJ
                 lSnapShot!cdTipoDocumento.Value = 4
                 lSnapShot!cdTipoDocumentoSAJ.Value = cbotpDocumento.ItemData(cbotpDocumento.ListIndex)

@@ -649,7 +649,7 @@ Err_tabDados_Click:
 
                     ReDim Preserve loctabProcessos(UBound(loctabProcessos) + 1)
                     loctabProcessos(UBound(loctabProcessos)).cdProcesso = CInt(glbSnapShot("cdProcesso").Value)
-                    loctabProcessos(UBound(loctabProcessos)).dtInclusao = Format(glbSnapShot("dtInclusao").Value, "DD/MM/YYYY")
+                    loctabProcessos(UBound(loctabProcessos)).dtInclusao = Format6(glbSnapShot("dtInclusao").Value, "DD/MM/YYYY")
                     loctabProcessos(UBound(loctabProcessos)).nrPasta = CStr(If(IsNull(glbSnapShot("nrPasta")), "", glbSnapShot("nrPasta").Value))
                     loctabProcessos(UBound(loctabProcessos)).nmReu = CStr(If(IsNull(glbSnapShot("nmReu")), "", glbSnapShot("nmReu").Value))
 
@@ -718,7 +718,7 @@ Err_tabDados_Click:
 
                     ReDim Preserve loctabProcessos(UBound(loctabProcessos) + 1)
                     loctabProcessos(UBound(loctabProcessos)).cdProcesso = CInt(glbSnapShot("cdProcesso").Value)
-                    loctabProcessos(UBound(loctabProcessos)).dtInclusao = Format(glbSnapShot("dtInclusao").Value, "DD/MM/YYYY")
+                    loctabProcessos(UBound(loctabProcessos)).dtInclusao = Format6(glbSnapShot("dtInclusao").Value, "DD/MM/YYYY")
                     loctabProcessos(UBound(loctabProcessos)).nrPasta = CStr(If(IsNull(glbSnapShot("nrPasta")), "", glbSnapShot("nrPasta").Value))
                     loctabProcessos(UBound(loctabProcessos)).nmReu = CStr(If(IsNull(glbSnapShot("nmReu")), "", glbSnapShot("nmReu").Value))
                     loctabProcessos(UBound(loctabProcessos)).cdPetIntermediariaSAJ = CLng(If(IsNull(glbSnapShot("cdPetIntermediariaSAJ")), 0, glbSnapShot("cdPetIntermediariaSAJ").Value))

@@ -28,12 +28,16 @@ Partial Module modRotinas
     ''' Prints a formatted document (model parTipoDocumento/parDocumento, sequence parSequencia) through
     ''' LannoLia's document formatting: parinSaida and parnmArquivoSaida say where it goes (0 the
     ''' printer; 6 a copy into the folder given, to be attached to each process; 4 the file given, for
-    ''' the court), parinRepeticao "S" when the copies repeat per process.
+    ''' the court), parinRepeticao "S" when the copies repeat per process: the formatting is started
+    ''' (its configuration window), run (the fields filled, the output written) and finished.
     ''' </summary>
     Public Function funFormataDocumento(ByVal parTipoDocumento As Short, ByVal parDocumento As Short, ByVal parSequencia As Short,
                                         ByVal parnmArquivoSaida As String, ByVal parinSaida As Short, ByVal parinRepeticao As String) As Boolean
-        Return LannoLia.modSUFDLIB.supInicializaImpressaoFormatacao(parTipoDocumento, parDocumento, parSequencia, parnmArquivoSaida, parinSaida,
-                                                                    String.Equals(parinRepeticao, "S", StringComparison.OrdinalIgnoreCase))
+        If Not LannoLia.modSUFDLIB.supInicializaImpressaoFormatacao(parTipoDocumento, parDocumento, parSequencia, parnmArquivoSaida, parinSaida,
+                                                                    String.Equals(parinRepeticao, "S", StringComparison.OrdinalIgnoreCase)) Then Return False
+        LannoLia.modSUFDLIB.supProcessaImpressaoFormatacao()
+        LannoLia.modSUFDLIB.supFinalizaImpressaoFormatacao()
+        Return True
     End Function
 
     ''' <summary>

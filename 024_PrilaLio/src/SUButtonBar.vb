@@ -552,7 +552,7 @@ Partial Public Class SUButtonBar
 			End If
 		End If
 		zzzApresentaBotoes()
-		imgPositioningBar.Left = Width - imgPositioningBar.Width - InTwips(90)
+		imgPositioningBar.Left = WidthTwips - imgPositioningBar.Width - InTwips(90)
 		imgCapturaTela.Left = imgPositioningBar.Left - InTwips(150) - imgCapturaTela.Width
 	End Sub
 

@@ -2738,7 +2738,7 @@ Public Class VB6HScrollBar
     Inherits HScrollBar
     Implements IVB6Control
 
-    ''' + "'''" + ''' <summary>VB6 Min/Max: Max is the value at the end of the bar (.NET's Maximum less LargeChange).</summary>
+    ''' <summary>VB6 Min/Max: Max is the value at the end of the bar (.NET's Maximum less LargeChange).</summary>
     Public Property Min As Short
         Get
             Return CShort(Minimum)
@@ -2748,12 +2748,16 @@ Public Class VB6HScrollBar
         End Set
     End Property
 
+    ''' <summary>VB6 lets Max go below Min (the bar then runs backwards); .NET can't, so that Max is kept here and the bar stays at Min.</summary>
+    Private _maxBelowMin As Short?
+
     Public Property Max As Short
         Get
-            Return CShort(Maximum - LargeChange + 1)
+            Return If(_maxBelowMin, CShort(Maximum - LargeChange + 1))
         End Get
         Set(value As Short)
-            Maximum = CInt(value) + LargeChange - 1
+            _maxBelowMin = If(value < Minimum, value, New Short?())
+            Maximum = Math.Max(CInt(value), Minimum) + LargeChange - 1
         End Set
     End Property
 
@@ -3049,7 +3053,7 @@ Public Class VB6VScrollBar
     Inherits VScrollBar
     Implements IVB6Control
 
-    ''' + "'''" + ''' <summary>VB6 Min/Max: Max is the value at the end of the bar (.NET's Maximum less LargeChange).</summary>
+    ''' <summary>VB6 Min/Max: Max is the value at the end of the bar (.NET's Maximum less LargeChange).</summary>
     Public Property Min As Short
         Get
             Return CShort(Minimum)

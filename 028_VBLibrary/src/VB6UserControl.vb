@@ -1,6 +1,7 @@
 ' VB6 user controls over Windows Forms: the base of the program's own controls (the grid, the masked edit, the button
 ' bar ...), with the VB6 events Show, EnterFocus and ExitFocus, VB6-shaped key and mouse events, Ambient, VB6
-' graphics and the size in twips.
+' graphics, the size in twips (WidthTwips/HeightTwips, the control's own view) and, as the other VB6 controls, the
+' position and size in the container's scale (what the form's code sees).
 Imports System.ComponentModel
 Imports System.Drawing
 Imports System.Windows.Forms
@@ -293,20 +294,61 @@ Public Class VB6UserControl
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
     Public Property WidthTwips As Single
         Get
-            Return Width * VB6Utils.TwipsPerPixelX
+            Return MyBase.Width * VB6Utils.TwipsPerPixelX
         End Get
         Set(value As Single)
-            Width = CInt(Math.Round(value / VB6Utils.TwipsPerPixelX))
+            MyBase.Width = CInt(Math.Round(value / VB6Utils.TwipsPerPixelX))
         End Set
     End Property
 
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
     Public Property HeightTwips As Single
         Get
-            Return Height * VB6Utils.TwipsPerPixelY
+            Return MyBase.Height * VB6Utils.TwipsPerPixelY
         End Get
         Set(value As Single)
-            Height = CInt(Math.Round(value / VB6Utils.TwipsPerPixelY))
+            MyBase.Height = CInt(Math.Round(value / VB6Utils.TwipsPerPixelY))
+        End Set
+    End Property
+
+    ''' <summary>Position and size in the container's scale (twips unless it sets another ScaleMode).</summary>
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Shadows Property Left As Single
+        Get
+            Return VB6ControlSupport.FromPixels(Me, MyBase.Left, True, False)
+        End Get
+        Set(value As Single)
+            MyBase.Left = VB6ControlSupport.ToPixels(Me, value, True, False)
+        End Set
+    End Property
+
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Shadows Property Top As Single
+        Get
+            Return VB6ControlSupport.FromPixels(Me, MyBase.Top, False, False)
+        End Get
+        Set(value As Single)
+            MyBase.Top = VB6ControlSupport.ToPixels(Me, value, False, False)
+        End Set
+    End Property
+
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Shadows Property Width As Single
+        Get
+            Return VB6ControlSupport.FromPixels(Me, MyBase.Width, True, True)
+        End Get
+        Set(value As Single)
+            MyBase.Width = VB6ControlSupport.ToPixels(Me, value, True, True)
+        End Set
+    End Property
+
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Shadows Property Height As Single
+        Get
+            Return VB6ControlSupport.FromPixels(Me, MyBase.Height, False, True)
+        End Get
+        Set(value As Single)
+            MyBase.Height = VB6ControlSupport.ToPixels(Me, value, False, True)
         End Set
     End Property
 

@@ -7,7 +7,8 @@ static class Dml
 {
     static string Q(string s) => Translator.Q(s);
 
-    static string Store(ColInfo c, string sql) => "t_store(" + Translator.Lit(c.Type.ToDecl()) + ", " + sql + ")";
+    // The empty binary literal (0x) is stored as it is: a function's empty blob result would become NULL in SQLite.
+    static string Store(ColInfo c, string sql) => sql == "X''" && c.Type.IsBinary ? sql : "t_store(" + Translator.Lit(c.Type.ToDecl()) + ", " + sql + ")";
 
     /// <summary>A column's default (kept as T-SQL text) translated to SQLite.</summary>
     static string Default(Translator tr, ColInfo c)

@@ -36,6 +36,39 @@ Public Class SubstitutosIntegracoes
         Para(8731)
     End Sub
 
+    Public ReadOnly PastaSAJ As String = Pasta("SAJ")
+
+    ''' <summary>The SAJ replacement (stubs/SAJService), on the port of the tests' ParametroSAJ.dsUrlSAJ (8732).</summary>
+    Public Sub IniciaSAJ()
+        Inicia(8732, "stubs/SAJService/bin/Debug/SAJService.exe", PastaSAJ)
+    End Sub
+
+    Public Sub ParaSAJ()
+        Para(8732)
+    End Sub
+
+    Public ReadOnly PastaTJ As String = Pasta("TJ")
+
+    ''' <summary>The TJ's MNI replacement (stubs/TJService), on the port of the app.config's TJE endpoint (8733).</summary>
+    Public Sub IniciaTJ()
+        Inicia(8733, "stubs/TJService/bin/Debug/TJService.exe", PastaTJ)
+    End Sub
+
+    Public Sub ParaTJ()
+        Para(8733)
+    End Sub
+
+    Public ReadOnly PastaCustas As String = Pasta("Custas")
+
+    ''' <summary>The TJ's custas e taxas replacement (stubs/TJCustas/Servidor), on the port of the tests' ParametroSistema.nmLink (8734).</summary>
+    Public Sub IniciaCustas()
+        Inicia(8734, "stubs/TJCustas/Servidor/bin/Debug/TJCustas.exe", PastaCustas)
+    End Sub
+
+    Public Sub ParaCustas()
+        Para(8734)
+    End Sub
+
     Public Shared Function Escuta(porta As Integer) As Boolean
         Try
             Using cliente As New TcpClient("127.0.0.1", porta)
@@ -86,10 +119,12 @@ Public Class SubstitutosIntegracoes
         For Each porta In Servidores.Keys.ToList()
             Para(porta)
         Next
-        Try
-            Directory.Delete(PastaAR, True)
-        Catch
-        End Try
+        For Each dados In {PastaAR, PastaSAJ, PastaTJ, PastaCustas}
+            Try
+                Directory.Delete(dados, True)
+            Catch
+            End Try
+        Next
     End Sub
 End Class
 

@@ -12,7 +12,7 @@ Namespace cyteRel.GraphLib
         Implements System.ComponentModel.ISupportInitialize
 
         Private glfNumSets As Short = 1
-        Private glfNumPoints As Short = 5
+        Private glfNumPoints As Short = 2
         Private glfThisSet As Short = 1
         Private glfThisPoint As Short = 1
         Private glfDados As New Dictionary(Of Integer, Single)
