@@ -26,7 +26,7 @@ Partial Module modPCARCETIL
         funImportaTabelasAcessoriasAR = False
 
         glbSQL = "select * from ParametroSistema"
-        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, 2, glbPlataforma, rsSC) = 0 Then
+        If (Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, 2, glbPlataforma, rsSC)) = 0 Then
             If rsSC.EOF = True Then
                 Call supSMsgBox("O sistema não foi Parametrizado!", 48)
                 Call rsSC.Close()
@@ -47,7 +47,7 @@ Partial Module modPCARCETIL
             Call rsSC.Close()
 
             glbSQL = "SELECT * FROM Municipio WHERE cdMunicipio = " & locMunicipioPadrao
-            If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, 2, glbPlataforma, rsDB) = 0 Then
+            If (Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, 2, glbPlataforma, rsDB)) = 0 Then
                 If rsDB.EOF Then
                     Call supSMsgBox("Município Padrão não Cadastrado!", 48)
                     Call rsDB.Close()
@@ -173,7 +173,7 @@ Partial Module modPCARCETIL
 
             VB6FileMethods.FileClose6(locNumArqLog)
 
-            If FileLen(locnomeArqLOG) > 0 Then
+            If VB6FileMethods.FileLen6(locnomeArqLOG) > 0 Then
                 Screen6.MousePointer = 0
                 If supFMsgBox("ATENÇÃO! Houveram erros de Importação." & Chr(10) & "O arquivo " & locnomeArqLOG & " de LOG foi gerado." & Chr(10) & "Deseja abrir este arquivo agora?", 36, 0) = 6 Then
                     Screen6.MousePointer = 11
@@ -201,7 +201,7 @@ Erro_Trata:
 
         VB6FileMethods.FileClose6(locNumArqLog)
 
-        If FileLen(locnomeArqLOG) > 0 Then
+        If VB6FileMethods.FileLen6(locnomeArqLOG) > 0 Then
             Call supSMsgBox("Houveram erros de Importação verifique os detalhes no arquivo: " & locnomeArqLOG, 64)
         End If
     End Function
@@ -232,7 +232,7 @@ Erro_Trata:
         If Val(Trim(locRegBairro.cdMunicipio.Value)) > 0 Then
             glbSQL = "SELECT cdMunicipio FROM Municipio WHERE cdMunicipio = " & Val(Trim(locRegBairro.cdMunicipio.Value))
 
-            If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, 2, glbPlataforma, rsSC) <> 0 Then
+            If (Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, 2, glbPlataforma, rsSC)) <> 0 Then
                 Exit Function
             End If
 
@@ -267,7 +267,7 @@ Erro_Trata:
 
         glbSQL = glbSQL & " AND cdBairro = " & Val(Trim(locRegBairro.cdBairro.Value))
 
-        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, 2, glbPlataforma, rsDB) <> 0 Then
+        If (Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, 2, glbPlataforma, rsDB)) <> 0 Then
             Exit Function
         End If
 
@@ -284,7 +284,7 @@ Erro_Trata:
 
             glbSQL = glbSQL & ")"
 
-            If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, 4, glbPlataforma) <> 0 Then
+            If (Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, 4, glbPlataforma)) <> 0 Then
                 Call rsDB.Close()
                 Exit Function
             End If
@@ -296,7 +296,7 @@ Erro_Trata:
 
                 glbSQL = glbSQL & " AND cdBairro = " & Val(Trim(locRegBairro.cdBairro.Value))
 
-                If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, 4, glbPlataforma) <> 0 Then
+                If (Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, 4, glbPlataforma)) <> 0 Then
                     Call rsDB.Close()
                     Exit Function
                 End If

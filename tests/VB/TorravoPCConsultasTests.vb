@@ -211,6 +211,22 @@ Friend Module TorravoPCApoioConsultas
         Return linhas
     End Function
 
+    ''' <summary>
+    ''' Fills a field and moves on to the next, as the user does (the field's Leave checks it); the main window gets the X
+    ''' input focus first (no window manager runs under Xvfb), so that the screen is the active form.
+    ''' </summary>
+    Public Sub Digita(tela As Form, campo As Object, texto As String, proximo As Control)
+        Using p = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("xdotool", "windowfocus --sync " & DirectCast(TorravoPCSessao.Principal, Form).Handle.ToInt64()) With {.UseShellExecute = False})
+            TorravoPCSessao.Espera(Function() p.HasExited, 10)
+        End Using
+        tela.Activate()
+        campo.Text = texto
+        campo.Focus()
+        TorravoPCSessao.Espera(Function() CBool(campo.ContainsFocus), 2)
+        proximo.Focus()
+        TorravoPCSessao.Espera(Function() proximo.Focused, 2)
+    End Sub
+
 End Module
 
 ''' <summary>

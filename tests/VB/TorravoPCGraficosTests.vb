@@ -132,22 +132,6 @@ Public Class TorravoPCGraficosTests
     End Sub
 
     ''' <summary>
-    ''' Fills a field and moves on to the next, as the user does (the field's Leave checks it); the main window gets the X
-    ''' input focus first (no window manager runs under Xvfb), so that the screen is the active form.
-    ''' </summary>
-    Private Shared Sub Digita(tela As Form, campo As Object, texto As String, proximo As Control)
-        Using p = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("xdotool", "windowfocus --sync " & DirectCast(TorravoPCSessao.Principal, Form).Handle.ToInt64()) With {.UseShellExecute = False})
-            TorravoPCSessao.Espera(Function() p.HasExited, 10)
-        End Using
-        tela.Activate()
-        campo.Text = texto
-        campo.Focus()
-        TorravoPCSessao.Espera(Function() CBool(campo.ContainsFocus), 2)
-        proximo.Focus()
-        TorravoPCSessao.Espera(Function() proximo.Focused, 2)
-    End Sub
-
-    ''' <summary>
     ''' Runs what opens the chart window (LannoLia's frmGraficoInterno, modal) and gives what its chart shows: a line a
     ''' series, with the chart's title and the points' labels and values; the window is closed once read.
     ''' </summary>

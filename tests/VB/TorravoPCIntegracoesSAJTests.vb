@@ -5,6 +5,7 @@ Imports System.Security.Cryptography.X509Certificates
 Imports System.Text
 Imports System.Windows.Forms
 Imports System.Xml.Linq
+Imports Org.BouncyCastle.Asn1
 Imports Org.BouncyCastle.Asn1.X509
 Imports Org.BouncyCastle.Crypto
 Imports Org.BouncyCastle.Crypto.Generators
@@ -39,7 +40,7 @@ Public Class TorravoPCIntegracoesSAJTests
             Limpa()
             Referencias()
             Configura()
-            Certificado = CertificadoNoRepositorio()
+            Certificado = CertificadosDeTeste.NoRepositorio(NOME_CERTIFICADO)
         Catch
             ' xUnit disposes no test class whose constructor failed: the rows and parameters are put back here.
             Dispose()
@@ -58,7 +59,7 @@ Public Class TorravoPCIntegracoesSAJTests
             If ParametrosAntes IsNot Nothing Then RestauraParametroSistema(ParametrosAntes)
             Dim nomes = ParametrosSAJAntes.Keys.ToList()
             If nomes.Count > 0 Then Sql("UPDATE ParametroSAJ SET " & String.Join(", ", nomes.Select(Function(n, i) $"{n} = @p{i}")), nomes.Select(Function(n) ParametrosSAJAntes(n)).ToArray())
-            If Certificado IsNot Nothing Then Retira(Certificado)
+            If Certificado IsNot Nothing Then CertificadosDeTeste.Retira(Certificado)
         Finally
             TorravoPCSessao.Fecha()
             Substitutos.ParaSAJ()
@@ -197,73 +198,6 @@ Public Class TorravoPCIntegracoesSAJTests
                "<PartePassiva><Pessoa><Tipo>F</Tipo><CpfCnpj><Cpf>11122233396</Cpf></CpfCnpj><NomeRazaoSocial>Ana Souza 96</NomeRazaoSocial>" &
                "<Endereco><Logradouro>Rua B</Logradouro><Numero>20</Numero><Bairro>Centro</Bairro><Cep>01000001</Cep><Municipio>Orvalia</Municipio><Uf>SP</Uf></Endereco></Pessoa></PartePassiva>" &
                "</Versao></Dados></CDAe>"
-    End Function
-
-    ''' <summary>
-    ''' A certificate made by the test, in the user's store (an earlier run's that did not end taken out first), with
-    ''' its key in Mono's key container (named by the SHA-256 of the certificate's signed part), as Mono's store keeps
-    ''' the certificate alone. Now and then Mono's store does not give a certificate its key back: another is made.
-    ''' </summary>
-    Private Shared Function CertificadoNoRepositorio() As X509Certificate2
-        Using store As New X509Store(StoreName.My, StoreLocation.CurrentUser)
-            store.Open(OpenFlags.ReadWrite)
-            store.RemoveRange(store.Certificates.Find(X509FindType.FindBySubjectName, NOME_CERTIFICADO, False))
-        End Using
-        For tentativa = 1 To 10
-            Dim certificado = CertificadoDeTeste()
-            Using store As New X509Store(StoreName.My, StoreLocation.CurrentUser)
-                store.Open(OpenFlags.ReadWrite)
-                store.Add(certificado)
-            End Using
-            Using chave As New RSACryptoServiceProvider(ContainerDaChave(certificado))
-                chave.ImportParameters(DirectCast(certificado.PrivateKey, RSA).ExportParameters(True))
-                chave.PersistKeyInCsp = True
-            End Using
-            Using store As New X509Store(StoreName.My, StoreLocation.CurrentUser)
-                store.Open(OpenFlags.ReadOnly)
-                If store.Certificates.Find(X509FindType.FindByThumbprint, certificado.Thumbprint, False)(0).HasPrivateKey Then Return certificado
-            End Using
-            Retira(certificado)
-        Next
-        Throw New InvalidOperationException("O repositório de certificados não devolve a chave do certificado de teste.")
-    End Function
-
-    Private Shared Sub Retira(certificado As X509Certificate2)
-        Using store As New X509Store(StoreName.My, StoreLocation.CurrentUser)
-            store.Open(OpenFlags.ReadWrite)
-            store.Remove(certificado)
-        End Using
-        Using chave As New RSACryptoServiceProvider(ContainerDaChave(certificado))
-            chave.PersistKeyInCsp = False
-        End Using
-    End Sub
-
-    Private Shared Function ContainerDaChave(certificado As X509Certificate2) As CspParameters
-        Dim assinado = New X509CertificateParser().ReadCertificate(certificado.RawData).GetTbsCertificate()
-        Using sha As SHA256 = SHA256.Create()
-            Return New CspParameters With {.KeyContainerName = String.Concat(sha.ComputeHash(assinado).Select(Function(x) x.ToString("X2")))}
-        End Using
-    End Function
-
-    ''' <summary>A self-signed RSA certificate with its private key (CN NOME_CERTIFICADO), made here for signing.</summary>
-    Private Shared Function CertificadoDeTeste() As X509Certificate2
-        Dim geradorChaves As New RsaKeyPairGenerator()
-        geradorChaves.Init(New KeyGenerationParameters(New SecureRandom(), 1024))
-        Dim chaves = geradorChaves.GenerateKeyPair()
-        Dim nome As New X509Name("CN=" & NOME_CERTIFICADO)
-        Dim gerador As New X509V3CertificateGenerator()
-        gerador.SetSerialNumber(BigInteger.ValueOf(DateTime.Now.Ticks))
-        gerador.SetIssuerDN(nome)
-        gerador.SetSubjectDN(nome)
-        gerador.SetNotBefore(DateTime.UtcNow.AddDays(-1))
-        gerador.SetNotAfter(DateTime.UtcNow.AddDays(1))
-        gerador.SetPublicKey(chaves.Public)
-        Dim pkcs12 = New Pkcs12StoreBuilder().Build()
-        pkcs12.SetKeyEntry("saj", New AsymmetricKeyEntry(chaves.Private), {New X509CertificateEntry(gerador.Generate(New Asn1SignatureFactory("SHA256WITHRSA", chaves.Private)))})
-        Using pfx As New MemoryStream()
-            pkcs12.Save(pfx, "saj".ToCharArray(), New SecureRandom())
-            Return New X509Certificate2(pfx.ToArray(), "saj", X509KeyStorageFlags.Exportable Or X509KeyStorageFlags.PersistKeySet)
-        End Using
     End Function
 
     ''' <summary>
@@ -408,3 +342,79 @@ Public Class TorravoPCIntegracoesSAJTests
     End Sub
 
 End Class
+
+''' <summary>The certificates the SAJ and TJE tests make and put in the user's store for the program's signing.</summary>
+Friend Module CertificadosDeTeste
+
+    ''' <summary>
+    ''' A certificate made by the test, in the user's store (an earlier run's that did not end taken out first), with
+    ''' its key in Mono's key container (named by the SHA-256 of the certificate's signed part), as Mono's store keeps
+    ''' the certificate alone. Now and then Mono's store does not give a certificate its key back: another is made.
+    ''' </summary>
+    Public Function NoRepositorio(nome As String, Optional cnpj As String = Nothing) As X509Certificate2
+        Using store As New X509Store(StoreName.My, StoreLocation.CurrentUser)
+            store.Open(OpenFlags.ReadWrite)
+            store.RemoveRange(store.Certificates.Find(X509FindType.FindBySubjectName, nome, False))
+        End Using
+        For tentativa = 1 To 10
+            Dim certificado = Gera(nome, cnpj)
+            Using store As New X509Store(StoreName.My, StoreLocation.CurrentUser)
+                store.Open(OpenFlags.ReadWrite)
+                store.Add(certificado)
+            End Using
+            Using chave As New RSACryptoServiceProvider(ContainerDaChave(certificado))
+                chave.ImportParameters(DirectCast(certificado.PrivateKey, RSA).ExportParameters(True))
+                chave.PersistKeyInCsp = True
+            End Using
+            Using store As New X509Store(StoreName.My, StoreLocation.CurrentUser)
+                store.Open(OpenFlags.ReadOnly)
+                If store.Certificates.Find(X509FindType.FindByThumbprint, certificado.Thumbprint, False)(0).HasPrivateKey Then Return certificado
+            End Using
+            Retira(certificado)
+        Next
+        Throw New InvalidOperationException("O repositório de certificados não devolve a chave do certificado de teste.")
+    End Function
+
+    Public Sub Retira(certificado As X509Certificate2)
+        Using store As New X509Store(StoreName.My, StoreLocation.CurrentUser)
+            store.Open(OpenFlags.ReadWrite)
+            store.Remove(certificado)
+        End Using
+        Using chave As New RSACryptoServiceProvider(ContainerDaChave(certificado))
+            chave.PersistKeyInCsp = False
+        End Using
+    End Sub
+
+    Private Function ContainerDaChave(certificado As X509Certificate2) As CspParameters
+        Dim assinado = New X509CertificateParser().ReadCertificate(certificado.RawData).GetTbsCertificate()
+        Using sha As SHA256 = SHA256.Create()
+            Return New CspParameters With {.KeyContainerName = String.Concat(sha.ComputeHash(assinado).Select(Function(x) x.ToString("X2")))}
+        End Using
+    End Function
+
+    ''' <summary>A self-signed RSA certificate with its private key (CN nome; the CNPJ, where given, as ICP-Brasil's), made here for signing.</summary>
+    Private Function Gera(nome As String, cnpj As String) As X509Certificate2
+        Dim geradorChaves As New RsaKeyPairGenerator()
+        geradorChaves.Init(New KeyGenerationParameters(New SecureRandom(), 1024))
+        Dim chaves = geradorChaves.GenerateKeyPair()
+        Dim titular As New X509Name("CN=" & nome)
+        Dim gerador As New X509V3CertificateGenerator()
+        gerador.SetSerialNumber(BigInteger.ValueOf(DateTime.Now.Ticks))
+        gerador.SetIssuerDN(titular)
+        gerador.SetSubjectDN(titular)
+        gerador.SetNotBefore(DateTime.UtcNow.AddDays(-1))
+        gerador.SetNotAfter(DateTime.UtcNow.AddDays(1))
+        gerador.SetPublicKey(chaves.Public)
+        If cnpj IsNot Nothing Then
+            gerador.AddExtension(X509Extensions.SubjectAlternativeName, False, New GeneralNames(New GeneralName(GeneralName.OtherName,
+                New DerSequence(New DerObjectIdentifier("2.16.76.1.3.3"), New DerTaggedObject(True, 0, New DerOctetString(Encoding.ASCII.GetBytes(cnpj)))))))
+        End If
+        Dim pkcs12 = New Pkcs12StoreBuilder().Build()
+        pkcs12.SetKeyEntry("teste", New AsymmetricKeyEntry(chaves.Private), {New X509CertificateEntry(gerador.Generate(New Asn1SignatureFactory("SHA256WITHRSA", chaves.Private)))})
+        Using pfx As New MemoryStream()
+            pkcs12.Save(pfx, "teste".ToCharArray(), New SecureRandom())
+            Return New X509Certificate2(pfx.ToArray(), "teste", X509KeyStorageFlags.Exportable Or X509KeyStorageFlags.PersistKeySet)
+        End Using
+    End Function
+
+End Module

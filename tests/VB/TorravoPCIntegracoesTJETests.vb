@@ -43,16 +43,7 @@ Public Class TorravoPCIntegracoesTJETests
         Limpa()
         Referencias()
         Configura()
-        Certificado = CertificadoDeTeste()
-        Using store As New X509Store(StoreName.My, StoreLocation.CurrentUser)
-            store.Open(OpenFlags.ReadWrite)
-            store.Add(Certificado)
-        End Using
-        ' Mono's store keeps the certificate alone, and gives it the key of its key container.
-        Using chave As New RSACryptoServiceProvider(ContainerDaChave())
-            chave.ImportParameters(DirectCast(Certificado.PrivateKey, RSA).ExportParameters(True))
-            chave.PersistKeyInCsp = True
-        End Using
+        Certificado = CertificadosDeTeste.NoRepositorio(NOME_CERTIFICADO, "12345678000195")
         substitutos.IniciaTJ()
         ' As in TorravoPCIntegracoesTests: Mono's WCF client posts part of a call to the calling thread's context, which
         ' the screen's thread, waiting for the answer, does not pump.
@@ -64,13 +55,7 @@ Public Class TorravoPCIntegracoesTJETests
     Public Sub Dispose() Implements IDisposable.Dispose
         Try
             Substitutos.ParaTJ()
-            Using store As New X509Store(StoreName.My, StoreLocation.CurrentUser)
-                store.Open(OpenFlags.ReadWrite)
-                store.Remove(Certificado)
-            End Using
-            Using chave As New RSACryptoServiceProvider(ContainerDaChave())
-                chave.PersistKeyInCsp = False
-            End Using
+            CertificadosDeTeste.Retira(Certificado)
             Limpa()
             RestauraParametroSistema(ParametrosAntes)
             Sql("UPDATE ParametroSAJ SET " & String.Join(", ", ParametroSAJAntes.Keys.Select(Function(n, i) $"{n} = @p{i}")), ParametroSAJAntes.Values.ToArray())
@@ -168,38 +153,6 @@ Public Class TorravoPCIntegracoesTJETests
         Sql("UPDATE ParametroSAJ SET inIntegracaoSAJ = 'S', cdFasePeticaoIntermediaria = 9650, dsLocalArmazenamentoCertPeticao = 'CurrentUser', " &
             "dsNomeArmazenamentoCertPeticao = 'My', dsNomeAmigavelCertPeticao = @p0, inSelecionarCertificadoPeticao = 'N', AMBIENTE_HOMOLOGACAO = 1", NOME_CERTIFICADO)
     End Sub
-
-    ''' <summary>A self-signed RSA certificate with its private key and the CNPJ (ICP-Brasil OID 2.16.76.1.3.3).</summary>
-    Private Shared Function CertificadoDeTeste() As X509Certificate2
-        Dim geradorChaves As New RsaKeyPairGenerator()
-        geradorChaves.Init(New KeyGenerationParameters(New SecureRandom(), 1024))
-        Dim chaves = geradorChaves.GenerateKeyPair()
-        Dim nome As New X509Name("CN=" & NOME_CERTIFICADO)
-        Dim gerador As New X509V3CertificateGenerator()
-        gerador.SetSerialNumber(BigInteger.ValueOf(DateTime.Now.Ticks))
-        gerador.SetIssuerDN(nome)
-        gerador.SetSubjectDN(nome)
-        gerador.SetNotBefore(DateTime.UtcNow.AddDays(-1))
-        gerador.SetNotAfter(DateTime.UtcNow.AddDays(1))
-        gerador.SetPublicKey(chaves.Public)
-        gerador.AddExtension(X509Extensions.SubjectAlternativeName, False, New GeneralNames(New GeneralName(GeneralName.OtherName,
-            New DerSequence(New DerObjectIdentifier("2.16.76.1.3.3"), New DerTaggedObject(True, 0, New DerOctetString(Encoding.ASCII.GetBytes("12345678000195")))))))
-        Dim certificado = gerador.Generate(New Asn1SignatureFactory("SHA256WITHRSA", chaves.Private))
-        Dim pkcs12 = New Pkcs12StoreBuilder().Build()
-        pkcs12.SetKeyEntry("tje", New AsymmetricKeyEntry(chaves.Private), {New X509CertificateEntry(certificado)})
-        Using pfx As New MemoryStream()
-            pkcs12.Save(pfx, "tje".ToCharArray(), New SecureRandom())
-            Return New X509Certificate2(pfx.ToArray(), "tje", X509KeyStorageFlags.Exportable Or X509KeyStorageFlags.PersistKeySet)
-        End Using
-    End Function
-
-    ''' <summary>The key container Mono's store reads a certificate's key from: named after the hash of its signed part.</summary>
-    Private Function ContainerDaChave() As CspParameters
-        Dim assinado = New X509CertificateParser().ReadCertificate(Certificado.RawData).GetTbsCertificate()
-        Using sha As SHA256 = SHA256.Create()
-            Return New CspParameters With {.KeyContainerName = String.Concat(sha.ComputeHash(assinado).Select(Function(b) b.ToString("X2")))}
-        End Using
-    End Function
 
     ''' <summary>The manifestante of a person, saved through the program's own TJE_ManifestanteBLL (which keeps the password XOR'ed).</summary>
     Private Shared Sub GravaManifestante(cdPessoa As Integer, identificador As String, senha As String)

@@ -31,22 +31,6 @@ Public Class TorravoPCRelatoriosTests
         Sql("DELETE FROM Orgao WHERE cdOrgao BETWEEN 930 AND 939")
     End Sub
 
-    ''' <summary>
-    ''' Types the text into the field and moves the focus on to the next control, as the user does; the main window
-    ''' gets the X input focus first (no window manager runs under Xvfb), so that the screen is the active form.
-    ''' </summary>
-    Private Shared Sub Digita(tela As Form, campo As Object, texto As String, proximo As Control)
-        Using p = Process.Start(New ProcessStartInfo("xdotool", "windowfocus --sync " & DirectCast(TorravoPCSessao.Principal, Form).Handle.ToInt64()) With {.UseShellExecute = False})
-            TorravoPCSessao.Espera(Function() p.HasExited, 10)
-        End Using
-        tela.Activate()
-        campo.Text = texto
-        campo.Focus()
-        TorravoPCSessao.Espera(Function() CBool(campo.ContainsFocus), 2)
-        proximo.Focus()
-        TorravoPCSessao.Espera(Function() proximo.Focused, 2)
-    End Sub
-
     ''' <summary>CDA 1993/nr of the debtor, linked to the processo, as the import saves it.</summary>
     Private Shared Sub Cda(nr As Integer, nome As String, processo As Integer)
         Dim xml = $"<CDAe Id=""{nr}""><DataGeracao>1993-03-01T00:00:00</DataGeracao><Ano>1993</Ano><Numero>{nr}</Numero><Situacao>0</Situacao>" &
