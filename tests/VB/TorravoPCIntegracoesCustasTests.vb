@@ -9,9 +9,11 @@ Imports Xunit
 ''' <summary>
 ''' 019's Integrações TJ/SAJ behind the licence check (TorravoPCSessao): the custas e taxas of the agreements sent through
 ''' the SOAP client stand-in to the custas replacement (frmGeraCustasTaxasTJ), the SAJ integration's errors
-''' (frmErroIntegraSAJ), the documentos iniciais of a shipment (frmImprDoctosIniciais) and the anexos of an intermediate
+''' (frmErroIntegraSAJ), the documentos iniciais of a shipment (frmImprDoctosIniciais), a processo's formatted document and
+''' intermediate petition (frmImprDoctoFormatado) and the anexos of an intermediate
 ''' petition (frmAnexoPetIntermediaria), on rows the tests save (codes 9700-9749, 970-974 where a field holds three digits
-''' or fewer; default municipality Velmora, the TJ's 970).
+''' or fewer; the formatted documents number 97, of types 970/971 and of types 2 and 4 that the screen requires;
+''' default municipality Velmora, the TJ's 970).
 ''' </summary>
 Public Class TorravoPCIntegracoesCustasTests
     Implements IDisposable, IClassFixture(Of SubstitutosIntegracoes)
@@ -56,15 +58,25 @@ Public Class TorravoPCIntegracoesCustasTests
                              "DELETE FROM Envio WHERE cdEnvio BETWEEN 9700 AND 9749",
                              "DELETE FROM Vara WHERE cdOrgao BETWEEN 970 AND 974",
                              "DELETE FROM Orgao WHERE cdOrgao BETWEEN 970 AND 974",
-                             "DELETE FROM FD_FormataDocumento WHERE cdTipoDocumento = 970",
-                             "DELETE FROM FD_TipoDocumento WHERE cdTipoDocumentoReduzido = 970"}
+                             "DELETE FROM Assunto WHERE cdArea = 9701",
+                             "DELETE FROM TipoAcao WHERE cdArea = 9701",
+                             "DELETE FROM Area WHERE cdArea = 9701",
+                             "DELETE FROM FD_FormataArquivo WHERE cdTipoDocumento BETWEEN 970 AND 974",
+                             "DELETE FROM FD_FormataDocumento WHERE cdTipoDocumento BETWEEN 970 AND 974",
+                             "DELETE FROM FD_TipoDocumento WHERE cdTipoDocumentoReduzido BETWEEN 970 AND 974",
+                             "DELETE FROM FD_TipoDocumento WHERE dsTipoDocumento = 'Petições 97'",
+                             "DELETE FROM FD_FormataArquivo WHERE cdTipoDocumento = 2 AND nrDocumento = 97",
+                             "DELETE FROM FD_FormataDocumento WHERE cdTipoDocumento = 2 AND nrDocumento = 97",
+                             "DELETE FROM SAJTipoDiversa_FDFormataDocumento WHERE cdTipoDiversa = 9701",
+                             "DELETE FROM SAJ_TipoDiversa WHERE cdTipoDiversa = 9701"}
             Sql(comando)
         Next
     End Sub
 
     ''' <summary>
     ''' The municipality (Velmora, the TJ's 970); processos 9701 and 9702 distributed in May 1997; processos 9711 and
-    ''' 9712 (March 1997) of the executado Rui Réu 97.
+    ''' 9712 (March 1997) of the executado Rui Réu 97; processo 9722, active, of área/tipo de ação/assunto 9701, in the
+    ''' vara 970/1 and shipment 9702 (no documents emitted yet).
     ''' </summary>
     Private Shared Sub Referencias()
         Sql("INSERT INTO Municipio (cdMunicipio, nmMunicipio, sgUf, cdMunicipioTJ) VALUES (9701, 'Velmora', 'RJ', 970)")
@@ -76,6 +88,13 @@ Public Class TorravoPCIntegracoesCustasTests
             Sql("INSERT INTO Processo (cdProcesso, dtInclusao, inSituacaoProcesso, inNatureza, nrPasta) VALUES (@p0, @p1, 'A', 'J', @p2)", p.Cd, New Date(1997, 3, p.Dia), "P" & p.Cd)
             Sql("INSERT INTO PessoaProcesso (cdProcesso, cdPessoa, inPrincipalPessoa, inTipoPessoa) VALUES (@p0, 9711, 'S', 2)", p.Cd)
         Next
+        Sql("INSERT INTO Area (cdArea, dsArea) VALUES (9701, 'Fiscal 97')")
+        Sql("INSERT INTO TipoAcao (cdArea, cdTipoAcao, dsTipoAcao) VALUES (9701, 9701, 'Execução 97')")
+        Sql("INSERT INTO Assunto (cdArea, cdTipoAcao, cdAssunto, dsAssunto) VALUES (9701, 9701, 9701, 'Dívida 97')")
+        Sql("INSERT INTO Orgao (cdOrgao, dsOrgao, nrInstancia) VALUES (970, 'Fórum 97', 1)")
+        Sql("INSERT INTO Vara (cdOrgao, cdVara, dsVara) VALUES (970, 1, 'Vara Cível 97')")
+        Sql("INSERT INTO Envio (cdEnvio, cdInicialProcesso, cdFinalProcesso, dtEnvio, qtDividaAvulsa, qtCertidoes, qtProcessos, qtExecutados, inDocumentosEmitidos) VALUES (9702, 9722, 9722, '1997-05-03', 0, 0, 1, 1, 'N')")
+        Sql("INSERT INTO Processo (cdProcesso, dtInclusao, inSituacaoProcesso, inNatureza, cdEnvio, cdOrgao, cdVara, inRejeitadoTJ, cdArea, cdTipoAcao, cdAssunto, nrDistribuicao) VALUES (9722, '1997-05-01', 'A', 'J', 9702, 970, 1, 'N', 9701, 9701, 9701, '1997.001.009722-0')")
     End Sub
 
     ''' <summary>The customisation the screens read (ParametroSistema): sending by web service to the custas replacement.</summary>
@@ -242,10 +261,9 @@ Public Class TorravoPCIntegracoesCustasTests
     End Sub
 
     ''' <summary>
-    ''' Emite Documentos Iniciais, up to the formatting of the documents: the type of form and the form (not the model)
-    ''' are checked in FD_*, the shipment 9701 (documents already emitted: the user is asked) shows its processos and
-    ''' its varas; with its only processo baixado, none is ready for the active ones. Wrong codes get the program's
-    ''' messages.
+    ''' Emite Documentos Iniciais: the type of form and the form (not the model) are checked in FD_*, the shipment 9701
+    ''' (documents already emitted: the user is asked) shows its processos and its varas; with its only processo baixado,
+    ''' none is ready for the active ones. Wrong codes get the program's messages.
     ''' </summary>
     <Fact>
     Public Sub EmiteDocumentosIniciaisConfereEnvioEFormulario()
@@ -253,26 +271,12 @@ Public Class TorravoPCIntegracoesCustasTests
         Sql("INSERT INTO FD_FormataDocumento (cdTipoDocumento, nrDocumento, nrSequencia, dsDocumento, inTipoFormatacao, nrVersaoDocumento) VALUES (970, 97, 0, 'Modelo 97', 1, 1), (970, 97, 1, 'Citação 97', 1, 1)")
         Sql("INSERT INTO Envio (cdEnvio, cdInicialProcesso, cdFinalProcesso, dtEnvio, qtDividaAvulsa, qtCertidoes, qtProcessos, qtExecutados, inDocumentosEmitidos) VALUES (9701, 9721, 9721, '1997-05-02', 0, 0, 1, 1, 'S')")
         ' The órgão's code has three digits: the screen keeps it with the vara's six in a combo's ItemData (a Long).
-        Sql("INSERT INTO Orgao (cdOrgao, dsOrgao, nrInstancia) VALUES (970, 'Fórum 97', 1)")
-        Sql("INSERT INTO Vara (cdOrgao, cdVara, dsVara) VALUES (970, 1, 'Vara Cível 97')")
         Sql("INSERT INTO Processo (cdProcesso, dtInclusao, inSituacaoProcesso, inNatureza, cdEnvio, cdOrgao, cdVara, inRejeitadoTJ) VALUES (9721, '1997-05-01', 'B', 'J', 9701, 970, 1, 'N')")
 
         Dim tela As Object = AbreTela("mnuIntegEmiteDoctos", "frmImprDoctosIniciais")
-        ' The main window gets the X input focus (no window manager runs under Xvfb), so that the screen is the active
-        ' form; a code is typed in its field, which is left as Tab leaves it (its Leave checks the code).
-        Using p = Process.Start(New ProcessStartInfo("xdotool", "windowfocus --sync " & DirectCast(TorravoPCSessao.Principal, Form).Handle.ToInt64()) With {.UseShellExecute = False})
-            TorravoPCSessao.Espera(Function() p.HasExited, 10)
-        End Using
-        TorravoPCSessao.Espera(Function() Form.ActiveForm IsNot Nothing, 2)
+        Foca(TorravoPCSessao.Principal)
         Dim campo = Function(controle As String, texto As String) As String
-                        Dim antes = _host.Mensagens.Count
-                        Dim c As Control = CallByName(tela, controle, CallType.Get)
-                        c.Focus()
-                        TorravoPCSessao.Espera(Function() False, 0)
-                        CObj(c).Text = texto
-                        DirectCast(tela, Form).SelectNextControl(c, True, True, True, True)
-                        TorravoPCSessao.Espera(Function() False, 0)
-                        Return Msgs(antes)
+                        Return Me.Campo(tela, controle, texto)
                     End Function
         Assert.Equal("Tipo de Formulário não cadastrado!", campo("mskCdTipoFormulario", "974"))
         Assert.Equal("", campo("mskCdTipoFormulario", "970"))
@@ -296,6 +300,132 @@ Public Class TorravoPCIntegracoesCustasTests
         Evento(tela, "sbbButtonBar_Imprime")
         Assert.Equal("Não existem processos prontos neste envio para emissão dos documentos iniciais!", Msgs(antes2))
         Assert.Equal("S", Sql("SELECT inDocumentosEmitidos FROM Envio WHERE cdEnvio = 9701"))
+        FechaTela(DirectCast(tela, Form))
+    End Sub
+
+    ''' <summary>The model of the documents (Word), as FD_FormataArquivo keeps it.</summary>
+    Private Shared ReadOnly MODELO As Byte() = Text.Encoding.ASCII.GetBytes("Modelo 97 (Word)")
+
+    ''' <summary>What the formatting window's configuration tells where the system lists no printer (the output goes to a file).</summary>
+    Private Const SEM_IMPRESSORA As String = "A impressora padrão não foi definida."
+
+    ''' <summary>Gives the window the X input focus (no window manager runs under Xvfb), so that it is the active form.</summary>
+    Private Shared Sub Foca(janela As Form)
+        If Form.ActiveForm Is janela Then Return
+        Using p = Process.Start(New ProcessStartInfo("xdotool", "windowfocus --sync " & janela.Handle.ToInt64()) With {.UseShellExecute = False})
+            TorravoPCSessao.Espera(Function() p.HasExited, 10)
+        End Using
+        TorravoPCSessao.Espera(Function() Form.ActiveForm IsNot Nothing, 2)
+    End Sub
+
+    ''' <summary>Types a code in a field of the screen and leaves it as Tab leaves it (its Leave checks the code); the messages given.</summary>
+    Private Function Campo(tela As Object, controle As String, texto As String) As String
+        Dim antes = _host.Mensagens.Count
+        Dim c As Control = CallByName(tela, controle, CallType.Get)
+        c.Focus()
+        TorravoPCSessao.Espera(Function() False, 0)
+        CObj(c).Text = texto
+        DirectCast(tela, Form).SelectNextControl(c, True, True, True, True)
+        TorravoPCSessao.Espera(Function() False, 0)
+        Return Msgs(antes)
+    End Function
+
+    ''' <summary>
+    ''' Answers LannoLia's formatting window while a document is emitted: its configuration sends the output to the file
+    ''' given only (as the window offers it; with none, as the program gives it), and the window is closed when the
+    ''' document is done (or after 10 s).
+    ''' </summary>
+    Private Shared Function FormataParaArquivo(arquivo As String) As Timer
+        Dim relogio As New Timer With {.Interval = 100}
+        Dim vezes As Integer = 0
+        AddHandler relogio.Tick, Sub()
+                                     Dim f = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(x) x.GetType().Name = "frmImpressaoFormatacaoDocumento" AndAlso x.Visible)
+                                     vezes = If(f Is Nothing, 0, vezes + 1)
+                                     If f Is Nothing Then Return
+                                     Dim confirma = DirectCast(Membro(f, "cmdConfirma"), Button)
+                                     If vezes > 100 Then
+                                         f.Close()
+                                     ElseIf confirma.Visible Then
+                                         If arquivo IsNot Nothing Then
+                                             Membro(f, "chkDestinoVideo").Value = 0
+                                             Membro(f, "chkDestinoArquivo").Value = 1
+                                             Membro(f, "msknmArquivoSaida").Text = arquivo
+                                         End If
+                                         Foca(f)
+                                         confirma.Focus()
+                                         Application.DoEvents()
+                                         confirma.PerformClick()
+                                     ElseIf CStr(Membro(f, "cmdCancelaProcesso").Caption) = "&Fecha" Then
+                                         DirectCast(Membro(f, "cmdCancelaProcesso"), Button).PerformClick()
+                                     End If
+                                 End Sub
+        relogio.Start()
+        Return relogio
+    End Function
+
+    ''' <summary>
+    ''' Documento Formatado (Impressão de Documentos Formatados) of processo 9722: a type of form must be one of the
+    ''' formatting's types (below 5) and the first processo not above the last (the program's messages); the document is
+    ''' formatted from its model to the file that the formatting window is given. Gera makes the intermediate petition.
+    ''' </summary>
+    <Fact>
+    Public Sub DocumentoFormatadoDoProcesso()
+        Sql("UPDATE ParametroSistema SET inAnexaDocAutomaticamente = 'N'")
+        Sql("INSERT INTO FD_TipoDocumento (cdTipoDocumento, dsTipoDocumento, cdTipoDocumentoReduzido) VALUES (970, 'Iniciais 97', 970), (4, 'Formatados 97', 971)")
+        Sql("INSERT INTO FD_FormataDocumento (cdTipoDocumento, nrDocumento, nrSequencia, dsDocumento, inTipoFormatacao, nrVersaoDocumento) VALUES (971, 97, 1, 'Notificação 97', 1, 1)")
+        Sql("INSERT INTO FD_FormataArquivo (cdTipoDocumento, nrDocumento, nrSequencia, inTipoFormatacao, sbDocumento) VALUES (971, 97, 1, 1, @p0)", MODELO)
+        Dim documento = Path.Combine(TorravoPCSessao.Sessao.Pasta, "Notificacao97.doc")
+        File.Delete(documento)
+
+        Dim tela As Object = AbreTela("mnuArqForImpressao", "frmImprDoctoFormatado")
+        Foca(TorravoPCSessao.Principal)
+        Assert.Equal("Tipo de Formulário não cadastrado!", Campo(tela, "mskCdTipoFormulario", "970"))
+        Assert.Equal("", Campo(tela, "mskCdTipoFormulario", "971"))
+        Assert.Equal("", Campo(tela, "mskCdFormulario", "970001"))
+        Assert.Equal("Formatados 97 Notificação 97 Microsoft WORD", CStr(tela.lblTipoFormulario.Caption) & " " & CStr(tela.lblFormulario.Caption) & " " & CStr(tela.lblTipoEditor.Caption))
+        Assert.Equal("", Campo(tela, "mskCdProcessoIni", "9722"))
+        Assert.Equal("Fiscal 97 Execução 97 Dívida 97 9722", CStr(tela.lblAreaIni.Caption) & " " & CStr(tela.lblTipoIni.Caption) & " " & CStr(tela.lblAssuntoIni.Caption) & " " & CStr(tela.mskcdProcessoFinal.Text))
+
+        tela.mskcdProcessoFinal.Text = "9721"
+        Dim antes = _host.Mensagens.Count
+        Evento(tela, "sbbButtonBar_Imprime")
+        Assert.Equal("Código do Processo Inicial maior que Código do Processo Final!", Msgs(antes))
+
+        tela.mskcdProcessoFinal.Text = "9722"
+        antes = _host.Mensagens.Count
+        Using FormataParaArquivo(documento)
+            Evento(tela, "sbbButtonBar_Imprime")
+        End Using
+        Assert.Contains(Msgs(antes), {"", SEM_IMPRESSORA})
+        Assert.Equal(MODELO, File.ReadAllBytes(documento))
+
+        ' Gera (a petition, type 2, with the TJE's integration on): the petition of the SAJ's tipo diversa 9701 is formatted
+        ' to the program's file, saved as PDF and kept in the processo (its document, sequence 1) with the petition to send.
+        Dim integracao = Sql("SELECT inIntegracaoSAJ FROM ParametroSAJ")
+        Sql("UPDATE ParametroSAJ SET inIntegracaoSAJ = 'S'")
+        Try
+            Sql("INSERT INTO FD_TipoDocumento (cdTipoDocumento, dsTipoDocumento, cdTipoDocumentoReduzido) VALUES (2, 'Petições 97', 2)")
+            Sql("INSERT INTO FD_FormataDocumento (cdTipoDocumento, nrDocumento, nrSequencia, dsDocumento, inTipoFormatacao, nrVersaoDocumento) VALUES (2, 97, 1, 'Penhora 97', 1, 1)")
+            Sql("INSERT INTO FD_FormataArquivo (cdTipoDocumento, nrDocumento, nrSequencia, inTipoFormatacao, sbDocumento) VALUES (2, 97, 1, 1, @p0)", MODELO)
+            Sql("INSERT INTO SAJ_TipoDiversa (cdTipoDiversa, nmTipoDiversa) VALUES (9701, 'Penhora 97')")
+            Sql("INSERT INTO SAJTipoDiversa_FDFormataDocumento (cdTipoDiversa, cdTipoDocumento, nrDocumento, nrSequencia) VALUES (9701, 2, 97, 1)")
+            Evento(tela, "sbbButtonBar_Limpa")
+            Foca(TorravoPCSessao.Principal)
+            Assert.Equal("", Campo(tela, "mskCdTipoFormulario", "2"))
+            Assert.Equal("", Campo(tela, "mskCdFormulario", "970001"))
+            Assert.Equal("", Campo(tela, "mskCdProcessoIni", "9722"))
+            Assert.True(CBool(tela.sbbButtonBar.ButtonEnabled("Gera")))
+            antes = _host.Mensagens.Count
+            Using FormataParaArquivo(Nothing)
+                Evento(tela, "sbbButtonBar_OutrosEventos", "Gera")
+            End Using
+            Assert.EndsWith("Petição(s) intermediária(s) gerada(s) com sucesso.", Msgs(antes))
+            Assert.Equal("Penhora 97 3", Sql("SELECT CONCAT(dsDocumento, ' ', cdTipoDocumento) FROM DocumentoProcesso WHERE cdProcesso = 9722 AND nrSequencia = 1"))
+            Assert.Equal(MODELO, DirectCast(Sql("SELECT sbDocumento FROM DocumentoProcesso WHERE cdProcesso = 9722 AND nrSequencia = 1"), Byte()))
+            Assert.Equal("1 1 9701", Sql("SELECT CONCAT(nrSequenciaDoc, ' ', cdStatus, ' ', cdTipoDiversa) FROM SAJ_PetIntermediaria WHERE cdProcesso = 9722"))
+        Finally
+            Sql("UPDATE ParametroSAJ SET inIntegracaoSAJ = @p0", integracao)
+        End Try
         FechaTela(DirectCast(tela, Form))
     End Sub
 
