@@ -29,7 +29,8 @@ Partial Module modRotinas
     ''' LannoLia's document formatting: parinSaida and parnmArquivoSaida say where it goes (0 the
     ''' printer; 6 a copy into the folder given, to be attached to each process; 4 the file given, for
     ''' the court), parinRepeticao "S" when the copies repeat per process: the formatting is started
-    ''' (its configuration window), run (the fields filled, the output written) and finished.
+    ''' (its configuration window), run (the fields filled, the output written) and finished; documents
+    ''' emitted (not cancelled) set glbAtualizaDocEmitidos, which the emitting screens read.
     ''' </summary>
     Public Function funFormataDocumento(ByVal parTipoDocumento As Short, ByVal parDocumento As Short, ByVal parSequencia As Short,
                                         ByVal parnmArquivoSaida As String, ByVal parinSaida As Short, ByVal parinRepeticao As String) As Boolean
@@ -37,6 +38,7 @@ Partial Module modRotinas
                                                                     String.Equals(parinRepeticao, "S", StringComparison.OrdinalIgnoreCase)) Then Return False
         LannoLia.modSUFDLIB.supProcessaImpressaoFormatacao()
         LannoLia.modSUFDLIB.supFinalizaImpressaoFormatacao()
+        If Not LannoLia.modSUPRINT.glbRelatorioCancelado Then glbAtualizaDocEmitidos = -1
         Return True
     End Function
 

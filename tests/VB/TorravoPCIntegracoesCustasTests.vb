@@ -263,7 +263,8 @@ Public Class TorravoPCIntegracoesCustasTests
     ''' <summary>
     ''' Emite Documentos Iniciais: the type of form and the form (not the model) are checked in FD_*, the shipment 9701
     ''' (documents already emitted: the user is asked) shows its processos and its varas; with its only processo baixado,
-    ''' none is ready for the active ones. Wrong codes get the program's messages.
+    ''' none is ready for the active ones. Wrong codes get the program's messages. The documents of shipment 9702 are
+    ''' formatted and written, and the shipment marked emitted.
     ''' </summary>
     <Fact>
     Public Sub EmiteDocumentosIniciaisConfereEnvioEFormulario()
@@ -300,6 +301,27 @@ Public Class TorravoPCIntegracoesCustasTests
         Evento(tela, "sbbButtonBar_Imprime")
         Assert.Equal("Não existem processos prontos neste envio para emissão dos documentos iniciais!", Msgs(antes2))
         Assert.Equal("S", Sql("SELECT inDocumentosEmitidos FROM Envio WHERE cdEnvio = 9701"))
+
+        ' Shipment 9702's active processo 9722: with no copy to attach (inAnexaDocAutomaticamente 'N') the document is
+        ' formatted from its model to the file that the formatting window is given, and the shipment is marked emitted.
+        Sql("UPDATE ParametroSistema SET inAnexaDocAutomaticamente = 'N'")
+        Sql("INSERT INTO FD_FormataArquivo (cdTipoDocumento, nrDocumento, nrSequencia, inTipoFormatacao, sbDocumento) VALUES (970, 97, 1, 1, @p0)", MODELO)
+        Dim documento = Path.Combine(TorravoPCSessao.Sessao.Pasta, "Citacao97.doc")
+        File.Delete(documento)
+        FechaTela(DirectCast(tela, Form))
+        tela = AbreTela("mnuIntegEmiteDoctos", "frmImprDoctosIniciais")
+        Foca(TorravoPCSessao.Principal)
+        campo("mskCdTipoFormulario", "970")
+        campo("mskCdFormulario", "970001")
+        Assert.Equal("", campo("mskNrEnvio", "9702"))
+        Assert.Equal("9722 9722 1", CStr(tela.lblProcInicial.Caption) & " " & CStr(tela.lblProcFinal.Caption) & " " & CStr(tela.lblQuantProcessos.Caption))
+        Dim antes3 = _host.Mensagens.Count
+        Using FormataParaArquivo(documento)
+            Evento(tela, "sbbButtonBar_Imprime")
+        End Using
+        Assert.Contains(Msgs(antes3), {"", SEM_IMPRESSORA})
+        Assert.Equal(MODELO, File.ReadAllBytes(documento))
+        Assert.Equal("S", Sql("SELECT inDocumentosEmitidos FROM Envio WHERE cdEnvio = 9702"))
         FechaTela(DirectCast(tela, Form))
     End Sub
 
@@ -355,7 +377,7 @@ Public Class TorravoPCIntegracoesCustasTests
                                          confirma.Focus()
                                          Application.DoEvents()
                                          confirma.PerformClick()
-                                     ElseIf CStr(Membro(f, "cmdCancelaProcesso").Caption) = "&Fecha" Then
+                                     ElseIf CStr(Membro(f, "cmdCancelaProcesso").Caption) = "&Fecha" AndAlso CStr(f.Tag) = "ESCONDER" Then
                                          DirectCast(Membro(f, "cmdCancelaProcesso"), Button).PerformClick()
                                      End If
                                  End Sub
