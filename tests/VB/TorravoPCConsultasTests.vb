@@ -227,6 +227,43 @@ Friend Module TorravoPCApoioConsultas
         TorravoPCSessao.Espera(Function() proximo.Focused, 2)
     End Sub
 
+    ''' <summary>
+    ''' Answers LannoLia's formatting window while a document is emitted: its configuration sends the output to the file
+    ''' given only (as the window offers it; with none, as the program gives it), and the window is closed when the
+    ''' document is done (or after 10 s).
+    ''' </summary>
+    Public Function FormataParaArquivo(arquivo As String) As Timer
+        Dim relogio As New Timer With {.Interval = 100}
+        Dim vezes As Integer = 0
+        AddHandler relogio.Tick, Sub()
+                                     Dim f = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(x) x.GetType().Name = "frmImpressaoFormatacaoDocumento" AndAlso x.Visible)
+                                     vezes = If(f Is Nothing, 0, vezes + 1)
+                                     If f Is Nothing Then Return
+                                     Dim confirma = DirectCast(Membro(f, "cmdConfirma"), Button)
+                                     If vezes > 100 Then
+                                         f.Close()
+                                     ElseIf confirma.Visible Then
+                                         If arquivo IsNot Nothing Then
+                                             Membro(f, "chkDestinoVideo").Value = 0
+                                             Membro(f, "chkDestinoArquivo").Value = 1
+                                             Membro(f, "msknmArquivoSaida").Text = arquivo
+                                         End If
+                                         If Form.ActiveForm IsNot f Then
+                                             Using p = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("xdotool", "windowfocus --sync " & f.Handle.ToInt64()) With {.UseShellExecute = False})
+                                                 p.WaitForExit(5000)
+                                             End Using
+                                         End If
+                                         confirma.Focus()
+                                         Application.DoEvents()
+                                         confirma.PerformClick()
+                                     ElseIf CStr(Membro(f, "cmdCancelaProcesso").Caption) = "&Fecha" AndAlso CStr(f.Tag) = "ESCONDER" Then
+                                         DirectCast(Membro(f, "cmdCancelaProcesso"), Button).PerformClick()
+                                     End If
+                                 End Sub
+        relogio.Start()
+        Return relogio
+    End Function
+
 End Module
 
 ''' <summary>

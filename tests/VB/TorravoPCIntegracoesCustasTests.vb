@@ -353,39 +353,6 @@ Public Class TorravoPCIntegracoesCustasTests
     End Function
 
     ''' <summary>
-    ''' Answers LannoLia's formatting window while a document is emitted: its configuration sends the output to the file
-    ''' given only (as the window offers it; with none, as the program gives it), and the window is closed when the
-    ''' document is done (or after 10 s).
-    ''' </summary>
-    Private Shared Function FormataParaArquivo(arquivo As String) As Timer
-        Dim relogio As New Timer With {.Interval = 100}
-        Dim vezes As Integer = 0
-        AddHandler relogio.Tick, Sub()
-                                     Dim f = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(x) x.GetType().Name = "frmImpressaoFormatacaoDocumento" AndAlso x.Visible)
-                                     vezes = If(f Is Nothing, 0, vezes + 1)
-                                     If f Is Nothing Then Return
-                                     Dim confirma = DirectCast(Membro(f, "cmdConfirma"), Button)
-                                     If vezes > 100 Then
-                                         f.Close()
-                                     ElseIf confirma.Visible Then
-                                         If arquivo IsNot Nothing Then
-                                             Membro(f, "chkDestinoVideo").Value = 0
-                                             Membro(f, "chkDestinoArquivo").Value = 1
-                                             Membro(f, "msknmArquivoSaida").Text = arquivo
-                                         End If
-                                         Foca(f)
-                                         confirma.Focus()
-                                         Application.DoEvents()
-                                         confirma.PerformClick()
-                                     ElseIf CStr(Membro(f, "cmdCancelaProcesso").Caption) = "&Fecha" AndAlso CStr(f.Tag) = "ESCONDER" Then
-                                         DirectCast(Membro(f, "cmdCancelaProcesso"), Button).PerformClick()
-                                     End If
-                                 End Sub
-        relogio.Start()
-        Return relogio
-    End Function
-
-    ''' <summary>
     ''' Documento Formatado (Impressão de Documentos Formatados) of processo 9722: a type of form must be one of the
     ''' formatting's types (below 5) and the first processo not above the last (the program's messages); the document is
     ''' formatted from its model to the file that the formatting window is given. Gera makes the intermediate petition.

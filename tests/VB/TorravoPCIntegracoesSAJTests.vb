@@ -31,6 +31,8 @@ Public Class TorravoPCIntegracoesSAJTests
     Private ParametrosAntes As Dictionary(Of String, Object)
     Private ParametrosSAJAntes As New Dictionary(Of String, Object)
     Private ReadOnly Contexto As Threading.SynchronizationContext
+    ''' <summary>Answers the document formatting's window while the test runs (FormataParaArquivo).</summary>
+    Private Formatacao As Timer
 
     Public Sub New(substitutos As SubstitutosIntegracoes)
         Me.Substitutos = substitutos
@@ -53,7 +55,7 @@ Public Class TorravoPCIntegracoesSAJTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        Relogios.ForEach(Sub(r) r.Dispose())
+        Formatacao?.Dispose()
         Try
             Limpa()
             If ParametrosAntes IsNot Nothing Then RestauraParametroSistema(ParametrosAntes)
@@ -201,42 +203,6 @@ Public Class TorravoPCIntegracoesSAJTests
     End Function
 
     ''' <summary>
-    ''' Answers the modal window of that type each time it shows while the test runs: acao runs on it from the message
-    ''' loop (the window shown blocks the call that shows it). One still showing after 10 s is closed, so that none
-    ''' is left waiting.
-    ''' </summary>
-    Private Sub AoAbrir(nome As String, acao As Action(Of Form))
-        Dim relogio As New Timer With {.Interval = 100}
-        Dim vezes As Integer = 0
-        AddHandler relogio.Tick, Sub()
-                                     Dim f = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(x) x.GetType().Name = nome AndAlso x.Visible)
-                                     vezes = If(f Is Nothing, 0, vezes + 1)
-                                     If vezes > 100 Then
-                                         f.Close()
-                                     ElseIf f IsNot Nothing Then
-                                         acao(f)
-                                     End If
-                                 End Sub
-        Relogios.Add(relogio)
-        relogio.Start()
-    End Sub
-
-    Private ReadOnly Relogios As New List(Of Timer)
-
-    ''' <summary>Clicks a button of a modal window as the mouse does: the window gets the X input focus, the button the focus.</summary>
-    Private Shared Sub Aperta(janela As Form, nome As String)
-        If Form.ActiveForm IsNot janela Then
-            Using p = Process.Start(New ProcessStartInfo("xdotool", "windowfocus --sync " & janela.Handle.ToInt64()) With {.UseShellExecute = False})
-                p.WaitForExit(5000)
-            End Using
-        End If
-        Dim botao = DirectCast(Membro(janela, nome), Button)
-        botao.Focus()
-        Application.DoEvents()
-        botao.PerformClick()
-    End Sub
-
-    ''' <summary>
     ''' Integra Processos SAJ: lists the processos of the operation (Processos tab), ticks them all and integrates them;
     ''' the messages given.
     ''' </summary>
@@ -265,13 +231,7 @@ Public Class TorravoPCIntegracoesSAJTests
     <Fact>
     Public Sub PeticaoInicialEnviadaAoSAJ()
         ' The petition is formatted to its file (Arquivo), as the print window offers it, and the window closed when done.
-        AoAbrir("frmImpressaoFormatacaoDocumento", Sub(f)
-                                                      If DirectCast(Membro(f, "cmdConfirma"), Control).Visible Then
-                                                          Aperta(f, "cmdConfirma")
-                                                      ElseIf CStr(Membro(f, "cmdCancelaProcesso").Caption) = "&Fecha" Then
-                                                          DirectCast(Membro(f, "cmdCancelaProcesso"), Button).PerformClick()
-                                                      End If
-                                                  End Sub)
+        Formatacao = FormataParaArquivo(Nothing)
         ' With the SAJ out of reach the petition fails: the inconsistency is kept and the processo, flagged rejected
         ' (shipment 9601), stays to be sent again.
         Substitutos.ParaSAJ()
