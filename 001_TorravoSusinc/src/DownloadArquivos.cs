@@ -1,5 +1,6 @@
 using System;
 using System.IO;
+using System.Linq;
 
 namespace Torravo.Susinc
 {
@@ -22,7 +23,8 @@ namespace Torravo.Susinc
                 if (!Directory.Exists(origem))
                     return;
 
-                foreach (FileInfo info in new DirectoryInfo(origem).EnumerateFiles("*.exe", SearchOption.AllDirectories))
+                foreach (FileInfo info in new DirectoryInfo(origem).EnumerateFiles("*", SearchOption.AllDirectories)
+                    .Where(f => f.Extension.Equals(".exe", StringComparison.OrdinalIgnoreCase)))
                 {
                     FileInfo dest = new FileInfo(Path.Combine(Util.DownloadsDir, info.Name));
                     if (dest.Exists && dest.LastWriteTime == info.LastWriteTime && dest.Length == info.Length)

@@ -180,7 +180,8 @@ namespace Torravo.Susinc
                 if (Directory.Exists(origem))
                 {
                     DirectoryInfo dir = new DirectoryInfo(origem);
-                    FileInfo[] files = dir.EnumerateFiles("*.exe", SearchOption.AllDirectories).OrderByDescending(f => f.LastWriteTime).ToArray();
+                    FileInfo[] files = dir.EnumerateFiles("*", SearchOption.AllDirectories)
+                        .Where(f => f.Extension.Equals(".exe", StringComparison.OrdinalIgnoreCase)).OrderByDescending(f => f.LastWriteTime).ToArray();
 
                     foreach (FileInfo info in files)
                     {

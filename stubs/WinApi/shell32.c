@@ -1,7 +1,8 @@
-/* stubs/WinApi: shell32 (ShellExecute opens a file or address with xdg-open; the user's special folders), secur32
-   (GetUserNameEx: COMPUTER\user) and iphlpapi (GetIpAddrTable: this machine's IPv4 addresses) for 026 and 019. */
+/* stubs/WinApi: shell32 (ShellExecute opens a file or address with xdg-open; the user's special folders and Downloads),
+   secur32 (GetUserNameEx: COMPUTER\user) and iphlpapi (GetIpAddrTable: this machine's IPv4 addresses) for 026, 019, 001. */
 #include "winapi.h"
 #include <arpa/inet.h>
+#include <iconv.h>
 #include <ifaddrs.h>
 #include <net/if.h>
 #include <pwd.h>
@@ -40,6 +41,36 @@ int SHGetSpecialFolderPathA(int hwnd, char *buf, int csidl, int create)
             if (create) mkdir(path, 0777);
             return wa_put(buf, 260, path), 1;
         }
+    return 0;
+}
+
+/* FOLDERID_Downloads only: XDG_DOWNLOAD_DIR of user-dirs.dirs, else ~/Downloads, made when missing (a Windows profile
+   has it). *path is UTF-16 from malloc: the caller frees it with CoTaskMemFree, which is free() under Mono. */
+int SHGetKnownFolderPath(const unsigned char *id, unsigned flags, void *token, char **path)
+{
+    static const unsigned char downloads[16] = { 0x90, 0xE2, 0x4D, 0x37, 0x3F, 0x12, 0x65, 0x45,
+                                                 0x91, 0x64, 0x39, 0xC4, 0x92, 0x5E, 0x46, 0x7B };
+    const char *home = getenv("HOME") ? getenv("HOME") : "", *cfg = getenv("XDG_CONFIG_HOME");
+    char dir[PATH_MAX], line[PATH_MAX], *v = line + 18, *in = dir, *out;
+    size_t nin, nout;
+    FILE *f;
+    *path = NULL;
+    if (memcmp(id, downloads, 16)) return 0x80070057;                               /* E_INVALIDARG */
+    snprintf(dir, sizeof dir, "%s/Downloads", home);
+    snprintf(line, sizeof line, "%s%s/user-dirs.dirs", cfg ? cfg : home, cfg ? "" : "/.config");
+    for (f = fopen(line, "r"); f && fgets(line, sizeof line, f); )
+        if (!strncmp(line, "XDG_DOWNLOAD_DIR=\"", 18) && strchr(v, '"')) {
+            int h = !strncmp(v, "$HOME", 5);
+            *strchr(v, '"') = 0;
+            snprintf(dir, sizeof dir, "%s%s", h ? home : "", v + 5 * h);
+        }
+    if (f) fclose(f);
+    mkdir(dir, 0777);
+    iconv_t cd = iconv_open("UTF-16LE", "UTF-8");
+    nin = strlen(dir) + 1, nout = 2 * nin;
+    out = *path = malloc(nout);
+    iconv(cd, &in, &nin, &out, &nout);
+    iconv_close(cd);
     return 0;
 }
 

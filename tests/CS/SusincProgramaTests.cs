@@ -1,4 +1,5 @@
 using System;
+using System.Diagnostics;
 using System.IO;
 using System.Linq;
 using System.Reflection;
@@ -139,6 +140,40 @@ namespace Tests.CS
             Assert.Equal("do servidor", File.ReadAllText(Path.Combine(loc, "novo.ini")));
             Assert.Equal("do servidor", File.ReadAllText(Path.Combine(loc, "mudou.txt")));
             Assert.Equal("local", File.ReadAllText(Path.Combine(loc, "so_local.txt")));
+        }
+
+        [Fact]
+        public void SincronizaRunsAnInstallerNamedInCapitals()
+        {
+            string servidor = Pasta("instalador", "servidor");
+            string instalador = Path.Combine(servidor, "SUREINST.EXE");
+            File.WriteAllText(instalador, "#!/bin/sh\necho \"$@\" > \"$0.txt\"\n");
+            Process.Start("chmod", "+x " + instalador).WaitForExit();
+
+            Atualizador("/c", "/pastalocal:" + Pasta("instalador", "local"), "/pastaservidor:" + servidor, "/pastainstaladores:",
+                "/autenticar:false");
+            Atualizador("/s");
+
+            Assert.Equal("/S\n", File.ReadAllText(instalador + ".txt"));
+        }
+
+        [Fact]
+        public void TransfereCopiesTheInstallersToTheDownloadsFolder()
+        {
+            string downloads = Pasta("transfere", "Downloads");
+            File.WriteAllText(Path.Combine(Pasta("transfere", "config"), "user-dirs.dirs"), "XDG_DOWNLOAD_DIR=\"" + downloads + "\"\n");
+            File.WriteAllText(Path.Combine(Pasta("transfere", "servidor", "SIS"), "COMPONENTES.EXE"), "kit");
+            Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", Pasta("transfere", "config"));
+            try
+            {
+                Atualizador("/c", "/pastaservidor:" + Pasta("transfere", "servidor"), "/pastainstaladores:", "/autenticar:false");
+                Atualizador("/t");
+            }
+            finally
+            {
+                Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", null);
+            }
+            Assert.Equal("kit", File.ReadAllText(Path.Combine(downloads, "COMPONENTES.EXE")));
         }
     }
 }
