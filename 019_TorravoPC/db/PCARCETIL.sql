@@ -967,7 +967,7 @@ GO
 CREATE TABLE TipoArquivo (
     cdArquivo   SMALLINT    NOT NULL PRIMARY KEY,
     dsArquivo   VARCHAR(15) NOT NULL,
-    dsExtensao  VARCHAR(3)  NOT NULL
+    dsExtensao  VARCHAR(4)  NOT NULL
 )
 GO
 

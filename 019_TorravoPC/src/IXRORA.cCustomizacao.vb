@@ -350,8 +350,13 @@ Partial Class frmCustomizacao
         On Error GoTo TrataErro
 
         ' Called before the parameter object is filled. It takes the code typed in the field and
-        ' True, while the load path passes the id and False.
-        modPCPROJET.funRetornaNomeMotivoGRERJAusente(mskTJEMotivoAusenteGRERJ.Text, True, locIdMotivoGRERJAusente)
+        ' True, while the load path passes the id and False. A blank or zero code, which the field's
+        ' Leave lets pass, is no motive.
+        If Val(mskTJEMotivoAusenteGRERJ.Text) = 0 Then
+            locIdMotivoGRERJAusente = 0
+        Else
+            modPCPROJET.funRetornaNomeMotivoGRERJAusente(mskTJEMotivoAusenteGRERJ.Text, True, locIdMotivoGRERJAusente)
+        End If
         lobjParametro.subCarregaParametro(chkTJEIntegra.Checked, chkTJEHomologacao.Checked, "", chkTJEIntegraAutomatico.Checked, locTJEcdTipoDocPeticaoInicial, locTJEnrDocumentoPeticaoInicial, locTJEnrSequenciaPeticaoInicial, locTJEcdTipoDocDividaAtiva, locTJEnrDocumentoDividaAtiva, locTJEnrSequenciaDividaAtiva, locIdMotivoGRERJAusente, locTJEcdFasePeticionamentoInicial, locSAJcdFasePeticionamentoIntermediario, locSAJcdFaseIntimacao, cmbTJELocalCertificado.Text, cmbTJENomeLocalCertificado.Text, mskTJENomeCertificado.Text, cmbTJELocalCertificadoPeticao.Text, cmbTJENomeLocalCertificadoPeticao.Text, mskTJENomeCertificadoPeticao.Text, chkTJECertificadoPeticao.Checked, cmbTJELocalCertificadoCDA.Text, cmbTJENomeLocalCertificadoCDA.Text, mskTJENomeCertificadoCDA.Text, chkTJECertificadoCDA.Checked, mskTJETamanhoAnexo.Text)
 
         If lobjParametro.funAtualiza() Then

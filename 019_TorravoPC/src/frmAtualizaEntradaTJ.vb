@@ -712,6 +712,11 @@ subGravaLOGNaoExisteValoresNoSistema_Err:
 
             Loop
 
+            ' Opened for this certidão only.
+            snpPessoa.Close()
+
+            snpDebitoCertidao.Close()
+
             snpCertidao.MoveNext()
 
         Loop
@@ -719,10 +724,6 @@ subGravaLOGNaoExisteValoresNoSistema_Err:
         locRegistro = locRegistro _
                       & "MENSAGEM DE ERRO: " & locMensagem & vbNewLine & vbNewLine
         FilePrintLine6(locArquivoLOG, locRegistro)
-
-        snpPessoa.Close()
-
-        snpDebitoCertidao.Close()
 
         snpCertidao.Close()
 

@@ -75,7 +75,7 @@ Partial Friend Class frmConsultaDocAnexado
         Trim(Mid(locChave, 15, 15))
 
         ' Pega a Extensão do Arquivo a ser executado.
-        locDsExtensao = Trim(Mid(locChave, 30, 3))
+        locDsExtensao = Trim(Mid(locChave, 30, 4))
 
         ' Atualiza o nome completo do Arquivo Selecionado.
         locFileaux = App6.Path & "\Temp" & VB6Methods.Format6(glbCdUsuario, "00000", 0, 0) & "Anexo." & locDsExtensao

@@ -159,6 +159,20 @@ Public Class VB6Form
         If Not IsDisposed Then MyBase.OnShown(e)
     End Sub
 
+    ''' <summary>
+    ''' Mono activates an MDI child twice as it shows: as it turns visible (the parent's ActiveControl becomes the
+    ''' child, whose first control takes the focus), then again at the end of Form.SetVisibleCore unless the form shows
+    ''' without activation; that second time the focus goes to the form and the parent's ActiveControl is set to the
+    ''' child once more, which raises Leave on the child's first control before the user has left it. A child that is
+    ''' already the parent's ActiveControl is not activated again, so its first control keeps the focus.
+    ''' </summary>
+    Protected Overrides ReadOnly Property ShowWithoutActivation As Boolean
+        Get
+            If Type.GetType("Mono.Runtime") IsNot Nothing AndAlso IsMdiChild AndAlso MdiParent.ActiveControl Is Me Then Return True
+            Return MyBase.ShowWithoutActivation
+        End Get
+    End Property
+
     ''' <summary>VB6 Load: the form's Load event runs once, when the form is loaded (by Load6 or when first shown).</summary>
     Public Sub PerformLoad()
         If _loaded Then Return

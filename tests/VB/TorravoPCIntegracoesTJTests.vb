@@ -192,6 +192,27 @@ Public Class TorravoPCIntegracoesTJTests
         FechaTela(tela)
     End Sub
 
+    ''' <summary>The same return with processo 9402 refused while it has no certidão: it is flagged and logged, with no error.</summary>
+    <Fact>
+    Public Sub AtualizaEntradaTJRJRecusaProcessoSemCertidao()
+        Dim envio = GeraEnvio()
+        Dim processo = envio(1).Substring(0, 19) & "09401" & "06051994" & envio(1).Substring(32, 32) & "1994.001.009401-0".PadRight(20) & envio(1).Substring(84)
+        Dim recusado = "2" & "0000009402" & "12041994" & Space(45) & Space(20) & "00000" & "EXECUTADO SEM CERTIDAO"
+        Dim retorno = Path.Combine(Pasta, "retexecfiscal941_9401.txt")
+        File.WriteAllLines(retorno, {envio(0), processo, envio(2), envio(3), recusado, "9000002000001000001"}, Text.Encoding.Default)
+
+        Dim tela As Object = AbreTela("mnuIntegAtualizaProcessos", "frmAtualizaEntradaTJ")
+        tela.mskCaminhoArqImportacao.Text = retorno
+        _host.Resposta = vbNo
+        tela.sbbButtonBar.Buttons("Importa").Execute()
+        TorravoPCSessao.Espera(Function() False, 0)
+        FechaTela(tela)
+        Assert.DoesNotContain(_host.Mensagens, Function(m) m.Contains("<Excecao>"))
+        Assert.Equal("S", Sql("SELECT inRejeitadoTJ FROM Processo WHERE cdProcesso = 9402"))
+        Dim log = Directory.GetFiles(Pasta, "ret" & Today.ToString("ddMMyyyy") & "*.log").Single()
+        Assert.Contains("Código do processo: 9402" & vbNewLine & "MENSAGEM DE ERRO: EXECUTADO SEM CERTIDAO", File.ReadAllText(log, Text.Encoding.Default))
+    End Sub
+
     ''' <summary>
     ''' The TJ's RJ movements (tjrjmov941_001.txt, tab-separated: header, then a record a movement): an inclusion and a
     ''' change of processo 9401's first andamento are applied; a movement of a processo the program lacks is logged.

@@ -621,6 +621,21 @@ Public Class TorravoPCTabelasTests
         Assert.Null(Sql("SELECT dsCompromisso FROM TipoCompromisso WHERE cdTipoCompromisso = 2 AND cdCompromisso = 911"))
     End Sub
 
+    <Fact>
+    Public Sub TipoCompromissoOpensOnTheKindForTheUserToChoose()
+        Sql("DELETE FROM TipoCompromisso WHERE cdTipoCompromisso = 3 AND cdCompromisso = 912")
+        Abre("mnuTipoCompromisso", "frmTipoCompromisso")
+
+        ' The kind keeps the focus until the user leaves it: Intimação picked with the keys, then the event.
+        Assert.True(CBool(tela.cmbTipoCompromisso.Enabled))
+        XDoTool("key Down Down Tab")
+        Assert.Equal("Intimação", tela.cmbTipoCompromisso.Text)
+        Digita(tela.mskcdCompromisso, "912")
+        Digita(tela.mskdsCompromisso, "Intimação de teste")
+        Botao("Grava")
+        Assert.Equal("Intimação de teste", Sql("SELECT dsCompromisso FROM TipoCompromisso WHERE cdTipoCompromisso = 3 AND cdCompromisso = 912"))
+    End Sub
+
     ''' <summary>Chooses the list's item in the combo box and tabs out of it.</summary>
     Private Sub Escolhe(campo As Object, indice As Integer)
         DirectCast(campo, Control).Select()
@@ -789,6 +804,29 @@ Public Class TorravoPCTabelasTests
                 Repoe(guardada.Key, guardada.Value)
             Next
             If municipio Then Sql("DELETE FROM Municipio WHERE cdMunicipio = 9100")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub CustomizacaoSavesTheTJEIntegrationWithoutAMotivoGRERJ()
+        Dim guardadas = {"ParametroSistema", "ParametroFormulario", "PARAMETRO_SISTEMA", "ParametroSAJ"}.ToDictionary(Function(t) t, Function(t) Tabela(t))
+        Sql("DELETE FROM Municipio WHERE cdMunicipio = 9114")
+        Sql("INSERT INTO Municipio (cdMunicipio, nmMunicipio, sgUf) VALUES (9114, @p0, 'RJ')", "Cidade de teste")
+        Try
+            ' The default municipality in RJ shows the TJE integration, whose Motivo GRERJ is left blank.
+            UsaNosParametros("cdMunicipioPadrao", 9114,
+                Sub()
+                    Abre("mnuArqParCustomizacao", "frmCustomizacao")
+                    Assert.Equal("", tela.mskTJEMotivoAusenteGRERJ.Text)
+                    Digita(tela.mskcdProxProcesso, "9171")
+                    Botao("Grava")
+                    Assert.Equal(9171, CInt(Sql("SELECT cdProximoProcesso FROM ParametroSistema")))
+                End Sub)
+        Finally
+            For Each guardada In guardadas
+                Repoe(guardada.Key, guardada.Value)
+            Next
+            Sql("DELETE FROM Municipio WHERE cdMunicipio = 9114")
         End Try
     End Sub
 
@@ -1063,6 +1101,17 @@ Public Class TorravoPCTabelasTests
         Assert.Equal("Texto de teste", Campo("mskdsArquivo").Text)
         Botao("Exclui")
         Assert.Null(Sql("SELECT dsArquivo FROM TipoArquivo WHERE cdArquivo = 93"))
+    End Sub
+
+    <Fact>
+    Public Sub TipoArquivoKeepsAFourLetterExtension()
+        Sql("DELETE FROM TipoArquivo WHERE cdArquivo BETWEEN 92 AND 93")
+        Abre("mnuTipoArquivo", "frmTipoArquivo")
+        Digita(Campo("mskcdArquivo"), "92")
+        Digita(Campo("mskdsArquivo"), "Certidao")
+        Digita(Campo("mskExtensao"), "docx")
+        Botao("Grava")
+        Assert.Equal("DOCX", Sql("SELECT dsExtensao FROM TipoArquivo WHERE cdArquivo = 92"))
     End Sub
 
     Private Shared Function Tabela(nome As String) As DataTable
