@@ -247,11 +247,11 @@ Partial Public Class BravoVex
         End If
     End Sub
 
-    Private Sub UserControl_Click() Handles Me.Click
+    Private Sub UserControl_Click() Handles MyBase.Click
         VB6EventDispatcher.Raise(Me, "Click")
     End Sub
 
-    Private Sub UserControl_DblClick() Handles Me.DblClick
+    Private Sub UserControl_DblClick() Handles MyBase.DblClick
         VB6EventDispatcher.Raise(Me, "DblClick")
     End Sub
 

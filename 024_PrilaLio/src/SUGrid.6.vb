@@ -494,12 +494,12 @@ naoFoiEmborro:
 #End Region
 
 #Region "Eventos do UserControl"
-    Private Sub UserControl_Click() Handles Me.Click
+    Private Sub UserControl_Click() Handles MyBase.Click
         If RowIndex > Rows OrElse Rows = 0 OrElse m_mouseOnSelector = False Then Exit Sub
         zzzRaiseClick(RowIndex, 0, m_mouseButton)
     End Sub
 
-    Private Sub UserControl_DblClick() Handles Me.DblClick
+    Private Sub UserControl_DblClick() Handles MyBase.DblClick
         If RowIndex > Rows OrElse Rows = 0 OrElse m_mouseOnSelector = False Then Exit Sub
         zzzRaiseDblClick(RowIndex, 0, m_mouseButton)
     End Sub

@@ -93,6 +93,10 @@ Public Class PrilaLioControlsTests
             Log.Add("ButtonClick")
         End Sub
 
+        Private Sub mskDtNascimento_Click() Handles mskDtNascimento.Click
+            Log.Add("Click")
+        End Sub
+
         Private Sub xpbMenu_ItemClick(ByRef itm As SoldeMexItem) Handles xpbMenu.ItemClick
             Log.Add("ItemClick " & itm.Key)
         End Sub
@@ -169,6 +173,26 @@ Public Class PrilaLioControlsTests
             f.Dispose()
         End Try
     End Sub
+
+    ''' <summary>
+    ''' A click into the field raises the form's Click once and returns. It runs after Task.Yield, off the runner's own
+    ''' thread: there a Click that raises itself ends the test host (stack overflow) instead of hanging the run.
+    ''' </summary>
+    <Fact>
+    Public Async Function MouseClickIntoBravoVexRaisesItsClickOnce() As Task
+        Await Task.Yield()
+        Dim f As New Tela()
+        Try
+            ShowFocused(f)
+            Dim campo As Control = f.mskDtNascimento.Controls.Find("txtNormal", False).Single()
+            Dim p As System.Drawing.Point = campo.PointToScreen(New System.Drawing.Point(campo.Width \ 2, campo.Height \ 2))
+            XDoTool("mousemove --sync " & p.X & " " & p.Y & " click 1")
+            Assert.Equal({"Click"}, f.Log)
+            Assert.True(f.mskDtNascimento.ContainsFocus)
+        Finally
+            f.Dispose()
+        End Try
+    End Function
 
     <Fact>
     Public Sub ExplorerBarRaisesItemClickForTheClickedLink()
