@@ -677,7 +677,9 @@ Partial Public Class SUButtonBar
 	Protected Sub NotifyDefault(value As Boolean) Implements IButtonControl.NotifyDefault
 	End Sub
 
+	''' <summary>As the form's cancel button the bar gets its Escape here (Form.ProcessDialogKey) and closes the form as its Escape key does.</summary>
 	Public Sub PerformClick() Implements IButtonControl.PerformClick
+		m_parentForm_KeyDown(Me, New KeyEventArgs(Keys.Escape))
 	End Sub
 
 #End Region '"Métodos & Propriedades de Interface"

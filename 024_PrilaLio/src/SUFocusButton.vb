@@ -71,12 +71,30 @@ Public Class SUFocusButton
 
     Protected Overrides Function ProcessMnemonic(ByVal charCode As Char) As Boolean
         ' Mnemonics fire only while Alt is held, so plain letter keys do not click the button.
-        If (Control.ModifierKeys And Keys.Alt) = Keys.Alt Then
+        ' Under Mono an MDI child's Alt keys are looked for from the main window through every open screen (the
+        ' first button with the key takes it, hidden or not): only a button of the screen in use takes it.
+        Dim tela As Form = FindForm()
+        If (Control.ModifierKeys And Keys.Alt) = Keys.Alt AndAlso
+           (tela Is Nothing OrElse Not tela.IsMdiChild OrElse tela.MdiParent.ActiveMdiChild Is tela) Then
             Return MyBase.ProcessMnemonic(charCode)
         End If
 
         Return False
     End Function
+
+    ''' <summary>
+    ''' A click leaves the focus in the field, as the VB6 focusless button did: under Mono the field's Leave would
+    ''' otherwise come after the button's command (a field that Limpa emptied then checked and refused).
+    ''' </summary>
+    Protected Overrides Sub WndProc(ByRef m As Message)
+        Const WM_LBUTTONDOWN As Integer = &H201
+        If m.Msg = WM_LBUTTONDOWN Then SetStyle(ControlStyles.Selectable, False)
+        Try
+            MyBase.WndProc(m)
+        Finally
+            SetStyle(ControlStyles.Selectable, True)
+        End Try
+    End Sub
 
     ''' <summary>
     ''' Hidden, unserialized aliases kept for the legacy property names.

@@ -66,7 +66,6 @@ Public MustInherit Class VB6ControlWrapper
     End Sub
 
     Private Sub Wrapped_MouseDown(sender As Object, e As MouseEventArgs)
-        VB6ControlSupport.RaiseMouse(_wrapped, "MouseDown", e)
         RaiseMouse("MouseDown", e)
     End Sub
 

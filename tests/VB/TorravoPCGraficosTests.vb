@@ -125,6 +125,50 @@ Public Class TorravoPCGraficosTests
         Assert.Equal("Sucumbência Prevista X Realizada no Período de 01/03/1993 a 31/03/1993 | SUCUMBÊMCIA CALCULADA=600 | SUCUMBÊMCIA RECEBIDA=200", pontos)
     End Sub
 
+    ''' <summary>
+    ''' The chart window (frmGraficoInterno): a click on the Pizza button of its style toolbar redraws the chart as a pie,
+    ''' with no error, and Escape closes the window (its button bar is the form's cancel button).
+    ''' </summary>
+    <Fact>
+    Public Sub GraficoEstiloEEscape()
+        Dim tela As Object = AbreTela("mnuProcessosPorArea", "frmGProcessosPorArea")
+        tela.mskDtInicio.Text = PERIODO_INICIO
+        tela.mskdtFim.Text = "15/03/1993"
+        tela.chTodos.Value = 1
+        Dim tipo As String = "", passo As Integer = 0
+        Dim relogio As New Timer With {.Interval = 300}
+        AddHandler relogio.Tick,
+            Sub()
+                Dim janela = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "frmGraficoInterno" AndAlso f.Visible)
+                If janela Is Nothing Then Return
+                passo += 1
+                If passo = 1 Then
+                    ' The new window gets the X focus, as a window manager gives it.
+                    Dim pizza As ToolStripButton = Membro(janela, "tlbTipoGrafico_Button12")
+                    Dim ponto = pizza.Owner.PointToScreen(New Drawing.Point(pizza.Bounds.X + pizza.Width \ 2, pizza.Bounds.Y + pizza.Height \ 2))
+                    Xdotool("windowfocus --sync " & janela.Handle.ToInt64() & " mousemove --sync " & ponto.X & " " & ponto.Y & " click 1")
+                ElseIf passo = 2 Then
+                    tipo = DirectCast(Membro(janela, "grpPadrao_Control"), Chart).Series(0).ChartType.ToString()
+                    Xdotool("key Escape")
+                ElseIf passo = 10 Then
+                    janela.Close()
+                End If
+            End Sub
+        relogio.Start()
+        Botao(tela, "Gráfico")
+        TorravoPCSessao.Espera(Function() passo >= 2 AndAlso Not Application.OpenForms.Cast(Of Form)().Any(Function(f) f.GetType().Name = "frmGraficoInterno" AndAlso f.Visible), 15)
+        relogio.Dispose()
+        Assert.Equal("", String.Join(" | ", TorravoPCSessao.Falhas.Select(Function(x) x.Message)))
+        Assert.Equal("Pie", tipo)
+        Assert.True(passo < 10, "Escape não fechou a janela do gráfico")
+    End Sub
+
+    Private Shared Sub Xdotool(argumentos As String)
+        Using p = Process.Start(New ProcessStartInfo("xdotool", argumentos) With {.UseShellExecute = False})
+            p.WaitForExit(5000)
+        End Using
+    End Sub
+
     ''' <summary>Presses a button of a screen's button bar (SUButtonBar runs it once the focus has left the field).</summary>
     Private Shared Sub Botao(tela As Object, nome As String)
         tela.sbbButtonBar.Buttons(nome).Execute()

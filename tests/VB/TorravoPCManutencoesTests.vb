@@ -17,13 +17,16 @@ Public Class TorravoPCManutencoesTests
     Private _parametroInserido As Boolean
     Private _usuarioPessoas As String = ""
     Private _proximoProcesso As Object
+    Private ReadOnly _teclas As New TorravoPCTabelasTests.Teclado
 
     Public Sub New()
         Prepara()
         TorravoPCSessao.Abre()
+        Application.AddMessageFilter(_teclas)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        Application.RemoveMessageFilter(_teclas)
         modTALMERIA.glbInformouSenha = False
         TorravoPCSessao.Fecha()
         Limpa()
@@ -37,7 +40,9 @@ Public Class TorravoPCManutencoesTests
         End If
     End Sub
 
-    Private Shared Function Abre(menu As String, nome As String) As Object
+    ''' <summary>Opens a screen from the menu; grande: the main window first fills the screen, so the whole screen shows.</summary>
+    Private Shared Function Abre(menu As String, nome As String, Optional grande As Boolean = False) As Object
+        If grande Then DirectCast(TorravoPCSessao.Principal, Form).SetBounds(0, 0, 1280, 1000)
         Dim opcao As ToolStripMenuItem = CallByName(TorravoPCSessao.Principal, menu, CallType.Get)
         opcao.PerformClick()
         Dim tela As Form = Nothing
@@ -56,6 +61,14 @@ Public Class TorravoPCManutencoesTests
         End Using
         TorravoPCSessao.Espera(Function() Form.ActiveForm IsNot Nothing, 2)
         TorravoPCSessao.Espera(Function() False, 0)
+    End Sub
+
+    ''' <summary>Keys or clicks through the X server (xdotool), as the user gives them; the screens then run their events.</summary>
+    Private Shared Sub Tecla(argumentos As String)
+        Using p = Process.Start(New ProcessStartInfo("xdotool", argumentos) With {.UseShellExecute = False})
+            TorravoPCSessao.Espera(Function() p.HasExited, 10)
+        End Using
+        TorravoPCSessao.Espera(Function() False, 1)
     End Sub
 
     Private Shared Function Sql(comando As String) As Object
@@ -385,6 +398,40 @@ Public Class TorravoPCManutencoesTests
         Botao(tela, "Exclui")
         Assert.Equal(0, CInt(Sql("SELECT COUNT(*) FROM Pessoa WHERE cdPessoa = 9204")) + CInt(Sql("SELECT COUNT(*) FROM Endereco WHERE cdPessoa = 9204")) + CInt(Sql("SELECT COUNT(*) FROM Advogado WHERE cdPessoa = 9204")))
         Fecha(tela)
+    End Sub
+
+    ''' <summary>
+    ''' Limpa after a refused delete (Alt+E, the focus still in Nome) gives the screen back as it opens: a click on Limpa leaves
+    ''' the focus in the field, so the emptied Nome is not checked after it and Código stays open for the next pessoa.
+    ''' </summary>
+    <Fact>
+    Public Sub PessoaLimpaAposExclusaoRecusada()
+        Dim tela As Object = Abre("mnuManPessoas", "frmPessoa", True)
+        Tecla("type 9201")
+        Tecla("key Tab")
+        Assert.Equal("Reu Manutencoes", CStr(tela.msknmPessoa.Text))
+        Tecla("key alt+e")
+        Assert.Equal("Confirma a exclusão? | Não é permitida a exclusão. Existem processos cadastrados para esta pessoa!", Msgs())
+        Dim limpa As Control = DirectCast(tela.sbbButtonBar, Control).Controls.OfType(Of PrilaLio.SUFocusButton)().First(Function(b) b.AccessibleName = "Limpa")
+        Dim ponto = limpa.PointToScreen(New Drawing.Point(limpa.Width \ 2, limpa.Height \ 2))
+        Tecla("mousemove --sync " & ponto.X & " " & ponto.Y & " click 1")
+        Assert.True(CBool(tela.mskcdPessoa.Enabled))
+        Assert.Same(tela.mskcdPessoa, DirectCast(tela, Form).ActiveControl)
+        Fecha(tela)
+    End Sub
+
+    ''' <summary>An access key goes to the screen in use: Alt+L on Pessoa, with Processo open behind it, clears Pessoa.</summary>
+    <Fact>
+    Public Sub TeclaDeAcessoDaTelaEmUso()
+        Dim processo As Object = Abre("mnuManProcessos", "frmProcesso")
+        Dim tela As Object = Abre("mnuManPessoas", "frmPessoa")
+        Tecla("type 9201")
+        Tecla("key Tab")
+        Assert.Equal("Reu Manutencoes", CStr(tela.msknmPessoa.Text))
+        Tecla("key alt+l")
+        Assert.Equal("", CStr(tela.msknmPessoa.Text))
+        Fecha(tela)
+        Fecha(processo)
     End Sub
 
     <Fact>
