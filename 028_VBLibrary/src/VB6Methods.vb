@@ -367,7 +367,13 @@ Partial Public Module VB6Methods
             t = VB6Utils.TypesWithProgID.GetValue(progId, Nothing)
         End If
         If t IsNot Nothing Then Return Activator.CreateInstance(t)
-        Return CreateObject(progId, serverName)
+        Try
+            Return CreateObject(progId, serverName)
+        Catch ex As Exception
+            ' Where no class fits the ProgId, Mono's CreateObject raises 5; VB raises 429, which the callers test for.
+            If Err.Number = 5 Then Err.Raise(429, , ex.Message)
+            Throw
+        End Try
     End Function
 
     Private s_dbEngine As DAODBEngine

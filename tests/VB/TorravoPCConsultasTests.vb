@@ -18,17 +18,10 @@ Friend Module TorravoPCApoioConsultas
 
     ''' <summary>
     ''' The session's host, that also keeps the program's error reports (supTrataErro) among the messages instead of
-    ''' showing the error window; with Desktop False it is the program's host without a desktop (spreadsheets through
-    ''' EPPlus into the reports folder, as on this machine, which has neither Excel nor a printer).
+    ''' showing the error window.
     ''' </summary>
     Public Class HostDosTestes
         Inherits TorravoPCSessao.Host
-
-        Public Desktop As Boolean = True
-
-        Public Overrides Function supAmbienteDesktop() As Boolean
-            Return Desktop
-        End Function
 
         Public Overrides Function supTrataErro(parErr As Object) As Boolean
             Mensagens.Add("ERRO: " & CStr(parErr.Description))
@@ -264,6 +257,39 @@ Friend Module TorravoPCApoioConsultas
         Return relogio
     End Function
 
+    ''' <summary>Clicks a control through the X server, as the user's mouse does (its window gets the input focus first).</summary>
+    Public Sub ClicaX(c As Control)
+        Dim p As System.Drawing.Point = c.PointToScreen(New System.Drawing.Point(c.Width \ 2, c.Height \ 2))
+        Using x = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("xdotool", $"windowfocus --sync {c.FindForm().Handle.ToInt64()} mousemove --sync {p.X} {p.Y} click 1") With {.UseShellExecute = False})
+            TorravoPCSessao.Espera(Function() x.HasExited, 5)
+        End Using
+        TorravoPCSessao.Espera(Function() False, 0)
+    End Sub
+
+    ''' <summary>
+    ''' Prints a screen's spreadsheet report on the desktop, with the printer set up as README's "Start the programs" says:
+    ''' Imprime, then in the report's settings (frmConfiguracoesRelatorioXLS) the output (0 vídeo, 1 impressora, 2 arquivo),
+    ''' the express generation (EPPlus; Excel without it) where the output offers it, and OK.
+    ''' </summary>
+    Public Sub ImprimePlanilha(tela As Object, saida As Integer, expressa As Boolean)
+        Dim relogio As New Timer With {.Interval = 100}
+        AddHandler relogio.Tick, Sub()
+                                     Dim d As Object = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.GetType().Name = "frmConfiguracoesRelatorioXLS" AndAlso f.Visible)
+                                     If d Is Nothing Then Return
+                                     relogio.Stop()
+                                     ClicaX(d.optSaida(saida))
+                                     If d.chkGeracaoAlternativa.Enabled AndAlso CBool(d.chkGeracaoAlternativa.Checked) <> expressa Then ClicaX(d.chkGeracaoAlternativa)
+                                     ClicaX(d.cmdOK)
+                                 End Sub
+        relogio.Start()
+        Try
+            tela.sbbButtonBar.Buttons("Imprime").Execute()
+            TorravoPCSessao.Espera(Function() False, 0)
+        Finally
+            relogio.Dispose()
+        End Try
+    End Sub
+
 End Module
 
 ''' <summary>
@@ -292,7 +318,6 @@ Public Class TorravoPCConsultasTests
 
     <Fact>
     Public Sub ConsultaDeProcessos()
-        Dim host = DirectCast(TorravoPCSessao.Sessao, HostDosTestes)
         Dim tela As Object = AbreTela("mnuConProcesso", "frmConsultaProcessos")
         Dim antes As Integer = TorravoPCSessao.Mensagens.Count
 
@@ -338,9 +363,7 @@ Public Class TorravoPCConsultasTests
         Assert.Equal(1, CInt(tela.chkProcessosFavoritos.Value))
 
         ' The print writes the shown processo's record to a spreadsheet.
-        host.Desktop = False
-        Botao(tela, "Imprime")
-        host.Desktop = True
+        ImprimePlanilha(tela, 2, True)
         Assert.True(Msgs(antes) = "", Msgs(antes))
         Dim linhas = Planilha(modSUEXCEL.glbNomeDoArquivo)
         Assert.Equal("Prontuário do Processo", linhas(0)(0))

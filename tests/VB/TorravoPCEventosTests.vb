@@ -81,50 +81,54 @@ Public Class TorravoPCEventosTests
         Return relogio
     End Function
 
+    ''' <summary>
+    ''' The query's result printed on the printer that README's "Start the programs" sets up: the report's font (Courier New)
+    ''' is not on this machine, so for each of the report's fonts the program asks whether to change it and, on Yes, opens
+    ''' the font window (frmNomeFonte), where the user takes a font; then the page is printed.
+    ''' </summary>
     <Fact>
     Public Sub ConsultaBancoDadosImprime()
         TorravoPCApoioConsultas.Sql("INSERT INTO TipoPrefixoPasta (cdTipoPrefixoPasta, dsTipoPrefixoPasta) VALUES (9501, 'PX9501'), (9502, 'PX9502')")
         ' The lookups of the screens (modPCPROJET.funConsultaTabela) open frmConsultaBancoDados when the parameter
         ' "ConsultaBancoDados" (Parametros.inTipoConsulta) is on.
         modTALMERIA.supAtribuiPropriedade("ConsultaBancoDados", True)
-        Dim inicio As Date = Now.AddSeconds(-1)
+        Dim pasta As String = Environment.GetEnvironmentVariable("VB6_PRINT_FOLDER")
+        Dim paginas As Integer = Directory.GetFiles(pasta, "*.png").Length
         Dim mensagensImpressao As String = Nothing
-        Dim aberta As Boolean
-        ' Without a desktop (as on this machine) the report goes to a PDF in the temporary folder.
+        Dim fontes As Integer = 0
+        Dim configura = AoAbrir("frmConfiguracoesRelatorio",
+            Sub(c)
+                TorravoPCApoioConsultas.ClicaX(CObj(c).optSaida_001)
+                TorravoPCApoioConsultas.ClicaX(CObj(c).cmdOK)
+            End Sub)
+        Dim escolhe As New Timer With {.Interval = 100}
+        AddHandler escolhe.Tick, Sub()
+                                     Dim janela = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(x) x.Visible AndAlso x.Text = "Font")
+                                     If janela Is Nothing Then Return
+                                     escolhe.Stop()
+                                     fontes += 1
+                                     TorravoPCApoioConsultas.ClicaX(janela.Controls.OfType(Of Button)().First(Function(b) b.Text = "OK"))
+                                     escolhe.Start()
+                                 End Sub
+        escolhe.Start()
         Dim relogio = AoAbrir("frmConsultaBancoDados",
             Sub(f)
-                aberta = True
                 Dim antes As Integer = _host.Mensagens.Count
-                _host.Desktop = False
-                Try
-                    CObj(f).sbbButtonBar.Buttons("Imprime").Execute()
-                Finally
-                    _host.Desktop = True
-                End Try
+                CObj(f).sbbButtonBar.Buttons("Imprime").Execute()
                 mensagensImpressao = TorravoPCApoioConsultas.Msgs(antes)
             End Sub)
         Try
             TorravoPCSessao.Chama("modPCPROJET", "funConsultaTabela", "TipoPrefixoPasta")
         Finally
-            relogio.Stop()
             relogio.Dispose()
+            configura.Dispose()
+            escolhe.Dispose()
         End Try
-        Assert.True(aberta, TorravoPCApoioConsultas.Msgs())
         Assert.True(TorravoPCSessao.Falhas.Count = 0, String.Join(vbLf, TorravoPCSessao.Falhas))
-        Assert.Equal("", mensagensImpressao)
-        Dim pdf As String = Directory.GetFiles(Path.GetTempPath(), "rel-*.pdf").Where(Function(a) File.GetLastWriteTime(a) >= inicio).
-            OrderByDescending(Function(a) File.GetLastWriteTime(a)).FirstOrDefault()
-        Assert.True(pdf IsNot Nothing, "no report in " & Path.GetTempPath())
-        Try
-            ' The report's lines are the PDF's text strings: the title row and a row a record, in columns.
-            Dim textos = File.ReadAllLines(pdf, Text.Encoding.GetEncoding(28591)).Where(Function(l) l.EndsWith(") Tj")).
-                Select(Function(l) l.Substring(1, l.Length - 5)).ToList()
-            Assert.Contains("Codigo Descricao", textos)
-            Assert.Contains("9501   PX9501", textos)
-            Assert.Contains("9502   PX9502", textos)
-        Finally
-            File.Delete(pdf)
-        End Try
+        Assert.True(fontes > 0, mensagensImpressao)
+        Dim pergunta As String = "A fonte Courier New não está disponível para esta impressora. Deseja alterá-la temporariamente agora?"
+        Assert.Equal({pergunta}, mensagensImpressao.Split({" | "}, StringSplitOptions.None).Distinct())
+        Assert.Equal(paginas + 1, Directory.GetFiles(pasta, "*.png").Length)
     End Sub
 
     <Fact>

@@ -5,7 +5,8 @@ Imports Xunit
 ''' <summary>
 ''' The Relatórios of 019's main window behind the licence check (TorravoPCSessao), on rows the test saves (codes
 ''' 9300-9399, TorravoPCApoioConsultas): each report, with filters that take the test's rows, writes its spreadsheet
-''' through LannoLia's supXLS* (EPPlus: the host without a desktop, as on this machine), and the rows are read back.
+''' through LannoLia's supXLS* (on the desktop, with the printer set up as README's "Start the programs" says), and the
+''' rows are read back.
 ''' </summary>
 Public Class TorravoPCRelatoriosTests
     Implements IDisposable
@@ -51,20 +52,21 @@ Public Class TorravoPCRelatoriosTests
         Return Msgs(antes)
     End Function
 
-    ''' <summary>Prints the report of the screen (its button bar's Imprime) and returns the rows of its spreadsheet.</summary>
+    ''' <summary>
+    ''' Prints the report of the screen (its button bar's Imprime) to a file, generated expressly (EPPlus), and returns the
+    ''' rows of its spreadsheet, whose file then goes (the next print would ask whether to make it anew).
+    ''' </summary>
     Private Function Imprime(tela As Object) As List(Of String())
         Dim antes As Integer = _host.Mensagens.Count
         modSUEXCEL.glbNomeDoArquivo = ""
-        _host.Desktop = False
-        Try
-            tela.sbbButtonBar.Buttons("Imprime").Execute()
-            TorravoPCSessao.Espera(Function() False, 0)
-        Finally
-            _host.Desktop = True
-        End Try
+        ImprimePlanilha(tela, 2, True)
         Assert.True(Msgs(antes) = "", Msgs(antes))
         Assert.True(IO.File.Exists(modSUEXCEL.glbNomeDoArquivo), "no spreadsheet: " & modSUEXCEL.glbNomeDoArquivo)
-        Return Planilha(modSUEXCEL.glbNomeDoArquivo)
+        Try
+            Return Planilha(modSUEXCEL.glbNomeDoArquivo)
+        Finally
+            IO.File.Delete(modSUEXCEL.glbNomeDoArquivo)
+        End Try
     End Function
 
     ''' <summary>The row of the spreadsheet that holds the text in one of its cells.</summary>
