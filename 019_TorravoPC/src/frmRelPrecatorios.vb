@@ -76,7 +76,8 @@ Public Class frmRelPrecatorios
             Dim parameters As New Dictionary(Of String, Object)
             parameters.Add("ANO", Convert.ToInt16(mskAno.Text))
 
-            Process.Start(StimulsoftHelper.GeneratePDF(stiReportBuffer, New Object() {Convert.ToInt16(mskAno.Text)}, "ANO", String.Format("{0}Impressoes\\relacaoprecatorios_{1}.pdf", AppDomain.CurrentDomain.BaseDirectory, mskAno.Text), connectionString, "PPA", "PPA", parameters, False))
+            ' Opened by its type as the program opens its files (Mono's Process.Start reaches no viewer).
+            supAbreArquivo(Me, StimulsoftHelper.GeneratePDF(stiReportBuffer, New Object() {Convert.ToInt16(mskAno.Text)}, "ANO", String.Format("{0}Impressoes\\relacaoprecatorios_{1}.pdf", AppDomain.CurrentDomain.BaseDirectory, mskAno.Text), connectionString, "PPA", "PPA", parameters, False))
 
         Catch ex As Exception
             supSMsgBox(ex.Message, vbCritical)

@@ -360,7 +360,7 @@ Namespace Microsoft.Office.Interop.Excel
             Dim primeira As Integer = If(IsNumeric(From), CInt(From), 1)
             Dim ultima As Integer = Math.Min(If(IsNumeric([To]), CInt([To]), imagens.Count), imagens.Count)
             Dim impressora As VB6Printer = Application.Impressora()
-            impressora.Orientation = If(Folha.PrinterSettings.Orientation = eOrientation.Landscape, 2S, 1S)
+            impressora.Orientation = If(Paginas.Paisagem(Folha), 2S, 1S)
             For copia As Integer = 1 To If(IsNumeric(Copies), CInt(Copies), 1)
                 For pagina As Integer = primeira To ultima
                     If copia > 1 OrElse pagina > primeira Then impressora.NewPage()
@@ -865,7 +865,7 @@ Namespace Microsoft.Office.Interop.Excel
         ''' <summary>xlPortrait 1, xlLandscape 2.</summary>
         Public Property Orientation As Integer
             Get
-                Return If(_config.Orientation = eOrientation.Landscape, 2, 1)
+                Return If(Paginas.Paisagem(_folha.Folha), 2, 1)
             End Get
             Set(value As Integer)
                 _config.Orientation = If(value = 2, eOrientation.Landscape, eOrientation.Portrait)
@@ -929,6 +929,15 @@ Namespace Microsoft.Office.Interop.Excel
             Return If(c.Hidden, 0, CSng(Math.Truncate(c.Width * 7 + 5) * 0.75))
         End Function
 
+        ''' <summary>A sheet whose page sets no orientation (EPPlus then fails to read it) is in portrait.</summary>
+        Friend Shared Function Paisagem(folha As ExcelWorksheet) As Boolean
+            Try
+                Return folha.PrinterSettings.Orientation = eOrientation.Landscape
+            Catch ex As ArgumentException
+                Return False
+            End Try
+        End Function
+
         Private Shared Function Altura(folha As ExcelWorksheet, linha As Integer) As Single
             Return If(folha.Row(linha).Hidden, 0, CSng(folha.Row(linha).Height))
         End Function
@@ -967,7 +976,7 @@ Namespace Microsoft.Office.Interop.Excel
             Dim resultado As New List(Of Bitmap)
             If folha.Dimension Is Nothing Then Return resultado
             Dim config As ExcelPrinterSettings = folha.PrinterSettings
-            Dim paisagem As Boolean = config.Orientation = eOrientation.Landscape
+            Dim paisagem As Boolean = Paginas.Paisagem(folha)
             Dim pagina As New SizeF(If(paisagem, 842, 595), If(paisagem, 595, 842))
             Dim area As New RectangleF(CSng(config.LeftMargin) * 72, CSng(config.TopMargin) * 72,
                                        pagina.Width - CSng(config.LeftMargin + config.RightMargin) * 72, pagina.Height - CSng(config.TopMargin + config.BottomMargin) * 72)

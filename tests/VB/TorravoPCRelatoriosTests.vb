@@ -229,6 +229,41 @@ Public Class TorravoPCRelatoriosTests
         Assert.Equal("Não há Pessoas cadastradas com os filtros selecionados!", Msgs(antes))
     End Sub
 
+    ''' <summary>
+    ''' Relação de Pessoas on the printer, which always goes through Excel (the stand-in): the workbook Excel saved holds
+    ''' the rows, and the page is printed.
+    ''' </summary>
+    <Fact>
+    Public Sub RelacaoDePessoasNaImpressora()
+        Dim pasta As String = Environment.GetEnvironmentVariable("VB6_PRINT_FOLDER")
+        Dim paginas As Integer = IO.Directory.GetFiles(pasta, "*.png").Length
+        Dim tela As Object = AbreTela("mnuRelPessoas", "frmRelPessoas")
+        tela.mskcdPessoaInicial.Text = "9301"
+        tela.mskCdPessoaFinal.Text = "9303"
+        Dim antes As Integer = _host.Mensagens.Count
+        ImprimePlanilha(tela, 1, False)
+        Assert.True(Msgs(antes) = "", Msgs(antes))
+        Assert.Equal("111.222.426-03", Linha(Planilha(modSUEXCEL.glbNomeDoArquivo), "Carla Procuradora 93")(3))
+        Assert.Equal(paginas + 1, IO.Directory.GetFiles(pasta, "*.png").Length)
+    End Sub
+
+    ''' <summary>A user whose spreadsheet program is LibreOffice (not on this machine) is told so, without the express generation.</summary>
+    <Fact>
+    Public Sub RelacaoDePessoasSemLibreOffice()
+        Dim planilhaAntes As Object = Sql("SELECT inPlanilha FROM Usuario WHERE cdUsuario = 1")
+        Sql("UPDATE Usuario SET inPlanilha = 2 WHERE cdUsuario = 1")
+        Try
+            Dim tela As Object = AbreTela("mnuRelPessoas", "frmRelPessoas")
+            tela.mskcdPessoaInicial.Text = "9301"
+            tela.mskCdPessoaFinal.Text = "9303"
+            Dim antes As Integer = _host.Mensagens.Count
+            ImprimePlanilha(tela, 2, False)
+            Assert.Equal("Erro ao acessar o LibreOffice. O produto pode não estar instalado ou a instalação pode estar corrompida.", Msgs(antes))
+        Finally
+            Sql("UPDATE Usuario SET inPlanilha = @p0 WHERE cdUsuario = 1", If(planilhaAntes, DBNull.Value))
+        End Try
+    End Sub
+
     <Fact>
     Public Sub TabelasGerais()
         Dim tela As Object = AbreTela("mnuRelTabGerais", "frmRelTabelasGerais")
@@ -370,11 +405,16 @@ Public Class TorravoPCRelatoriosTests
             tela.mskAno.Text = "1993"
             ' Without the section the program refuses.
             Assert.Equal("Os dados de conexão da base de dados PPA estão incompletos.", Recusa(tela))
-            ' The precatórios of 1993, by number, in the report's PDF (the viewer it then opens is not on this machine).
+            ' The precatórios of 1993, by number, in the report's PDF, which opens in the machine's viewer (the test closes it).
             IO.File.WriteAllText(ini, iniAntes & vbLf & "[BASEPPA]" & vbLf & "DRIVER=SQL Server" & vbLf & "SERVER=127.0.0.1," & porta & vbLf & "DATABASE=PPA" & vbLf &
                                   "UID=sa" & vbLf & "PWD=" & modSUCRYPTO.supCriptografaXOR("x", "sa") & vbLf)
             IO.File.Delete(pdf)
-            Recusa(tela)
+            Assert.Equal("", Recusa(tela))
+            Using visor = Process.Start(New ProcessStartInfo("xdotool", "search --sync --name relacaoprecatorios_1993 windowkill") With {.UseShellExecute = False})
+                Dim aberto As Boolean = visor.WaitForExit(20000)
+                If Not aberto Then visor.Kill()
+                Assert.True(aberto, "the PDF did not open")
+            End Using
             Dim textos = IO.File.ReadAllLines(pdf, Text.Encoding.GetEncoding(28591)).Where(Function(l) l.EndsWith(") Tj ET")).
                 Select(Function(l) l.Substring(l.IndexOf("("c) + 1, l.LastIndexOf(") Tj") - l.IndexOf("("c) - 1)).ToList()
             Assert.Contains("Exercício 1993", textos)
