@@ -4,7 +4,8 @@
 ' whatever the name's extension, encrypted when saved with a password); a range is a block of the package's cells.
 ' PrintOut draws the sheet's pages (column widths, row heights, fonts, fills, borders, merged cells, header and
 ' footer, page breaks, title rows, zoom) and prints them on 028's VB6 printer that ActivePrinter names (the program's
-' current printer when none); PrintPreview shows those pages in a window whose Imprimir prints them.
+' current printer until the program names another); PrintPreview shows those pages in a window whose Imprimir prints
+' them.
 Imports System.Drawing
 Imports System.IO
 Imports System.Text.RegularExpressions
@@ -20,8 +21,8 @@ Namespace Microsoft.Office.Interop.Excel
         Public ReadOnly Property Version As String = "16.0"
         Public Property Visible As Boolean
         Public Property DisplayAlerts As Boolean = True
-        ''' <summary>"device em port" as the program sets it; "" is the program's current printer.</summary>
-        Public Property ActivePrinter As String = ""
+        ''' <summary>"device em port": the program's current printer until the program names another.</summary>
+        Public Property ActivePrinter As String = VisualBasic6_Support.Printer6.DeviceName & " em " & VisualBasic6_Support.Printer6.Port
         Public ReadOnly Property Workbooks As Workbooks
         Public ReadOnly Property LanguageSettings As New LanguageSettings
         Public Property Selection As Object
@@ -64,9 +65,9 @@ Namespace Microsoft.Office.Interop.Excel
             Visible = False
         End Sub
 
-        ''' <summary>The printer that ActivePrinter names ("device em port", "device on port"), else the program's current one.</summary>
+        ''' <summary>The printer that ActivePrinter names ("device em port", "device on port"), else the system's default.</summary>
         Friend Function Impressora() As VB6Printer
-            Return If(VisualBasic6_Support.Printers6.FirstOrDefault(Function(p) ActivePrinter.StartsWith(p.DeviceName & " ")), VisualBasic6_Support.Printer6)
+            Return If(VisualBasic6_Support.Printers6.FirstOrDefault(Function(p) ActivePrinter.StartsWith(p.DeviceName & " ")), New VB6Printer())
         End Function
     End Class
 
