@@ -964,11 +964,11 @@ Namespace Microsoft.Office.Interop.Excel
             End Using
         End Function
 
-        ''' <summary>Excel's header and footer codes: &amp;P and &amp;N (with +n), &amp;D, &amp;T, &amp;F, &amp;A; font codes dropped.</summary>
+        ''' <summary>Excel's header and footer codes: &amp;P and &amp;N (with +n), &amp;D, &amp;T, &amp;F, &amp;A; font and section codes dropped.</summary>
         Private Shared Function Codigos(texto As String, pagina As Integer, total As Integer, arquivo As String, folha As String) As String
             If String.IsNullOrEmpty(texto) Then Return ""
             texto = Regex.Replace(texto, "&([PN])(\+(\d+))?", Function(m) CStr(If(m.Groups(1).Value = "P", pagina, total) + If(m.Groups(3).Success, CInt(m.Groups(3).Value), 0)))
-            texto = Regex.Replace(texto, "&""[^""]*""|&\d+|&[BIUGSXYEKH]", "")
+            texto = Regex.Replace(texto, "&""[^""]*""|&\d+|&[BIUGSXYEKHLCR]", "")
             Return texto.Replace("&D", Now.ToString("dd/MM/yyyy")).Replace("&T", Now.ToString("HH:mm")).Replace("&F", arquivo).Replace("&A", folha).Replace("&&", "&").Replace(vbCrLf, vbLf).Replace(vbCr, vbLf)
         End Function
 
