@@ -1759,6 +1759,15 @@ GO
 INSERT INTO ParametroSAJ (inIntegracaoSAJ) VALUES ('N')
 GO
 
+-- The customisation row that Customização writes on its first Grava and the screens read before it (a processo's
+-- load, Impressão de Documentos Formatados): what the screen shows on a new database (codes and texts empty, its
+-- boxes and the TJ sending by file as they start), and the next processo after the sample processo 1.
+INSERT INTO ParametroSistema (cdProximoProcesso, inDigitoCadastro, idAlteraNrDistribuicao, idAlteraCamposProcesso,
+    idImprimeLogo, inAnexaDocAutomaticamente, inRetornoAR, inAtuRegTabAcessoria, inExeContrGlobal, inExeCPFCNPJ,
+    inExeNome, inMantemExecutado, inAtuRegCadastro, inTpEnvioTJRJ)
+VALUES (2, 'N', 0, 0, 0, 'N', 'N', 'S', 'S', 'S', 'N', 'S', 'S', 1)
+GO
+
 -- Fixed codes the program relies on, inserted by steps 5030300 (TipoCadastro, TipoTributo),
 -- 5100102 (TipoTributo) and 5040100 (TipoPessoa: 1/14 author, 2/15 defendant, 3 own lawyer ...).
 INSERT INTO TipoCadastro (cdTipoCadastro, dsTipoCadastro, naTipoCadastro) VALUES (1, 'Imobiliário', 'Imobiliário')

@@ -589,7 +589,7 @@ End Sub
 			.Situacao = situacao
 			' Blank dates are sent as Date.MinValue.
 			.DataInclusao = If(String.IsNullOrWhiteSpace(mskdtInclusao.Text), Date.MinValue, mskdtInclusao.Text)
-			.DataDistribuicao = If(String.IsNullOrWhiteSpace(mskDtDistribuicao.Text), Date.MinValue, mskDtDistribuicao.Text)
+			.DataDistribuicao = If(String.IsNullOrWhiteSpace(mskDtDistribuicao.Text), Date.MinValue, CDate(mskDtDistribuicao.Text))
 			.NrFolhas = If(String.IsNullOrWhiteSpace(mskNrFolhas.Text), 0, mskNrFolhas.Text)
 			.NrVolumes = If(String.IsNullOrWhiteSpace(mskNrVolumes.Text), 0, mskNrVolumes.Text)
 			.NrPasta = If(String.IsNullOrWhiteSpace(mskNrPasta.Text), 0, mskNrPasta.Text)

@@ -332,6 +332,12 @@ Partial Public Class BravoVex
         If Not IsDisposed Then MyBase.OnEnter(e)
     End Sub
 
+    ''' <summary>True while a field of the control's form has its Leave still to raise (OnLeave above).</summary>
+    Friend Shared Function LeavePending(parControl As Control) As Boolean
+        s_leavesPending.RemoveAll(Function(c) c.IsDisposed)
+        Return parControl.IsHandleCreated AndAlso s_leavesPending.Exists(Function(c) c.FindForm() Is parControl.FindForm())
+    End Function
+
     Private Sub UserControl_Show() Handles Me.Show
         If MyBase.Ambient IsNot Nothing AndAlso zzzIsRunTime() Then
             DirectCast(txtNormal, Control).Tag = CStr(0) & "-" & CStr(0)

@@ -504,6 +504,19 @@ naoFoiEmborro:
         zzzRaiseDblClick(RowIndex, 0, m_mouseButton)
     End Sub
 
+    ''' <summary>
+    ''' Under Mono the Leave of the field the focus comes from is raised once the focus has moved (BravoVex.OnLeave):
+    ''' EnterFocus waits for it, as on .NET, where that Leave may first fill the grid (a processo's rows); not when
+    ''' the Leave sent the focus back.
+    ''' </summary>
+    Protected Overrides Sub OnEnter(e As EventArgs)
+        If BravoVex.LeavePending(Me) Then
+            BeginInvoke(Sub() If ContainsFocus Then MyBase.OnEnter(e))
+        Else
+            MyBase.OnEnter(e)
+        End If
+    End Sub
+
     Private Sub UserControl_EnterFocus() Handles Me.EnterFocus
         m_focusAsync = True
         UserControl_EnterFocus_2()

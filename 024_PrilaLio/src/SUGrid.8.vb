@@ -270,7 +270,8 @@ Partial Public Class SUGrid
                     ' visible slot's m_rowTop.
                     If Not CurCellVisible Then CurCellVisible = True
 
-                    If .VListType = SUGridVListType.Combo Then
+                    ' A combo column whose list is empty is typed in, as a text column.
+                    If .VListType = SUGridVListType.Combo AndAlso .VListCount > 0 Then
 
                         zzzEditCombo(l_column)
                         mskEdit.Visible = False

@@ -503,8 +503,8 @@ Partial Public Class SUGrid
 
     ''' <summary>
     ''' Removes the mask's literal characters from the text, including every occurrence of each. If
-    ''' the mask has "&amp;" or "-", all mask characters are removed. Otherwise "/", ".", ",", "#"
-    ''' and "0" are kept. For example, mask "(###)" turns "(123)" into "123".
+    ''' the mask has "&amp;" or "-", all mask characters are removed. Otherwise "/", ":", ".", ",", "#"
+    ''' and "0" are kept (an hour keeps its ":", as a date its "/"). For example, mask "(###)" turns "(123)" into "123".
     ''' </summary>
     Private Function zzzRemoveFormat(ByVal parText As String, ByVal parMask As String) As String
         Dim LCChar As String
@@ -525,7 +525,7 @@ Partial Public Class SUGrid
             ' Writes one mask character into the one-character buffer.
             Mid$(LCChar, 1, 1) = Mid$(parMask, LCPos, 1)
 
-            If LCTemFormat OrElse InStr("/.,#0", LCChar) = 0 Then
+            If LCTemFormat OrElse InStr("/:.,#0", LCChar) = 0 Then
                 If InStr(parText, LCChar) > 0 Then
                     parText = Replace(parText, Mid$(parMask, LCPos, 1), "")
                 End If

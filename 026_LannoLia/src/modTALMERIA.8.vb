@@ -141,7 +141,7 @@ Partial Public Module modTALMERIA
                     Else
                         parControl.FontUnderline = False
                     End If
-                    parControl.Print(Mid(parItens(vgCont), i, 1))
+                    parControl.Print(Mid(parItens(vgCont), i, 1), ";")
                     ' Bold text is printed one character at a time, so the pen is moved back one
                     ' pixel after each character.
                     If parControl.FontBold Then parControl.CurrentX -= 1

@@ -261,9 +261,10 @@ Public Class VB6MonthView
         RaiseEvent DateClick(drevent.Start)
     End Sub
 
-    Protected Overrides Sub OnDoubleClick(e As EventArgs)
-        MyBase.OnDoubleClick(e)
-        RaiseEvent DateDblClick(Value)
+    ''' <summary>A double click on a date raises DateDblClick (the calendar raises no DoubleClick).</summary>
+    Protected Overrides Sub OnMouseDown(e As MouseEventArgs)
+        MyBase.OnMouseDown(e)
+        If e.Clicks = 2 AndAlso HitTest(e.Location).HitArea = HitArea.Date Then RaiseEvent DateDblClick(Value)
     End Sub
 End Class
 

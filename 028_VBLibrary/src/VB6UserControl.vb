@@ -120,6 +120,16 @@ Public Class VB6UserControl
         End If
     End Sub
 
+    ''' <summary>
+    ''' Mono makes the window again on a change of BorderStyle and, showing the new one (WM_SHOWWINDOW), moves the
+    ''' children's old windows into it before they are destroyed: they stayed there, unpainted, over the new ones and
+    ''' took their clicks. The children get new windows anyway.
+    ''' </summary>
+    Protected Overrides Sub WndProc(ByRef m As Message)
+        If m.Msg = &H18 AndAlso RecreatingHandle AndAlso Type.GetType("Mono.Runtime") IsNot Nothing Then Return
+        MyBase.WndProc(m)
+    End Sub
+
     Protected Overrides Sub OnEnter(e As EventArgs)
         MyBase.OnEnter(e)
         RaiseEvent EnterFocus()

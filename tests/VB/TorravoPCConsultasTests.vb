@@ -293,6 +293,7 @@ Public Class TorravoPCConsultasTests
     <Fact>
     Public Sub ConsultaDeProcessos()
         Dim host = DirectCast(TorravoPCSessao.Sessao, HostDosTestes)
+        TorravoPCSessao.Maximiza()
         Dim tela As Object = AbreTela("mnuConProcesso", "frmConsultaProcessos")
         Dim antes As Integer = TorravoPCSessao.Mensagens.Count
 
@@ -303,11 +304,14 @@ Public Class TorravoPCConsultasTests
         Assert.Equal("Processo inicial não pode ser maior que processo final!", Msgs(antes))
         Assert.True(tela.picArgumentos.Visible)
 
-        ' Processos 9301 to 9302: both are found; the first shows with its tabs, then the next one.
+        ' Processos 9301 to 9302, consulted from the strip's second tab, Consulta (its captions in a row on top): both
+        ' are found; the first shows with its tabs, then the next one.
         antes = TorravoPCSessao.Mensagens.Count
         tela.mskcdProcessoInicial.Text = "9301"
         tela.mskcdProcessoFinal.Text = "9302"
-        tela.cmdC.PerformClick()
+        Dim tiras As Control = tela.picTabs
+        TorravoPCSessao.Clica(tiras, New System.Drawing.Point(tiras.Width * 3 \ 4, 13))
+        Assert.True(TorravoPCSessao.Pixels(tiras, New System.Drawing.Rectangle(tiras.Width \ 2 + 10, 8, tiras.Width \ 2 - 20, 12)).Distinct().Count() > 2)
         Assert.True(Msgs(antes) = "", Msgs(antes))
         Assert.Equal("2", CStr(tela.lblTotalProcessos.Caption))
         Assert.Equal("3.000,00", CStr(tela.lblTotalVlCausa.Caption))

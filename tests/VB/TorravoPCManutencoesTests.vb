@@ -6,38 +6,37 @@ Imports Xunit
 
 ''' <summary>
 ''' 019's Manutenções screens behind the licence check (TorravoPCSessao), opened from mdiPrincipal's menu and driven
-''' through their fields (typed and left as Tab leaves them), grids (their cell events), buttons and the program's
-''' messages, on the SQL Server replacement. The rows are the test's own: processos and pessoas 9200-9299, área/tipo de
-''' ação/assunto/custas/fase/tipo de arquivo 920, município 9200, UF XZ; ParametroSistema's next processo and ADMIN's
-''' pessoa are set for the test and given back.
+''' through their fields (typed and left as Tab leaves them), grids, tab strips and calendar (keys and clicks through the
+''' X server, or their cell events), buttons and the program's messages, on the SQL Server replacement. The rows are the
+''' test's own: processos and pessoas 9200-9299, área/tipo de ação/assunto/custas/fase/tipo de arquivo 920, município
+''' 9200, UF XZ; the shipped ParametroSistema's next processo and ADMIN's pessoa are set for the test and given back.
 ''' </summary>
 Public Class TorravoPCManutencoesTests
     Implements IDisposable
 
-    Private _parametroInserido As Boolean
     Private _usuarioPessoas As String = ""
     Private _proximoProcesso As Object
+    Private Shared ReadOnly teclas As New TorravoPCTabelasTests.Teclado
 
     Public Sub New()
         Prepara()
         TorravoPCSessao.Abre()
+        Application.AddMessageFilter(teclas)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        Application.RemoveMessageFilter(teclas)
         modTALMERIA.glbInformouSenha = False
         TorravoPCSessao.Fecha()
         Limpa()
         For Each codigo In _usuarioPessoas.Split({"|"c}, StringSplitOptions.RemoveEmptyEntries)
             Sql("INSERT INTO PessoaUsuario (cdPessoa, cdUsuario) VALUES (" & codigo & ", 1)")
         Next
-        If _parametroInserido Then
-            Sql("DELETE FROM ParametroSistema")
-        Else
-            Sql("UPDATE ParametroSistema SET cdProximoProcesso = " & If(IsDBNull(_proximoProcesso), "NULL", CStr(_proximoProcesso)))
-        End If
+        Sql("UPDATE ParametroSistema SET cdProximoProcesso = " & If(IsDBNull(_proximoProcesso), "NULL", CStr(_proximoProcesso)))
     End Sub
 
     Private Shared Function Abre(menu As String, nome As String) As Object
+        TorravoPCSessao.Maximiza()
         Dim opcao As ToolStripMenuItem = CallByName(TorravoPCSessao.Principal, menu, CallType.Get)
         opcao.PerformClick()
         Dim tela As Form = Nothing
@@ -92,6 +91,21 @@ Public Class TorravoPCManutencoesTests
         TorravoPCSessao.Espera(Function() False, 0)
     End Sub
 
+    ''' <summary>Types into a field through the X server and leaves it with Tab (the field takes the focus as a click gives it).</summary>
+    Private Shared Sub Digita(campo As Object, texto As String)
+        campo.Focus()
+        TorravoPCSessao.Espera(Function() False, 0)
+        Escreve(texto)
+    End Sub
+
+    ''' <summary>Types each text through the X server and presses Tab after it, as into fields or a grid's cells.</summary>
+    Private Shared Sub Escreve(ParamArray textos As String())
+        For Each texto In textos
+            TorravoPCSessao.XDoTool("type --delay 30 " & texto)
+            TorravoPCSessao.XDoTool("key Tab")
+        Next
+    End Sub
+
     ''' <summary>Raises a grid's CellValidate as its editing does; False when the form cancels the cell.</summary>
     Private Shared Function Celula(grade As Object, linha As Integer, coluna As Short, valor As String) As Boolean
         Dim argumentos As Object() = {linha, coluna, valor, False}
@@ -100,18 +114,6 @@ Public Class TorravoPCManutencoesTests
         Return Not CBool(argumentos(3))
     End Function
 
-    ''' <summary>Picks a value in a grid's list cell as a user does: the cell is made current and its list takes the value,
-    ''' which the grid validates when the focus leaves it.</summary>
-    Private Shared Sub Escolhe(grade As Object, linha As Integer, coluna As Short, valor As String)
-        grade.RowIndex = linha
-        grade.ColumnIndex = coluna
-        TorravoPCSessao.Espera(Function() False, 0)
-        Dim lista As Object = GetType(PrilaLio.SUGrid).GetField("_cmbEdit", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(grade)
-        For i As Integer = 0 To CInt(lista.ListCount) - 1
-            If CStr(lista.List(i)) = valor Then lista.ListIndex = i
-        Next
-    End Sub
-
     ''' <summary>Raises a grid's RowInsert as its editing does on a new line.</summary>
     Private Shared Sub NovaLinha(grade As Object)
         GetType(PrilaLio.SUGrid).GetMethod("OnRowInsert", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(grade, {CInt(grade.Rows) + 1})
@@ -119,10 +121,10 @@ Public Class TorravoPCManutencoesTests
     End Sub
 
     ''' <summary>Puts the focus in a grid, as a click on it does, and starts a new line.</summary>
-    Private Shared Sub Grade(grade As Object, Optional novaLinha As Boolean = True)
+    Private Shared Sub Grade(grade As Object)
         grade.Focus()
         TorravoPCSessao.Espera(Function() False, 0)
-        If novaLinha Then TorravoPCManutencoesTests.NovaLinha(grade)
+        NovaLinha(grade)
     End Sub
 
     ''' <summary>Closes a screen without its question about unsaved data.</summary>
@@ -183,14 +185,9 @@ Public Class TorravoPCManutencoesTests
         Sql("INSERT INTO AgendaCustomizacao (inAgendaInicio, cdPessoa, qtDiasVerAgenda, inSelecionaAgenda, qtHorasAntecede) VALUES ('N', 9203, 1, 'N', '1900-01-01 01:00:00')")
         Sql("INSERT INTO UnidadeFederacao (sgUf, nmUf) VALUES ('XZ', 'UF Manutencoes')")
         Sql("INSERT INTO Municipio (cdMunicipio, nmMunicipio, sgUf) VALUES (9200, 'Municipio Manutencoes', 'XZ')")
-        ' The next processo code is this test's first.
-        _parametroInserido = CInt(Sql("SELECT COUNT(*) FROM ParametroSistema")) = 0
-        If _parametroInserido Then
-            Sql("INSERT INTO ParametroSistema (cdProximoProcesso) VALUES (9200)")
-        Else
-            _proximoProcesso = Sql("SELECT cdProximoProcesso FROM ParametroSistema")
-            Sql("UPDATE ParametroSistema SET cdProximoProcesso = 9200")
-        End If
+        ' The next processo code (the shipped customisation's) is this test's first.
+        _proximoProcesso = Sql("SELECT cdProximoProcesso FROM ParametroSistema")
+        Sql("UPDATE ParametroSistema SET cdProximoProcesso = 9200")
     End Sub
 
     Private Shared Sub Limpa()
@@ -230,10 +227,15 @@ Public Class TorravoPCManutencoesTests
         Sai(tela.mskdtInclusao, Format(Today, "dd/MM/yyyy"))
         Sai(tela.mskNrPasta, "12")
         Sai(tela.mskvlCausa, "1500")
+        Sai(tela.mskNrDistribuicao, "0009200-11.2024.8.26.0100")
+        Digita(tela.mskDtDistribuicao, "05032024")
         Assert.Equal("Assunto Manutencoes", tela.mskcdAssunto.Description)
 
-        ' The people: the client (autor) and the other party (réu); a person is in one grid only.
-        tela.tabProcesso.Tab = 2
+        ' The people, on the page that its tab shows: the client (autor) and the other party (réu); a person is in one
+        ' grid only.
+        Dim pessoas As Drawing.Rectangle = tela.tabProcesso.GetTabRect(2)
+        TorravoPCSessao.Clica(tela.tabProcesso, New Drawing.Point(pessoas.X + pessoas.Width \ 2, pessoas.Y + pessoas.Height \ 2))
+        Assert.Equal(2, CInt(tela.tabProcesso.Tab))
         Grade(tela.trgPessoaClientes)
         Assert.True(Celula(tela.trgPessoaClientes, 1, 1, "9200"))
         Assert.True(Celula(tela.trgPessoaClientes, 1, 3, "1"))
@@ -248,6 +250,7 @@ Public Class TorravoPCManutencoesTests
         Botao(tela, "Grava")
         Assert.Contains("Código do Processo: 9200!", TorravoPCSessao.Mensagens)
         Assert.Equal(9201, CInt(Sql("SELECT cdProximoProcesso FROM ParametroSistema")))
+        Assert.Equal("03/05/2024 00:00:00", Linhas("SELECT dtDistribuicao FROM Processo WHERE cdProcesso = 9200"))
 
         ' Read back by its code.
         Sai(tela.mskcdProcesso, "9200")
@@ -264,21 +267,27 @@ Public Class TorravoPCManutencoesTests
         Fecha(tela)
     End Sub
 
+    ''' <summary>A processo with its réu loads whole on the customisation that a new database ships (read by its check of
+    ''' Execução Fiscal).</summary>
+    <Fact>
+    Public Sub ProcessoCarregaAsPartes()
+        Dim tela As Object = Abre("mnuManProcessos", "frmProcesso")
+        Digita(tela.mskcdProcesso, "9201")
+        Assert.DoesNotContain("Os parametros de customização da Execução Fiscal Judicial não foram encontrados", TorravoPCSessao.Mensagens)
+        Assert.Equal(1, CInt(tela.trgPessoaOutras.Rows))
+        Fecha(tela)
+    End Sub
+
     <Fact>
     Public Sub Custas()
         Dim tela As Object = Abre("mnuManCustasProcesso", "frmCustasProcesso")
-        Sai(tela.mskProcesso, "9201")
-        Grade(tela.trgCustasProcesso, False)
+        ' Tab leaves the processo for the grid, whose cells are typed in; Tab from a line's last cell opens the next.
+        Digita(tela.mskProcesso, "9201")
         ' The kind of custas is looked up.
-        Assert.False(Celula(tela.trgCustasProcesso, 1, 1, "919"))
+        Escreve("919")
         Assert.Equal("Tipo de custas não cadastrada!", Msgs())
-        Assert.True(Celula(tela.trgCustasProcesso, 1, 1, "920"))
-        Assert.True(Celula(tela.trgCustasProcesso, 1, 3, "01/03/2024"))
-        Assert.True(Celula(tela.trgCustasProcesso, 1, 4, "150,25"))
-        NovaLinha(tela.trgCustasProcesso)
-        Assert.True(Celula(tela.trgCustasProcesso, 2, 1, "920"))
-        Assert.True(Celula(tela.trgCustasProcesso, 2, 3, "02/03/2024"))
-        Assert.True(Celula(tela.trgCustasProcesso, 2, 4, "49,75"))
+        Escreve("920", "01032024", "150,25", "920", "02032024", "49,75")
+        Assert.Equal("200,00", CStr(tela.lblTotalCustas.Caption))
         Botao(tela, "Grava")
         Assert.Equal("9201-1-150.2500-920-03/01/2024 00:00:00|9201-2-49.7500-920-03/02/2024 00:00:00", Linhas("SELECT * FROM Custas WHERE cdProcesso = 9201 ORDER BY nrSequencia"))
 
@@ -458,16 +467,14 @@ Public Class TorravoPCManutencoesTests
     <Fact>
     Public Sub JuntadaEJulgamento()
         Dim tela As Object = Abre("mnuJuntadaProcessos", "frmJuntadaProcessos")
-        Sai(tela.mskCdProcesso, "9201")
-        Grade(tela.trgProcessosJuntados)
-        Escolhe(tela.trgProcessosJuntados, 1, 1, "Anexação")
-        Assert.True(Celula(tela.trgProcessosJuntados, 1, 1, "Anexação"))
-        Assert.True(Celula(tela.trgProcessosJuntados, 1, 2, "05/03/2024"))
+        ' Tab leaves the processo for the grid: the kind of joining picked in its list, the date and the processo typed.
+        Digita(tela.mskCdProcesso, "9201")
+        TorravoPCSessao.XDoTool("key Down Tab")
+        Escreve("05032024", "9201")
         ' A processo is not joined to itself.
-        Assert.False(Celula(tela.trgProcessosJuntados, 1, 3, "9201"))
         Assert.Equal("O processo juntado não pode ser igual ao processo principal.", Msgs())
         TorravoPCSessao.Mensagens.Clear()
-        Assert.True(Celula(tela.trgProcessosJuntados, 1, 3, "9202"))
+        Escreve("9202")
         Botao(tela, "Grava")
         Assert.Equal("", Msgs())
         Assert.Equal("9201-9202-AN-03/05/2024 00:00:00", Linhas("SELECT * FROM ProcessosJuntados WHERE cdProcessoPrincipal = 9201"))
@@ -512,22 +519,30 @@ Public Class TorravoPCManutencoesTests
         Sai(tela.mskcdPessoa, "9200")
         Assert.Equal("Você não está autorizado a ver a agenda desta pessoa!", Msgs())
         TorravoPCSessao.Mensagens.Clear()
-        ' A double click on the calendar's day opens a new compromisso; two are added.
-        GetType(Control).GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(tela.Calendario, {EventArgs.Empty})
-        TorravoPCSessao.Espera(Function() False, 0)
+        ' A double click on a day of the calendar opens a new compromisso; two are added.
+        Dim calendario As Control = tela.Calendario
+        TorravoPCSessao.Clica(calendario, New Drawing.Point(calendario.Width \ 2, calendario.Height * 2 \ 3), 2)
         Assert.True(CBool(tela.fraNovoCompromisso.Visible))
         Dim dia As Date = tela.Calendario.Value
         Sai(tela.mskhrAgenda, "0930")
         Sai(tela.mskdsCompromisso, "Audiencia do processo")
         tela.cmdGrava.PerformClick()
         TorravoPCSessao.Espera(Function() False, 0)
+        ' The list's hours, as its grid draws them (column 3): the two cells differ as their hours do.
+        Dim grade As PrilaLio.SUGrid = tela.trgAgenda
+        Dim horas As New Dictionary(Of Integer, Drawing.Rectangle)
+        Dim desenho As PrilaLio.SUGrid.CellDrawEventHandler = Sub(linha, coluna, x, y, w, h, contexto) If coluna = 3 Then horas(linha) = New Drawing.Rectangle(CInt(x / 15), CInt(y / 15), CInt(w / 15), CInt(h / 15))
+        AddHandler grade.CellDraw, desenho
         Sai(tela.mskhrAgenda, "1400")
         Sai(tela.mskdsCompromisso, "Prazo de recurso")
         tela.cmdGrava.PerformClick()
         TorravoPCSessao.Espera(Function() False, 0)
+        RemoveHandler grade.CellDraw, desenho
         Assert.Equal("", Msgs())
         Assert.Equal(String.Format("{0:MM/dd/yyyy} 09:30:00-Audiencia do processo-2-N|{0:MM/dd/yyyy} 14:00:00-Prazo de recurso-2-N", dia), Linhas("SELECT dtCompromisso, dsCompromisso, inTipoCompromisso, inBaixado FROM Agenda WHERE cdPessoa = 9203 ORDER BY dtCompromisso"))
         Assert.Equal(2, CInt(tela.trgAgenda.Rows))
+        Dim lista As Control = grade.Controls.Find("picGrid", True).Single()
+        Assert.NotEqual(TorravoPCSessao.Pixels(lista, horas(1)), TorravoPCSessao.Pixels(lista, horas(2)))
         tela.cmdCancela.PerformClick()
         TorravoPCSessao.Espera(Function() False, 0)
 

@@ -159,6 +159,36 @@ Friend Module TorravoPCSessao
         Return parCondicao()
     End Function
 
+    ''' <summary>Runs xdotool: keys and clicks go through the X server, as the user's do.</summary>
+    Public Sub XDoTool(argumentos As String)
+        Using p = Process.Start(New ProcessStartInfo("xdotool", argumentos) With {.UseShellExecute = False})
+            Espera(Function() p.HasExited, 10)
+        End Using
+        Dim fim As Date = Now.AddMilliseconds(200)
+        Espera(Function() Now > fim, 1)
+    End Sub
+
+    ''' <summary>The main window takes the screen, as a window manager maximizes it (none runs under Xvfb).</summary>
+    Public Sub Maximiza()
+        DirectCast(Principal, Form).Bounds = Screen.PrimaryScreen.Bounds
+        Espera(Function() False, 0)
+    End Sub
+
+    ''' <summary>Clicks a point of a control with the mouse (vezes 2: a double click), the main window maximized.</summary>
+    Public Sub Clica(controle As Control, ponto As Drawing.Point, Optional vezes As Integer = 1)
+        Maximiza()
+        Dim p As Drawing.Point = controle.PointToScreen(ponto)
+        XDoTool("mousemove " & p.X & " " & p.Y & " click --repeat " & vezes & " --delay 100 1")
+    End Sub
+
+    ''' <summary>The pixels (ARGB) that the screen shows in a part of a control, read from the X server.</summary>
+    Public Function Pixels(controle As Control, parte As Drawing.Rectangle) As Integer()
+        Using figura As New Drawing.Bitmap(parte.Width, parte.Height), desenho = Drawing.Graphics.FromImage(figura)
+            desenho.CopyFromScreen(controle.PointToScreen(parte.Location), Drawing.Point.Empty, parte.Size)
+            Return (From y In Enumerable.Range(0, parte.Height) From x In Enumerable.Range(0, parte.Width) Select figura.GetPixel(x, y).ToArgb()).ToArray()
+        End Using
+    End Function
+
     ''' <summary>
     ''' Closes a screen as its user does with the window's close box, answering parResposta ("Yes") to the question a
     ''' message box may ask on the way (a button bar with Grava enabled asks whether to leave unsaved data). True when

@@ -95,7 +95,7 @@ Public Class TorravoPCTabelasTests
     ''' control, while Application.Run first lets the control and its form pre-process them (Tab moves to the next
     ''' field). While no modal window runs its own loop, this does the same for the test's pumping.
     ''' </summary>
-    Private Class Teclado
+    Friend Class Teclado
         Implements IMessageFilter
 
         Public Function PreFilterMessage(ByRef m As Message) As Boolean Implements IMessageFilter.PreFilterMessage
