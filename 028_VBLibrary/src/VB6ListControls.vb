@@ -43,6 +43,19 @@ Public Class VB6ComboBox
         _newIndex = -1
     End Sub
 
+    Private _visible As Boolean = True
+
+    ''' <summary>VB6 Visible: what the program set, also while its container (a tab page not shown) is hidden.</summary>
+    Public Shadows Property Visible As Boolean
+        Get
+            Return _visible
+        End Get
+        Set(value As Boolean)
+            _visible = value
+            MyBase.Visible = value
+        End Set
+    End Property
+
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
     Public ReadOnly Property NewIndex As Integer
         Get

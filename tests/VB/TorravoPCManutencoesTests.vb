@@ -250,7 +250,8 @@ Public Class TorravoPCManutencoesTests
         Botao(tela, "Grava")
         Assert.Contains("Código do Processo: 9200!", TorravoPCSessao.Mensagens)
         Assert.Equal(9201, CInt(Sql("SELECT cdProximoProcesso FROM ParametroSistema")))
-        Assert.Equal("03/05/2024 00:00:00", Linhas("SELECT dtDistribuicao FROM Processo WHERE cdProcesso = 9200"))
+        ' Saved from the Pessoas page, it is Ativo as the hidden page's Situação says.
+        Assert.Equal("03/05/2024 00:00:00-A", Linhas("SELECT dtDistribuicao, inSituacaoProcesso FROM Processo WHERE cdProcesso = 9200"))
 
         ' Read back by its code.
         Sai(tela.mskcdProcesso, "9200")
