@@ -314,9 +314,20 @@ Partial Public Class BravoVex
     Private Shared ReadOnly s_leavesPending As New List(Of BravoVex)
 
     Private Sub zzzLeaveAfterFocus(e As EventArgs)
+        If Not m_leavePending Then Exit Sub
         m_leavePending = False
         s_leavesPending.Remove(Me)
         If Not IsDisposed AndAlso Not ContainsFocus Then MyBase.OnLeave(e)
+    End Sub
+
+    ''' <summary>
+    ''' Raises now the Leave that a field of the form still owes (SUButtonBar: a button runs once the field left has been
+    ''' checked and the check has put the focus back, as on .NET, where Leave comes within the click).
+    ''' </summary>
+    Friend Shared Sub RaisePendingLeaves(form As Form)
+        For Each campo In s_leavesPending.Where(Function(c) c.FindForm() Is form).ToList()
+            campo.zzzLeaveAfterFocus(EventArgs.Empty)
+        Next
     End Sub
 
     Protected Overrides Sub OnEnter(e As EventArgs)

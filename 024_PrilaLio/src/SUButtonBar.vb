@@ -462,6 +462,7 @@ Partial Public Class SUButtonBar
 		CausesValidation = button.CausesValidation
 		If CausesValidation Then
 			Me.Select()
+			BravoVex.RaisePendingLeaves(m_parentForm)
 			'   Alterado [DoEvents] por [BeginInvoke]...
 			BeginInvoke(Sub() zzzExecuta(button))
 		Else

@@ -9,7 +9,9 @@ Public Structure OSVERSIONINFOEX
     Public dwMinorVersion As Integer
     Public dwBuildNumber As Integer
     Public dwPlatformId As Integer
-    Public szCSDVersion As VBLibrary.VB6FixedString
+    ''' <summary>VB6's String * 128, marshalled as the 128 characters that the API writes in place.</summary>
+    <VBFixedString(128), Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.ByValTStr, SizeConst:=128)>
+    Public szCSDVersion As String
     Public wServicePackMajor As Short
     Public wServicePackMinor As Short
     Public wSuiteMask As Short
@@ -27,16 +29,12 @@ Public Structure OSVERSIONINFOEX
 
     Public Sub InitializeUDT()
         ' 128 characters, the length of the Win32 szCSDVersion field.
-        szCSDVersion = New VBLibrary.VB6FixedString(128)
+        szCSDVersion = Space(128)
     End Sub
 
     Public Function Clone() As OSVERSIONINFOEX
-        ' Assigning Me copies every field. szCSDVersion is then replaced by its own Clone so the
-        ' copy and the source do not hold the same instance. Calling this before InitializeUDT
-        ' throws, because szCSDVersion is still Nothing.
-        Dim copia As OSVERSIONINFOEX = Me
-        copia.szCSDVersion = szCSDVersion.Clone()
-        Return copia
+        ' Assigning Me copies every field (the text is immutable).
+        Return Me
     End Function
 
     Private Function ICloneable_Clone() As Object Implements ICloneable.Clone

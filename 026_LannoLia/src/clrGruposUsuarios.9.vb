@@ -352,6 +352,7 @@ Mano:
         Call tvwGruposUsuarios_NodeClick(.SelectedItem)
 
         Call zzzAjustaAcoesPopUp(.SelectedItem.Key)
+        Form.PopupMenu(mnuGrupoUsuarios)
       End With
 
     Catch excecao As Exception

@@ -28,6 +28,15 @@ Public NotInheritable Class DAONull
         Return False
     End Operator
 
+    ' Two nulls compared (the two operators above would both fit): False too.
+    Public Shared Operator =(ByVal nul As DAONull, ByVal outro As DAONull) As Boolean
+        Return False
+    End Operator
+
+    Public Shared Operator <>(ByVal nul As DAONull, ByVal outro As DAONull) As Boolean
+        Return False
+    End Operator
+
     ''' <summary>
     ''' Only &lt;= and &gt;= are defined, and both always return False. &lt; and &gt; have no
     ''' overloads here.

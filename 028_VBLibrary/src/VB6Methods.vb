@@ -25,7 +25,8 @@ Partial Public Module VB6Methods
             ' VB6 Len of a user-defined type: the bytes of its fields (a fixed string by its length, a reference by its pointer).
             Return tipo.GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic).Sum(
                 Function(f) If(f.FieldType Is GetType(VB6FixedString) OrElse (f.FieldType.IsValueType AndAlso Not f.FieldType.IsPrimitive), Len6(f.GetValue(value)),
-                               If(f.FieldType.IsPrimitive, Runtime.InteropServices.Marshal.SizeOf(f.FieldType), 4)))
+                               If(f.FieldType.IsPrimitive, Runtime.InteropServices.Marshal.SizeOf(f.FieldType),
+                                  If(f.GetCustomAttribute(Of VBFixedStringAttribute)()?.Length, 4))))
         End If
         Return CStr(value).Length
     End Function
@@ -366,6 +367,18 @@ Partial Public Module VB6Methods
             If entry IsNot Nothing Then VB6Utils.ParseAssembly(entry, True)
             t = VB6Utils.TypesWithProgID.GetValue(progId, Nothing)
         End If
+        ' A class that the program ships in an assembly of its own that nothing has loaded yet (COM finds it by its
+        ' registration): the assembly named by the ProgId's namespace, Torravo.DevReport.Interop for
+        ' Torravo.DevReport.Interop.ReportWindow.
+        Dim nome As String = progId
+        Do While t Is Nothing AndAlso nome.Contains(".")
+            nome = nome.Substring(0, nome.LastIndexOf("."c))
+            Try
+                VB6Utils.ParseAssembly(Assembly.Load(nome), False)
+            Catch ex As IOException
+            End Try
+            t = VB6Utils.TypesWithProgID.GetValue(progId, Nothing)
+        Loop
         If t IsNot Nothing Then Return Activator.CreateInstance(t)
         Return CreateObject(progId, serverName)
     End Function

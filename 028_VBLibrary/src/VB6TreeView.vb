@@ -152,7 +152,22 @@ Public Class VB6TreeView
         _singleSelNode = e.Node
         MyBase.OnAfterSelect(e)
         Dim node = TryCast(e.Node, VB6Node)
-        If node IsNot Nothing Then RaiseEvent NodeClick(node)
+        If node IsNot Nothing AndAlso Not _focusing Then RaiseEvent NodeClick(node)
+    End Sub
+
+    ''' <summary>
+    ''' The tree that gets the focus with no node selected selects its first one (Mono's GotFocus handler): that is no
+    ''' click, and raises no NodeClick (a click on another node would find the tree changed under the mouse).
+    ''' </summary>
+    Private _focusing As Boolean
+
+    Protected Overrides Sub OnGotFocus(e As EventArgs)
+        _focusing = True
+        Try
+            MyBase.OnGotFocus(e)
+        Finally
+            _focusing = False
+        End Try
     End Sub
 
     Protected Overrides Sub OnAfterCheck(e As TreeViewEventArgs)
@@ -256,8 +271,27 @@ Public Class VB6TreeView
         VB6ControlSupport.RaiseMouse(Me, "MouseMove", e)
     End Sub
 
+    ''' <summary>
+    ''' Mono raises a mouse click's Click before its mouse-up handler selects the clicked node; Click waits for that, so
+    ''' that it sees the node selected, as on Windows.
+    ''' </summary>
+    Private _clickPending As EventArgs
+
+    Protected Overrides Sub OnClick(e As EventArgs)
+        If TypeOf e Is MouseEventArgs AndAlso Type.GetType("Mono.Runtime") IsNot Nothing Then
+            _clickPending = e
+        Else
+            MyBase.OnClick(e)
+        End If
+    End Sub
+
     Protected Overrides Sub OnMouseUp(e As MouseEventArgs)
         MyBase.OnMouseUp(e)
+        If _clickPending IsNot Nothing Then
+            Dim clique As EventArgs = _clickPending
+            _clickPending = Nothing
+            MyBase.OnClick(clique)
+        End If
         VB6ControlSupport.RaiseMouse(Me, "MouseUp", e)
     End Sub
 

@@ -1,4 +1,6 @@
 Imports System.Data.SqlClient
+Imports System.Drawing
+Imports System.IO
 Imports System.Windows.Forms
 Imports LannoLia
 Imports Xunit
@@ -18,6 +20,8 @@ Public Class TorravoPCMenuTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        _relogios.ForEach(Sub(r) r.Dispose())
+        _relogios.Clear()
         TorravoPCSessao.Fecha()
         ' The program logs the login and each menu access (supLog) in SU_LogRemoto: the rows of this test go.
         Sql("DELETE FROM SU_LogRemoto WHERE cdLog > @p0", _ultimoLog)
@@ -131,5 +135,184 @@ Public Class TorravoPCMenuTests
         End Try
         Assert.True(erros.Count = 0, String.Join(vbLf, erros))
     End Sub
+
+#Region "Suporte and Ajuda, driven with the mouse and keys"
+
+    ''' <summary>xdotool through the X server (the user's mouse and keys); the program's messages run meanwhile.</summary>
+    Private Shared Sub XDoTool(argumentos As String)
+        Using p = Process.Start(New ProcessStartInfo("xdotool", argumentos) With {.UseShellExecute = False})
+            TorravoPCSessao.Espera(Function() p.HasExited, 10)
+        End Using
+        Dim fim As Date = Now.AddMilliseconds(300)
+        TorravoPCSessao.Espera(Function() Now > fim, 1)
+    End Sub
+
+    ''' <summary>
+    ''' Clicks (button 1, or 3 for the right one) the middle of a control or of an area of it; its window gets the X focus
+    ''' first, as a window manager gives it to the window shown or clicked.
+    ''' </summary>
+    Private Shared Sub Clica(controle As Control, Optional area As Rectangle = Nothing, Optional botao As Integer = 1)
+        If TypeOf controle.TopLevelControl Is Form Then XDoTool("windowfocus --sync " & controle.TopLevelControl.Handle.ToInt64())
+        If area.IsEmpty Then area = controle.ClientRectangle
+        Dim ponto As Point = controle.PointToScreen(New Point(area.X + area.Width \ 2, area.Y + area.Height \ 2))
+        XDoTool("mousemove --sync " & ponto.X & " " & ponto.Y & " click " & botao)
+    End Sub
+
+    ''' <summary>The button of a screen's button bar with that text: the bar shows its enabled buttons in their order.</summary>
+    Private Shared Function Botao(tela As Form, texto As String) As Control
+        Dim barra = DirectCast(tela.Controls.Find("sbbButtonBar", True)(0), PrilaLio.SUButtonBar)
+        Dim mostrados = barra.Buttons.Cast(Of PrilaLio.SUButtonBarButton)().Where(Function(b) b.Visible AndAlso b.Enabled).Select(Function(b) b.Text).ToList()
+        Return barra.Controls.OfType(Of PrilaLio.SUFocusButton)().Where(Function(b) b.Visible).OrderBy(Function(b) b.Location.X).ElementAt(mostrados.IndexOf(texto))
+    End Function
+
+    ''' <summary>Opens an option of the main window's menus: a click on its group, then one on the option.</summary>
+    Private Shared Sub AbreMenu(grupo As String, opcao As String)
+        Dim g As ToolStripMenuItem = TorravoPCSessao.Menu(grupo), o As ToolStripMenuItem = TorravoPCSessao.Menu(opcao)
+        Clica(g.Owner, g.Bounds)
+        Assert.True(TorravoPCSessao.Espera(Function() o.Owner.Visible, 5), o.Text)
+        Clica(o.Owner, o.Bounds)
+    End Sub
+
+    ''' <summary>Waits of QuandoAbrir: those that found no window end with the test.</summary>
+    Private Shared ReadOnly _relogios As New List(Of Timer)
+
+    ''' <summary>
+    ''' A modal window blocks the click that opens it: once the window of that type shows, acao runs on it from its
+    ''' message loop (on each such window shown when todas; a failure is kept in Falhas and the window hidden).
+    ''' </summary>
+    Private Shared Sub QuandoAbrir(tipo As String, acao As Action(Of Form), Optional todas As Boolean = False)
+        Dim relogio As New Timer With {.Interval = 200}
+        Dim vistas As New HashSet(Of Form)
+        _relogios.Add(relogio)
+        AddHandler relogio.Tick,
+            Sub()
+                Dim janela As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = tipo AndAlso f.Visible AndAlso Not vistas.Contains(f))
+                If janela Is Nothing Then Return
+                vistas.Add(janela)
+                If Not todas Then relogio.Dispose()
+                Try
+                    acao(janela)
+                Catch ex As Exception
+                    TorravoPCSessao.Falhas.Add(ex)
+                    janela.Hide()
+                End Try
+            End Sub
+        relogio.Start()
+    End Sub
+
+    ''' <summary>
+    ''' Licença de Uso: the file's path typed in its field (which has the focus), Grava clicked; Esc leaves, saying Yes to
+    ''' leaving what is not saved.
+    ''' </summary>
+    Private Shared Sub GravaLicenca(arquivo As String)
+        QuandoAbrir("frmLicencaUsoChavePublica",
+                    Sub(tela)
+                        XDoTool("windowfocus --sync " & tela.Handle.ToInt64())
+                        XDoTool("type --delay 20 " & arquivo)
+                        Clica(Botao(tela, "Grava"))
+                        QuandoAbrir("MessageBoxForm", Sub(pergunta) Clica(pergunta.Controls.OfType(Of Button)().First(Function(b) b.Text = "Yes")))
+                        XDoTool("windowfocus --sync " & tela.Handle.ToInt64() & " key Escape")
+                    End Sub)
+        AbreMenu("mnuSuporte", "mnuLicencaUso")
+    End Sub
+
+    ''' <summary>
+    ''' A handled error shows LannoLia's error window with the original error (a file that is no licence: the maker's
+    ''' public key, not in the repository, cannot be read); OK closes it (once) and the program goes on to refuse the file.
+    ''' </summary>
+    <Fact>
+    Public Sub ErrorWindowShowsTheOriginalErrorAndTheProgramGoesOn()
+        Dim arquivo As String = Path.Combine(TorravoPCSessao.Sessao.Pasta, "nada.lic")
+        File.WriteAllText(arquivo, "nada")
+        Dim detalhes As New List(Of String)
+        QuandoAbrir("frmDetalhesExcecao",
+                    Sub(janela)
+                        detalhes.Add(janela.Controls.Find("rtbMensagem", True)(0).Text)
+                        Clica(janela.Controls.Find("cmdOK", True)(0))
+                    End Sub, True)
+        GravaLicenca(arquivo)
+        Assert.Empty(TorravoPCSessao.Falhas)
+        Assert.Contains("Resource with identifier 'CHAVEPUBLICA' not found", detalhes.First())
+        Assert.Equal("O arquivo de licença é inválido.", TorravoPCSessao.Mensagens.Last())
+        Assert.DoesNotContain(TorravoPCSessao.Mensagens, Function(m) m.StartsWith("<Excecao>"))
+    End Sub
+
+    ''' <summary>Licença de Uso: one click on Grava with a file that does not exist says so once.</summary>
+    <Fact>
+    Public Sub LicencaSaysOnceThatTheFileIsMissing()
+        GravaLicenca(Path.Combine(TorravoPCSessao.Sessao.Pasta, "falta.lic"))
+        Assert.Empty(TorravoPCSessao.Falhas)
+        Assert.Equal({"O arquivo de licença não foi encontrado."}, TorravoPCSessao.Mensagens)
+    End Sub
+
+    ''' <summary>Grupos de Usuários: a right click on a group opens its popup menu, whose Novo usuário adds a user to it.</summary>
+    <Fact>
+    Public Sub GruposDeUsuariosRightClickAddsAUser()
+        QuandoAbrir("frmGruposUsuarios",
+                    Sub(tela)
+                        Dim arvore As TreeView = DirectCast(tela, frmGruposUsuarios).tvwGruposUsuarios
+                        Clica(arvore, arvore.Nodes.Find("Grupo: Usuários", True)(0).Bounds, 3)
+                        Dim item As ToolStripItem = DirectCast(tela, frmGruposUsuarios).mnuNovoUsuario
+                        Assert.True(TorravoPCSessao.Espera(Function() item.Owner IsNot Nothing AndAlso item.Owner.Visible, 5), "popup")
+                        Clica(item.Owner, item.Bounds)
+                        XDoTool("windowfocus --sync " & tela.Handle.ToInt64() & " key Escape")
+                    End Sub)
+        Try
+            AbreMenu("mnuSuporte", "mnuGruposUsuarios")
+            Assert.Empty(TorravoPCSessao.Falhas)
+            Assert.Equal(1, CInt(Sql("SELECT COUNT(*) FROM GrupoUsuarios_Usuario g JOIN Usuario u ON u.cdUsuario = g.cdUsuario WHERE g.cdGrupoUsuarios = 2 AND u.nmUsuario LIKE 'NOVO%'")))
+        Finally
+            For Each tabela In {"GrupoUsuarios_Usuario", "Usuario"}
+                Sql("DELETE FROM " & tabela & " WHERE cdUsuario IN (SELECT cdUsuario FROM Usuario WHERE nmUsuario LIKE 'NOVO%')")
+            Next
+        End Try
+    End Sub
+
+    ''' <summary>Eventos: the first click on a condition (a user) takes it out of the events shown (its picture changes).</summary>
+    <Fact>
+    Public Sub EventosFirstClickOnAConditionChangesIt()
+        Dim imagem As String = ""
+        QuandoAbrir("frmEventos",
+                    Sub(tela)
+                        Dim arvore As TreeView = DirectCast(tela, frmEventos).tvwEventos
+                        Dim usuario = DirectCast(arvore.Nodes.Find("Usuário: ADMIN", True)(0), VBLibrary.VB6Node)
+                        usuario.EnsureVisible()
+                        Clica(arvore, usuario.Bounds)
+                        imagem = CStr(usuario.Image)
+                        XDoTool("windowfocus --sync " & tela.Handle.ToInt64() & " key Escape")
+                    End Sub)
+        AbreMenu("mnuSuporte", "mnuEventos")
+        Assert.Empty(TorravoPCSessao.Falhas)
+        Assert.Equal("2", imagem)
+    End Sub
+
+    ''' <summary>Relatórios Customizados opens the report manager (020's ReportWindow, found by its ProgId).</summary>
+    <Fact>
+    Public Sub RelatoriosCustomizadosOpensTheReportManager()
+        Dim titulo As String = Nothing
+        QuandoAbrir("MainWindow",
+                    Sub(janela)
+                        titulo = janela.Text
+                        XDoTool("windowfocus --sync " & janela.Handle.ToInt64() & " key Escape")
+                    End Sub)
+        AbreMenu("mnuSuporte", "mnuRelatoriosCustomizados")
+        Assert.True(titulo IsNot Nothing, String.Join(" | ", TorravoPCSessao.Mensagens))
+        Assert.Empty(TorravoPCSessao.Falhas)
+    End Sub
+
+    ''' <summary>Ajuda › Sobre opens at its designed size (476 × 527, the size of its picture).</summary>
+    <Fact>
+    Public Sub SobreOpensAtItsDesignedSize()
+        Dim tamanho As Size
+        QuandoAbrir("frmSobre",
+                    Sub(janela)
+                        tamanho = janela.Size
+                        XDoTool("windowfocus --sync " & janela.Handle.ToInt64() & " key Escape")
+                    End Sub)
+        AbreMenu("mnuAjuda", "mnuSobre")
+        Assert.Equal(New Size(476, 527), tamanho)
+    End Sub
+
+#End Region
 
 End Class
