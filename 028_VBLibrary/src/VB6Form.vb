@@ -558,11 +558,12 @@ Public Class VB6Form
     Public Sub PopupMenu(menu As ToolStripMenuItem, Optional flags As Object = Nothing, Optional x As Object = Nothing, Optional y As Object = Nothing, Optional defaultMenu As Object = Nothing)
         Dim strip As New ContextMenuStrip()
         Dim items = menu.DropDownItems.Cast(Of ToolStripItem)().ToList()
-        ' Taken out of the menu first: Mono leaves an item added to another strip in its old one too, drawn and clicked
-        ' only there (a VB6 popup menu is hidden).
+        ' Taken out of the menu first (and out of the strip when they go back): Mono leaves an item added to another
+        ' strip in its old one too, drawn and clicked only there (a VB6 popup menu is hidden).
         menu.DropDownItems.Clear()
         strip.Items.AddRange(items.ToArray())
         AddHandler strip.Closed, Sub(s, e)
+                                     strip.Items.Clear()
                                      menu.DropDownItems.AddRange(items.ToArray())
                                  End Sub
         If x IsNot Nothing AndAlso y IsNot Nothing Then

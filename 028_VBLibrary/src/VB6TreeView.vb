@@ -152,7 +152,10 @@ Public Class VB6TreeView
         _singleSelNode = e.Node
         MyBase.OnAfterSelect(e)
         Dim node = TryCast(e.Node, VB6Node)
-        If node IsNot Nothing AndAlso Not _focusing Then RaiseEvent NodeClick(node)
+        If node IsNot Nothing AndAlso Not _focusing AndAlso Not (_inMouseUp AndAlso node Is _nodeClicked) Then
+            If _inMouseUp Then _nodeClicked = node
+            RaiseEvent NodeClick(node)
+        End If
     End Sub
 
     ''' <summary>
@@ -273,9 +276,12 @@ Public Class VB6TreeView
 
     ''' <summary>
     ''' Mono raises a mouse click's Click before its mouse-up handler selects the clicked node; Click waits for that, so
-    ''' that it sees the node selected, as on Windows.
+    ''' that it sees the node selected, as on Windows. The node is selected twice in that handler (OnNodeMouseClick, then
+    ''' Mono): one click raises one NodeClick.
     ''' </summary>
     Private _clickPending As EventArgs
+    Private _inMouseUp As Boolean
+    Private _nodeClicked As TreeNode
 
     Protected Overrides Sub OnClick(e As EventArgs)
         If TypeOf e Is MouseEventArgs AndAlso Type.GetType("Mono.Runtime") IsNot Nothing Then
@@ -286,7 +292,13 @@ Public Class VB6TreeView
     End Sub
 
     Protected Overrides Sub OnMouseUp(e As MouseEventArgs)
-        MyBase.OnMouseUp(e)
+        _inMouseUp = True
+        Try
+            MyBase.OnMouseUp(e)
+        Finally
+            _inMouseUp = False
+            _nodeClicked = Nothing
+        End Try
         If _clickPending IsNot Nothing Then
             Dim clique As EventArgs = _clickPending
             _clickPending = Nothing

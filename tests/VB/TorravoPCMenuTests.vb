@@ -245,22 +245,33 @@ Public Class TorravoPCMenuTests
         Assert.Equal({"O arquivo de licença não foi encontrado."}, TorravoPCSessao.Mensagens)
     End Sub
 
-    ''' <summary>Grupos de Usuários: a right click on a group opens its popup menu, whose Novo usuário adds a user to it.</summary>
+    ''' <summary>
+    ''' Grupos de Usuários: a right click on a group opens its popup menu, whose Novo usuário adds a user to it; a right
+    ''' click on that user opens the user's, whose Remover usuário removes it (the host says Yes).
+    ''' </summary>
     <Fact>
-    Public Sub GruposDeUsuariosRightClickAddsAUser()
+    Public Sub GruposDeUsuariosPopupAddsAndRemovesAUser()
+        Dim contagem As String = "SELECT COUNT(*) FROM GrupoUsuarios_Usuario g JOIN Usuario u ON u.cdUsuario = g.cdUsuario WHERE g.cdGrupoUsuarios = 2 AND u.nmUsuario LIKE 'NOVO%'"
+        Dim adicionados As Integer = -1
         QuandoAbrir("frmGruposUsuarios",
                     Sub(tela)
-                        Dim arvore As TreeView = DirectCast(tela, frmGruposUsuarios).tvwGruposUsuarios
+                        Dim f = DirectCast(tela, frmGruposUsuarios), arvore As TreeView = f.tvwGruposUsuarios
+                        Dim escolhe = Sub(item As ToolStripItem)
+                                          Assert.True(TorravoPCSessao.Espera(Function() item.Owner IsNot Nothing AndAlso item.Owner.Visible, 5), item.Text)
+                                          Clica(item.Owner, item.Bounds)
+                                      End Sub
                         Clica(arvore, arvore.Nodes.Find("Grupo: Usuários", True)(0).Bounds, 3)
-                        Dim item As ToolStripItem = DirectCast(tela, frmGruposUsuarios).mnuNovoUsuario
-                        Assert.True(TorravoPCSessao.Espera(Function() item.Owner IsNot Nothing AndAlso item.Owner.Visible, 5), "popup")
-                        Clica(item.Owner, item.Bounds)
+                        escolhe(f.mnuNovoUsuario)
+                        adicionados = CInt(Sql(contagem))
+                        Clica(arvore, arvore.SelectedNode.Bounds, 3)
+                        escolhe(f.mnuRemoverUsuario)
                         XDoTool("windowfocus --sync " & tela.Handle.ToInt64() & " key Escape")
                     End Sub)
         Try
             AbreMenu("mnuSuporte", "mnuGruposUsuarios")
             Assert.Empty(TorravoPCSessao.Falhas)
-            Assert.Equal(1, CInt(Sql("SELECT COUNT(*) FROM GrupoUsuarios_Usuario g JOIN Usuario u ON u.cdUsuario = g.cdUsuario WHERE g.cdGrupoUsuarios = 2 AND u.nmUsuario LIKE 'NOVO%'")))
+            Assert.Equal(1, adicionados)
+            Assert.Equal(0, CInt(Sql(contagem)))
         Finally
             For Each tabela In {"GrupoUsuarios_Usuario", "Usuario"}
                 Sql("DELETE FROM " & tabela & " WHERE cdUsuario IN (SELECT cdUsuario FROM Usuario WHERE nmUsuario LIKE 'NOVO%')")
@@ -268,15 +279,18 @@ Public Class TorravoPCMenuTests
         End Try
     End Sub
 
-    ''' <summary>Eventos: the first click on a condition (a user) takes it out of the events shown (its picture changes).</summary>
+    ''' <summary>
+    ''' Eventos: a click on the folder of the users opens it, and the first click on a condition (a user) takes it out of
+    ''' the events shown (its picture changes).
+    ''' </summary>
     <Fact>
     Public Sub EventosFirstClickOnAConditionChangesIt()
         Dim imagem As String = ""
         QuandoAbrir("frmEventos",
                     Sub(tela)
                         Dim arvore As TreeView = DirectCast(tela, frmEventos).tvwEventos
+                        Clica(arvore, arvore.Nodes.Find("Usuários", True)(0).Bounds)
                         Dim usuario = DirectCast(arvore.Nodes.Find("Usuário: ADMIN", True)(0), VBLibrary.VB6Node)
-                        usuario.EnsureVisible()
                         Clica(arvore, usuario.Bounds)
                         imagem = CStr(usuario.Image)
                         XDoTool("windowfocus --sync " & tela.Handle.ToInt64() & " key Escape")
