@@ -516,10 +516,12 @@ Public Enum eProvedorGestaoDocumentos
     eDocsManager = 2
 End Enum
 
-''' <summary>What the user chose in frmDetalhesExcecao (its MostraJanela: -1 OK, 1 debug, 0 not shown).</summary>
+''' <summary>
+''' What frmDetalhesExcecao's MostraJanela returns: OK (0) when the text is no exception's XML and the window is not shown,
+''' so its caller shows the text in a message box; 1 debug; -1 once the user has closed the window.
+''' </summary>
 Public Enum DetalhesExcecaoResultado
-    NaoExibida = 0
-    OK = -1
+    OK = 0
     Depurar = 1
 End Enum
 

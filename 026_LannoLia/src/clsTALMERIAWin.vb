@@ -567,7 +567,7 @@ supLimpaObjetosForm_Erro:
 			Dim lDetalhes As String = zzzMontaDetalhesExcecao(lExcecaoVB6)
 			Dim lResultado = frmDetalhesExcecao.MostraJanela(lDetalhes)
 			Select Case lResultado
-				Case DetalhesExcecaoResultado.NaoExibida
+				Case DetalhesExcecaoResultado.OK
 					supSMsgBox(lDetalhes, vbCritical)
 					Return False
 				Case DetalhesExcecaoResultado.Depurar
@@ -1078,7 +1078,7 @@ supValidacao_Erro:
 		Try
 			lResultado = frmDetalhesExcecao.MostraJanela(parMensagem)
 			Select Case lResultado
-				Case DetalhesExcecaoResultado.NaoExibida
+				Case DetalhesExcecaoResultado.OK
 					zzzExibeMsgBox(parMensagem, MsgBoxStyle.Critical, "")
 				Case DetalhesExcecaoResultado.Depurar
 					Stop
