@@ -3059,9 +3059,17 @@ Public Class VB6VScrollBar
             Return CShort(Minimum)
         End Get
         Set(value As Short)
-            Minimum = value
+            ' A Value that the new Min moves raises no Change, as on Windows (Mono's Minimum raises ValueChanged).
+            _minChanging = True
+            Try
+                Minimum = value
+            Finally
+                _minChanging = False
+            End Try
         End Set
     End Property
+
+    Private _minChanging As Boolean
 
     Public Property Max As Short
         Get
@@ -3097,7 +3105,7 @@ Public Class VB6VScrollBar
 
     Protected Overrides Sub OnValueChanged(e As EventArgs)
         MyBase.OnValueChanged(e)
-        RaiseEvent Change()
+        If Not _minChanging Then RaiseEvent Change()
     End Sub
 
     Protected Overrides Sub OnScroll(se As ScrollEventArgs)

@@ -125,6 +125,7 @@ Public Class TorravoPCEventosTests
             escolhe.Dispose()
         End Try
         Assert.True(TorravoPCSessao.Falhas.Count = 0, String.Join(vbLf, TorravoPCSessao.Falhas))
+        Assert.DoesNotContain(_host.Mensagens, Function(m) m.StartsWith("ERRO:"))
         Assert.True(fontes > 0, mensagensImpressao)
         Dim pergunta As String = "A fonte Courier New não está disponível para esta impressora. Deseja alterá-la temporariamente agora?"
         Assert.Equal({pergunta}, mensagensImpressao.Split({" | "}, StringSplitOptions.None).Distinct())
