@@ -287,7 +287,10 @@ Public Class TorravoPCManutencoesTests
         ' The kind of custas is looked up.
         Escreve("919")
         Assert.Equal("Tipo de custas não cadastrada!", Msgs())
-        Escreve("920", "01032024", "150,25", "920", "02032024", "49,75")
+        ' The user sees the first line totalled before typing the next.
+        Escreve("920", "01032024", "150,25")
+        Assert.True(TorravoPCSessao.Espera(Function() CStr(tela.lblTotalCustas.Caption) = "150,25", 5))
+        Escreve("920", "02032024", "49,75")
         Assert.Equal("200,00", CStr(tela.lblTotalCustas.Caption))
         Botao(tela, "Grava")
         Assert.Equal("9201-1-150.2500-920-03/01/2024 00:00:00|9201-2-49.7500-920-03/02/2024 00:00:00", Linhas("SELECT * FROM Custas WHERE cdProcesso = 9201 ORDER BY nrSequencia"))
