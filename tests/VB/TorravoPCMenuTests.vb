@@ -141,7 +141,7 @@ Public Class TorravoPCMenuTests
     ''' <summary>xdotool through the X server (the user's mouse and keys); the program's messages run meanwhile.</summary>
     Private Shared Sub XDoTool(argumentos As String)
         Using p = Process.Start(New ProcessStartInfo("xdotool", argumentos) With {.UseShellExecute = False})
-            TorravoPCSessao.Espera(Function() p.HasExited, 10)
+            If Not TorravoPCSessao.Espera(Function() p.HasExited, 10) Then p.Kill()
         End Using
         Dim fim As Date = Now.AddMilliseconds(300)
         TorravoPCSessao.Espera(Function() Now > fim, 1)
@@ -321,7 +321,11 @@ Public Class TorravoPCMenuTests
         QuandoAbrir("frmSobre",
                     Sub(janela)
                         tamanho = janela.Size
-                        XDoTool("windowfocus --sync " & janela.Handle.ToInt64() & " key Escape")
+                        ' Esc again while the window stays, as a user does when the first press came before it had the focus.
+                        For vez As Integer = 1 To 3
+                            XDoTool("windowfocus --sync " & janela.Handle.ToInt64() & " key Escape")
+                            If janela.DialogResult <> DialogResult.None Then Exit For
+                        Next
                     End Sub)
         AbreMenu("mnuAjuda", "mnuSobre")
         Assert.Equal(New Size(476, 527), tamanho)
