@@ -331,8 +331,7 @@ Partial Public Class BravoVex
     End Sub
 
     Protected Overrides Sub OnEnter(e As EventArgs)
-        s_leavesPending.RemoveAll(Function(c) c.IsDisposed)
-        If IsHandleCreated AndAlso s_leavesPending.Exists(Function(c) c.FindForm() Is FindForm()) Then
+        If LeavePending(Me) Then
             BeginInvoke(New Action(Of EventArgs)(AddressOf zzzEnterAfterLeave), e)
         Else
             MyBase.OnEnter(e)

@@ -138,15 +138,6 @@ Public Class TorravoPCMenuTests
 
 #Region "Suporte and Ajuda, driven with the mouse and keys"
 
-    ''' <summary>xdotool through the X server (the user's mouse and keys); the program's messages run meanwhile.</summary>
-    Private Shared Sub XDoTool(argumentos As String)
-        Using p = Process.Start(New ProcessStartInfo("xdotool", argumentos) With {.UseShellExecute = False})
-            If Not TorravoPCSessao.Espera(Function() p.HasExited, 10) Then p.Kill()
-        End Using
-        Dim fim As Date = Now.AddMilliseconds(300)
-        TorravoPCSessao.Espera(Function() Now > fim, 1)
-    End Sub
-
     ''' <summary>
     ''' Clicks (button 1, or 3 for the right one) the middle of a control or of an area of it; its window gets the X focus
     ''' first, as a window manager gives it to the window shown or clicked.

@@ -159,10 +159,13 @@ Friend Module TorravoPCSessao
         Return parCondicao()
     End Function
 
-    ''' <summary>Runs xdotool: keys and clicks go through the X server, as the user's do.</summary>
+    ''' <summary>
+    ''' Runs xdotool: keys and clicks go through the X server, as the user's do; the program's messages run meanwhile. One
+    ''' that hangs is ended, not left to press keys later.
+    ''' </summary>
     Public Sub XDoTool(argumentos As String)
         Using p = Process.Start(New ProcessStartInfo("xdotool", argumentos) With {.UseShellExecute = False})
-            Espera(Function() p.HasExited, 10)
+            If Not Espera(Function() p.HasExited, 10) Then p.Kill()
         End Using
         Dim fim As Date = Now.AddMilliseconds(200)
         Espera(Function() Now > fim, 1)
