@@ -7,7 +7,16 @@ Public Class FileHelper
     Public Shared Sub Show(ByVal fileName As String)
 
         ' A missing file is ignored silently; an existing one opens in its associated program.
-        If IO.File.Exists(fileName) Then Process.Start(fileName)
+        If IO.File.Exists(fileName) Then
+            ' Mono 6.8 fails Process.Start of a document with "Access denied" before it tries xdg-open
+            ' (mono/mono#17204): there the file is handed to xdg-open itself, with the path's backslashes
+            ' as MONO_IOMAP reads them.
+            If Environment.OSVersion.Platform = PlatformID.Unix Then
+                Process.Start("xdg-open", """" & fileName.Replace("\", "/") & """")
+            Else
+                Process.Start(fileName)
+            End If
+        End If
     End Sub
 
     Public Shared Function SaveTextOnFile(ByVal text As String) As String

@@ -819,7 +819,7 @@ Public Class frmConsultaCDA
             dicionarioPDF = Controlador.Imprimir(Me.ObterListaIdsSelecionados())
             For Each valor In dicionarioPDF
                 ' Each returned path is opened with the program associated with it.
-                Process.Start(valor.Value)
+                supAbreArquivo(Me, valor.Value)
             Next
         Catch ex As Exception
             supSMsgBox(ex.Message, MsgBoxStyle.Exclamation)

@@ -515,7 +515,7 @@ TrataErro:
             ' The file picked on this screen takes priority. Otherwise Tag holds either a path or
             ' the numeric code of a file stored in the database.
             If Not String.IsNullOrEmpty(cmdSelecionaTermo.Tag) AndAlso supArquivoExiste(cmdSelecionaTermo.Tag) Then
-                Process.Start(cmdSelecionaTermo.Tag)
+                supAbreArquivo(Form, cmdSelecionaTermo.Tag)
                 Exit Sub
             End If
 
@@ -536,7 +536,7 @@ TrataErro:
                     End If
                 End If
 
-                If supArquivoExiste(cmdVisualizaTermo.Tag) Then Process.Start(cmdVisualizaTermo.Tag)
+                If supArquivoExiste(cmdVisualizaTermo.Tag) Then supAbreArquivo(Form, cmdVisualizaTermo.Tag)
             End If
         Catch objException As Exception
             If supTrataErro(Err, "") Then Stop

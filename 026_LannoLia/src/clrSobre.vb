@@ -338,7 +338,7 @@ Public Class clrSobre
 
     Public Sub rtbVersoes_LinkClicked(sender As Object, e As System.Windows.Forms.LinkClickedEventArgs)
         ' Hands the clicked link text to the shell, which opens it with the associated program.
-        Process.Start(e.LinkText)
+        supAbreArquivo(Form, e.LinkText)
     End Sub
 	
     Friend Function xxxConsulta_SU_Novidade(ByVal parsgSistema As String, ByVal parcdUsuario As Integer, ByVal parnrContextID As Integer, ByVal parnrExercicio As Short, ByVal parsgUF As String, ByVal parExibirTodas As Boolean, ByRef parRetorno As DAORecordset) As Boolean

@@ -161,7 +161,7 @@ Friend Class clsNotificacaoGD
                     ' The file is overwritten on every click.
                     IO.File.WriteAllText("\\tsclient\WebFile\notificacoes.html", strHTML)
                 Else
-                    Process.Start(strUrl)
+                    supAbreArquivo(Nothing, strUrl)
                 End If
             End If
         Catch ex As Exception

@@ -702,7 +702,7 @@ ConfiguraFonte:
 
         'Se for necessario abrir o documento...
         If glfAbrirDocumento And Not modSUPRINT.glbRelatorioCancelado Then
-            Process.Start(EnderecoFisicoDocumento)
+            Call modTALMERIA.supAbreArquivo(Nothing, EnderecoFisicoDocumento)
         End If
     End Sub
 

@@ -245,4 +245,34 @@ Friend Module TorravoPCSessao
         Directory.Delete(Sessao.Pasta, True)
     End Sub
 
+    ''' <summary>
+    ''' The machine's viewer, seen by a test: an xdg-open put first on this process's PATH (which the program's openings
+    ''' and the processes they start read) notes what it is asked to open instead of showing it; Dispose puts the PATH back.
+    ''' </summary>
+    Public Class Visor
+        Implements IDisposable
+
+        Private ReadOnly _pasta As String = Path.Combine(Path.GetTempPath(), "visor" & Guid.NewGuid().ToString("N").Substring(0, 8))
+        Private ReadOnly _path As String = Environment.GetEnvironmentVariable("PATH")
+
+        Public Sub New()
+            Directory.CreateDirectory(_pasta)
+            File.WriteAllText(Path.Combine(_pasta, "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$1"" >> """ & _pasta & "/abertos""" & vbLf)
+            Process.Start(New ProcessStartInfo("chmod", "+x " & _pasta & "/xdg-open") With {.UseShellExecute = False}).WaitForExit()
+            Environment.SetEnvironmentVariable("PATH", _pasta & ":" & _path)
+        End Sub
+
+        ''' <summary>What the viewer was asked to open, waited for a while (the opening runs apart from the program).</summary>
+        Public Function Abertos() As String()
+            Dim arquivo As String = Path.Combine(_pasta, "abertos")
+            Espera(Function() File.Exists(arquivo) AndAlso File.ReadAllText(arquivo).EndsWith(vbLf), 10)
+            Return If(File.Exists(arquivo), File.ReadAllLines(arquivo), New String() {})
+        End Function
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            Environment.SetEnvironmentVariable("PATH", _path)
+            Directory.Delete(_pasta, True)
+        End Sub
+    End Class
+
 End Module

@@ -214,6 +214,21 @@ Public Class TorravoUtilsTests
         End Try
     End Sub
 
+    ''' <summary>Show hands a file to the machine's viewer (Consulta Erros de Integração's XML, 018's logs).</summary>
+    <Fact>
+    Public Sub ShowOpensTheFileInTheViewer()
+        Dim arquivo As String = Path.Combine(Path.GetTempPath(), "TorravoUtilsTests_" & Guid.NewGuid().ToString("N") & ".xml")
+        File.WriteAllText(arquivo, "<xml/>")
+        Try
+            Using visor As New TorravoPCSessao.Visor
+                FileHelper.Show(arquivo)
+                Assert.Equal({arquivo}, visor.Abertos())
+            End Using
+        Finally
+            File.Delete(arquivo)
+        End Try
+    End Sub
+
 #End Region
 
 #Region "StimulsoftHelper"
