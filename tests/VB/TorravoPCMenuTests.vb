@@ -324,4 +324,28 @@ Public Class TorravoPCMenuTests
 
 #End Region
 
+    ''' <summary>
+    ''' Main's version control on a database one version older (5.21.01.02), the conversion said Yes to: the database is
+    ''' stamped 5.22.01.01 and the summary PCCONVER.TXT opens in the text viewer (notepad.exe, stubs/Notepad on the PATH),
+    ''' with no error, and the progress window goes.
+    ''' </summary>
+    <Fact>
+    Public Sub ConversionOpensItsSummaryInTheTextViewer()
+        Dim resumo As String = VisualBasic6_Support.App6.Path & "/PCCONVER.TXT", mensagens As Integer = TorravoPCSessao.Mensagens.Count
+        Sql("UPDATE Parametros SET NrVersao = 5210102")
+        Try
+            Using visor As New TorravoPCSessao.Visor
+                TorravoPCSessao.Chama("modPCPROJET", "funControleVersao", True, 0)
+                Assert.Equal({resumo}, visor.Abertos())
+            End Using
+            Assert.Equal(5220101, CInt(Sql("SELECT NrVersao FROM Parametros")))
+            ' The conversion's question only.
+            Assert.Equal(mensagens + 1, TorravoPCSessao.Mensagens.Count)
+            Assert.DoesNotContain(Application.OpenForms.Cast(Of Form)(), Function(f) f.Visible AndAlso f.Text = "Atualização de versões")
+        Finally
+            Sql("UPDATE Parametros SET NrVersao = 5220101")
+            File.Delete(resumo)
+        End Try
+    End Sub
+
 End Class
