@@ -5,7 +5,7 @@
 ' PrintOut draws the sheet's pages (column widths, row heights, fonts, fills, borders, merged cells, header and
 ' footer, page breaks, title rows, zoom) and prints them on 028's VB6 printer that ActivePrinter names (the program's
 ' current printer until the program names another); PrintPreview shows those pages in a window whose Imprimir prints
-' them.
+' them; ExportAsFixedFormat writes them as a PDF file.
 Imports System.Drawing
 Imports System.IO
 Imports System.Text.RegularExpressions
@@ -171,6 +171,15 @@ Namespace Microsoft.Office.Interop.Excel
         ''' <summary>Prints the active sheet, as Excel prints the sheets selected.</summary>
         Public Sub PrintOut(Optional From As Object = Nothing, Optional [To] As Object = Nothing, Optional Copies As Object = Nothing)
             ActiveSheet.PrintOut(From, [To], Copies)
+        End Sub
+
+        ''' <summary>Type 0 (xlTypePDF): the pages of the visible sheets, as PrintOut draws them, in a PDF file.</summary>
+        Public Sub ExportAsFixedFormat(Type As Integer, Filename As String)
+            Dim paginas As New List(Of Bitmap)
+            For Each folha In Worksheets.Lista.Where(Function(f) f.Visible = -1)
+                paginas.AddRange(Excel.Paginas.Desenha(folha, Name))
+            Next
+            Excel.Paginas.EscrevePdf(paginas, Path.GetFullPath(Filename))
         End Sub
 
         ''' <summary>The active sheet's pages in a window, until the user closes it (or prints them).</summary>
@@ -972,6 +981,7 @@ Namespace Microsoft.Office.Interop.Excel
             Return texto.Replace("&D", Now.ToString("dd/MM/yyyy")).Replace("&T", Now.ToString("HH:mm")).Replace("&F", arquivo).Replace("&A", folha).Replace("&&", "&").Replace(vbCrLf, vbLf).Replace(vbCr, vbLf)
         End Function
 
+        ''' <summary>The pages; each one's Tag keeps the texts drawn on it (TextoDaPagina).</summary>
         Friend Shared Function Desenha(planilha As Worksheet, arquivo As String) As List(Of Bitmap)
             Dim folha As ExcelWorksheet = planilha.Folha
             Dim resultado As New List(Of Bitmap)
@@ -1019,6 +1029,8 @@ Namespace Microsoft.Office.Interop.Excel
             For Each faixaColunas In colunas
                 For Each faixaLinhas In linhas
                     Dim bmp As New Bitmap(CInt(pagina.Width * PONTOS), CInt(pagina.Height * PONTOS))
+                    Dim textos As New List(Of TextoDaPagina)
+                    bmp.Tag = textos
                     bmp.SetResolution(100, 100)
                     Using g As Graphics = Graphics.FromImage(bmp)
                         g.Clear(Color.White)
@@ -1031,7 +1043,7 @@ Namespace Microsoft.Office.Interop.Excel
                                                   New With {.Texto = parte.Texto.CenteredText, .Alinha = StringAlignment.Center},
                                                   New With {.Texto = parte.Texto.RightAlignedText, .Alinha = StringAlignment.Far}}
                                     Using formato As New StringFormat With {.Alignment = lado.Alinha, .LineAlignment = If(parte.Topo, StringAlignment.Near, StringAlignment.Far)}
-                                        g.DrawString(Codigos(lado.Texto, numero, quantas + If(planilha.PrimeiraPagina > 0, planilha.PrimeiraPagina - 1, 0), arquivo, folha.Name), f, Brushes.Black, faixa, formato)
+                                        Escreve(g, Codigos(lado.Texto, numero, quantas + If(planilha.PrimeiraPagina > 0, planilha.PrimeiraPagina - 1, 0), arquivo, folha.Name), f, Brushes.Black, faixa, formato, textos)
                                     End Using
                                 Next
                             Next
@@ -1054,7 +1066,7 @@ Namespace Microsoft.Office.Interop.Excel
                                         caixa.Width = Enumerable.Range(c, mesclada.End.Column - c + 1).Where(Function(i) faixaColunas.Contains(i)).Sum(Function(i) Largura(folha, i))
                                         caixa.Height = Enumerable.Range(l, mesclada.End.Row - l + 1).Sum(Function(i) Altura(folha, i))
                                     End If
-                                    DesenhaCelula(g, folha, celula, caixa, faixaColunas, mesclada IsNot Nothing)
+                                    DesenhaCelula(g, folha, celula, caixa, faixaColunas, mesclada IsNot Nothing, textos)
                                 End If
                                 x += Largura(folha, c)
                             Next
@@ -1069,7 +1081,7 @@ Namespace Microsoft.Office.Interop.Excel
         End Function
 
         ''' <summary>A cell: its fill, borders and text (text that does not wrap runs on over the empty cells to its right).</summary>
-        Private Shared Sub DesenhaCelula(g As Graphics, folha As ExcelWorksheet, celula As ExcelRange, caixa As RectangleF, colunas As List(Of Integer), mesclada As Boolean)
+        Private Shared Sub DesenhaCelula(g As Graphics, folha As ExcelWorksheet, celula As ExcelRange, caixa As RectangleF, colunas As List(Of Integer), mesclada As Boolean, textos As List(Of TextoDaPagina))
             Dim estilo As ExcelStyle = celula.Style
             If estilo.Fill.PatternType <> ExcelFillStyle.None Then
                 Using pincel As New SolidBrush(Cor(estilo.Fill.BackgroundColor, Color.Silver))
@@ -1108,7 +1120,80 @@ Namespace Microsoft.Office.Interop.Excel
                                                     .LineAlignment = If(estilo.VerticalAlignment = ExcelVerticalAlignment.Top, StringAlignment.Near,
                                                                         If(estilo.VerticalAlignment = ExcelVerticalAlignment.Center, StringAlignment.Center, StringAlignment.Far))}
                 If Not estilo.WrapText Then formato.FormatFlags = StringFormatFlags.NoWrap
-                g.DrawString(texto, f, pincel, caixa, formato)
+                Escreve(g, texto, f, pincel, caixa, formato, textos)
+            End Using
+        End Sub
+
+        ''' <summary>A text drawn on a page: where its first line starts (points from the page's top left) and its size.</summary>
+        Friend Class TextoDaPagina
+            Public Texto As String
+            Public X, Y, Tamanho As Single
+        End Class
+
+        ''' <summary>DrawString, keeping the text with where it stands on the page.</summary>
+        Private Shared Sub Escreve(g As Graphics, texto As String, f As System.Drawing.Font, pincel As Brush, caixa As RectangleF, formato As StringFormat, textos As List(Of TextoDaPagina))
+            If texto = "" Then Return
+            g.DrawString(texto, f, pincel, caixa, formato)
+            Dim medida As SizeF = g.MeasureString(texto, f, caixa.Size, formato)
+            Dim inicio As PointF() = {New PointF(caixa.X + (caixa.Width - medida.Width) * CInt(formato.Alignment) / 2, caixa.Y + (caixa.Height - medida.Height) * CInt(formato.LineAlignment) / 2)}
+            Using m As Drawing2D.Matrix = g.Transform
+                m.TransformPoints(inicio)
+                textos.Add(New TextoDaPagina With {.Texto = texto, .X = inicio(0).X / PONTOS, .Y = inicio(0).Y / PONTOS, .Tamanho = f.Size * m.Elements(0) / PONTOS})
+            End Using
+        End Sub
+
+        ''' <summary>
+        ''' The pages as a PDF file: each page is its picture (RGB, Flate), with the texts drawn on it laid over it unseen
+        ''' (rendering mode 3; Helvetica, WinAnsi) where they stand, so that a PDF reader finds and copies them.
+        ''' </summary>
+        Friend Shared Sub EscrevePdf(paginas As List(Of Bitmap), arquivo As String)
+            Dim ansi As System.Text.Encoding = System.Text.Encoding.GetEncoding(1252)
+            Dim numero = Function(v As Single) v.ToString("0.##", Globalization.CultureInfo.InvariantCulture)
+            Dim fluxo = Function(dicionario As String, dados As Byte()) ansi.GetBytes("<< " & dicionario & " /Length " & dados.Length & " >>" & vbLf & "stream" & vbLf).Concat(dados).Concat(ansi.GetBytes(vbLf & "endstream")).ToArray()
+            Dim objetos As New List(Of Byte()) From {ansi.GetBytes("<< /Type /Catalog /Pages 2 0 R >>"), Nothing, ansi.GetBytes("<< /Type /Font /Subtype /Type1 /BaseFont /Helvetica /Encoding /WinAnsiEncoding >>")}
+            Dim folhas As New List(Of String)
+            For Each pagina In paginas
+                Dim largura As Single = CSng(Math.Round(pagina.Width / PONTOS)), altura As Single = CSng(Math.Round(pagina.Height / PONTOS))
+                Dim rgb(pagina.Width * pagina.Height * 3 - 1) As Byte
+                Dim dados As Imaging.BitmapData = pagina.LockBits(New Rectangle(Point.Empty, pagina.Size), Imaging.ImageLockMode.ReadOnly, Imaging.PixelFormat.Format24bppRgb)
+                For y As Integer = 0 To pagina.Height - 1
+                    System.Runtime.InteropServices.Marshal.Copy(dados.Scan0 + y * dados.Stride, rgb, y * pagina.Width * 3, pagina.Width * 3)
+                Next
+                pagina.UnlockBits(dados)
+                For i As Integer = 0 To rgb.Length - 1 Step 3
+                    Dim azul As Byte = rgb(i)
+                    rgb(i) = rgb(i + 2)
+                    rgb(i + 2) = azul
+                Next
+                objetos.Add(fluxo($"/Type /XObject /Subtype /Image /Width {pagina.Width} /Height {pagina.Height} /ColorSpace /DeviceRGB /BitsPerComponent 8 /Filter /FlateDecode",
+                                  Ionic.Zlib.ZlibStream.CompressBuffer(rgb)))
+                Dim conteudo As New System.Text.StringBuilder($"q {numero(largura)} 0 0 {numero(altura)} 0 0 cm /Im Do Q BT 3 Tr")
+                For Each t As TextoDaPagina In CType(pagina.Tag, List(Of TextoDaPagina))
+                    Dim linhas As String() = t.Texto.Split(CChar(vbLf))
+                    For l As Integer = 0 To linhas.Length - 1
+                        conteudo.Append($" /F1 {numero(t.Tamanho)} Tf 1 0 0 1 {numero(t.X)} {numero(altura - t.Y - t.Tamanho * (0.9F + 1.15F * l))} Tm (")
+                        conteudo.Append(linhas(l).Replace("\", "\\").Replace("(", "\(").Replace(")", "\)").Replace(vbCr, "")).Append(") Tj")
+                    Next
+                Next
+                objetos.Add(fluxo("", ansi.GetBytes(conteudo.Append(" ET").ToString())))
+                objetos.Add(ansi.GetBytes($"<< /Type /Page /Parent 2 0 R /MediaBox [0 0 {numero(largura)} {numero(altura)}] /Resources << /Font << /F1 3 0 R >> " &
+                                          $"/XObject << /Im {objetos.Count - 1} 0 R >> >> /Contents {objetos.Count} 0 R >>"))
+                folhas.Add(objetos.Count & " 0 R")
+            Next
+            objetos(1) = ansi.GetBytes($"<< /Type /Pages /Kids [{String.Join(" ", folhas)}] /Count {folhas.Count} >>")
+            Using saida As New FileStream(arquivo, FileMode.Create)
+                Dim escreve = Sub(texto As String) saida.Write(ansi.GetBytes(texto), 0, ansi.GetByteCount(texto))
+                escreve("%PDF-1.4" & vbLf)
+                Dim posicoes As New List(Of Long)
+                For i As Integer = 0 To objetos.Count - 1
+                    posicoes.Add(saida.Position)
+                    escreve((i + 1) & " 0 obj" & vbLf)
+                    saida.Write(objetos(i), 0, objetos(i).Length)
+                    escreve(vbLf & "endobj" & vbLf)
+                Next
+                Dim xref As Long = saida.Position
+                escreve("xref" & vbLf & "0 " & (objetos.Count + 1) & vbLf & "0000000000 65535 f " & vbLf & String.Concat(posicoes.Select(Function(p) p.ToString("0000000000") & " 00000 n " & vbLf)))
+                escreve("trailer" & vbLf & "<< /Size " & (objetos.Count + 1) & " /Root 1 0 R >>" & vbLf & "startxref" & vbLf & xref & vbLf & "%%EOF" & vbLf)
             End Using
         End Sub
     End Class

@@ -90,6 +90,38 @@ Public Class TorravoPCRelatoriosTests
         Assert.Equal("2", Linha(linhas, "TOTAL:")(1))
     End Sub
 
+    ''' <summary>
+    ''' Relação de Processos in PDF (the settings' fourth output, through Excel): a PDF of the report's page, with its texts,
+    ''' that opens in the machine's viewer (the test closes it).
+    ''' </summary>
+    <Fact>
+    Public Sub RelacaoDeProcessosEmPdf()
+        Dim tela As Object = AbreTela("mnuRelProcessos", "frmRelacaoProcessos")
+        tela.optIntervaloDtProc(1).Value = True
+        tela.mskCdProcInicial.Text = "9301"
+        tela.mskCdProcFinal.Text = "9302"
+        Dim antes As Integer = _host.Mensagens.Count
+        modSUEXCEL.glbNomeDoArquivo = ""
+        ImprimePlanilha(tela, 3, False)
+        Try
+            Assert.True(Msgs(antes) = "", Msgs(antes))
+            Using visor = Process.Start(New ProcessStartInfo("xdotool", "search --sync --name " & IO.Path.GetFileName(modSUEXCEL.glbNomeDoArquivo) & " windowkill") With {.UseShellExecute = False})
+                Dim aberto As Boolean = visor.WaitForExit(20000)
+                If Not aberto Then visor.Kill()
+                Assert.True(aberto, "the PDF did not open")
+            End Using
+            Using pdf = UglyToad.PdfPig.PdfDocument.Open(modSUEXCEL.glbNomeDoArquivo)
+                Assert.Equal(1, pdf.NumberOfPages)
+                Dim texto As String = pdf.GetPage(1).Text
+                For Each esperado In {"Relação de Processos", "009301-93.1993.8.26.0100", "009302-93.1993.8.26.0100", "Bruno Réu 93", "Assunto........: 9302  -  ISS 93"}
+                    Assert.True(texto.Contains(esperado), esperado & " not in: " & texto)
+                Next
+            End Using
+        Finally
+            IO.File.Delete(modSUEXCEL.glbNomeDoArquivo)
+        End Try
+    End Sub
+
     <Fact>
     Public Sub CustasPorProcesso()
         Dim tela As Object = AbreTela("mnuRelCustasProcesso", "frmRelCustasProcesso")
