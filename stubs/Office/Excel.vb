@@ -965,11 +965,26 @@ Namespace Microsoft.Office.Interop.Excel
             Return New System.Drawing.Font(If(String.IsNullOrEmpty(f.Name), "Arial", f.Name), If(f.Size > 0, f.Size, 11), estilo, GraphicsUnit.Pixel)
         End Function
 
+        Private Shared ReadOnly Rascunho As ExcelRange = New ExcelPackage().Workbook.Worksheets.Add("Texto").Cells(1, 1)
+
+        ''' <summary>
+        ''' A cell's text as Excel shows it: EPPlus formats the value with the format's codes D, M, Y, H and S in lower case
+        ''' (Excel reads them in any case, EPPlus takes upper-case ones literally: "DD/MM/YYYY" gave "DD/03/YYYY"), on a
+        ''' cell of its own (EPPlus keeps one format of those that differ only in case).
+        ''' </summary>
+        Private Shared Function Texto(celula As ExcelRangeBase) As String
+            Dim formato As String = Regex.Replace(celula.Style.Numberformat.Format, """[^""]*""|\\.|\[[^\]]*\]|[_*].|AM/PM|A/P|[DMYHS]", Function(m) If(m.Length = 1, m.Value.ToLowerInvariant(), m.Value))
+            If formato = celula.Style.Numberformat.Format Then Return celula.Text
+            Rascunho.Value = celula.Value
+            Rascunho.Style.Numberformat.Format = formato
+            Return Rascunho.Text
+        End Function
+
         ''' <summary>The height in points that a cell's text takes in its column's width.</summary>
         Friend Shared Function AlturaTexto(folha As ExcelWorksheet, celula As ExcelRangeBase) As Double
             Using bmp As New Bitmap(1, 1), g As Graphics = Graphics.FromImage(bmp), f As System.Drawing.Font = Fonte(celula)
                 Dim espaco As Single = If(celula.Style.WrapText, Largura(folha, celula.Start.Column), 10000)
-                Return g.MeasureString(celula.Text, f, CInt(espaco)).Height + 2
+                Return g.MeasureString(Texto(celula), f, CInt(espaco)).Height + 2
             End Using
         End Function
 
@@ -1101,7 +1116,7 @@ Namespace Microsoft.Office.Interop.Excel
                     End Using
                 End If
             Next
-            Dim texto As String = celula.Text
+            Dim texto As String = Paginas.Texto(celula)
             If texto = "" Then Return
             Dim numero As Boolean = TypeOf celula.Value Is Double OrElse TypeOf celula.Value Is Decimal OrElse TypeOf celula.Value Is Integer OrElse TypeOf celula.Value Is Date
             Dim horizontal As StringAlignment = If(estilo.HorizontalAlignment = ExcelHorizontalAlignment.Center OrElse estilo.HorizontalAlignment = ExcelHorizontalAlignment.CenterContinuous, StringAlignment.Center,

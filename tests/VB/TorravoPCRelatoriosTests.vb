@@ -122,6 +122,38 @@ Public Class TorravoPCRelatoriosTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Relação de Processos no vídeo through Excel (without the express generation): the preview's page shows the dates
+    ''' that the report writes with its format DD/MM/YYYY (the test reads the texts drawn on the page and closes it).
+    ''' </summary>
+    <Fact>
+    Public Sub RelacaoDeProcessosNoVideo()
+        Dim tela As Object = AbreTela("mnuRelProcessos", "frmRelacaoProcessos")
+        tela.optIntervaloDtProc(1).Value = True
+        tela.mskCdProcInicial.Text = "9301"
+        tela.mskCdProcFinal.Text = "9302"
+        Dim textos As New List(Of String)
+        Dim relogio As New Timer With {.Interval = 200}
+        AddHandler relogio.Tick, Sub()
+                                     Dim janela As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "Visualizacao" AndAlso f.Visible)
+                                     If janela Is Nothing Then Return
+                                     relogio.Stop()
+                                     For Each t In CType(janela.Controls.OfType(Of PictureBox)().First().Image.Tag, IEnumerable)
+                                         textos.Add(CStr(t.Texto))
+                                     Next
+                                     ClicaX(janela.Controls.OfType(Of FlowLayoutPanel)().First().Controls.OfType(Of Button)().First(Function(b) b.Text = "&Fechar"))
+                                 End Sub
+        relogio.Start()
+        Try
+            ImprimePlanilha(tela, 0, False)
+        Finally
+            relogio.Dispose()
+            IO.File.Delete(modSUEXCEL.glbNomeDoArquivo)
+        End Try
+        ' 9301's and 9302's inclusion and distribution.
+        Assert.Equal({"05/03/1993", "05/03/1993", "10/03/1993", "10/03/1993"}, textos.Where(Function(t) t.Contains("/03/")))
+    End Sub
+
     <Fact>
     Public Sub CustasPorProcesso()
         Dim tela As Object = AbreTela("mnuRelCustasProcesso", "frmRelCustasProcesso")
