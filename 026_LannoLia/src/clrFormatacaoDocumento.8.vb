@@ -84,6 +84,9 @@ Partial Public Class clrFormatacaoDocumento
             zzzAlternaApresentacaoFormulario(True)
             If supAmbienteDesktop() AndAlso glbtpFormatador <> 2 Then
                 zzzPreparaEdicao()
+                ' The field panel (its tool window, which Finaliza Formatação closes) and the cancel button.
+                supCriaBarraFormatador(picBotoesOpenOffice)
+                cmdCancelar.Enabled = True
                 timConsultaEditor.Enabled = True
             End If
 

@@ -1,0 +1,119 @@
+Imports System.IO
+Imports System.Windows.Forms
+Imports Xunit
+
+''' <summary>
+''' Suporte's Formatação de Documentos and Impressão de Documentos Formatados behind the licence check
+''' (TorravoPCSessao), on rows the test saves (type of document 981, its document 98, processo 9801 of área 9801,
+''' vara 980/1, the processo query 1 described "Processo 98"); Word is the stand-in of stubs/Office.
+''' </summary>
+Public Class TorravoPCFormatacaoTests
+    Implements IDisposable
+
+    Private ReadOnly _host As HostDosTestes
+
+    Public Sub New()
+        _host = AbreSessao()
+        Limpa()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Try
+            Limpa()
+        Finally
+            TorravoPCSessao.Fecha()
+        End Try
+    End Sub
+
+    Private Shared Sub Limpa()
+        For Each comando In {"DELETE FROM FD_FormataArquivo WHERE cdTipoDocumento = 981",
+                             "DELETE FROM FD_FormataDocumentoCampoQuery WHERE cdTipoDocumento = 981",
+                             "DELETE FROM FD_FormataDocumentoQuery WHERE cdTipoDocumento = 981",
+                             "DELETE FROM FD_FormataDocumento WHERE cdTipoDocumento = 981",
+                             "DELETE FROM FD_TipoDocumento WHERE cdTipoDocumentoReduzido = 981",
+                             "DELETE FROM FD_FormataCampoQuery WHERE nrQuery IN (SELECT nrQuery FROM FD_FormataQuery WHERE dsQueryUsuario = 'Processo 98')",
+                             "DELETE FROM FD_FormataQuery WHERE dsQueryUsuario = 'Processo 98'",
+                             "DELETE FROM Processo WHERE cdProcesso = 9801",
+                             "DELETE FROM Vara WHERE cdOrgao = 980",
+                             "DELETE FROM Orgao WHERE cdOrgao = 980",
+                             "DELETE FROM Assunto WHERE cdArea = 9801",
+                             "DELETE FROM TipoAcao WHERE cdArea = 9801",
+                             "DELETE FROM Area WHERE cdArea = 9801"}
+            Sql(comando)
+        Next
+    End Sub
+
+    ''' <summary>The centre of a node of a tree, where the user clicks it.</summary>
+    Private Shared Function Centro(no As TreeNode) As Drawing.Point
+        Return New Drawing.Point(no.Bounds.X + no.Bounds.Width \ 2, no.Bounds.Y + no.Bounds.Height \ 2)
+    End Function
+
+    ''' <summary>
+    ''' A Word document model (type 981, document 98, sequence 1, never formatted) is formatted: chosen in the tree,
+    ''' Formata opens it in Word with the field panel; Campo de Tabela inserts the processo's Vara (query 1) and
+    ''' Finaliza Formatação saves and stores the model (version 1). Impressão de Documentos Formatados then writes it,
+    ''' for processo 9801, to the file given, with the processo's vara in place of the field.
+    ''' </summary>
+    <Fact>
+    Public Sub FormataModeloEImprimeParaProcesso()
+        Sql("INSERT INTO FD_TipoDocumento (cdTipoDocumento, dsTipoDocumento, inNatureza, cdTipoDocumentoReduzido, nrNivel) VALUES (3, 'Petições 98', 'N', 981, 1)")
+        Sql("INSERT INTO FD_FormataDocumento (cdTipoDocumento, nrDocumento, nrSequencia, dsDocumento, nmSubDiretorio, nmArquivoFisico, inTipoFormatacao, nrVersaoDocumento, nrTotalCampos, inPermiteCopia) " &
+            "VALUES (981, 98, 1, 'Petição 98', '', 'PET98', 1, 0, 0, 1)")
+        Sql("INSERT INTO FD_FormataQuery (nrQuery, nmQuery, dsQueryUsuario) VALUES (1, 'Processo', 'Processo 98')")
+        Sql("INSERT INTO FD_FormataCampoQuery (nrQuery, nrCampo, nmCampo, dsCampoUsuario, tpCampo) VALUES (1, 6, 'dsVara', 'Vara 98 - Descrição', 10)")
+        Sql("INSERT INTO FD_FormataDocumentoQuery (cdTipoDocumento, nrDocumento, nrQuery, inMultiplosRegistros) VALUES (981, 98, 1, 0)")
+        Sql("INSERT INTO Area (cdArea, dsArea) VALUES (9801, 'Fiscal 98')")
+        Sql("INSERT INTO TipoAcao (cdArea, cdTipoAcao, dsTipoAcao) VALUES (9801, 9801, 'Execução 98')")
+        Sql("INSERT INTO Assunto (cdArea, cdTipoAcao, cdAssunto, dsAssunto) VALUES (9801, 9801, 9801, 'Dívida 98')")
+        Sql("INSERT INTO Orgao (cdOrgao, dsOrgao, nrInstancia) VALUES (980, 'Fórum 98', 1)")
+        Sql("INSERT INTO Vara (cdOrgao, cdVara, dsVara) VALUES (980, 1, 'Vara Cível 98')")
+        Sql("INSERT INTO Processo (cdProcesso, dtInclusao, inSituacaoProcesso, inNatureza, cdOrgao, cdVara, cdArea, cdTipoAcao, cdAssunto) VALUES (9801, '1998-01-05', 'A', 'J', 980, 1, 9801, 9801, 9801)")
+
+        ' The model: the type's node opens with a double click, the document is chosen with a click, then Formata.
+        Dim tela As Object = AbreTela("mnuArqForCadastramento", "frmFormatacaoDocumento")
+        Dim arvore As TreeView = tela.tvwDocumentos
+        Dim tipo As TreeNode = arvore.Nodes.Cast(Of TreeNode)().Single(Function(n) n.Text = "Petições 98")
+        TorravoPCSessao.Clica(arvore, Centro(tipo), 2)
+        TorravoPCSessao.Clica(arvore, Centro(tipo.Nodes.Cast(Of TreeNode)().Single(Function(n) n.Text = "Petição 98")))
+        ClicaX(Membro(tela.sbbButtonBar.Buttons("Formata"), "Control"))
+        Dim painel As Control = tela.cmdOpenIncluiCampoTabela
+        Assert.True(TorravoPCSessao.Espera(Function() painel.Visible AndAlso CBool(tela.cmdCancelar.Enabled), 10), "Sem o painel de campos: " & Msgs())
+
+        ' Campo de Tabela: in its window the query's node opens with a double click, the field is chosen, Insere.
+        Dim insercao As New Timer With {.Interval = 200}
+        AddHandler insercao.Tick, Sub()
+                                      Dim campos As Object = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "frmInserirCampos" AndAlso f.Visible)
+                                      If campos Is Nothing Then Return
+                                      insercao.Stop()
+                                      Dim querys As TreeView = campos.tvwQuerys
+                                      Dim query As TreeNode = querys.Nodes.Cast(Of TreeNode)().Single(Function(n) n.Text = "Processo 98")
+                                      TorravoPCSessao.Clica(querys, Centro(query), 2)
+                                      TorravoPCSessao.Clica(querys, Centro(query.Nodes.Cast(Of TreeNode)().Single(Function(n) n.Text = "Vara 98 - Descrição")))
+                                      ClicaX(campos.cmdInserirCampo)
+                                  End Sub
+        Using insercao
+            insercao.Start()
+            ClicaX(painel)
+            TorravoPCSessao.Espera(Function() Not insercao.Enabled AndAlso Not Application.OpenForms.Cast(Of Form)().Any(Function(f) f.GetType().Name = "frmInserirCampos" AndAlso f.Visible), 20)
+        End Using
+        ClicaX(tela.cmdOpenFinalizaFormatacao)
+        TorravoPCSessao.Espera(Function() CBool(tela.sbbButtonBar.Visible), 10)
+        Assert.Equal("1 1  <1>", Sql("SELECT CONCAT(nrVersaoDocumento, ' ', nrTotalCampos, ' ', dsQuerysUtilizadas) FROM FD_FormataDocumento WHERE cdTipoDocumento = 981"))
+        FechaTela(DirectCast(tela, Form))
+
+        ' Printed for processo 9801 (form 980001) to a file.
+        Dim documento As String = Path.Combine(TorravoPCSessao.Sessao.Pasta, "Peticao98.doc")
+        tela = AbreTela("mnuArqForImpressao", "frmImprDoctoFormatado")
+        Digita(tela, tela.mskCdTipoFormulario, "981", tela.mskCdFormulario)
+        Digita(tela, tela.mskCdFormulario, "980001", tela.mskCdProcessoIni)
+        Digita(tela, tela.mskCdProcessoIni, "9801", tela.mskcdProcessoFinal)
+        Using FormataParaArquivo(documento)
+            ClicaX(Membro(tela.sbbButtonBar.Buttons("Imprime"), "Control"))
+            TorravoPCSessao.Espera(Function() File.Exists(documento) AndAlso New FileInfo(documento).Length > 0, 20)
+        End Using
+        Dim texto As String = File.ReadAllText(documento)
+        Assert.True(texto.Contains("Vara C\u237?vel 98") AndAlso Not texto.Contains("FORMTEXT"), texto & " " & Msgs())
+        FechaTela(DirectCast(tela, Form))
+    End Sub
+
+End Class
