@@ -38,7 +38,7 @@ Public Sub ImprimeCabecalho()
     ' starting a page so the title repeats on every page.
     If locImprimiCabecalho = 1 Then
         '---------------------------------------------------------------------------
-        Call supXLSImprimeCelula("Relação de Pessoas", locLinha, 1, "C", 10, 1, "", enuIndiceCores.PRETO, enuIndiceCores.PRETO, "", 0, "", False, 0)
+        Call supXLSImprimeCelula("Relação de Pessoas", locLinha, 1, "C", 10, 1, retNull, HP1_PRETO, HP1_PRETO, retNull, 0, retNull, False, 0)
         '---------------------------------------------------------------------------
         locImprimiCabecalho = 2
     End If
@@ -49,12 +49,12 @@ Public Sub ImprimeCabecalho()
     Call supXLSPulaLinha(4, locLinha)
     '-------------------------------------------------------------
 
-    Call supXLSImprimeCelula("Código", locLinha, 1, "C", 10, 1, "", enuIndiceCores.PRETO, enuIndiceCores.PRETO, "", 0, "", False, 0)
-    Call supXLSImprimeCelula("Nome", locLinha, 2, "E", 10, 1, "", enuIndiceCores.PRETO, enuIndiceCores.PRETO, "", 0, "", False, 0)
-    Call supXLSImprimeCelula("Identidade", locLinha, 3, "E", 10, 1, "", enuIndiceCores.PRETO, enuIndiceCores.PRETO, "", 0, "", False, 0)
-    Call supXLSImprimeCelula("CNPJ/CPF", locLinha, 4, "E", 10, 1, "", enuIndiceCores.PRETO, enuIndiceCores.PRETO, "", 0, "", False, 0)
-    Call supXLSImprimeCelula("Nascto./Abertura", locLinha, 5, "C", 10, 1, "", enuIndiceCores.PRETO, enuIndiceCores.PRETO, "", 0, "", False, 0)
-    Call supXLSPintaCelulas(locLinha, 1, locLinha, 5, enuIndiceCores.MARROM_CLARO, 0)
+    Call supXLSImprimeCelula("Código", locLinha, 1, "C", 10, 1, retNull, HP1_PRETO, HP1_PRETO, retNull, 0, retNull, False, 0)
+    Call supXLSImprimeCelula("Nome", locLinha, 2, "E", 10, 1, retNull, HP1_PRETO, HP1_PRETO, retNull, 0, retNull, False, 0)
+    Call supXLSImprimeCelula("Identidade", locLinha, 3, "E", 10, 1, retNull, HP1_PRETO, HP1_PRETO, retNull, 0, retNull, False, 0)
+    Call supXLSImprimeCelula("CNPJ/CPF", locLinha, 4, "E", 10, 1, retNull, HP1_PRETO, HP1_PRETO, retNull, 0, retNull, False, 0)
+    Call supXLSImprimeCelula("Nascto./Abertura", locLinha, 5, "C", 10, 1, retNull, HP1_PRETO, HP1_PRETO, retNull, 0, retNull, False, 0)
+    Call supXLSPintaCelulas(locLinha, 1, locLinha, 5, HP1_BEGE, 0)
 
     ' The detailed layout adds two header lines for the address fields. These must line up with
     ' the two extra lines each record prints in the main loop.
@@ -62,13 +62,13 @@ Public Sub ImprimeCabecalho()
 
         Call supXLSPulaLinha(1, locLinha)
         '---------------------------------------------------------------------
-        Call supXLSImprimeCelula("Endereço", locLinha, 2, "E", 10, 1, "", enuIndiceCores.PRETO, enuIndiceCores.PRETO, "", 0, "", False, 0)
-        Call supXLSImprimeCelula("Bairro", locLinha, 3, "E", 10, 1, "", enuIndiceCores.PRETO, enuIndiceCores.PRETO, "", 0, "", False, 0)
-        Call supXLSImprimeCelula("Município", locLinha, 4, "E", 10, 1, "", enuIndiceCores.PRETO, enuIndiceCores.PRETO, "", 0, "", False, 0)
-        Call supXLSImprimeCelula("CEP", locLinha, 5, "C", 10, 1, "", enuIndiceCores.PRETO, enuIndiceCores.PRETO, "", 0, "", False, 0)
+        Call supXLSImprimeCelula("Endereço", locLinha, 2, "E", 10, 1, retNull, HP1_PRETO, HP1_PRETO, retNull, 0, retNull, False, 0)
+        Call supXLSImprimeCelula("Bairro", locLinha, 3, "E", 10, 1, retNull, HP1_PRETO, HP1_PRETO, retNull, 0, retNull, False, 0)
+        Call supXLSImprimeCelula("Município", locLinha, 4, "E", 10, 1, retNull, HP1_PRETO, HP1_PRETO, retNull, 0, retNull, False, 0)
+        Call supXLSImprimeCelula("CEP", locLinha, 5, "C", 10, 1, retNull, HP1_PRETO, HP1_PRETO, retNull, 0, retNull, False, 0)
         Call supXLSPulaLinha(1, locLinha)
-        Call supXLSImprimeCelula("UF", locLinha, 5, "C", 10, 1, "", enuIndiceCores.PRETO, enuIndiceCores.PRETO, "", 0, "", False, 0)
-        Call supXLSPintaCelulas(locLinha - 1, 1, locLinha, 5, enuIndiceCores.MARROM_CLARO, 0)
+        Call supXLSImprimeCelula("UF", locLinha, 5, "C", 10, 1, retNull, HP1_PRETO, HP1_PRETO, retNull, 0, retNull, False, 0)
+        Call supXLSPintaCelulas(locLinha - 1, 1, locLinha, 5, HP1_BEGE, 0)
         '---------------------------------------------------------------------
 
     End If
@@ -110,27 +110,27 @@ Public Function funFiltrosRelatorio() As Boolean
     Try
 
         '-------------------------------------------------------------
-        If mskcdPessoaInicial.Text = "" And _
-            mskCdPessoaFinal.Text <> "" Then
+        If mskcdPessoaInicial.Text = retNull And _
+            mskCdPessoaFinal.Text <> retNull Then
             Call supSMsgBox("Informe o código da Pessoa Inicial!", VBExclamation)
             Call supVoltaCampo(mskcdPessoaInicial)
             Return False
         End If
         '-------------------------------------------------------------
-        If mskCdPessoaFinal.Text = "" And _
-            mskcdPessoaInicial.Text <> "" Then
+        If mskCdPessoaFinal.Text = retNull And _
+            mskcdPessoaInicial.Text <> retNull Then
             Call supSMsgBox("Informe o código do pessoa Final!", VBExclamation)
             Call supVoltaCampo(mskCdPessoaFinal)
             Return False
         End If
         '-------------------------------------------------------------
-        If msknmInicial.Text = "" And msknmFinal.Text <> "" Then
+        If msknmInicial.Text = retNull And msknmFinal.Text <> retNull Then
             Call supSMsgBox("Informe o Nome Inicial!", VBExclamation)
             Call supVoltaCampo(msknmInicial)
             Return False
         End If
         '-------------------------------------------------------------
-        If msknmFinal.Text = "" And msknmInicial.Text <> "" Then
+        If msknmFinal.Text = retNull And msknmInicial.Text <> retNull Then
             Call supSMsgBox("Informe o Nome Final!", VBExclamation)
             Call supVoltaCampo(msknmFinal)
             Return False
@@ -146,7 +146,7 @@ Public Function funFiltrosRelatorio() As Boolean
 
             ' Judge filter. It appends AND when the address-type condition was already added by
             ' the caller, otherwise it opens the WHERE clause.
-            If locWHERE <> "" Then
+            If locWHERE <> retNull Then
                 locWHERE = locWHERE & " AND Pessoa.inJuiz = " & Chr(34) & "S" & Chr(34)
             Else
                 locWHERE = locWHERE & " WHERE Pessoa.inJuiz = " & Chr(34) & "S" & Chr(34)
@@ -158,8 +158,8 @@ Public Function funFiltrosRelatorio() As Boolean
 
             ' The paired checks above ensure that a non-empty initial code comes with a final
             ' code, so BETWEEN always gets both bounds.
-            If mskcdPessoaInicial.Text <> "" Then
-                If locWHERE <> "" Then
+            If mskcdPessoaInicial.Text <> retNull Then
+                If locWHERE <> retNull Then
                     locWHERE = locWHERE & " AND Pessoa.cdPessoa BETWEEN " & mskcdPessoaInicial.Text & " AND " & mskCdPessoaFinal.Text
                 Else
                     locWHERE = locWHERE & " WHERE Pessoa.cdPessoa BETWEEN " & mskcdPessoaInicial.Text & " AND " & mskCdPessoaFinal.Text
@@ -168,7 +168,7 @@ Public Function funFiltrosRelatorio() As Boolean
 
         Else
 
-            If msknmInicial.Text <> "" Then
+            If msknmInicial.Text <> retNull Then
 
                 ' Pads the final name with "z" to 15 characters so the BETWEEN range covers every
                 ' name that starts with it. "SILVA" becomes "SILVAzzzzzzzzzz", which UCase turns
@@ -177,7 +177,7 @@ Public Function funFiltrosRelatorio() As Boolean
                     msknmFinal.Text = Mid(msknmFinal.Text, 1, VB6Methods.Len6(Trim(msknmFinal.Text))) & VB6Methods.String6(15 - VB6Methods.Len6(Trim(msknmFinal.Text)), "z")
                 End If
 
-                If locWHERE <> "" Then
+                If locWHERE <> retNull Then
                     ' Double quotes inside the names are doubled because the values are placed
                     ' between double quotes in the SQL text.
                     locWHERE = locWHERE & " AND Pessoa.naPessoa BETWEEN " & Chr(34) & Replace(Trim(UCase(msknmInicial.Text)), Chr(34), Chr(34) & Chr(34)) & Chr(34) & " AND  " & Chr(34) & Replace(Trim(UCase(msknmFinal.Text)), Chr(34), Chr(34) & Chr(34)) & Chr(34)
@@ -210,7 +210,7 @@ Private Sub sbbButtonBar_Imprime() Handles sbbButtonBar.Imprime
   On Error GoTo L0
 
   ' locWHERE is rebuilt from scratch on every print because the filters only ever append to it.
-  locWHERE = ""
+  locWHERE = retNull
 
     If optTipoRelatorio(1).Value Then
 
@@ -289,7 +289,7 @@ Private Sub sbbButtonBar_Imprime() Handles sbbButtonBar.Imprime
     End If
     '--------------------------------------------------------------------------------------------------
     If optTipoRelatorio(0).Value Then
-        If locWHERE <> "" Then
+        If locWHERE <> retNull Then
             ' Because this condition sits in WHERE on a left-joined table, persons without an
             ' Endereco row of type "1" do not appear in the detailed layout.
             locWHERE = locWHERE & " AND Endereco.inTipoEndereco = " & Chr(34) & "1" & Chr(34)
@@ -361,19 +361,19 @@ Private Sub sbbButtonBar_Imprime() Handles sbbButtonBar.Imprime
         While snpPessoa.EOF = False
             '-----------------------------------------------------------------------------------------------
 
-            Call supXLSImprimeCelula(snpPessoa("cdPessoa"), locLinha, 1, "C", 8, 0, "", enuIndiceCores.PRETO, enuIndiceCores.PRETO, "", 1, "", False, 0)
-            Call supXLSImprimeCelula(snpPessoa("naPessoa"), locLinha, 2, "E", 8, 0, "", enuIndiceCores.PRETO, enuIndiceCores.PRETO, "", 1, "", False, 0)
-            Call supXLSImprimeCelula(snpPessoa("nrIdentidade"), locLinha, 3, "E", 8, 0, "", enuIndiceCores.PRETO, enuIndiceCores.PRETO, "", 1, "", False, 0)
+            Call supXLSImprimeCelula(snpPessoa("cdPessoa"), locLinha, 1, "C", 8, 0, retNull, HP1_PRETO, HP1_PRETO, retNull, 1, retNull, False, 0)
+            Call supXLSImprimeCelula(snpPessoa("naPessoa"), locLinha, 2, "E", 8, 0, retNull, HP1_PRETO, HP1_PRETO, retNull, 1, retNull, False, 0)
+            Call supXLSImprimeCelula(snpPessoa("nrIdentidade"), locLinha, 3, "E", 8, 0, retNull, HP1_PRETO, HP1_PRETO, retNull, 1, retNull, False, 0)
 
             ' "F" selects the 11-digit mask, so 12345678901 prints as 123.456.789-01. Any other
             ' value uses the 14-digit mask, so 12345678000190 prints as 12.345.678/0001-90.
             If snpPessoa("inNaturezaJuridica").Value = "F" Then
-                Call supXLSImprimeCelula(VB6Methods.Format6(snpPessoa("nrCnpjCpf").Value, "@@@.@@@.@@@\-@@", 0, 0), locLinha, 4, "E", 8, 0, "", enuIndiceCores.PRETO, enuIndiceCores.PRETO, "", 0, "", False, 0)
+                Call supXLSImprimeCelula(VB6Methods.Format6(snpPessoa("nrCnpjCpf").Value, "@@@.@@@.@@@\-@@", 0, 0), locLinha, 4, "E", 8, 0, retNull, HP1_PRETO, HP1_PRETO, retNull, 0, retNull, False, 0)
             Else
-                Call supXLSImprimeCelula(VB6Methods.Format6(snpPessoa("nrCnpjCpf").Value, "@@.@@@.@@@/@@@@-@@", 0, 0), locLinha, 4, "E", 8, 0, "", enuIndiceCores.PRETO, enuIndiceCores.PRETO, "", 0, "", False, 0)
+                Call supXLSImprimeCelula(VB6Methods.Format6(snpPessoa("nrCnpjCpf").Value, "@@.@@@.@@@/@@@@-@@", 0, 0), locLinha, 4, "E", 8, 0, retNull, HP1_PRETO, HP1_PRETO, retNull, 0, retNull, False, 0)
             End If
 
-            Call supXLSImprimeCelula(VB6Methods.Format6(snpPessoa("dtNascimento").Value, "dd/mm/yyyy", 0, 0), locLinha, 5, "C", 8, 0, "", enuIndiceCores.PRETO, enuIndiceCores.PRETO, "", 0, "", False, 0)
+            Call supXLSImprimeCelula(VB6Methods.Format6(snpPessoa("dtNascimento").Value, "dd/mm/yyyy", 0, 0), locLinha, 5, "C", 8, 0, retNull, HP1_PRETO, HP1_PRETO, retNull, 0, retNull, False, 0)
 
             ' A detailed record takes four rows: data, address, UF and a blank row, counting the
             ' step below. A summary record takes one row.
@@ -381,14 +381,14 @@ Private Sub sbbButtonBar_Imprime() Handles sbbButtonBar.Imprime
 
                 Call supXLSPulaLinha(1, locLinha)
                 '--------------------------------------------------------------------------------------------------------------------------------------
-                Call supXLSImprimeCelula(snpPessoa("naTpLogradouro").Value & " " & snpPessoa("nmLogradouro").Value, locLinha, 2, "E", 8, 0, "", enuIndiceCores.PRETO, enuIndiceCores.PRETO, "", 1, "", False, 0)
-                Call supXLSImprimeCelula(snpPessoa("nmBairro"), locLinha, 3, "E", 8, 0, "", enuIndiceCores.PRETO, enuIndiceCores.PRETO, "", 1, "", False, 0)
-                Call supXLSImprimeCelula(snpPessoa("nmMunicipio"), locLinha, 4, "E", 8, 0, "", enuIndiceCores.PRETO, enuIndiceCores.PRETO, "", 1, "", False, 0)
-                Call supXLSImprimeCelula(snpPessoa("cdCep"), locLinha, 5, "C", 8, 0, "", enuIndiceCores.PRETO, enuIndiceCores.PRETO, "", 99, "00000-000", False, 0)
+                Call supXLSImprimeCelula(snpPessoa("naTpLogradouro").Value & " " & snpPessoa("nmLogradouro").Value, locLinha, 2, "E", 8, 0, retNull, HP1_PRETO, HP1_PRETO, retNull, 1, retNull, False, 0)
+                Call supXLSImprimeCelula(snpPessoa("nmBairro"), locLinha, 3, "E", 8, 0, retNull, HP1_PRETO, HP1_PRETO, retNull, 1, retNull, False, 0)
+                Call supXLSImprimeCelula(snpPessoa("nmMunicipio"), locLinha, 4, "E", 8, 0, retNull, HP1_PRETO, HP1_PRETO, retNull, 1, retNull, False, 0)
+                Call supXLSImprimeCelula(snpPessoa("cdCep"), locLinha, 5, "C", 8, 0, retNull, HP1_PRETO, HP1_PRETO, retNull, 99, "00000-000", False, 0)
                 '--------------------------------------------------------------------------------------------------------------------------------------
                 Call supXLSPulaLinha(1, locLinha)
                 '--------------------------------------------------------------------------------------------------------------------------------------
-                Call supXLSImprimeCelula(snpPessoa("sgUF"), locLinha, 5, "C", 8, 0, "", enuIndiceCores.PRETO, enuIndiceCores.PRETO, "", 1, "", False, 0)
+                Call supXLSImprimeCelula(snpPessoa("sgUF"), locLinha, 5, "C", 8, 0, retNull, HP1_PRETO, HP1_PRETO, retNull, 1, retNull, False, 0)
                 '--------------------------------------------------------------------------------------------------------------------------------------
 
                 Call supXLSPulaLinha(1, locLinha)
@@ -409,7 +409,7 @@ Private Sub sbbButtonBar_Imprime() Handles sbbButtonBar.Imprime
 
             If locImprimiCabecalho = 1 Then
                 '---------------------------------------------------------------------------
-                Call supXLSImprimeCelula("Relação de Pessoas", locLinha, 1, "C", 10, 1, "", enuIndiceCores.PRETO, enuIndiceCores.PRETO, "", 0, "", False, 0)
+                Call supXLSImprimeCelula("Relação de Pessoas", locLinha, 1, "C", 10, 1, retNull, HP1_PRETO, HP1_PRETO, retNull, 0, retNull, False, 0)
                 '---------------------------------------------------------------------------
                 locImprimiCabecalho = 2
             End If
@@ -587,8 +587,8 @@ Private Sub optSelecao_Click(ByRef Index As Short)
         fraPorCodigo.Left = 240 : fraPorCodigo.Top = 480
         ' The fields of the hidden mode are cleared so the paired checks and the code-range
         ' comparison in funFiltrosRelatorio see them as empty.
-        msknmInicial.Text = ""
-        msknmFinal.Text = ""
+        msknmInicial.Text = retNull
+        msknmFinal.Text = retNull
 
         Call supVoltaCampo(mskcdPessoaInicial)
 
@@ -599,8 +599,8 @@ Private Sub optSelecao_Click(ByRef Index As Short)
         fraPorCodigo.Enabled = False
         fraPorCodigo.Visible = False
         fraPorNome.Left = 240 : fraPorNome.Top = 480
-        mskcdPessoaInicial.Text = ""
-        mskCdPessoaFinal.Text = ""
+        mskcdPessoaInicial.Text = retNull
+        mskCdPessoaFinal.Text = retNull
 
         Call supVoltaCampo(msknmInicial)
 

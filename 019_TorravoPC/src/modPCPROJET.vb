@@ -42,6 +42,12 @@ Partial Module modPCPROJET
     Public Const COLOR_GRAYTEXT As Short = 17
     Public Const COLOR_INACTIVECAPTIONTEXT As Short = 19
 
+    ' Colours of the spreadsheet reports' cells (Excel ColorIndex, as enuIndiceCores). HP1_PRETO is Excel's automatic
+    ' colour (xlColorIndexAutomatic): black text and, as a fill, none (modSUEXCEL paints only an index above 0).
+    Public Const HP1_PRETO As Integer = -4105
+    Public Const HP1_BEGE As Integer = enuIndiceCores.MARROM_CLARO
+    Public Const retNull As String = ""
+
     Public Declare Function ShellExecute Lib "shell32.dll" Alias "ShellExecuteA" (ByVal hwnd As Integer, ByVal lpOperation As String, ByVal lpFile As String, ByVal lpParameters As String, ByVal lpDirectory As String, ByVal nShowCmd As Integer) As Integer
 
     'RELATORIO GLOBAL

@@ -231,7 +231,7 @@ Public Class TorravoPCRelatoriosTests
 
     ''' <summary>
     ''' Relação de Pessoas on the printer, which always goes through Excel (the stand-in): the workbook Excel saved holds
-    ''' the rows, and the page is printed.
+    ''' the rows, and the page is printed, its title and rows in black on no fill (no black bar as wide as a column).
     ''' </summary>
     <Fact>
     Public Sub RelacaoDePessoasNaImpressora()
@@ -244,7 +244,19 @@ Public Class TorravoPCRelatoriosTests
         ImprimePlanilha(tela, 1, False)
         Assert.True(Msgs(antes) = "", Msgs(antes))
         Assert.Equal("111.222.426-03", Linha(Planilha(modSUEXCEL.glbNomeDoArquivo), "Carla Procuradora 93")(3))
-        Assert.Equal(paginas + 1, IO.Directory.GetFiles(pasta, "*.png").Length)
+        Dim arquivos = IO.Directory.GetFiles(pasta, "*.png")
+        Assert.Equal(paginas + 1, arquivos.Length)
+        Dim maiorTraco As Integer = 0
+        Using pagina As New Drawing.Bitmap(arquivos.OrderBy(Function(a) IO.File.GetLastWriteTime(a)).Last())
+            For y As Integer = 0 To pagina.Height - 1
+                Dim traco As Integer = 0
+                For x As Integer = 0 To pagina.Width - 1
+                    traco = If(pagina.GetPixel(x, y).GetBrightness() < 0.2, traco + 1, 0)
+                    maiorTraco = Math.Max(maiorTraco, traco)
+                Next
+            Next
+        End Using
+        Assert.True(maiorTraco < 100, "a black bar on the page: " & maiorTraco & " px")
     End Sub
 
     ''' <summary>A user whose spreadsheet program is LibreOffice (not on this machine) is told so, without the express generation.</summary>
