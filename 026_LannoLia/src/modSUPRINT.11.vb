@@ -269,6 +269,13 @@ TrataErro:
 
         End If
 
+        ' A font changed once serves the report (its question says "temporariamente"): the same answer, unasked.
+        If glfFonteTrocada <> "" AndAlso parFontName = glfFonteTrocada Then
+            parFontName = glfFonteTemporaria
+            parFontSize = glfTamanhoFonteTemporaria
+            Return True
+        End If
+
         If supFMsgBox("A fonte " & Trim(parFontName) & " não está disponível para esta impressora. " & _
                       "Deseja alterá-la temporariamente agora?", _
                       vbQuestion + vbYesNo, 7) = vbYes Then
@@ -283,6 +290,7 @@ TrataErro:
             ' path; the printer font is left to the caller.
             If glbFontName <> "" Then
 
+                glfFonteTrocada = parFontName
                 parFontName = glbFontName
 
                 ' A zero size keeps the current size.
@@ -290,6 +298,8 @@ TrataErro:
                     parFontSize = glbFontSize
                 End If
 
+                glfFonteTemporaria = parFontName
+                glfTamanhoFonteTemporaria = parFontSize
                 Return True
 
             End If

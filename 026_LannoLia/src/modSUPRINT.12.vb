@@ -60,33 +60,26 @@ Partial Public Module modSUPRINT
 
     ''' <summary>
     ''' Checks that the printer has the report's fonts (title, both header lines and data), each through
-    ''' supVerificaFonte, and leaves the data font selected. Output to a file only records the font names.
+    ''' supVerificaFonte, and leaves the data font selected. The font the printer takes (the equivalent, or the one
+    ''' the user chose for the report) goes into the report's settings, which the page is printed in. Output to a
+    ''' file only records the font names.
     ''' </summary>
     Private Function zzzVerificaFontes(ByVal parVerificacao As enuVerificacaoFonte) As Boolean
-        Dim locFonte As String
-        Dim locTamanho As Single
-
         If glfParametrosRelatorio.inSaidaRelatorio <> 1 Then Return True
 
-        For Each locItem In {({glfParametrosRelatorio.dsFonteDoTitulo, glfParametrosRelatorio.nrTamanhoFonteTitulo}),
-                             ({glfParametrosRelatorio.dsFonteCabecalhoLinha1, glfParametrosRelatorio.nrTamanhoFonteCabecalhoLinha1}),
-                             ({glfParametrosRelatorio.dsFonteCabecalhoLinha2, glfParametrosRelatorio.nrTamanhoFonteCabecalhoLinha2})}
-            locFonte = CStr(locItem(0))
-            locTamanho = CSng(locItem(1))
-            If locFonte <> "" AndAlso Not supVerificaFonte(locFonte, locTamanho) Then
-                supSMsgBox("A fonte " & locFonte & " não está disponível na impressora " & Impressora.DeviceName & ".", 48)
-                Return False
-            End If
-        Next
+        With glfParametrosRelatorio
+            Return zzzVerificaFonte(.dsFonteDoTitulo, .nrTamanhoFonteTitulo) AndAlso
+                   zzzVerificaFonte(.dsFonteCabecalhoLinha1, .nrTamanhoFonteCabecalhoLinha1) AndAlso
+                   zzzVerificaFonte(.dsFonteCabecalhoLinha2, .nrTamanhoFonteCabecalhoLinha2) AndAlso
+                   zzzVerificaFonte(.dsFonteDados, .nrTamanhoFonteDados)
+        End With
+    End Function
 
-        locFonte = glfParametrosRelatorio.dsFonteDados
-        locTamanho = glfParametrosRelatorio.nrTamanhoFonteDados
-        If locFonte = "" Then Return True
-        If Not supVerificaFonte(locFonte, locTamanho) Then
-            supSMsgBox("A fonte " & locFonte & " não está disponível na impressora " & Impressora.DeviceName & ".", 48)
-            Return False
-        End If
-        Return True
+    ''' <summary>One font of zzzVerificaFontes (none named: nothing to check).</summary>
+    Private Function zzzVerificaFonte(ByRef parFonte As String, ByRef parTamanho As Single) As Boolean
+        If parFonte = "" OrElse supVerificaFonte(parFonte, parTamanho) Then Return True
+        supSMsgBox("A fonte " & parFonte & " não está disponível na impressora " & Impressora.DeviceName & ".", 48)
+        Return False
     End Function
 
     ''' <summary>The report follows the printer: its orientation (1 portrait) decides glbOrientacao.</summary>

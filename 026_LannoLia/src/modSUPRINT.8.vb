@@ -477,6 +477,7 @@ ErrorHandler:
         glfFaceImpressao = enuFaceImpressao.suFrente
         glfFontName = ""
         glfFontSize = 0
+        glfFonteTrocada = ""
         glbImprimeRelatorioPCL = False
         glfImprimePanoFundo = False
         glfNrCopias = 0

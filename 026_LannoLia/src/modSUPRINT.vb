@@ -91,6 +91,10 @@ Partial Public Module modSUPRINT
     Private glfFontName As String = ""
     Private glfFontSize As Single
     Private glfFonteDefault As String = ""
+    ' The font that the user changed for the report (supVerificaFonte's question), and the font and size taken for it.
+    Private glfFonteTrocada As String = ""
+    Private glfFonteTemporaria As String = ""
+    Private glfTamanhoFonteTemporaria As Single
     Private glfImpressaoFrenteVerso As tyfImpressaoFrenteVerso
     Private glfImprimePanoFundo As Boolean
     Private glfImprimeRodape As Boolean

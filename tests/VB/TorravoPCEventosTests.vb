@@ -82,31 +82,27 @@ Public Class TorravoPCEventosTests
     End Function
 
     ''' <summary>
-    ''' The query's result printed on the printer that README's "Start the programs" sets up: the report's font (Courier New)
-    ''' is not on this machine, so for each of the report's fonts the program asks whether to change it and, on Yes, opens
-    ''' the font window (frmNomeFonte), where the user takes a font; then the page is printed.
+    ''' The lookup of TipoPrefixoPasta (rows 9501 and 9502) in the extended query (the screens' lookups,
+    ''' modPCPROJET.funConsultaTabela, open frmConsultaBancoDados when the parameter "ConsultaBancoDados",
+    ''' Parametros.inTipoConsulta, is on) and its Imprime pressed: the report's settings (frmConfiguracoesRelatorio) go to
+    ''' aoConfigurar, which chooses the output and presses OK or Cancela; the report's font (Courier New) is not on this
+    ''' machine, so the program asks whether to change it and, on Yes, opens the font window (frmNomeFonte), where the
+    ''' user takes the fixed-pitch font it offers (counted in _fontes); the report's viewer goes to aoVisualizar. A modal
+    ''' window blocks the call that shows it: each is answered from a timer. Returns the messages of the print.
     ''' </summary>
-    <Fact>
-    Public Sub ConsultaBancoDadosImprime()
+    Private Function ImprimeConsulta(aoConfigurar As Action(Of Object), Optional aoVisualizar As Action(Of Object) = Nothing) As String
+        Dim mensagens As String = Nothing
+        TorravoPCApoioConsultas.Sql("DELETE FROM TipoPrefixoPasta WHERE cdTipoPrefixoPasta BETWEEN 9500 AND 9599")
         TorravoPCApoioConsultas.Sql("INSERT INTO TipoPrefixoPasta (cdTipoPrefixoPasta, dsTipoPrefixoPasta) VALUES (9501, 'PX9501'), (9502, 'PX9502')")
-        ' The lookups of the screens (modPCPROJET.funConsultaTabela) open frmConsultaBancoDados when the parameter
-        ' "ConsultaBancoDados" (Parametros.inTipoConsulta) is on.
         modTALMERIA.supAtribuiPropriedade("ConsultaBancoDados", True)
-        Dim pasta As String = Environment.GetEnvironmentVariable("VB6_PRINT_FOLDER")
-        Dim paginas As Integer = Directory.GetFiles(pasta, "*.png").Length
-        Dim mensagensImpressao As String = Nothing
-        Dim fontes As Integer = 0
-        Dim configura = AoAbrir("frmConfiguracoesRelatorio",
-            Sub(c)
-                TorravoPCApoioConsultas.ClicaX(CObj(c).optSaida_001)
-                TorravoPCApoioConsultas.ClicaX(CObj(c).cmdOK)
-            End Sub)
+        Dim configura = AoAbrir("frmConfiguracoesRelatorio", Sub(c) aoConfigurar(c))
+        Dim visualiza = AoAbrir("frmVisualizacaoRelatorio", Sub(v) aoVisualizar?.Invoke(v))
         Dim escolhe As New Timer With {.Interval = 100}
         AddHandler escolhe.Tick, Sub()
                                      Dim janela = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(x) x.Visible AndAlso x.Text = "Font")
                                      If janela Is Nothing Then Return
                                      escolhe.Stop()
-                                     fontes += 1
+                                     _fontes += 1
                                      TorravoPCApoioConsultas.ClicaX(janela.Controls.OfType(Of Button)().First(Function(b) b.Text = "OK"))
                                      escolhe.Start()
                                  End Sub
@@ -115,21 +111,69 @@ Public Class TorravoPCEventosTests
             Sub(f)
                 Dim antes As Integer = _host.Mensagens.Count
                 CObj(f).sbbButtonBar.Buttons("Imprime").Execute()
-                mensagensImpressao = TorravoPCApoioConsultas.Msgs(antes)
+                mensagens = TorravoPCApoioConsultas.Msgs(antes)
             End Sub)
         Try
             TorravoPCSessao.Chama("modPCPROJET", "funConsultaTabela", "TipoPrefixoPasta")
         Finally
             relogio.Dispose()
             configura.Dispose()
+            visualiza.Dispose()
             escolhe.Dispose()
         End Try
         Assert.True(TorravoPCSessao.Falhas.Count = 0, String.Join(vbLf, TorravoPCSessao.Falhas))
-        Assert.DoesNotContain(_host.Mensagens, Function(m) m.StartsWith("ERRO:"))
-        Assert.True(fontes > 0, mensagensImpressao)
-        Dim pergunta As String = "A fonte Courier New não está disponível para esta impressora. Deseja alterá-la temporariamente agora?"
-        Assert.Equal({pergunta}, mensagensImpressao.Split({" | "}, StringSplitOptions.None).Distinct())
-        Assert.Equal(paginas + 1, Directory.GetFiles(pasta, "*.png").Length)
+        Assert.True(Not _host.Mensagens.Any(Function(m) m.StartsWith("ERRO:")), TorravoPCApoioConsultas.Msgs())
+        Return mensagens
+    End Function
+
+    Private _fontes As Integer
+
+    ''' <summary>
+    ''' Where the second column of each line of a printed page begins: the first ink after five blank pixel columns
+    ''' (a word's gap; -1 where there is none); the lines top to bottom, a line's ink broken by two blank rows at most.
+    ''' </summary>
+    Private Shared Function SegundasColunas(png As String) As List(Of Integer)
+        Dim inicios As New List(Of Integer)
+        Using pagina As New Drawing.Bitmap(png)
+            Dim tinta = Function(x As Integer, y As Integer) pagina.GetPixel(x, y).GetBrightness() < 0.75
+            Dim linhas = Enumerable.Range(0, pagina.Height).Where(Function(y) Enumerable.Range(0, pagina.Width).Any(Function(x) tinta(x, y))).ToList()
+            Dim i As Integer = 0
+            Do While i < linhas.Count
+                Dim j As Integer = i
+                Do While j + 1 < linhas.Count AndAlso linhas(j + 1) - linhas(j) <= 3
+                    j += 1
+                Loop
+                Dim y0 As Integer = linhas(i), y1 As Integer = linhas(j)
+                Dim colunas = Enumerable.Range(0, pagina.Width).Select(Function(x) Enumerable.Range(y0, y1 - y0 + 1).Any(Function(y) tinta(x, y))).ToList()
+                Dim primeira As Integer = colunas.IndexOf(True)
+                inicios.Add(Enumerable.Range(primeira + 6, Math.Max(0, pagina.Width - primeira - 6)).
+                            Where(Function(x) colunas(x) AndAlso Not colunas.Skip(x - 5).Take(5).Contains(True)).DefaultIfEmpty(-1).First())
+                i = j + 1
+            Loop
+        End Using
+        Return inicios
+    End Function
+
+    ''' <summary>
+    ''' The query's result printed on the printer that README's "Start the programs" sets up: the program asks once
+    ''' whether to change the missing font, the font taken serves the whole report, and the page is printed in it.
+    ''' </summary>
+    <Fact>
+    Public Sub ConsultaBancoDadosImprime()
+        Dim pasta As String = Environment.GetEnvironmentVariable("VB6_PRINT_FOLDER")
+        Dim paginas As Integer = Directory.GetFiles(pasta, "*.png").Length
+        Dim mensagens As String = ImprimeConsulta(Sub(c)
+                                                      TorravoPCApoioConsultas.ClicaX(c.optSaida_001)
+                                                      TorravoPCApoioConsultas.ClicaX(c.cmdOK)
+                                                  End Sub)
+        Assert.Equal("A fonte Courier New não está disponível para esta impressora. Deseja alterá-la temporariamente agora?", mensagens)
+        Assert.Equal(1, _fontes)
+        Dim arquivos = Directory.GetFiles(pasta, "*.png")
+        Assert.Equal(paginas + 1, arquivos.Length)
+        ' Below the title lines, "Codigo Descricao", "9501   PX9501", "9502   PX9502": their columns line up, as in the
+        ' fixed-pitch font taken (a proportional font does not line up the spaces that pad the columns).
+        Dim colunas = SegundasColunas(arquivos.OrderBy(Function(a) File.GetLastWriteTime(a)).Last())
+        Assert.True(colunas.Skip(2).Take(3).Distinct().Count() = 1 AndAlso colunas(2) > 0, String.Join(" ", colunas))
     End Sub
 
     <Fact>
