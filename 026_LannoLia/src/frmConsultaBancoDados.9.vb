@@ -41,11 +41,14 @@ Partial Class frmConsultaBancoDados
         Return locResultado
     End Function
 
-    ''' <summary>The button bar's "Imprime": the result as a text report, with the "Consulta" layout of zzzDefineRelatorio.</summary>
+    ''' <summary>
+    ''' The button bar's "Imprime": the result as a text report, with the "Consulta" layout of zzzDefineRelatorio, whose
+    ''' fields take the values in order (supVerificaMacro): the title's the client's name, the header's the query's title.
+    ''' </summary>
     Private Sub sbbButtonBar_Imprime() Handles sbbButtonBar.Imprime
         Try
             zzzDefineRelatorio()
-            If supInicializaRelatorio(0, "<@" & supNomePrefeitura() & "@>", Nothing) Then
+            If supInicializaRelatorio(0, "<@" & supNomePrefeitura() & "@><@" & glfConsulta.TituloConsulta(glfConsultaAtual) & "@>", Nothing) Then
                 For Each locTexto In zzzLinhasAlinhadas(zzzLinhasConsulta())
                     supImprimeLinha(locTexto, "")
                 Next

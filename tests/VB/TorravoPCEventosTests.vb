@@ -176,6 +176,27 @@ Public Class TorravoPCEventosTests
         Assert.True(colunas.Skip(2).Take(3).Distinct().Count() = 1 AndAlso colunas(2) > 0, String.Join(" ", colunas))
     End Sub
 
+    ''' <summary>
+    ''' The query's result shown on the screen (output to a file, Visualiza): the fields of the report's layout take the
+    ''' values the query hands in, its header the query's title.
+    ''' </summary>
+    <Fact>
+    Public Sub ConsultaBancoDadosVisualiza()
+        Dim texto As String = Nothing
+        ImprimeConsulta(Sub(c)
+                            TorravoPCApoioConsultas.ClicaX(c.optSaida_002)
+                            If c.chkVisualiza.Value = 0 Then TorravoPCApoioConsultas.ClicaX(c.chkVisualiza)
+                            TorravoPCApoioConsultas.ClicaX(c.cmdOK)
+                        End Sub, Sub(v)
+                                 Dim visor = DirectCast(v, frmVisualizacaoRelatorio)
+                                 ' Designed maximized, the window opens at its designed size (no window manager): the user enlarges it.
+                                 visor.Size = New Drawing.Size(900, 600)
+                                 TorravoPCSessao.Espera(Function() visor.txtTexto.Text.Trim() <> "", 10)
+                                 texto = visor.txtTexto.Text
+                             End Sub)
+        Assert.True(texto IsNot Nothing AndAlso texto.Contains("Tipo de Prefixo de Pasta") AndAlso Not texto.Contains("<@"), "[" & texto & "]")
+    End Sub
+
     <Fact>
     Public Sub ImportaCertidoes()
         ' The importation reads the default municipality of the customisation (ParametroSistema), put back afterwards.
