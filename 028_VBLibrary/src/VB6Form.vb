@@ -386,6 +386,9 @@ Public Class VB6Form
             Dim habilitados = Application.OpenForms.Cast(Of Form)().Where(Function(f) f IsNot Me AndAlso f.Enabled).ToList()
             Dim owner = TryCast(ownerForm, IWin32Window)
             If owner IsNot Nothing Then ShowDialog(owner) Else ShowDialog()
+            ' A modal form that was unloaded is gone, as in VB6 (a closed dialog is only hidden): its default instance
+            ' comes back fresh at the next reference.
+            If _unloaded AndAlso Not IsDisposed Then Dispose()
             For Each f In habilitados.Where(Function(x) Not x.IsDisposed)
                 f.Enabled = True
             Next

@@ -197,6 +197,21 @@ Public Class TorravoPCEventosTests
         Assert.True(texto IsNot Nothing AndAlso texto.Contains("Tipo de Prefixo de Pasta") AndAlso Not texto.Contains("<@"), "[" & texto & "]")
     End Sub
 
+    ''' <summary>Imprime twice, the settings cancelled each time: the window shows its title with the report's number once.</summary>
+    <Fact>
+    Public Sub ConsultaBancoDadosImprimeDuasVezes()
+        Dim titulos As New List(Of String)
+        For vez As Integer = 1 To 2
+            ImprimeConsulta(Sub(c)
+                                titulos.Add(c.Text)
+                                ' The pointer leaves the button first (xdotool's move to where it already is waits for a move).
+                                TorravoPCSessao.XDoTool("mousemove 0 0")
+                                TorravoPCApoioConsultas.ClicaX(c.cmdCancela)
+                            End Sub)
+        Next
+        Assert.Equal({"Configurações do Relatório (0)", "Configurações do Relatório (0)"}, titulos)
+    End Sub
+
     <Fact>
     Public Sub ImportaCertidoes()
         ' The importation reads the default municipality of the customisation (ParametroSistema), put back afterwards.
