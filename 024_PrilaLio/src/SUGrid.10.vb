@@ -286,6 +286,7 @@ Partial Public Class SUGrid
     Public Sub New()
         AllowTabs = True
         HeaderForeColor = SystemColors.ControlText
+        HorzScrollBar = SUGridScrollBar.Automatic
         LineInsertType = SUGridLineInsertType.TabOnly
         MarqueeStyle = SUGridMarqueeStyle.Row
         SelectedBackColor = SystemColors.Highlight

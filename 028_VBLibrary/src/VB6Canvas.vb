@@ -303,8 +303,12 @@ Friend MustInherit Class VB6Canvas
         Draw(Sub(g) g.DrawImage(picture, dest, src, GraphicsUnit.Pixel))
     End Sub
 
+    ''' <summary>
+    ''' Not given: missing, or what the callers pass for it (-32768, Single.MinValue, and the -1 of width2 and height2
+    ''' that 024's grid and 026's forms pass for the whole picture).
+    ''' </summary>
     Private Shared Function IsGiven(value As Object) As Boolean
-        Return value IsNot Nothing AndAlso Not VB6VariantMethods.IsMissing6(value) AndAlso Not (IsNumeric(value) AndAlso (CSng(value) = -32768.0F OrElse CSng(value) = Single.MinValue))
+        Return value IsNot Nothing AndAlso Not VB6VariantMethods.IsMissing6(value) AndAlso Not (IsNumeric(value) AndAlso (CSng(value) = -32768.0F OrElse CSng(value) = Single.MinValue OrElse CSng(value) = -1.0F))
     End Function
 
     Public Function TextWidth(text As String) As Single
