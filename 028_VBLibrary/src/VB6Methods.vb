@@ -208,14 +208,23 @@ Partial Public Module VB6Methods
         Return Application.OpenForms.Count
     End Function
 
-    ''' <summary>VB6 MsgBox; VB6Support.IsMsgBoxActive tells the controls that a message box is up.</summary>
+    ''' <summary>
+    ''' VB6 MsgBox; VB6Support.IsMsgBoxActive tells the controls that a message box is up. The control that had the
+    ''' focus has it again when the box closes, as Windows gives it back to the window it activates (Mono's activation of
+    ''' the owner needs a window manager, and without one the focus stays with the closed box: keys went nowhere).
+    ''' </summary>
     Public Function MsgBox6(prompt As Object, Optional buttons As MsgBoxStyle = MsgBoxStyle.OkOnly, Optional title As Object = Nothing) As MsgBoxResult
         Dim wasActive As Boolean = VB6Support.IsMsgBoxActive
+        Dim focused As Control = Form.ActiveForm
+        Do While TypeOf focused Is ContainerControl AndAlso DirectCast(focused, ContainerControl).ActiveControl IsNot Nothing
+            focused = DirectCast(focused, ContainerControl).ActiveControl
+        Loop
         VB6Support.IsMsgBoxActive = True
         Try
             Return MsgBox(prompt, buttons, title)
         Finally
             VB6Support.IsMsgBoxActive = wasActive
+            If focused IsNot Nothing AndAlso Not focused.IsDisposed AndAlso Not focused.Focused Then focused.Focus()
         End Try
     End Function
 

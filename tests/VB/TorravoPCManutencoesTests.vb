@@ -433,6 +433,24 @@ Public Class TorravoPCManutencoesTests
         Fecha(processo)
     End Sub
 
+    ''' <summary>
+    ''' The keys act as soon as a message box closes: Exclui refused on the program's own message boxes, answered with
+    ''' Enter, and Alt+L clears Pessoa at once.
+    ''' </summary>
+    <Fact>
+    Public Sub TeclaDeAcessoAposMensagem()
+        Dim tela As Object = Abre("mnuManPessoas", "frmPessoa")
+        TorravoPCSessao.XDoTool("type 9201")
+        TorravoPCSessao.XDoTool("key Tab")
+        Assert.Equal("Reu Manutencoes", CStr(tela.msknmPessoa.Text))
+        TorravoPCSessao.Sessao.Caixas = True
+        TorravoPCSessao.Responde("Return", Sub() TorravoPCSessao.XDoTool("key alt+e"))
+        Assert.Equal("Confirma a exclusão? | Não é permitida a exclusão. Existem processos cadastrados para esta pessoa!", Msgs())
+        TorravoPCSessao.XDoTool("key alt+l")
+        Assert.Equal("", CStr(tela.msknmPessoa.Text))
+        Fecha(tela)
+    End Sub
+
     <Fact>
     Public Sub AnexaDocumentos()
         Dim pasta As String = IO.Path.Combine(IO.Path.GetTempPath(), "Manutencoes" & Guid.NewGuid().ToString("N").Substring(0, 8))

@@ -27,6 +27,8 @@ Friend Module TorravoPCSessao
         Public Pasta As String
         Public ReadOnly Mensagens As New List(Of String)
         Public Resposta As Integer = vbYes
+        ''' <summary>The program's own message boxes show too, and the user answers them.</summary>
+        Public Caixas As Boolean
 
         Public Overrides Function supCaminhoAplicacao() As String
             Return Pasta
@@ -34,14 +36,17 @@ Friend Module TorravoPCSessao
 
         Public Overrides Sub supMsgBox(parMensagem As String, parEstilo As Integer, parTitulo As String)
             Mensagens.Add(parMensagem)
+            If Caixas Then MyBase.supMsgBox(parMensagem, parEstilo, parTitulo)
         End Sub
 
         Public Overrides Sub supSMsgBox(parMsg As String, parOpcoes As Integer)
             Mensagens.Add(parMsg)
+            If Caixas Then MyBase.supSMsgBox(parMsg, parOpcoes)
         End Sub
 
         Public Overrides Function supFMsgBox(parMsg As String, parOpcoes As Integer, parOpcaoPadrao As Integer) As Integer
             Mensagens.Add(parMsg)
+            If Caixas Then Return MyBase.supFMsgBox(parMsg, parOpcoes, parOpcaoPadrao)
             Return Resposta
         End Function
     End Class
@@ -169,6 +174,28 @@ Friend Module TorravoPCSessao
         End Using
         Dim fim As Date = Now.AddMilliseconds(200)
         Espera(Function() Now > fim, 1)
+    End Sub
+
+    ''' <summary>
+    ''' Runs an action while the user answers each modal window that shows meanwhile (a message box, a file dialog) with a
+    ''' key, pressed through the X server once the window is up.
+    ''' </summary>
+    Public Sub Responde(tecla As String, acao As Action)
+        Dim respondidas As New List(Of Form)
+        Dim relogio As New System.Windows.Forms.Timer With {.Interval = 200}
+        AddHandler relogio.Tick,
+            Sub()
+                Dim janela As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Modal AndAlso f.Visible AndAlso Not respondidas.Contains(f))
+                If janela Is Nothing Then Return
+                respondidas.Add(janela)
+                Process.Start(New ProcessStartInfo("xdotool", "sleep 0.5 key " & tecla) With {.UseShellExecute = False}).Dispose()
+            End Sub
+        relogio.Start()
+        Try
+            acao()
+        Finally
+            relogio.Dispose()
+        End Try
     End Sub
 
     ''' <summary>The main window takes the screen, as a window manager maximizes it (none runs under Xvfb).</summary>
