@@ -86,7 +86,8 @@ Friend Module TorravoPCApoioConsultas
 
     ''' <summary>Removes the rows of the tests (codes 9300-9399).</summary>
     Public Sub Limpa()
-        For Each comando In {"DELETE FROM CERTIDAO_DIVIDA_ATIVA_PROCESSO WHERE ID_CERTIDAO_DIVIDA_ATIVA IN (SELECT ID FROM CERTIDAO_DIVIDA_ATIVA WHERE ANO = 1993 AND NUMERO BETWEEN 9300 AND 9399)",
+        For Each comando In {"DELETE FROM InconsistenciaIntegracaoSAJ WHERE cdProcesso BETWEEN 9300 AND 9399",
+                             "DELETE FROM CERTIDAO_DIVIDA_ATIVA_PROCESSO WHERE ID_CERTIDAO_DIVIDA_ATIVA IN (SELECT ID FROM CERTIDAO_DIVIDA_ATIVA WHERE ANO = 1993 AND NUMERO BETWEEN 9300 AND 9399)",
                              "DELETE FROM CERTIDAO_DIVIDA_ATIVA WHERE ANO = 1993 AND NUMERO BETWEEN 9300 AND 9399",
                              "DELETE FROM TributoDebito WHERE dtAnoCertidao = 1993 AND nrCertidao BETWEEN 9300 AND 9399",
                              "DELETE FROM DebitoCertidao WHERE dtAnoCertidao = 1993 AND nrCertidao BETWEEN 9300 AND 9399",
@@ -520,6 +521,92 @@ Public Class TorravoPCConsultasTests
         tela.msknrCertidaoFinal.Text = "9304"
         Botao(tela, "Consulta")
         Assert.Equal("Não há dados a serem consultados.", Msgs(antes))
+    End Sub
+
+    ''' <summary>
+    ''' Consulta CDA's list: each certidão's Situação shows its picture whole, and a click on the X of two certidões marks
+    ''' those two.
+    ''' </summary>
+    <Fact>
+    Public Sub ConsultaCDAMarcaPorCliques()
+        For Each numero In {9301, 9302, 9303}
+            Sql("INSERT INTO CERTIDAO_DIVIDA_ATIVA (ANO, NUMERO, XML_CDA, VALOR_TOTAL, DATA_GERACAO, DATA_ATUALIZACAO, SITUACAO, NR_VERSAO, INTEGRADO, TIPO_CADASTRO, NUMERO_CADASTRO) " &
+                "VALUES (1993, @p0, '<CDAe/>', 100, '1993-03-01', '1993-03-01', 1, 1, 1, 1, @p0)", numero)
+        Next
+        TorravoPCSessao.Maximiza()
+        Dim tela As Object = AbreTela("mnuConsultaCDA", "frmConsultaCDA")
+        tela.mskdtAnoInicial.Text = "1993"
+        tela.msknrCertidaoInicial.Text = "9301"
+        tela.mskdtAnoFinal.Text = "1993"
+        tela.msknrCertidaoFinal.Text = "9303"
+        Dim grade As PrilaLio.SUGrid = tela.tgrSelecaoCDA
+        Dim celulas As New Dictionary(Of String, System.Drawing.Rectangle)
+        Dim situacao As System.Drawing.Image = Nothing
+        Dim desenho As PrilaLio.SUGrid.CellDrawEventHandler = Sub(linha, coluna, x, y, w, h, contexto) celulas(linha & "," & coluna) = New System.Drawing.Rectangle(CInt(x / 15), CInt(y / 15), CInt(w / 15), CInt(h / 15))
+        Dim figura As PrilaLio.SUGrid.FetchPictureEventHandler = Sub(linha As Integer, coluna As Short, ByRef imagem As System.Drawing.Image) If linha = 1 AndAlso coluna = 3 Then situacao = imagem
+        AddHandler grade.CellDraw, desenho
+        AddHandler grade.FetchPicture, figura
+        Botao(tela, "Consulta")
+        RemoveHandler grade.CellDraw, desenho
+        RemoveHandler grade.FetchPicture, figura
+        Dim lista As Control = grade.Controls.Find("picGrid", True).Single()
+        Dim centro = Function(celula As String) New System.Drawing.Point(celulas(celula).X + celulas(celula).Width \ 2, celulas(celula).Y + celulas(celula).Height \ 2)
+        Using imagem As New System.Drawing.Bitmap(situacao)
+            Assert.Equal(imagem.GetPixel(imagem.Width \ 2, imagem.Height \ 2).ToArgb(), TorravoPCSessao.Pixels(lista, New System.Drawing.Rectangle(centro("1,3"), New System.Drawing.Size(1, 1)))(0))
+        End Using
+
+        TorravoPCSessao.Clica(lista, centro("1,1"))
+        TorravoPCSessao.Clica(lista, centro("3,1"))
+        Dim dados = DirectCast(Membro(tela, "_gridDataCDA"), clsGridData).Dados
+        Dim marcadas As New List(Of Integer)
+        dados.MoveFirst()
+        While Not dados.EOF
+            If dados.FieldByName("SELECIONADO").AsBoolean Then marcadas.Add(dados.FieldByName("NUMERO").AsInteger)
+            dados.MoveNext()
+        End While
+        Assert.Equal({9301, 9303}, marcadas)
+    End Sub
+
+    ''' <summary>
+    ''' Consulta Erros de Integração: the columns past the list's right edge are reached with its horizontal scroll bar, and
+    ''' a click on XML Retorno saves the SAJ's answer where the save dialog says (Enter).
+    ''' </summary>
+    <Fact>
+    Public Sub ConsultaErrosAteXMLRetorno()
+        Sql("INSERT INTO InconsistenciaIntegracaoSAJ (cdProcesso, cdEnvio, cdErro, dsMensagem, dsFaseIntegracao, XML_DADOS_ENVIO, XML_DADOS_RETORNO) VALUES (9301, 9301, 1, 'CPF do réu inválido', 'Pet. Inicial', '<Peticao/>', '<Resposta/>')")
+        TorravoPCSessao.Maximiza()
+        Dim tela As Object = AbreTela("mnuConsultaErrosIntegracao", "frmErroIntegraSAJ")
+        tela.mskcdProcessoInicial.Text = "9301"
+        tela.mskcdProcessoFinal.Text = "9301"
+        Dim grade As PrilaLio.SUGrid = tela.trgProcessos
+        Dim retorno As System.Drawing.Rectangle
+        Dim desenho As PrilaLio.SUGrid.CellDrawEventHandler = Sub(linha, coluna, x, y, w, h, contexto) If linha = 1 AndAlso coluna = 10 Then retorno = New System.Drawing.Rectangle(CInt(x / 15), CInt(y / 15), CInt(w / 15), CInt(h / 15))
+        AddHandler grade.CellDraw, desenho
+        Dim processos As System.Drawing.Rectangle = tela.tabDados.GetTabRect(1)
+        TorravoPCSessao.Clica(tela.tabDados, New System.Drawing.Point(processos.X + processos.Width \ 2, processos.Y + processos.Height \ 2))
+        RemoveHandler grade.CellDraw, desenho
+        Assert.Equal(1, CInt(grade.Rows))
+
+        ' The scroll bar's right arrow, clicked until the column shows whole.
+        Dim lista As Control = grade.Controls.Find("picGrid", True).Single()
+        Dim barra As Control = grade.Controls.Find("scrHorizontal", True).Single()
+        For vez As Integer = 1 To 10
+            If lista.Left + retorno.Right <= lista.Parent.Width OrElse Not barra.Visible Then Exit For
+            TorravoPCSessao.Clica(barra, New System.Drawing.Point(barra.Width - 8, barra.Height \ 2))
+        Next
+        Assert.True(lista.Left + retorno.Right <= lista.Parent.Width, "XML Retorno fora da lista")
+
+        Dim arquivo As String = Path.Combine(Path.GetDirectoryName(Application.ExecutablePath), "9301_RET.xml")
+        File.Delete(arquivo)
+        Try
+            TorravoPCSessao.Sessao.Resposta = vbNo
+            Dim antes As Integer = TorravoPCSessao.Mensagens.Count
+            TorravoPCSessao.Responde("Return", Sub() TorravoPCSessao.Clica(lista, New System.Drawing.Point(retorno.X + retorno.Width \ 2, retorno.Y + retorno.Height \ 2)))
+            Assert.Equal("Arquivo salvo!" & Environment.NewLine & "Deseja visualizar o arquivo agora?", Msgs(antes))
+            Assert.Equal("Resposta", System.Xml.Linq.XElement.Load(arquivo).Name.LocalName)
+        Finally
+            File.Delete(arquivo)
+        End Try
     End Sub
 
     <Fact>
