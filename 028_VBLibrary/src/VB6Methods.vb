@@ -210,8 +210,9 @@ Partial Public Module VB6Methods
 
     ''' <summary>
     ''' VB6 MsgBox; VB6Support.IsMsgBoxActive tells the controls that a message box is up. The control that had the
-    ''' focus has it again when the box closes, as Windows gives it back to the window it activates (Mono's activation of
-    ''' the owner needs a window manager, and without one the focus stays with the closed box: keys went nowhere).
+    ''' focus has it again when the box closes (its screen, where the control was disabled meanwhile), as Windows gives it
+    ''' back to the window it activates (Mono's activation of the owner needs a window manager, and without one the focus
+    ''' stays with the closed box: keys went nowhere).
     ''' </summary>
     Public Function MsgBox6(prompt As Object, Optional buttons As MsgBoxStyle = MsgBoxStyle.OkOnly, Optional title As Object = Nothing) As MsgBoxResult
         Dim wasActive As Boolean = VB6Support.IsMsgBoxActive
@@ -224,6 +225,7 @@ Partial Public Module VB6Methods
             Return MsgBox(prompt, buttons, title)
         Finally
             VB6Support.IsMsgBoxActive = wasActive
+            If focused IsNot Nothing AndAlso Not focused.IsDisposed AndAlso Not focused.CanFocus Then focused = focused.FindForm()
             If focused IsNot Nothing AndAlso Not focused.IsDisposed AndAlso Not focused.Focused Then focused.Focus()
         End Try
     End Function
