@@ -109,7 +109,7 @@ namespace Tests.CS
             // A format with no exporter: exit code 1, the reason in the error file, no output.
             var doc = Path.Combine(dir, "saida.doc");
             Assert.Equal(1, Run("/mrt:" + Encode(mrt), "/var:" + variables, "/cnn:" + connections, "/out:" + Encode(doc), "/fmt:" + Encode("doc"), "/par:", "/err:" + Encode(err)));
-            Assert.Contains("Extensão não reconhecida.", File.ReadAllText(err));
+            Assert.Contains("Extensão não reconhecida.", File.ReadAllText(err, Encoding.Default));
             Assert.False(File.Exists(doc));
         }
     }

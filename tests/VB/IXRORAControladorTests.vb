@@ -1,5 +1,4 @@
 Imports System.Data.SqlClient
-Imports System.Globalization
 Imports System.IO
 Imports System.Threading
 Imports System.Xml.Serialization
@@ -54,7 +53,6 @@ Public Class IXRORAControladorTests
     End Property
 
     Public Sub New()
-        Thread.CurrentThread.CurrentCulture = New CultureInfo("pt-BR")
         Dim ws As DAOWorkspace = VB6Methods.DBEngine6.CreateWorkspace("", "", "", DAOEnums.WorkspaceTypeEnum.dbUseODBC)
         modSUSQL.glbDataBaseODBC = ws.OpenDatabase(Nothing, DAOEnums.DriverPromptEnum.dbDriverNoPrompt, False, "ODBC;DRIVER=SQL Server;SERVER=" & Server & ";UID=sa;PWD=x;DATABASE=PCARCETIL;")
         modTALMERIA.glbDatabase = modSUSQL.glbDataBaseODBC

@@ -132,6 +132,45 @@ Public Class TorravoPCEventosTests
         Assert.Equal(paginas + 1, Directory.GetFiles(pasta, "*.png").Length)
     End Sub
 
+    ''' <summary>
+    ''' Tabelas › Tipo de Prefixo de Pasta: the code's look-up, switched to the consulta estendida, exports its result as
+    ''' text into the file named in the save dialog. The program writes it in Encoding.Default, on its Windows the ANSI code
+    ''' page (1252), which the locale of README's "Start the programs" gives: the accents are kept.
+    ''' </summary>
+    <Fact>
+    Public Sub ConsultaBancoDadosExportaTexto()
+        TorravoPCApoioConsultas.Sql("INSERT INTO TipoPrefixoPasta (cdTipoPrefixoPasta, dsTipoPrefixoPasta) VALUES (9503, 'Ação')")
+        Dim arquivo As String = Path.Combine(_host.Pasta, "prefixos.txt")
+        Dim estendida = AoAbrir("frmConsultaTabela", Sub(f) TorravoPCApoioConsultas.ClicaX(CObj(f).cmdConsultaEstendida))
+        Dim exporta = AoAbrir("frmConsultaBancoDados", Sub(f) CObj(f).sbbButtonBar.Buttons("Exporta para Texto").Execute())
+        Dim salva As New Timer With {.Interval = 100}
+        AddHandler salva.Tick, Sub()
+                                   Dim dialogo = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(x) x.Visible AndAlso x.Text = "Exportar o relatório para o arquivo...")
+                                   If dialogo Is Nothing Then Return
+                                   salva.Stop()
+                                   TorravoPCSessao.XDoTool("windowfocus --sync " & dialogo.Handle.ToInt64() & " key ctrl+a type " & arquivo)
+                                   TorravoPCApoioConsultas.ClicaX(dialogo.Controls.OfType(Of Button)().Single(Function(b) b.Text = "Save"))
+                               End Sub
+        salva.Start()
+        ' The dialog leaves the file's folder as the current one (as on Windows: the program's flags keep no folder); the test's goes back.
+        Dim pasta As String = Environment.CurrentDirectory
+        Try
+            Dim tela As Form = TorravoPCApoioConsultas.AbreTela("mnuTipoPrefixoPasta", "frmTipoPrefixoPasta")
+            Dim codigo As Control = CObj(tela).mskcdTipoPrefixoPasta
+            TorravoPCApoioConsultas.ClicaX(codigo.Controls.OfType(Of PrilaLio.SUFocuslessButton)().Single())
+        Finally
+            estendida.Dispose()
+            exporta.Dispose()
+            salva.Dispose()
+            Environment.CurrentDirectory = pasta
+        End Try
+        Assert.True(TorravoPCSessao.Falhas.Count = 0, String.Join(vbLf, TorravoPCSessao.Falhas))
+        Assert.Contains("Exportação concluída com sucesso.", _host.Mensagens)
+        Dim texto As String = Text.Encoding.GetEncoding(1252).GetString(File.ReadAllBytes(arquivo))
+        Assert.StartsWith("Código Descrição" & vbLf, texto)
+        Assert.Contains(vbLf & "9503   Ação" & vbLf, texto)
+    End Sub
+
     <Fact>
     Public Sub ImportaCertidoes()
         ' The importation reads the default municipality of the customisation (ParametroSistema), put back afterwards.
@@ -164,8 +203,9 @@ Public Class TorravoPCEventosTests
         Assert.Equal("Versão do layout do aquivo (" & arquivo & ") está incompatível com o layout atual (0003) do Sistema de Procuradoria!",
                      TorravoPCApoioConsultas.Msgs(antes))
 
-        ' A file of the current layout: a block a certidão, its executado (1), the certidão (2), its cadastro (3), a
-        ' débito (4) and its tributo (5), on the tables of the AR (type of cadastro 3, dívida and tributo 9601).
+        ' A file of the current layout, in the program's code page as the AR writes it: a block a certidão, its executado (1),
+        ' the certidão (2), its cadastro (3), a débito (4) and its tributo (5), on the tables of the AR (type of cadastro 3,
+        ' dívida and tributo 9601).
         TorravoPCApoioConsultas.Sql("INSERT INTO Divida (cdTipoCadastro, cdDivida, dsDivida) VALUES (3, 9601, 'Taxa 96')")
         TorravoPCApoioConsultas.Sql("INSERT INTO Tributo (cdTipoCadastro, cdTributo, dsTributo, naTributo, sgTributo, cdTipoTributo) VALUES (3, 9601, 'Tributo 96', 'Trib 96', 'T96', 'T')")
         arquivo = Path.Combine(TorravoPCSessao.Sessao.Pasta, "Cert141226100100.txt")
@@ -176,7 +216,7 @@ Public Class TorravoPCEventosTests
             Registro("3", 1, "3", 1, "9601", 15, "0", 1, "", 21, "Proprietário 96", 150, "", 51, "1", 1, "", 100),
             Registro("4", 1, "2025", 4, "9601", 4, "0", 4, "1", 4, "10/01/2025", 10, "15/01/2025", 10, "1", 4, "2", 4, "9601", 7,
                      "20/01/2025", 10, "1", 4, "05/01/2025", 10, "", 12),
-            Registro("5", 1, "9601", 4, "000000000012345", 15, "000000000010000", 15, "", 60)})
+            Registro("5", 1, "9601", 4, "000000000012345", 15, "000000000010000", 15, "", 60)}, Text.Encoding.Default)
         antes = _host.Mensagens.Count
         _host.Resposta = vbNo
         tela.txtCaminhoArqImportacao.Text = arquivo

@@ -1,5 +1,4 @@
 Imports System.Data.SqlClient
-Imports System.Globalization
 Imports System.IO
 Imports System.Reflection
 Imports System.Threading
@@ -96,7 +95,6 @@ Friend Module TorravoPCSessao
 
     ''' <summary>Opens the session: Main up to the licence check, what a passing check sets, Main after it, the login.</summary>
     Public Sub Abre()
-        Thread.CurrentThread.CurrentCulture = New CultureInfo("pt-BR")
         If Not _falhasLigadas Then
             AddHandler Application.ThreadException, Sub(o, e) Falhas.Add(e.Exception)
             _falhasLigadas = True
