@@ -141,10 +141,23 @@ Public Module VB6FileMethods
     End Function
 
     ''' <summary>VB6 Open: a file open For Input without a Lock clause may be opened For Input again (Mono's run-time
-    ''' locks it against every other open).</summary>
+    ''' locks it against every other open); a text file (Input, Output, Append) is read and written in the ANSI code
+    ''' page, as VB6 does (Mono's run-time takes UTF-8 for them).</summary>
     Public Sub FileOpen6(fileNumber As Integer, fileName As String, mode As OpenMode, Optional access As OpenAccess = OpenAccess.Default, Optional share As OpenShare = OpenShare.Default, Optional recordLength As Integer = -1)
         If mode = OpenMode.Input AndAlso share = OpenShare.Default Then share = OpenShare.LockWrite
         FileOpen(fileNumber, VB6Support.NativePath(fileName), mode, access, share, recordLength)
+        If mode = OpenMode.Input OrElse mode = OpenMode.Output OrElse mode = OpenMode.Append Then
+            ' The run-time's file (VB6File) keeps its encoding, and its reader or writer over the file just opened.
+            Dim arquivo As Object = GetType(FileSystem).GetMethod("GetStream", BindingFlags.NonPublic Or BindingFlags.Static, Nothing, {GetType(Assembly), GetType(Integer)}, Nothing).Invoke(Nothing, {GetType(VB6FileMethods).Assembly, fileNumber})
+            Dim campo = Function(nome As String) arquivo.GetType().GetField(nome, BindingFlags.NonPublic Or BindingFlags.Instance)
+            Dim fluxo As IO.FileStream = DirectCast(campo("m_file").GetValue(arquivo), IO.FileStream)
+            campo("m_Encoding").SetValue(arquivo, VB6Support.AnsiEncoding)
+            If mode = OpenMode.Input Then
+                campo("m_sr").SetValue(arquivo, New IO.StreamReader(fluxo, VB6Support.AnsiEncoding, False, 128))
+            Else
+                campo("m_sw").SetValue(arquivo, New IO.StreamWriter(fluxo, VB6Support.AnsiEncoding) With {.AutoFlush = True, .NewLine = vbCrLf})
+            End If
+        End If
     End Sub
 
     Public Sub FileClose6(ParamArray fileNumbers() As Integer)
