@@ -137,7 +137,6 @@ Public Class TorravoPCIntegracoesTests
 
     Private ReadOnly Substitutos As SubstitutosIntegracoes
     Private ParametrosAntes As Dictionary(Of String, Object)
-    Private ReadOnly Contexto As Threading.SynchronizationContext
 
     Public Sub New(substitutos As SubstitutosIntegracoes)
         Me.Substitutos = substitutos
@@ -145,12 +144,6 @@ Public Class TorravoPCIntegracoesTests
         LimpaLinhas()
         Referencias()
         Configura()
-        ' Mono's WCF client posts part of a call's work to the calling thread's SynchronizationContext; the program calls
-        ' the AR from the screen's thread, which waits for the answer without pumping messages, so now and then a call
-        ' stalls until its time-out. The screens' thread runs here without Windows Forms' context.
-        Contexto = Threading.SynchronizationContext.Current
-        WindowsFormsSynchronizationContext.AutoInstall = False
-        Threading.SynchronizationContext.SetSynchronizationContext(Nothing)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -159,8 +152,6 @@ Public Class TorravoPCIntegracoesTests
             Restaura()
         Finally
             TorravoPCSessao.Fecha()
-            WindowsFormsSynchronizationContext.AutoInstall = True
-            Threading.SynchronizationContext.SetSynchronizationContext(Contexto)
         End Try
     End Sub
 
@@ -568,6 +559,27 @@ Public Class TorravoPCIntegracoesTests
         Assert.Equal(1, CInt(Valor("SELECT COUNT(*) FROM CERTIDAO_DIVIDA_ATIVA_PROCESSO p JOIN CERTIDAO_DIVIDA_ATIVA c ON c.ID = p.ID_CERTIDAO_DIVIDA_ATIVA WHERE p.ID_PROCESSO_CDPROCESSO = 9551 AND c.NUMERO = 9521")))
         Assert.Equal(1, CInt(Valor("SELECT COUNT(*) FROM PessoaProcesso WHERE cdProcesso = 9551 AND cdPessoa = 9402")))
         Assert.Equal({9552}, LinhasGrade(grade, "NUMERO").Select(Function(l) CInt(l("NUMERO"))))
+    End Sub
+
+    <Fact>
+    Public Sub LoteDeCDAsImportaTodasDepoisDeUmaPausa()
+        EscreveAR({CDA(2024, 9531, "Ana Souza", "11122233344", 1), CDA(2024, 9532, "Ana Souza", "11122233344", 1), CDA(2024, 9533, "Ana Souza", "11122233344", 1)})
+
+        ' Importa, Solicita, three CDAs marked (the user takes a while over it), Grava: each of them is imported, none of
+        ' the calls to the AR waits for its time-out (no lote de processos asked for).
+        Dim consulta = AbreMenu("mnuConsultaCDA", "frmConsultaCDA")
+        Clica(consulta, "Importa")
+        Dim importacao = Tela("frmImportacaoCDA")
+        Clica(importacao, "Solicita")
+        MarcaTodas(DirectCast(Membro(importacao, "_gridDataCDA"), clsGridData))
+        TorravoPCSessao.Espera(Function() False, 16)
+        TorravoPCSessao.Sessao.Resposta = vbNo
+        Dim resultado As List(Of Dictionary(Of String, Object)) = Nothing
+        AoAbrir("frmImportacaoResultado", Sub(f) resultado = LinhasGrade(Membro(f, "GridResultado"), "NUMERO", "EXCECAO"))
+        Clica(importacao, "Grava")
+        SemFalhas()
+        Assert.Equal({"9531: ", "9532: ", "9533: "}, resultado.Select(Function(l) $"{l("NUMERO")}: {l("EXCECAO")}"))
+        Assert.Equal(3, CInt(Valor("SELECT COUNT(*) FROM CERTIDAO_DIVIDA_ATIVA WHERE ANO = 2024 AND NUMERO IN (9531, 9532, 9533)")))
     End Sub
 
 End Class

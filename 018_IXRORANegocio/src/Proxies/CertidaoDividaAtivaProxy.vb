@@ -14,75 +14,75 @@ Namespace DRAVIREL.Integracao.Proxies
         End Sub
 
         Public Function ObterCertidaoDividaAtiva(filtrosCDA As FiltrosCertidaoDividaAtivaContract) As IEnumerable(Of CertidaoDividaAtivaContract) Implements ICertidaoDividaAtivaService.ObterCertidaoDividaAtiva
-            Return Channel.ObterCertidaoDividaAtiva(filtrosCDA)
+            Return SemContexto(Function() Channel.ObterCertidaoDividaAtiva(filtrosCDA))
         End Function
 
         Public Function ObterListaCertidaoDividaAtivaPorID(listaCertidoesSelecionadas As IEnumerable(Of Integer)) As IEnumerable(Of CertidaoDividaAtivaContract) Implements ICertidaoDividaAtivaService.ObterListaCertidaoDividaAtivaPorID
-            Return Channel.ObterListaCertidaoDividaAtivaPorID(listaCertidoesSelecionadas)
+            Return SemContexto(Function() Channel.ObterListaCertidaoDividaAtivaPorID(listaCertidoesSelecionadas))
         End Function
 
         Public Function ObterCertidaoDividaAtivaPorId(idCDA As Integer) As CertidaoDividaAtivaContract Implements ICertidaoDividaAtivaService.ObterCertidaoDividaAtivaPorId
-            Return Channel.ObterCertidaoDividaAtivaPorId(idCDA)
+            Return SemContexto(Function() Channel.ObterCertidaoDividaAtivaPorId(idCDA))
         End Function
 
         Public Function ObterCertidaoDividaAtivaPorAnoENumero(pAno As Short, pNumero As Integer, pCarregaXML As Boolean, pCarregaPDF As Boolean) As CertidaoDividaAtivaContract Implements ICertidaoDividaAtivaService.ObterCertidaoDividaAtivaPorAnoENumero
-            Return Channel.ObterCertidaoDividaAtivaPorAnoENumero(pAno, pNumero, pCarregaXML, pCarregaPDF)
+            Return SemContexto(Function() Channel.ObterCertidaoDividaAtivaPorAnoENumero(pAno, pNumero, pCarregaXML, pCarregaPDF))
         End Function
 
         Public Function ObterXMLPorAnoENumero(pAno As Short, pNumero As Integer) As String Implements ICertidaoDividaAtivaService.ObterXMLPorAnoENumero
-            Return Channel.ObterXMLPorAnoENumero(pAno, pNumero)
+            Return SemContexto(Function() Channel.ObterXMLPorAnoENumero(pAno, pNumero))
         End Function
 
         Public Function ObterXMLPorId(pId As Integer) As String Implements ICertidaoDividaAtivaService.ObterXMLPorId
-            Return Channel.ObterXMLPorId(pId)
+            Return SemContexto(Function() Channel.ObterXMLPorId(pId))
         End Function
 
         Public Function ObterPDFPorAnoENumero(pAno As Short, pNumero As Integer) As Byte() Implements ICertidaoDividaAtivaService.ObterPDFPorAnoENumero
-            Return Channel.ObterPDFPorAnoENumero(pAno, pNumero)
+            Return SemContexto(Function() Channel.ObterPDFPorAnoENumero(pAno, pNumero))
         End Function
 
         Public Function ObterPDFPorId(pId As Integer) As Byte() Implements ICertidaoDividaAtivaService.ObterPDFPorId
-            Return Channel.ObterPDFPorId(pId)
+            Return SemContexto(Function() Channel.ObterPDFPorId(pId))
         End Function
 
         Public Function ObterPDFPeloXML(pXML As String, pAno As Short, pNumero As Integer) As Byte() Implements ICertidaoDividaAtivaService.ObterPDFPeloXML
-            Return Channel.ObterPDFPeloXML(pXML, pAno, pNumero)
+            Return SemContexto(Function() Channel.ObterPDFPeloXML(pXML, pAno, pNumero))
         End Function
 
         Public Sub AtualizarCDAIntegrada(idCDA As Integer) Implements ICertidaoDividaAtivaService.AtualizarCDAIntegrada
-            Channel.AtualizarCDAIntegrada(idCDA)
+            SemContexto(Sub() Channel.AtualizarCDAIntegrada(idCDA))
         End Sub
 
         Public Sub AtualizarCDAIntegradaPorAnoNumero(ano As Short, numero As Integer) Implements ICertidaoDividaAtivaService.AtualizarCDAIntegradaPorAnoNumero
-            Channel.AtualizarCDAIntegradaPorAnoNumero(ano, numero)
+            SemContexto(Sub() Channel.AtualizarCDAIntegradaPorAnoNumero(ano, numero))
         End Sub
 
         Public Sub MarcaCDAComoNaoIntegrada(pIdCDA As Integer) Implements ICertidaoDividaAtivaService.MarcaCDAComoNaoIntegrada
-            Channel.MarcaCDAComoNaoIntegrada(pIdCDA)
+            SemContexto(Sub() Channel.MarcaCDAComoNaoIntegrada(pIdCDA))
         End Sub
 
         Public Sub MarcaCDAComoNaoIntegradaPoAnoNumero(pAno As Short, pNumero As Integer) Implements ICertidaoDividaAtivaService.MarcaCDAComoNaoIntegradaPoAnoNumero
-            Channel.MarcaCDAComoNaoIntegradaPoAnoNumero(pAno, pNumero)
+            SemContexto(Sub() Channel.MarcaCDAComoNaoIntegradaPoAnoNumero(pAno, pNumero))
         End Sub
 
         Public Sub AtualizarDadosPeticionamento(listaDadosPeticionamento As IEnumerable(Of PeticaoContract)) Implements ICertidaoDividaAtivaService.AtualizarDadosPeticionamento
-            Channel.AtualizarDadosPeticionamento(listaDadosPeticionamento)
+            SemContexto(Sub() Channel.AtualizarDadosPeticionamento(listaDadosPeticionamento))
         End Sub
 
         Public Sub ExcluirDadosPeticionamento(pListaDadosPeticionamento As IEnumerable(Of PeticaoContract)) Implements ICertidaoDividaAtivaService.ExcluirDadosPeticionamento
-            Channel.ExcluirDadosPeticionamento(pListaDadosPeticionamento)
+            SemContexto(Sub() Channel.ExcluirDadosPeticionamento(pListaDadosPeticionamento))
         End Sub
 
         Public Function ValidarConfiguracoesDeIntegracao() As Boolean Implements ICertidaoDividaAtivaService.ValidarConfiguracoesDeIntegracao
-            Return Channel.ValidarConfiguracoesDeIntegracao()
+            Return SemContexto(Function() Channel.ValidarConfiguracoesDeIntegracao())
         End Function
 
         Public Sub ConverterPeticao(pListaPeticao As IEnumerable(Of PeticaoContract)) Implements ICertidaoDividaAtivaService.ConverterPeticao
-            Channel.ConverterPeticao(pListaPeticao)
+            SemContexto(Sub() Channel.ConverterPeticao(pListaPeticao))
         End Sub
 
         Public Function ObterListaUltimaVersaoCDA(listaCDAContract As IList(Of CertidaoDividaAtivaContract)) As IEnumerable(Of CertidaoDividaAtivaContract) Implements ICertidaoDividaAtivaService.ObterListaUltimaVersaoCDA
-            Return Channel.ObterListaUltimaVersaoCDA(listaCDAContract)
+            Return SemContexto(Function() Channel.ObterListaUltimaVersaoCDA(listaCDAContract))
         End Function
 
     End Class

@@ -13,15 +13,15 @@ Namespace DRAVIREL.Integracao.Proxies
         End Sub
 
         Public Function Obter(id As Integer) As PeticaoContract Implements IPeticaoService.Obter
-            Return Channel.Obter(id)
+            Return SemContexto(Function() Channel.Obter(id))
         End Function
 
         Public Function Consultar(filtoPeticoes As FiltrosPeticaoContract) As IList(Of PeticaoContract) Implements IPeticaoService.Consultar
-            Return Channel.Consultar(filtoPeticoes)
+            Return SemContexto(Function() Channel.Consultar(filtoPeticoes))
         End Function
 
         Public Function AtualizarPeticaoIntegrada(id As Integer) As Boolean Implements IPeticaoService.AtualizarPeticaoIntegrada
-            Return Channel.AtualizarPeticaoIntegrada(id)
+            Return SemContexto(Function() Channel.AtualizarPeticaoIntegrada(id))
         End Function
 
     End Class
