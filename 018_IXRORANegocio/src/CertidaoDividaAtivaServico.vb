@@ -143,7 +143,7 @@ Public Class CertidaoDividaAtivaServico : Implements ICertidaoDividaAtivaServico
                 ' rendered from the stored XML when that XML serializes to a non-empty string,
                 ' otherwise the service is asked by year and number. The result is written back so
                 ' later prints reuse it.
-                If daoRecordset("ARQUIVO_PDF").Value Is Nothing Then
+                If supIsNull(daoRecordset("ARQUIVO_PDF")) Then
                     Dim xmlCda As String = ObterPeloAnoENumero(daoRecordset("ANO").Value, daoRecordset("NUMERO").Value).XML.SerializeToXML()
                     Dim pdf As Byte() = Nothing
 

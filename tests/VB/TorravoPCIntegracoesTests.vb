@@ -582,4 +582,25 @@ Public Class TorravoPCIntegracoesTests
         Assert.Equal(3, CInt(Valor("SELECT COUNT(*) FROM CERTIDAO_DIVIDA_ATIVA WHERE ANO = 2024 AND NUMERO IN (9531, 9532, 9533)")))
     End Sub
 
+    <Fact>
+    Public Sub CDASemPDFGuardadoImprimeOPDFDoAR()
+        ' An imported CDA, no PDF stored; the AR holds it.
+        Executa("INSERT INTO CERTIDAO_DIVIDA_ATIVA (ANO, NUMERO, XML_CDA, VALOR_TOTAL, DATA_GERACAO, DATA_ATUALIZACAO, SITUACAO, NR_VERSAO, INTEGRADO, TIPO_CADASTRO, NUMERO_CADASTRO) " &
+                "VALUES (2024, 9541, @p0, 100, '2024-03-01', '2024-03-01', 0, 1, 1, 1, 9541)", CDAe(2024, 9541, 1, "Ana Souza", "11122233344"))
+        EscreveAR({CDA(2024, 9541, "Ana Souza", "11122233344", 1)})
+        Dim arquivo = AppDomain.CurrentDomain.BaseDirectory & "Impressoes/cda_2024_9541.pdf"   ' where 018 writes it
+        If File.Exists(arquivo) Then File.Delete(arquivo)
+
+        ' Consulta CDA: Consulta lists it, marked, Imprime gets its PDF from the AR, keeps it and writes it to be opened.
+        Dim consulta = AbreMenu("mnuConsultaCDA", "frmConsultaCDA")
+        DirectCast(Membro(consulta, "msknrCertidaoInicial"), PrilaLio.BravoVex).Text = "9541"
+        DirectCast(Membro(consulta, "msknrCertidaoFinal"), PrilaLio.BravoVex).Text = "9541"
+        Clica(consulta, "Consulta")
+        MarcaTodas(DirectCast(Membro(consulta, "_gridDataCDA"), clsGridData))
+        Clica(consulta, "Imprime")
+        Assert.True(File.Exists(arquivo), String.Join(" | ", TorravoPCSessao.Mensagens))
+        Assert.Equal("%PDF", Text.Encoding.ASCII.GetString(File.ReadAllBytes(arquivo), 0, 4))
+        Assert.Equal(File.ReadAllBytes(arquivo), Valor("SELECT ARQUIVO_PDF FROM CERTIDAO_DIVIDA_ATIVA WHERE ANO = 2024 AND NUMERO = 9541"))
+    End Sub
+
 End Class
