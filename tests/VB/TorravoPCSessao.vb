@@ -176,16 +176,17 @@ Friend Module TorravoPCSessao
 
     ''' <summary>
     ''' Runs an action while the user answers each modal window that shows meanwhile (a message box, a file dialog) with a
-    ''' key, pressed through the X server once the window is up.
+    ''' key, pressed through the X server once the window is up, and again while it stays (under load a key pressed before
+    ''' the window had the focus went elsewhere).
     ''' </summary>
     Public Sub Responde(tecla As String, acao As Action)
-        Dim respondidas As New List(Of Form)
+        Dim respondidas As New Dictionary(Of Form, Date)
         Dim relogio As New System.Windows.Forms.Timer With {.Interval = 200}
         AddHandler relogio.Tick,
             Sub()
-                Dim janela As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Modal AndAlso f.Visible AndAlso Not respondidas.Contains(f))
+                Dim janela As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Modal AndAlso f.Visible AndAlso (Not respondidas.ContainsKey(f) OrElse Now > respondidas(f)))
                 If janela Is Nothing Then Return
-                respondidas.Add(janela)
+                respondidas(janela) = Now.AddSeconds(3)
                 Process.Start(New ProcessStartInfo("xdotool", "sleep 0.5 key " & tecla) With {.UseShellExecute = False}).Dispose()
             End Sub
         relogio.Start()
