@@ -96,7 +96,7 @@ Public Class WebServiceSAJServico
                     .MessageBody = String.Empty
                 }).SerializeToXML(), "MessageBody", ParametroSAJServico.ObterCertificado(TipoDocumento.PeticionamentoIntermediario))
 
-            resposta = webService.SolicitaLogon(xmlLogon).DeserializeXml(Of Message)()
+            resposta = SemContexto(Function() webService.SolicitaLogon(xmlLogon)).DeserializeXml(Of Message)()
 
             If resposta.MessageBody.Resposta.Mensagens(0).Codigo.Equals(0) Then
 
@@ -117,7 +117,7 @@ Public Class WebServiceSAJServico
                         }
                  }).SerializeToXML(), "MessageBody", ParametroSAJServico.ObterCertificado(TipoDocumento.PeticionamentoIntermediario))
 
-                resposta = webService.confirmaLogon(xmlLogin).DeserializeXml(Of Message)()
+                resposta = SemContexto(Function() webService.confirmaLogon(xmlLogin)).DeserializeXml(Of Message)()
 
             End If
 
@@ -250,7 +250,7 @@ Public Class WebServiceSAJServico
                 Dim caminhoArquivoResposta = String.Format("{0}\\Resposta.xml", processoCaminho)
 
 
-                resposta = ExtrairResposta(processoCaminho, processoCaminhoZip, webService.ajuizar(xmlAssinado, caminhoNovosDocumentos), caminhoArquivoResposta)
+                resposta = ExtrairResposta(processoCaminho, processoCaminhoZip, SemContexto(Function() webService.ajuizar(xmlAssinado, caminhoNovosDocumentos)), caminhoArquivoResposta)
 
                 ' The raw reply text is kept alongside the parsed message.
                 resposta.XML_RETORNO = File.ReadAllText(caminhoArquivoResposta)
@@ -299,7 +299,7 @@ Public Class WebServiceSAJServico
 
                 Dim caminhoArquivoResposta = String.Format("{0}\\Resposta.xml", processoCaminho)
 
-                resposta = ExtrairResposta(processoCaminho, processoCaminhoZip, webService.peticionarIntermediariaDiversa(xmlAssinado, caminhoNovosDocumentos), caminhoArquivoResposta)
+                resposta = ExtrairResposta(processoCaminho, processoCaminhoZip, SemContexto(Function() webService.peticionarIntermediariaDiversa(xmlAssinado, caminhoNovosDocumentos)), caminhoArquivoResposta)
                 resposta.XML_RETORNO = File.ReadAllText(caminhoArquivoResposta)
 
                 ' After extraction the folder holds only files from the reply zip. Each file other

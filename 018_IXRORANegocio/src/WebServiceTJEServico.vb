@@ -9,7 +9,7 @@ Public Class WebServiceTJEServico
     Public Shared Function Peticionamento(ByVal dados As WebServiceTJE.tipoEntregarManifestacaoProcessual) As WebServiceTJE.tipoEntregarManifestacaoProcessualResposta
         Try
 
-            Return ConfiguraAmbiente().entregarManifestacaoProcessual(dados)
+            Return SemContexto(Function() ConfiguraAmbiente().entregarManifestacaoProcessual(dados))
 
         Catch ex As Exception
             Throw New Exception($"Falha na comunicação com TJE - AjuizaProcessoTJE : {ex.Message}")
@@ -19,7 +19,7 @@ Public Class WebServiceTJEServico
     Public Shared Function ConsultarProcesso(ByVal dados As WebServiceTJE.tipoConsultarProcesso) As WebServiceTJE.tipoConsultarProcessoResposta
         Try
 
-            Return ConfiguraAmbiente().consultarProcesso(dados)
+            Return SemContexto(Function() ConfiguraAmbiente().consultarProcesso(dados))
 
         Catch ex As Exception
             Throw New Exception($"Falha na comunicação com TJE - ConsultaProcessoTJE : {ex.Message}")

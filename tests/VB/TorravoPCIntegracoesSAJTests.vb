@@ -30,7 +30,6 @@ Public Class TorravoPCIntegracoesSAJTests
     Private ReadOnly Certificado As X509Certificate2
     Private ParametrosAntes As Dictionary(Of String, Object)
     Private ParametrosSAJAntes As New Dictionary(Of String, Object)
-    Private ReadOnly Contexto As Threading.SynchronizationContext
     ''' <summary>Answers the document formatting's window while the test runs (FormataParaArquivo).</summary>
     Private Formatacao As Timer
 
@@ -48,10 +47,6 @@ Public Class TorravoPCIntegracoesSAJTests
             Dispose()
             Throw
         End Try
-        ' As in TorravoPCIntegracoesTests: the WCF client runs on the screen's thread without Windows Forms' context.
-        Contexto = Threading.SynchronizationContext.Current
-        WindowsFormsSynchronizationContext.AutoInstall = False
-        Threading.SynchronizationContext.SetSynchronizationContext(Nothing)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -65,8 +60,6 @@ Public Class TorravoPCIntegracoesSAJTests
         Finally
             TorravoPCSessao.Fecha()
             Substitutos.ParaSAJ()
-            WindowsFormsSynchronizationContext.AutoInstall = True
-            Threading.SynchronizationContext.SetSynchronizationContext(Contexto)
         End Try
     End Sub
 

@@ -33,7 +33,6 @@ Public Class TorravoPCIntegracoesTJETests
     Private ParametrosAntes As Dictionary(Of String, Object)
     Private ParametroSAJAntes As Dictionary(Of String, Object)
     Private ReadOnly Certificado As X509Certificate2
-    Private ReadOnly Contexto As Threading.SynchronizationContext
 
     Public Sub New(substitutos As SubstitutosIntegracoes)
         Me.Substitutos = substitutos
@@ -45,11 +44,6 @@ Public Class TorravoPCIntegracoesTJETests
         Configura()
         Certificado = CertificadosDeTeste.NoRepositorio(NOME_CERTIFICADO, "12345678000195")
         substitutos.IniciaTJ()
-        ' As in TorravoPCIntegracoesTests: Mono's WCF client posts part of a call to the calling thread's context, which
-        ' the screen's thread, waiting for the answer, does not pump.
-        Contexto = Threading.SynchronizationContext.Current
-        WindowsFormsSynchronizationContext.AutoInstall = False
-        Threading.SynchronizationContext.SetSynchronizationContext(Nothing)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -61,8 +55,6 @@ Public Class TorravoPCIntegracoesTJETests
             Sql("UPDATE ParametroSAJ SET " & String.Join(", ", ParametroSAJAntes.Keys.Select(Function(n, i) $"{n} = @p{i}")), ParametroSAJAntes.Values.ToArray())
         Finally
             TorravoPCSessao.Fecha()
-            WindowsFormsSynchronizationContext.AutoInstall = True
-            Threading.SynchronizationContext.SetSynchronizationContext(Contexto)
         End Try
     End Sub
 
