@@ -420,6 +420,10 @@ FunImprimeRelatorio_Err:
                 End
             End If
 
+        Finally
+            ' VB6 runs on while a form is loaded: the main window, once shown, runs the program's message loop.
+            Dim principal As Form = Application.OpenForms.OfType(Of mdiPrincipal)().FirstOrDefault()
+            If principal IsNot Nothing AndAlso principal.Visible Then Application.Run(principal)
         End Try
 
     End Sub
