@@ -16,16 +16,13 @@ Public Class TorravoPCManutencoesTests
 
     Private _usuarioPessoas As String = ""
     Private _proximoProcesso As Object
-    Private Shared ReadOnly teclas As New TorravoPCTabelasTests.Teclado
 
     Public Sub New()
         Prepara()
         TorravoPCSessao.Abre()
-        Application.AddMessageFilter(teclas)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        Application.RemoveMessageFilter(teclas)
         modTALMERIA.glbInformouSenha = False
         TorravoPCSessao.Fecha()
         Limpa()

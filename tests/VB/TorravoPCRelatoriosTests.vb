@@ -90,6 +90,22 @@ Public Class TorravoPCRelatoriosTests
         Assert.Equal("2", Linha(linhas, "TOTAL:")(1))
     End Sub
 
+    ''' <summary>A user clicks into Relação de Processos' first code, types it and presses Tab: the second code takes the next
+    ''' (each code as the field keeps it once left).</summary>
+    <Fact>
+    Public Sub RelacaoDeProcessosDigitada()
+        Dim tela As Object = AbreTela("mnuRelProcessos", "frmRelacaoProcessos")
+        Dim inicial As Control = tela.mskCdProcInicial.TextBox
+        TorravoPCSessao.XDoTool("windowfocus --sync " & DirectCast(TorravoPCSessao.Principal, Form).Handle.ToInt64())
+        TorravoPCSessao.Clica(tela.optIntervaloDtProc(1), New Drawing.Point(6, 8))
+        TorravoPCSessao.Clica(inicial, New Drawing.Point(inicial.Width \ 2, inicial.Height \ 2))
+        TorravoPCSessao.XDoTool("type --delay 30 9301")
+        TorravoPCSessao.XDoTool("key Tab")
+        TorravoPCSessao.XDoTool("type --delay 30 9302")
+        TorravoPCSessao.XDoTool("key Tab")
+        Assert.Equal("9301|9302", tela.mskCdProcInicial.Text & "|" & tela.mskCdProcFinal.Text)
+    End Sub
+
     ''' <summary>
     ''' Relação de Processos in PDF (the settings' fourth output, through Excel): a PDF of the report's page, with its texts,
     ''' that opens in the machine's viewer (the test closes it).

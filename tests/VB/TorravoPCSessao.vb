@@ -148,8 +148,38 @@ Friend Module TorravoPCSessao
         modTALMERIA.glbGenericas.PropriedadeTemporaria("VisualizacaoRelatorios") = True
         modTALMERIA.glbGenericas.PropriedadeTemporaria("DuplaCustodiaAcao") = True
         mdi.Enabled = True
+        Application.AddMessageFilter(Teclas)
         Espera(Function() mdi.Visible, 5)
     End Sub
+
+    ''' <summary>
+    ''' Keys as the program's message loop takes them: Mono's Application.DoEvents (the session's Espera) hands key
+    ''' messages straight to the control, while Application.Run, as .NET's DoEvents, first lets the control and its form
+    ''' pre-process them (Tab moves to the next field, whose Leave check runs). While no modal window runs its own loop,
+    ''' this does the same for the session's pumping, from Abre to Fecha.
+    ''' </summary>
+    Private Class Teclado
+        Implements IMessageFilter
+
+        Public Function PreFilterMessage(ByRef m As Message) As Boolean Implements IMessageFilter.PreFilterMessage
+            If m.Msg < &H100 OrElse m.Msg > &H108 Then Return False
+            If Application.OpenForms.Cast(Of Form)().Any(Function(f) f.Modal) Then Return False
+            Dim controle As Control = Control.FromHandle(m.HWnd)
+            If controle Is Nothing Then
+                ' Without a window manager the X focus stays on a closed modal window (the look-up): a key sent
+                ' then goes to the field that has the focus in the active screen, where Windows would send it.
+                controle = If(Form.ActiveForm?.ActiveMdiChild, Form.ActiveForm)
+                While TypeOf controle Is ContainerControl AndAlso DirectCast(controle, ContainerControl).ActiveControl IsNot Nothing
+                    controle = DirectCast(controle, ContainerControl).ActiveControl
+                End While
+                If controle Is Nothing OrElse Not controle.IsHandleCreated Then Return True
+                m.HWnd = controle.Handle
+            End If
+            Return controle.PreProcessControlMessage(m) = PreProcessControlState.MessageProcessed
+        End Function
+    End Class
+
+    Private ReadOnly Teclas As New Teclado
 
     ''' <summary>Runs the message loop until parCondicao holds or parSegundos pass; True when it held.</summary>
     Public Function Espera(parCondicao As Func(Of Boolean), parSegundos As Integer) As Boolean
@@ -249,6 +279,7 @@ Friend Module TorravoPCSessao
         Dim protecaoTela As clsProtecaoTela = modTALMERIA.glbProtecaoTela
         Dim hierarquiaMenus As clsHierarquiaMenus = modTALMERIA.glbHierarquiaMenus
         Dim mdi As Form = Formulario("mdiPrincipal")
+        Application.RemoveMessageFilter(Teclas)
         modTALMERIA.glbInformouSenha = 0
         For Each janela As Form In Application.OpenForms.Cast(Of Form)().Reverse().ToList()
             Try

@@ -32,12 +32,10 @@ Public Class TorravoPCTabelasTests
                 Next
             End Sub
         vigia.Start()
-        Application.AddMessageFilter(teclas)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         vigia.Dispose()
-        Application.RemoveMessageFilter(teclas)
         TorravoPCSessao.Fecha()
         Sql("DELETE FROM TipoPessoa WHERE inTipoPessoa BETWEEN 92 AND 93")
         Sql("DELETE FROM TipoArquivo WHERE cdArquivo BETWEEN 92 AND 93")
@@ -89,34 +87,6 @@ Public Class TorravoPCTabelasTests
             End Using
         End Using
     End Function
-
-    ''' <summary>
-    ''' Keys as the program's message loop takes them: Mono's Application.DoEvents hands key messages straight to the
-    ''' control, while Application.Run first lets the control and its form pre-process them (Tab moves to the next
-    ''' field). While no modal window runs its own loop, this does the same for the test's pumping.
-    ''' </summary>
-    Friend Class Teclado
-        Implements IMessageFilter
-
-        Public Function PreFilterMessage(ByRef m As Message) As Boolean Implements IMessageFilter.PreFilterMessage
-            If m.Msg < &H100 OrElse m.Msg > &H108 Then Return False
-            If Application.OpenForms.Cast(Of Form)().Any(Function(f) f.Modal) Then Return False
-            Dim controle As Control = Control.FromHandle(m.HWnd)
-            If controle Is Nothing Then
-                ' Without a window manager the X focus stays on a closed modal window (the look-up): a key sent
-                ' then goes to the field that has the focus in the active screen, where Windows would send it.
-                controle = If(Form.ActiveForm?.ActiveMdiChild, Form.ActiveForm)
-                While TypeOf controle Is ContainerControl AndAlso DirectCast(controle, ContainerControl).ActiveControl IsNot Nothing
-                    controle = DirectCast(controle, ContainerControl).ActiveControl
-                End While
-                If controle Is Nothing OrElse Not controle.IsHandleCreated Then Return True
-                m.HWnd = controle.Handle
-            End If
-            Return controle.PreProcessControlMessage(m) = PreProcessControlState.MessageProcessed
-        End Function
-    End Class
-
-    Private Shared ReadOnly teclas As New Teclado
 
     Private Shared Sub Pausa(milissegundos As Integer)
         Dim fim As Date = Now.AddMilliseconds(milissegundos)
