@@ -1,8 +1,10 @@
 /* stubs/WinApi: user32, gdi32, winspool.drv, wtsapi32 and olepro32 for 026_LannoLia, 019_TorravoPC ("user", user32)
    and 024_PrilaLio. The program's own windows are Mono's Windows Forms controls: GetFocus, GetParent, IsWindowVisible,
-   GetCursorPos and GetKeyState ask Mono's System.Windows.Forms. What moves or draws windows, hooks or injects input,
-   prints raw or messages other sessions is a plain stand-in that returns what the API returns when nothing is there. */
+   GetCursorPos and GetKeyState ask Mono's System.Windows.Forms (GetKeyState of the lock keys, the X server). What moves
+   or draws windows, hooks or injects input, prints raw or messages other sessions is a plain stand-in that returns what
+   the API returns when nothing is there. */
 #include "winapi.h"
+#include <dlfcn.h>
 
 typedef void MonoObject;                                   /* Mono's embedding API, from the process that loaded us */
 #define MONO __attribute__((weak))
@@ -62,10 +64,31 @@ int GetCursorPos(int *point)
     return 1;
 }
 
-/* Down (0x8000) for the mouse buttons and Shift, Ctrl, Alt, from Control.MouseButtons and Control.ModifierKeys. */
+/* Toggled, for Caps Lock, Num Lock and Scroll Lock: the X server's keyboard indicator of that name (Mono's Windows
+   Forms tells none on X11, where Control.IsKeyLocked is always False); libX11 is Mono's own, opened as it runs. */
+static int locked(int vk)
+{
+    static void *display;
+    static unsigned long (*atom)(void *, const char *, int);
+    static int (*indicator)(void *, unsigned long, int *, int *, void *, int *);
+    void *x11 = display ? NULL : dlopen("libX11.so.6", RTLD_LAZY);
+    int on = 0;
+    if (x11) {
+        void *(*open)(const char *) = dlsym(x11, "XOpenDisplay");
+        atom = dlsym(x11, "XInternAtom");
+        indicator = dlsym(x11, "XkbGetNamedIndicator");
+        display = open && atom && indicator ? open(NULL) : NULL;
+    }
+    return display && indicator(display, atom(display, vk == 20 ? "Caps Lock" : vk == 144 ? "Num Lock" : "Scroll Lock", 0),
+                                NULL, &on, NULL, NULL) && on;
+}
+
+/* Down (0x8000) for the mouse buttons and Shift, Ctrl, Alt, from Control.MouseButtons and Control.ModifierKeys;
+   toggled (1) for the lock keys. */
 short GetKeyState(int vk)
 {
     static const int keys[][2] = { { 1, 0x100000 }, { 2, 0x200000 }, { 4, 0x400000 }, { 16, 0x10000 }, { 17, 0x20000 }, { 18, 0x40000 } };
+    if (vk == 20 || vk == 144 || vk == 145) return locked(vk);
     MonoObject *m = forms("Control", "get_ModifierKeys", NULL, 0, NULL), *b = forms("Control", "get_MouseButtons", NULL, 0, NULL);
     int state = (m ? *(int *)mono_object_unbox(m) : 0) | (b ? *(int *)mono_object_unbox(b) : 0);
     for (int i = 0; i < 6; i++) if (keys[i][0] == vk) return state & keys[i][1] ? (short)0x8000 : 0;

@@ -265,6 +265,23 @@ Public Class TorravoPCManutencoesTests
         Fecha(tela)
     End Sub
 
+    ''' <summary>In the Enter+Tab mode the keypad's Enter (Num Lock on) leaves a field clicked into as Tab does: the
+    ''' processo typed into Processo's Código loads.</summary>
+    <Fact>
+    Public Sub ProcessoEnterComoTab()
+        Dim tela As Object = Abre("mnuManProcessos", "frmProcesso")
+        Dim codigo As Control = tela.mskcdProcesso.TextBox
+        TorravoPCSessao.Clica(codigo, New Drawing.Point(codigo.Width \ 2, codigo.Height \ 2))
+        TorravoPCSessao.XDoTool("type --delay 30 9201")
+        Try
+            TorravoPCSessao.XDoTool("key Num_Lock KP_Enter")
+        Finally
+            TorravoPCSessao.XDoTool("key Num_Lock")
+        End Try
+        Assert.Equal(1, CInt(tela.trgPessoaOutras.Rows))
+        Fecha(tela)
+    End Sub
+
     ''' <summary>A processo with its réu loads whole on the customisation that a new database ships (read by its check of
     ''' Execução Fiscal).</summary>
     <Fact>
