@@ -16,16 +16,13 @@ Public Class TorravoPCManutencoesTests
 
     Private _usuarioPessoas As String = ""
     Private _proximoProcesso As Object
-    Private Shared ReadOnly teclas As New TorravoPCTabelasTests.Teclado
 
     Public Sub New()
         Prepara()
         TorravoPCSessao.Abre()
-        Application.AddMessageFilter(teclas)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        Application.RemoveMessageFilter(teclas)
         modTALMERIA.glbInformouSenha = False
         TorravoPCSessao.Fecha()
         Limpa()
@@ -265,6 +262,23 @@ Public Class TorravoPCManutencoesTests
         TorravoPCSessao.Mensagens.Clear()
         ComAR(Sub() Botao(tela, "Exclui"))
         Assert.True(0 = CInt(Sql("SELECT COUNT(*) FROM Processo WHERE cdProcesso = 9200")), Msgs())
+        Fecha(tela)
+    End Sub
+
+    ''' <summary>In the Enter+Tab mode the keypad's Enter (Num Lock on) leaves a field clicked into as Tab does: the
+    ''' processo typed into Processo's Código loads.</summary>
+    <Fact>
+    Public Sub ProcessoEnterComoTab()
+        Dim tela As Object = Abre("mnuManProcessos", "frmProcesso")
+        Dim codigo As Control = tela.mskcdProcesso.TextBox
+        TorravoPCSessao.Clica(codigo, New Drawing.Point(codigo.Width \ 2, codigo.Height \ 2))
+        TorravoPCSessao.XDoTool("type --delay 30 9201")
+        Try
+            TorravoPCSessao.XDoTool("key Num_Lock KP_Enter")
+        Finally
+            TorravoPCSessao.XDoTool("key Num_Lock")
+        End Try
+        Assert.Equal(1, CInt(tela.trgPessoaOutras.Rows))
         Fecha(tela)
     End Sub
 
