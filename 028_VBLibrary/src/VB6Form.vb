@@ -144,6 +144,17 @@ Public Class VB6Form
         Loop
     End Sub
 
+    ''' <summary>
+    ''' The second build's first control on the form (its designer adds them once every field holds the second build)
+    ''' drops the first build then, so that code run before the form loads reaches the controls shown and the control
+    ''' arrays' elements among them (the main window's menus, filled before it is shown).
+    ''' </summary>
+    Protected Overrides Sub OnControlAdded(e As ControlEventArgs)
+        MyBase.OnControlAdded(e)
+        If _componentsInitialized AndAlso Not _objectIsInitializing AndAlso Not String.IsNullOrEmpty(e.Control.Name) AndAlso
+           Controls.Cast(Of Control)().Any(Function(c) c IsNot e.Control AndAlso c.Name = e.Control.Name) Then DropFirstBuild()
+    End Sub
+
     Protected Overrides Sub OnLoad(e As EventArgs)
         If Not _loaded Then RunLoad()
         MyBase.OnLoad(e)

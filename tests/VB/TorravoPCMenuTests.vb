@@ -305,6 +305,41 @@ Public Class TorravoPCMenuTests
         Assert.Empty(TorravoPCSessao.Falhas)
     End Sub
 
+    ''' <summary>
+    ''' Suporte › Programas Externos › Adicionar Programa: Return on Adicionar novo..., a name and a command line typed into their fields,
+    ''' Grava; after a restart the program shows in the submenu.
+    ''' </summary>
+    <Fact>
+    Public Sub ProgramaExternoAddedShowsInTheMenuAfterARestart()
+        QuandoAbrir("frmProgramasExternos",
+                    Sub(lista)
+                        QuandoAbrir("frmManutencaoProgramaExterno",
+                                    Sub(tela)
+                                        Clica(tela.Controls.Find("mskNome", True)(0))
+                                        XDoTool("type --delay 20 Editor")
+                                        Clica(tela.Controls.Find("mskLinhaComando", True)(0))
+                                        XDoTool("type --delay 20 mousepad")
+                                        Clica(Botao(tela, "Grava"))
+                                    End Sub)
+                        XDoTool("windowfocus --sync " & lista.Handle.ToInt64() & " key Return")
+                        XDoTool("windowfocus --sync " & lista.Handle.ToInt64() & " key Escape")
+                    End Sub)
+        Try
+            AbreMenu("mnuSuporte", "mnuProgramasExternos")
+            Clica(TorravoPCSessao.Menu("mnuProgramaExterno_000").Owner, TorravoPCSessao.Menu("mnuProgramaExterno_000").Bounds)
+            Assert.Empty(TorravoPCSessao.Falhas)
+            TorravoPCSessao.Fecha()
+            TorravoPCSessao.Abre()
+            AbreMenu("mnuSuporte", "mnuProgramasExternos")
+            Dim programa As ToolStripMenuItem = TorravoPCSessao.Menu("mnuProgramaExterno_002")
+            Assert.True(programa.Visible, programa.Text)
+            Assert.Equal("&1 - Editor", programa.Text)
+            Clica(TorravoPCSessao.Menu("mnuSuporte").Owner, TorravoPCSessao.Menu("mnuSuporte").Bounds)
+        Finally
+            Sql("DELETE FROM ProgramaExterno WHERE dsProgramaExterno = 'Editor'")
+        End Try
+    End Sub
+
     ''' <summary>Ajuda › Sobre opens at its designed size (476 × 527, the size of its picture).</summary>
     <Fact>
     Public Sub SobreOpensAtItsDesignedSize()
