@@ -25,6 +25,9 @@ Public Class SUSearchMenu
         m_listBox.Name = "m_listBox"
         m_listBoxHost = New System.Windows.Forms.ToolStripControlHost(m_listBox)
         m_listBoxHost.AutoSize = False
+        ' The list fills its host from the top left corner; centred, Mono places it in the host's
+        ' size before the last change (rows drawn above the drop-down, blank, and not clicked).
+        m_listBoxHost.ControlAlign = ContentAlignment.TopLeft
         m_listBoxHost.Margin = System.Windows.Forms.Padding.Empty
         m_listBoxHost.Name = "m_listBoxHost"
         m_listBoxHost.Padding = System.Windows.Forms.Padding.Empty

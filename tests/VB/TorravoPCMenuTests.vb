@@ -340,6 +340,26 @@ Public Class TorravoPCMenuTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Localizar (Ctrl+Q): "assunto" lists Tabelas' Assunto and Gráficos' Processos por Assunto below the box, a row of
+    ''' 38 pixels each; a click on the second row opens Processos por Assunto.
+    ''' </summary>
+    <Fact>
+    Public Sub LocalizarOpensTheSecondResultWithAClick()
+        Dim mdi As Form = TorravoPCSessao.Principal
+        Dim busca = DirectCast(mdi.Controls.OfType(Of MenuStrip)().First().Items("mnuPesquisaMenus"), ToolStripControlHost)
+        XDoTool("windowfocus --sync " & mdi.Handle.ToInt64() & " key ctrl+q type --delay 20 assunto")
+        Dim linha As Point = busca.Control.PointToScreen(New Point(20, busca.Height + 38 + 19))
+        XDoTool("mousemove --sync " & linha.X & " " & linha.Y & " click 1")
+        Dim tela As Form = Nothing
+        Assert.True(TorravoPCSessao.Espera(Function()
+                                               tela = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "frmGProcessosPorAssunto" AndAlso f.Visible)
+                                               Return tela IsNot Nothing
+                                           End Function, 10))
+        Assert.Empty(TorravoPCSessao.Falhas)
+        TorravoPCSessao.FechaTela(tela)
+    End Sub
+
     ''' <summary>Ajuda › Sobre opens at its designed size (476 × 527, the size of its picture).</summary>
     <Fact>
     Public Sub SobreOpensAtItsDesignedSize()
