@@ -127,7 +127,22 @@ Public Class VB6UserControl
     ''' </summary>
     Protected Overrides Sub WndProc(ByRef m As Message)
         If m.Msg = &H18 AndAlso RecreatingHandle AndAlso Type.GetType("Mono.Runtime") IsNot Nothing Then Return
+        If m.Msg = &H8 Then _focusTo = m.WParam
         MyBase.WndProc(m)
+    End Sub
+
+    Private _focusTo As IntPtr
+
+    ''' <summary>
+    ''' VB6 raises a user control's LostFocus when the focus leaves it and its constituent controls, not when the control
+    ''' passes the focus on to one of them (WM_KILLFOCUS naming its child), as it does when a form shows with it first: its
+    ''' LostFocus code (a lookup's search) ran before the form was active, with no Screen.ActiveControl.
+    ''' </summary>
+    Protected Overrides Sub OnLostFocus(e As EventArgs)
+        Dim target As Control = Control.FromHandle(_focusTo)
+        _focusTo = IntPtr.Zero
+        If target IsNot Nothing AndAlso target IsNot Me AndAlso Contains(target) Then Return
+        MyBase.OnLostFocus(e)
     End Sub
 
     Protected Overrides Sub OnEnter(e As EventArgs)

@@ -341,6 +341,43 @@ Public Class TorravoPCMenuTests
     End Sub
 
     ''' <summary>
+    ''' Definição de Relatórios, the X focus elsewhere (on the desktop: no window manager gives it to the screen clicked):
+    ''' a click on the button of Código opens its lookup (Consulta de Relatórios) with no error window; Esc closes the
+    ''' lookup, then the screen. A tick presses OK on an error window (it may show again at once), else Esc on the lookup.
+    ''' </summary>
+    <Fact>
+    Public Sub DefinicaoDeRelatoriosOpensItsLookupWithoutError()
+        Dim erros As New List(Of String), consulta As String = Nothing
+        Dim vigia As New Timer With {.Interval = 300}
+        _relogios.Add(vigia)
+        AddHandler vigia.Tick,
+            Sub()
+                Dim abertas = Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Visible).ToList()
+                Dim erro As Form = abertas.FirstOrDefault(Function(f) f.GetType().Name = "frmDetalhesExcecao")
+                Dim lista As Form = abertas.FirstOrDefault(Function(f) f.GetType().Name = "frmConsultaTabela")
+                If erro IsNot Nothing Then
+                    erros.Add(erro.Controls.Find("rtbMensagem", True)(0).Text)
+                    erro.BeginInvoke(New Action(AddressOf DirectCast(erro.Controls.Find("cmdOK", True)(0), Button).PerformClick))
+                ElseIf lista IsNot Nothing Then
+                    consulta = lista.Text
+                    Process.Start(New ProcessStartInfo("xdotool", "windowfocus --sync " & lista.Handle.ToInt64() & " key Escape") With {.UseShellExecute = False})
+                End If
+            End Sub
+        vigia.Start()
+        QuandoAbrir("frmDefinicaoRelatorio",
+                    Sub(tela)
+                        Dim botao As Control = tela.Controls.Find("mskCodigo", True)(0).Controls.Find("cmdHelpButton", False)(0)
+                        Dim ponto As Point = botao.PointToScreen(New Point(botao.Width \ 2, botao.Height \ 2))
+                        XDoTool("search --maxdepth 0 --name """" windowfocus %1 mousemove --sync " & ponto.X & " " & ponto.Y & " click 1")
+                        XDoTool("windowfocus --sync " & tela.Handle.ToInt64() & " key Escape")
+                    End Sub)
+        AbreMenu("mnuSuporte", "mnuDefinicaoRelatorio")
+        Assert.Equal("Consulta de Relatórios", consulta)
+        Assert.True(erros.Count = 0, String.Join(vbLf, erros))
+        Assert.Empty(TorravoPCSessao.Falhas)
+    End Sub
+
+    ''' <summary>
     ''' Localizar (Ctrl+Q): "assunto" lists Tabelas' Assunto and Gráficos' Processos por Assunto below the box, a row of
     ''' 38 pixels each; a click on the second row opens Processos por Assunto.
     ''' </summary>
