@@ -601,6 +601,8 @@ Public Class TorravoPCIntegracoesTests
         Assert.True(File.Exists(arquivo), String.Join(" | ", TorravoPCSessao.Mensagens))
         Assert.Equal("%PDF", Text.Encoding.ASCII.GetString(File.ReadAllBytes(arquivo), 0, 4))
         Assert.Equal(File.ReadAllBytes(arquivo), Valor("SELECT ARQUIVO_PDF FROM CERTIDAO_DIVIDA_ATIVA WHERE ANO = 2024 AND NUMERO = 9541"))
+        ' It opens in the machine's viewer (the test closes it).
+        Assert.True(TorravoPCSessao.FechaVisor("cda_2024_9541"), "the PDF did not open")
     End Sub
 
 End Class

@@ -121,11 +121,7 @@ Public Class TorravoPCRelatoriosTests
         ImprimePlanilha(tela, 3, False)
         Try
             Assert.True(Msgs(antes) = "", Msgs(antes))
-            Using visor = Process.Start(New ProcessStartInfo("xdotool", "search --sync --name " & IO.Path.GetFileName(modSUEXCEL.glbNomeDoArquivo) & " windowkill") With {.UseShellExecute = False})
-                Dim aberto As Boolean = visor.WaitForExit(20000)
-                If Not aberto Then visor.Kill()
-                Assert.True(aberto, "the PDF did not open")
-            End Using
+            Assert.True(TorravoPCSessao.FechaVisor(IO.Path.GetFileName(modSUEXCEL.glbNomeDoArquivo)), "the PDF did not open")
             Using pdf = UglyToad.PdfPig.PdfDocument.Open(modSUEXCEL.glbNomeDoArquivo)
                 Assert.Equal(1, pdf.NumberOfPages)
                 Dim texto As String = pdf.GetPage(1).Text
@@ -502,11 +498,7 @@ Public Class TorravoPCRelatoriosTests
                                   "UID=sa" & vbLf & "PWD=" & modSUCRYPTO.supCriptografaXOR("x", "sa") & vbLf)
             IO.File.Delete(pdf)
             Assert.Equal("", Recusa(tela))
-            Using visor = Process.Start(New ProcessStartInfo("xdotool", "search --sync --name relacaoprecatorios_1993 windowkill") With {.UseShellExecute = False})
-                Dim aberto As Boolean = visor.WaitForExit(20000)
-                If Not aberto Then visor.Kill()
-                Assert.True(aberto, "the PDF did not open")
-            End Using
+            Assert.True(TorravoPCSessao.FechaVisor("relacaoprecatorios_1993"), "the PDF did not open")
             Dim textos = IO.File.ReadAllLines(pdf, Text.Encoding.GetEncoding(28591)).Where(Function(l) l.EndsWith(") Tj ET")).
                 Select(Function(l) l.Substring(l.IndexOf("("c) + 1, l.LastIndexOf(") Tj") - l.IndexOf("("c) - 1)).ToList()
             Assert.Contains("Exercício 1993", textos)

@@ -204,10 +204,20 @@ Friend Module TorravoPCSessao
         Espera(Function() Now > fim, 1)
     End Sub
 
+    ''' <summary>The viewer's window whose title holds the name closed, as its user does: False when none opened in 20 s.</summary>
+    Public Function FechaVisor(nome As String) As Boolean
+        Using visor = Process.Start(New ProcessStartInfo("xdotool", "search --sync --name " & nome & " windowkill") With {.UseShellExecute = False})
+            If visor.WaitForExit(20000) Then Return True
+            visor.Kill()
+            Return False
+        End Using
+    End Function
+
     ''' <summary>
     ''' Runs an action while the user answers each modal window that shows meanwhile (a message box, a file dialog) with a
-    ''' key, pressed through the X server once the window is up, and again while it stays (under load a key pressed before
-    ''' the window had the focus went elsewhere).
+    ''' key, pressed through the X server once the window is up, has the X focus and its user has clicked into it (no window
+    ''' manager activates it), and again while it stays (under load a key pressed before the window had the focus went
+    ''' elsewhere).
     ''' </summary>
     Public Sub Responde(tecla As String, acao As Action)
         Dim respondidas As New Dictionary(Of Form, Date)
@@ -217,7 +227,7 @@ Friend Module TorravoPCSessao
                 Dim janela As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Modal AndAlso f.Visible AndAlso (Not respondidas.ContainsKey(f) OrElse Now > respondidas(f)))
                 If janela Is Nothing Then Return
                 respondidas(janela) = Now.AddSeconds(3)
-                Process.Start(New ProcessStartInfo("xdotool", "sleep 0.5 key " & tecla) With {.UseShellExecute = False}).Dispose()
+                Process.Start(New ProcessStartInfo("xdotool", "sleep 0.5 windowfocus " & janela.Handle.ToInt64() & " mousemove --window " & janela.Handle.ToInt64() & " 5 5 click 1 sleep 0.3 key " & tecla) With {.UseShellExecute = False}).Dispose()
             End Sub
         relogio.Start()
         Try
