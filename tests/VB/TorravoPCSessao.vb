@@ -215,9 +215,9 @@ Friend Module TorravoPCSessao
 
     ''' <summary>
     ''' Runs an action while the user answers each modal window that shows meanwhile (a message box, a file dialog) with a
-    ''' key, pressed through the X server once the window is up, has the X focus and its user has clicked into it (no window
-    ''' manager activates it), and again while it stays (under load a key pressed before the window had the focus went
-    ''' elsewhere).
+    ''' key, pressed through the X server once the window is up; while it stays, the user gives it the X focus, clicks into
+    ''' it and presses again (no window manager activates it: under load a key pressed before the window had the focus, or
+    ''' while the X focus was on no window, went elsewhere).
     ''' </summary>
     Public Sub Responde(tecla As String, acao As Action)
         Dim respondidas As New Dictionary(Of Form, Date)
@@ -226,8 +226,10 @@ Friend Module TorravoPCSessao
             Sub()
                 Dim janela As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Modal AndAlso f.Visible AndAlso (Not respondidas.ContainsKey(f) OrElse Now > respondidas(f)))
                 If janela Is Nothing Then Return
+                Dim janelaX As String = janela.Handle.ToInt64().ToString()
+                Dim clique As String = If(respondidas.ContainsKey(janela), "windowfocus " & janelaX & " mousemove --window " & janelaX & " 5 5 click 1 sleep 0.3 ", "")
                 respondidas(janela) = Now.AddSeconds(3)
-                Process.Start(New ProcessStartInfo("xdotool", "sleep 0.5 windowfocus " & janela.Handle.ToInt64() & " mousemove --window " & janela.Handle.ToInt64() & " 5 5 click 1 sleep 0.3 key " & tecla) With {.UseShellExecute = False}).Dispose()
+                Process.Start(New ProcessStartInfo("xdotool", "sleep 0.5 " & clique & "key " & tecla) With {.UseShellExecute = False}).Dispose()
             End Sub
         relogio.Start()
         Try
