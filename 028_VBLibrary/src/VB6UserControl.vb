@@ -142,10 +142,14 @@ Public Class VB6UserControl
         Dim target As Control = Control.FromHandle(_focusTo)
         _focusTo = IntPtr.Zero
         If target IsNot Nothing AndAlso target IsNot Me AndAlso Contains(target) Then Return
+        _lostFocusRaised = True
         MyBase.OnLostFocus(e)
     End Sub
 
+    Private _lostFocusRaised As Boolean
+
     Protected Overrides Sub OnEnter(e As EventArgs)
+        _lostFocusRaised = False
         MyBase.OnEnter(e)
         RaiseEvent EnterFocus()
     End Sub
@@ -157,9 +161,15 @@ Public Class VB6UserControl
         If Not VB6Utils.TakeIgnoredEvent("Validate") Then VB6Utils.DispatchValidate(Me, e)
     End Sub
 
+    ''' <summary>
+    ''' The focus leaves the control from one of its constituent controls (the one it passed the focus on to), which
+    ''' raises no LostFocus of the control's own: VB6 raises it then. The control that held the focus itself raises it
+    ''' on losing it (before or after Leave).
+    ''' </summary>
     Protected Overrides Sub OnLeave(e As EventArgs)
         MyBase.OnLeave(e)
         RaiseEvent ExitFocus()
+        If Not Focused AndAlso Not _lostFocusRaised Then MyBase.OnLostFocus(e)
     End Sub
 
     Protected Overrides Sub OnDoubleClick(e As EventArgs)

@@ -50,9 +50,10 @@ Public Class TorravoPCFormatacaoTests
 
     ''' <summary>
     ''' A Word document model (type 981, document 98, sequence 1, never formatted) is formatted: chosen in the tree,
-    ''' Formata opens it in Word with the field panel; Campo de Tabela inserts the processo's Vara (query 1) and
-    ''' Finaliza Formatação saves and stores the model (version 1). Impressão de Documentos Formatados then writes it,
-    ''' for processo 9801, to the file given, with the processo's vara in place of the field.
+    ''' Formata opens it in Word with the field panel; Campo de Tabela inserts the processo's Vara (query 1), Campo
+    ''' Informativo a field with its question (query 9999), and Finaliza Formatação saves and stores the model (version
+    ''' 1). Impressão de Documentos Formatados then writes it, for processo 9801, to the file given, with the processo's
+    ''' vara and the answer the user typed to the question in place of the fields.
     ''' </summary>
     <Fact>
     Public Sub FormataModeloEImprimeParaProcesso()
@@ -96,9 +97,22 @@ Public Class TorravoPCFormatacaoTests
             ClicaX(painel)
             TorravoPCSessao.Espera(Function() Not insercao.Enabled AndAlso Not Application.OpenForms.Cast(Of Form)().Any(Function(f) f.GetType().Name = "frmInserirCampos" AndAlso f.Visible), 20)
         End Using
+        ' Campo Informativo: the question typed in the input box, Return (apart from the session's pumping, so that the
+        ' box's own loop takes it for OK).
+        Dim pergunta As New Timer With {.Interval = 200}
+        AddHandler pergunta.Tick, Sub()
+                                      Dim caixa As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Modal AndAlso f.Visible)
+                                      If caixa Is Nothing Then Return
+                                      pergunta.Stop()
+                                      Process.Start(New ProcessStartInfo("sh", $"-c ""xdotool windowfocus --sync {caixa.Handle} type --delay 20 'Parecer 98'; xdotool key Return""") With {.UseShellExecute = False}).Dispose()
+                                  End Sub
+        Using pergunta
+            pergunta.Start()
+            ClicaX(tela.cmdOpenIncluiCampoInformativo)
+        End Using
         ClicaX(tela.cmdOpenFinalizaFormatacao)
         TorravoPCSessao.Espera(Function() CBool(tela.sbbButtonBar.Visible), 10)
-        Assert.Equal("1 1  <1>", Sql("SELECT CONCAT(nrVersaoDocumento, ' ', nrTotalCampos, ' ', dsQuerysUtilizadas) FROM FD_FormataDocumento WHERE cdTipoDocumento = 981"))
+        Assert.Equal("1 2  <1><9999>", Sql("SELECT CONCAT(nrVersaoDocumento, ' ', nrTotalCampos, ' ', dsQuerysUtilizadas) FROM FD_FormataDocumento WHERE cdTipoDocumento = 981"))
         FechaTela(DirectCast(tela, Form))
 
         ' Printed for processo 9801 (form 980001) to a file.
@@ -107,12 +121,22 @@ Public Class TorravoPCFormatacaoTests
         Digita(tela, tela.mskCdTipoFormulario, "981", tela.mskCdFormulario)
         Digita(tela, tela.mskCdFormulario, "980001", tela.mskCdProcessoIni)
         Digita(tela, tela.mskCdProcessoIni, "9801", tela.mskcdProcessoFinal)
-        Using FormataParaArquivo(documento)
+        ' The question, once its window has shown: the answer typed in Conteúdo, Confirma.
+        Using informativo As New Timer With {.Interval = 200}, formatacao = FormataParaArquivo(documento)
+            AddHandler informativo.Tick, Sub()
+                                             Dim f As Object = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.Visible AndAlso x.Text.EndsWith("Campos Informativos"))
+                                             If f Is Nothing OrElse CStr(f.Tag) <> "" Then Return
+                                             informativo.Stop()
+                                             ClicaX(f.mskCampoInformado)
+                                             TorravoPCSessao.XDoTool("type --delay 20 ""Deferido 98""")
+                                             ClicaX(f.cmdConfirmaCampo)
+                                         End Sub
+            informativo.Start()
             ClicaX(Membro(tela.sbbButtonBar.Buttons("Imprime"), "Control"))
             TorravoPCSessao.Espera(Function() File.Exists(documento) AndAlso New FileInfo(documento).Length > 0, 20)
         End Using
         Dim texto As String = File.ReadAllText(documento)
-        Assert.True(texto.Contains("Vara C\u237?vel 98") AndAlso Not texto.Contains("FORMTEXT"), texto & " " & Msgs())
+        Assert.True(texto.Contains("Vara C\u237?vel 98") AndAlso texto.Contains("Deferido 98") AndAlso Not texto.Contains("FORMTEXT"), texto & " " & Msgs())
         FechaTela(DirectCast(tela, Form))
     End Sub
 
