@@ -258,11 +258,14 @@ Friend Module TorravoPCApoioConsultas
         Return relogio
     End Function
 
-    ''' <summary>Clicks a control through the X server, as the user's mouse does (its window gets the input focus first).</summary>
+    ''' <summary>
+    ''' Clicks a control through the X server, as the user's mouse does (its window gets the input focus first, once X shows
+    ''' a window just opened: X refuses the focus before).
+    ''' </summary>
     Public Sub ClicaX(c As Control)
         Dim p As System.Drawing.Point = c.PointToScreen(New System.Drawing.Point(c.Width \ 2, c.Height \ 2))
-        Using x = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("xdotool", $"windowfocus --sync {c.FindForm().Handle.ToInt64()} mousemove --sync {p.X} {p.Y} click 1") With {.UseShellExecute = False})
-            TorravoPCSessao.Espera(Function() x.HasExited, 5)
+        Using x = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("sh", $"-c ""for i in $(seq 25); do xdotool windowfocus --sync {c.FindForm().Handle.ToInt64()} 2>/dev/null && break; sleep 0.2; done; xdotool mousemove --sync {p.X} {p.Y} click 1""") With {.UseShellExecute = False})
+            TorravoPCSessao.Espera(Function() x.HasExited, 10)
         End Using
         TorravoPCSessao.Espera(Function() False, 0)
     End Sub
