@@ -460,7 +460,8 @@ Public Class TorravoPCManutencoesTests
         TorravoPCSessao.Sessao.Caixas = True
         TorravoPCSessao.Responde("Return", Sub() TorravoPCSessao.XDoTool("key alt+e"))
         Assert.Equal("Confirma a exclusão? | Não é permitida a exclusão. Existem processos cadastrados para esta pessoa!", Msgs())
-        TorravoPCSessao.XDoTool("key alt+l")
+        ' The main window with the X focus (a box clicked into took it along when it closed), Alt+L.
+        TorravoPCSessao.XDoTool("windowfocus --sync " & DirectCast(TorravoPCSessao.Principal, Form).Handle.ToInt64() & " key alt+l")
         Assert.Equal("", CStr(tela.msknmPessoa.Text))
         Fecha(tela)
     End Sub
