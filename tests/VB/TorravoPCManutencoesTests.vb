@@ -461,7 +461,8 @@ Public Class TorravoPCManutencoesTests
         TorravoPCSessao.Responde("Return", Sub() TorravoPCSessao.XDoTool("key alt+e"))
         Assert.Equal("Confirma a exclusão? | Não é permitida a exclusão. Existem processos cadastrados para esta pessoa!", Msgs())
         ' The main window with the X focus (a box clicked into took it along when it closed), Alt+L.
-        TorravoPCSessao.XDoTool("windowfocus --sync " & DirectCast(TorravoPCSessao.Principal, Form).Handle.ToInt64() & " key alt+l")
+        Foco()
+        TorravoPCSessao.XDoTool("key alt+l")
         Assert.Equal("", CStr(tela.msknmPessoa.Text))
         Fecha(tela)
     End Sub
