@@ -145,7 +145,7 @@ Partial Public Class clsPDF
             'Tamanho da Fonte
             If supEhImpressoraPDF() Then
                 With Impressora
-                    AlturaLinha = Impressora.ScaleY(Impressora.TextHeight("R"), Impressora.ScaleMode, vbMillimeters)
+                    AlturaLinha = Impressora.ScaleY(Impressora.TextHeight("R"), Impressora.ScaleMode, ScaleModeConstants.vbPoints) / glfUnidadeMedidaPadrao
                 End With
             Else
                 AlturaLinha = glfTamanhoFonte

@@ -253,9 +253,10 @@ TrataErro:
         If supEhImpressoraPDF() = True Then
 
             ' For a PDF printer the routine always ends on Courier New and returns True; the
-            ' notice is only shown outside DLL use. The size may already have been changed by the
-            ' mapping above.
-            If supEhDll() = False Then
+            ' notice is only shown outside DLL use, once a report for a font. The size may already
+            ' have been changed by the mapping above.
+            If supEhDll() = False And parFontName <> glfFonteAvisadaPDF Then
+                glfFonteAvisadaPDF = parFontName
                 supSMsgBox("Atualmente a fonte " & Trim(parFontName) & " não pode ser utilizada para a impressão PDF nativa do sistema. " & _
                            "A fonte Courier New será utilizada em seu lugar. Poderão ocorrer diferenças no leiaute do relatório.", vbOKOnly + vbExclamation)
             End If

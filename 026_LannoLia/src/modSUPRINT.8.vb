@@ -478,6 +478,7 @@ ErrorHandler:
         glfFontName = ""
         glfFontSize = 0
         glfFonteTrocada = ""
+        glfFonteAvisadaPDF = ""
         glbImprimeRelatorioPCL = False
         glfImprimePanoFundo = False
         glfNrCopias = 0

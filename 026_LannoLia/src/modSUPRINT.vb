@@ -95,6 +95,8 @@ Partial Public Module modSUPRINT
     Private glfFonteTrocada As String = ""
     Private glfFonteTemporaria As String = ""
     Private glfTamanhoFonteTemporaria As Single
+    ' The font that the PDF printer's notice (supVerificaFonte) was given for in the report.
+    Private glfFonteAvisadaPDF As String = ""
     Private glfImpressaoFrenteVerso As tyfImpressaoFrenteVerso
     Private glfImprimePanoFundo As Boolean
     Private glfImprimeRodape As Boolean

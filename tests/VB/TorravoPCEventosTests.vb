@@ -177,6 +177,29 @@ Public Class TorravoPCEventosTests
     End Sub
 
     ''' <summary>
+    ''' The query's result in PDF, the program's own PDF writer: the notice that the report's font gives way to the
+    ''' PDF's Courier New comes once, and the page's lines lie at least a font's height apart, as on the printed page.
+    ''' </summary>
+    <Fact>
+    Public Sub ConsultaBancoDadosEmPdf()
+        Dim arquivo As String = Path.Combine(_host.Pasta, "consulta.pdf")
+        Dim mensagens As String = ImprimeConsulta(Sub(c)
+                                                      TorravoPCApoioConsultas.ClicaX(c.optSaida_003)
+                                                      TorravoPCApoioConsultas.ClicaX(c.mskNmArquivo)
+                                                      TorravoPCSessao.XDoTool("key ctrl+a type " & arquivo)
+                                                      TorravoPCApoioConsultas.ClicaX(c.chkVisualiza)
+                                                      TorravoPCApoioConsultas.ClicaX(c.cmdOK)
+                                                  End Sub)
+        Assert.Equal("Atualmente a fonte Courier New não pode ser utilizada para a impressão PDF nativa do sistema. A fonte Courier New será utilizada em seu lugar. Poderão ocorrer diferenças no leiaute do relatório.", mensagens)
+        Using pdf = UglyToad.PdfPig.PdfDocument.Open(arquivo)
+            Dim letras = pdf.GetPage(1).Letters
+            Dim linhas = letras.Select(Function(l) l.StartBaseLine.Y).Distinct().OrderByDescending(Function(y) y).ToList()
+            Dim menor = Enumerable.Range(1, linhas.Count - 1).Min(Function(i) linhas(i - 1) - linhas(i))
+            Assert.True(menor >= letras.Max(Function(l) l.PointSize), String.Join(" ", linhas) & " / " & String.Join(" ", letras.Select(Function(l) l.PointSize).Distinct()))
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' The query's result shown on the screen (output to a file, Visualiza): the fields of the report's layout take the
     ''' values the query hands in, its header the query's title.
     ''' </summary>
