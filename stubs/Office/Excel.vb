@@ -1004,8 +1004,11 @@ Namespace Microsoft.Office.Interop.Excel
             Dim config As ExcelPrinterSettings = folha.PrinterSettings
             Dim paisagem As Boolean = Paginas.Paisagem(folha)
             Dim pagina As New SizeF(If(paisagem, 842, 595), If(paisagem, 595, 842))
-            Dim area As New RectangleF(CSng(config.LeftMargin) * 72, CSng(config.TopMargin) * 72,
-                                       pagina.Width - CSng(config.LeftMargin + config.RightMargin) * 72, pagina.Height - CSng(config.TopMargin + config.BottomMargin) * 72)
+            ' A sheet that sets no margins (EPPlus reads 0) prints with Excel's own: 0.7" each side, 0.75" top and bottom, 0.3" for header and footer.
+            Dim padrao As Boolean = folha.WorksheetXml.GetElementsByTagName("pageMargins", folha.WorksheetXml.DocumentElement.NamespaceURI).Count = 0
+            Dim margem = Function(valor As Decimal, excel As Single) If(padrao, excel, CSng(valor)) * 72
+            Dim area As New RectangleF(margem(config.LeftMargin, 0.7), margem(config.TopMargin, 0.75),
+                                       pagina.Width - margem(config.LeftMargin, 0.7) - margem(config.RightMargin, 0.7), pagina.Height - margem(config.TopMargin, 0.75) - margem(config.BottomMargin, 0.75))
             Dim ultimaLinha As Integer = folha.Dimension.End.Row, ultimaColuna As Integer = folha.Dimension.End.Column
             Dim total As Single = Enumerable.Range(1, ultimaColuna).Sum(Function(c) Largura(folha, c))
             Dim escala As Single = If(config.FitToPage, If(config.FitToWidth > 0, Math.Min(1, area.Width / total), 1), If(config.Scale > 0, config.Scale / 100.0F, 1))
@@ -1053,7 +1056,7 @@ Namespace Microsoft.Office.Interop.Excel
                         Dim cabecalho As ExcelHeaderFooter = folha.HeaderFooter
                         Using f As New System.Drawing.Font("Arial", 9, GraphicsUnit.Pixel)
                             For Each parte In {New With {.Texto = cabecalho.OddHeader, .Topo = True}, New With {.Texto = cabecalho.OddFooter, .Topo = False}}
-                                Dim faixa As New RectangleF(area.Left, If(parte.Topo, CSng(config.HeaderMargin) * 72, 0), area.Width, If(parte.Topo, area.Top, pagina.Height - CSng(config.FooterMargin) * 72))
+                                Dim faixa As New RectangleF(area.Left, If(parte.Topo, margem(config.HeaderMargin, 0.3), 0), area.Width, If(parte.Topo, area.Top, pagina.Height - margem(config.FooterMargin, 0.3)))
                                 For Each lado In {New With {.Texto = parte.Texto.LeftAlignedText, .Alinha = StringAlignment.Near},
                                                   New With {.Texto = parte.Texto.CenteredText, .Alinha = StringAlignment.Center},
                                                   New With {.Texto = parte.Texto.RightAlignedText, .Alinha = StringAlignment.Far}}

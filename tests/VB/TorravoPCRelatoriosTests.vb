@@ -191,6 +191,30 @@ Public Class TorravoPCRelatoriosTests
         TorravoPCSessao.Espera(Function() False, 0)
         Assert.Equal("Não há Custas cadastradas com os filtros selecionados!", Msgs(antes))
     End Sub
+    ''' <summary>
+    ''' Custas por Processo on the printer, through Excel (the stand-in): the report sets no page margins, and the page is
+    ''' printed within Excel's own, its ink away from the paper's edges.
+    ''' </summary>
+    <Fact>
+    Public Sub CustasPorProcessoNaImpressora()
+        Dim pasta As String = Environment.GetEnvironmentVariable("VB6_PRINT_FOLDER")
+        Dim paginas As Integer = IO.Directory.GetFiles(pasta, "*.png").Length
+        Dim tela As Object = AbreTela("mnuRelCustasProcesso", "frmRelCustasProcesso")
+        tela.mskcdProcessoInicial.Text = "9301"
+        tela.mskcdProcessoFinal.Text = "9302"
+        Dim antes As Integer = _host.Mensagens.Count
+        ImprimePlanilha(tela, 1, False)
+        Assert.True(Msgs(antes) = "", Msgs(antes))
+        Dim arquivos = IO.Directory.GetFiles(pasta, "*.png")
+        Assert.Equal(paginas + 1, arquivos.Length)
+        Using pagina As New Drawing.Bitmap(arquivos.OrderBy(Function(a) IO.File.GetLastWriteTime(a)).Last())
+            Dim tinta = (From y In Enumerable.Range(0, pagina.Height) From x In Enumerable.Range(0, pagina.Width) Where pagina.GetPixel(x, y).GetBrightness() < 0.75 Select New Drawing.Point(x, y)).ToList()
+            ' Excel's margins (0,7" each side, 0,75" top and bottom, the header and footer at 0,3") at the page's 100 dpi.
+            Assert.True(tinta.Min(Function(p) p.X) >= 70 AndAlso tinta.Max(Function(p) p.X) < pagina.Width - 70 AndAlso tinta.Min(Function(p) p.Y) >= 30,
+                        tinta.Min(Function(p) p.X) & " " & tinta.Max(Function(p) p.X) & " " & tinta.Min(Function(p) p.Y))
+        End Using
+    End Sub
+
     <Fact>
     Public Sub ProcessosPorAdvogado()
         Dim tela As Object = AbreTela("mnuRelProcAdvogado", "frmRelProcessosAdvogado")
