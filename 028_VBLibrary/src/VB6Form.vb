@@ -241,7 +241,12 @@ Public Class VB6Form
                 Case Else : mode = VBRUN.QueryUnloadConstants.vbFormControlMenu
             End Select
         End If
-        If Not RunUnload(mode) Then e.Cancel = True
+        If RunUnload(mode) Then Return
+        e.Cancel = True
+        ' Mono's Form.Close marks the form closed once its closing returns, cancelled or not, and a closed form is no
+        ' longer Form.ActiveForm (the program's field checks then give up): a cancelled unload leaves a form that stays
+        ' shown as it was.
+        If Visible Then BeginInvoke(New Action(Sub() GetType(Form).GetField("closed", BindingFlags.Instance Or BindingFlags.NonPublic)?.SetValue(Me, False)))
     End Sub
 
     Protected Overrides Sub OnFormClosed(e As FormClosedEventArgs)
@@ -395,6 +400,10 @@ Public Class VB6Form
             ' Mono leaves the other forms disabled when a modal form hides itself instead of closing (Cancel in
             ' QueryUnload, then Hide: the form stays loaded), so those enabled before are enabled again.
             Dim habilitados = Application.OpenForms.Cast(Of Form)().Where(Function(f) f IsNot Me AndAlso f.Enabled).ToList()
+            ' Windows gives the focus back to the control that had it when a modal form closes (it activates the owner
+            ' again); Mono without a window manager leaves it on no window, and the keys that follow (a look-up's Tab,
+            ' Alt+G) went nowhere.
+            Dim focused As Control = Screen6.ActiveControl
             Dim owner = TryCast(ownerForm, IWin32Window)
             If owner IsNot Nothing Then ShowDialog(owner) Else ShowDialog()
             ' A modal form that was unloaded is gone, as in VB6 (a closed dialog is only hidden): its default instance
@@ -403,6 +412,7 @@ Public Class VB6Form
             For Each f In habilitados.Where(Function(x) Not x.IsDisposed)
                 f.Enabled = True
             Next
+            If focused IsNot Nothing AndAlso Not focused.IsDisposed AndAlso Not focused.ContainsFocus Then focused.Focus()
         Else
             Dim owner = TryCast(ownerForm, Form)
             If owner IsNot Nothing AndAlso Not IsMdiChild Then Me.Owner = owner

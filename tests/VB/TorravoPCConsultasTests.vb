@@ -555,7 +555,9 @@ Public Class TorravoPCConsultasTests
         Dim lista As Control = grade.Controls.Find("picGrid", True).Single()
         Dim centro = Function(celula As String) New System.Drawing.Point(celulas(celula).X + celulas(celula).Width \ 2, celulas(celula).Y + celulas(celula).Height \ 2)
         Using imagem As New System.Drawing.Bitmap(situacao)
-            Assert.Equal(imagem.GetPixel(imagem.Width \ 2, imagem.Height \ 2).ToArgb(), TorravoPCSessao.Pixels(lista, New System.Drawing.Rectangle(centro("1,3"), New System.Drawing.Size(1, 1)))(0))
+            ' The picture is a blank placeholder: the cell shows through it as at its edge, with no black square.
+            Assert.Equal(0, imagem.GetPixel(imagem.Width \ 2, imagem.Height \ 2).A)
+            Assert.Equal(TorravoPCSessao.Pixels(lista, New System.Drawing.Rectangle(celulas("1,3").X + 2, celulas("1,3").Y + 2, 1, 1))(0), TorravoPCSessao.Pixels(lista, New System.Drawing.Rectangle(centro("1,3"), New System.Drawing.Size(1, 1)))(0))
         End Using
 
         TorravoPCSessao.Clica(lista, centro("1,1"))

@@ -136,6 +136,23 @@ Public Class TorravoPCMenuTests
         Assert.True(erros.Count = 0, String.Join(vbLf, erros))
     End Sub
 
+    ''' <summary>
+    ''' Escape on the main window asks whether to leave; answered No (Enter, its default), the program stays as it was:
+    ''' Área, opened afterwards, checks its code when Tab leaves it (the code locks).
+    ''' </summary>
+    <Fact>
+    Public Sub CancelledExitLeavesTheScreensChecking()
+        Dim mdi As Form = TorravoPCSessao.Principal
+        Responde("Return", Sub() XDoTool("windowfocus --sync " & mdi.Handle.ToInt64() & " key Escape"))
+        Assert.True(mdi.Visible)
+        AbreMenu("mnuArqTabelas", "mnuArqTabArea")
+        Assert.True(TorravoPCSessao.Espera(Function() If(mdi.ActiveMdiChild?.GetType().Name, "") = "frmArea", 20))
+        Dim tela As Object = mdi.ActiveMdiChild
+        XDoTool("key Tab")
+        Assert.False(CBool(tela.mskCdArea.Enabled))
+        Assert.True(TorravoPCSessao.FechaTela(tela))
+    End Sub
+
 #Region "Suporte and Ajuda, driven with the mouse and keys"
 
     ''' <summary>

@@ -165,16 +165,8 @@ Friend Module TorravoPCSessao
             If m.Msg < &H100 OrElse m.Msg > &H108 Then Return False
             If Application.OpenForms.Cast(Of Form)().Any(Function(f) f.Modal) Then Return False
             Dim controle As Control = Control.FromHandle(m.HWnd)
-            If controle Is Nothing Then
-                ' Without a window manager the X focus stays on a closed modal window (the look-up): a key sent
-                ' then goes to the field that has the focus in the active screen, where Windows would send it.
-                controle = If(Form.ActiveForm?.ActiveMdiChild, Form.ActiveForm)
-                While TypeOf controle Is ContainerControl AndAlso DirectCast(controle, ContainerControl).ActiveControl IsNot Nothing
-                    controle = DirectCast(controle, ContainerControl).ActiveControl
-                End While
-                If controle Is Nothing OrElse Not controle.IsHandleCreated Then Return True
-                m.HWnd = controle.Handle
-            End If
+            ' A key sent to no window (the focus on none) goes nowhere, as in the program's loop.
+            If controle Is Nothing Then Return False
             Return controle.PreProcessControlMessage(m) = PreProcessControlState.MessageProcessed
         End Function
     End Class

@@ -236,6 +236,30 @@ Public Class TorravoPCTabelasTests
         Assert.NotNull(Sql("SELECT dsArea FROM Area WHERE cdArea = 910"))
     End Sub
 
+    ''' <summary>
+    ''' The look-up opened with F2 on Área's code closes with the row chosen with Enter and gives the focus back to the
+    ''' code: its Tab loads the row, and Alt+L clears the screen at once.
+    ''' </summary>
+    <Fact>
+    Public Sub AreaTakesTheKeysAfterItsLookup()
+        Sql("DELETE FROM Area WHERE cdArea BETWEEN 910 AND 919")
+        Sql("INSERT INTO Area (cdArea, dsArea) VALUES (910, @p0)", "Area de teste")
+        Abre("mnuArqTabArea", "frmArea")
+        Dim relogio As New Timer With {.Interval = 200}
+        AddHandler relogio.Tick,
+            Sub()
+                If Not Application.OpenForms.Cast(Of Form)().Any(Function(f) f.GetType().Name = "frmConsultaTabela" AndAlso f.Visible) Then Exit Sub
+                relogio.Stop()
+                Process.Start(New ProcessStartInfo("sh", "-c ""sleep 0.5; xdotool type --delay 50 'Area de'; sleep 1; xdotool key Return""") With {.UseShellExecute = False}).Dispose()
+            End Sub
+        relogio.Start()
+        XDoTool("key F2")
+        Assert.True(TorravoPCSessao.Espera(Function() CStr(tela.mskdsArea.Text) = "Area de teste", 20))
+        relogio.Dispose()
+        XDoTool("key alt+l")
+        Assert.Equal("", CStr(tela.mskdsArea.Text))
+    End Sub
+
     <Fact>
     Public Sub TipoAcaoKeepsTheTypesOfAnAreaAndRefusesDeletingTheTypeOfTheParameters()
         Sql("DELETE FROM TipoAcao WHERE cdArea BETWEEN 910 AND 919")
