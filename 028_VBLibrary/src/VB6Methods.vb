@@ -212,7 +212,8 @@ Partial Public Module VB6Methods
     ''' VB6 MsgBox; VB6Support.IsMsgBoxActive tells the controls that a message box is up. The control that had the
     ''' focus has it again when the box closes (its screen, where the control was disabled meanwhile), as Windows gives it
     ''' back to the window it activates (Mono's activation of the owner needs a window manager, and without one the focus
-    ''' stays with the closed box: keys went nowhere).
+    ''' stays with the closed box: keys went nowhere). No screen is active once a box has closed, so a box that follows
+    ''' gives the focus back to the control that had it before the first.
     ''' </summary>
     Public Function MsgBox6(prompt As Object, Optional buttons As MsgBoxStyle = MsgBoxStyle.OkOnly, Optional title As Object = Nothing) As MsgBoxResult
         Dim wasActive As Boolean = VB6Support.IsMsgBoxActive
@@ -220,6 +221,7 @@ Partial Public Module VB6Methods
         Do While TypeOf focused Is ContainerControl AndAlso DirectCast(focused, ContainerControl).ActiveControl IsNot Nothing
             focused = DirectCast(focused, ContainerControl).ActiveControl
         Loop
+        If focused Is Nothing Then focused = s_msgBoxFocused Else s_msgBoxFocused = focused
         VB6Support.IsMsgBoxActive = True
         Try
             Return MsgBox(prompt, buttons, title)
@@ -229,6 +231,8 @@ Partial Public Module VB6Methods
             If focused IsNot Nothing AndAlso Not focused.IsDisposed AndAlso Not focused.Focused Then focused.Focus()
         End Try
     End Function
+
+    Private s_msgBoxFocused As Control
 
     Public Function InputBox6(prompt As String, Optional title As String = "", Optional defaultResponse As String = "", Optional xPos As Integer = -1, Optional yPos As Integer = -1) As String
         Return InputBox(prompt, title, defaultResponse, xPos, yPos)

@@ -467,6 +467,36 @@ Public Class TorravoPCManutencoesTests
         Fecha(tela)
     End Sub
 
+    ''' <summary>
+    ''' The keys act after message boxes in a row, answered as a user does without a window manager: Pessoa's Exclui
+    ''' answered with the box given the X focus (none has it once the box closes), the refusal with the main window given
+    ''' it again; then a name typed goes into Nome, where the focus was.
+    ''' </summary>
+    <Fact>
+    Public Sub TeclasAposMensagensSeguidas()
+        Dim tela As Object = Abre("mnuManPessoas", "frmPessoa")
+        TorravoPCSessao.XDoTool("type 9201")
+        TorravoPCSessao.XDoTool("key Tab")
+        TorravoPCSessao.Sessao.Caixas = True
+        Dim janelas As New Queue(Of Form)({Nothing, DirectCast(TorravoPCSessao.Principal, Form)}), caixas As New List(Of Form)
+        Dim relogio As New Timer With {.Interval = 200}
+        AddHandler relogio.Tick,
+            Sub()
+                Dim caixa As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Modal AndAlso f.Visible AndAlso Not caixas.Contains(f))
+                If caixa Is Nothing Then Return
+                caixas.Add(caixa)
+                Dim janela As Form = If(janelas.Dequeue(), caixa)
+                Process.Start(New ProcessStartInfo("xdotool", "sleep 0.5 windowfocus --sync " & janela.Handle.ToInt64() & " key Return") With {.UseShellExecute = False}).Dispose()
+            End Sub
+        relogio.Start()
+        TorravoPCSessao.XDoTool("key alt+e")
+        relogio.Dispose()
+        Assert.Equal("Confirma a exclusão? | Não é permitida a exclusão. Existem processos cadastrados para esta pessoa!", Msgs())
+        TorravoPCSessao.XDoTool("key ctrl+a type Novo")
+        Assert.Equal("Novo", CStr(tela.msknmPessoa.Text))
+        Fecha(tela)
+    End Sub
+
     <Fact>
     Public Sub AnexaDocumentos()
         Dim pasta As String = IO.Path.Combine(IO.Path.GetTempPath(), "Manutencoes" & Guid.NewGuid().ToString("N").Substring(0, 8))
