@@ -221,6 +221,7 @@ trataErro:
         mskcdprocessoOrigem.Clear()
 
         mskNrDistribuicao.Enabled = True
+        mskDtDistribuicao.Enabled = True
         mskNrDistribuicao.Clear()
         mskCdArea.Clear()
         mskCdTipoAcao.Clear()

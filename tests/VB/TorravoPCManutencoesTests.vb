@@ -265,6 +265,20 @@ Public Class TorravoPCManutencoesTests
         Fecha(tela)
     End Sub
 
+    ''' <summary>Limpa after a processo shown opens Data da Distribuição again with the number: a date clicked into and typed stays.</summary>
+    <Fact>
+    Public Sub ProcessoLimpaReabreDataDistribuicao()
+        Dim tela As Object = Abre("mnuManProcessos", "frmProcesso")
+        Digita(tela.mskcdProcesso, "9201")
+        Dim limpa As Control = DirectCast(tela.sbbButtonBar, Control).Controls.OfType(Of PrilaLio.SUFocusButton)().First(Function(b) b.AccessibleName = "Limpa")
+        TorravoPCSessao.Clica(limpa, New Drawing.Point(limpa.Width \ 2, limpa.Height \ 2))
+        Dim data As Control = tela.mskDtDistribuicao.TextBox
+        TorravoPCSessao.Clica(data, New Drawing.Point(data.Width \ 2, data.Height \ 2))
+        TorravoPCSessao.XDoTool("type 05032024")
+        Assert.Equal("05/03/2024", CStr(tela.mskDtDistribuicao.Text))
+        Fecha(tela)
+    End Sub
+
     ''' <summary>In the Enter+Tab mode the keypad's Enter (Num Lock on) leaves a field clicked into as Tab does: the
     ''' processo typed into Processo's Código loads.</summary>
     <Fact>
