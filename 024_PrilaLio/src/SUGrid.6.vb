@@ -698,12 +698,15 @@ naoFoiEmborro:
         m_extendLastColumn = True
 
         ' set the title visibility, text, and layout
+        m_headerVisible = True
         m_header = String.Empty
         m_headerAlign = SUGridAlignment.Center
         m_headerBackColor = SystemColors.Control
         m_titleHeight = TextHeight("M") + 45
         m_inactiveBackColor = SystemColors.Control
         m_inactiveForeColor = SystemColors.ControlText
+        m_style = SUGridStyle.Normal
+        m_vertScrollBar = SUGridScrollBar.Automatic
         m_refreshOrder = True
         m_firstVisibleColumn = 1
 

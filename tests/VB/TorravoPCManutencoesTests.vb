@@ -307,6 +307,24 @@ Public Class TorravoPCManutencoesTests
         Fecha(tela)
     End Sub
 
+    ''' <summary>Processo's Outras Pessoas with more persons than fit shows its vertical bar, and the mouse wheel scrolls it.</summary>
+    <Fact>
+    Public Sub ProcessoOutrasPessoasRolamComARoda()
+        For pessoa As Integer = 9210 To 9217
+            Sql("INSERT INTO Pessoa (cdPessoa, nmPessoa, naPessoa, inNaturezaJuridica) VALUES (" & pessoa & ", 'Outra " & pessoa & "', 'Outra', 'F')")
+            Sql("INSERT INTO PessoaProcesso (cdProcesso, cdPessoa, inPrincipalPessoa, inTipoPessoa) VALUES (9201, " & pessoa & ", 'N', 2)")
+        Next
+        Dim tela As Object = Abre("mnuManProcessos", "frmProcesso")
+        Digita(tela.mskcdProcesso, "9201")
+        Dim pessoas As Drawing.Rectangle = tela.tabProcesso.GetTabRect(2)
+        TorravoPCSessao.Clica(tela.tabProcesso, New Drawing.Point(pessoas.X + pessoas.Width \ 2, pessoas.Y + pessoas.Height \ 2))
+        Dim grade As Control = tela.trgPessoaOutras
+        TorravoPCSessao.Clica(grade, New Drawing.Point(grade.Width \ 2, grade.Height \ 2))
+        TorravoPCSessao.XDoTool("click 5")
+        Assert.True(CInt(tela.trgPessoaOutras.TopRow) > 1)
+        Fecha(tela)
+    End Sub
+
     <Fact>
     Public Sub Custas()
         Dim tela As Object = Abre("mnuManCustasProcesso", "frmCustasProcesso")
