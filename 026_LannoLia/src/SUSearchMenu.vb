@@ -167,6 +167,12 @@ Public Class SUSearchMenu
         m_dropDown.AutoClose = True
     End Sub
 
+    Private Sub m_dropDown_PreviewKeyDown(sender As Object, e As System.Windows.Forms.PreviewKeyDownEventArgs) Handles m_dropDown.PreviewKeyDown
+        ' Mono gives the open list the keys first (its arrows select its only item, Return closes it): the keys that
+        ' the box handles go on to the box.
+        If e.KeyCode = System.Windows.Forms.Keys.Up OrElse e.KeyCode = System.Windows.Forms.Keys.Down OrElse e.KeyCode = System.Windows.Forms.Keys.Enter Then e.IsInputKey = True
+    End Sub
+
     Private Sub m_listBox_DrawItem(sender As Object, e As System.Windows.Forms.DrawItemEventArgs) Handles m_listBox.DrawItem
         Dim item As SearchItem = CType(m_listBox.Items(e.Index), SearchItem)
         Dim pathColor As System.Drawing.Color

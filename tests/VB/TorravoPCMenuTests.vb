@@ -397,6 +397,29 @@ Public Class TorravoPCMenuTests
         TorravoPCSessao.FechaTela(tela)
     End Sub
 
+    ''' <summary>
+    ''' Localizar (Ctrl+Q) by the keys: "assunto", Down, Down, Return opens the second result, Processos por Assunto. The
+    ''' keys run through the program's message loop (Application.Run), where Mono gives the open list the keys first.
+    ''' </summary>
+    <Fact>
+    Public Sub LocalizarOpensTheSecondResultWithTheArrowKeys()
+        Dim mdi As Form = TorravoPCSessao.Principal
+        Dim tela As Form = Nothing, laco As New ApplicationContext, fim As Date = Now.AddSeconds(20)
+        Using relogio As New Timer With {.Interval = 200}
+            AddHandler relogio.Tick,
+                Sub()
+                    tela = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "frmGProcessosPorAssunto" AndAlso f.Visible)
+                    If tela IsNot Nothing OrElse Now > fim Then laco.ExitThread()
+                End Sub
+            relogio.Start()
+            Process.Start(New ProcessStartInfo("sh", "-c ""xdotool windowfocus --sync " & mdi.Handle.ToInt64() & " key ctrl+q type --delay 20 assunto; xdotool sleep 0.5 key Down Down Return""") With {.UseShellExecute = False}).Dispose()
+            Application.Run(laco)
+        End Using
+        Assert.NotNull(tela)
+        Assert.Empty(TorravoPCSessao.Falhas)
+        TorravoPCSessao.FechaTela(tela)
+    End Sub
+
     ''' <summary>Ajuda › Sobre opens at its designed size (476 × 527, the size of its picture).</summary>
     <Fact>
     Public Sub SobreOpensAtItsDesignedSize()
