@@ -265,6 +265,20 @@ Public Class TorravoPCManutencoesTests
         Fecha(tela)
     End Sub
 
+    ''' <summary>Limpa after a processo shown opens Data da Distribuição again with the number: a date clicked into and typed stays.</summary>
+    <Fact>
+    Public Sub ProcessoLimpaReabreDataDistribuicao()
+        Dim tela As Object = Abre("mnuManProcessos", "frmProcesso")
+        Digita(tela.mskcdProcesso, "9201")
+        Dim limpa As Control = DirectCast(tela.sbbButtonBar, Control).Controls.OfType(Of PrilaLio.SUFocusButton)().First(Function(b) b.AccessibleName = "Limpa")
+        TorravoPCSessao.Clica(limpa, New Drawing.Point(limpa.Width \ 2, limpa.Height \ 2))
+        Dim data As Control = tela.mskDtDistribuicao.TextBox
+        TorravoPCSessao.Clica(data, New Drawing.Point(data.Width \ 2, data.Height \ 2))
+        TorravoPCSessao.XDoTool("type 05032024")
+        Assert.Equal("05/03/2024", CStr(tela.mskDtDistribuicao.Text))
+        Fecha(tela)
+    End Sub
+
     ''' <summary>In the Enter+Tab mode the keypad's Enter (Num Lock on) leaves a field clicked into as Tab does: the
     ''' processo typed into Processo's Código loads.</summary>
     <Fact>
@@ -290,6 +304,24 @@ Public Class TorravoPCManutencoesTests
         Digita(tela.mskcdProcesso, "9201")
         Assert.DoesNotContain("Os parametros de customização da Execução Fiscal Judicial não foram encontrados", TorravoPCSessao.Mensagens)
         Assert.Equal(1, CInt(tela.trgPessoaOutras.Rows))
+        Fecha(tela)
+    End Sub
+
+    ''' <summary>Processo's Outras Pessoas with more persons than fit shows its vertical bar, and the mouse wheel scrolls it.</summary>
+    <Fact>
+    Public Sub ProcessoOutrasPessoasRolamComARoda()
+        For pessoa As Integer = 9210 To 9217
+            Sql("INSERT INTO Pessoa (cdPessoa, nmPessoa, naPessoa, inNaturezaJuridica) VALUES (" & pessoa & ", 'Outra " & pessoa & "', 'Outra', 'F')")
+            Sql("INSERT INTO PessoaProcesso (cdProcesso, cdPessoa, inPrincipalPessoa, inTipoPessoa) VALUES (9201, " & pessoa & ", 'N', 2)")
+        Next
+        Dim tela As Object = Abre("mnuManProcessos", "frmProcesso")
+        Digita(tela.mskcdProcesso, "9201")
+        Dim pessoas As Drawing.Rectangle = tela.tabProcesso.GetTabRect(2)
+        TorravoPCSessao.Clica(tela.tabProcesso, New Drawing.Point(pessoas.X + pessoas.Width \ 2, pessoas.Y + pessoas.Height \ 2))
+        Dim grade As Control = tela.trgPessoaOutras
+        TorravoPCSessao.Clica(grade, New Drawing.Point(grade.Width \ 2, grade.Height \ 2))
+        TorravoPCSessao.XDoTool("click 5")
+        Assert.True(CInt(tela.trgPessoaOutras.TopRow) > 1)
         Fecha(tela)
     End Sub
 
@@ -464,6 +496,36 @@ Public Class TorravoPCManutencoesTests
         Foco()
         TorravoPCSessao.XDoTool("key alt+l")
         Assert.Equal("", CStr(tela.msknmPessoa.Text))
+        Fecha(tela)
+    End Sub
+
+    ''' <summary>
+    ''' The keys act after message boxes in a row, answered as a user does without a window manager: Pessoa's Exclui
+    ''' answered with the box given the X focus (none has it once the box closes), the refusal with the main window given
+    ''' it again; then a name typed goes into Nome, where the focus was.
+    ''' </summary>
+    <Fact>
+    Public Sub TeclasAposMensagensSeguidas()
+        Dim tela As Object = Abre("mnuManPessoas", "frmPessoa")
+        TorravoPCSessao.XDoTool("type 9201")
+        TorravoPCSessao.XDoTool("key Tab")
+        TorravoPCSessao.Sessao.Caixas = True
+        Dim janelas As New Queue(Of Form)({Nothing, DirectCast(TorravoPCSessao.Principal, Form)}), caixas As New List(Of Form)
+        Dim relogio As New Timer With {.Interval = 200}
+        AddHandler relogio.Tick,
+            Sub()
+                Dim caixa As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Modal AndAlso f.Visible AndAlso Not caixas.Contains(f))
+                If caixa Is Nothing Then Return
+                caixas.Add(caixa)
+                Dim janela As Form = If(janelas.Dequeue(), caixa)
+                Process.Start(New ProcessStartInfo("xdotool", "sleep 0.5 windowfocus --sync " & janela.Handle.ToInt64() & " key Return") With {.UseShellExecute = False}).Dispose()
+            End Sub
+        relogio.Start()
+        TorravoPCSessao.XDoTool("key alt+e")
+        relogio.Dispose()
+        Assert.Equal("Confirma a exclusão? | Não é permitida a exclusão. Existem processos cadastrados para esta pessoa!", Msgs())
+        TorravoPCSessao.XDoTool("key ctrl+a type Novo")
+        Assert.Equal("Novo", CStr(tela.msknmPessoa.Text))
         Fecha(tela)
     End Sub
 
