@@ -228,6 +228,9 @@ Public Class VB6Form
     Protected Overrides Sub OnFormClosing(e As FormClosingEventArgs)
         MyBase.OnFormClosing(e)
         If e.Cancel OrElse _unloaded Then Return
+        ' A modal form that hid itself (a VB6 dialog's OK) ends its ShowDialog, whose end raises FormClosing: the form
+        ' stays loaded with its values until the caller unloads it, as in VB6.
+        If Modal AndAlso Not Visible AndAlso _closingStatus <> FormClosingStatus.ClosingByCode Then Return
         Dim mode As VBRUN.QueryUnloadConstants
         If _closingStatus = FormClosingStatus.ClosingByCode Then
             mode = VBRUN.QueryUnloadConstants.vbFormCode

@@ -136,7 +136,7 @@ Public Class TorravoPCMenuTests
         Assert.True(erros.Count = 0, String.Join(vbLf, erros))
     End Sub
 
-#Region "Suporte and Ajuda, driven with the mouse and keys"
+#Region "Consultas, Suporte and Ajuda, driven with the mouse and keys"
 
     ''' <summary>
     ''' Clicks (button 1, or 3 for the right one) the middle of a control or of an area of it; its window gets the X focus
@@ -412,6 +412,50 @@ Public Class TorravoPCMenuTests
                     End Sub)
         AbreMenu("mnuAjuda", "mnuSobre")
         Assert.Equal(New Size(476, 527), tamanho)
+    End Sub
+
+    ''' <summary>
+    ''' Consultas › GOVBR AR - Módulo Consulta, no ARCETIL.INI yet: in the dialog asking for CONSULTA.EXE's folder, a double
+    ''' click on the folder holding it (the stand-in stubs/Consulta), then OK: the folder goes into ARCETIL.INI beside the
+    ''' program and the module is started for the session's user.
+    ''' </summary>
+    <Fact>
+    Public Sub ModuloConsultaSavesTheFolderChosenAndStartsIt()
+        ' The module's folder near the top of the temporary folder's list (the scroll bar's arrow reaches it soon).
+        Dim pasta As String = TorravoPCSessao.Sessao.Pasta, modulo As String = Path.Combine(Path.GetTempPath(), "0AR" & Guid.NewGuid().ToString("N").Substring(0, 8)), atual As String = Environment.CurrentDirectory
+        Dim ini As String = Path.Combine(VisualBasic6_Support.App6.Path, "ARCETIL.INI")
+        Directory.CreateDirectory(modulo)
+        File.Copy(Path.Combine(Path.GetDirectoryName(GetType(TorravoPCMenuTests).Assembly.Location), "..", "..", "..", "..", "stubs", "Consulta", "CONSULTA.EXE"), Path.Combine(modulo, "CONSULTA.EXE"))
+        Environment.CurrentDirectory = pasta
+        QuandoAbrir("frmCaminhoArquivo",
+                    Sub(dialogo)
+                        Dim pastas = DirectCast(dialogo.Controls.Find("dirDiretorio", True)(0), ListBox)
+                        Clica(dialogo.Controls.Find("drvUnidade", True)(0))
+                        XDoTool("key Down Return")
+                        ' From the drive's root, a double click on each folder of the way, brought into sight with the scroll bar's arrow.
+                        For Each nome In modulo.Split("/"c).Skip(1)
+                            Dim flecha As Point = pastas.PointToScreen(New Point(pastas.ClientSize.Width - 8, pastas.ClientSize.Height - 8))
+                            XDoTool("mousemove " & flecha.X & " " & flecha.Y)
+                            Do While pastas.GetItemRectangle(pastas.Items.IndexOf(nome)).Bottom > pastas.ClientSize.Height
+                                XDoTool("click 1")
+                            Loop
+                            Dim linha As Rectangle = pastas.GetItemRectangle(pastas.Items.IndexOf(nome))
+                            Dim ponto As Point = pastas.PointToScreen(New Point(linha.X + linha.Width \ 2, linha.Y + linha.Height \ 2))
+                            XDoTool("mousemove --sync " & ponto.X & " " & ponto.Y & " click --repeat 2 --delay 100 1")
+                        Next
+                        Clica(dialogo.Controls.Find("cmdOK", True)(0))
+                    End Sub)
+        Try
+            AbreMenu("mnuConsulta", "mnuConArrecadacao")
+            Assert.Empty(TorravoPCSessao.Falhas)
+            Assert.Equal("PATH=" & modulo, File.ReadAllLines(ini).Last())
+            Assert.True(TorravoPCSessao.Espera(Function() File.Exists(Path.Combine(pasta, "CONSULTA.LOG")), 10), String.Join(" | ", TorravoPCSessao.Mensagens))
+            Assert.Equal({"ADMIN"}, File.ReadAllLines(Path.Combine(pasta, "CONSULTA.LOG")))
+        Finally
+            Environment.CurrentDirectory = atual
+            File.Delete(ini)
+            Directory.Delete(modulo, True)
+        End Try
     End Sub
 
 #End Region
