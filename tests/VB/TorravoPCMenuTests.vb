@@ -431,7 +431,7 @@ Public Class TorravoPCMenuTests
                     Sub(dialogo)
                         Dim pastas = DirectCast(dialogo.Controls.Find("dirDiretorio", True)(0), ListBox)
                         Clica(dialogo.Controls.Find("drvUnidade", True)(0))
-                        XDoTool("key Down Return")
+                        XDoTool("key Down")
                         ' From the drive's root, a double click on each folder of the way, brought into sight with the scroll bar's arrow.
                         For Each nome In modulo.Split("/"c).Skip(1)
                             Dim flecha As Point = pastas.PointToScreen(New Point(pastas.ClientSize.Width - 8, pastas.ClientSize.Height - 8))
