@@ -28,26 +28,35 @@ Partial Module modRotinas
     ''' Prints a formatted document (model parTipoDocumento/parDocumento, sequence parSequencia) through
     ''' LannoLia's document formatting: parinSaida and parnmArquivoSaida say where it goes (0 the
     ''' printer; 6 a copy into the folder given, to be attached to each process; 4 the file given, for
-    ''' the court), parinRepeticao "S" when the copies repeat per process: the formatting is started
-    ''' (its configuration window), given the data of its fields, run (the fields filled, the output
-    ''' written) and finished; documents emitted (not cancelled) set glbAtualizaDocEmitidos, which the
-    ''' emitting screens read.
+    ''' the court), parinRepeticao "S" where the screens attach a copy to each process (the formatting
+    ''' repeats per process in any case): the formatting is started (its configuration window), given
+    ''' the data of its fields, run once for each process of the screen's range (LannoLia's repetition
+    ''' mode: each run adds the model filled with that process's data to the one document) and finished
+    ''' (the document written, shown or printed); documents emitted (not cancelled) set
+    ''' glbAtualizaDocEmitidos, which the emitting screens read.
     ''' </summary>
     Public Function funFormataDocumento(ByVal parTipoDocumento As Short, ByVal parDocumento As Short, ByVal parSequencia As Short,
                                         ByVal parnmArquivoSaida As String, ByVal parinSaida As Short, ByVal parinRepeticao As String) As Boolean
-        If Not LannoLia.modSUFDLIB.supInicializaImpressaoFormatacao(parTipoDocumento, parDocumento, parSequencia, parnmArquivoSaida, parinSaida,
-                                                                    String.Equals(parinRepeticao, "S", StringComparison.OrdinalIgnoreCase)) Then Return False
-        ' The data of the fields: query 1 is the processos that the screen chose (glbProcesso); query 9999 the
-        ' informative fields, whose answers the user gives.
+        Dim locProcessos As VBLibrary.DAORecordset = Nothing
+
+        If Not LannoLia.modSUFDLIB.supInicializaImpressaoFormatacao(parTipoDocumento, parDocumento, parSequencia, parnmArquivoSaida, parinSaida, True) Then Return False
+        ' The data of the fields: query 1 is the processos that the screen chose (glbProcesso), one run each; query
+        ' 9999 the informative fields, whose answers the user gives once.
         If LannoLia.modSUFDLIB.supUtilizaQuery(1) Then
-            LannoLia.modSUSQL.supCreateRecordsetMatrizSnapshot(glbProcesso, 0, LannoLia.modTALMERIA.glbDatabase, LannoLia.modSUSQL.glbDataBaseODBC,
-                                                               LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, LannoLia.modSUSQL.glbPlataforma,
-                                                               LannoLia.modSUFDLIB.UBoundGlbMatrizSnapShot)
+            If LannoLia.modSUSQL.supCreateRecordsetMatrizSnapshot(glbProcesso, 0, LannoLia.modTALMERIA.glbDatabase, LannoLia.modSUSQL.glbDataBaseODBC,
+                                                                  LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, LannoLia.modSUSQL.glbPlataforma,
+                                                                  LannoLia.modSUFDLIB.UBoundGlbMatrizSnapShot) Then
+                locProcessos = LannoLia.modSUFDLIB.glbMatrizSnapShot(LannoLia.modSUFDLIB.UBoundGlbMatrizSnapShot)
+                LannoLia.modSUFDLIB.glbFormataDocumento.nrRepeticoes = locProcessos.RecordCount
+            End If
         End If
         If LannoLia.modSUFDLIB.supUtilizaQuery(9999) AndAlso LannoLia.modSUFDLIB.supCarregaCamposInformativos() Then
             LannoLia.modSUFDLIB.supProcessaCamposInformativos()
         End If
-        LannoLia.modSUFDLIB.supProcessaImpressaoFormatacao()
+        Do
+            LannoLia.modSUFDLIB.supProcessaImpressaoFormatacao()
+            locProcessos?.MoveNext()
+        Loop Until LannoLia.modSUPRINT.glbRelatorioCancelado OrElse locProcessos Is Nothing OrElse locProcessos.EOF
         LannoLia.modSUFDLIB.supFinalizaImpressaoFormatacao()
         If Not LannoLia.modSUPRINT.glbRelatorioCancelado Then glbAtualizaDocEmitidos = -1
         Return True

@@ -227,7 +227,9 @@ Public Class VB6Form
 
     Protected Overrides Sub OnFormClosing(e As FormClosingEventArgs)
         MyBase.OnFormClosing(e)
-        If e.Cancel OrElse _unloaded Then Return
+        ' A modal form that the program hides ends its dialog with FormClosing (and FormClosed) too: VB6's Hide leaves it
+        ' loaded.
+        If e.Cancel OrElse _unloaded OrElse (Modal AndAlso Not Visible AndAlso _closingStatus <> FormClosingStatus.ClosingByCode) Then Return
         Dim mode As VBRUN.QueryUnloadConstants
         If _closingStatus = FormClosingStatus.ClosingByCode Then
             mode = VBRUN.QueryUnloadConstants.vbFormCode
@@ -247,7 +249,7 @@ Public Class VB6Form
     Protected Overrides Sub OnFormClosed(e As FormClosedEventArgs)
         MyBase.OnFormClosed(e)
         _closingStatus = FormClosingStatus.NonClosing
-        VB6Forms.RemoveLoadedForm(Me)
+        If Not _loaded Then VB6Forms.RemoveLoadedForm(Me)
     End Sub
 
     ''' <summary>VB6 Unload of this form by the program (Unload6).</summary>

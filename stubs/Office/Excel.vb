@@ -184,7 +184,7 @@ Namespace Microsoft.Office.Interop.Excel
 
         ''' <summary>The active sheet's pages in a window, until the user closes it (or prints them).</summary>
         Public Sub PrintPreview()
-            Using janela As New Visualizacao(ActiveSheet, Name)
+            Using janela As New Visualizacao(Paginas.Desenha(ActiveSheet, Name), Name, Sub() ActiveSheet.PrintOut())
                 janela.ShowDialog()
             End Using
         End Sub
@@ -1213,15 +1213,15 @@ Namespace Microsoft.Office.Interop.Excel
         End Sub
     End Class
 
-    ''' <summary>Excel's print preview: the pages, one at a time, with Imprimir (prints them and closes) and Fechar.</summary>
+    ''' <summary>Excel's print preview (and the Word stand-in's window): the pages, one at a time, with Imprimir (prints them and closes) and Fechar.</summary>
     Friend Class Visualizacao
         Inherits Form
         Private ReadOnly _paginas As List(Of Bitmap)
         Private ReadOnly _imagem As New PictureBox With {.Dock = DockStyle.Fill, .SizeMode = PictureBoxSizeMode.Zoom, .BackColor = Color.Gray}
         Private _atual As Integer
 
-        Public Sub New(planilha As Worksheet, arquivo As String)
-            _paginas = Paginas.Desenha(planilha, arquivo)
+        Public Sub New(paginas As List(Of Bitmap), arquivo As String, imprime As Action)
+            _paginas = paginas
             Text = "Visualizar impressão - " & arquivo
             Size = New Size(620, 820)
             StartPosition = FormStartPosition.CenterScreen
@@ -1233,7 +1233,7 @@ Namespace Microsoft.Office.Interop.Excel
                             Return b
                         End Function
             Dim imprimir As Button = botao("&Imprimir", Sub()
-                                                            planilha.PrintOut()
+                                                            imprime()
                                                             Close()
                                                         End Sub)
             imprimir.Enabled = _paginas.Count > 0

@@ -6,10 +6,17 @@
 ' one, else as plain text; what the program changes in it (a text form field added where the selection is, a form
 ' field's properties, its deletion, a range's text) is written back to the file at once, as RTF: the text with its
 ' paragraphs and its text form fields (FORMTEXT fields with their name, default text, format and status text, each
-' under the bookmark of its name); other formatting of the file is not kept. The document holds no tables. Word's
-' window is not there: Visible and Activate show nothing.
+' under the bookmark of its name; a page break as \page); other formatting of the file is not kept. The document holds
+' no tables. Its pages are its text in Times New Roman 12 on A4, wrapped within margins of 2.5 cm; PrintOut prints them
+' on 028's VB6 printer that ActivePrinter names (the program's current printer until the program names another). Word's
+' editing window is not there: a document that the program opened and saved under another name (a merged one) is
+' shown, once Word is visible and the document activated, as its pages in the Excel stand-in's preview window; the
+' model that a formatting session edits in place is not shown.
+Imports System.Drawing
 Imports System.IO
 Imports System.Text
+Imports System.Windows.Forms
+Imports VBLibrary
 
 Namespace Word
 
@@ -21,6 +28,8 @@ Namespace Word
         Public ReadOnly Property Documents As New Documents(Me)
         Public Property ActiveDocument As Document
         Public ReadOnly Property Dialogs As New Dialogs(Me)
+        ''' <summary>"device em port": the program's current printer until the program names another.</summary>
+        Public Property ActivePrinter As String = VisualBasic6_Support.Printer6.DeviceName & " em " & VisualBasic6_Support.Printer6.Port
 
         ''' <summary>The insertion point (or the selected text) of the active document.</summary>
         Public ReadOnly Property Selection As Selection
@@ -37,6 +46,17 @@ Namespace Word
             Documents.Lista.ToList().ForEach(Sub(d) d.Close())
             Visible = False
         End Sub
+
+        ''' <summary>The printer that ActivePrinter names (its name, or "device em port"), else the system's default.</summary>
+        Friend Function Impressora() As VB6Printer
+            Return If(VisualBasic6_Support.Printers6.FirstOrDefault(Function(p) ActivePrinter = p.DeviceName OrElse ActivePrinter.StartsWith(p.DeviceName & " ")), New VB6Printer())
+        End Function
+
+        ''' <summary>A file as Word reads it: an open document's file as last saved (the document's changes are not saved yet).</summary>
+        Friend Function Arquivo(parNome As String) As Byte()
+            Dim locAberto As Document = Documents.Lista.FirstOrDefault(Function(d) String.Equals(d.FullName, Path.GetFullPath(parNome), StringComparison.OrdinalIgnoreCase))
+            Return If(locAberto Is Nothing, File.ReadAllBytes(parNome), locAberto.Gravado)
+        End Function
     End Class
 
     Public Class Documents
@@ -79,11 +99,15 @@ Namespace Word
         ''' <summary>The ranges handed out, the selection among them, which follow the edits of the text.</summary>
         Private ReadOnly _faixas As New List(Of Range)
         Friend ReadOnly Selecao As Selection
+        ''' <summary>The file the document was opened from (Nothing for a new one), and its window once shown.</summary>
+        Private ReadOnly _aberto As String
+        Private _janela As Form
 
         Friend Sub New(word As Application, nome As String)
             _word = word
             FullName = nome
             If File.Exists(nome) Then _gravado = File.ReadAllBytes(nome)
+            If File.Exists(nome) Then _aberto = nome
             ' Word opens a document with the insertion point at its start.
             Selecao = New Selection(Me)
         End Sub
@@ -93,6 +117,19 @@ Namespace Word
         Public Property WritePassword As String = ""
         Public ReadOnly Property FormFields As New FormFields(Me)
         Public ReadOnly Property Bookmarks As New Bookmarks(Me)
+
+        ''' <summary>The document's text, from its start to its end.</summary>
+        Public ReadOnly Property Content As Range
+            Get
+                Return New Range(Me, 0, Le().Texto.Length)
+            End Get
+        End Property
+
+        Friend ReadOnly Property Gravado As Byte()
+            Get
+                Return _gravado
+            End Get
+        End Property
 
         Public ReadOnly Property Name As String
             Get
@@ -124,9 +161,69 @@ Namespace Word
             _gravado = conteudo
         End Sub
 
+        ''' <summary>Word's window, once Word is visible, for a document saved under another name than the file it was opened from.</summary>
         Public Sub Activate()
             _word.ActiveDocument = Me
+            If Not _word.Visible OrElse _aberto Is Nothing OrElse FullName = _aberto Then Return
+            If _janela Is Nothing OrElse _janela.IsDisposed Then _janela = New Microsoft.Office.Interop.Excel.Visualizacao(Paginas(), Name, Sub() PrintOut())
+            _janela.Show()
+            _janela.Activate()
         End Sub
+
+        ''' <summary>Prints the pages on the printer that ActivePrinter names.</summary>
+        Public Sub PrintOut(Optional Background As Object = Nothing)
+            Dim locImpressora As VB6Printer = _word.Impressora()
+            Dim locPaginas As List(Of Bitmap) = Paginas()
+            locImpressora.Orientation = 1S
+            For i As Integer = 0 To locPaginas.Count - 1
+                If i > 0 Then locImpressora.NewPage()
+                locImpressora.PaintPicture(locPaginas(i), 0, 0, locImpressora.ScaleWidth, locImpressora.ScaleHeight)
+            Next
+            locImpressora.EndDoc()
+        End Sub
+
+        ''' <summary>
+        ''' The pages, drawn at 100 dots an inch on A4 as the Excel stand-in draws a sheet's: each paragraph's words wrapped
+        ''' within the margins, a page break (character 12) or a full page beginning the next page.
+        ''' </summary>
+        Friend Function Paginas() As List(Of Bitmap)
+            Const MARGEM As Integer = 98, LARGURA As Integer = 827, ALTURA As Integer = 1169
+            Dim locPaginas As New List(Of Bitmap)
+            Dim g As Graphics = Nothing
+            Dim y As Single
+            Using locFonte As New Font("Times New Roman", 12 * 100 / 72.0F, GraphicsUnit.Pixel)
+                Dim NovaPagina = Sub()
+                                     g?.Dispose()
+                                     locPaginas.Add(New Bitmap(LARGURA, ALTURA))
+                                     locPaginas.Last().SetResolution(100, 100)
+                                     g = Graphics.FromImage(locPaginas.Last())
+                                     g.Clear(Color.White)
+                                     y = MARGEM
+                                 End Sub
+                Dim Escreve = Sub(parLinha As String)
+                                  If y + locFonte.Height > ALTURA - MARGEM Then NovaPagina()
+                                  g.DrawString(parLinha, locFonte, Brushes.Black, MARGEM, y)
+                                  y += locFonte.Height
+                              End Sub
+                For Each locTrecho In Le().Texto.ToString().Replace(vbCrLf, vbCr).Replace(vbLf, vbCr).Split(ChrW(12))
+                    NovaPagina()
+                    For Each locParagrafo In locTrecho.Split(ChrW(13))
+                        Dim locLinha As String = Nothing
+                        For Each locPalavra In locParagrafo.Replace(vbTab, "    ").Split(" "c)
+                            Dim locNova As String = If(locLinha Is Nothing, locPalavra, locLinha & " " & locPalavra)
+                            If locLinha IsNot Nothing AndAlso g.MeasureString(locNova, locFonte).Width > LARGURA - 2 * MARGEM Then
+                                Escreve(locLinha)
+                                locNova = locPalavra
+                            End If
+                            locLinha = locNova
+                        Next
+                        Escreve(locLinha)
+                    Next
+                Next
+            End Using
+            g.Dispose()
+            Return locPaginas
+        End Function
 
         Public Sub Close(Optional SaveChanges As Object = Nothing)
             _word.Documents.Lista.Remove(Me)
@@ -160,6 +257,19 @@ Namespace Word
         ''' </summary>
         Friend Sub Edita(parInicio As Integer, parFim As Integer, parTexto As String, parCampo As DadosCampo)
             Edita(Le(), parInicio, parFim, parTexto, parCampo)
+        End Sub
+
+        ''' <summary>The text and text form fields of the file parArquivo in place of the text from parInicio to parFim.</summary>
+        Friend Sub Insere(parInicio As Integer, parFim As Integer, parArquivo As String)
+            Dim locInserido As Conteudo = Conteudo.De(_word.Arquivo(parArquivo))
+            Edita(parInicio, parFim, locInserido.Texto.ToString(), Nothing)
+            Dim locConteudo As Conteudo = Le()
+            For Each locCampo In locInserido.Campos
+                locCampo.Inicio += parInicio
+                locCampo.Fim += parInicio
+                locConteudo.Campos.Add(locCampo)
+            Next
+            File.WriteAllText(FullName, locConteudo.Rtf(), Encoding.ASCII)
         End Sub
 
         Private Sub Edita(parConteudo As Conteudo, parInicio As Integer, parFim As Integer, parTexto As String, parCampo As DadosCampo)
@@ -211,6 +321,22 @@ Namespace Word
                 _documento.Edita(Start, [End], value, Nothing)
             End Set
         End Property
+
+        ''' <summary>To its end (wdCollapseEnd, 0) or its start.</summary>
+        Public Sub Collapse(Optional Direction As Integer = 1)
+            If Direction = 0 Then Start = [End] Else [End] = Start
+        End Sub
+
+        ''' <summary>A page break (wdPageBreak, 7) in place of the range.</summary>
+        Public Sub InsertBreak(Optional Type As Integer = 7)
+            If Type <> 7 Then Throw New NotSupportedException("InsertBreak(" & Type & ")")
+            Text = ChrW(12)
+        End Sub
+
+        ''' <summary>A file's text and text form fields in place of the range.</summary>
+        Public Sub InsertFile(FileName As String)
+            _documento.Insere(Start, [End], FileName)
+        End Sub
     End Class
 
     Public Class Selection
@@ -516,6 +642,8 @@ Namespace Word
                         parRtf.Append("\par" & vbCrLf)
                     Case ChrW(9)
                         parRtf.Append("\tab ")
+                    Case ChrW(12)
+                        parRtf.Append("\page" & vbCrLf)
                     Case Else
                         If AscW(c) < 128 Then parRtf.Append(c) Else parRtf.Append("\u" & CShort(If(AscW(c) > 32767, AscW(c) - 65536, AscW(c))) & "?")
                 End Select
@@ -602,7 +730,8 @@ Namespace Word
                         End If
                         locGrupo.Ignoravel = False
                         Select Case locPalavra
-                            Case "par", "line", "sect", "page" : Acrescenta(ChrW(13)) : Acrescenta(ChrW(10))
+                            Case "par", "line", "sect" : Acrescenta(ChrW(13)) : Acrescenta(ChrW(10))
+                            Case "page" : Acrescenta(ChrW(12))
                             Case "tab" : Acrescenta(ChrW(9))
                             Case "u"
                                 Acrescenta(ChrW(If(locParametro.GetValueOrDefault() < 0, locParametro.GetValueOrDefault() + 65536, locParametro.GetValueOrDefault())))

@@ -4,8 +4,8 @@ Imports Xunit
 
 ''' <summary>
 ''' Suporte's Formatação de Documentos and Impressão de Documentos Formatados behind the licence check
-''' (TorravoPCSessao), on rows the test saves (type of document 981, its document 98, processo 9801 of área 9801,
-''' vara 980/1, the processo query 1 described "Processo 98"); Word is the stand-in of stubs/Office.
+''' (TorravoPCSessao), on rows the test saves (type of document 981, its document 98, processos 9801 and 9802 of área
+''' 9801, varas 980/1 and 980/2, the processo query 1 described "Processo 98"); Word is the stand-in of stubs/Office.
 ''' </summary>
 Public Class TorravoPCFormatacaoTests
     Implements IDisposable
@@ -33,7 +33,7 @@ Public Class TorravoPCFormatacaoTests
                              "DELETE FROM FD_TipoDocumento WHERE cdTipoDocumentoReduzido = 981",
                              "DELETE FROM FD_FormataCampoQuery WHERE nrQuery IN (SELECT nrQuery FROM FD_FormataQuery WHERE dsQueryUsuario = 'Processo 98')",
                              "DELETE FROM FD_FormataQuery WHERE dsQueryUsuario = 'Processo 98'",
-                             "DELETE FROM Processo WHERE cdProcesso = 9801",
+                             "DELETE FROM Processo WHERE cdProcesso IN (9801, 9802)",
                              "DELETE FROM Vara WHERE cdOrgao = 980",
                              "DELETE FROM Orgao WHERE cdOrgao = 980",
                              "DELETE FROM Assunto WHERE cdArea = 9801",
@@ -51,12 +51,9 @@ Public Class TorravoPCFormatacaoTests
     ''' <summary>
     ''' A Word document model (type 981, document 98, sequence 1, never formatted) is formatted: chosen in the tree,
     ''' Formata opens it in Word with the field panel; Campo de Tabela inserts the processo's Vara (query 1), Campo
-    ''' Informativo a field with its question (query 9999), and Finaliza Formatação saves and stores the model (version
-    ''' 1). Impressão de Documentos Formatados then writes it, for processo 9801, to the file given, with the processo's
-    ''' vara and the answer the user typed to the question in place of the fields.
+    ''' Informativo a field with its question (query 9999), and Finaliza Formatação saves and stores the model (version 1).
     ''' </summary>
-    <Fact>
-    Public Sub FormataModeloEImprimeParaProcesso()
+    Private Shared Sub FormataModelo()
         Sql("INSERT INTO FD_TipoDocumento (cdTipoDocumento, dsTipoDocumento, inNatureza, cdTipoDocumentoReduzido, nrNivel) VALUES (3, 'Petições 98', 'N', 981, 1)")
         Sql("INSERT INTO FD_FormataDocumento (cdTipoDocumento, nrDocumento, nrSequencia, dsDocumento, nmSubDiretorio, nmArquivoFisico, inTipoFormatacao, nrVersaoDocumento, nrTotalCampos, inPermiteCopia) " &
             "VALUES (981, 98, 1, 'Petição 98', '', 'PET98', 1, 0, 0, 1)")
@@ -68,7 +65,9 @@ Public Class TorravoPCFormatacaoTests
         Sql("INSERT INTO Assunto (cdArea, cdTipoAcao, cdAssunto, dsAssunto) VALUES (9801, 9801, 9801, 'Dívida 98')")
         Sql("INSERT INTO Orgao (cdOrgao, dsOrgao, nrInstancia) VALUES (980, 'Fórum 98', 1)")
         Sql("INSERT INTO Vara (cdOrgao, cdVara, dsVara) VALUES (980, 1, 'Vara Cível 98')")
+        Sql("INSERT INTO Vara (cdOrgao, cdVara, dsVara) VALUES (980, 2, 'Vara Criminal 98')")
         Sql("INSERT INTO Processo (cdProcesso, dtInclusao, inSituacaoProcesso, inNatureza, cdOrgao, cdVara, cdArea, cdTipoAcao, cdAssunto) VALUES (9801, '1998-01-05', 'A', 'J', 980, 1, 9801, 9801, 9801)")
+        Sql("INSERT INTO Processo (cdProcesso, dtInclusao, inSituacaoProcesso, inNatureza, cdOrgao, cdVara, cdArea, cdTipoAcao, cdAssunto) VALUES (9802, '1998-01-05', 'A', 'J', 980, 2, 9801, 9801, 9801)")
 
         ' The model: the type's node opens with a double click, the document is chosen with a click, then Formata.
         Dim tela As Object = AbreTela("mnuArqForCadastramento", "frmFormatacaoDocumento")
@@ -114,30 +113,93 @@ Public Class TorravoPCFormatacaoTests
         TorravoPCSessao.Espera(Function() CBool(tela.sbbButtonBar.Visible), 10)
         Assert.Equal("1 2  <1><9999>", Sql("SELECT CONCAT(nrVersaoDocumento, ' ', nrTotalCampos, ' ', dsQuerysUtilizadas) FROM FD_FormataDocumento WHERE cdTipoDocumento = 981"))
         FechaTela(DirectCast(tela, Form))
+    End Sub
 
-        ' Printed for processo 9801 (form 980001) to a file.
-        Dim documento As String = Path.Combine(TorravoPCSessao.Sessao.Pasta, "Peticao98.doc")
-        tela = AbreTela("mnuArqForImpressao", "frmImprDoctoFormatado")
+    ''' <summary>
+    ''' Impressão de Documentos Formatados of the model (form 980001) for processos 9801 to parFinal: Imprime, and in the
+    ''' formatting window what the user does: the outputs given checked and the others not (those that differ clicked),
+    ''' the file's name (put in as it is: the field upper-cases what is typed) and Confirma; the answer to the question
+    ''' typed in Conteúdo, Confirma; Fecha once the document is done on the screen, the window brought to the front (it
+    ''' closes by itself otherwise).
+    ''' </summary>
+    Private Shared Sub Imprime(parFinal As String, parArquivo As String, ParamArray parSaidas As String())
+        Dim tela As Object = AbreTela("mnuArqForImpressao", "frmImprDoctoFormatado")
         Digita(tela, tela.mskCdTipoFormulario, "981", tela.mskCdFormulario)
         Digita(tela, tela.mskCdFormulario, "980001", tela.mskCdProcessoIni)
         Digita(tela, tela.mskCdProcessoIni, "9801", tela.mskcdProcessoFinal)
-        ' The question, once its window has shown: the answer typed in Conteúdo, Confirma.
-        Using informativo As New Timer With {.Interval = 200}, formatacao = FormataParaArquivo(documento)
-            AddHandler informativo.Tick, Sub()
-                                             Dim f As Object = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.Visible AndAlso x.Text.EndsWith("Campos Informativos"))
-                                             If f Is Nothing OrElse CStr(f.Tag) <> "" Then Return
-                                             informativo.Stop()
-                                             ClicaX(f.mskCampoInformado)
-                                             TorravoPCSessao.XDoTool("type --delay 20 ""Deferido 98""")
-                                             ClicaX(f.cmdConfirmaCampo)
-                                         End Sub
-            informativo.Start()
+        Digita(tela, tela.mskcdProcessoFinal, parFinal, tela.cmbEmitirpara)
+        Dim visto As Boolean
+        Dim formatacao = Function() Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(x) x.GetType().Name = "frmImpressaoFormatacaoDocumento" AndAlso x.Visible)
+        Using janela As New Timer With {.Interval = 200}
+            AddHandler janela.Tick, Sub()
+                                        Dim f As Object = formatacao()
+                                        visto = visto OrElse f IsNot Nothing
+                                        If f Is Nothing OrElse (CStr(f.Tag) <> "" AndAlso CStr(f.Tag) <> "ESCONDER") Then Return
+                                        janela.Stop()
+                                        If f.cmdConfirma.Visible Then
+                                            For Each saida In {"chkDestinoVideo", "chkDestinoImpressora", "chkDestinoArquivo"}
+                                                If (CInt(Membro(f, saida).Value) <> 0) <> parSaidas.Contains(saida) Then ClicaX(Membro(f, saida))
+                                            Next
+                                            If parArquivo <> "" Then f.msknmArquivoSaida.Text = parArquivo
+                                            ClicaX(f.cmdConfirma)
+                                        ElseIf CStr(f.Text).EndsWith("Campos Informativos") Then
+                                            ClicaX(f.mskCampoInformado)
+                                            TorravoPCSessao.XDoTool("type --delay 20 ""Deferido 98""")
+                                            ClicaX(f.cmdConfirmaCampo)
+                                        ElseIf CStr(f.Tag) = "ESCONDER" Then
+                                            TorravoPCSessao.XDoTool("search --name ""Documentos - Gera"" windowraise")
+                                            ClicaX(f.cmdCancelaProcesso)
+                                        End If
+                                        janela.Start()
+                                    End Sub
+            janela.Start()
             ClicaX(Membro(tela.sbbButtonBar.Buttons("Imprime"), "Control"))
-            TorravoPCSessao.Espera(Function() File.Exists(documento) AndAlso New FileInfo(documento).Length > 0, 20)
+            TorravoPCSessao.Espera(Function() visto AndAlso formatacao() Is Nothing, 30)
         End Using
-        Dim texto As String = File.ReadAllText(documento)
-        Assert.True(texto.Contains("Vara C\u237?vel 98") AndAlso texto.Contains("Deferido 98") AndAlso Not texto.Contains("FORMTEXT"), texto & " " & Msgs())
         FechaTela(DirectCast(tela, Form))
+    End Sub
+
+    ''' <summary>
+    ''' The model written, for processos 9801 to 9802, to the file given: each processo's document in turn (a page break
+    ''' between them), with its vara and the answer the user typed to the question in place of the fields.
+    ''' </summary>
+    <Fact>
+    Public Sub FormataModeloEImprimeParaProcessos()
+        FormataModelo()
+        Dim documento As String = Path.Combine(TorravoPCSessao.Sessao.Pasta, "Peticao98.doc")
+        Imprime("9802", documento, "chkDestinoArquivo")
+        Dim texto As String = File.ReadAllText(documento)
+        Dim quebra As Integer = texto.IndexOf("\page")
+        Assert.True(texto.IndexOf("Vara C\u237?vel 98") < quebra AndAlso texto.IndexOf("Vara Criminal 98") > quebra AndAlso
+                    texto.Split({"Deferido 98"}, StringSplitOptions.None).Length = 3 AndAlso Not texto.Contains("FORMTEXT"), texto & " " & Msgs())
+    End Sub
+
+    ''' <summary>The model printed for processo 9801 on the printer (README's "Print to PNG"): one page, with its text.</summary>
+    <Fact>
+    Public Sub FormataModeloEImprimeNaImpressora()
+        FormataModelo()
+        Dim pasta As String = Environment.GetEnvironmentVariable("VB6_PRINT_FOLDER")
+        Dim antes As String() = Directory.GetFiles(pasta, "*.png")
+        Imprime("9801", "", "chkDestinoImpressora")
+        Dim paginas As String() = Directory.GetFiles(pasta, "*.png").Except(antes).ToArray()
+        Assert.True(paginas.Length = 1, Msgs())
+        Using pagina As New Drawing.Bitmap(paginas(0))
+            Assert.True(Enumerable.Range(0, pagina.Width).Any(Function(x) pagina.GetPixel(x, 110).R < 100), paginas(0))
+        End Using
+    End Sub
+
+    ''' <summary>The model shown for processo 9801 (output Vídeo): Word's window shows its page.</summary>
+    <Fact>
+    Public Sub FormataModeloEMostraNoVideo()
+        FormataModelo()
+        Imprime("9801", "", "chkDestinoVideo")
+        Dim janela As Form = Nothing
+        Assert.True(TorravoPCSessao.Espera(Function()
+                                               janela = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Visible AndAlso f.Text.StartsWith("Visualizar impressão"))
+                                               Return janela IsNot Nothing
+                                           End Function, 10), Msgs())
+        Dim pagina As PictureBox = janela.Controls.OfType(Of PictureBox)().Single()
+        Assert.True(TorravoPCSessao.Pixels(pagina, pagina.ClientRectangle).Count(Function(p) (p And &HFF) < 100) > 100, Msgs())
     End Sub
 
 End Class
