@@ -255,7 +255,7 @@ Public Class VB6Form
     Protected Overrides Sub OnFormClosed(e As FormClosedEventArgs)
         MyBase.OnFormClosed(e)
         _closingStatus = FormClosingStatus.NonClosing
-        VB6Forms.RemoveLoadedForm(Me)
+        If Not _loaded Then VB6Forms.RemoveLoadedForm(Me)
     End Sub
 
     ''' <summary>VB6 Unload of this form by the program (Unload6).</summary>
