@@ -191,6 +191,7 @@ Public Class TorravoPCRelatoriosTests
         TorravoPCSessao.Espera(Function() False, 0)
         Assert.Equal("Não há Custas cadastradas com os filtros selecionados!", Msgs(antes))
     End Sub
+
     ''' <summary>
     ''' Custas por Processo on the printer, through Excel (the stand-in): the report sets no page margins, and the page is
     ''' printed within Excel's own, its ink away from the paper's edges.
