@@ -417,7 +417,7 @@ Partial Public Class clrGruposUsuarios
 
         blnExistente = (chkBloqueiaAcesso.Checked AndAlso chkExpirada.Checked)
 
-        zzzValidaEmail = (New clsUsuario).ValidaEmail(parCampo, blnExistente)
+        zzzValidaEmail = (New clsUsuario).ValidaEmail(parCampo, blnExistente, mskcdUsuario.Text)
     End Function
     Private Function zzzValidaNmGrupoUsuario() As Boolean
         Dim snpGrupoUsuario As DAORecordset

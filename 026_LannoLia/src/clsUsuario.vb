@@ -34,8 +34,9 @@ Public Class clsUsuario
         Return True
     End Function
 
-    ''' <summary>The e-mail, when given, must be well formed and belong to no other user (unless parExistente).</summary>
-    Public Function ValidaEmail(parCampo As PrilaLio.ISUMask, parExistente As Boolean) As Boolean
+    ''' <summary>The e-mail, when given, must be well formed and belong to no user but parCdUsuario (by default the user
+    ''' logged in), unless parExistente.</summary>
+    Public Function ValidaEmail(parCampo As PrilaLio.ISUMask, parExistente As Boolean, Optional parCdUsuario As Object = Nothing) As Boolean
         Dim locEmail As String = Trim(parCampo.Text)
         Dim locOutro As String
 
@@ -47,7 +48,7 @@ Public Class clsUsuario
         End If
         If parExistente Then Return True
 
-        locOutro = zzzOutroUsuario("dsEmail", LCase(locEmail), glbCdUsuario)
+        locOutro = zzzOutroUsuario("dsEmail", LCase(locEmail), If(parCdUsuario, glbCdUsuario))
         If locOutro <> "" Then
             supSMsgBox("O e-mail informado já está cadastrado para o usuário " & locOutro & ".", MsgBoxStyle.Exclamation)
             supVoltaCampo(parCampo)

@@ -69,6 +69,17 @@ Public Class SubstitutosIntegracoes
         Para(8734)
     End Sub
 
+    Public ReadOnly PastaGD As String = Pasta("GD")
+
+    ''' <summary>The GD replacement (stubs/GDService), on the port of the tests' ServidorGD and ServidorAuth (8735).</summary>
+    Public Sub IniciaGD()
+        Inicia(8735, "stubs/GDService/bin/Debug/GDService.exe", PastaGD)
+    End Sub
+
+    Public Sub ParaGD()
+        Para(8735)
+    End Sub
+
     Public Shared Function Escuta(porta As Integer) As Boolean
         Try
             Using cliente As New TcpClient("127.0.0.1", porta)
@@ -119,7 +130,7 @@ Public Class SubstitutosIntegracoes
         For Each porta In Servidores.Keys.ToList()
             Para(porta)
         Next
-        For Each dados In {PastaAR, PastaSAJ, PastaTJ, PastaCustas}
+        For Each dados In {PastaAR, PastaSAJ, PastaTJ, PastaCustas, PastaGD}
             Try
                 Directory.Delete(dados, True)
             Catch

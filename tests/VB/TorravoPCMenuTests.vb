@@ -142,7 +142,7 @@ Public Class TorravoPCMenuTests
     ''' Clicks (button 1, or 3 for the right one) the middle of a control or of an area of it; its window gets the X focus
     ''' first, as a window manager gives it to the window shown or clicked.
     ''' </summary>
-    Private Shared Sub Clica(controle As Control, Optional area As Rectangle = Nothing, Optional botao As Integer = 1)
+    Friend Shared Sub Clica(controle As Control, Optional area As Rectangle = Nothing, Optional botao As Integer = 1)
         If TypeOf controle.TopLevelControl Is Form Then XDoTool("windowfocus --sync " & controle.TopLevelControl.Handle.ToInt64())
         If area.IsEmpty Then area = controle.ClientRectangle
         Dim ponto As Point = controle.PointToScreen(New Point(area.X + area.Width \ 2, area.Y + area.Height \ 2))
@@ -150,14 +150,14 @@ Public Class TorravoPCMenuTests
     End Sub
 
     ''' <summary>The button of a screen's button bar with that text: the bar shows its enabled buttons in their order.</summary>
-    Private Shared Function Botao(tela As Form, texto As String) As Control
+    Friend Shared Function Botao(tela As Form, texto As String) As Control
         Dim barra = DirectCast(tela.Controls.Find("sbbButtonBar", True)(0), PrilaLio.SUButtonBar)
         Dim mostrados = barra.Buttons.Cast(Of PrilaLio.SUButtonBarButton)().Where(Function(b) b.Visible AndAlso b.Enabled).Select(Function(b) b.Text).ToList()
         Return barra.Controls.OfType(Of PrilaLio.SUFocusButton)().Where(Function(b) b.Visible).OrderBy(Function(b) b.Location.X).ElementAt(mostrados.IndexOf(texto))
     End Function
 
     ''' <summary>Opens an option of the main window's menus: a click on its group, then one on the option.</summary>
-    Private Shared Sub AbreMenu(grupo As String, opcao As String)
+    Friend Shared Sub AbreMenu(grupo As String, opcao As String)
         Dim g As ToolStripMenuItem = TorravoPCSessao.Menu(grupo), o As ToolStripMenuItem = TorravoPCSessao.Menu(opcao)
         Clica(g.Owner, g.Bounds)
         Assert.True(TorravoPCSessao.Espera(Function() o.Owner.Visible, 5), o.Text)
@@ -165,13 +165,13 @@ Public Class TorravoPCMenuTests
     End Sub
 
     ''' <summary>Waits of QuandoAbrir: those that found no window end with the test.</summary>
-    Private Shared ReadOnly _relogios As New List(Of Timer)
+    Friend Shared ReadOnly _relogios As New List(Of Timer)
 
     ''' <summary>
     ''' A modal window blocks the click that opens it: once the window of that type shows, acao runs on it from its
     ''' message loop (on each such window shown when todas; a failure is kept in Falhas and the window hidden).
     ''' </summary>
-    Private Shared Sub QuandoAbrir(tipo As String, acao As Action(Of Form), Optional todas As Boolean = False)
+    Friend Shared Sub QuandoAbrir(tipo As String, acao As Action(Of Form), Optional todas As Boolean = False)
         Dim relogio As New Timer With {.Interval = 200}
         Dim vistas As New HashSet(Of Form)
         _relogios.Add(relogio)

@@ -303,6 +303,11 @@ Friend Module TorravoPCSessao
         Next
         ' The main window's unload closed the workspace and let go of LannoLia's session objects.
         modTALMERIA.glbGenericas = New clsGenericas
+        ' The GD notification of the status bar (made once, for the first main window) goes with its window.
+        Dim notificacao As FieldInfo = GetType(clsNotificacaoGD).GetField("shaInstancia", BindingFlags.NonPublic Or BindingFlags.Static)
+        Dim anterior As Object = notificacao.GetValue(Nothing)
+        If anterior IsNot Nothing Then DirectCast(anterior.GetType().GetProperty("glfTimer", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(anterior), IDisposable)?.Dispose()
+        notificacao.SetValue(Nothing, Nothing)
         modTALMERIA.glbHierarquiaMenus = hierarquiaMenus
         modTALMERIA.glbProtecaoTela = protecaoTela
         modSUSQL.glbWorkSpace = Nothing
