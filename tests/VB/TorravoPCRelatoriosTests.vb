@@ -76,6 +76,18 @@ Public Class TorravoPCRelatoriosTests
         Return achada
     End Function
 
+    ''' <summary>Prints the screen's report on the printer (through Excel), with no message: the one page printed.</summary>
+    Private Function PaginaImpressa(tela As Object) As Drawing.Bitmap
+        Dim pasta As String = Environment.GetEnvironmentVariable("VB6_PRINT_FOLDER")
+        Dim paginas As Integer = IO.Directory.GetFiles(pasta, "*.png").Length
+        Dim antes As Integer = _host.Mensagens.Count
+        ImprimePlanilha(tela, 1, False)
+        Assert.True(Msgs(antes) = "", Msgs(antes))
+        Dim arquivos = IO.Directory.GetFiles(pasta, "*.png")
+        Assert.Equal(paginas + 1, arquivos.Length)
+        Return New Drawing.Bitmap(arquivos.OrderBy(Function(a) IO.File.GetLastWriteTime(a)).Last())
+    End Function
+
     <Fact>
     Public Sub RelacaoDeProcessos()
         Dim tela As Object = AbreTela("mnuRelProcessos", "frmRelacaoProcessos")
@@ -198,17 +210,10 @@ Public Class TorravoPCRelatoriosTests
     ''' </summary>
     <Fact>
     Public Sub CustasPorProcessoNaImpressora()
-        Dim pasta As String = Environment.GetEnvironmentVariable("VB6_PRINT_FOLDER")
-        Dim paginas As Integer = IO.Directory.GetFiles(pasta, "*.png").Length
         Dim tela As Object = AbreTela("mnuRelCustasProcesso", "frmRelCustasProcesso")
         tela.mskcdProcessoInicial.Text = "9301"
         tela.mskcdProcessoFinal.Text = "9302"
-        Dim antes As Integer = _host.Mensagens.Count
-        ImprimePlanilha(tela, 1, False)
-        Assert.True(Msgs(antes) = "", Msgs(antes))
-        Dim arquivos = IO.Directory.GetFiles(pasta, "*.png")
-        Assert.Equal(paginas + 1, arquivos.Length)
-        Using pagina As New Drawing.Bitmap(arquivos.OrderBy(Function(a) IO.File.GetLastWriteTime(a)).Last())
+        Using pagina As Drawing.Bitmap = PaginaImpressa(tela)
             Dim tinta = (From y In Enumerable.Range(0, pagina.Height) From x In Enumerable.Range(0, pagina.Width) Where pagina.GetPixel(x, y).GetBrightness() < 0.75 Select New Drawing.Point(x, y)).ToList()
             ' Excel's margins (0,7" each side, 0,75" top and bottom, the header and footer at 0,3") at the page's 100 dpi.
             Assert.True(tinta.Min(Function(p) p.X) >= 70 AndAlso tinta.Max(Function(p) p.X) < pagina.Width - 70 AndAlso tinta.Min(Function(p) p.Y) >= 30,
@@ -336,19 +341,12 @@ Public Class TorravoPCRelatoriosTests
     ''' </summary>
     <Fact>
     Public Sub RelacaoDePessoasNaImpressora()
-        Dim pasta As String = Environment.GetEnvironmentVariable("VB6_PRINT_FOLDER")
-        Dim paginas As Integer = IO.Directory.GetFiles(pasta, "*.png").Length
         Dim tela As Object = AbreTela("mnuRelPessoas", "frmRelPessoas")
         tela.mskcdPessoaInicial.Text = "9301"
         tela.mskCdPessoaFinal.Text = "9303"
-        Dim antes As Integer = _host.Mensagens.Count
-        ImprimePlanilha(tela, 1, False)
-        Assert.True(Msgs(antes) = "", Msgs(antes))
-        Assert.Equal("111.222.426-03", Linha(Planilha(modSUEXCEL.glbNomeDoArquivo), "Carla Procuradora 93")(3))
-        Dim arquivos = IO.Directory.GetFiles(pasta, "*.png")
-        Assert.Equal(paginas + 1, arquivos.Length)
         Dim maiorTraco As Integer = 0
-        Using pagina As New Drawing.Bitmap(arquivos.OrderBy(Function(a) IO.File.GetLastWriteTime(a)).Last())
+        Using pagina As Drawing.Bitmap = PaginaImpressa(tela)
+            Assert.Equal("111.222.426-03", Linha(Planilha(modSUEXCEL.glbNomeDoArquivo), "Carla Procuradora 93")(3))
             For y As Integer = 0 To pagina.Height - 1
                 Dim traco As Integer = 0
                 For x As Integer = 0 To pagina.Width - 1
