@@ -1,6 +1,7 @@
 ''' <summary>
 ''' The dialog where the users who sign a report are chosen (clrAssinantesGD.MostraJanela). Every handler only forwards
-''' to the controller.
+''' to the controller. The grid's clicks and its look-up button are handled by the controller's clsGridData (it ticks
+''' Lembrar-me, raises ClickButton): its trgAssinantes_ButtonClick and _ClickOnPoint, which do the same again, stay unjoined.
 ''' </summary>
 Partial Class frmAssinantesGD
     Implements ISUFormControlado(Of clrAssinantesGD)
@@ -44,14 +45,6 @@ Partial Class frmAssinantesGD
 
     Private Sub sbbButtonBar_Limpa() Handles sbbButtonBar.Limpa
         Controlador.sbbButtonBar_Limpa()
-    End Sub
-
-    Private Sub trgAssinantes_ButtonClick() Handles trgAssinantes.ButtonClick
-        Controlador.trgAssinantes_ButtonClick()
-    End Sub
-
-    Private Sub trgAssinantes_ClickOnPoint(Row As Integer, Col As Short, Button As Short, ByRef Cancel As Boolean) Handles trgAssinantes.ClickOnPoint
-        Controlador.trgAssinantes_ClickOnPoint(Row, Col, Button, Cancel, 0)
     End Sub
 
 End Class
