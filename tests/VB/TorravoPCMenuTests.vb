@@ -421,7 +421,10 @@ Public Class TorravoPCMenuTests
     <Fact>
     Public Sub LocalizarOpensTheSecondResultWithTheArrowKeys()
         Dim mdi As Form = TorravoPCSessao.Principal
-        Dim tela As Form = Nothing, laco As New ApplicationContext, fim As Date = Now.AddSeconds(20)
+        ' The loop's context names the main window, as PC.exe's does: Mono posts the loop's end to the context's main form,
+        ' else to a hidden window of the thread that first used Windows Forms, another test's thread maybe (the loop then
+        ' never ended).
+        Dim tela As Form = Nothing, laco As New ApplicationContext(mdi), fim As Date = Now.AddSeconds(20)
         Using relogio As New Timer With {.Interval = 200}
             AddHandler relogio.Tick,
                 Sub()
@@ -432,6 +435,7 @@ Public Class TorravoPCMenuTests
             Process.Start(New ProcessStartInfo("sh", "-c ""xdotool windowfocus --sync " & mdi.Handle.ToInt64() & " key ctrl+q type --delay 20 assunto; xdotool sleep 0.5 key Down Down Return""") With {.UseShellExecute = False}).Dispose()
             Application.Run(laco)
         End Using
+        laco.MainForm = Nothing
         Assert.NotNull(tela)
         Assert.Empty(TorravoPCSessao.Falhas)
         TorravoPCSessao.FechaTela(tela)
