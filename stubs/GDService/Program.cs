@@ -10,6 +10,7 @@ using System;
 using System.Linq;
 using System.Net;
 using System.Text;
+using System.Xml.Linq;
 using Newtonsoft.Json.Linq;
 
 namespace GDService
@@ -83,9 +84,9 @@ namespace GDService
             if ((string)conta.Attribute("acesso") == "nao") return new Resposta(403, Falha("access_denied", "Usuário sem permissão de acesso."));
 
             var token = Guid.NewGuid().ToString("N");
-            Base.Usar(b => b.Add(new System.Xml.Linq.XElement("Token", new System.Xml.Linq.XAttribute("valor", token),
-                new System.Xml.Linq.XAttribute("realm", realm), new System.Xml.Linq.XAttribute("usuario", usuario),
-                new System.Xml.Linq.XAttribute("cliente", formulario.Campo("client_id")), new System.Xml.Linq.XAttribute("emitido", DateTime.Now.ToString("s")))));
+            Base.Usar(b => b.Add(new XElement("Token", new XAttribute("valor", token),
+                new XAttribute("realm", realm), new XAttribute("usuario", usuario),
+                new XAttribute("cliente", formulario.Campo("client_id")), new XAttribute("emitido", DateTime.Now.ToString("s")))));
             return new Resposta(200, new JObject { ["access_token"] = token, ["token_type"] = "Bearer", ["expires_in"] = 3600, ["scope"] = "openid" });
         }
 

@@ -16,7 +16,7 @@ Imports Xunit
 Public Class SubstitutosIntegracoes
     Implements IDisposable
 
-    Public ReadOnly Raiz As String = Path.GetFullPath(Path.Combine(Path.GetDirectoryName(GetType(SubstitutosIntegracoes).Assembly.Location), "..", "..", "..", ".."))
+    Public Shared ReadOnly Raiz As String = Path.GetFullPath(Path.Combine(Path.GetDirectoryName(GetType(SubstitutosIntegracoes).Assembly.Location), "..", "..", "..", ".."))
     Public ReadOnly PastaAR As String = Pasta("AR")
     Private ReadOnly Servidores As New Dictionary(Of Integer, Process)
 
@@ -91,14 +91,19 @@ Public Class SubstitutosIntegracoes
     End Function
 
     Private Sub Inicia(porta As Integer, exe As String, dados As String)
+        Servidores(porta) = Servidor(porta, exe, dados)
+    End Sub
+
+    ''' <summary>Starts a replacement (exe under the project's folder) on the port, with its data folder; once it listens.</summary>
+    Public Shared Function Servidor(porta As Integer, exe As String, dados As String) As Process
         If Escuta(porta) Then Throw New InvalidOperationException($"A porta {porta} já está em uso: {exe} não pode ser iniciado.")
         Dim processo As New Process With {.StartInfo = New ProcessStartInfo("mono", $"""{Path.Combine(Raiz, exe)}"" {porta} ""{dados}""") With {
             .UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True}}
         ' What the server writes goes to a log beside its data, so that a full pipe never stops it.
-        Dim log = Path.Combine(dados, "servidor.log")
+        Dim log = Path.Combine(dados, "servidor.log"), trava As New Object
         Dim escreve As DataReceivedEventHandler = Sub(o, e)
                                                      If e.Data IsNot Nothing Then
-                                                         SyncLock Servidores
+                                                         SyncLock trava
                                                              File.AppendAllText(log, e.Data & vbLf)
                                                          End SyncLock
                                                      End If
@@ -108,13 +113,13 @@ Public Class SubstitutosIntegracoes
         processo.Start()
         processo.BeginOutputReadLine()
         processo.BeginErrorReadLine()
-        Servidores(porta) = processo
         Dim fim = Now.AddSeconds(30)
         Do Until Escuta(porta)
             If processo.HasExited OrElse Now > fim Then Throw New InvalidOperationException(exe & " não escuta na porta " & porta)
             Threading.Thread.Sleep(100)
         Loop
-    End Sub
+        Return processo
+    End Function
 
     Private Sub Para(porta As Integer)
         Dim processo As Process = Nothing
