@@ -8,8 +8,9 @@
 ' paragraphs and its text form fields (FORMTEXT fields with their name, default text, format and status text, each
 ' under the bookmark of its name; a page break as \page); other formatting of the file is not kept. The document holds
 ' no tables. Its pages are its text in Times New Roman 12 on A4, wrapped within margins of 2.5 cm; PrintOut prints them
-' on 028's VB6 printer that ActivePrinter names (the program's current printer until the program names another). Word's
-' editing window is not there: a document that the program opened and saved under another name (a merged one) is
+' on 028's VB6 printer that ActivePrinter names (the program's current printer until the program names another), and
+' SaveAs in format 17 (wdFormatPDF) writes them as a PDF file, through the Excel stand-in's writer. Word's editing
+' window is not there: a document that the program opened and saved under another name (a merged one) is
 ' shown, once Word is visible and the document activated, as its pages in the Excel stand-in's preview window; the
 ' model that a formatting session edits in place is not shown.
 Imports System.Drawing
@@ -154,6 +155,11 @@ Namespace Word
 
         Public Sub SaveAs(Optional FileName As Object = Nothing, Optional FileFormat As Object = Nothing, Optional LockComments As Object = Nothing,
                           Optional Password As Object = Nothing, Optional AddToRecentFiles As Object = Nothing)
+            ' Format 17 (wdFormatPDF): the pages, as PrintOut draws them, in a PDF file; the document stays what it is.
+            If FileFormat IsNot Nothing AndAlso CInt(FileFormat) = 17 Then
+                Microsoft.Office.Interop.Excel.Paginas.EscrevePdf(Paginas(), Path.GetFullPath(CStr(FileName)))
+                Return
+            End If
             Dim conteudo As Byte() = If(File.Exists(FullName), File.ReadAllBytes(FullName), _gravado)
             If FileName IsNot Nothing Then FullName = Path.GetFullPath(CStr(FileName))
             If Password IsNot Nothing Then Me.Password = CStr(Password)
@@ -194,7 +200,7 @@ Namespace Word
             Using locFonte As New Font("Times New Roman", 12 * 100 / 72.0F, GraphicsUnit.Pixel)
                 Dim NovaPagina = Sub()
                                      g?.Dispose()
-                                     locPaginas.Add(New Bitmap(LARGURA, ALTURA))
+                                     locPaginas.Add(New Bitmap(LARGURA, ALTURA) With {.Tag = New List(Of Microsoft.Office.Interop.Excel.Paginas.TextoDaPagina)})
                                      locPaginas.Last().SetResolution(100, 100)
                                      g = Graphics.FromImage(locPaginas.Last())
                                      g.Clear(Color.White)
@@ -203,6 +209,7 @@ Namespace Word
                 Dim Escreve = Sub(parLinha As String)
                                   If y + locFonte.Height > ALTURA - MARGEM Then NovaPagina()
                                   g.DrawString(parLinha, locFonte, Brushes.Black, MARGEM, y)
+                                  locPaginas.Last().Tag.Add(New Microsoft.Office.Interop.Excel.Paginas.TextoDaPagina With {.Texto = parLinha, .X = MARGEM * 0.72F, .Y = y * 0.72F, .Tamanho = 12})
                                   y += locFonte.Height
                               End Sub
                 For Each locTrecho In Le().Texto.ToString().Replace(vbCrLf, vbCr).Replace(vbLf, vbCr).Split(ChrW(12))

@@ -26,11 +26,16 @@ Public Class TorravoPCFormatacaoTests
     End Sub
 
     Private Shared Sub Limpa()
-        For Each comando In {"DELETE FROM FD_FormataArquivo WHERE cdTipoDocumento = 981",
-                             "DELETE FROM FD_FormataDocumentoCampoQuery WHERE cdTipoDocumento = 981",
-                             "DELETE FROM FD_FormataDocumentoQuery WHERE cdTipoDocumento = 981",
-                             "DELETE FROM FD_FormataDocumento WHERE cdTipoDocumento = 981",
-                             "DELETE FROM FD_TipoDocumento WHERE cdTipoDocumentoReduzido = 981",
+        For Each comando In {"DELETE FROM FD_FormataArquivo WHERE cdTipoDocumento IN (981, 2) AND nrDocumento = 98",
+                             "DELETE FROM FD_FormataDocumentoCampoQuery WHERE cdTipoDocumento IN (981, 2) AND nrDocumento = 98",
+                             "DELETE FROM FD_FormataDocumentoQuery WHERE cdTipoDocumento IN (981, 2) AND nrDocumento = 98",
+                             "DELETE FROM FD_FormataDocumento WHERE cdTipoDocumento IN (981, 2) AND nrDocumento = 98",
+                             "DELETE FROM FD_TipoDocumento WHERE dsTipoDocumento = 'Petições 98'",
+                             "DELETE FROM SAJTipoDiversa_FDFormataDocumento WHERE cdTipoDiversa = 9801",
+                             "DELETE FROM SAJ_TipoDiversa WHERE cdTipoDiversa = 9801",
+                             "DELETE FROM SAJ_PetIntermediaria WHERE cdProcesso IN (9801, 9802)",
+                             "DELETE FROM DocumentoProcesso WHERE cdProcesso IN (9801, 9802)",
+                             "DELETE FROM Municipio WHERE cdMunicipio = 9801",
                              "DELETE FROM FD_FormataCampoQuery WHERE nrQuery IN (SELECT nrQuery FROM FD_FormataQuery WHERE dsQueryUsuario = 'Processo 98')",
                              "DELETE FROM FD_FormataQuery WHERE dsQueryUsuario = 'Processo 98'",
                              "DELETE FROM Processo WHERE cdProcesso IN (9801, 9802)",
@@ -49,17 +54,18 @@ Public Class TorravoPCFormatacaoTests
     End Function
 
     ''' <summary>
-    ''' A Word document model (type 981, document 98, sequence 1, never formatted) is formatted: chosen in the tree,
-    ''' Formata opens it in Word with the field panel; Campo de Tabela inserts the processo's Vara (query 1), Campo
-    ''' Informativo a field with its question (query 9999), and Finaliza Formatação saves and stores the model (version 1).
+    ''' A Word document model (type 981, or the one given, document 98, sequence 1, never formatted) is formatted: chosen
+    ''' in the tree, Formata opens it in Word with the field panel; Campo de Tabela inserts the processo's Vara (query 1),
+    ''' Campo Informativo a field with its question (query 9999), and Finaliza Formatação saves and stores the model
+    ''' (version 1).
     ''' </summary>
-    Private Shared Sub FormataModelo()
-        Sql("INSERT INTO FD_TipoDocumento (cdTipoDocumento, dsTipoDocumento, inNatureza, cdTipoDocumentoReduzido, nrNivel) VALUES (3, 'Petições 98', 'N', 981, 1)")
+    Private Shared Sub FormataModelo(Optional parTipo As Integer = 981)
+        Sql("INSERT INTO FD_TipoDocumento (cdTipoDocumento, dsTipoDocumento, inNatureza, cdTipoDocumentoReduzido, nrNivel) VALUES (3, 'Petições 98', 'N', @p0, 1)", parTipo)
         Sql("INSERT INTO FD_FormataDocumento (cdTipoDocumento, nrDocumento, nrSequencia, dsDocumento, nmSubDiretorio, nmArquivoFisico, inTipoFormatacao, nrVersaoDocumento, nrTotalCampos, inPermiteCopia) " &
-            "VALUES (981, 98, 1, 'Petição 98', '', 'PET98', 1, 0, 0, 1)")
+            "VALUES (@p0, 98, 1, 'Petição 98', '', 'PET98', 1, 0, 0, 1)", parTipo)
         Sql("INSERT INTO FD_FormataQuery (nrQuery, nmQuery, dsQueryUsuario) VALUES (1, 'Processo', 'Processo 98')")
         Sql("INSERT INTO FD_FormataCampoQuery (nrQuery, nrCampo, nmCampo, dsCampoUsuario, tpCampo) VALUES (1, 6, 'dsVara', 'Vara 98 - Descrição', 10)")
-        Sql("INSERT INTO FD_FormataDocumentoQuery (cdTipoDocumento, nrDocumento, nrQuery, inMultiplosRegistros) VALUES (981, 98, 1, 0)")
+        Sql("INSERT INTO FD_FormataDocumentoQuery (cdTipoDocumento, nrDocumento, nrQuery, inMultiplosRegistros) VALUES (@p0, 98, 1, 0)", parTipo)
         Sql("INSERT INTO Area (cdArea, dsArea) VALUES (9801, 'Fiscal 98')")
         Sql("INSERT INTO TipoAcao (cdArea, cdTipoAcao, dsTipoAcao) VALUES (9801, 9801, 'Execução 98')")
         Sql("INSERT INTO Assunto (cdArea, cdTipoAcao, cdAssunto, dsAssunto) VALUES (9801, 9801, 9801, 'Dívida 98')")
@@ -111,7 +117,7 @@ Public Class TorravoPCFormatacaoTests
         End Using
         ClicaX(tela.cmdOpenFinalizaFormatacao)
         TorravoPCSessao.Espera(Function() CBool(tela.sbbButtonBar.Visible), 10)
-        Assert.Equal("1 2  <1><9999>", Sql("SELECT CONCAT(nrVersaoDocumento, ' ', nrTotalCampos, ' ', dsQuerysUtilizadas) FROM FD_FormataDocumento WHERE cdTipoDocumento = 981"))
+        Assert.Equal("1 2  <1><9999>", Sql("SELECT CONCAT(nrVersaoDocumento, ' ', nrTotalCampos, ' ', dsQuerysUtilizadas) FROM FD_FormataDocumento WHERE cdTipoDocumento = @p0", parTipo))
         FechaTela(DirectCast(tela, Form))
     End Sub
 
@@ -123,8 +129,13 @@ Public Class TorravoPCFormatacaoTests
     ''' closes by itself otherwise).
     ''' </summary>
     Private Shared Sub Imprime(parFinal As String, parArquivo As String, ParamArray parSaidas As String())
+        Emite("981", "Imprime", parFinal, parArquivo, parSaidas)
+    End Sub
+
+    ''' <summary>As Imprime, of the model of the type given, by the button given.</summary>
+    Private Shared Sub Emite(parTipo As String, parBotao As String, parFinal As String, parArquivo As String, ParamArray parSaidas As String())
         Dim tela As Object = AbreTela("mnuArqForImpressao", "frmImprDoctoFormatado")
-        Digita(tela, tela.mskCdTipoFormulario, "981", tela.mskCdFormulario)
+        Digita(tela, tela.mskCdTipoFormulario, parTipo, tela.mskCdFormulario)
         Digita(tela, tela.mskCdFormulario, "980001", tela.mskCdProcessoIni)
         Digita(tela, tela.mskCdProcessoIni, "9801", tela.mskcdProcessoFinal)
         Digita(tela, tela.mskcdProcessoFinal, parFinal, tela.cmbEmitirpara)
@@ -153,7 +164,7 @@ Public Class TorravoPCFormatacaoTests
                                         janela.Start()
                                     End Sub
             janela.Start()
-            ClicaX(Membro(tela.sbbButtonBar.Buttons("Imprime"), "Control"))
+            ClicaX(Membro(tela.sbbButtonBar.Buttons(parBotao), "Control"))
             TorravoPCSessao.Espera(Function() visto AndAlso formatacao() Is Nothing, 30)
         End Using
         FechaTela(DirectCast(tela, Form))
@@ -172,6 +183,36 @@ Public Class TorravoPCFormatacaoTests
         Dim quebra As Integer = texto.IndexOf("\page")
         Assert.True(texto.IndexOf("Vara C\u237?vel 98") < quebra AndAlso texto.IndexOf("Vara Criminal 98") > quebra AndAlso
                     texto.Split({"Deferido 98"}, StringSplitOptions.None).Length = 3 AndAlso Not texto.Contains("FORMTEXT"), texto & " " & Msgs())
+    End Sub
+
+    ''' <summary>Processo's document parSequencia as DocumentoProcesso keeps it, read as a PDF reader reads its texts.</summary>
+    Private Shared Function Documento(parProcesso As Integer, parSequencia As Integer) As String
+        Return Text.Encoding.GetEncoding(1252).GetString(If(TryCast(Sql("SELECT sbDocumento FROM DocumentoProcesso WHERE cdProcesso = @p0 AND nrSequencia = @p1", parProcesso, parSequencia), Byte()), {}))
+    End Function
+
+    ''' <summary>
+    ''' With the SAJ's integration on (a municipality of São Paulo the default one), Gera (a petition, type 2, of the SAJ's
+    ''' tipo diversa 9801) for processos 9801 to 9802 (distributed): each processo keeps its petition as a PDF of its own
+    ''' document (its vara).
+    ''' </summary>
+    <Fact>
+    Public Sub GeraPeticoesEmPdf()
+        FormataModelo(2)
+        Sql("INSERT INTO SAJ_TipoDiversa (cdTipoDiversa, nmTipoDiversa) VALUES (9801, 'Penhora 98')")
+        Sql("INSERT INTO SAJTipoDiversa_FDFormataDocumento (cdTipoDiversa, cdTipoDocumento, nrDocumento, nrSequencia) VALUES (9801, 2, 98, 1)")
+        Sql("INSERT INTO Municipio (cdMunicipio, nmMunicipio, sgUf) VALUES (9801, 'Velmora 98', 'SP')")
+        Sql("UPDATE Processo SET nrDistribuicao = CONCAT('000', cdProcesso, '-98.1998.8.26.0001') WHERE cdProcesso IN (9801, 9802)")
+        Dim integracao = Sql("SELECT inIntegracaoSAJ FROM ParametroSAJ"), municipio = Sql("SELECT cdMunicipioPadrao FROM ParametroSistema")
+        Sql("UPDATE ParametroSAJ SET inIntegracaoSAJ = 'S'")
+        Sql("UPDATE ParametroSistema SET cdMunicipioPadrao = 9801")
+        Try
+            Emite("2", "Gera", "9802", "", "chkDestinoArquivo")
+        Finally
+            Sql("UPDATE ParametroSAJ SET inIntegracaoSAJ = @p0", integracao)
+            Sql("UPDATE ParametroSistema SET cdMunicipioPadrao = @p0", municipio)
+        End Try
+        Assert.True(Documento(9801, 1).StartsWith("%PDF") AndAlso Documento(9801, 1).Contains("(Vara Cível 98") AndAlso
+                    Documento(9802, 1).StartsWith("%PDF") AndAlso Documento(9802, 1).Contains("(Vara Criminal 98"), Msgs())
     End Sub
 
     ''' <summary>The model printed for processo 9801 on the printer (README's "Print to PNG"): one page, with its text.</summary>

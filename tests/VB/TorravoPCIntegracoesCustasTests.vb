@@ -410,7 +410,8 @@ Public Class TorravoPCIntegracoesCustasTests
             End Using
             Assert.EndsWith("Petição(s) intermediária(s) gerada(s) com sucesso.", Msgs(antes))
             Assert.Equal("Penhora 97 3", Sql("SELECT CONCAT(dsDocumento, ' ', cdTipoDocumento) FROM DocumentoProcesso WHERE cdProcesso = 9722 AND nrSequencia = 1"))
-            Assert.Equal(MODELO, DirectCast(Sql("SELECT sbDocumento FROM DocumentoProcesso WHERE cdProcesso = 9722 AND nrSequencia = 1"), Byte()))
+            Dim peticao = Text.Encoding.ASCII.GetString(DirectCast(Sql("SELECT sbDocumento FROM DocumentoProcesso WHERE cdProcesso = 9722 AND nrSequencia = 1"), Byte()))
+            Assert.True(peticao.StartsWith("%PDF") AndAlso peticao.Contains("(Modelo 97"), peticao)
             Assert.Equal("1 1 9701", Sql("SELECT CONCAT(nrSequenciaDoc, ' ', cdStatus, ' ', cdTipoDiversa) FROM SAJ_PetIntermediaria WHERE cdProcesso = 9722"))
         Finally
             Sql("UPDATE ParametroSAJ SET inIntegracaoSAJ = @p0", integracao)
