@@ -33,7 +33,8 @@ Partial Module modRotinas
     ''' the data of its fields, run once for each process of the screen's range (LannoLia's repetition
     ''' mode: each run adds the model filled with that process's data to the one document) and finished
     ''' (the document written, shown or printed); documents emitted (not cancelled) set
-    ''' glbAtualizaDocEmitidos, which the emitting screens read.
+    ''' glbAtualizaDocEmitidos, which the emitting screens read. With "S", each process then gets its copy
+    ''' (subAnexaDocumentos), once for the copies printed (the first, glbContadorNumVias).
     ''' </summary>
     Public Function funFormataDocumento(ByVal parTipoDocumento As Short, ByVal parDocumento As Short, ByVal parSequencia As Short,
                                         ByVal parnmArquivoSaida As String, ByVal parinSaida As Short, ByVal parinRepeticao As String) As Boolean
@@ -59,8 +60,49 @@ Partial Module modRotinas
         Loop Until LannoLia.modSUPRINT.glbRelatorioCancelado OrElse locProcessos Is Nothing OrElse locProcessos.EOF
         LannoLia.modSUFDLIB.supFinalizaImpressaoFormatacao()
         If Not LannoLia.modSUPRINT.glbRelatorioCancelado Then glbAtualizaDocEmitidos = -1
+        If parinRepeticao = "S" AndAlso glbContadorNumVias <= 1 AndAlso locProcessos IsNot Nothing AndAlso Not LannoLia.modSUPRINT.glbRelatorioCancelado Then
+            ' The outputs that the user chose stay for the next formatting's configuration, not the copies' file.
+            Dim locFormatacao As LannoLia.typFormataDocumento = LannoLia.modSUFDLIB.glbFormataDocumento
+            subAnexaDocumentos(parTipoDocumento, parDocumento, parSequencia, parnmArquivoSaida, locProcessos)
+            LannoLia.modSUFDLIB.glbFormataDocumento = locFormatacao
+        End If
         Return True
     End Function
+
+    ''' <summary>
+    ''' The copy attached to each process of parProcessos (query 1 as the formatting just ran): the model formatted
+    ''' again for that process alone, with the same data and answers, to a file of the folder parPasta named by its
+    ''' code (begun with the screen as output, as one with a file asks for the configuration again, then given the
+    ''' file output only), saved as PDF and kept in the process's documents (DocumentoProcesso), as Gera keeps a
+    ''' petition.
+    ''' </summary>
+    Private Sub subAnexaDocumentos(ByVal parTipoDocumento As Short, ByVal parDocumento As Short, ByVal parSequencia As Short,
+                                   ByVal parPasta As String, ByVal parProcessos As VBLibrary.DAORecordset)
+        Dim locQuerys As Short() = LannoLia.modSUFDLIB.glbNumeroQuery
+        Dim locDados As VBLibrary.DAORecordset() = LannoLia.modSUFDLIB.glbMatrizSnapShot
+        Dim locRespostas As LannoLia.typCampoInformativo() = LannoLia.modSUFDLIB.glbCampoInformativo
+
+        IO.Directory.CreateDirectory(parPasta)
+        parProcessos.MoveFirst()
+        Do Until parProcessos.EOF
+            Dim locArquivo As String = parPasta & "\" & parProcessos("cdProcesso").Value
+            If Not LannoLia.modSUFDLIB.supInicializaImpressaoFormatacao(parTipoDocumento, parDocumento, parSequencia, locArquivo, 1) Then Return
+            LannoLia.modSUFDLIB.glbNumeroQuery = locQuerys
+            LannoLia.modSUFDLIB.glbMatrizSnapShot = locDados
+            LannoLia.modSUFDLIB.glbCampoInformativo = locRespostas
+            LannoLia.modSUFDLIB.glbFormataDocumento.inSaida = 4
+            LannoLia.modSUFDLIB.supProcessaImpressaoFormatacao()
+            LannoLia.modSUFDLIB.supFinalizaImpressaoFormatacao()
+            If LannoLia.modSUPRINT.glbRelatorioCancelado OrElse
+               Not LannoLia.modSUFDLIB.supSalvaDocumentoComoPDF(LannoLia.modSUFDLIB.glbFormataDocumento.nmArquivoSaida, locArquivo & ".pdf") Then Return
+            IXRORA.Negocio.DocumentoProcessoServico.Adicionar(New IXRORA.Dominio.DocumentoProcesso With {
+                .Processo = New IXRORA.Dominio.Processo With {.Codigo = parProcessos("cdProcesso").Value},
+                .Sequencia = IXRORA.Negocio.DocumentoProcessoServico.ObterProximaSequencia(parProcessos("cdProcesso").Value),
+                .Descricao = LannoLia.modSUFDLIB.glbFormataDocumento.dsDocumento, .Data = Now,
+                .TipoDocumento = IXRORA.Dominio.TipoDocumento.Outro, .Documento = IO.File.ReadAllBytes(locArquivo & ".pdf")})
+            parProcessos.MoveNext()
+        Loop
+    End Sub
 
     ''' <summary>
     ''' Writes the attached document parSequencia of process parProcesso (DocumentoProcesso.sbDocumento)

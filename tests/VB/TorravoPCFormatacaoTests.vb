@@ -191,6 +191,25 @@ Public Class TorravoPCFormatacaoTests
     End Function
 
     ''' <summary>
+    ''' With Anexar Documentos Automaticamente (Customização), the model printed for processos 9801 to 9802, Yes to the
+    ''' question whether a copy goes to each processo: each has its own document attached (its vara), a PDF.
+    ''' </summary>
+    <Fact>
+    Public Sub ImprimeEAnexaACadaProcesso()
+        FormataModelo()
+        Dim anexa = Sql("SELECT inAnexaDocAutomaticamente FROM ParametroSistema")
+        Sql("UPDATE ParametroSistema SET inAnexaDocAutomaticamente = 'S'")
+        Try
+            _host.Resposta = vbYes
+            Imprime("9802", "", "chkDestinoImpressora")
+        Finally
+            Sql("UPDATE ParametroSistema SET inAnexaDocAutomaticamente = @p0", anexa)
+        End Try
+        Assert.Equal("Petição 98 11", Sql("SELECT CONCAT(MAX(dsDocumento), ' ', MAX(cdTipoDocumento)) FROM DocumentoProcesso WHERE cdProcesso = 9801 AND nrSequencia = 1"))
+        Assert.True(Documento(9801, 1).StartsWith("%PDF") AndAlso Documento(9801, 1).Contains("(Vara Cível 98") AndAlso Documento(9802, 1).Contains("(Vara Criminal 98"), Msgs())
+    End Sub
+
+    ''' <summary>
     ''' With the SAJ's integration on (a municipality of São Paulo the default one), Gera (a petition, type 2, of the SAJ's
     ''' tipo diversa 9801) for processos 9801 to 9802 (distributed): each processo keeps its petition as a PDF of its own
     ''' document (its vara).
