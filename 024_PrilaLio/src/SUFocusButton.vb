@@ -72,11 +72,13 @@ Public Class SUFocusButton
     Protected Overrides Function ProcessMnemonic(ByVal charCode As Char) As Boolean
         ' Mnemonics fire only while Alt is held, so plain letter keys do not click the button.
         ' Under Mono an MDI child's Alt keys are looked for from the main window through every open screen (the
-        ' first button with the key takes it, hidden or not): only a button of the screen in use takes it.
+        ' first button with the key takes it, hidden or not): only a button of the screen in use takes it. The focus
+        ' stays in the field, as after a click (a command button's access key gives the button the focus).
         Dim tela As Form = FindForm()
         If (Control.ModifierKeys And Keys.Alt) = Keys.Alt AndAlso
-           (tela Is Nothing OrElse Not tela.IsMdiChild OrElse tela.MdiParent.ActiveMdiChild Is tela) Then
-            Return MyBase.ProcessMnemonic(charCode)
+           (tela Is Nothing OrElse Not tela.IsMdiChild OrElse tela.MdiParent.ActiveMdiChild Is tela) AndAlso IsMnemonic(charCode, Text) Then
+            PerformClick()
+            Return True
         End If
 
         Return False

@@ -1337,6 +1337,15 @@ Public Class VB6CommandButton
         End Set
     End Property
 
+    ''' <summary>
+    ''' Its access key gives the button the focus before its Click, as in VB6 (a dialog tells by its ActiveControl which
+    ''' button closed it); Mono's button clicks without.
+    ''' </summary>
+    Protected Overrides Function ProcessMnemonic(charCode As Char) As Boolean
+        If UseMnemonic AndAlso CanSelect AndAlso IsMnemonic(charCode, Text) Then [Select]()
+        Return MyBase.ProcessMnemonic(charCode)
+    End Function
+
     Private _mousePointer As VBRUN.MousePointerConstants
 
     Public Property MousePointer As VBRUN.MousePointerConstants

@@ -465,6 +465,20 @@ Public Class TorravoPCMenuTests
     ''' </summary>
     <Fact>
     Public Sub ModuloConsultaSavesTheFolderChosenAndStartsIt()
+        ModuloConsulta(Sub(dialogo) Clica(dialogo.Controls.Find("cmdOK", True)(0)))
+    End Sub
+
+    ''' <summary>
+    ''' The same, OK pressed by its access key, Alt+O (through the dialog's own loop, its window with the X focus): the
+    ''' folder is saved and the module started as by a click.
+    ''' </summary>
+    <Fact>
+    Public Sub ModuloConsultaTakesOKsAccessKey()
+        ModuloConsulta(Sub(dialogo) Process.Start(New ProcessStartInfo("xdotool", "windowfocus --sync " & dialogo.Handle.ToInt64() & " key alt+o") With {.UseShellExecute = False}).Dispose())
+    End Sub
+
+    ''' <summary>Módulo Consulta with no ARCETIL.INI: the module's folder chosen in the dialog, which ok closes.</summary>
+    Private Shared Sub ModuloConsulta(ok As Action(Of Form))
         ' The module's folder near the top of the temporary folder's list (the scroll bar's arrow reaches it soon).
         Dim pasta As String = TorravoPCSessao.Sessao.Pasta, modulo As String = Path.Combine(Path.GetTempPath(), "0AR" & Guid.NewGuid().ToString("N").Substring(0, 8)), atual As String = Environment.CurrentDirectory
         Dim ini As String = Path.Combine(VisualBasic6_Support.App6.Path, "ARCETIL.INI")
@@ -487,7 +501,7 @@ Public Class TorravoPCMenuTests
                             Dim ponto As Point = pastas.PointToScreen(New Point(linha.X + linha.Width \ 2, linha.Y + linha.Height \ 2))
                             XDoTool("mousemove --sync " & ponto.X & " " & ponto.Y & " click --repeat 2 --delay 100 1")
                         Next
-                        Clica(dialogo.Controls.Find("cmdOK", True)(0))
+                        ok(dialogo)
                     End Sub)
         Try
             AbreMenu("mnuConsulta", "mnuConArrecadacao")
