@@ -948,8 +948,31 @@ Namespace Microsoft.Office.Interop.Excel
             End Try
         End Function
 
+        ''' <summary>A row's height in points: its own, else (a row that holds cells) its tallest font's, as Excel sizes it.</summary>
         Private Shared Function Altura(folha As ExcelWorksheet, linha As Integer) As Single
-            Return If(folha.Row(linha).Hidden, 0, CSng(folha.Row(linha).Height))
+            If folha.Row(linha).Hidden Then Return 0
+            Dim celulas As ExcelRange = folha.Cells(linha, 1, linha, folha.Dimension.End.Column)
+            If folha.Row(linha).CustomHeight OrElse Not celulas.Any() Then Return CSng(folha.Row(linha).Height)
+            Return celulas.Max(Function(c) AlturaFonte(c))
+        End Function
+
+        Private Shared ReadOnly AlturasFonte As New Dictionary(Of String, Single)
+
+        ''' <summary>
+        ''' The height in points of a row for a cell's font: the font's ascent and descent, each in whole pixels at the
+        ''' font's size on a 96-dpi screen, and a pixel above and below (with the fonts' own metrics, as Excel: Calibri 11
+        ''' 15 pt, Arial 10 12,75 pt).
+        ''' </summary>
+        Private Shared Function AlturaFonte(celula As ExcelRangeBase) As Single
+            Dim f As ExcelFont = celula.Style.Font, chave As String = f.Name & "|" & f.Size & "|" & f.Bold & "|" & f.Italic, altura As Single
+            If Not AlturasFonte.TryGetValue(chave, altura) Then
+                Using letra As System.Drawing.Font = Fonte(celula)
+                    Dim familia As FontFamily = letra.FontFamily, pixels As Double = Math.Round(letra.Size * 96 / 72), em As Integer = familia.GetEmHeight(letra.Style)
+                    altura = CSng((Math.Round(familia.GetCellAscent(letra.Style) * pixels / em) + Math.Round(familia.GetCellDescent(letra.Style) * pixels / em) + 2) * 0.75)
+                End Using
+                AlturasFonte(chave) = altura
+            End If
+            Return altura
         End Function
 
         Private Shared Function Cor(c As ExcelColor, padrao As Color) As Color

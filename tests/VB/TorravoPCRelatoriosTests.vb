@@ -221,6 +221,24 @@ Public Class TorravoPCRelatoriosTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Custas por Processo of 63 processos on the printer, through Excel (the stand-in): the report breaks its pages every
+    ''' 50 rows, and its rows, as high as their fonts, fill two printed pages (none spills onto a page of its own).
+    ''' </summary>
+    <Fact>
+    Public Sub CustasPorProcessoNaImpressoraQuebraAs50Linhas()
+        For cd = 9310 To 9369
+            Sql("INSERT INTO Processo (cdProcesso, dtInclusao, inSituacaoProcesso, vlCausa) VALUES (@p0, @p1, 'A', 100)", cd, New Date(1993, 3, 5))
+            Sql("INSERT INTO Custas (cdProcesso, nrSequencia, vlDasCustas, cdTipoCustas, dtTipoCustas) VALUES (@p0, 1, 10, 9301, @p1)", cd, New Date(1993, 3, 26))
+        Next
+        Dim tela As Object = AbreTela("mnuRelCustasProcesso", "frmRelCustasProcesso")
+        tela.mskcdProcessoInicial.Text = "9301"
+        tela.mskcdProcessoFinal.Text = "9369"
+        Dim pasta As String = Environment.GetEnvironmentVariable("VB6_PRINT_FOLDER"), paginas As Integer = IO.Directory.GetFiles(pasta, "*.png").Length
+        ImprimePlanilha(tela, 1, False)
+        Assert.Equal(paginas + 2, IO.Directory.GetFiles(pasta, "*.png").Length)
+    End Sub
+
     <Fact>
     Public Sub ProcessosPorAdvogado()
         Dim tela As Object = AbreTela("mnuRelProcAdvogado", "frmRelProcessosAdvogado")
