@@ -181,29 +181,34 @@ Public Class TorravoPCMenuTests
         Clica(o.Owner, o.Bounds)
     End Sub
 
-    ''' <summary>Waits of QuandoAbrir: those that found no window end with the test.</summary>
+    ''' <summary>Waits of QuandoAbrir: they end with the test.</summary>
     Friend Shared ReadOnly _relogios As New List(Of Timer)
 
     ''' <summary>
     ''' A modal window blocks the click that opens it: once the window of that type shows, acao runs on it from its
-    ''' message loop (on each such window shown when todas; a failure is kept in Falhas and the window hidden).
+    ''' message loop (on each such window shown when todas; a failure is kept in Falhas and the window hidden). A window
+    ''' still shown 30 s after its acao is a failure too, and hidden, so that the click that opened it returns.
     ''' </summary>
     Friend Shared Sub QuandoAbrir(tipo As String, acao As Action(Of Form), Optional todas As Boolean = False)
         Dim relogio As New Timer With {.Interval = 200}
-        Dim vistas As New HashSet(Of Form)
+        Dim vistas As New Dictionary(Of Form, Date)
         _relogios.Add(relogio)
         AddHandler relogio.Tick,
             Sub()
-                Dim janela As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = tipo AndAlso f.Visible AndAlso Not vistas.Contains(f))
-                If janela Is Nothing Then Return
-                vistas.Add(janela)
-                If Not todas Then relogio.Dispose()
+                For Each presa In vistas.Where(Function(v) v.Key.Visible AndAlso Now > v.Value).Select(Function(v) v.Key).ToList()
+                    TorravoPCSessao.Falhas.Add(New TimeoutException(tipo & " still open 30 s after its action: " & presa.Text))
+                    presa.Hide()
+                Next
+                Dim janela As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = tipo AndAlso f.Visible AndAlso Not vistas.ContainsKey(f))
+                If janela Is Nothing OrElse (vistas.Count > 0 AndAlso Not todas) Then Return
+                vistas(janela) = Date.MaxValue
                 Try
                     acao(janela)
                 Catch ex As Exception
                     TorravoPCSessao.Falhas.Add(ex)
                     janela.Hide()
                 End Try
+                vistas(janela) = Now.AddSeconds(30)
             End Sub
         relogio.Start()
     End Sub
@@ -455,6 +460,7 @@ Public Class TorravoPCMenuTests
                         Next
                     End Sub)
         AbreMenu("mnuAjuda", "mnuSobre")
+        Assert.Empty(TorravoPCSessao.Falhas)
         Assert.Equal(New Size(476, 527), tamanho)
     End Sub
 
