@@ -36,6 +36,8 @@ Public Class TorravoPCTabelasTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         vigia.Dispose()
+        TorravoPCMenuTests._relogios.ForEach(Sub(r) r.Dispose())
+        TorravoPCMenuTests._relogios.Clear()
         TorravoPCSessao.Fecha()
         Sql("DELETE FROM TipoPessoa WHERE inTipoPessoa BETWEEN 92 AND 93")
         Sql("DELETE FROM TipoArquivo WHERE cdArquivo BETWEEN 92 AND 93")
@@ -245,17 +247,11 @@ Public Class TorravoPCTabelasTests
         Sql("DELETE FROM Area WHERE cdArea BETWEEN 910 AND 919")
         Sql("INSERT INTO Area (cdArea, dsArea) VALUES (910, @p0)", "Area de teste")
         Abre("mnuArqTabArea", "frmArea")
-        Dim relogio As New Timer With {.Interval = 200}
-        AddHandler relogio.Tick,
-            Sub()
-                If Not Application.OpenForms.Cast(Of Form)().Any(Function(f) f.GetType().Name = "frmConsultaTabela" AndAlso f.Visible) Then Exit Sub
-                relogio.Stop()
-                Process.Start(New ProcessStartInfo("sh", "-c ""sleep 0.5; xdotool type --delay 50 'Area de'; sleep 1; xdotool key Return""") With {.UseShellExecute = False}).Dispose()
-            End Sub
-        relogio.Start()
+        TorravoPCMenuTests.QuandoAbrir("frmConsultaTabela",
+                                       Sub() Process.Start(New ProcessStartInfo("sh", "-c ""sleep 0.5; xdotool type --delay 50 'Area de'; sleep 1; xdotool key Return""") With {.UseShellExecute = False}).Dispose())
         XDoTool("key F2")
+        Assert.Empty(TorravoPCSessao.Falhas)
         Assert.True(TorravoPCSessao.Espera(Function() CStr(tela.mskdsArea.Text) = "Area de teste", 20))
-        relogio.Dispose()
         XDoTool("key alt+l")
         Assert.Equal("", CStr(tela.mskdsArea.Text))
     End Sub
