@@ -184,6 +184,8 @@ zzzImprimePorPagina_Erro:
             glfCabecalho2 = ""
             glbNomeArquivoDisco = ""
             glbNumeroLinha = 1 'Linha de impressao Online = 1 (nao confundir com visuallinha)
+            ' As the text reports do (modSUPRINT.7): a 99 left by a report cancelled before stops only that report.
+            glbSaltouPagina = parNumeroRelatorio
             'Inicializa assinantes
             If Not supInStr(parParametros, "<NAO_EDITA_ASSINANTES>") Then glfAssinantes.DeleteAll()
             'LIB 8060

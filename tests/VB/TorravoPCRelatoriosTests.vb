@@ -120,7 +120,7 @@ Public Class TorravoPCRelatoriosTests
 
     ''' <summary>
     ''' Relação de Processos in PDF (the settings' fourth output, through Excel): a PDF of the report's page, with its texts,
-    ''' that opens in the machine's viewer (the test closes it).
+    ''' that opens in the machine's viewer (the test closes it), also after a first Imprime whose settings were cancelled.
     ''' </summary>
     <Fact>
     Public Sub RelacaoDeProcessosEmPdf()
@@ -129,6 +129,8 @@ Public Class TorravoPCRelatoriosTests
         tela.mskCdProcInicial.Text = "9301"
         tela.mskCdProcFinal.Text = "9302"
         Dim antes As Integer = _host.Mensagens.Count
+        TorravoPCMenuTests.QuandoAbrir("frmConfiguracoesRelatorioXLS", Sub(d) ClicaX(CObj(d).cmdCancela))
+        Assert.Equal("", Recusa(tela))
         modSUEXCEL.glbNomeDoArquivo = ""
         ImprimePlanilha(tela, 3, False)
         Try
