@@ -334,9 +334,7 @@ Public Class TorravoPCIntegracoesCustasTests
     ''' <summary>Gives the window the X input focus (no window manager runs under Xvfb), so that it is the active form.</summary>
     Private Shared Sub Foca(janela As Form)
         If Form.ActiveForm Is janela Then Return
-        Using p = Process.Start(New ProcessStartInfo("xdotool", "windowfocus --sync " & janela.Handle.ToInt64()) With {.UseShellExecute = False})
-            TorravoPCSessao.Espera(Function() p.HasExited, 10)
-        End Using
+        TorravoPCSessao.XDoTool("windowfocus --sync " & janela.Handle.ToInt64())
         TorravoPCSessao.Espera(Function() Form.ActiveForm IsNot Nothing, 2)
     End Sub
 

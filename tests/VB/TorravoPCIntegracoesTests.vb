@@ -233,9 +233,7 @@ Public Class TorravoPCIntegracoesTests
     ''' </summary>
     Private Shared Sub Foca(tela As Form)
         If Form.ActiveForm Is tela OrElse Not tela.Modal Then Return
-        Using p = Process.Start(New ProcessStartInfo("xdotool", "windowfocus --sync " & tela.Handle.ToInt64()) With {.UseShellExecute = False})
-            TorravoPCSessao.Espera(Function() p.HasExited, 5)
-        End Using
+        TorravoPCSessao.XDoTool("windowfocus --sync " & tela.Handle.ToInt64())
         TorravoPCSessao.Espera(Function() Form.ActiveForm Is tela, 2)
     End Sub
 

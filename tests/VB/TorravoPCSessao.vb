@@ -186,14 +186,19 @@ Friend Module TorravoPCSessao
 
     ''' <summary>
     ''' Runs xdotool: keys and clicks go through the X server, as the user's do; the program's messages run meanwhile. One
-    ''' that hangs is ended, not left to press keys later.
+    ''' that hangs is ended, not left to press keys later. X refuses the focus to a window that it does not show yet
+    ''' (BadMatch, and xdotool ends with 1): a chain that begins by focusing a window is run again, for 5 s at most.
     ''' </summary>
     Public Sub XDoTool(argumentos As String)
-        Using p = Process.Start(New ProcessStartInfo("xdotool", argumentos) With {.UseShellExecute = False})
-            If Not Espera(Function() p.HasExited, 10) Then p.Kill()
-        End Using
-        Dim fim As Date = Now.AddMilliseconds(200)
-        Espera(Function() Now > fim, 1)
+        Dim ate As Date = Now.AddSeconds(5)
+        Dim codigo As Integer
+        Do
+            Using p = Process.Start(New ProcessStartInfo("xdotool", argumentos) With {.UseShellExecute = False})
+                If Espera(Function() p.HasExited, 10) Then codigo = p.ExitCode Else p.Kill()
+            End Using
+            Dim fim As Date = Now.AddMilliseconds(200)
+            Espera(Function() Now > fim, 1)
+        Loop While codigo <> 0 AndAlso argumentos.StartsWith("windowfocus") AndAlso Now < ate
     End Sub
 
     ''' <summary>The viewer's window whose title holds the name closed, as its user does: False when none opened in 20 s.</summary>
