@@ -285,6 +285,9 @@ Friend Module TorravoPCSessao
     ''' given) and closes the workspace; LannoLia gets its session objects back for the next test.
     ''' </summary>
     Public Sub Fecha()
+        ' What a test waited for is not watched in the next one (the program shows a form kept loaded again).
+        TorravoPCMenuTests._relogios.ForEach(Sub(r) r.Dispose())
+        TorravoPCMenuTests._relogios.Clear()
         Dim protecaoTela As clsProtecaoTela = modTALMERIA.glbProtecaoTela
         Dim hierarquiaMenus As clsHierarquiaMenus = modTALMERIA.glbHierarquiaMenus
         Dim mdi As Form = Formulario("mdiPrincipal")

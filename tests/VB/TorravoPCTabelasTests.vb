@@ -36,8 +36,6 @@ Public Class TorravoPCTabelasTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         vigia.Dispose()
-        TorravoPCMenuTests._relogios.ForEach(Sub(r) r.Dispose())
-        TorravoPCMenuTests._relogios.Clear()
         TorravoPCSessao.Fecha()
         Sql("DELETE FROM TipoPessoa WHERE inTipoPessoa BETWEEN 92 AND 93")
         Sql("DELETE FROM TipoArquivo WHERE cdArquivo BETWEEN 92 AND 93")
