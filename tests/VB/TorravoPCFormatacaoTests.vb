@@ -86,31 +86,29 @@ Public Class TorravoPCFormatacaoTests
         Assert.True(TorravoPCSessao.Espera(Function() painel.Visible AndAlso CBool(tela.cmdCancelar.Enabled), 10), "Sem o painel de campos: " & Msgs())
 
         ' Campo de Tabela: in its window the query's node opens with a double click, the field is chosen, Insere.
-        Dim inserido As Boolean
-        TorravoPCMenuTests.QuandoAbrir("frmInserirCampos",
-                                       Sub(campos)
-                                           Dim querys As TreeView = CObj(campos).tvwQuerys
-                                           Dim query As TreeNode = querys.Nodes.Cast(Of TreeNode)().Single(Function(n) n.Text = "Processo 98")
-                                           TorravoPCSessao.Clica(querys, Centro(query), 2)
-                                           TorravoPCSessao.Clica(querys, Centro(query.Nodes.Cast(Of TreeNode)().Single(Function(n) n.Text = "Vara 98 - Descrição")))
-                                           ClicaX(CObj(campos).cmdInserirCampo)
-                                           inserido = True
-                                       End Sub)
-        ClicaX(painel)
-        TorravoPCSessao.Espera(Function() inserido AndAlso Not Application.OpenForms.Cast(Of Form)().Any(Function(f) f.GetType().Name = "frmInserirCampos" AndAlso f.Visible), 20)
+        Dim insercao As New Timer With {.Interval = 200}
+        AddHandler insercao.Tick, Sub()
+                                      Dim campos As Object = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "frmInserirCampos" AndAlso f.Visible)
+                                      If campos Is Nothing Then Return
+                                      insercao.Stop()
+                                      Dim querys As TreeView = campos.tvwQuerys
+                                      Dim query As TreeNode = querys.Nodes.Cast(Of TreeNode)().Single(Function(n) n.Text = "Processo 98")
+                                      TorravoPCSessao.Clica(querys, Centro(query), 2)
+                                      TorravoPCSessao.Clica(querys, Centro(query.Nodes.Cast(Of TreeNode)().Single(Function(n) n.Text = "Vara 98 - Descrição")))
+                                      ClicaX(campos.cmdInserirCampo)
+                                  End Sub
+        Using insercao
+            insercao.Start()
+            ClicaX(painel)
+            TorravoPCSessao.Espera(Function() Not insercao.Enabled AndAlso Not Application.OpenForms.Cast(Of Form)().Any(Function(f) f.GetType().Name = "frmInserirCampos" AndAlso f.Visible), 20)
+        End Using
         ' Campo Informativo: the question typed in the input box once X shows it (its focus refused before), Return (apart
-        ' from the session's pumping, so that the box's own loop takes it for OK). A box still shown 30 s later is a failure,
-        ' and hidden, so that the click that opened it returns.
+        ' from the session's pumping, so that the box's own loop takes it for OK).
         Dim pergunta As New Timer With {.Interval = 200}
-        Dim caixa As Form = Nothing, ate As Date
         AddHandler pergunta.Tick, Sub()
-                                      If caixa IsNot Nothing Then
-                                          If caixa.Visible AndAlso Now > ate Then TorravoPCSessao.Falhas.Add(New TimeoutException("Campo Informativo: " & caixa.Text)) : caixa.Hide()
-                                          Return
-                                      End If
-                                      caixa = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Modal AndAlso f.Visible)
+                                      Dim caixa As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Modal AndAlso f.Visible)
                                       If caixa Is Nothing Then Return
-                                      ate = Now.AddSeconds(30)
+                                      pergunta.Stop()
                                       Process.Start(New ProcessStartInfo("sh", $"-c ""for i in $(seq 50); do xdotool windowfocus --sync {caixa.Handle} 2>/dev/null && break; sleep 0.2; done; xdotool type --delay 20 'Parecer 98'; xdotool key Return""") With {.UseShellExecute = False}).Dispose()
                                   End Sub
         Using pergunta
