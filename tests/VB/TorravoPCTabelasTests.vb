@@ -97,7 +97,13 @@ Public Class TorravoPCTabelasTests
     End Sub
 
     Private Shared Sub XDoTool(argumentos As String)
-        TorravoPCSessao.XDoTool(argumentos)
+        Using p = Process.Start(New ProcessStartInfo("xdotool", argumentos) With {.UseShellExecute = False})
+            While Not p.HasExited
+                Application.DoEvents()
+                Threading.Thread.Sleep(10)
+            End While
+        End Using
+        Pausa(50)
     End Sub
 
     ''' <summary>Opens the screen as the menu item does; the main window gets the X input focus (no window manager).</summary>
