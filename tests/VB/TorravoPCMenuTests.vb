@@ -20,8 +20,6 @@ Public Class TorravoPCMenuTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        _relogios.ForEach(Sub(r) r.Dispose())
-        _relogios.Clear()
         TorravoPCSessao.Fecha()
         ' The program logs the login and each menu access (supLog) in SU_LogRemoto: the rows of this test go.
         Sql("DELETE FROM SU_LogRemoto WHERE cdLog > @p0", _ultimoLog)
