@@ -948,11 +948,15 @@ Namespace Microsoft.Office.Interop.Excel
             End Try
         End Function
 
-        ''' <summary>A row's height in points: its own, else (a row that holds cells) its tallest font's, as Excel sizes it.</summary>
+        ''' <summary>
+        ''' A row's height in points: its own, else (a row that holds cells) its tallest font's, as Excel sizes it (a cell
+        ''' that a merge covers, not the merge's first, shows nothing and does not count).
+        ''' </summary>
         Private Shared Function Altura(folha As ExcelWorksheet, linha As Integer) As Single
             If folha.Row(linha).Hidden Then Return 0
-            Dim celulas As ExcelRange = folha.Cells(linha, 1, linha, folha.Dimension.End.Column)
-            If folha.Row(linha).CustomHeight OrElse Not celulas.Any() Then Return CSng(folha.Row(linha).Height)
+            Dim celulas = folha.Cells(linha, 1, linha, folha.Dimension.End.Column).Where(Function(c) folha.MergedCells(linha, c.Start.Column) Is Nothing OrElse
+                                                                                          New ExcelAddress(folha.MergedCells(linha, c.Start.Column)).Start.Address = c.Address).ToList()
+            If folha.Row(linha).CustomHeight OrElse celulas.Count = 0 Then Return CSng(folha.Row(linha).Height)
             Return celulas.Max(Function(c) AlturaFonte(c))
         End Function
 

@@ -225,13 +225,17 @@ Public Class TorravoPCRelatoriosTests
 
     ''' <summary>
     ''' Custas por Processo of 63 processos on the printer, through Excel (the stand-in): the report breaks its pages every
-    ''' 50 rows, and its rows, as high as their fonts, fill two printed pages (none spills onto a page of its own).
+    ''' 50 rows, and its rows, as high as their fonts, fill two printed pages (none spills onto a page of its own); so do
+    ''' the 60 custas of one processo in the Analítico, whose rows merge G:H.
     ''' </summary>
     <Fact>
     Public Sub CustasPorProcessoNaImpressoraQuebraAs50Linhas()
-        For cd = 9310 To 9369
+        For cd = 9310 To 9370
             Sql("INSERT INTO Processo (cdProcesso, dtInclusao, inSituacaoProcesso, vlCausa) VALUES (@p0, @p1, 'A', 100)", cd, New Date(1993, 3, 5))
             Sql("INSERT INTO Custas (cdProcesso, nrSequencia, vlDasCustas, cdTipoCustas, dtTipoCustas) VALUES (@p0, 1, 10, 9301, @p1)", cd, New Date(1993, 3, 26))
+        Next
+        For sequencia = 2 To 60
+            Sql("INSERT INTO Custas (cdProcesso, nrSequencia, vlDasCustas, cdTipoCustas, dtTipoCustas) VALUES (9370, @p0, 17, 9301, @p1)", sequencia, New Date(1993, 3, 26))
         Next
         Dim tela As Object = AbreTela("mnuRelCustasProcesso", "frmRelCustasProcesso")
         tela.mskcdProcessoInicial.Text = "9301"
@@ -239,6 +243,13 @@ Public Class TorravoPCRelatoriosTests
         Dim pasta As String = Environment.GetEnvironmentVariable("VB6_PRINT_FOLDER"), paginas As Integer = IO.Directory.GetFiles(pasta, "*.png").Length
         ImprimePlanilha(tela, 1, False)
         Assert.Equal(paginas + 2, IO.Directory.GetFiles(pasta, "*.png").Length)
+        ' The spreadsheet goes (the next print would ask whether to make it anew); then processo 9370 in the Analítico.
+        IO.File.Delete(modSUEXCEL.glbNomeDoArquivo)
+        TorravoPCSessao.Clica(tela.optTipoRelatorio(0), New Drawing.Point(6, 8))
+        tela.mskcdProcessoInicial.Text = "9370"
+        tela.mskcdProcessoFinal.Text = "9370"
+        ImprimePlanilha(tela, 1, False)
+        Assert.Equal(paginas + 4, IO.Directory.GetFiles(pasta, "*.png").Length)
     End Sub
 
     <Fact>
