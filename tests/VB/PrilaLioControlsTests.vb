@@ -186,7 +186,7 @@ Public Class PrilaLioControlsTests
             ShowFocused(f)
             Dim campo As Control = f.mskDtNascimento.Controls.Find("txtNormal", False).Single()
             Dim p As System.Drawing.Point = campo.PointToScreen(New System.Drawing.Point(campo.Width \ 2, campo.Height \ 2))
-            XDoTool("mousemove --sync " & p.X & " " & p.Y & " click 1")
+            XDoTool("mousemove " & p.X & " " & p.Y & " click 1")
             Assert.Equal({"Click"}, f.Log)
             Assert.True(f.mskDtNascimento.ContainsFocus)
         Finally
@@ -204,7 +204,7 @@ Public Class PrilaLioControlsTests
             ShowFocused(f)
             Dim link As Control = f.xpbMenu.Controls.Find("lblebicad_pro", True).Single()
             Dim p As System.Drawing.Point = link.PointToScreen(New System.Drawing.Point(link.Width \ 2, link.Height \ 2))
-            XDoTool("mousemove --sync " & p.X & " " & p.Y & " click 1")
+            XDoTool("mousemove " & p.X & " " & p.Y & " click 1")
             Assert.Equal({"ItemClick pro"}, f.Log)
         Finally
             f.Dispose()

@@ -264,7 +264,7 @@ Friend Module TorravoPCApoioConsultas
     ''' </summary>
     Public Sub ClicaX(c As Control)
         Dim p As System.Drawing.Point = c.PointToScreen(New System.Drawing.Point(c.Width \ 2, c.Height \ 2))
-        Using x = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("sh", $"-c ""for i in $(seq 25); do xdotool windowfocus --sync {c.FindForm().Handle.ToInt64()} 2>/dev/null && break; sleep 0.2; done; xdotool mousemove --sync {p.X} {p.Y} click 1""") With {.UseShellExecute = False})
+        Using x = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("sh", $"-c ""for i in $(seq 25); do xdotool windowfocus --sync {c.FindForm().Handle.ToInt64()} 2>/dev/null && break; sleep 0.2; done; xdotool mousemove {p.X} {p.Y} click 1""") With {.UseShellExecute = False})
             TorravoPCSessao.Espera(Function() x.HasExited, 10)
         End Using
         TorravoPCSessao.Espera(Function() False, 0)

@@ -227,8 +227,6 @@ Public Class TorravoPCEventosTests
         For vez As Integer = 1 To 2
             ImprimeConsulta(Sub(c)
                                 titulos.Add(c.Text)
-                                ' The pointer leaves the button first (xdotool's move to where it already is waits for a move).
-                                TorravoPCSessao.XDoTool("mousemove 0 0")
                                 TorravoPCApoioConsultas.ClicaX(c.cmdCancela)
                             End Sub)
         Next

@@ -147,7 +147,7 @@ Public Class TorravoPCGraficosTests
                     Dim pizza As ToolStripButton = Membro(janela, "tlbTipoGrafico_Button12")
                     Dim ponto = pizza.Owner.PointToScreen(New Drawing.Point(pizza.Bounds.X + pizza.Width \ 2, pizza.Bounds.Y + pizza.Height \ 2))
                     ' (X refuses the focus until it shows the window: asked again, as ClicaX does.)
-                    Using x = Process.Start(New ProcessStartInfo("sh", $"-c ""for i in $(seq 25); do xdotool windowfocus --sync {janela.Handle.ToInt64()} 2>/dev/null && break; sleep 0.2; done; xdotool mousemove --sync {ponto.X} {ponto.Y} click 1""") With {.UseShellExecute = False})
+                    Using x = Process.Start(New ProcessStartInfo("sh", $"-c ""for i in $(seq 25); do xdotool windowfocus --sync {janela.Handle.ToInt64()} 2>/dev/null && break; sleep 0.2; done; xdotool mousemove {ponto.X} {ponto.Y} click 1""") With {.UseShellExecute = False})
                         x.WaitForExit(10000)
                     End Using
                 ElseIf passo = 2 Then

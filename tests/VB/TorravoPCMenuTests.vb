@@ -161,7 +161,7 @@ Public Class TorravoPCMenuTests
         If TypeOf controle.TopLevelControl Is Form Then XDoTool("windowfocus --sync " & controle.TopLevelControl.Handle.ToInt64())
         If area.IsEmpty Then area = controle.ClientRectangle
         Dim ponto As Point = controle.PointToScreen(New Point(area.X + area.Width \ 2, area.Y + area.Height \ 2))
-        XDoTool("mousemove --sync " & ponto.X & " " & ponto.Y & " click " & botao)
+        XDoTool("mousemove " & ponto.X & " " & ponto.Y & " click " & botao)
     End Sub
 
     ''' <summary>The button of a screen's button bar with that text: the bar shows its enabled buttons in their order.</summary>
@@ -388,7 +388,7 @@ Public Class TorravoPCMenuTests
                     Sub(tela)
                         Dim botao As Control = tela.Controls.Find("mskCodigo", True)(0).Controls.Find("cmdHelpButton", False)(0)
                         Dim ponto As Point = botao.PointToScreen(New Point(botao.Width \ 2, botao.Height \ 2))
-                        XDoTool("search --maxdepth 0 --name """" windowfocus %1 mousemove --sync " & ponto.X & " " & ponto.Y & " click 1")
+                        XDoTool("search --maxdepth 0 --name """" windowfocus %1 mousemove " & ponto.X & " " & ponto.Y & " click 1")
                         XDoTool("windowfocus --sync " & tela.Handle.ToInt64() & " key Escape")
                     End Sub)
         AbreMenu("mnuSuporte", "mnuDefinicaoRelatorio")
@@ -407,7 +407,7 @@ Public Class TorravoPCMenuTests
         Dim busca = DirectCast(mdi.Controls.OfType(Of MenuStrip)().First().Items("mnuPesquisaMenus"), ToolStripControlHost)
         XDoTool("windowfocus --sync " & mdi.Handle.ToInt64() & " key ctrl+q type --delay 20 assunto")
         Dim linha As Point = busca.Control.PointToScreen(New Point(20, busca.Height + 38 + 19))
-        XDoTool("mousemove --sync " & linha.X & " " & linha.Y & " click 1")
+        XDoTool("mousemove " & linha.X & " " & linha.Y & " click 1")
         Dim tela As Form = Nothing
         Assert.True(TorravoPCSessao.Espera(Function()
                                                tela = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "frmGProcessosPorAssunto" AndAlso f.Visible)
@@ -474,15 +474,18 @@ Public Class TorravoPCMenuTests
 
     ''' <summary>
     ''' The same, OK pressed by its access key, Alt+O (through the dialog's own loop, its window with the X focus): the
-    ''' folder is saved and the module started as by a click.
+    ''' folder is saved and the module started as by a click. The keys come up once the dialog is gone, in the main window
+    ''' that then has the focus, as its user's do (Mono drops the key releases that reach a window it has destroyed, and then
+    ''' holds Alt down for every later key).
     ''' </summary>
     <Fact>
     Public Sub ModuloConsultaTakesOKsAccessKey()
-        ModuloConsulta(Sub(dialogo) Process.Start(New ProcessStartInfo("xdotool", "windowfocus --sync " & dialogo.Handle.ToInt64() & " key alt+o") With {.UseShellExecute = False}).Dispose())
+        ModuloConsulta(Sub(dialogo) Process.Start(New ProcessStartInfo("xdotool", "windowfocus --sync " & dialogo.Handle.ToInt64() & " keydown alt+o") With {.UseShellExecute = False}).Dispose(),
+                       Sub() XDoTool("windowfocus --sync " & DirectCast(TorravoPCSessao.Principal, Form).Handle.ToInt64() & " keyup alt+o"))
     End Sub
 
-    ''' <summary>Módulo Consulta with no ARCETIL.INI: the module's folder chosen in the dialog, which ok closes.</summary>
-    Private Shared Sub ModuloConsulta(ok As Action(Of Form))
+    ''' <summary>Módulo Consulta with no ARCETIL.INI: the module's folder chosen in the dialog, which ok closes (then fechado runs).</summary>
+    Private Shared Sub ModuloConsulta(ok As Action(Of Form), Optional fechado As Action = Nothing)
         ' The module's folder near the top of the temporary folder's list (the scroll bar's arrow reaches it soon).
         Dim pasta As String = TorravoPCSessao.Sessao.Pasta, modulo As String = Path.Combine(Path.GetTempPath(), "0AR" & Guid.NewGuid().ToString("N").Substring(0, 8)), atual As String = Environment.CurrentDirectory
         Dim ini As String = Path.Combine(VisualBasic6_Support.App6.Path, "ARCETIL.INI")
@@ -503,7 +506,7 @@ Public Class TorravoPCMenuTests
                             Loop
                             Dim linha As Rectangle = pastas.GetItemRectangle(pastas.Items.IndexOf(nome))
                             Dim ponto As Point = pastas.PointToScreen(New Point(linha.X + linha.Width \ 2, linha.Y + linha.Height \ 2))
-                            XDoTool("mousemove --sync " & ponto.X & " " & ponto.Y & " click --repeat 2 --delay 100 1")
+                            XDoTool("mousemove " & ponto.X & " " & ponto.Y & " click --repeat 2 --delay 100 1")
                         Next
                         ok(dialogo)
                     End Sub)
@@ -514,6 +517,7 @@ Public Class TorravoPCMenuTests
             Assert.True(TorravoPCSessao.Espera(Function() File.Exists(Path.Combine(pasta, "CONSULTA.LOG")), 10), String.Join(" | ", TorravoPCSessao.Mensagens))
             Assert.Equal({"ADMIN"}, File.ReadAllLines(Path.Combine(pasta, "CONSULTA.LOG")))
         Finally
+            fechado?.Invoke()
             Environment.CurrentDirectory = atual
             File.Delete(ini)
             Directory.Delete(modulo, True)
