@@ -135,7 +135,7 @@ Public Class TorravoPCGraficosTests
         tela.mskDtInicio.Text = PERIODO_INICIO
         tela.mskdtFim.Text = "15/03/1993"
         tela.chTodos.Value = 1
-        Dim tipo As String = "", passo As Integer = 0
+        Dim tipo As String = "", passo As Integer = 0, escape As Integer = Integer.MaxValue - 10
         Dim relogio As New Timer With {.Interval = 300}
         AddHandler relogio.Tick,
             Sub()
@@ -150,20 +150,24 @@ Public Class TorravoPCGraficosTests
                     Using x = Process.Start(New ProcessStartInfo("sh", $"-c ""for i in $(seq 25); do xdotool windowfocus --sync {janela.Handle.ToInt64()} 2>/dev/null && break; sleep 0.2; done; xdotool mousemove {ponto.X} {ponto.Y} click 1""") With {.UseShellExecute = False})
                         x.WaitForExit(10000)
                     End Using
-                ElseIf passo = 2 Then
-                    tipo = DirectCast(Membro(janela, "grpPadrao_Control"), Chart).Series(0).ChartType.ToString()
+                ElseIf tipo = "" Then
+                    ' Once the chart shows the click's style (10 s at most), Escape, through the window's own loop.
+                    Dim estilo As String = DirectCast(Membro(janela, "grpPadrao_Control"), Chart).Series(0).ChartType.ToString()
+                    If estilo <> "Pie" AndAlso passo < 35 Then Return
+                    tipo = estilo
+                    escape = passo
                     Xdotool("key Escape")
-                ElseIf passo = 10 Then
+                ElseIf passo = escape + 10 Then
                     janela.Close()
                 End If
             End Sub
         relogio.Start()
         Botao(tela, "Gráfico")
-        TorravoPCSessao.Espera(Function() passo >= 2 AndAlso Not Application.OpenForms.Cast(Of Form)().Any(Function(f) f.GetType().Name = "frmGraficoInterno" AndAlso f.Visible), 15)
+        TorravoPCSessao.Espera(Function() tipo <> "" AndAlso Not Application.OpenForms.Cast(Of Form)().Any(Function(f) f.GetType().Name = "frmGraficoInterno" AndAlso f.Visible), 20)
         relogio.Dispose()
         Assert.Equal("", String.Join(" | ", TorravoPCSessao.Falhas.Select(Function(x) x.Message)))
         Assert.Equal("Pie", tipo)
-        Assert.True(passo < 10, "Escape não fechou a janela do gráfico")
+        Assert.True(passo < escape + 10, "Escape não fechou a janela do gráfico")
     End Sub
 
     Private Shared Sub Xdotool(argumentos As String)

@@ -451,11 +451,7 @@ Public Class TorravoPCMenuTests
         QuandoAbrir("frmSobre",
                     Sub(janela)
                         tamanho = janela.Size
-                        ' Esc again while the window stays, as a user does when the first press came before it had the focus.
-                        For vez As Integer = 1 To 3
-                            XDoTool("windowfocus --sync " & janela.Handle.ToInt64() & " key Escape")
-                            If janela.DialogResult <> DialogResult.None Then Exit For
-                        Next
+                        TorravoPCSessao.Pressiona(janela, "key Escape")
                     End Sub)
         AbreMenu("mnuAjuda", "mnuSobre")
         Assert.Empty(TorravoPCSessao.Falhas)

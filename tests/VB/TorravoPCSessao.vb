@@ -105,6 +105,9 @@ Friend Module TorravoPCSessao
             _falhasLigadas = True
         End If
         Falhas.Clear()
+        _vigia = New System.Windows.Forms.Timer With {.Interval = 1000}
+        AddHandler _vigia.Tick, AddressOf Vigia
+        _vigia.Start()
         Sessao = New Host With {.Pasta = Path.Combine(Path.GetTempPath(), "TorravoPC" & Guid.NewGuid().ToString("N").Substring(0, 8))}
         Directory.CreateDirectory(Sessao.Pasta)
         modTALMERIA.supConfiguraTALMERIA(Sessao)
@@ -201,6 +204,15 @@ Friend Module TorravoPCSessao
         Loop While codigo <> 0 AndAlso argumentos.StartsWith("windowfocus") AndAlso Now < ate
     End Sub
 
+    ''' <summary>
+    ''' Presses keys (an xdotool chain: "key Escape") in a window as its user does: once X gives it the focus (asked again
+    ''' while X refuses it, before it shows the window), apart from the test's pumping, so that the window's own message
+    ''' loop takes them, as the program's (a modal window's loop lets its form pre-process them). Returns at once.
+    ''' </summary>
+    Public Sub Pressiona(janela As Form, teclas As String)
+        Process.Start(New ProcessStartInfo("sh", $"-c ""for i in $(seq 50); do xdotool windowfocus --sync {janela.Handle.ToInt64()} {teclas} 2>/dev/null && break; sleep 0.2; done""") With {.UseShellExecute = False}).Dispose()
+    End Sub
+
     ''' <summary>The viewer's window whose title holds the name closed, as its user does: False when none opened in 20 s.</summary>
     Public Function FechaVisor(nome As String) As Boolean
         Using visor = Process.Start(New ProcessStartInfo("xdotool", "search --sync --name " & nome & " windowkill") With {.UseShellExecute = False})
@@ -288,6 +300,8 @@ Friend Module TorravoPCSessao
         ' What a test waited for is not watched in the next one (the program shows a form kept loaded again).
         TorravoPCMenuTests._relogios.ForEach(Sub(r) r.Dispose())
         TorravoPCMenuTests._relogios.Clear()
+        _vigia?.Dispose()
+        _modais.Clear()
         Dim protecaoTela As clsProtecaoTela = modTALMERIA.glbProtecaoTela
         Dim hierarquiaMenus As clsHierarquiaMenus = modTALMERIA.glbHierarquiaMenus
         Dim mdi As Form = Formulario("mdiPrincipal")
@@ -317,6 +331,36 @@ Friend Module TorravoPCSessao
         End Try
         SqlConnection.ClearAllPools()
         Directory.Delete(Sessao.Pasta, True)
+        If _presas.Count > 0 Then
+            Dim presas As String = String.Join(", ", _presas)
+            _presas.Clear()
+            Throw New TimeoutException("Still shown a minute after they showed, and hidden: " & presas)
+        End If
+    End Sub
+
+    Private _vigia As System.Windows.Forms.Timer
+    Private ReadOnly _modais As New Dictionary(Of Form, Date)
+    Private ReadOnly _presas As New List(Of String)
+
+    ''' <summary>
+    ''' A modal window nests in the test's click or key that opened it: one still shown a minute after it showed (what
+    ''' would answer it lost) is a failure (in Falhas, and Fecha's), and hidden, so that the click returns and the test
+    ''' fails instead of hanging the run.
+    ''' </summary>
+    Private Sub Vigia(sender As Object, e As EventArgs)
+        For Each janela In _modais.Keys.Where(Function(f) f.IsDisposed OrElse Not f.Visible).ToList()
+            _modais.Remove(janela)
+        Next
+        For Each janela In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal AndAlso f.Visible).ToList()
+            Dim desde As Date
+            If Not _modais.TryGetValue(janela, desde) Then
+                _modais(janela) = Now
+            ElseIf Now > desde.AddMinutes(1) Then
+                _presas.Add(janela.GetType().Name & " (" & janela.Text & ")")
+                Falhas.Add(New TimeoutException(janela.GetType().Name & " still shown a minute after it showed: " & janela.Text))
+                janela.Hide()
+            End If
+        Next
     End Sub
 
     ''' <summary>
