@@ -102,13 +102,14 @@ Public Class TorravoPCFormatacaoTests
             ClicaX(painel)
             TorravoPCSessao.Espera(Function() Not insercao.Enabled AndAlso Not Application.OpenForms.Cast(Of Form)().Any(Function(f) f.GetType().Name = "frmInserirCampos" AndAlso f.Visible), 20)
         End Using
-        ' Campo Informativo: the question typed in the input box once X shows it (its focus refused before), Return (apart
+        ' Campo Informativo: the question typed in the input box once it is drawn and X gives it the focus, Return (apart
         ' from the session's pumping, so that the box's own loop takes it for OK).
         Dim pergunta As New Timer With {.Interval = 200}
         AddHandler pergunta.Tick, Sub()
                                       Dim caixa As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Modal AndAlso f.Visible)
                                       If caixa Is Nothing Then Return
                                       pergunta.Stop()
+                                      TorravoPCSessao.Desenhada(caixa, 10)
                                       Process.Start(New ProcessStartInfo("sh", $"-c ""for i in $(seq 50); do xdotool windowfocus --sync {caixa.Handle} 2>/dev/null && break; sleep 0.2; done; xdotool type --delay 20 'Parecer 98'; xdotool key Return""") With {.UseShellExecute = False}).Dispose()
                                   End Sub
         Using pergunta

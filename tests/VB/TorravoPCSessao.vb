@@ -205,6 +205,23 @@ Friend Module TorravoPCSessao
     End Sub
 
     ''' <summary>
+    ''' Waits until the window has been drawn (a Paint of it has run, its first one included), as its user waits to see it
+    ''' before typing: keys typed before a window's first paint are lost where that paint lays its fields out anew (a
+    ''' look-up's search field) or moves the caret (the login). False when it is not drawn in the seconds given.
+    ''' </summary>
+    Public Function Desenhada(janela As Form, segundos As Integer) As Boolean
+        Dim pintou As Boolean
+        Dim pinta As PaintEventHandler = Sub() pintou = True
+        AddHandler janela.Paint, pinta
+        Try
+            janela.Invalidate()
+            Return Espera(Function() pintou, segundos)
+        Finally
+            RemoveHandler janela.Paint, pinta
+        End Try
+    End Function
+
+    ''' <summary>
     ''' Presses keys (an xdotool chain: "key Escape") in a window as its user does: once X gives it the focus (asked again
     ''' while X refuses it, before it shows the window), apart from the test's pumping, so that the window's own message
     ''' loop takes them, as the program's (a modal window's loop lets its form pre-process them). Returns at once.

@@ -245,9 +245,9 @@ Public Class TorravoPCTabelasTests
         Sql("DELETE FROM Area WHERE cdArea BETWEEN 910 AND 919")
         Sql("INSERT INTO Area (cdArea, dsArea) VALUES (910, @p0)", "Area de teste")
         Abre("mnuArqTabArea", "frmArea")
-        ' In the look-up, once the caret is in its search field, the text typed; once the text is in and its search has run,
-        ' a row chosen, Return (each through the look-up's own loop). A look-up still shown 30 s after it showed is a failure,
-        ' and hidden, so that F2 returns.
+        ' In the look-up, once it is drawn with the caret in its search field, the text typed; once the text is in and its
+        ' search has run, a row chosen, Return (each through the look-up's own loop). A look-up still shown 30 s after it
+        ' showed is a failure, and hidden, so that F2 returns.
         Dim teclado As Process = Nothing, confirmou As Boolean, ate As Date
         Dim relogio As New Timer With {.Interval = 200}
         AddHandler relogio.Tick,
@@ -259,7 +259,9 @@ Public Class TorravoPCTabelasTests
                     TorravoPCSessao.Falhas.Add(New TimeoutException("frmConsultaTabela still open 30 s after it showed: " & CStr(consulta.mskTexto.Text)))
                     DirectCast(consulta, Form).Hide()
                 ElseIf teclado Is Nothing Then
-                    If CBool(consulta.mskTexto.ContainsFocus) Then teclado = Process.Start(New ProcessStartInfo("xdotool", "type --delay 50 ""Area de""") With {.UseShellExecute = False})
+                    relogio.Stop()
+                    If CBool(consulta.mskTexto.ContainsFocus) AndAlso TorravoPCSessao.Desenhada(consulta, 5) Then teclado = Process.Start(New ProcessStartInfo("xdotool", "type --delay 50 ""Area de""") With {.UseShellExecute = False})
+                    relogio.Start()
                 ElseIf Not confirmou AndAlso String.Equals(CStr(consulta.mskTexto.Text), "Area de", StringComparison.OrdinalIgnoreCase) AndAlso Not CBool(consulta.timExecutaPesquisa.Enabled) AndAlso CInt(consulta.trgLista.RowIndex) > 0 Then
                     confirmou = True
                     Process.Start(New ProcessStartInfo("xdotool", "key Return") With {.UseShellExecute = False}).Dispose()
