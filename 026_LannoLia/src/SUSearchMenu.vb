@@ -161,6 +161,9 @@ Public Class SUSearchMenu
 
     Private Sub m_dropDown_Closed(sender As Object, e As ToolStripDropDownClosedEventArgs) Handles m_dropDown.Closed
         m_dropDown.AutoClose = False
+        ' Mono's message loop keeps giving the keys to the list once closed (its keyboard capture), and drops those of every
+        ' other window until Alt or a click: the list hands the keyboard back when it closes, as on Windows.
+        GetType(System.Windows.Forms.ToolStrip).GetProperty("KeyboardActive", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)?.SetValue(m_dropDown, False)
     End Sub
 
     Private Sub m_dropDown_Opened(sender As Object, e As EventArgs) Handles m_dropDown.Opened

@@ -399,20 +399,36 @@ Public Class TorravoPCMenuTests
 
     ''' <summary>
     ''' Localizar (Ctrl+Q): "assunto" lists Tabelas' Assunto and Gráficos' Processos por Assunto below the box, a row of
-    ''' 38 pixels each; a click on the second row opens Processos por Assunto.
+    ''' 38 pixels each; a click on the second row opens Processos por Assunto, whose first field then takes the date typed
+    ''' (the keys run through the program's message loop, Application.Run, as PC.exe's).
     ''' </summary>
     <Fact>
     Public Sub LocalizarOpensTheSecondResultWithAClick()
         Dim mdi As Form = TorravoPCSessao.Principal
         Dim busca = DirectCast(mdi.Controls.OfType(Of MenuStrip)().First().Items("mnuPesquisaMenus"), ToolStripControlHost)
-        XDoTool("windowfocus --sync " & mdi.Handle.ToInt64() & " key ctrl+q type --delay 20 assunto")
         Dim linha As Point = busca.Control.PointToScreen(New Point(20, busca.Height + 38 + 19))
-        XDoTool("mousemove " & linha.X & " " & linha.Y & " click 1")
-        Dim tela As Form = Nothing
-        Assert.True(TorravoPCSessao.Espera(Function()
-                                               tela = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "frmGProcessosPorAssunto" AndAlso f.Visible)
-                                               Return tela IsNot Nothing
-                                           End Function, 10))
+        Dim tela As Form = Nothing, inicio As Object = Nothing, laco As New ApplicationContext(mdi), fim As Date = Now.AddSeconds(20)
+        Using relogio As New Timer With {.Interval = 200}
+            AddHandler relogio.Tick,
+                Sub()
+                    If tela Is Nothing Then
+                        tela = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "frmGProcessosPorAssunto" AndAlso f.Visible)
+                        If tela IsNot Nothing Then
+                            relogio.Stop()
+                            inicio = tela.Controls.Find("mskDtInicio", True)(0)
+                            If TorravoPCSessao.Desenhada(tela, 5) AndAlso TorravoPCSessao.Espera(Function() CBool(inicio.ContainsFocus), 5) Then Process.Start(New ProcessStartInfo("xdotool", "windowfocus --sync " & mdi.Handle.ToInt64() & " type --delay 20 01012024") With {.UseShellExecute = False}).Dispose()
+                            relogio.Start()
+                        End If
+                    End If
+                    If (inicio IsNot Nothing AndAlso CStr(inicio.Text).Contains("2024")) OrElse Now > fim Then laco.ExitThread()
+                End Sub
+            relogio.Start()
+            Process.Start(New ProcessStartInfo("sh", "-c ""xdotool windowfocus --sync " & mdi.Handle.ToInt64() & " key ctrl+q type --delay 20 assunto; xdotool mousemove " & linha.X & " " & linha.Y & " click 1""") With {.UseShellExecute = False}).Dispose()
+            Application.Run(laco)
+        End Using
+        laco.MainForm = Nothing
+        Assert.NotNull(tela)
+        Assert.Contains("2024", CStr(inicio.Text))
         Assert.Empty(TorravoPCSessao.Falhas)
         TorravoPCSessao.FechaTela(tela)
     End Sub
