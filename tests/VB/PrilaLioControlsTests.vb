@@ -124,7 +124,7 @@ Public Class PrilaLioControlsTests
     Private Shared Sub ShowFocused(f As Tela)
         f.Show()
         Application.DoEvents()
-        XDoTool("search --name " & f.Text & " windowfocus --sync")
+        XDoTool("search --maxdepth 1 --name " & f.Text & " windowfocus --sync")
     End Sub
 
     ''' <summary>The button of the bar with that text, clicked as the mouse does.</summary>

@@ -159,7 +159,7 @@ Public Class TorravoPCFormatacaoTests
                                             TorravoPCSessao.XDoTool("type --delay 20 ""Deferido 98""")
                                             ClicaX(f.cmdConfirmaCampo)
                                         ElseIf CStr(f.Tag) = "ESCONDER" Then
-                                            TorravoPCSessao.XDoTool("search --name ""Documentos - Gera"" windowraise")
+                                            TorravoPCSessao.XDoTool("search --maxdepth 1 --name ""Documentos - Gera"" windowraise")
                                             ClicaX(f.cmdCancelaProcesso)
                                         End If
                                         janela.Start()

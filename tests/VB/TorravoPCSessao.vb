@@ -230,13 +230,22 @@ Friend Module TorravoPCSessao
         Process.Start(New ProcessStartInfo("sh", $"-c ""for i in $(seq 50); do xdotool windowfocus --sync {janela.Handle.ToInt64()} {teclas} 2>/dev/null && break; sleep 0.2; done""") With {.UseShellExecute = False}).Dispose()
     End Sub
 
-    ''' <summary>The viewer's window whose title holds the name closed, as its user does: False when none opened in 20 s.</summary>
+    ''' <summary>
+    ''' The viewer's window whose title holds the name closed, as its user does: False when none opened in 20 s. Only the
+    ''' top-level windows are looked at, a viewer's among them (late in a full run the display holds tens of thousands of
+    ''' the program's windows, and one walk of them all took up to 9 s); each look is a new one, as a look ends, with no
+    ''' window closed, when a window goes away under it.
+    ''' </summary>
     Public Function FechaVisor(nome As String) As Boolean
-        Using visor = Process.Start(New ProcessStartInfo("xdotool", "search --sync --name " & nome & " windowkill") With {.UseShellExecute = False})
-            If visor.WaitForExit(20000) Then Return True
-            visor.Kill()
-            Return False
-        End Using
+        Dim fim As Date = Now.AddSeconds(20)
+        Do
+            Using visor = Process.Start(New ProcessStartInfo("xdotool", "search --maxdepth 1 --name " & nome & " windowkill") With {.UseShellExecute = False})
+                If Not visor.WaitForExit(10000) Then visor.Kill()
+                If visor.HasExited AndAlso visor.ExitCode = 0 Then Return True
+            End Using
+            Thread.Sleep(200)
+        Loop While Now < fim
+        Return False
     End Function
 
     ''' <summary>
