@@ -1041,11 +1041,11 @@ Namespace Microsoft.Office.Interop.Excel
             Dim escala As Single = If(config.FitToPage, If(config.FitToWidth > 0, Math.Min(1, area.Width / total), 1), If(config.Scale > 0, config.Scale / 100.0F, 1))
 
             ' Bands of columns and of rows that fit a page, cut also where the sheet breaks its pages.
-            Dim faixas = Function(ultimo As Integer, medida As Func(Of Integer, Single), espaco As Single, quebra As Func(Of Integer, Boolean))
+            Dim faixas = Function(ultimo As Integer, medida As Func(Of Integer, Single), espaco As Func(Of Integer, Single), quebra As Func(Of Integer, Boolean))
                              Dim lista As New List(Of List(Of Integer)) From {New List(Of Integer)}
                              Dim usado As Single = 0
                              For i As Integer = 1 To ultimo
-                                 If lista.Last().Count > 0 AndAlso (usado + medida(i) * escala > espaco OrElse quebra(i - 1)) Then
+                                 If lista.Last().Count > 0 AndAlso (usado + medida(i) * escala > espaco(lista.Last()(0)) OrElse quebra(i - 1)) Then
                                      lista.Add(New List(Of Integer))
                                      usado = 0
                                  End If
@@ -1057,8 +1057,9 @@ Namespace Microsoft.Office.Interop.Excel
             Dim titulo As New List(Of Integer)
             If config.RepeatRows IsNot Nothing Then titulo.AddRange(Enumerable.Range(config.RepeatRows.Start.Row, config.RepeatRows.End.Row - config.RepeatRows.Start.Row + 1))
             Dim alturaTitulo As Single = titulo.Sum(Function(l) Altura(folha, l)) * escala
-            Dim colunas = faixas(ultimaColuna, Function(c) Largura(folha, c), area.Width, Function(c) c > 0 AndAlso folha.Column(c).PageBreak)
-            Dim linhas = faixas(ultimaLinha, Function(l) Altura(folha, l), area.Height - alturaTitulo, Function(l) l > 0 AndAlso folha.Row(l).PageBreak)
+            Dim colunas = faixas(ultimaColuna, Function(c) Largura(folha, c), Function(c) area.Width, Function(c) c > 0 AndAlso folha.Column(c).PageBreak)
+            ' A band that starts within the title rows prints them as its own (no title added): the whole height is its.
+            Dim linhas = faixas(ultimaLinha, Function(l) Altura(folha, l), Function(l) area.Height - If(l > titulo.DefaultIfEmpty(0).Max(), alturaTitulo, 0), Function(l) l > 0 AndAlso folha.Row(l).PageBreak)
             Dim mescladas As New Dictionary(Of Integer, ExcelAddress)
             For Each endereco In folha.MergedCells.Where(Function(m) m IsNot Nothing)
                 Dim e As New ExcelAddress(endereco)

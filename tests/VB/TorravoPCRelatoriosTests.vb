@@ -500,6 +500,20 @@ Public Class TorravoPCRelatoriosTests
         Assert.Equal("Não há informações com os filtros selecionados!", Recusa(tela))
     End Sub
 
+    ''' <summary>
+    ''' Prontuário do Processo of processo 9301 with a second andamento on the printer, through Excel (the stand-in): its
+    ''' 56 rows, with no page break, fit the page at the sheet's scale of 80 and print as one page (page 1 prints the
+    ''' title rows as its own, with no room kept for them again).
+    ''' </summary>
+    <Fact>
+    Public Sub ProntuarioDoProcessoNaImpressora()
+        Sql("INSERT INTO Andamento (cdProcesso, nrSequencia, cdFase, dtInicioFase, dtTerminoFase, qtPrazoFase) VALUES (9301, 2, 9301, @p0, @p0, 15)", New Date(1993, 3, 29))
+        Dim tela As Object = AbreTela("mnuRelProntuarioProcesso", "frmRelProntuarioProcesso")
+        tela.mskcdProcessoInicial.Text = "9301"
+        tela.mskcdProcessoFinal.Text = "9301"
+        PaginaImpressa(tela).Dispose()
+    End Sub
+
     <Fact>
     Public Sub ProntuarioDaPessoa()
         Dim tela As Object = AbreTela("mnuRelProntuarioPessoas", "frmRelProntuarioPessoa")
