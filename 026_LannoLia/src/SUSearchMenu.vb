@@ -4,7 +4,7 @@ Imports VBLibrary
 <System.Windows.Forms.Design.ToolStripItemDesignerAvailability(System.Windows.Forms.Design.ToolStripItemDesignerAvailability.MenuStrip)>
 Public Class SUSearchMenu
     Inherits System.Windows.Forms.ToolStripTextBox
-    Implements System.ComponentModel.ISupportInitialize
+    Implements System.ComponentModel.ISupportInitialize, System.Windows.Forms.IMessageFilter
 
     Private Const ITEM_HEIGHT As Integer = 38
     Private Const SEARCH_TEXT As String = "Localizar (Ctrl+Q)"
@@ -55,12 +55,14 @@ Public Class SUSearchMenu
         If Not Me.DesignMode Then
             m_parentForm = Me.Owner.FindForm()
             m_parentMenu = CType(Me.Owner, MenuStrip)
+            Application.AddMessageFilter(Me)
         End If
     End Sub
 
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
         If disposing Then
             m_listBoxHost.Dispose()
+            Application.RemoveMessageFilter(Me)
         End If
         MyBase.Dispose(disposing)
     End Sub
@@ -99,6 +101,13 @@ Public Class SUSearchMenu
     Protected Overrides Sub OnLeave(ByVal e As System.EventArgs)
         zzzReset()
         MyBase.OnLeave(e)
+    End Sub
+
+    Protected Overrides Sub OnLostFocus(ByVal e As System.EventArgs)
+        ' A screen clicked into becomes the main window's active control with no Leave of the box under Mono: the box
+        ' leaves here once it is no longer the active control.
+        If m_parentForm.ActiveControl IsNot MyBase.Control Then OnLeave(e)
+        MyBase.OnLostFocus(e)
     End Sub
 
     Protected Overrides Sub OnTextChanged(ByVal e As System.EventArgs)
@@ -157,6 +166,17 @@ Public Class SUSearchMenu
             Return True
         End If
         Return MyBase.ProcessDialogKey(keyData)
+    End Function
+
+    ''' <summary>
+    ''' Mono's menu bar hands ProcessDialogKey on to its items only while its own menus have the keyboard: the box's
+    ''' Escape went on to the main window, whose KeyPreview asked "Confirma a saída do sistema?". The box's Escape
+    ''' (WM_KEYDOWN) comes here first, as Windows gives it to ProcessDialogKey.
+    ''' </summary>
+    Private Function PreFilterMessage(ByRef m As Message) As Boolean Implements System.Windows.Forms.IMessageFilter.PreFilterMessage
+        Return m.Msg = &H100 AndAlso CInt(m.WParam) = System.Windows.Forms.Keys.Escape AndAlso
+            System.Windows.Forms.Control.FromHandle(m.HWnd) Is MyBase.Control AndAlso
+            ProcessDialogKey(System.Windows.Forms.Keys.Escape Or System.Windows.Forms.Control.ModifierKeys)
     End Function
 
     Private Sub m_dropDown_Closed(sender As Object, e As ToolStripDropDownClosedEventArgs) Handles m_dropDown.Closed
@@ -307,9 +327,9 @@ Public Class SUSearchMenu
 
     Private Sub zzzResetAndLeave()
         zzzReset()
-        ' Disabling the focused box forces focus elsewhere; enabling it again leaves it usable.
-        MyBase.Control.Enabled = False
-        MyBase.Control.Enabled = True
+        ' The focus moves on to the form's next control, as disabling the focused box moves it on Windows; Mono's
+        ' disabling looks for that control among the box's own (none) and kept the focus in the box.
+        m_parentForm.SelectNextControl(MyBase.Control, True, True, True, True)
     End Sub
 
     Private Class SearchItem

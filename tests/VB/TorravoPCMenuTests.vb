@@ -460,6 +460,45 @@ Public Class TorravoPCMenuTests
         TorravoPCSessao.FechaTela(tela)
     End Sub
 
+    ''' <summary>
+    ''' Localizar (Ctrl+Q): "custas" lists its results; Escape closes the list and a second Escape gives the box back its
+    ''' "Localizar (Ctrl+Q)", with no question of the main window ("Confirma a saída do sistema?"); the next Ctrl+Q then
+    ''' searches for the new word alone ("assunto"). The keys run through the program's message loop (Application.Run).
+    ''' </summary>
+    <Fact>
+    Public Sub LocalizarTakesItsTextBackWithTheSecondEscape()
+        Dim mdi As Form = TorravoPCSessao.Principal
+        Dim busca = DirectCast(mdi.Controls.OfType(Of MenuStrip)().First().Items("mnuPesquisaMenus"), ToolStripControlHost)
+        Dim lista = DirectCast(busca.GetType().GetProperty("m_dropDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(busca), ToolStripDropDown)
+        Dim perguntas As New List(Of String), texto As String = Nothing, passo As Integer, laco As New ApplicationContext(mdi), fim As Date = Now.AddSeconds(20)
+        Dim tecla = Sub(teclas As String) Process.Start(New ProcessStartInfo("xdotool", "windowfocus --sync " & mdi.Handle.ToInt64() & " " & teclas) With {.UseShellExecute = False}).Dispose()
+        Using relogio As New Timer With {.Interval = 200}
+            AddHandler relogio.Tick,
+                Sub()
+                    Dim caixa As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Visible AndAlso f.GetType().Name.Contains("MessageBox"))
+                    If caixa IsNot Nothing Then
+                        perguntas.Add(caixa.Text)
+                        caixa.Controls.OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "No").PerformClick()
+                    ElseIf lista.Visible AndAlso (passo = 0 AndAlso busca.Text = "custas" OrElse passo = 3 AndAlso busca.Text.Contains("assunto")) Then
+                        If passo = 3 Then texto = busca.Text
+                        passo += 1 : tecla("key Escape")
+                    ElseIf passo = 1 AndAlso Not lista.Visible Then
+                        passo = 2 : tecla("key Escape")
+                    ElseIf passo = 2 AndAlso busca.Text = "Localizar (Ctrl+Q)" Then
+                        passo = 3 : tecla("key ctrl+q type --delay 20 assunto")
+                    End If
+                    If (passo = 4 AndAlso Not lista.Visible) OrElse Now > fim Then laco.ExitThread()
+                End Sub
+            relogio.Start()
+            tecla("key ctrl+q type --delay 20 custas")
+            Application.Run(laco)
+        End Using
+        laco.MainForm = Nothing
+        Assert.Equal("assunto", If(texto, busca.Text))
+        Assert.Empty(perguntas)
+        Assert.Empty(TorravoPCSessao.Falhas)
+    End Sub
+
     ''' <summary>Ajuda › Sobre opens at its designed size (476 × 527, the size of its picture).</summary>
     <Fact>
     Public Sub SobreOpensAtItsDesignedSize()
