@@ -231,22 +231,67 @@ Friend Module TorravoPCSessao
     End Sub
 
     ''' <summary>
-    ''' The viewer's window whose title holds the name closed, as its user does: False when none opened in 20 s. Only the
-    ''' top-level windows are looked at, a viewer's among them (late in a full run the display holds tens of thousands of
-    ''' the program's windows, and one walk of them all took up to 9 s); each look is a new one, as a look ends, with no
-    ''' window closed, when a window goes away under it.
+    ''' The viewer's window whose title holds the name closed, as its user does: False when none opened in 20 s. The
+    ''' top-level windows' titles (WM_NAME) are asked of the X server all at once and read after, so that a look takes one
+    ''' wait for the server however many windows it holds (late in a full run, some 12,000 top-level windows of the
+    ''' program: xdotool's look, a wait for each, took seconds); one gone meanwhile gives no title (XCB answers no reply,
+    ''' where xdotool's look ended with BadWindow).
     ''' </summary>
     Public Function FechaVisor(nome As String) As Boolean
-        Dim fim As Date = Now.AddSeconds(20)
-        Do
-            Using visor = Process.Start(New ProcessStartInfo("xdotool", "search --maxdepth 1 --name " & nome & " windowkill") With {.UseShellExecute = False})
-                If Not visor.WaitForExit(10000) Then visor.Kill()
-                If visor.HasExited AndAlso visor.ExitCode = 0 Then Return True
-            End Using
-            Thread.Sleep(200)
-        Loop While Now < fim
-        Return False
+        Dim tela As Integer
+        Dim conexao As IntPtr = xcb_connect(IntPtr.Zero, tela)
+        Try
+            Dim raiz As Integer = Runtime.InteropServices.Marshal.ReadInt32(xcb_setup_roots_iterator(xcb_get_setup(conexao)).Tela)
+            Dim fim As Date = Now.AddSeconds(20)
+            Do
+                Dim arvore As IntPtr = xcb_query_tree_reply(conexao, xcb_query_tree(conexao, raiz), IntPtr.Zero)
+                Dim janelas(xcb_query_tree_children_length(arvore) - 1) As Integer
+                Runtime.InteropServices.Marshal.Copy(xcb_query_tree_children(arvore), janelas, 0, janelas.Length)
+                free(arvore)
+                Dim pedidos As Integer() = janelas.Select(Function(j) xcb_get_property(conexao, 0, j, 39, 0, 0, 256)).ToArray()
+                Dim achada As Integer = 0
+                For i As Integer = 0 To janelas.Length - 1
+                    Dim resposta As IntPtr = xcb_get_property_reply(conexao, pedidos(i), IntPtr.Zero)
+                    If resposta = IntPtr.Zero Then Continue For
+                    Dim titulo(xcb_get_property_value_length(resposta) - 1) As Byte
+                    Runtime.InteropServices.Marshal.Copy(xcb_get_property_value(resposta), titulo, 0, titulo.Length)
+                    free(resposta)
+                    If achada = 0 AndAlso Text.Encoding.GetEncoding(28591).GetString(titulo).Contains(nome) Then achada = janelas(i)
+                Next
+                If achada <> 0 Then
+                    xcb_kill_client(conexao, achada)
+                    xcb_flush(conexao)
+                    Return True
+                End If
+                Thread.Sleep(200)
+            Loop While Now < fim
+            Return False
+        Finally
+            xcb_disconnect(conexao)
+        End Try
     End Function
+
+    ' The X server's own protocol library (libxcb, under Xlib), for FechaVisor; a request's cookie is its number.
+    Private Structure Telas
+        Public Tela As IntPtr
+        Public Restantes As Integer
+        Public Indice As Integer
+    End Structure
+    Private Declare Function xcb_connect Lib "libxcb.so.1" (nome As IntPtr, ByRef tela As Integer) As IntPtr
+    Private Declare Function xcb_get_setup Lib "libxcb.so.1" (conexao As IntPtr) As IntPtr
+    Private Declare Function xcb_setup_roots_iterator Lib "libxcb.so.1" (setup As IntPtr) As Telas
+    Private Declare Function xcb_query_tree Lib "libxcb.so.1" (conexao As IntPtr, janela As Integer) As Integer
+    Private Declare Function xcb_query_tree_reply Lib "libxcb.so.1" (conexao As IntPtr, pedido As Integer, erro As IntPtr) As IntPtr
+    Private Declare Function xcb_query_tree_children Lib "libxcb.so.1" (resposta As IntPtr) As IntPtr
+    Private Declare Function xcb_query_tree_children_length Lib "libxcb.so.1" (resposta As IntPtr) As Integer
+    Private Declare Function xcb_get_property Lib "libxcb.so.1" (conexao As IntPtr, apaga As Byte, janela As Integer, propriedade As Integer, tipo As Integer, inicio As Integer, tamanho As Integer) As Integer
+    Private Declare Function xcb_get_property_reply Lib "libxcb.so.1" (conexao As IntPtr, pedido As Integer, erro As IntPtr) As IntPtr
+    Private Declare Function xcb_get_property_value Lib "libxcb.so.1" (resposta As IntPtr) As IntPtr
+    Private Declare Function xcb_get_property_value_length Lib "libxcb.so.1" (resposta As IntPtr) As Integer
+    Private Declare Function xcb_kill_client Lib "libxcb.so.1" (conexao As IntPtr, recurso As Integer) As Integer
+    Private Declare Function xcb_flush Lib "libxcb.so.1" (conexao As IntPtr) As Integer
+    Private Declare Sub xcb_disconnect Lib "libxcb.so.1" (conexao As IntPtr)
+    Private Declare Sub free Lib "libc.so.6" (dados As IntPtr)
 
     ''' <summary>
     ''' Runs an action while the user answers each modal window that shows meanwhile (a message box, a file dialog) with a
