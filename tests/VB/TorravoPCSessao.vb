@@ -235,7 +235,8 @@ Friend Module TorravoPCSessao
     ''' top-level windows' titles (WM_NAME) are asked of the X server all at once and read after, so that a look takes one
     ''' wait for the server however many windows it holds (late in a full run, some 12,000 top-level windows of the
     ''' program: xdotool's look, a wait for each, took seconds); one gone meanwhile gives no title (XCB answers no reply,
-    ''' where xdotool's look ended with BadWindow).
+    ''' where xdotool's look ended with BadWindow). It returns once the server has closed the window's program (a request
+    ''' still unread when the connection closes is dropped).
     ''' </summary>
     Public Function FechaVisor(nome As String) As Boolean
         Dim tela As Integer
@@ -259,8 +260,7 @@ Friend Module TorravoPCSessao
                     If achada = 0 AndAlso Text.Encoding.GetEncoding(28591).GetString(titulo).Contains(nome) Then achada = janelas(i)
                 Next
                 If achada <> 0 Then
-                    xcb_kill_client(conexao, achada)
-                    xcb_flush(conexao)
+                    free(xcb_request_check(conexao, xcb_kill_client_checked(conexao, achada)))
                     Return True
                 End If
                 Thread.Sleep(200)
@@ -288,8 +288,8 @@ Friend Module TorravoPCSessao
     Private Declare Function xcb_get_property_reply Lib "libxcb.so.1" (conexao As IntPtr, pedido As Integer, erro As IntPtr) As IntPtr
     Private Declare Function xcb_get_property_value Lib "libxcb.so.1" (resposta As IntPtr) As IntPtr
     Private Declare Function xcb_get_property_value_length Lib "libxcb.so.1" (resposta As IntPtr) As Integer
-    Private Declare Function xcb_kill_client Lib "libxcb.so.1" (conexao As IntPtr, recurso As Integer) As Integer
-    Private Declare Function xcb_flush Lib "libxcb.so.1" (conexao As IntPtr) As Integer
+    Private Declare Function xcb_kill_client_checked Lib "libxcb.so.1" (conexao As IntPtr, recurso As Integer) As Integer
+    Private Declare Function xcb_request_check Lib "libxcb.so.1" (conexao As IntPtr, pedido As Integer) As IntPtr
     Private Declare Sub xcb_disconnect Lib "libxcb.so.1" (conexao As IntPtr)
     Private Declare Sub free Lib "libc.so.6" (dados As IntPtr)
 
