@@ -471,7 +471,7 @@ Public Class TorravoPCMenuTests
         Dim busca = DirectCast(mdi.Controls.OfType(Of MenuStrip)().First().Items("mnuPesquisaMenus"), ToolStripControlHost)
         Dim lista = DirectCast(busca.GetType().GetProperty("m_dropDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(busca), ToolStripDropDown)
         Dim perguntas As New List(Of String), texto As String = Nothing, passo As Integer, laco As New ApplicationContext(mdi), fim As Date = Now.AddSeconds(20)
-        Dim tecla = Sub(teclas As String) Process.Start(New ProcessStartInfo("xdotool", "windowfocus --sync " & mdi.Handle.ToInt64() & " " & teclas) With {.UseShellExecute = False}).Dispose()
+        Dim tecla = Sub(teclas As String) TorravoPCSessao.Pressiona(mdi, teclas)
         Using relogio As New Timer With {.Interval = 200}
             AddHandler relogio.Tick,
                 Sub()
