@@ -405,8 +405,13 @@ Public Class VB6Form
             Dim habilitados = Application.OpenForms.Cast(Of Form)().Where(Function(f) f IsNot Me AndAlso f.Enabled).ToList()
             ' Windows gives the focus back to the control that had it when a modal form closes (it activates the owner
             ' again); Mono without a window manager leaves it on no window, and the keys that follow (a look-up's Tab,
-            ' Alt+G) went nowhere.
+            ' Alt+G) went nowhere. Where Mono has no active form (none activated without a window manager, as the main
+            ' window after the login), it is the control that has the keyboard, or the form itself.
             Dim focused As Control = Screen6.ActiveControl
+            Dim teclado As Control = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.ContainsFocus)
+            Do While focused Is Nothing AndAlso teclado IsNot Nothing
+                If teclado.Focused Then focused = teclado Else teclado = teclado.Controls.Cast(Of Control)().FirstOrDefault(Function(c) c.ContainsFocus)
+            Loop
             Dim owner = TryCast(ownerForm, IWin32Window)
             If owner IsNot Nothing Then ShowDialog(owner) Else ShowDialog()
             ' A modal form that was unloaded is gone, as in VB6 (a closed dialog is only hidden): its default instance

@@ -514,6 +514,36 @@ Public Class TorravoPCMenuTests
     End Sub
 
     ''' <summary>
+    ''' Ajuda › Sobre first thing after the login (no control of the main window has the focus), in the program's message
+    ''' loop, closed by Escape typed into the main window, which keeps the X focus: the main window then takes the keys with
+    ''' no click, Ctrl+Q and "assunto" list Localizar's results.
+    ''' </summary>
+    <Fact>
+    Public Sub MainWindowTakesTheKeysAfterSobre()
+        Dim mdi As Form = TorravoPCSessao.Principal
+        Dim busca = DirectCast(mdi.Controls.OfType(Of MenuStrip)().First().Items("mnuPesquisaMenus"), ToolStripControlHost)
+        Dim lista = DirectCast(busca.GetType().GetProperty("m_dropDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(busca), ToolStripDropDown)
+        QuandoAbrir("frmSobre", Sub(janela) TorravoPCSessao.Pressiona(mdi, "key Escape"))
+        Dim passo As Integer, laco As New ApplicationContext(mdi), fim As Date = Now.AddSeconds(30)
+        Using relogio As New Timer With {.Interval = 200}
+            AddHandler relogio.Tick,
+                Sub()
+                    If passo = 0 Then
+                        passo = 1 : AbreMenu("mnuAjuda", "mnuSobre")
+                        passo = 2 : TorravoPCSessao.Pressiona(mdi, "key ctrl+q type --delay 20 assunto")
+                    End If
+                    If (lista.Visible AndAlso busca.Text = "assunto") OrElse Now > fim Then laco.ExitThread()
+                End Sub
+            relogio.Start()
+            Application.Run(laco)
+        End Using
+        laco.MainForm = Nothing
+        Assert.Empty(TorravoPCSessao.Falhas)
+        Assert.True(lista.Visible, "Localizar: " & busca.Text)
+        Assert.Equal("assunto", busca.Text)
+    End Sub
+
+    ''' <summary>
     ''' Consultas › GOVBR AR - Módulo Consulta, no ARCETIL.INI yet: in the dialog asking for CONSULTA.EXE's folder, a double
     ''' click on the folder holding it (the stand-in stubs/Consulta), then OK: the folder goes into ARCETIL.INI beside the
     ''' program and the module is started for the session's user.

@@ -135,9 +135,11 @@ Friend Module TorravoPCSessao
         versaoZerada = CInt(argumentos(0))
         Assert.True(modTALMERIA.supAtualizacaoTabelasSuporte(False))
 
-        ' Main, after the licence check: version control (the schema is current), the main window, the login.
+        ' Main, after the licence check: version control (the schema is current), the main window (shown disabled until
+        ' the login and then given the focus, as Main does: none of its controls has it), the login.
         Assert.NotEqual(0, CInt(Chama("modPCPROJET", "funControleVersao", True, versaoZerada)))
         Dim mdi As Form = Formulario("mdiPrincipal")
+        mdi.Enabled = False
         modTALMERIA.glbGenericas.MDI = mdi
         mdi.Show()
         Dim autenticacao As New clsAutenticacao
@@ -151,6 +153,7 @@ Friend Module TorravoPCSessao
         modTALMERIA.glbGenericas.PropriedadeTemporaria("VisualizacaoRelatorios") = True
         modTALMERIA.glbGenericas.PropriedadeTemporaria("DuplaCustodiaAcao") = True
         mdi.Enabled = True
+        DirectCast(mdi, VB6Form).SetFocus()
         Application.AddMessageFilter(Teclas)
         Espera(Function() mdi.Visible, 5)
     End Sub
