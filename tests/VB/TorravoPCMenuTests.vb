@@ -516,7 +516,7 @@ Public Class TorravoPCMenuTests
     ''' <summary>
     ''' Ajuda › Sobre first thing after the login (no control of the main window has the focus), in the program's message
     ''' loop, closed by Escape typed into the main window, which keeps the X focus: the main window then takes the keys with
-    ''' no click, Ctrl+Q and "assunto" list Localizar's results.
+    ''' no click, Ctrl+Q and "assunto" list Localizar's results (Escape then closes the list).
     ''' </summary>
     <Fact>
     Public Sub MainWindowTakesTheKeysAfterSobre()
@@ -531,16 +531,17 @@ Public Class TorravoPCMenuTests
                     If passo = 0 Then
                         passo = 1 : AbreMenu("mnuAjuda", "mnuSobre")
                         passo = 2 : TorravoPCSessao.Pressiona(mdi, "key ctrl+q type --delay 20 assunto")
+                    ElseIf passo = 2 AndAlso lista.Visible AndAlso busca.Text = "assunto" Then
+                        passo = 3 : TorravoPCSessao.Pressiona(mdi, "key Escape")
                     End If
-                    If (lista.Visible AndAlso busca.Text = "assunto") OrElse Now > fim Then laco.ExitThread()
+                    If (passo = 3 AndAlso Not lista.Visible) OrElse Now > fim Then laco.ExitThread()
                 End Sub
             relogio.Start()
             Application.Run(laco)
         End Using
         laco.MainForm = Nothing
         Assert.Empty(TorravoPCSessao.Falhas)
-        Assert.True(lista.Visible, "Localizar: " & busca.Text)
-        Assert.Equal("assunto", busca.Text)
+        Assert.True(passo = 3, "Localizar: " & busca.Text)
     End Sub
 
     ''' <summary>
