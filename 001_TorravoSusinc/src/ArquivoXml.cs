@@ -40,6 +40,7 @@ namespace Torravo.Susinc
                     // A missing or broken file is logged and treated as empty, which starts a new
                     // document.
                     Log.Print(ex.ToString());
+                    _doc.RemoveAll();
                 }
             }
             if (!carregou)
