@@ -61,6 +61,7 @@ namespace Torravo.Susinc
                     string.Format("Não foi possível executar o arquivo: \"{0}\"\r\nMensagem: {1}", _exe, ex.Message),
                     "Erro ao executar", MessageBoxButtons.OK, MessageBoxIcon.Error);
                 Log.Print(ex.Message);
+                proc.Dispose();
                 OnFinished();
                 return;
             }
@@ -70,6 +71,7 @@ namespace Torravo.Susinc
                 proc.WaitForExit();
             }
 
+            proc.Dispose();
             OnFinished();
         }
 
@@ -118,7 +120,7 @@ namespace Torravo.Susinc
 
                 try
                 {
-                    Process.Start(info).WaitForExit();
+                    using (Process p = Process.Start(info)) p.WaitForExit();
                 }
                 catch (Exception ex)
                 {
