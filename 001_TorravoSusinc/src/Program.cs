@@ -90,9 +90,9 @@ namespace Torravo.Susinc
                 Log.Print("Não foi possível copiar o atualizador.");
             }
 
-            // Arguments are joined with spaces and not quoted, so a value containing spaces splits
-            // on relaunch.
-            Process.Start(tempPath, string.Join(" ", args));
+            // Each argument is quoted and joined with spaces, so a value containing spaces stays
+            // whole on relaunch.
+            Process.Start(tempPath, string.Join(" ", args.Select(a => "\"" + a + "\"")));
 
             return false;
         }
@@ -144,8 +144,8 @@ namespace Torravo.Susinc
                     {
                         if (!ExecutandoPeloTemp(args))
                         {
-                            // The mutex stays held until this process exits, so the temp copy may
-                            // still find it taken.
+                            // The mutex is released here so the temp copy can take it.
+                            s_mutex.ReleaseMutex();
                             return;
                         }
 
