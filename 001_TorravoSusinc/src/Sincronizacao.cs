@@ -228,9 +228,10 @@ namespace Torravo.Susinc
                         UseShellExecute = true
                     };
 
-                    Process prs = Process.Start(psi);
-
-                    prs.WaitForExit();
+                    using (Process prs = Process.Start(psi))
+                    {
+                        prs.WaitForExit();
+                    }
                 }
 
                 instaladores.Salvar();
