@@ -158,14 +158,16 @@ namespace Foundation.Bootstrap
         }
 
         /// <summary>
-        /// Tasks pull in the message bus files. This path does not add the messaging persistence
-        /// file, so with persistence enabled first it is left out unless EnablePersistence or
-        /// EnableMessageBus runs afterwards.
+        /// Tasks pull in the message bus files, and the messaging persistence file as well when
+        /// persistence is already enabled; otherwise EnablePersistence adds it later.
         /// </summary>
         public void EnableTasks()
         {
             _assembliesToLoad.AddRange(_tasksAssemblies);
             _assembliesToLoad.AddRange(_messageBusAssemblies);
+
+            if (_persistenceAssemblies.Any(x => _assembliesToLoad.Contains(x)))
+                _assembliesToLoad.AddRange(_messagingPersistenceAssemblies);
         }
 
         public void EnableCustomWebPages()
