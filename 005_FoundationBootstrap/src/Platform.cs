@@ -102,7 +102,7 @@ namespace Foundation.Bootstrap
             foreach (var module in modules)
             {
                 // Cria um novo array de parâmetros que servirá de contrato para a inicialização de todos os módulos da plataforma
-                object[] parameters = _parameters.Union(new[] { this }).ToArray();
+                object[] parameters = _parameters.Concat(new[] { this }).ToArray();
 
                 // Modules start in dependency order; an exception stops the loop with the earlier
                 // modules already started.
