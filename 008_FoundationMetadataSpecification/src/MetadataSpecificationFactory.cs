@@ -37,7 +37,9 @@ namespace Foundation.Metadata.Specification
             {
                 // The entity is converted to the context type so it matches the parameter of the
                 // closed generic method.
-                var specifiedObject = Convert.ChangeType(objectToValidate, boundedContextType);
+                var specifiedObject = boundedContextType.IsInstanceOfType(objectToValidate)
+                                ? (Object)objectToValidate
+                                : Convert.ChangeType(objectToValidate, boundedContextType);
                 var method = typeof(SpecificationContext)
                                 .GetMethod("IsSatisfiedBy").MakeGenericMethod(boundedContextType);
 
@@ -63,7 +65,9 @@ namespace Foundation.Metadata.Specification
 
             if (entityType.IsBoundedContext(out boundedContextType))
             {
-                var specifiedObject = Convert.ChangeType(objectToValidate, boundedContextType);
+                var specifiedObject = boundedContextType.IsInstanceOfType(objectToValidate)
+                                ? (Object)objectToValidate
+                                : Convert.ChangeType(objectToValidate, boundedContextType);
                 var method = typeof(SpecificationContext).GetMethod("Validate")
                                 .MakeGenericMethod(boundedContextType);
 
