@@ -69,15 +69,12 @@ namespace Foundation.Persistence
         }
 
         /// <summary>
-        /// The finalizer only restores a batch size of one; it never touches the wrapped
-        /// transaction, which may already be collected.
+        /// The finalizer never touches the session, which another transaction may be using by
+        /// then, nor the wrapped transaction, which may already be collected.
         /// </summary>
         ~BatchTransaction()
         {
-            if (_session != null)
-            {
-                _session.SetBatchSize(1);
-            }
+            Dispose(false);
         }
 
         public void Dispose()
