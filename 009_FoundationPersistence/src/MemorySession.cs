@@ -89,10 +89,10 @@ namespace Foundation.Persistence
 
         private void CheckGenericCollection<TEntity>()
         {
-            // The check and the add are two separate steps on the IDictionary interface, so two
-            // threads adding the same type at once can still collide.
+            // The add goes through the concurrent dictionary, so when two threads add the same
+            // type at once only the first list is kept.
             if (!Storage.ContainsKey(typeof (TEntity)))
-                Storage.Add(typeof (TEntity), new List<TEntity>());
+                ((ConcurrentDictionary<Type, IEnumerable>)Storage).TryAdd(typeof (TEntity), new List<TEntity>());
         }
 
         /// <summary>
