@@ -18,8 +18,8 @@ namespace Foundation.Persistence.NHibernate.Conventions
             var schema = entityDefinition.DatabaseSchema;
             
             var tableName = NameConventionApplier.ApplyOnTable(instance.EntityType.Name);
-            // Only the schema is bracketed: schema "sales" and table "ORDER" give "[sales].ORDER".
-            var mappedTable = string.Format("[{0}].{1}", schema, tableName);
+            // Schema and table are bracketed: schema "sales" and table "ORDER" give "[sales].[ORDER]".
+            var mappedTable = string.Format("[{0}].[{1}]", schema, tableName);
 
             instance.Table(mappedTable);
         }
