@@ -90,8 +90,13 @@ namespace Foundation.Persistence.NHibernate.CustomDataTypes
             {
                 byte[] photo;
                 photo = null;
+                stream.Position = 0;
                 photo = new byte[stream.Length];
-                stream.Read(photo, 0, photo.Length);
+                int offset = 0, read;
+                while (offset < photo.Length && (read = stream.Read(photo, offset, photo.Length - offset)) > 0)
+                {
+                    offset += read;
+                }
                 IDataParameter dataParameter = (IDataParameter)cmd.Parameters[index];
                 dataParameter.Value = photo;
             }
