@@ -16,7 +16,7 @@ namespace Foundation.Persistence.NHibernate.DatabaseConfiguration
             return MsSqlConfiguration
                     .MsSql2008
                     .ConnectionString(connectionString)
-                    .IsolationLevel(IsolationLevel.Snapshot)
+                    .IsolationLevel(IsolationLevel.ReadCommitted)
                     .ShowSql();
         }
 
