@@ -159,7 +159,7 @@ namespace Foundation.Persistence.NHibernate.Fetching
 
         /// <summary>
         /// Builds the query from left to right. Each top-level member becomes Fetch/FetchMany, and
-        /// each of its children becomes ThenFetch/ThenFetchMany chained right after it. Only one
+        /// each of its children becomes ThenFetch/ThenFetchMany chained right after a fetch of that member. Only one
         /// nesting level is applied, because ChildMembers of children are never visited.
         /// </summary>
         public IQueryable<T> Affect(IQueryable<T> query)
@@ -178,8 +178,15 @@ namespace Foundation.Persistence.NHibernate.Fetching
 
                 if (member.ChildMembers != null && member.ChildMembers.Count > 0)
                 {
+                    bool firstChild = true;
                     foreach (FetchingMember childMember in member.ChildMembers)
                     {
+                        // Each further child needs the parent fetched again so Then* receives a
+                        // request typed on the parent.
+                        if (!firstChild)
+                            retorno = InternalAffect(retorno, member, GetFetchMethod(member));
+                        firstChild = false;
+
                         // The parent's MasterEntity (the queried type) is passed so that the Then*
                         // overload gets the three generic arguments <queried, parent-child,
                         // grandchild>.
