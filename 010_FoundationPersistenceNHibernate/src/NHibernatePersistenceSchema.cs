@@ -172,11 +172,10 @@ namespace Foundation.Persistence.NHibernate
 
                         // Constrói a fábrica de sessões.
                         _sessionFactory = _configuration.BuildSessionFactory();
-                        // The flag is set before the version check and the schema update. If
-                        // either of those throws, later calls keep the factory already built and
-                        // do not run them again.
-                        _configured = true;
+                        // The flag is set after the version check and the schema update. If
+                        // either of those throws, later calls configure again.
                         this.ApplyConfigurationToDatabase(rawConfiguration);
+                        _configured = true;
                     }
                 }
             }
@@ -249,7 +248,8 @@ namespace Foundation.Persistence.NHibernate
             // The metadata entity is the first registered entity whose bounded contexts include
             // IDatabaseMetadata. If there is none, First throws.
             Type databaseMetadataType = MetadataContext.Entities.First(x => x.BoundedContexts.Contains(typeof(IDatabaseMetadata))).EntityType;
-            global::NHibernate.ISession currentSession = _sessionFactory.OpenSession();
+            using (global::NHibernate.ISession currentSession = _sessionFactory.OpenSession())
+            {
             IDatabaseMetadata metadata = null;
             try
             {
@@ -265,9 +265,9 @@ namespace Foundation.Persistence.NHibernate
             {
                 string currentDatabaseVersion = CryptographyHelper.Decrypt(metadata.Version);
 
-                // Both versions are compared as text, character by character and ignoring case,
-                // not as numbers.
-                int versionComparison = string.Compare(systemVersion, currentDatabaseVersion, StringComparison.InvariantCultureIgnoreCase);
+                // Both versions are compared component by component as numbers when both parse,
+                // otherwise as text ignoring case.
+                int versionComparison = CompareVersions(systemVersion, currentDatabaseVersion);
                 // Caso a versão do sistema seja anterior a versão do banco de dados (mesmo que de build).
                 if (versionComparison < 0)
                 {
@@ -289,6 +289,18 @@ namespace Foundation.Persistence.NHibernate
                     currentSession.Dispose();
                 }
             }
+            }
+        }
+
+        private static int CompareVersions(string systemVersion, string databaseVersion)
+        {
+            Version system;
+            Version database;
+            if (Version.TryParse(systemVersion, out system) && Version.TryParse(databaseVersion, out database))
+            {
+                return system.CompareTo(database);
+            }
+            return string.Compare(systemVersion, databaseVersion, StringComparison.InvariantCultureIgnoreCase);
         }
 
         private void CreateCustomSchemas()
