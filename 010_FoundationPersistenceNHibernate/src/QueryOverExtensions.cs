@@ -88,9 +88,9 @@ namespace Foundation.Persistence.NHibernate
             {
                 var source = Expression.Property(target, property);
 
-                var select = Expression.Lambda<Func<T, object>>(source, target);
+                var select = Expression.Lambda<Func<T, object>>(Expression.Convert(source, typeof(object)), target);
 
-                var convert = BuildConvertExpression(constant, property.Name, property.PropertyType);
+                var convert = BuildConvertExpression(constant, property.Name, typeof(object));
                 var selectAlias = Expression.Lambda<Func<object>>(convert);
 
                 list = list.Select(select).WithAlias(selectAlias);
