@@ -29,7 +29,7 @@ namespace Foundation.Specification
                 // Every named dependency must have its own Setup in the same specification.
                 if (!RequiredPropertyHasBeenSpecified(property, propertiesSpecifications))
                 {
-                    throw new MissingDependencySpecificationException(property.PropertyName, "", typeof (T).Name);
+                    throw new MissingDependencySpecificationException(property.PropertyName, property.Dependencies.First(dependencyName => !propertiesSpecifications.Any(y => y.PropertyName == dependencyName)), typeof (T).Name);
                 }
             }
         }
