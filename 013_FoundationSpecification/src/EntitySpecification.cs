@@ -51,8 +51,8 @@ namespace Foundation.Specification
         /// </summary>
         public IPropertySpecification<T, TReturn> Setup<TReturn>(Expression<Func<T, TReturn>> fieldAccessor)
         {
-            // Expressions are compared by reference, not by their text.
-            if (_propertiesSpecifications.Any(x => x.FieldAccessor == fieldAccessor))
+            // Expressions are compared by their text, not by reference.
+            if (_propertiesSpecifications.Any(x => x.FieldAccessor.ToString() == fieldAccessor.ToString()))
             {
                 throw new InvalidOperationException(
                     string.Format("Já foi definido um conjunto de regras para a propriedade '{0}' contida nesta especificação.", fieldAccessor));
