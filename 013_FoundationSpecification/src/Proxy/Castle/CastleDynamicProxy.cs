@@ -1,4 +1,5 @@
 using System;
+using System.Collections.Generic;
 using System.Linq;
 using System.Reflection;
 using Castle.DynamicProxy;
@@ -13,14 +14,15 @@ namespace Foundation.Specification.Proxy.Castle
     /// </summary>
     internal class CastleDynamicProxy<TProxyable> : DynamicProxy<TProxyable>
     {
+        private static readonly ProxyGenerator SharedProxyGenerator = new ProxyGenerator(new PersistentProxyBuilder());
         private readonly ProxyGenerator _castleDynamicProxy;
 
         public CastleDynamicProxy()
         {
             // PersistentProxyBuilder is the Castle builder whose generated assembly can be saved.
-            // Each instance keeps its own type cache, so proxy types are not shared between
-            // generator instances.
-            _castleDynamicProxy = new ProxyGenerator(new PersistentProxyBuilder());
+            // One generator is shared by all instances for the same TProxyable, so its type cache
+            // and module scope are reused.
+            _castleDynamicProxy = SharedProxyGenerator;
         }
 
         public override TProxyable CreateClassProxy()
@@ -125,19 +127,25 @@ namespace Foundation.Specification.Proxy.Castle
         /// </summary>
         private void GenerateObjectMembersProxy(Type type, object proxyableObject)
         {
+            GenerateObjectMembersProxy(type, proxyableObject, new List<object>());
+        }
+
+        private void GenerateObjectMembersProxy(Type type, object proxyableObject, List<object> visited)
+        {
             foreach (var propertyInfo in type.GetProperties())
             {
                 if (propertyInfo.PropertyType.IsClass)
                 {
                     var innerEntityValue = propertyInfo.GetValue(proxyableObject, null);
-                    if (innerEntityValue is EntityBase)
+                    if (innerEntityValue is EntityBase && !visited.Any(v => ReferenceEquals(v, innerEntityValue)))
                     {
+                        visited.Add(innerEntityValue);
                         // The nested proxy is created here but never assigned back to the
                         // property, so the parent keeps its original inner value.
                         var innerEntityProxy = CreateClassProxyWithTarget(innerEntityValue.GetType(), innerEntityValue);
-                        // Recursion is on the proxy type. A cycle of EntityBase references would
-                        // have no stopping point.
-                        GenerateObjectMembersProxy(innerEntityProxy.GetType(), innerEntityProxy);
+                        // Recursion is on the proxy type. Entities already visited are skipped,
+                        // so a cycle of EntityBase references stops.
+                        GenerateObjectMembersProxy(innerEntityProxy.GetType(), innerEntityProxy, visited);
                     }
                 }
             }
