@@ -14,9 +14,10 @@ namespace Foundation.Specification.RuleEngine.ConcreteRules
         public ClassDynamicRule(Expression<Func<T, Boolean>> condition)
         {
             _condition = condition.Compile();
-            // The compiled delegate, not the expression text, is formatted here, so the message
-            // shows the delegate's type name.
-            Message = string.Format("A regra informada deve ser validada com sucesso. Regra informada: '{0}'.", _condition);
+            // The expression text, not the compiled delegate, is formatted here, so the message
+            // shows the rule itself; its braces are doubled because Validate formats Message again.
+            Message = string.Format("A regra informada deve ser validada com sucesso. Regra informada: '{0}'.",
+                                    condition.ToString().Replace("{", "{{").Replace("}", "}}"));
         }
 
         public override RuleOutcome Validate(TReturn objectToValidate)
