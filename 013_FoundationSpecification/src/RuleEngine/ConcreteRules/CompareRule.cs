@@ -16,10 +16,10 @@ namespace Foundation.Specification.RuleEngine.ConcreteRules
         public CompareRule(object databaseEntity)
         {
             _databaseEntity = databaseEntity;
-            // The stored value is formatted in at construction. Any brace in its text makes the
-            // later string.Format call throw FormatException.
+            // The stored value is formatted in at construction. Braces in its text are doubled so
+            // the later string.Format call reads them as literal text.
             Message = string.Format("Os valores informados devem ser iguais. Valor existente: '{0}'.",
-                                    databaseEntity);
+                                    Convert.ToString(databaseEntity).Replace("{", "{{").Replace("}", "}}"));
         }
 
         public override RuleOutcome Validate(object objectToValidate)
