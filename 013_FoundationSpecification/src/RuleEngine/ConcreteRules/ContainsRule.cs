@@ -12,7 +12,7 @@ namespace Foundation.Specification.RuleEngine.ConcreteRules
         {
             _expectedContent = expectedContent;
             _ignoreCase = ignoreCase;
-            Message = string.Format("A string informada deve conter '{0}'.", _expectedContent);
+            Message = "A string informada deve conter '{0}'.";
         }
 
         public override RuleOutcome Validate(string objectToValidate)
