@@ -15,6 +15,7 @@ namespace Foundation.Specification.RuleEngine.ConcreteRules
     {
         private readonly IPropertySpecification<T, Dictionary<TKey, TValue>> _spec;
         readonly Action<IPropertySpecification<Dictionary<TKey, TValue>, KeyValuePair<TKey, TValue>>> _validacoes;
+        private readonly List<DictionaryItemRule<T, TKey, TValue>> _itemRules = new List<DictionaryItemRule<T, TKey, TValue>>();
 
         public DictionaryForEachRule(IPropertySpecification<T, Dictionary<TKey, TValue>> spec,
                                      Action<IPropertySpecification<Dictionary<TKey, TValue>, KeyValuePair<TKey, TValue>>> validacoes)
@@ -28,6 +29,9 @@ namespace Foundation.Specification.RuleEngine.ConcreteRules
         {
             // A snapshot of the entries; index i selects the i-th pair in enumeration order.
             var dicitonaryValueArray = objectToValidate.ToArray();
+            foreach (var itemRule in _itemRules)
+                Rules.Remove(itemRule);
+            _itemRules.Clear();
             var arrayConstantExpression = Expression.Constant(dicitonaryValueArray);
 
             // A null dictionary throws here. An empty one adds no rules and is judged by the
@@ -46,9 +50,10 @@ namespace Foundation.Specification.RuleEngine.ConcreteRules
 
                 _validacoes(spec);
 
-                // Rules are appended on every Validate call and never cleared, so calling again on
-                // the same instance repeats the earlier entries' rules.
-                Rules.Add(new DictionaryItemRule<T, TKey, TValue>(arrayHandler));
+                // Entry rules from an earlier Validate call are removed at the start of each call.
+                var itemRule = new DictionaryItemRule<T, TKey, TValue>(arrayHandler);
+                _itemRules.Add(itemRule);
+                Rules.Add(itemRule);
             }
 
             return base.Validate(objectToValidate);
