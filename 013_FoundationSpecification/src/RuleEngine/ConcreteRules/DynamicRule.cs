@@ -14,9 +14,10 @@ namespace Foundation.Specification.RuleEngine.ConcreteRules
         public DynamicRule(Expression<Func<TReturn, Boolean>> condition)
         {
             _condition = condition.Compile();
-            // As with ClassDynamicRule, {0} receives the delegate, so the message names its type
-            // rather than the rule text.
-            Message = string.Format("A regra especificada deve ser validada com sucesso. Regra informada: '{0}'.", _condition);
+            // {0} receives the expression, so the message shows the rule text rather than the
+            // delegate type; its braces are doubled because Validate formats Message again.
+            Message = string.Format("A regra especificada deve ser validada com sucesso. Regra informada: '{0}'.",
+                                    condition.ToString().Replace("{", "{{").Replace("}", "}}"));
         }
 
         public override RuleOutcome Validate(TReturn objectToValidate)
