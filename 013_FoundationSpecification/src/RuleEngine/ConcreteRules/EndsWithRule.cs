@@ -14,7 +14,7 @@ namespace Foundation.Specification.RuleEngine.ConcreteRules
         {
             _expectedStringEnd = expectedStringEnd;
             _ignoreCase = ignoreCase;
-            Message = string.Format("A string informada deve terminar com '{0}'.", _expectedStringEnd);
+            Message = "A string informada deve terminar com '{0}'.";
         }
 
         public override RuleOutcome Validate(string objectToValidate)

@@ -14,7 +14,7 @@ namespace Foundation.Specification.RuleEngine.ConcreteRules
         {
             _expectedStringStart = expectedStringStart;
             _ignoreCase = ignoreCase;
-            Message = string.Format("A string informada deve começar com '{0}'.", _expectedStringStart);
+            Message = "A string informada deve começar com '{0}'.";
         }
 
         public override RuleOutcome Validate(string objectToValidate)

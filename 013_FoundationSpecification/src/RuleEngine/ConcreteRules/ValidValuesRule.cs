@@ -17,7 +17,7 @@ namespace Foundation.Specification.RuleEngine.ConcreteRules
             // it do not alter the rule.
             _validValues = validValues.ToList();
             _stringJoinedValues = string.Join("; ", _validValues);
-            Message = string.Format("O valor informado deve estar entre os valores permitidos: '{0}'.", _stringJoinedValues);
+            Message = "O valor informado deve estar entre os valores permitidos: '{0}'.";
         }
 
         public override RuleOutcome Validate(TReturn objectToValidate)

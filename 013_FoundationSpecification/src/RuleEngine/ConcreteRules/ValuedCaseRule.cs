@@ -18,9 +18,8 @@ namespace Foundation.Specification.RuleEngine.ConcreteRules
             _condition = condition;
             _shouldBeEqual = shouldBeEqual;
             _expectedValue = expectedValue;
-            // The expected value is formatted into Message here, so the extra arguments of the
-            // later Format call fill placeholders only if Message keeps any.
-            Message = string.Format("O valor real deve corresponder ao valor esperado. Valor esperado: '{0}'.", _expectedValue);
+            // Message keeps {0}; Validate fills it with the expected value.
+            Message = "O valor real deve corresponder ao valor esperado. Valor esperado: '{0}'.";
         }
 
         public override RuleOutcome Validate(TReturn objectToValidate)

@@ -18,7 +18,7 @@ namespace Foundation.Specification.RuleEngine.ConcreteRules
             _condition = condition;
             _shouldBeEqual = shouldBeEqual;
             _expectedValue = expectedValue;
-            Message = string.Format("O valor real deve corresponder ao valor esperado. Valor esperado: '{0}'.", _expectedValue);
+            Message = "O valor real deve corresponder ao valor esperado. Valor esperado: '{0}'.";
         }
 
         public override RuleOutcome Validate(TReturn objectToValidate)
