@@ -13,7 +13,7 @@ namespace Foundation.Specification.RuleEngine.ConcreteRules
         public MatchesRegexRule(string regexPattern)
         {
             _regexPattern = regexPattern;
-            Message = string.Format("O valor informado deve corresponder ao padrão '{0}'.", _regexPattern);
+            Message = "O valor informado deve corresponder ao padrão '{0}'.";
         }
 
         public override RuleOutcome Validate(string objectToValidate)
