@@ -16,8 +16,8 @@ namespace Foundation.Specification.RuleEngine.ConcreteRules
         private readonly XmlSchemaSet _xmlSchemaSet;
         private readonly IList<RuleOutcome> _rulesOutcome;
         /// <summary>
-        /// _passed and _rulesOutcome are instance fields that are never reset, so after one failure
-        /// a reused instance keeps failing and keeps the earlier messages.
+        /// _passed and _rulesOutcome are instance fields that are reset at the start of each
+        /// Validate call.
         /// </summary>
         private bool _passed;
 
@@ -45,6 +45,9 @@ namespace Foundation.Specification.RuleEngine.ConcreteRules
 
         public override RuleOutcome Validate(XmlContent objectToValidate)
         {
+            _passed = true;
+            _rulesOutcome.Clear();
+
             // With no schemas loaded the document cannot be judged, so this counts as failure
             // instead of an empty pass.
             if (_xmlSchemaSet.Schemas().Count == 0)
@@ -54,16 +57,15 @@ namespace Foundation.Specification.RuleEngine.ConcreteRules
 
             try
             {
-                // With a null handler the first schema error is thrown, so at most one error is
-                // recorded per call.
-                objectToValidate.Document.Validate(_xmlSchemaSet, null);
+                // The handler records every schema error and warning raised during validation.
+                objectToValidate.Document.Validate(_xmlSchemaSet, (sender, args) => HandleValidationError(args.Severity, args.Message));
             }
             catch (XmlSchemaValidationException e)
             {
                 HandleValidationError(XmlSeverityType.Error, e.Message);
             }
 
-            return BuildOutcome(_passed, "Foram encontrados problemas durante a validação do Xml.", _rulesOutcome);
+            return BuildOutcome(_passed, "Foram encontrados problemas durante a validação do Xml.", new List<RuleOutcome>(_rulesOutcome));
         }
 
         /// <summary>
