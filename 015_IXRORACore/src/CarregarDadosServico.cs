@@ -58,8 +58,8 @@ namespace IXRORA.Core
             {
                 var forosXml = client.getForosEVaras();
                 foros = DesserializaRetornoSAJ<ForosResposta>(forosXml);
-                // A reply that cannot be deserialized yields null and ends this load without any
-                // log entry.
+                // A reply that cannot be deserialized yields null and ends this load; the error is
+                // logged during deserialization.
                 if (foros == null) return;
             }
             catch (Exception exc)
@@ -215,7 +215,7 @@ namespace IXRORA.Core
         }        
 
         /// <summary>
-        /// Any deserialization error is swallowed and turns into default(T), which is null for the
+        /// Any deserialization error is logged and turns into default(T), which is null for the
         /// reply classes, so callers treat a malformed reply as an empty result.
         /// </summary>
         private T DesserializaRetornoSAJ<T>(string resposta)
@@ -224,8 +224,9 @@ namespace IXRORA.Core
             {
                 return XmlHelper.DeserializeXml<T>(new StringReader(resposta));
             }
-            catch
+            catch (Exception exc)
             {
+                LogHelper.EscreverLogErro("Erro ao desserializar retorno SAJ " + exc.ToString());
                 return default(T);
             }
         }  
