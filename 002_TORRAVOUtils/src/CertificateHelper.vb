@@ -111,8 +111,9 @@ Public Class CertificateHelper
         Dim cadeia = {New Org.BouncyCastle.X509.X509CertificateParser().ReadCertificate(certificate.RawData)}
         Dim assinatura As IExternalSignature = New X509Certificate2Signature(certificate, "SHA-1")
 
+        Using saida As New FileStream(outputPath, FileMode.Create, FileAccess.Write)
         Dim aparencia = PdfStamper.CreateSignature(New PdfReader(document),
-                                                   New FileStream(outputPath, FileMode.Create, FileAccess.Write),
+                                                   saida,
                                                    ChrW(0), Nothing, True).SignatureAppearance
         aparencia.Reason = reason
         aparencia.Contact = contact
@@ -120,6 +121,7 @@ Public Class CertificateHelper
         aparencia.SignatureRenderingMode = PdfSignatureAppearance.RenderingMode.DESCRIPTION
 
         MakeSignature.SignDetached(aparencia, assinatura, cadeia, Nothing, Nothing, Nothing, 0, CryptoStandard.CMS)
+        End Using
     End Sub
 
     ''' <summary>

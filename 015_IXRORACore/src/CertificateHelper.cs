@@ -182,7 +182,9 @@ namespace IXRORA.Core
             IExternalSignature signature = new X509Certificate2Signature(cert, "SHA-1");
             // The final true argument selects append mode, so existing signatures in the PDF are
             // kept.
-            PdfSignatureAppearance signAppearance = PdfStamper.CreateSignature(new PdfReader(inputFile), new FileStream(outputPath, FileMode.Create, FileAccess.Write), '\0', null, true).SignatureAppearance;
+            using (var outputStream = new FileStream(outputPath, FileMode.Create, FileAccess.Write))
+            {
+            PdfSignatureAppearance signAppearance = PdfStamper.CreateSignature(new PdfReader(inputFile), outputStream, '\0', null, true).SignatureAppearance;
 
             signAppearance.Reason = signReason;
             signAppearance.Contact = signContact;
@@ -196,6 +198,7 @@ namespace IXRORA.Core
             }
 
             MakeSignature.SignDetached(signAppearance, signature, chain, null, null, null, 0, CryptoStandard.CMS);
+            }
         }
 
         /// <summary>
