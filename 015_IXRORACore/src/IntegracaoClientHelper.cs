@@ -6,7 +6,7 @@ namespace IXRORA.Core
 {
     /// <summary>
     /// Keeps one shared SAJ client and creates a new one only when none exists or the last one has
-    /// been closed.
+    /// been closed or has faulted.
     /// </summary>
     public class IntegracaoClientHelper
     {
@@ -17,8 +17,10 @@ namespace IXRORA.Core
 
         public static ServicoSAJ.ServicoPJPortTypeClient ObterClient()
         {
-            if (_client == null || _client.State == CommunicationState.Closed)
+            if (_client == null || _client.State == CommunicationState.Closed || _client.State == CommunicationState.Faulted)
             {
+                if (_client != null && _client.State == CommunicationState.Faulted)
+                    _client.Abort();
                 _client = new ServicoSAJ.ServicoPJPortTypeClient();
                 var uriSAJ = ServiceContext.GetService<IParametrosSAJServico>().Parametros.UrlSAJ;
                 _client.Endpoint.Address = new EndpointAddress(uriSAJ);
