@@ -9,13 +9,15 @@ namespace IXRORA.Core
         private static ServicoTJE.servicointercomunicacao222Client _client;
 
         /// <summary>
-        /// Built once and kept; changing the URL parameter afterwards has no effect on the existing
+        /// Built once and kept while usable; changing the URL parameter afterwards has no effect on the existing
         /// client.
         /// </summary>
         public static ServicoTJE.servicointercomunicacao222Client ObterClient()
         {
-            if (_client == null)
+            if (_client == null || _client.State == CommunicationState.Faulted || _client.State == CommunicationState.Closed)
             {
+                if (_client != null)
+                    _client.Abort();
                 var endereco = new EndpointAddress(ServiceContext.GetService<IParametrosSAJServico>().Parametros.UrlSAJ);
 
                 // Addresses starting with https get a transport-security binding; other addresses
