@@ -61,10 +61,10 @@ namespace IXRORA.Dominio
         /// <returns>O código hash da entidade com base na sua identidade.</returns>
         public override int GetHashCode()
         {
-            // Throws NullReferenceException if NumeroOAB or SiglaUF is null, although Equals
+            // A null NumeroOAB or SiglaUF hashes as 0, consistent with Equals, which
             // accepts nulls for them. Example: hash = ((typeHash*397) ^ numHash)*397 ^ ufHash,
             // with int overflow wrapping unchecked.
-            return (GetType().GetHashCode() * 397 ^ NumeroOAB.GetHashCode()) * 397 ^ SiglaUF.GetHashCode();
+            return (GetType().GetHashCode() * 397 ^ (NumeroOAB == null ? 0 : NumeroOAB.GetHashCode())) * 397 ^ (SiglaUF == null ? 0 : SiglaUF.GetHashCode());
         }
 
         #endregion Sobrescrita de Métodos
