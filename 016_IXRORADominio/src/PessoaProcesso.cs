@@ -46,7 +46,7 @@ namespace IXRORA.Dominio
         /// </summary>
         public override int GetHashCode()
         {
-            int hashCode = GetType().GetHashCode();
+            int hashCode = typeof(PessoaProcesso).GetHashCode();
             hashCode = (hashCode * 397) ^ CodigoProcesso.GetHashCode();
             hashCode = (hashCode * 397) ^ CodigoPessoa.GetHashCode();
             return hashCode;
