@@ -235,8 +235,9 @@ namespace IXRORA.Dominio.SAJ.Webservice
         public string Nome { get; set; }
 
         /// <summary>
-        /// Has no attribute, so each area is serialized as a child element.
+        /// Each area is serialized as a repeated "Area" child element.
         /// </summary>
+        [System.Xml.Serialization.XmlElementAttribute("Area")]
         public AreaWS[] Area { get; set; }
     }
 
