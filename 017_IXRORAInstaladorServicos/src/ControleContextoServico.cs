@@ -273,6 +273,7 @@ namespace IXRORA.Instalador.Servicos
             {
                 radio.Text = "Remover serviço";
                 txtRemover.Text = "Para remover o serviço \"Consulta ciência intimação\" do computador.";
+                RegCPU.Close();
             }
 
             Botoes["btContinuar"].Text = "Continuar";
