@@ -12,6 +12,8 @@ namespace IXRORA.Negocio
     /// </summary>
     public class AgendaServico : IAgendaServico
     {
+        private static readonly object travaCodigo = new object();
+
         /// <summary>
         /// Next code is the highest existing code plus one; with no rows Max yields null and the
         /// first code is 1.
@@ -32,6 +34,7 @@ namespace IXRORA.Negocio
         /// </summary>
         public void CriarCompromissoParaProcessoInexistente(IntimacaoResposta resposta)
         {
+            lock (travaCodigo)
             using (var uow = UnitOfWorkContext.CreateNew())
             {
                 var repository = uow.CreateRepository();
@@ -64,8 +67,8 @@ namespace IXRORA.Negocio
                     proximoDiaUtil = proximoDiaUtil.AddDays(1);
                 }
 
-                // The code is read in its own unit of work, so two reminders created at the same
-                // time can get the same code.
+                // The code is read in its own unit of work; the lock keeps two reminders created at
+                // the same time in this process from getting the same code.
                 Agenda agenda = new Agenda
                 {
                     Codigo = ObterProximoCodigo(),
