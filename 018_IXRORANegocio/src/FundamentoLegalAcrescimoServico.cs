@@ -12,10 +12,12 @@ namespace IXRORA.Negocio
             using (var uow = UnitOfWorkContext.CreateNew())
             {
                 var repository = uow.CreateRepository();
-                // Returns the first record whose LancamentoAte falls on or before the registration
+                // Returns the earliest record whose LancamentoAte falls on or after the registration
                 // date, comparing dates only and ignoring time. Returns null when none qualifies.
                 return repository.Query<FundamentoLegalAcrescimo>()
-                    .FirstOrDefault(x => x.LancamentoAte.Date <= debitoDataInscricao.Date);
+                    .Where(x => x.LancamentoAte.Date >= debitoDataInscricao.Date)
+                    .OrderBy(x => x.LancamentoAte)
+                    .FirstOrDefault();
             }
         }
     }

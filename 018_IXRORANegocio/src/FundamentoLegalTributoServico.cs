@@ -11,7 +11,7 @@ namespace IXRORA.Negocio
     {
         /// <summary>
         /// The tax's legal basis in force for the registration date: as FundamentoLegalAcrescimo,
-        /// one whose LancamentoAte falls on or before it, the latest such; null when none does.
+        /// one whose LancamentoAte falls on or after it, the earliest such; null when none does.
         /// </summary>
         public FundamentoLegalTributo ObterPeloTributoETipoCadastro(int codigoTributo, int codigoTipoCadastro, DateTime dataInscricaoDebito)
         {
@@ -20,8 +20,8 @@ namespace IXRORA.Negocio
                 return uow.CreateRepository().Query<FundamentoLegalTributo>()
                     .Fetch(x => x.Tributo)
                     .Where(x => x.Tributo.CodigoTributo == codigoTributo && x.Tributo.CodigoTipoCadastro == codigoTipoCadastro &&
-                                x.LancamentoAte <= dataInscricaoDebito.Date)
-                    .OrderByDescending(x => x.LancamentoAte)
+                                x.LancamentoAte >= dataInscricaoDebito.Date)
+                    .OrderBy(x => x.LancamentoAte)
                     .ToList().FirstOrDefault();
             }
         }
