@@ -109,12 +109,13 @@ namespace Torravo.DevReport.Manager
         {
             try
             {
-                var command = new SqlCommand(sql, _connection);
+                using (var command = new SqlCommand(sql, _connection))
+                {
+                    // argumentos
+                    AddParameters(command, args);
 
-                // argumentos
-                AddParameters(command, args);
-
-                command.ExecuteNonQuery();
+                    command.ExecuteNonQuery();
+                }
             }
             catch (Exception ex)
             {
@@ -291,8 +292,8 @@ namespace Torravo.DevReport.Manager
                 DatabaseDefinition.Tables["reports"].Name,
                 StringUtil.EscapeSQL(report.Name),
                 StringUtil.EscapeSQL(report.Description),
-                report.CreationDate.ToString(DatabaseCulture),
-                report.ModificationDate.ToString(DatabaseCulture));
+                report.CreationDate.ToString("s", CultureInfo.InvariantCulture),
+                report.ModificationDate.ToString("s", CultureInfo.InvariantCulture));
 
             // usar argumentos para que possa converter os caracteres do xml:mrt
             Execute(sql, System.Text.Encoding.UTF8.GetBytes(report.GetMrt()), string.Format("{0}", report.Id), report.Category.Id, report.Version);
@@ -309,7 +310,7 @@ namespace Torravo.DevReport.Manager
                    DatabaseDefinition.Tables["reports"].Name,
                    StringUtil.EscapeSQL(report.Name),
                    StringUtil.EscapeSQL(report.Description),
-                   report.ModificationDate.ToString(DatabaseCulture));
+                   report.ModificationDate.ToString("s", CultureInfo.InvariantCulture));
 
             // usar argumentos para que possa converter os caracteres do xml:mrt
             Execute(sql, System.Text.Encoding.UTF8.GetBytes(report.GetMrt()), id, report.Category.Id, report.Version);
@@ -396,7 +397,7 @@ namespace Torravo.DevReport.Manager
         public void NewCategory(Category category)
         {
             var sql = string.Format("INSERT INTO {0} (nmCategoria, dtCriacaoCategoria, dtAlteracaoCategoria) VALUES ('{1}', '{2}', '{2}')",
-                DatabaseDefinition.Tables["categories"].Name, StringUtil.EscapeSQL(category.Name), category.CreationDate.ToString(DatabaseCulture));
+                DatabaseDefinition.Tables["categories"].Name, StringUtil.EscapeSQL(category.Name), category.CreationDate.ToString("s", CultureInfo.InvariantCulture));
 
             Execute(sql);
         }
