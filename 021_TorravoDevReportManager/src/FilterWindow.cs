@@ -93,7 +93,7 @@ namespace Torravo.DevReport.Manager
             if (firstFieldCount <= FieldCountForDual)
             {
                 Width = MinimumSize.Width;
-                extraHeight = (_variables.Count * (FieldPanelHeight + FieldPanelSeparation)) - flpFields.Height;
+                extraHeight = (firstFieldCount * (FieldPanelHeight + FieldPanelSeparation)) - flpFields.Height;
             }
             else
             {
@@ -867,16 +867,18 @@ namespace Torravo.DevReport.Manager
                                 query = query.Replace(ph, _variables[key].Field.Text.Replace("'", "''"));
                             }
                         }
-                        var wndQuery = new QueryWindow(query, title, this);
-                        wndQuery.ShowDialog(this);
-                        if (wndQuery.Selected)
+                        using (var wndQuery = new QueryWindow(query, title, this))
                         {
-                            textField.Text = wndQuery.SelectedValue.ToString();
-                            SendKeys.Send("{TAB}");
-                        }
-                        else
-                        {
-                            textField.Focus();
+                            wndQuery.ShowDialog(this);
+                            if (wndQuery.Selected)
+                            {
+                                textField.Text = wndQuery.SelectedValue.ToString();
+                                SendKeys.Send("{TAB}");
+                            }
+                            else
+                            {
+                                textField.Focus();
+                            }
                         }
                     }
                     catch (Exception ex)
