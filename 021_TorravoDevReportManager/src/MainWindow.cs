@@ -481,18 +481,20 @@ namespace Torravo.DevReport.Manager
                         // Copy is enabled only for reports, so the parent here is the report's
                         // category. The tree is refreshed only when the dialog was confirmed, and
                         // then the source report is reselected.
-                        var editWindow = new EditReport("Duplicar Relatório", Convert.ToInt64(trvReportList.SelectedNode.Parent.Name), report)
+                        using (var editWindow = new EditReport("Duplicar Relatório", Convert.ToInt64(trvReportList.SelectedNode.Parent.Name), report)
                         {
                             NewReport = true,
                             DefaultName = trvReportList.SelectedNode.Text + " - Cópia"
-                        };
-                        editWindow.ShowDialog(this);
-                        if (editWindow.OkPressed)
+                        })
                         {
-                            MessageBoxUtil.Info(@"Relatório duplicado com sucesso.");
+                            editWindow.ShowDialog(this);
+                            if (editWindow.OkPressed)
+                            {
+                                MessageBoxUtil.Info(@"Relatório duplicado com sucesso.");
 
-                            UpdateReportList();
-                            SelectNode(report.Id);
+                                UpdateReportList();
+                                SelectNode(report.Id);
+                            }
                         }
                     }
                     else
@@ -564,7 +566,8 @@ namespace Torravo.DevReport.Manager
         }
 
         /// <summary>
-        /// Enter runs a report, F2 renames a category, and Delete removes whatever is selected.
+        /// Enter runs a report, F2 renames a category, and Delete removes whatever is selected when
+        /// the user may remove.
         /// </summary>
         private void trvReportList_KeyDown(object sender, KeyEventArgs e)
         {
@@ -578,7 +581,7 @@ namespace Torravo.DevReport.Manager
                 {
                     trvReportList.SelectedNode.BeginEdit();
                 }
-                else if (e.KeyCode == Keys.Delete)
+                else if (e.KeyCode == Keys.Delete && (!Util.IsClient || Util.IsUserAdmin))
                 {
                     RemoveReport();
                 }
@@ -823,14 +826,17 @@ namespace Torravo.DevReport.Manager
                                                 report.Category.Id = SqlUtil.DatabaseConnection.GetCategoryId(report.Category.Name);
                                                 if (report.Category.Id == -1)
                                                 {
-                                                    var chooseCategory = new ChooseCategory(report.Category.Name);
-                                                    chooseCategory.ShowDialog(this);
-                                                    if (!chooseCategory.OkPressed)
+                                                    using (var chooseCategory = new ChooseCategory(report.Category.Name))
                                                     {
-                                                        continue;
-                                                    }
+                                                        chooseCategory.ShowDialog(this);
+                                                        if (!chooseCategory.OkPressed)
+                                                        {
+                                                            continue;
+                                                        }
 
-                                                    report.Category = chooseCategory.ReportCategory;
+                                                        createdCategories[report.Category.Name] = chooseCategory.ReportCategory;
+                                                        report.Category = chooseCategory.ReportCategory;
+                                                    }
                                                 }
                                             }
 
