@@ -70,19 +70,28 @@ namespace Torravo.DevReport.Manager
 
     public static void Error(string value, Exception error)
     {
-      // The log is appended beside the executable; a folder the user cannot write to makes this
-      // throw before the window appears.
-      using (StreamWriter writer = new StreamWriter(Path.Combine(Path.GetDirectoryName(Process.GetCurrentProcess().MainModule.FileName), "DevReportLog.log"), true))
+      // The log is appended beside the executable; a folder the user cannot write to skips the
+      // log and the window still appears.
+      try
       {
-        writer.WriteLine();
-        writer.WriteLine("{0} - {1}", DateTime.Now.ToLocalTime(), error.Message);
-        writer.WriteLine(error.StackTrace);
-
-        if (error.InnerException != null)
+        using (StreamWriter writer = new StreamWriter(Path.Combine(Path.GetDirectoryName(Process.GetCurrentProcess().MainModule.FileName), "DevReportLog.log"), true))
         {
-          writer.WriteLine(error.InnerException.Message);
-          writer.WriteLine(error.InnerException.StackTrace);
+          writer.WriteLine();
+          writer.WriteLine("{0} - {1}", DateTime.Now.ToLocalTime(), error.Message);
+          writer.WriteLine(error.StackTrace);
+
+          if (error.InnerException != null)
+          {
+            writer.WriteLine(error.InnerException.Message);
+            writer.WriteLine(error.InnerException.StackTrace);
+          }
         }
+      }
+      catch (IOException)
+      {
+      }
+      catch (UnauthorizedAccessException)
+      {
       }
 
       using (ErrorWindow form = new ErrorWindow(value, error))
