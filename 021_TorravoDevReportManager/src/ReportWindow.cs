@@ -24,6 +24,8 @@ namespace Torravo.DevReport.Manager
             }
             catch (Exception ex)
             {
+                if (_database != null)
+                    _database.Dispose();
                 throw new InvalidOperationException("Não foi possível abrir a conexão com o banco de dados. " + ex.Message + "\r\n" + ex.StackTrace, ex);
             }
         }
@@ -41,6 +43,8 @@ namespace Torravo.DevReport.Manager
             {
                 SqlUtil.Configure(_database, _connections);
 
+                if (_mainWindow != null)
+                    _mainWindow.Dispose();
                 _mainWindow = new MainWindow();
                 _mainWindow.ShowDialog();
             }
