@@ -71,6 +71,7 @@ namespace Torravo.DevReport.Report
             }
 
             preview.ShowDialog();
+            preview.Dispose();
         }
 
         private void PublicarTB_Click(object sender, EventArgs e)
@@ -79,7 +80,7 @@ namespace Torravo.DevReport.Report
             {
                 // For "<PUBLICA_TB|proc1><CONEXAO_TB:srv>", group 1 is "proc1" and group 2 is
                 // "srv". PUBLICA_TB must come before CONEXAO_TB in Parameters.
-                var regexName = Regex.Match(Config.Parameters, "<PUBLICA_TB\\|(.*)>.*<CONEXAO_TB:(.*)>");
+                var regexName = Regex.Match(Config.Parameters, "<PUBLICA_TB\\|([^>]*)>.*<CONEXAO_TB:([^>]*)>");
 
                 if (!regexName.Success)
                     throw new ArgumentException("Parameters");
