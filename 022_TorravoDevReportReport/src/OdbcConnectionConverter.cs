@@ -121,6 +121,10 @@ namespace Torravo.DevReport.Report
                     sqlBuilder.UserID = _userName;
                     sqlBuilder.Password = _password;
                 }
+                else
+                {
+                    sqlBuilder.IntegratedSecurity = true;
+                }
             }
             return sqlBuilder.ToString();
         }
