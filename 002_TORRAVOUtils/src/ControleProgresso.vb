@@ -32,8 +32,8 @@ Public Class ControleProgresso
                 Cursor = Cursors.WaitCursor
 
                 ' Controls are disabled only once per showing. Later text updates skip this block
-                ' until Ocultar clears the list.
-                If (Me._controlesDesabilitados Is Nothing OrElse Me._controlesDesabilitados.Count = 0) AndAlso Not Me.ParentForm Is Nothing Then
+                ' until Ocultar resets the flag kept in Tag.
+                If Not True.Equals(Me.Tag) AndAlso Not Me.ParentForm Is Nothing Then
 
                     With Me.ParentForm
                         Me._minimizeBox = .MinimizeBox
@@ -290,7 +290,7 @@ Public Class ControleProgresso
                     ' Re-enables only the controls this panel disabled, form by form up the same
                     ' chain used when showing.
                     For Each control As Control In Me._controlesDesabilitados
-                        If control.FindForm Is pai Then
+                        If control.Parent Is pai Then
                             control.Enabled = True
                         End If
                     Next
@@ -311,6 +311,7 @@ Public Class ControleProgresso
             End With
             RemoveHandler Me.ParentForm.FormClosing, AddressOf Me.frmFormClosing
         End If
+        Me.Tag = False
         Cursor = Cursors.Default
 
         ' Resets to no bar, so each new run must set ValorMaximo or TipoControle again.
