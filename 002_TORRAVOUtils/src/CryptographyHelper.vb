@@ -93,10 +93,11 @@ Public Class CryptographyHelper
 
         ' FileMode.Create overwrites an existing file, and FileShare.None locks it until it is
         ' closed.
-        Dim fileStrm As New FileStream(fileOutputPath, FileMode.Create, FileAccess.Write, FileShare.None)
+        Using fileStrm As New FileStream(fileOutputPath, FileMode.Create, FileAccess.Write, FileShare.None)
 
-        fileStrm.Write(arrayBytes, 0, arrayBytes.Length)
-        fileStrm.Close()
+            fileStrm.Write(arrayBytes, 0, arrayBytes.Length)
+            fileStrm.Close()
+        End Using
     End Sub
 
 #End Region
