@@ -95,7 +95,7 @@ Public MustInherit Class ICPBrasilPropriedades
 
         Friend Shared Sub PreencherDados(dados As DadosCertificado, info As String)
             ' info.Substring needs at least eight characters or it throws. The fields are read at
-            ' consecutive offsets 0, 8, 19, 30, 45 and 50.
+            ' consecutive offsets 0, 8, 19, 30 and 45; the issuing body and its UF run to the end.
             Dim dataNascInformada = info.Substring(0, 8)
             Dim cpfInformado = StringExtensions.Substring(info, 8, 19)
             Dim nisInformado = StringExtensions.Substring(info, 19, 30)
@@ -107,7 +107,7 @@ Public MustInherit Class ICPBrasilPropriedades
             If Not rgInformado.Equals("000000000000000") Then
                 ' The issuing body is read only when the RG is not fifteen zeros; otherwise it
                 ' stays Nothing.
-                orgaoExpedidorRgInformado = StringExtensions.Substring(info, 45, 50)
+                orgaoExpedidorRgInformado = info.Substring(45).Trim()
             End If
 
 

@@ -149,8 +149,8 @@ namespace IXRORA.Core
                 PreencherDados(dados, valor);
             }
             /// <summary>
-            /// Fixed layout: 8 characters of birth date, 11 of CPF, 11 of NIS, 15 of RG, then 5 of
-            /// issuing body; 45 characters are required and 50 when RG is non-zero.
+            /// Fixed layout: 8 characters of birth date, 11 of CPF, 11 of NIS, 15 of RG, then the
+            /// issuing body and its UF up to the end, trimmed; 45 characters are required.
             /// </summary>
             internal static void PreencherDados(DadosCertificado dados, string info)
             {
@@ -162,7 +162,7 @@ namespace IXRORA.Core
                 string orgaoExpedidor = null;
                 if (!rg.Equals("000000000000000"))
                 {
-                    orgaoExpedidor = info.PSubstring(45, 50);
+                    orgaoExpedidor = info.Substring(45).Trim();
                 }
 
                 dados.Titular = new DadosTitular
