@@ -86,6 +86,7 @@ Public Module StimulsoftHelper
         reportStream.CopyTo(arquivoStream)
         ' Closing writes the copied bytes out and releases filePath before it is returned.
         arquivoStream.Close()
+        reportStream.Close()
 
         Return filePath
     End Function
@@ -109,10 +110,10 @@ Public Module StimulsoftHelper
         report.Render(False)
 
         ''Exporta o relatório para a extensão informada.
-        Dim streamExportado As New FileStream(String.Format("stimulsoft{0}", DateTime.Now.ToString("yyyyMMddHHmmss")),
-                                     FileMode.Create, FileAccess.ReadWrite)
-        ' The name has one-second resolution and FileMode.Create truncates an existing file, so
-        ' two exports in the same second share one file in the working directory.
+        Dim streamExportado As New FileStream(String.Format("stimulsoft{0}{1}", DateTime.Now.ToString("yyyyMMddHHmmss"), Guid.NewGuid().ToString("N")),
+                                     FileMode.Create, FileAccess.ReadWrite, FileShare.None, 4096, FileOptions.DeleteOnClose)
+        ' A unique suffix gives each export its own file in the working directory, which is
+        ' deleted when the stream is closed.
         report.ExportDocument(GetStiExportFormat(extensao), streamExportado)
 
         ''Aponta o stream para o início do arquivo.
@@ -135,9 +136,9 @@ Public Module StimulsoftHelper
         '*** constrói caminho aonde o relatório será salvo sem assinatura digital.
         Dim pastaStimulsoft = String.Format("{0}Impressoes\\Stimulsoft", AppDomain.CurrentDomain.BaseDirectory)
         ' The timestamp is appended right after "Stimulsoft", so the file is "Stimulsoft" plus the
-        ' timestamp plus ".pdf" inside Impressoes. FileStream does not create that folder, so it
-        ' must exist.
-        Dim caminhoImpresso = String.Concat(pastaStimulsoft, DateTime.Now.ToString("yyyyMMddHHmmss"), ".pdf")
+        ' timestamp plus a unique suffix plus ".pdf" inside Impressoes. FileStream does not create
+        ' that folder, so it must exist.
+        Dim caminhoImpresso = String.Concat(pastaStimulsoft, DateTime.Now.ToString("yyyyMMddHHmmss"), Guid.NewGuid().ToString("N"), ".pdf")
         Dim streamImpresso = New FileStream(caminhoImpresso, FileMode.Create, FileAccess.ReadWrite)
 
         '*** instância um documento, que servirá como base para importar os dados do pdf do stimulsoft.
