@@ -63,11 +63,14 @@ Public Class CertidaoDividaAtivaControlador
             toAdd.Ano = cda.Ano
             toAdd.Numero = cda.Numero
             toAdd.ValorTotal = cda.Valor
+            toAdd.ValorUfir = cda.ValorUfir
             toAdd.XML = cda.XML
             toAdd.DataGeracao = cda.DataGeracao
             toAdd.DataAtualizacao = cda.DataAtualizacao
             toAdd.Situacao = cda.Situacao
             toAdd.NumeroVersao = cda.NumeroVersao
+            toAdd.TipoCadastro = cda.TipoCadastro
+            toAdd.NumeroCadastro = cda.NumeroCadastro
             toAdd.ArquivoPDF = cda.PDF
             lista.Add(toAdd)
         Next
