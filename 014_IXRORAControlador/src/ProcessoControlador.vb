@@ -634,15 +634,15 @@ Public Class ProcessoControlador
                 ' locProcesso, so the domain object passed in is changed.
                 certidao = CDAServico.ObterPeloId(certidaoProcesso.ID)
                 certidaoProcesso.XML = certidao.XML
-                ' The CPF/CNPJ comes from the first passive party of the first data entry. The
-                ' name comes from the first party of the last entry, and the amounts from the last
-                ' entry. ObterCertidoesVinculadasAoProcesso takes the last party of the last entry
+                ' The CPF/CNPJ and the name come from the first passive party of the last data
+                ' entry, and the amounts from the last entry.
+                ' ObterCertidoesVinculadasAoProcesso takes the last party of the last entry
                 ' instead. With no data entries, these fields are Nothing.
                 lDTOProcessoRetorno.Certidoes.Add(New DTOCertidaoDividaAtiva() With {
                     .ID = certidaoProcesso.ID,
                     .Ano = certidaoProcesso.Ano,
                     .Numero = certidaoProcesso.Numero,
-                    .CPFCNPJ = certidaoProcesso.XML.Dados.FirstOrDefault?.PartePassiva.FirstOrDefault?.CpfCnpj.CpfCnpj,
+                    .CPFCNPJ = certidaoProcesso.XML.Dados.LastOrDefault?.PartePassiva.FirstOrDefault?.CpfCnpj.CpfCnpj,
                     .Valor = certidaoProcesso.ValorTotal,
                     .ValorPrincipal = certidaoProcesso.XML.Dados.LastOrDefault?.Lancamentos.Sum(Function(x) Convert.ToDouble(x.Valores.Principal.Valor)),
                     .ValorJuros = certidaoProcesso.XML.Dados.LastOrDefault?.Lancamentos.Sum(Function(x) Convert.ToDouble(x.Valores.Juros.Valor)),
@@ -676,12 +676,12 @@ Public Class ProcessoControlador
         Catch ex_formatException As FormatException
             ' The new message carries the text of the inner exception, or of this exception when
             ' there is none. The original exception object is not attached.
-            Throw New FormatException("Ocorreu um erro ao converter valores da Certidão de Dívida Ativa.\n" + If(ex_formatException.InnerException, ex_formatException).ToString())
+            Throw New FormatException("Ocorreu um erro ao converter valores da Certidão de Dívida Ativa." + Environment.NewLine + If(ex_formatException.InnerException, ex_formatException).ToString())
         Catch ex_overflowException As OverflowException
             ' An OverflowException, such as a value too large for its target type, is rethrown as
             ' a FormatException. Callers only need to catch FormatException for bad certificate
             ' values.
-            Throw New FormatException("Os valores informados na Certidão de Dívida Ativa são inválidos.\n" + If(ex_overflowException.InnerException, ex_overflowException).ToString())
+            Throw New FormatException("Os valores informados na Certidão de Dívida Ativa são inválidos." + Environment.NewLine + If(ex_overflowException.InnerException, ex_overflowException).ToString())
         Catch
             ' Every exception other than a format or overflow error is swallowed and Nothing is
             ' returned. Callers therefore cannot tell a failed mapping from a process that does
