@@ -50,7 +50,7 @@ Public Class IntegracaoTJEControlador
     Public Sub New(ByVal integracaoTJEServico As Negocio.IIntegracaoTJEServico)
         ' This assignment goes through the property setter. Passing Nothing here leaves the
         ' controller on the lazily created default service.
-        IntegracaoTJEServico = integracaoTJEServico
+        Me.IntegracaoTJEServico = integracaoTJEServico
     End Sub
 
     ''' <summary>
