@@ -36,7 +36,9 @@ Namespace IXRORA.Negocio
             If Not supConsultaSQL(sql, 512, glbDataBaseODBC, rst) Then
                 Return False
             Else
-                Return rst.RecordCount > 0
+                Dim existe As Boolean = rst.RecordCount > 0
+                rst.Close()
+                Return existe
             End If
         End Function
 
