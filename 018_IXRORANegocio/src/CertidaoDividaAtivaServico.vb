@@ -459,6 +459,7 @@ Public Class CertidaoDividaAtivaServico : Implements ICertidaoDividaAtivaServico
                 certidaoDividaAtivaContract = CertidaoDividaAtivaProxy.ObterCertidaoDividaAtivaPorAnoENumero(cdaContract.Ano, cdaContract.Numero, True, False)
             Catch ex As Exception
                 cda = New Dominio.CertidaoDividaAtiva
+                certidaoDividaAtivaContract = New DRAVIREL.Integracao.Contracts.CertidaoDividaAtivaContract() With {.ID = idCertidaoAR, .Excecao = ex.Message}
 
             End Try
 
@@ -640,6 +641,7 @@ Public Class CertidaoDividaAtivaServico : Implements ICertidaoDividaAtivaServico
         Dim resultado As DTOResultadoProcessamentoCDA = Nothing
 
         For Each cda As Dominio.CertidaoDividaAtiva In cdas
+            resultado = New DTOResultadoProcessamentoCDA() With {.ID = cda.ID, .Ano = cda.Ano, .Numero = cda.Numero, .Valor = cda.ValorTotal}
             Try
                 pControleProgresso.Informacao = $"Excluindo dados da Certidão de Dívida Ativa {cda.Ano}/{cda.Numero}..."
 
@@ -736,6 +738,8 @@ Public Class CertidaoDividaAtivaServico : Implements ICertidaoDividaAtivaServico
                                        .NomeProcurador = If(supIsNull(daoRecordSet("NMPESSOA")), "", daoRecordSet("NMPESSOA").Value)}
         End If
 
+        daoRecordSet.Close()
+
         Return dtoProcesso
     End Function
 
@@ -828,7 +832,7 @@ Public Class CertidaoDividaAtivaServico : Implements ICertidaoDividaAtivaServico
             Dim pessoaSAJ As Dominio.Pessoa
             ' A document that converts to 0 is looked up by name. Any other document is looked up
             ' by number.
-            Dim cpfCnpj As Decimal = Convert.ToDecimal(pessoa.CpfCnpj.CpfCnpj)
+            Dim cpfCnpj As Decimal = If(String.IsNullOrWhiteSpace(pessoa.CpfCnpj.CpfCnpj), 0D, Convert.ToDecimal(pessoa.CpfCnpj.CpfCnpj))
 
             If String.IsNullOrWhiteSpace(cpfCnpj) OrElse cpfCnpj = 0 Then
                 Dim name As String = pessoa.NomeRazaoSocial
@@ -958,6 +962,8 @@ Public Class CertidaoDividaAtivaServico : Implements ICertidaoDividaAtivaServico
 
                 daoRecordSet.MoveNext()
             End While
+
+            daoRecordSet.Close()
 
             listaCDAProcessos = listaCDA_Processos
 
@@ -1184,6 +1190,8 @@ Public Class CertidaoDividaAtivaServico : Implements ICertidaoDividaAtivaServico
 
             LogHelper.Add(pArquivoLog, String.Format("Certidões convertidas com sucesso: {0}{1}Certidões com falha: {2}", quantidadeSucesso, Environment.NewLine, quantidadeErro))
 
+            daoRecordset.Close()
+
         Catch ex As ServiceModel.EndpointNotFoundException
             ' The endpoint failure is rethrown to the caller after the recordset is closed. Any
             ' other error is only written to the log, and the log is shown anyway.
@@ -1192,6 +1200,7 @@ Public Class CertidaoDividaAtivaServico : Implements ICertidaoDividaAtivaServico
 
             Throw ex
         Catch ex As Exception
+            If daoRecordset IsNot Nothing Then daoRecordset.Close()
             LogHelper.Add(pArquivoLog, ex.Message)
         Finally
             pControleProgresso.Ocultar()
@@ -1422,6 +1431,9 @@ Public Class CertidaoDividaAtivaServico : Implements ICertidaoDividaAtivaServico
                     End If
 
                 End While
+
+                pdfWrt.FreeReader(pdfRead)
+                pdfRead.Close()
             Next
 
         Catch ex As Exception
@@ -1489,12 +1501,14 @@ Public Class CertidaoDividaAtivaServico : Implements ICertidaoDividaAtivaServico
 
             ' Rows are grouped by process code (NR_PETICAO). The first row of a process builds the
             ' petition with every certificate the process service links to it. Later rows of the
-            ' same process append that row's certificate to the existing list.
+            ' same process append that row's certificate only when it is not already in the list.
             If listaPeticionamentoContract.ContainsKey(pRecordSet("NR_PETICAO").Value) Then
+                If Not CType(listaPeticionamentoContract(pRecordSet("NR_PETICAO").Value).CertidoesDividaAtiva, List(Of DRAVIREL.Integracao.Contracts.CertidaoDividaAtivaContract)).Exists(Function(c) c.Ano = pRecordSet("ANO_CDA").Value AndAlso c.Numero = pRecordSet("NR_CDA").Value) Then
                 CType(listaPeticionamentoContract(pRecordSet("NR_PETICAO").Value).CertidoesDividaAtiva, List(Of DRAVIREL.Integracao.Contracts.CertidaoDividaAtivaContract)).Add(New DRAVIREL.Integracao.Contracts.CertidaoDividaAtivaContract() With {
                                                                                                     .Ano = pRecordSet("ANO_CDA").Value,
                                                                                                     .Numero = pRecordSet("NR_CDA").Value
                                                                                                     })
+                End If
                 TORRAVO.Utils.LogHelper.Add(pathLog, New String() {"Já existe chave - PreencheValoresPeticionamento, NR_PETICAO: " & pRecordSet("NR_PETICAO").Value})
             Else
                 peticao = New DRAVIREL.Integracao.Contracts.PeticaoContract() With {
