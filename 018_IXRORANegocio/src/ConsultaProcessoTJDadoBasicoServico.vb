@@ -105,7 +105,9 @@ Public Class ConsultaProcessoTJDadoBasicoServico
             ' text of the original exception survives.
             Throw New System.Exception(String.Format("Ocorreu um problema ao carregar dados da última consulta: {0}", ex.Message))
         Finally
-            Call recBusca.Close()
+            If recBusca IsNot Nothing Then
+                Call recBusca.Close()
+            End If
         End Try
 
         Return objConsultaProcessoTJDadoBasico
