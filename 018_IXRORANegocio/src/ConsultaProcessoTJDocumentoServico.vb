@@ -129,7 +129,7 @@ Public Class ConsultaProcessoTJDocumentoServico
             ' message kept.
             Throw New System.Exception(String.Format("Ocorreu um problema ao carregar dados da última consulta: {0}", ex.Message))
         Finally
-            Call recBusca.Close()
+            If recBusca IsNot Nothing Then Call recBusca.Close()
         End Try
 
     End Function
@@ -171,7 +171,7 @@ Public Class ConsultaProcessoTJDocumentoServico
             ' Failures are rewrapped here with only the original message kept.
             Throw New System.Exception(String.Format("Ocorreu um problema ao carregar dados da última consulta: {0}", ex.Message))
         Finally
-            Call recBusca.Close()
+            If recBusca IsNot Nothing Then Call recBusca.Close()
         End Try
 
         Return objConsultaProcessoTJDocumento

@@ -106,7 +106,7 @@ Namespace IXRORA.Negocio
                 ' as InnerException.
                 Throw New System.Exception(String.Concat("Ocorreu um problema ao carregar lista de parâmetros do documento: ", ex.Message))
             Finally
-                raProcessoTJDocumento.Close()
+                If raProcessoTJDocumento IsNot Nothing Then raProcessoTJDocumento.Close()
             End Try
 
         End Function
@@ -139,7 +139,7 @@ Namespace IXRORA.Negocio
             Catch ex As Exception
                 Throw New System.Exception(String.Concat("Ocorreu um problema ao carregar dados do parâmetro do documento: ", ex.Message))
             Finally
-                raProcessoTJDocumento.Close()
+                If raProcessoTJDocumento IsNot Nothing Then raProcessoTJDocumento.Close()
             End Try
 
         End Function
