@@ -38,16 +38,6 @@ Public Class EnderecoServico
         Try
             Dim municipio As Municipio = Nothing
             For Each endereco In listaEndereco
-                ' Deleting first means the insert never duplicates a person/address type pair,
-                ' whether or not a row already existed.
-                glbSQL = $" DELETE 
-                            FROM    Endereco 
-                            WHERE   cdPessoa = {endereco.Pessoa.Codigo} 
-                                    AND intipoendereco = {endereco.TipoEndereco.GetValue()}"
-                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, CType(4, TipoRecordset), glbPlataforma) Then
-                    Throw New Exception("Ocorreu um problema ao Adicionar/Atualizar o endereço da pessoa!")
-                End If
-
                 ' An address with no UF, or with an empty Sigla, is rejected. A Sigla not yet
                 ' stored is added as a new UnidadeFederacao with only the Sigla set.
                 If endereco.Municipio.UF IsNot Nothing Then
@@ -78,6 +68,16 @@ Public Class EnderecoServico
                     End If
                 Else
                     Throw New Exception("Endereço da pessoa com a Unidade da Federação inválida.")
+                End If
+
+                ' Deleting first means the insert never duplicates a person/address type pair,
+                ' whether or not a row already existed.
+                glbSQL = $" DELETE 
+                            FROM    Endereco 
+                            WHERE   cdPessoa = {endereco.Pessoa.Codigo} 
+                                    AND intipoendereco = {endereco.TipoEndereco.GetValue()}"
+                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, CType(4, TipoRecordset), glbPlataforma) Then
+                    Throw New Exception("Ocorreu um problema ao Adicionar/Atualizar o endereço da pessoa!")
                 End If
 
                 ' inLocalExtra is always saved as 'S'. CEP is written unquoted, as a number. Text
@@ -114,7 +114,7 @@ Public Class EnderecoServico
                                 'S'
                             )"
 
-                If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, CType(4, TipoRecordset), glbPlataforma) > 0 Then
+                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, CType(4, TipoRecordset), glbPlataforma) Then
                     Throw New Exception("Ocorreu um problema ao Adicionar/Atualizar o endereço da pessoa!")
                 End If
             Next
@@ -139,7 +139,11 @@ Public Class EnderecoServico
                 Throw New Exception(Err.Description)
             End If
         End If
-        Return PreencheCamposEndereco(rsTelefone)
+        Try
+            Return PreencheCamposEndereco(rsTelefone)
+        Finally
+            rsTelefone.Close()
+        End Try
     End Function
 
     ''' <summary>
