@@ -61,11 +61,11 @@ Namespace IXRORA.Negocio
         End Function
 
         ''' <summary>
-        ''' Existence is checked with DataHora as the reference, so a row for the same Numero and
-        ''' Documento dated on an earlier day is not found here and an insert is attempted.
+        ''' Existence is checked by Numero and Documento only, whatever the DataHora of the stored
+        ''' row.
         ''' </summary>
         Private Function Incluir(pProcessoTJ As ProcessoTJDocumento) As Boolean
-            If VB6Methods.IsNothing6(Obter(pProcessoTJ.Numero, pProcessoTJ.DataHora, pProcessoTJ.Documento)) Then
+            If Not Existe(pProcessoTJ.Numero, pProcessoTJ.Documento) Then
                 ' Conteudo is inserted as an empty binary value (0x); the bytes are written only
                 ' by AtualizarConteudo. Numero is cut to VARCHAR(25) and Descricao to
                 ' VARCHAR(100). Pagina and DocumentoPai are stored as SQL Null when Nothing.
@@ -109,6 +109,18 @@ Namespace IXRORA.Negocio
             Else
                 Return Atualizar(pProcessoTJ)
             End If
+        End Function
+
+        Private Function Existe(pNumero As String, pDocumento As Long) As Boolean
+            Dim raProcessoTJDocumento As DAORecordset = Nothing
+            Try
+                If Not supConsultaSQL(String.Format("SELECT Documento FROM ProcessoTJDocumento WHERE Numero = '{0}' AND Documento = {1}", supDuplicaApostrofo(pNumero), pDocumento), 512, glbDataBaseODBC, raProcessoTJDocumento) Then
+                    Throw New System.Exception(String.Format("Erro ao buscar documento do processo. {0}", Err.Description))
+                End If
+                Return Not raProcessoTJDocumento.EOF
+            Finally
+                If raProcessoTJDocumento IsNot Nothing Then raProcessoTJDocumento.Close()
+            End Try
         End Function
 
         ''' <summary>
@@ -162,7 +174,7 @@ Namespace IXRORA.Negocio
             Catch ex As Exception
                 Throw New System.Exception(String.Concat("Ocorreu um problema ao carregar dados da última consulta: ", ex.Message))
             Finally
-                raProcessoTJDocumento.Close()
+                If raProcessoTJDocumento IsNot Nothing Then raProcessoTJDocumento.Close()
             End Try
 
         End Function
@@ -198,18 +210,22 @@ Namespace IXRORA.Negocio
                     Throw New System.Exception(String.Format("Não existe registro do documento {0} do processo {1}, consultado diretamente no TJ.", pProcessoTJ.Documento, pProcessoTJ.Numero))
                 End If
 
-                raProcessoTJ.Edit()
+                Try
+                    raProcessoTJ.Edit()
 
-                If pProcessoTJ.Conteudo IsNot Nothing Then
-                    If Not GravaBytesBanco(pProcessoTJ.Conteudo, raProcessoTJ.Fields("Conteudo")) Then
-                        raProcessoTJ.Close()
-                        Throw New System.Exception(String.Format("Não foi possível atualizar registro do documento {0} do processo {1}, consultado diretamente no TJ.", pProcessoTJ.Documento, pProcessoTJ.Numero))
+                    If pProcessoTJ.Conteudo IsNot Nothing Then
+                        If Not GravaBytesBanco(pProcessoTJ.Conteudo, raProcessoTJ.Fields("Conteudo")) Then
+                            Throw New System.Exception(String.Format("Não foi possível atualizar registro do documento {0} do processo {1}, consultado diretamente no TJ.", pProcessoTJ.Documento, pProcessoTJ.Numero))
+                        End If
                     End If
-                End If
 
-                ' The edit reaches the database only at this Update; an exception before it leaves
-                ' the stored row unchanged.
-                raProcessoTJ.Update(DAOUpdate.dbUpdateRegular, False)
+                    ' The edit reaches the database only at this Update; an exception before it leaves
+                    ' the stored row unchanged.
+                    raProcessoTJ.Update(DAOUpdate.dbUpdateRegular, False)
+                Catch
+                    raProcessoTJ.Close()
+                    Throw
+                End Try
 
                 raProcessoTJ.Close()
 
