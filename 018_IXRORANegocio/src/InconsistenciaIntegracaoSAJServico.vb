@@ -83,10 +83,10 @@ Public Class InconsistenciaIntegracaoSAJServico
         Dim mensagemExcecao = "Não foi possível excluir os registros de inconsistências da integração."
         If Not LannoLia.supExecutaSQL(String.Format("DELETE FROM InconsistenciaIntegracaoSAJ
                                 WHERE cdProcesso = {0}
-                                    AND dsFaseIntegracao = {1}
+                                    AND dsFaseIntegracao {1}
                                     AND nrSequenciaDocumentoProcesso = {2}",
                                   codigoProcesso,
-                                  If(String.IsNullOrWhiteSpace(faseIntegracao), "NULL", String.Format("'{0}'", LannoLia.supDuplicaApostrofo(faseIntegracao))),
+                                  If(String.IsNullOrWhiteSpace(faseIntegracao), "IS NULL", String.Format("= '{0}'", LannoLia.supDuplicaApostrofo(faseIntegracao))),
                                   If(sequenciaDocumentoProcesso.HasValue, sequenciaDocumentoProcesso.Value, "0")), 512, LannoLia.glbDataBaseODBC) Then
             Throw New Exception(mensagemExcecao)
         End If
