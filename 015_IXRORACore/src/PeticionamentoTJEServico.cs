@@ -442,7 +442,7 @@ namespace IXRORA.Core
                 {
                     nome = pessoaProcesso.Pessoa.Nome,
                     inscricao = advogado.NumeroOAB,
-                    numeroDocumentoPrincipal = pessoaProcesso.Pessoa.NumeroIdentidade,
+                    numeroDocumentoPrincipal = ConverteCpfCnpj(pessoaProcesso.Pessoa),
                     intimacao = representanteProcesso != null && representanteProcesso.PreferencialParaIntimacao,
                     tipoRepresentante = modalidadeRepresentanteProcessual.A,
                     endereco = MontarEstruturaEnderecoTJE(pessoaProcesso.Pessoa.Enderecos)

@@ -482,7 +482,7 @@ Namespace IXRORA.Negocio
                 ListaRepresentanteProcessual.Add(New tipoRepresentanteProcessual With {
                                                  .nome = pessoa.Pessoa.NomeCompleto,
                                                  .inscricao = AdvogadoServico.ObterNumeroOAB(pessoa.Pessoa.Codigo),
-                                                 .numeroDocumentoPrincipal = pessoa.Pessoa.NumeroIdentidade,
+                                                 .numeroDocumentoPrincipal = ConverteCPFCNPJ(pessoa.Pessoa),
                                                  .intimacao = RepresentanteProcessoServico.VerificaPreferencialParaIntimacao(Processo.Codigo, pessoa.Pessoa.Codigo),
                                                  .tipoRepresentante = modalidadeRepresentanteProcessual.A,
                                                  .endereco = MontarEstruturaEndereco(pessoa.Pessoa)}
@@ -604,6 +604,8 @@ Namespace IXRORA.Negocio
                                                     ParametroSAJServico.ObterCertificado(Documento.TipoDocumento.Value))
 
                 oDocumento.conteudo = IO.File.ReadAllBytes(oCaminhoDocumentoAssinado)
+
+                oDocumento.assinatura = MontarAssinatura(oDocumento.SerializeToXML)
 
                 'Adição de documentos vinculados
                 Dim ListaDocumentoVinculado As New List(Of WebServiceTJE.tipoDocumento)
