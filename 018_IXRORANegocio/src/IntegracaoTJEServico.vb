@@ -63,7 +63,7 @@ Public Class IntegracaoTJEServico
     ''' Same contract as CarregaXMLEnvio, but reads the return XML column.
     ''' </summary>
     Private Shared Function CarregaXMLRetorno(codigoProcesso As Integer, ByRef xmlRetorno As String) As Integer
-        Dim sql = $"SELECT CAST( CAST( XML_DADOS_RETORNO as NVARCHAR(MAX) ) AS TEXT ) AS XML_DADOS_RETORNO FROM InconsistenciaIntegracaoSAJ WHERE cdProcesso = {codigoProcesso} AND XML_DADOS_ENVIO IS NOT NULL"
+        Dim sql = $"SELECT CAST( CAST( XML_DADOS_RETORNO as NVARCHAR(MAX) ) AS TEXT ) AS XML_DADOS_RETORNO FROM InconsistenciaIntegracaoSAJ WHERE cdProcesso = {codigoProcesso} AND XML_DADOS_RETORNO IS NOT NULL"
 
         Dim rs As DAORecordset = Nothing
         If Not supConsultaSQL(sql, 512, glbDataBaseODBC, rs) Then Throw New Exception()
