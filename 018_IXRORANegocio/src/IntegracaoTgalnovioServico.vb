@@ -679,13 +679,13 @@ Public MustInherit Class IntegracaoTgalnovioServico
         }
 
       ' Only a single matching row is read. With none, Codigo stays 0 and SalvarStatus inserts. A
-      ' null status column is read as 0.
+      ' null status column is read as no value.
       If rsIntegracao.RecordCount = 1 Then
 
         .Codigo = rsIntegracao("cdIntegracaoSAJ").Value
-        .StatusPeticaoInicial = If(modSUSQL.supIsNull(rsIntegracao("cdStatusPetIni")), 0, EnumHelper.GetByValue(Of IntegracaoStatus)(CInt(rsIntegracao("cdStatusPetIni").Value)))
-        .StatusPeticaoIntermediaria = If(modSUSQL.supIsNull(rsIntegracao("cdStatusPetInt")), 0, EnumHelper.GetByValue(Of IntegracaoStatus)(CInt(rsIntegracao("cdStatusPetInt").Value)))
-        .StatusIntimacao = If(modSUSQL.supIsNull(rsIntegracao("cdStatusIntimacao")), 0, EnumHelper.GetByValue(Of IntegracaoStatus)(CInt(rsIntegracao("cdStatusIntimacao").Value)))
+        .StatusPeticaoInicial = If(modSUSQL.supIsNull(rsIntegracao("cdStatusPetIni")), CType(Nothing, IntegracaoStatus?), EnumHelper.GetByValue(Of IntegracaoStatus)(CInt(rsIntegracao("cdStatusPetIni").Value)))
+        .StatusPeticaoIntermediaria = If(modSUSQL.supIsNull(rsIntegracao("cdStatusPetInt")), CType(Nothing, IntegracaoStatus?), EnumHelper.GetByValue(Of IntegracaoStatus)(CInt(rsIntegracao("cdStatusPetInt").Value)))
+        .StatusIntimacao = If(modSUSQL.supIsNull(rsIntegracao("cdStatusIntimacao")), CType(Nothing, IntegracaoStatus?), EnumHelper.GetByValue(Of IntegracaoStatus)(CInt(rsIntegracao("cdStatusIntimacao").Value)))
 
       End If
 
