@@ -19,6 +19,7 @@ Public Class ManifestanteTJEServico
         If Not LannoLia.supConsultaSQL(sql, 512, LannoLia.glbDataBaseODBC, rs) Then
             Throw New Exception("Não foi possível carregar os dados de Manifestantes do TJE.")
         Else
+            Try
             While Not rs.EOF
                 manifestantes.Add(New TJEManifestante With {
                         .Codigo = rs("idManifestante").Value,
@@ -30,7 +31,9 @@ Public Class ManifestanteTJEServico
                 rs.MoveNext()
             End While
 
-            rs.Close()
+            Finally
+                rs.Close()
+            End Try
         End If
 
         Return manifestantes
