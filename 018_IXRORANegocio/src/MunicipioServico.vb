@@ -64,6 +64,8 @@ Public Class MunicipioServico
             }
         End If
 
+        rsReader.Close()
+
         Return municipio
 
     End Function
