@@ -46,14 +46,17 @@ Public Class ParametrosSistemaLegadoServico
         End If
 
         If rParametro.EOF Then
+            rParametro.Close()
             InserirParametros()
             Return 1
         Else
-            If Not rParametro("cdProximoProcesso") Is Nothing Then
+            If Not supIsNull(rParametro("cdProximoProcesso")) Then
                 Dim proximoProcesso = rParametro("cdProximoProcesso").Value
+                rParametro.Close()
                 AtualizaNumeroProcesso(proximoProcesso + 1)
                 Return proximoProcesso
             Else
+                rParametro.Close()
                 AtualizaNumeroProcesso(2)
                 Return 1
             End If
@@ -102,7 +105,7 @@ Public Class ParametrosSistemaLegadoServico
     End Function
 
     Function ObterUFMunicipioPadrao() As String Implements IParametrosSistemaLegadoServico.ObterUFMunicipioPadrao
-        Return supValorSQL("SELECT M.sgUF AS 'UF' FROM Municipio M LEFT JOIN ParametroSistema P ON M.cdMunicipio = P.cdMunicipioPadrao", 512, glbDataBaseODBC, "UF", String.Empty)
+        Return supValorSQL("SELECT M.sgUF AS 'UF' FROM Municipio M INNER JOIN ParametroSistema P ON M.cdMunicipio = P.cdMunicipioPadrao", 512, glbDataBaseODBC, "UF", String.Empty)
     End Function
 
     ''' <summary>
@@ -118,6 +121,7 @@ Public Class ParametrosSistemaLegadoServico
         End If
 
         If rs.EOF Then
+            rs.Close()
             Throw New Exception("Os parametros de customização da Execução Fiscal Judicial não foram encontrados")
         End If
 
@@ -170,7 +174,7 @@ Public Class ParametrosSistemaLegadoServico
                                                      cdProximoEnvio,inGuardaDocumentos, cdOrgaoExecucaoFiscal, inRetornoAR, inDigitoCadastro,cdMunicipioPadrao, 
                                                      inAnexaDocAutomaticamente, cdAtosOficiaisJustica,cdAtosEscDividaAtiva, cdAtosDistribuidores1, CdCAARJ, 
                                                      cdAtosDistribuidores2, nrContaCorrente, cdTaxaJudiciaria, cdProcessoSP) 
-                       VALUES ( Null, 2, Null, Null, Null, Null, Null, Null, Null, Null, Null, Null, Null, Null, Null, Null, Null, Null, 500001)", 512, glbDataBaseODBC) Then
+                       VALUES ( Null, 2, Null, Null, Null, Null, Null, Null, Null, Null, Null, Null, Null, Null, Null, Null, Null, Null, Null, 500001)", 512, glbDataBaseODBC) Then
 
             Throw New Exception($"Erro ao cadastrar os Parâmetros do Sistema. {Err.Description}.")
         End If
