@@ -304,7 +304,7 @@ Partial Public Class ProcessoServico
 
         ' This throws when any given certidão is already linked to a process, unless that process
         ' is 'B' with cdJulgamento 4 or 5.
-        If lEhExecucaoFiscal Then CertidoesEstaoVinculadasAProcesso(pProcesso.Certidoes)
+        If lEhExecucaoFiscal AndAlso pProcesso.Certidoes.Count > 0 Then CertidoesEstaoVinculadasAProcesso(pProcesso.Certidoes)
 
         ' A Codigo of zero or less draws the next number from the sequence. A caller-supplied code
         ' is passed to AtualizaNumeroProcesso instead, and that happens before the duplicate check
@@ -411,7 +411,7 @@ Partial Public Class ProcessoServico
         ' An empty certidão list skips the link check, which would otherwise build an empty IN
         ' list.
         If (pProcesso.Certidoes.Count > 0) Then
-            CertidoesEstaoVinculadasAProcesso(pProcesso.Certidoes)
+            CertidoesEstaoVinculadasAProcesso(pProcesso.Certidoes, pProcesso.Codigo)
         End If
 
         ' Process data and people are saved first. The certidão links are then dropped and rebuilt
@@ -553,10 +553,10 @@ Partial Public Class ProcessoServico
                 Dim lAutorPadrao = ParametrosSistemaLegadoServico.ObterAutorPadrao()
                 If lAutorPadrao Is Nothing Then
                     Throw New ValidationException("Não foi possível carregar o autor padrão para o processo. Por favor confira os parâmetros do sistema.")
-                ElseIf Not lPessoasUnaso.ContainsKey(lAutorPadrao.CPFCNPJ) Then
+                ElseIf Not lPessoasUnaso.ContainsKey(lAutorPadrao.CPFCNPJ & lAutorPadrao.Codigo) Then
                     ' The default author always enters as principal and client with the role
                     ' "Autor".
-                    lPessoasUnaso.Add(lAutorPadrao.CPFCNPJ, New PessoaProcesso With {.Pessoa = lAutorPadrao, .PessoaPrincipal = True, .TipoPessoa = Me.TipoPessoaServico.ObterPelaDescricao("Autor"), .Cliente = True})
+                    lPessoasUnaso.Add(lAutorPadrao.CPFCNPJ & lAutorPadrao.Codigo, New PessoaProcesso With {.Pessoa = lAutorPadrao, .PessoaPrincipal = True, .TipoPessoa = Me.TipoPessoaServico.ObterPelaDescricao("Autor"), .Cliente = True})
                 End If
             End If
 
@@ -911,6 +911,8 @@ Partial Public Class ProcessoServico
 
         End While
 
+        lResultado.Close()
+
         Return lAgendas
 
     End Function
@@ -1246,11 +1248,11 @@ Partial Public Class ProcessoServico
     ''' <returns>Lista de Processos</returns>
     Public Function ObterListaProcessosAtivosCompleto() As IEnumerable(Of Processo) Implements IProcessoServico.ObterListaProcessosAtivosCompleto
         Try
-            ' This returns one Processo object per linked certidão, and each copy later receives
-            ' the full certidão and people lists for its code.
+            ' This returns one Processo object per active process with linked certidões, and each
+            ' later receives the full certidão and people lists for its code.
             Dim lComando As String = "SELECT PR.*
                     FROM Processo PR  
-                    INNER JOIN CERTIDAO_DIVIDA_ATIVA_PROCESSO CDAPR ON
+                    INNER JOIN (SELECT DISTINCT ID_PROCESSO_CDPROCESSO FROM CERTIDAO_DIVIDA_ATIVA_PROCESSO) CDAPR ON
                     CDAPR.ID_PROCESSO_CDPROCESSO = PR.cdProcesso 
                     WHERE PR.inSituacaoProcesso = 'A'                    
                     ORDER BY PR.cdProcesso"
@@ -1440,7 +1442,9 @@ Partial Public Class ProcessoServico
 
         ' Returns 'N' when any row with inTipoPessoa 2 already exists for the process, and 'S'
         ' otherwise.
-        Return CChar(If(Not lRetorno.EOF, "N", "S"))
+        Dim lPrincipal As Char = CChar(If(Not lRetorno.EOF, "N", "S"))
+        lRetorno.Close()
+        Return lPrincipal
     End Function
 
     ''' <summary>
@@ -1855,8 +1859,13 @@ Partial Public Class ProcessoServico
     ''' </summary>
     ''' <param name="pListaCDAs">Lista de Certidões de Dívida Ativa</param>
     Private Sub CertidoesEstaoVinculadasAProcesso(pListaCDAs As IEnumerable(Of CertidaoDividaAtiva))
+        CertidoesEstaoVinculadasAProcesso(pListaCDAs, Nothing)
+    End Sub
+
+    Private Sub CertidoesEstaoVinculadasAProcesso(pListaCDAs As IEnumerable(Of CertidaoDividaAtiva), pCodigoProcessoIgnorado As Integer?)
         Dim lRetorno As DAORecordset = Nothing
         Dim lComando As String
+        Dim lFiltroProcesso As String = If(pCodigoProcessoIgnorado.HasValue, " AND CP.ID_PROCESSO_CDPROCESSO <> " & pCodigoProcessoIgnorado.Value, String.Empty)
 
         ' A link blocks unless its process is 'B' and cdJulgamento is 4 or 5. A linked process
         ' with a NULL cdJulgamento always blocks.
@@ -1867,7 +1876,7 @@ Partial Public Class ProcessoServico
                                                 ON  CDA.ID = CP.ID_CERTIDAO_DIVIDA_ATIVA
                                             INNER JOIN Processo P 
                                                 ON  P.cdProcesso = CP.ID_PROCESSO_CDPROCESSO
-                                WHERE       CP.ID_CERTIDAO_DIVIDA_ATIVA IN ({String.Join(",", pListaCDAs.Select(Function(x) x.ID))})
+                                WHERE       CP.ID_CERTIDAO_DIVIDA_ATIVA IN ({String.Join(",", pListaCDAs.Select(Function(x) x.ID))}){lFiltroProcesso}
                                             AND (
                                                 P.INSITUACAOPROCESSO <> 'B'
                                                 OR P.CDJULGAMENTO NOT IN (4,5) 
@@ -1881,9 +1890,11 @@ Partial Public Class ProcessoServico
         If Not lRetorno.EOF Then
             ' Only the first conflicting certidão is reported, even when several are already
             ' linked.
-            Throw New Exception(String.Format("A certidão de dívida ativa {0} / {1} já está vinculada a um processo.",
+            Dim lMensagem As String = String.Format("A certidão de dívida ativa {0} / {1} já está vinculada a um processo.",
                                               lRetorno("ANO").Value,
-                                              lRetorno("NUMERO").Value))
+                                              lRetorno("NUMERO").Value)
+            lRetorno.Close()
+            Throw New Exception(lMensagem)
 
         End If
 
@@ -1922,10 +1933,12 @@ Partial Public Class ProcessoServico
 
         Next
 
-        ' Removo a última vírgula
-        lComando = lComando.Remove(lComando.Length - 2, 2)
+        If lComando.EndsWith(", ") Then
+            ' Removo a última vírgula
+            lComando = lComando.Remove(lComando.Length - 2, 2)
 
-        If Not supExecutaSQL(lComando, 512, glbDataBaseODBC) Then Throw New Exception("Ocorreu um problema ao vincular as Certidões de Dívida Ativa ao processo.")
+            If Not supExecutaSQL(lComando, 512, glbDataBaseODBC) Then Throw New Exception("Ocorreu um problema ao vincular as Certidões de Dívida Ativa ao processo.")
+        End If
 
         ' Se o código de distribuição não for branco, atualizo a situação da certidão para 'VIGENTE EM EXECUÇÃO'
 
