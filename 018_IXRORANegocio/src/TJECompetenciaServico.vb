@@ -47,7 +47,7 @@ Namespace IXRORA.Negocio
             Finally
                 ' Runs on both the success and the error path, so the recordset is released before
                 ' returning or rethrowing.
-                rs.Close()
+                If rs IsNot Nothing Then rs.Close()
             End Try
         End Function
 
