@@ -15,7 +15,7 @@ Namespace IXRORA.Negocio
         Public Function ObterPeloCodigoEArea(pCodigoTipoAcao As Short, pCodigoArea As Integer) As Dominio.TipoAcao Implements ITipoAcaoServico.ObterPeloCodigoEArea
             Dim vDAORecordset As DAORecordset = Nothing
             If Not supConsultaSQL(String.Format("SELECT * FROM TipoACAO WHERE cdArea = {0} AND cdTipoAcao = {1}", pCodigoArea, pCodigoTipoAcao), 512, glbDatabase, vDAORecordset) Then
-                If Not Err() Is Nothing OrElse Not String.IsNullOrWhiteSpace(Err.Description) Then
+                If Not Err() Is Nothing AndAlso Not String.IsNullOrWhiteSpace(Err.Description) Then
                     Throw New Exception(String.Format("ocorreu um problema ao consultar dados do Tipo de Ação. Detalhes: {0}", Err.Description))
                 Else
                     Throw New Exception("Ocorreu um problema desconhecido ao consultar os dados do Tipo de Ação.")
