@@ -90,6 +90,7 @@ Partial Friend Class frmConsultaProcessos
 		Else
 			CType(Me.chkProcessosFavoritos, VBLibrary.VB6CheckBox).Value = VBLibrary.VBRUN.CheckBoxConstants.vbUnchecked
 		End If
+		snpProcessosUsuario.Close()
 		' The flag is raised only while the checkbox is set from the database, so code checking it
 		' can tell this apart from a user click.
 		locConsultaProcFavoritos = False
@@ -303,7 +304,7 @@ Partial Friend Class frmConsultaProcessos
 		End If
 		
 		If Not snpProcesso2.EOF Then
-			mskdsObservacao.Text = snpProcesso2("dsobservacao").Value
+			mskdsObservacao.Text = snpProcesso2("dsobservacao").Value & ""
 		End If
 		
 		snpProcesso2.Close()
