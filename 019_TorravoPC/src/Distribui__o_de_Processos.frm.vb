@@ -101,6 +101,7 @@ Private Sub cmdSimulacao_Click() Handles cmdSimulacao.Click
     Else
         supSMsgBox("Não existem Advogados cadastrados como Procuradores!", vbExclamation)
         cmdSimulacao.Enabled = False
+        snpAdvogado.Close()
         Exit Sub
     End If
     snpAdvogado.Close()
@@ -187,6 +188,7 @@ Private Sub mskCdArea_ClickButton() Handles mskcdArea.ButtonClick
         mskcdArea.Text = glbItemSelect
     Else
         supVoltaCampo(mskcdArea)
+        Screen6.MousePointer = MousePointerConstants.vbDefault
         Exit Sub
     End If
 
