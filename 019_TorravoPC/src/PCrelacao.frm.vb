@@ -48,6 +48,7 @@ Partial Friend Class frmRelacaoProcessos
         ' A process with none of these steps leaves locLinha untouched, so no extra blank row
         ' appears in the report.
         If rsTeste.EOF Then
+            rsTeste.Close()
             Exit Sub
         End If
 
@@ -193,6 +194,7 @@ Trata_Erro:
         If Not String.IsNullOrEmpty(glbItemSelect) Then
             mskCdArea.Text = glbItemSelect
         Else
+            Screen6.MousePointer = MousePointerConstants.vbDefault
             Call supVoltaCampo(mskCdArea)
             Exit Sub
         End If
@@ -285,9 +287,10 @@ Trata_Erro:
 
         Call funConsultaTabela("Assunto")
 
-        If glbItemSelect <> VB6VariantMethods.Null6 Or glbItemSelect <> "" Then
+        If Not String.IsNullOrEmpty(glbItemSelect) Then
             mskcdAssunto.Text = glbItemSelect
         Else
+            Screen6.MousePointer = MousePointerConstants.vbDefault
             Call supVoltaCampo(mskcdAssunto)
             Exit Sub
         End If
@@ -561,6 +564,7 @@ Trata_Erro:
                         rs.Close()
                     End If
                 Else
+                    rs.Close()
                     Call supSMsgBox("CPF/CNPJ não encontrado!", 48)
                     Call supVoltaCampo(mskCdPessoa)
                     Exit Sub
@@ -617,6 +621,7 @@ Trata_Erro:
             lstTipoPessoa.ItemData(lstTipoPessoa.NewIndex) = rs("inTipoPessoa").Value
             rs.MoveNext()
         End While
+        rs.Close()
     End Sub
 
     Private Sub mskCdProcFinal_Leave() Handles mskCdProcFinal.Leave
