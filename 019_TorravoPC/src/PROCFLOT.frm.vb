@@ -487,6 +487,7 @@ Trata_Erro:
             mskArea.Text = glbItemSelect
         Else
             Call supVoltaCampo(mskArea)
+            Screen6.MousePointer = vbDefault
             Exit Sub
         End If
 
@@ -521,10 +522,11 @@ TrataErro:
 
         Call funConsultaTabela("Assunto")
 
-        If glbItemSelect <> VB6VariantMethods.Null6 Or glbItemSelect <> "" Then
+        If Not String.IsNullOrEmpty(glbItemSelect) Then
             mskAssunto.Text = glbItemSelect
         Else
             Call supVoltaCampo(mskAssunto)
+            Screen6.MousePointer = vbDefault
             Exit Sub
         End If
 
