@@ -80,6 +80,8 @@ Trata_Erro:
             End If
 
             If snpProcesso.EOF Then
+                snpProcesso.Close()
+                VisualBasic6_Support.Screen6.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
                 Call supSMsgBox("Não existem Processos cadastrados para esta Pessoa!", 48)
                 Call supVoltaCampo(mskcdProcessoFrame)
                 Exit Sub
@@ -94,6 +96,7 @@ Trata_Erro:
 
                     ' The TAB moves focus off the field, so its Leave handler validates the chosen
                     ' code and fills the commitment type list.
+                    VisualBasic6_Support.Screen6.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
                     Call SendKeys("{TAB}", False)
                     Exit Sub
                 Else
@@ -104,6 +107,7 @@ Trata_Erro:
                         Call snpProcesso.Close()
                         Call SendKeys("{TAB}", False)
                     Else
+                        Call snpProcesso.Close()
                         Call supVoltaCampo(mskcdProcessoFrame)
                     End If
                 End If
@@ -153,7 +157,7 @@ Trata_Erro:
             End If
 
             If snpProcesso.EOF Then
-                lblDistribuicao.Caption = ""
+                lblnrDistribuicao.Caption = ""
                 snpProcesso.Close()
                 Call supSMsgBox("Processo não cadastrado!", 48)
                 Call supVoltaCampo(mskcdProcessoFrame)
@@ -169,7 +173,9 @@ Trata_Erro:
                     If Not String.IsNullOrEmpty(glbItemSelect) Then
                         mskcdProcessoFrame.Text = CStr(Val(CStr(glbItemSelect)))
                     Else
+                        snpProcesso.Close()
                         Call supVoltaCampo(mskcdProcessoFrame)
+                        Exit Sub
                     End If
                 Else
                     mskcdProcessoFrame.Text = CStr(Val(snpProcesso("cdProcesso").Value))
