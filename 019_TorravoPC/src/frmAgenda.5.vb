@@ -132,6 +132,7 @@ msgErro:
 					glbSql = glbSql & " AND AGENDAAUTORIZACAO.CDPESSOAagenda = " & Val(mskcdPessoa.Text)
 					If Not supCreateRecordset(glbSql, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpAgendaAutorizada) Then Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault : Exit Sub
 					If snpAgendaAutorizada.EOF Then
+						snpAgendaAutorizada.Close()
 						supSMsgBox("Você não está autorizado a ver a agenda desta pessoa!", vbExclamation)
 						LimpaForm()
 						supVoltaCampo(mskcdPessoa)
@@ -178,6 +179,8 @@ msgErro:
 				Exit Sub
 			End If
 			If snpProcesso.EOF Then
+				snpProcesso.Close()
+				Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 				supSMsgBox("Não existem Processos cadastrados para esta Pessoa!", vbExclamation)
 				supVoltaCampo(mskcdProcesso)
 				Exit Sub
@@ -192,6 +195,7 @@ msgErro:
 				mskcdProcesso.Text = snpProcesso("cdprocesso").value
 				supVoltaCampo(mskcdProcesso)
 				snpProcesso.Close()
+				Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 				' TAB moves focus out so the field's Leave validation runs on the chosen code.
 				SendKeys("{TAB}", False)
 				Exit Sub
@@ -203,6 +207,7 @@ msgErro:
 					snpProcesso.Close()
 					SendKeys("{TAB}", False)
 				Else
+					snpProcesso.Close()
 					supVoltaCampo(mskcdProcesso)
 				End If
 			End If
@@ -294,6 +299,7 @@ msgErro:
 					snpPessoasAutorizadas.MoveNext()
 				Loop
 			End If
+			snpPessoasAutorizadas.Close()
 			glbSql = glbSql & ")"
 		End If
 		
