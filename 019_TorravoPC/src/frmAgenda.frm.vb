@@ -68,7 +68,6 @@ Partial Friend Class frmAgenda
                 supSMsgBox("Não existem Tipo de Compromissos para o Compromisso selecionado!", vbExclamation)
                 supVoltaCampo(cboTipoCompromisso)
                 cboCompromisso.Clear()
-                Exit Sub
             End If
             snpTipoCompromisso.Close()
             ' The combo is filled from TipoCompromisso first, then positioned on the entry whose
@@ -329,6 +328,11 @@ Trata_Erro:
         If supPermiteGravacao(Me, False, True) = False Then Exit Sub
         If supVerificaAutorizacao(sbbButtonBar.Menu, "Grava") = False Then Exit Sub
         If funVerificaAutorizacaoAlteracao() = False Then Exit Sub
+
+        If mskcdProcessoFrame.Text <> "" And (cboTipoCompromisso.ListIndex < 0 Or cboCompromisso.ListIndex < 0) Then
+            supSMsgBox("Selecione o Tipo de Compromisso e o Compromisso!", vbExclamation)
+            Exit Sub
+        End If
 
         Call supBeginTrans()
 
