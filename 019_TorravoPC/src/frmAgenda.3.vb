@@ -73,15 +73,14 @@ Partial Friend Class frmAgenda
         End If
 
         If cmbPeriodo.ListIndex = 0 Then
-            ' The day spans 00:00:01 to 23:59:59, so an entry stamped exactly 00:00:00 is not
-            ' matched.
-            locdtInicial = CStr(Calendario.Day) & "/" & CStr(Calendario.Month) & "/" & CStr(Calendario.Year) & " " & "00:00:01"
+            ' The day spans 00:00:00 to 23:59:59.
+            locdtInicial = CStr(Calendario.Day) & "/" & CStr(Calendario.Month) & "/" & CStr(Calendario.Year) & " " & "00:00:00"
             locdtFinal = CStr(Calendario.Day) & "/" & CStr(Calendario.Month) & "/" & CStr(Calendario.Year) & " " & "23:59:59"
             ' The date is built as day/month and reformatted month first for the # literal. Day 5,
             ' month 3 becomes 03/05.
             glbSQL = glbSQL & " AND dtcompromisso BETWEEN #" & VB6Methods.Format6(locdtInicial, "mm/dd/yyyy HH:MM:SS", 0, 0) & "# AND #" & VB6Methods.Format6(locdtFinal, "mm/dd/yyyy HH:MM:SS", 0, 0) & "#"
         Else
-            locdtInicial = mskdtinicial.Text & " " & "00:00:01"
+            locdtInicial = mskdtinicial.Text & " " & "00:00:00"
             locdtFinal = mskdtfinal.Text & " " & "23:59:59"
             glbSQL = glbSQL & " AND dtcompromisso BETWEEN #" & VB6Methods.Format6(locdtInicial, "mm/dd/yyyy HH:MM:SS", 0, 0) & "# AND #" & VB6Methods.Format6(locdtFinal, "mm/dd/yyyy HH:MM:SS", 0, 0) & "#"
         End If

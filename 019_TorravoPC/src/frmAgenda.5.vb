@@ -309,13 +309,13 @@ msgErro:
 		If Me.mskcdVara.Text <> "" Then glbSql = glbSql & " AND Processo.cdvara = " & Val(Me.mskcdVara.Text)
 		
 		If Me.cmbPeriodo.ListIndex = 0 Then
-			' Covers the day clicked on the calendar, from 00:00:01 to 23:59:59. The # literals
+			' Covers the day clicked on the calendar, from 00:00:00 to 23:59:59. The # literals
 			' are written month first, as Jet date syntax reads them.
-			locdtInicial = Calendario.Day & "/" & Calendario.Month & "/" & Calendario.Year & " 00:00:01"
+			locdtInicial = Calendario.Day & "/" & Calendario.Month & "/" & Calendario.Year & " 00:00:00"
 			locdtFinal = Calendario.Day & "/" & Calendario.Month & "/" & Calendario.Year & " 23:59:59"
 			glbSql = glbSql & " AND dtcompromisso BETWEEN #" & VB6Methods.Format6(locdtInicial, "mm/dd/yyyy HH:MM:SS", 0, 0) & "# AND #" & VB6Methods.Format6(locdtFinal, "mm/dd/yyyy HH:MM:SS", 0, 0) & "#"
 		Else
-			locdtInicial = Me.mskdtinicial.Text & " 00:00:01"
+			locdtInicial = Me.mskdtinicial.Text & " 00:00:00"
 			locdtFinal = Me.mskdtfinal.Text & " 23:59:59"
 			glbSql = glbSql & " AND dtcompromisso BETWEEN #" & VB6Methods.Format6(locdtInicial, "mm/dd/yyyy HH:MM:SS", 0, 0) & "# AND #" & VB6Methods.Format6(locdtFinal, "mm/dd/yyyy HH:MM:SS", 0, 0) & "#"
 		End If

@@ -98,13 +98,15 @@ Partial Friend Class frmAgenda
 
                 glbSQL = "SELECT * from Agenda"
                 glbSQL = glbSQL & " LEFT JOIN Processo ON Agenda.cdProcesso = Processo.cdProcesso "
-                glbSQL = glbSQL & " WHERE cdpessoa = " & locCdPessoaAgenda
+                glbSQL = glbSQL & " WHERE (cdpessoa = " & locCdPessoaAgenda
                 If Not snpPessoasAutorizadas.EOF Then
                     Do While Not snpPessoasAutorizadas.EOF
                         glbSQL = glbSQL & " OR cdPessoa = " & snpPessoasAutorizadas("cdPessoaAgenda").Value
                         snpPessoasAutorizadas.MoveNext()
                     Loop
                 End If
+                glbSQL = glbSQL & ")"
+                snpPessoasAutorizadas.Close()
             End If
 
             If mskcdProcesso.Text <> "" Then
@@ -119,7 +121,7 @@ Partial Friend Class frmAgenda
                 glbSQL = glbSQL & " AND Processo.cdvara = " & Val(mskcdVara.Text)
             End If
 
-            locdtInicial = parData & " 00:00:01"
+            locdtInicial = parData & " 00:00:00"
             locdtFinal = parData & " 23:59:59"
 
             glbSQL = glbSQL & " AND dtcompromisso BETWEEN #" & VB6Methods.Format6(locdtInicial, "mm/dd/yyyy HH:MM:SS", 0, 0) & "# AND #" & VB6Methods.Format6(locdtFinal, "mm/dd/yyyy HH:MM:SS", 0, 0) & "#"
@@ -190,7 +192,7 @@ Partial Friend Class frmAgenda
 
                 Else
                     locAgenda(locContador).cdProcesso = CInt(Trim(CStr(snpAgenda("cdProcesso").Value)))
-                    locAgenda(locContador).cdTipoCompromisso = CShort(snpAgenda("cdTipoCompromisso").Value)
+                    locAgenda(locContador).cdTipoCompromisso = CShort(lerCompromisso)
                     locAgenda(locContador).cdCompromisso = CShort(snpAgenda("cdCompromisso").Value)
                 End If
 
