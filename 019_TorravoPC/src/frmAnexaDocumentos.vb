@@ -147,6 +147,7 @@ ErrorHandler:
             locFileGrav = VB6Methods.Dir6(locFilename, vbNormal)
             If locFileGrav <> "" Then Kill(locFilename) : locFilename = ""
         End If
+        On Error GoTo 0
         'Limpando a variável para que o usuário possa mudar o local do arquivo.
 		locFilename = Space(250) '250 posições em local
 		' The temp name is per user: application path, "\Temp", the user code padded to five
@@ -176,6 +177,7 @@ ErrorHandler:
 		If UCase(locSequenciasDoc(locRowGrid).dsExtensao) <> "REL" And UCase(locSequenciasDoc(locRowGrid).dsExtensao) <> "EDC" Then
 			Call funChamaAplicativoAssociado(Me, locFileSmp, 0)
 		Else
+            locInstanciaImpressao = New LannoLia.clsImpressao
             locInstanciaImpressao.NomeArquivo = locFileSmp
             locInstanciaImpressao.ApresentaVisualizacaoRelatorio()
             locInstanciaImpressao = Nothing
@@ -461,6 +463,7 @@ ErrorHandler:
 			supLimpaForm(Me)
 			Exit Sub
 		End If
+		Exit Sub
 		
 ErrorHandler: 
 		'---------------------------------------------------------------------------
@@ -609,6 +612,7 @@ ErrorHandler:
         If cmbTpformato.ListIndex <> 1 Then
             Call funChamaAplicativoAssociado(Me, mskcamArquivo.Text, 0)
         Else
+            locInstanciaImpressao = New LannoLia.clsImpressao
             locInstanciaImpressao.NomeArquivo = mskcamArquivo.Text
             locInstanciaImpressao.ApresentaVisualizacaoRelatorio()
             locInstanciaImpressao = Nothing
@@ -684,6 +688,7 @@ ErrorHandler:
                 Call supSMsgBox("Para acessar esta função é necessário que os Tipos de Arquivos estejam cadastrados. Consulte o usuário Administrador do Sistema!", vbExclamation)
                 ' The form is still inside Load, so Unload is posted with BeginInvoke and runs
                 ' after Load returns. Hiding first keeps the empty form off screen.
+                snpTipoArquivo.Close()
                 Me.Hide()
                 Me.BeginInvoke(Sub() VB6Methods.Unload6(Me))
                 Exit Sub
@@ -914,7 +919,7 @@ ErrorHandler:
         End Try
 	End Sub
 	Private Sub msknrpagFinal_Leave() Handles msknrpagFinal.Leave
-		If supValidaCampo(msknrpagInicial) Then
+		If supValidaCampo(msknrpagFinal) Then
 			' An empty or zero start page skips the check. Start 10 with end 5 is rejected; start
 			' 5 with end 5 passes.
 			If Val(msknrpagInicial.Text) <> 0 Then
