@@ -152,11 +152,13 @@ Erro_mskdsAssunto_Leave:
 
         ' Any ParametroSistema row with this area, action type and subject blocks deletion.
         If Not glbSnapShot.EOF Then
+            Call glbSnapShot.Close()
             Call supSMsgBox("Exclusão não permitida. O assunto está sendo utilizado na funcionalidade Customização do Sistema.", vbExclamation + vbOKOnly)
             Call supVoltaCampo(sbbButtonBar)
             Screen6.MousePointer = vbDefault
             Exit Sub
         End If
+        Call glbSnapShot.Close()
 
         glbSQL = "Select cdAssunto from Assunto where"
         glbSQL = glbSQL & " cdArea = " & Val(Me.mskcdArea.Text)
@@ -243,6 +245,7 @@ Erro_sbbButtonBar_Exclui:
         strAux2 = ""
 
         If Not supVerificaAutorizacao(sbbButtonBar.Menu, sbbButtonBar.ActiveButton.Name) Then
+            Screen6.MousePointer = vbDefault
             Exit Sub
         End If
 
@@ -531,7 +534,7 @@ Erro_label1:
 
         Me.mskCdAssunto.Text = CStr(snpAssunto("cdassunto").Value)
         Me.mskdsAssunto.Text = CStr(snpAssunto("dsAssunto").Value)
-        Me.mskcdAssuntoSAJ.Text = CStr(snpAssunto("cdAssuntoSAJ").Value)
+        Me.mskcdAssuntoSAJ.Text = If(IsNull(snpAssunto("cdAssuntoSAJ")), "", CStr(snpAssunto("cdAssuntoSAJ").Value))
         ' nmAssuntoSAJ comes from a LEFT JOIN and is Null when the row has no matching TJ subject.
         Me.mskcdAssuntoSAJ.Description = If(IsNull(snpAssunto("nmAssuntoSAJ")), "", CStr(snpAssunto("nmAssuntoSAJ").Value))
 
@@ -634,10 +637,11 @@ Erro_mskCdArea_leave:
         glbItemSelect = Me.mskcdArea.Text & "@" & Me.mskCdTipoAcao.Text
         Call funConsultaTabela("Assunto")
 
-        If glbItemSelect <> VB6VariantMethods.Null6 Or glbItemSelect <> "" Then
+        If Not String.IsNullOrEmpty(CStr(glbItemSelect)) Then
             Me.mskCdAssunto.Text = CStr(glbItemSelect)
         Else
             Call supVoltaCampo(mskCdAssunto)
+            Screen6.MousePointer = vbDefault
             Exit Sub
         End If
 
