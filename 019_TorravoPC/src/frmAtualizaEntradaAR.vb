@@ -167,10 +167,16 @@ TrataErro:
 		End If
 		
 		' valida se o nome do arquivo existe no diretorio informado
-		If Dir6(mskCaminhoArqImportacao.Text, FileAttribute.Normal) = "" Then
+		Dim locNrErro As Integer
+		Dim locArqEncontrado As String
+		On Error Resume Next
+		locArqEncontrado = Dir6(mskCaminhoArqImportacao.Text, FileAttribute.Normal)
+		locNrErro = Err.Number
+		On Error GoTo TrataErro
+		If locArqEncontrado = "" Then
 			' 68 and 76 are the VB runtime codes for device unavailable and path not found. Any
 			' other empty result is reported as an invalid location.
-			If Err.Number = 68 Or Err.Number = 76 Then
+			If locNrErro = 68 Or locNrErro = 76 Then
 				supSMsgBox("O caminho não está disponível!", vbExclamation)
 			Else
 				supSMsgBox("A Localização indicada é inválida. Tente Novamente!", vbExclamation)
