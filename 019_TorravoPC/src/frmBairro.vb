@@ -27,9 +27,9 @@ Friend Class frmBairro
 
         If Not supConfirmaExclusao() Then Exit Sub
 
-        VisualBasic6_Support.Screen6.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbHourglass
-
         If Not supVerificaAutorizacao(Me.sbbButtonBar.Menu, sbbButtonBar.ActiveButton.Name) Then Exit Sub
+
+        VisualBasic6_Support.Screen6.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbHourglass
 
         ' The record is read again just before deleting, in case another user has already removed
         ' it.
