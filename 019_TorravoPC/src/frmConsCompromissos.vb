@@ -85,6 +85,7 @@ Friend Class frmConsCompromissos
         ' The logged-in user must be linked to a person, or the window closes.
         If snpPessoaUsuario.EOF Then
             supSMsgBox("Para se ter acesso a esta função, é necessário que usuário logado " & ProcuraUsuario(glbCdUsuario) & " esteja vinculado a uma pessoa. Este vínculo pode ser feito através da função ""Arquivos/Parâmetros/Vincula Pessoa x Usuário"".", vbExclamation)
+            snpPessoaUsuario.Close()
             Unload6(Me)
             Exit Sub
         End If
