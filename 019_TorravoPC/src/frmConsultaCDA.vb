@@ -431,7 +431,7 @@ Public Class frmConsultaCDA
 
     Private Sub msknrCertidaoFinal_ButtonClick() Handles msknrCertidaoFinal.ButtonClick
         Try
-            If supCampoPreenchido(Me.mskdtAnoInicial) = False Then Exit Sub
+            If supCampoPreenchido(Me.mskdtAnoFinal) = False Then Exit Sub
 
             Dim consulta As DTOConsulta = Controlador.ConsultaTabela(AnoFinalCertidao, Me.mskCPFCNPJ.Text)
             If consulta IsNot Nothing Then
@@ -773,6 +773,8 @@ Public Class frmConsultaCDA
     End Sub
 
     Private Sub tgrSelecaoCDA_FetchPicture(ByVal Row As Integer, ByVal Col As Short, ByRef ThePicture As System.Drawing.Image) Handles tgrSelecaoCDA.FetchPicture
+        ' The data cursor is moved to the drawn row before its fields are read.
+        Me._gridDataCDA.Dados.Index = Row
         Select Case (Col)
             Case 3
                 ' A Normal row shows the Normal icon only while DATAATUALIZACAO is blank. Image
