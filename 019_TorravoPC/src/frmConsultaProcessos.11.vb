@@ -158,6 +158,7 @@ Partial Friend Class frmConsultaProcessos
                         locTipoPessoa = locTipoPessoa & "#" & lstTipoPessoa.ItemData(locContador)
                     End If
                 Next
+                If locTipoPessoa <> "" Then
                 AdicionarANDouOR(locCondicoes, " AND ")
                 Dim locTipos = Split6(locTipoPessoa, "#", -1, CompareMethod.Binary)
                 ' Because the string starts with "#", element 0 of the split is empty and the
@@ -168,11 +169,16 @@ Partial Friend Class frmConsultaProcessos
                     locCondicoes.Append(String.Format(" OR PessoaProcesso.inTipoPessoa = {0}", locTipos(locContador)))
                 Next
                 locCondicoes.Append(")))")
+                Else
+                locCondicoes.Append("))")
+                End If
             End If
 
             ' This only appends the WHERE clause, so locSentenca must already hold the start of
             ' the query before this call.
-            locSentenca.Append(String.Format(" WHERE {0}", locCondicoes.ToString))
+            If locCondicoes.Length > 0 Then
+                locSentenca.Append(String.Format(" WHERE {0}", locCondicoes.ToString))
+            End If
 
             Return True
 
@@ -328,9 +334,9 @@ TratarErro:
 
         On Error GoTo TratarErro
 
-        Screen6.MousePointer = 11
-
         If GetFocus <> cmdProcessoPosterior.hWnd Then Exit Sub
+
+        Screen6.MousePointer = 11
 
         If snpProcesso.EOF = False Then
             snpProcesso.MoveNext()
