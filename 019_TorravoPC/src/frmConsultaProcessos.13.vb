@@ -240,6 +240,7 @@ TrataErro:
             ' sent to the linking function.
             If locSnpPessoaUsuario.EOF = True Then
                 Call supSMsgBox("Para se ter acesso a esta função, é necessário que usuário logado " & ProcuraUsuario(CStr(glbCdUsuario)) & " esteja vinculado a uma pessoa. Este vínculo pode ser feito através da função ""Arquivos/Parâmetros/Vincula Pessoa x Usuário"".", vbExclamation)
+                locSnpPessoaUsuario.Close()
                 Exit Sub
             End If
             glbSQL = "SELECT * from AgendaCustomizacao WHERE cdPessoa = " & locSnpPessoaUsuario("cdPessoa").Value
@@ -285,6 +286,8 @@ TrataErro:
                 ' when it holds no matching appointment.
                 If snpAgenda.EOF = False Then
                     Call subAbreAgenda(CShort(Row))
+                    locSnpAgendaCustomizacao.Close()
+                    locSnpPessoaUsuario.Close()
 
                 Else
                     ' The join keeps authorization rows where the logged person is the authorized
@@ -327,6 +330,9 @@ TrataErro:
                                 Else
                                     If snpAgenda.EOF = False Then
                                         Call subAbreAgenda(CShort(Row))
+                                        locSnpAgendaAutorizacao.Close()
+                                        locSnpAgendaCustomizacao.Close()
+                                        locSnpPessoaUsuario.Close()
                                         Exit Sub
                                     End If
                                 End If
@@ -337,6 +343,8 @@ TrataErro:
                     End If
 
                     locSnpAgendaAutorizacao.Close()
+                    locSnpAgendaCustomizacao.Close()
+                    locSnpPessoaUsuario.Close()
 
                     ' Reached only when no authorizing owner's agenda contains the appointment,
                     ' including when there are no authorization rows.
