@@ -58,19 +58,19 @@ Partial Class frmConsultaProcessos
             'pesquisado toda observacao que nao e nula ou vazia
             If (cmbPesquisaPalavra.ListIndex = 0) Then
                 If (glbPlataforma = 2) Then
-                    locTmpWhere = "((dsObservacao is not Null)"
+                    locTmpWhere = "(((dsObservacao is not Null)"
                     locTmpWhere = locTmpWhere & locOperador & " (dsTextoFase is not Null)"
                     locTmpWhere = locTmpWhere & locOperador & " (dsObservacaoFase is not Null))"
                     locTmpWhere = locTmpWhere & " OR ((TRIM(CAST(dsObservacao AS VARCHAR)) <> """")"
                     locTmpWhere = locTmpWhere & locOperador & " (TRIM(CAST(dsTextoFase AS VARCHAR)) <> """")"
-                    locTmpWhere = locTmpWhere & locOperador & " (TRIM(dsObservacaoFase) <> """")"
+                    locTmpWhere = locTmpWhere & locOperador & " (TRIM(dsObservacaoFase) <> """"))"
                 ElseIf (glbPlataforma = 3) Then
-                    locTmpWhere = "((UPPER(dsObservacao) is not Null)"
+                    locTmpWhere = "(((UPPER(dsObservacao) is not Null)"
                     locTmpWhere = locTmpWhere & locOperador & " (UPPER(dsTextoFase) is not Null)"
                     locTmpWhere = locTmpWhere & locOperador & " (UPPER(dsObservacaoFase) is not Null))"
                     locTmpWhere = locTmpWhere & "OR ((UPPER(TRIM(dsObservacao)) <> """")"
                     locTmpWhere = locTmpWhere & locOperador & " (UPPER(TRIM(dsTextoFase)) <> """")"
-                    locTmpWhere = locTmpWhere & locOperador & " (UPPER(TRIM(dsObservacaoFase)) <> """")"
+                    locTmpWhere = locTmpWhere & locOperador & " (UPPER(TRIM(dsObservacaoFase)) <> """"))"
                 End If
             Else
                 locTmpWhere = "((" & locCampoBuscar & " is not Null)"
