@@ -386,13 +386,17 @@ TrataErro:
                 Exit Sub
             End If
 
-            If Not funInicializaImpressao() Then Exit Sub
+            If Not funInicializaImpressao() Then
+                snpProcessoConsulta.Close()
+                Exit Sub
+            End If
 
             Do While Not snpProcessoConsulta.EOF
 
                 ' Carrega processo
                 glbSQL = "SELECT * FROM Processo "
                 glbSQL = glbSQL & " WHERE cdprocesso = " & snpProcessoConsulta("cdProcesso").Value
+                If Not locPrimeiraPagina Then snpProcesso.Close()
                 If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpProcesso) Then Exit Sub
 
                 GoTo ImprimeProcessos
@@ -441,8 +445,11 @@ ImprimeProcessos:
                 ' If the case header or the party section fails, the whole report is abandoned at
                 ' Mov_Exit, skipping column sizing and finalization. The later sections return
                 ' nothing, so they cannot stop it.
-                If Not funImprimeProcesso() Then GoTo Mov_Exit
-                If Not funImprimePessoa() Then GoTo Mov_Exit
+                If Not funImprimeProcesso() OrElse Not funImprimePessoa() Then
+                    If chTodos.Value = CheckBoxConstants.vbChecked Then snpProcessoConsulta.Close()
+                    snpProcesso.Close()
+                    GoTo Mov_Exit
+                End If
 
                 subImprimeJuntada(snpProcesso("cdProcesso").Value, locLinha)
                 subImprimeEnderCorrespondencia()
