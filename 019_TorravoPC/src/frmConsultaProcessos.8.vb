@@ -85,6 +85,11 @@ Partial Class frmConsultaProcessos
                     lintSalvaLinha = locLinha
                 End If
 
+                dSomaJuros -= somaDevlTributoOriginal
+                dSomaMulta -= somaDevlJuro
+                dSomaCorrecao -= somaDevlCorrecao
+                dSomaCorrigido -= somaDevlMulta
+
                 ' Besides adding this entry's amounts, this updates lintAnoAntes and
                 ' lintNrCertidaoAntes, which the break test above compares against on the next
                 ' entry.
