@@ -93,6 +93,7 @@ TrataErro:
             ' False.
             Case 1 : Resume
             Case 2 : supLimpaForm(Me)
+                If snpPessoa IsNot Nothing Then snpPessoa.Close()
                 Exit Function
         End Select
 
@@ -108,10 +109,10 @@ TrataErro:
             ' they are rebuilt.
             locCondicoes.Clear()
 
-            If chTodos.Value = VBLibrary.VBRUN.CheckBoxConstants.vbChecked Then
+            If chTodos.Value = VBLibrary.VBRUN.CheckBoxConstants.vbChecked OrElse lstTipoPessoa.ListCount > 0 Then
                 For locContador = 0 To (lstTipoPessoa.ListCount - 1)
-                    ' This branch runs only when chTodos is checked, so every item gets selected.
-                    ' The empty check below can only fire when the list has no items.
+                    ' When chTodos is checked every item gets selected, so the empty check below
+                    ' then fires only when the list has no items.
                     If chTodos.Value = VBLibrary.VBRUN.CheckBoxConstants.vbChecked Then
                         lstTipoPessoa.Selected(locContador) = True
                     End If
