@@ -198,6 +198,9 @@ L0:
 
                     End If
                 Else
+                    ' fecha a tabela de banco de dados
+                    snpPessoa.Close()
+
                     ' CPF não encontrado apresenta a mensagem abaixo.
                     supSMsgBox("CPF/CNPJ não encontrado!", vbExclamation + vbOKOnly)
 
@@ -261,6 +264,9 @@ L0:
             lstTipoPessoa.ItemData(lstTipoPessoa.NewIndex) = snpTabela("inTipoPessoa").Value
             snpTabela.MoveNext()
         Loop
+
+        ' fecha a tabela de banco de dados
+        snpTabela.Close()
     End Sub
 
     Private Sub mskCdTipoAcao_ClickButton() Handles mskCdTipoAcao.ButtonClick
