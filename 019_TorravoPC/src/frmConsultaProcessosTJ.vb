@@ -224,7 +224,7 @@ Public Class frmConsultaProcessosTJ
                 If Not supCampoPreenchido(mskcdProcessoFinal) Then
                     Return False
                 End If
-                If mskCdProcessoIni.Text > mskcdProcessoFinal.Text Then
+                If CInt(mskCdProcessoIni.Text) > CInt(mskcdProcessoFinal.Text) Then
                     supSMsgBox("Código do Processo Inicial maior que Código do Processo Final.", vbExclamation)
                     Return False
                 End If
@@ -401,7 +401,7 @@ Public Class frmConsultaProcessosTJ
             Try
                 _DadosGerais(UBound6(_DadosGerais, 1)).dsConteudo = String.Format("{0} - {1}", .Item.codigoAssunto, If(IsNothing6(.Item.descricao), "", .Item.descricao))
             Catch ex As Exception
-                _DadosGerais(UBound6(_DadosGerais, 1)).dsConteudo = String.Format("{0} - {1}", .Item.ToString(), BuscaOutrosParametros(oParametros, "DESC_ASSUNTO"))
+                _DadosGerais(UBound6(_DadosGerais, 1)).dsConteudo = String.Format("{0} - {1}", If(oCabecalho.assunto.Any(Function(x) x.principal), .Item.ToString(), ""), BuscaOutrosParametros(oParametros, "DESC_ASSUNTO"))
             End Try
         End With
 
@@ -912,9 +912,9 @@ Public Class frmConsultaProcessosTJ
 
         _fileName = Space(250)
 
-        ' There is one temporary file per user code. For example, user 42 gives "<app
-        ' path>\Temp00042Anexo.pdf".
-        sFileName = App6.Path & "\Temp" & Format6(LannoLia.modTALMERIA.glbCdUsuario, "00000", 0, 0) & "Anexo." & sExtensao
+        ' There is one temporary file per user code and document. For example, user 42 and
+        ' document 7 give "<app path>\Temp00042Anexo.7.pdf", still matched by the "Anexo.*" clean-ups.
+        sFileName = App6.Path & "\Temp" & Format6(LannoLia.modTALMERIA.glbCdUsuario, "00000", 0, 0) & "Anexo." & CStr(inNroDocumento) & "." & sExtensao
         sNomeArquivoCorrente = FreeFile6(0)
         ' Opening for output and closing at once creates the file, or empties an existing one,
         ' before the content is written.
@@ -946,7 +946,7 @@ Public Class frmConsultaProcessosTJ
     Private Function BuscaOutrosParametros(ByVal inParametros As WebServiceTJE.tipoParametro(), ByVal inNome As String) As String
         ' A Nothing parameter list gives an empty string.
         If Not IsNothing6(inParametros) Then
-            Return (From x In inParametros Where x.nome.Equals(inNome)).FirstOrDefault.valor
+            Return If((From x In inParametros Where x.nome.Equals(inNome) Select x.valor).FirstOrDefault, "")
         Else
             Return ""
         End If
@@ -1104,9 +1104,8 @@ Public Class frmConsultaProcessosTJ
                     Dim colValores As String() = _DadosGerais(Row - 1).dsConteudo.Split(";"c)
                     For Each sValor As String In colValores
                         subVisualizaPDF(_NrDistribuicao, _DtReferencia, sValor)
-                        ' Every document is written to the same per-user file, so each opening
-                        ' replaces the file of the previous one. The 1.5 second pause separates
-                        ' consecutive openings.
+                        ' Each document is written to its own per-user file. The 1.5 second
+                        ' pause separates consecutive openings.
                         Threading.Thread.Sleep(1500)
                     Next
 
@@ -1244,7 +1243,7 @@ Public Class frmConsultaProcessosTJ
                     trgRelacao.ColumnText(1) = _dtoProcessos(Row).Codigo
                     trgRelacao.ColumnText(2) = _dtoProcessos(Row).NrDistribuicao
                     ' The third column shows the last person flagged Principal.
-                    trgRelacao.ColumnText(3) = _dtoProcessos(Row).Pessoas.LastOrDefault(Function(x) x.Principal).Nome
+                    trgRelacao.ColumnText(3) = If(_dtoProcessos(Row).Pessoas.Where(Function(x) x.Principal).Select(Function(x) x.Nome).LastOrDefault, "")
             End Select
         Catch ex As Exception
             Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
@@ -1263,7 +1262,7 @@ Public Class frmConsultaProcessosTJ
             Case 2
                 Value = NumeroDistribuicao(If(IsNothing6(_dtoProcessos(Row).NrDistribuicao), "", _dtoProcessos(Row).NrDistribuicao))
             Case 3
-                Value = _dtoProcessos(Row).Pessoas.LastOrDefault(Function(x) x.Principal).Nome
+                Value = If(_dtoProcessos(Row).Pessoas.Where(Function(x) x.Principal).Select(Function(x) x.Nome).LastOrDefault, "")
         End Select
     End Sub
     Private Sub trgRelacao_RowDelete(ByVal Row As Integer) Handles trgRelacao.RowDelete
