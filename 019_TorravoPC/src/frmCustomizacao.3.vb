@@ -589,7 +589,7 @@ TrataErro:
     End Sub
 
     Private Sub txtServidorIntegracaoAR_Leave(sender As Object, e As EventArgs) Handles txtServidorIntegracaoAR.Leave
-        If Not Me.txtServidorIntegracaoAR.Text.StartsWith("http://") Then
+        If Me.txtServidorIntegracaoAR.Text <> "" AndAlso Not Me.txtServidorIntegracaoAR.Text.StartsWith("http://") Then
             Me.txtServidorIntegracaoAR.Text = String.Format("http://{0}", Me.txtServidorIntegracaoAR.Text)
         End If
     End Sub
