@@ -70,12 +70,12 @@ Partial Friend Class frmCustomizacao
                 End With
                 SnapShot.MoveNext()
             Loop
-            SnapShot.Close()
             ' L is a Short, so more than 32767 rows overflow and go to TrataErro.
             trgFormulario.Rows = L
             trgFormulario.Refresh(0)
             trgFormulario.Enabled = True
         End If
+        SnapShot.Close()
 
         Exit Sub
 
@@ -91,6 +91,7 @@ TrataErro:
             Case 2
                 zzzLimpaForm()
         End Select
+        If Not SnapShot Is Nothing Then SnapShot.Close()
 
     End Sub
 
@@ -103,7 +104,7 @@ TrataErro:
 
         SQL = ""
 
-        If Val(trgFormulario.Rows) < 1 Then
+        If Val(trgCodigoProcessoSP.Rows) < 1 Then
             ReDim locCodigoProcesso(1)
             trgCodigoProcessoSP.Rows = 1
             trgCodigoProcessoSP.Refresh(0)
@@ -126,12 +127,12 @@ TrataErro:
                 End With
                 SnapShot.MoveNext()
             Loop
-            SnapShot.Close()
             ' Rows gets the number of years returned, at most 5.
             trgCodigoProcessoSP.Rows = L
             trgCodigoProcessoSP.Refresh(0)
             trgCodigoProcessoSP.Enabled = True
         End If
+        SnapShot.Close()
 
         Exit Sub
 
@@ -143,6 +144,7 @@ TrataErro:
             Case 2
                 zzzLimpaForm()
         End Select
+        If Not SnapShot Is Nothing Then SnapShot.Close()
 
     End Sub
 
