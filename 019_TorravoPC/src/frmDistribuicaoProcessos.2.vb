@@ -436,10 +436,12 @@ InclusaoSimulacao_Error:
                         Exit Sub
                     End If
                     If snrPessoaCreditoCausa.EOF = True Then
+                        snrPessoaCreditoCausa.Close()
                         Call supSMsgBox("Pessoa não cadastrada como Procurador!", vbExclamation)
                         Cancel = True
                         Exit Sub
                     End If
+                    snrPessoaCreditoCausa.Close()
                     ' The same attorney may appear only once in the simulation. The row being
                     ' edited is skipped, so confirming its own code again is accepted.
                     For locContador = 1 To VB6ArrayMethods.UBound6(locSimulacao, 1)
