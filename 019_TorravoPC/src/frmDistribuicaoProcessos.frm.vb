@@ -66,7 +66,7 @@ Partial Class frmDistribuicaoProcessos
                 locSomaValores = locSomaValores + locProcessosSelecionados(locContador).vlCausa
 
                 'Menor Valor
-                If varMenorValor <> 0 Then
+                If varContador > 1 Then
                     If locProcessosSelecionados(locContador).vlCausa < varMenorValor Then
                         varMenorValor = locProcessosSelecionados(locContador).vlCausa
                     End If
@@ -201,6 +201,7 @@ Partial Class frmDistribuicaoProcessos
 
             supSMsgBox("Não existem Advogados cadastrados como Procuradores!", MsgBoxStyle.Exclamation)
             cmdSimulacao.Enabled = False
+            snpAdvogado.Close()
             Exit Function
 
         End If
@@ -265,6 +266,8 @@ SaidaErr:
             ' with no matching PessoaProcesso row keep the attorney from the simulation.
             If Not snpPessoaProcesso.EOF Then
 
+                snpPessoaProcesso.Close()
+
                 'Procura Advogado que está com menos processos
                 For varContador = 1 To UBound6(locSimulacao, 1)
 
@@ -309,6 +312,8 @@ SaidaErr:
                 End If
 
             End If
+
+            snpPessoaProcesso.Close()
         Next
 
         Screen6.MousePointer = MousePointerConstants.vbDefault
@@ -501,6 +506,7 @@ SaidaErr:
 
             mskcdProcessoFinal.Text = glbItemSelect
             SendKeys("{TAB}", False)
+            Screen6.MousePointer = MousePointerConstants.vbDefault
 
         Else
 
@@ -575,6 +581,8 @@ SaidaErr:
             mskcdProcessoInicial.Text = glbItemSelect
 
             SendKeys("{TAB}", False)
+
+            Screen6.MousePointer = MousePointerConstants.vbDefault
 
         Else
 
