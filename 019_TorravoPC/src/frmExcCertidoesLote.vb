@@ -141,6 +141,7 @@ Partial Friend Class frmExcCertidoesLote
     Private Sub cmdExclui_Click() Handles cmdExclui.Click
         On Error GoTo TrataErro
         Dim locQtdeCertidoesSelecionads As Integer
+        Dim locTransacaoAberta As Boolean
 
         If Not supPermiteExclusao(Me, False, True) Then
             Exit Sub
@@ -179,9 +180,11 @@ Partial Friend Class frmExcCertidoesLote
         ' The transaction opens before the lock, so a failed lock is undone with the same
         ' rollback.
         supBeginTrans()
+        locTransacaoAberta = True
 
         If Not funBloqueiaQualquerBanco(Nothing, "Certidao") Then
             supRollback()
+            locTransacaoAberta = False
             GoTo Saida
         End If
 
@@ -201,6 +204,7 @@ Partial Friend Class frmExcCertidoesLote
                 ' certidão is left partly deleted.
                 If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, 4, glbPlataforma) > 0 Then
                     supRollback()
+                    locTransacaoAberta = False
                     GoTo TrataErroRow
                 End If
 
@@ -210,6 +214,7 @@ Partial Friend Class frmExcCertidoesLote
                 glbSQL = glbSQL & " AND nrCertidao = " & locCertidao(locContador).nrCertidao
                 If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, 4, glbPlataforma) > 0 Then
                     supRollback()
+                    locTransacaoAberta = False
                     GoTo TrataErroRow
                 End If
 
@@ -219,6 +224,7 @@ Partial Friend Class frmExcCertidoesLote
                 glbSQL = glbSQL & " AND nrCertidao = " & locCertidao(locContador).nrCertidao
                 If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, 4, glbPlataforma) > 0 Then
                     supRollback()
+                    locTransacaoAberta = False
                     GoTo TrataErroRow
                 End If
 
@@ -232,6 +238,8 @@ Partial Friend Class frmExcCertidoesLote
                     ' liberando a certidão importada para importação novamente apagando a mesma do PCCertil
                     locEvento = "Eliminada CDA no PCcetil"
                     If Not funGravaOcorrenciaCertidao(Now, locCertidao(locContador).AnoCertidao, locCertidao(locContador).nrCertidao, 0, 0, "", "", "", 5, locEvento, "M", glbDataBaseODBC) Then
+                        supRollback()
+                        VisualBasic6_Support.Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
                         Exit Sub
                     End If
                 End If
@@ -242,6 +250,7 @@ Partial Friend Class frmExcCertidoesLote
         prgBarra.Refresh()
         ' The commit comes only after every selected certidão has gone through all three deletes.
         supCommitTrans()
+        locTransacaoAberta = False
         VisualBasic6_Support.Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Call supSMsgBox("Certidões excluídas com sucesso!", vbInformation)
 
@@ -260,6 +269,9 @@ TrataErro:
             Case 2 'Para Sair da Rotina
                 supLimpaForm(Me)
         End Select
+        If locTransacaoAberta Then
+            supRollback()
+        End If
         Exit Sub
 
 
@@ -530,10 +542,13 @@ TrataErro:
             If snpCertidao.EOF Then
                 supSMsgBox("Não existem Certidões cadastradas para esta Pessoa!", vbExclamation + vbOKOnly)
                 supVoltaCampo(mskNrCertidaoFinal)
+                snpCertidao.Close()
+                VisualBasic6_Support.Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
                 Exit Sub
             ElseIf snpCertidao.RecordCount = 1 Then
                 mskNrCertidaoFinal.Text = CStr(snpCertidao!nrCertidao.Value)
                 snpCertidao.Close()
+                VisualBasic6_Support.Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
                 Call modRotinas.SendKeys("{TAB}", False)
                 Exit Sub
             Else
@@ -559,6 +574,7 @@ teste:
 
         Else
             supVoltaCampo(mskNrCertidaoFinal)
+            snpCertidao.Close()
         End If
 
 
@@ -598,11 +614,14 @@ TrataErro:
             If snpCertidao.EOF Then
                 supSMsgBox("Não existem Certidões cadastradas para esta Pessoa!", vbExclamation + vbOKOnly)
                 supVoltaCampo(mskNrCertidaoInicial)
+                snpCertidao.Close()
+                VisualBasic6_Support.Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
                 Exit Sub
 
             ElseIf snpCertidao.RecordCount = 1 Then
                 mskNrCertidaoInicial.Text = CStr(snpCertidao!nrCertidao.Value)
                 snpCertidao.Close()
+                VisualBasic6_Support.Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
                 Call modRotinas.SendKeys("{TAB}", False)
                 Exit Sub
             Else
@@ -629,6 +648,7 @@ teste:
 
         Else
             supVoltaCampo(mskNrCertidaoInicial)
+            snpCertidao.Close()
 
         End If
 
@@ -721,6 +741,16 @@ TrataErro:
         'DEFAULT
         funMontaSQLCertidao = False
 
+        If mskNrCertidaoInicial.Text <> "" And mskNrCertidaoFinal.Text = "" Then
+            ' 9999999 is the largest value the seven-digit mask allows, so an open-ended range
+            ' reaches every number.
+            mskNrCertidaoFinal.Text = 9999999
+        End If
+        If mskdtCertidaoInicial.Text <> "" And mskdtCertidaoFinal.Text = "" Then
+            ' An open-ended date range stops at today.
+            mskdtCertidaoFinal.Text = Format6(Now, "dd/mm/yyyy", 0, 0)
+        End If
+
         'verifica argumentos
         If CDbl(Val(mskNrCertidaoInicial.Text)) > CDbl(Val(mskNrCertidaoFinal.Text)) Then
             supSMsgBox("Número da Certidão Inicial não pode ser maior que o número da Certidão Final!", vbExclamation + vbOKOnly)
@@ -750,15 +780,6 @@ TrataErro:
             Exit Function
         End If
 
-        If mskNrCertidaoInicial.Text <> "" And mskNrCertidaoFinal.Text = "" Then
-            ' 9999999 is the largest value the seven-digit mask allows, so an open-ended range
-            ' reaches every number.
-            mskNrCertidaoFinal.Text = 9999999
-        End If
-        If mskdtCertidaoInicial.Text <> "" And mskdtCertidaoFinal.Text = "" Then
-            ' An open-ended date range stops at today.
-            mskdtCertidaoFinal.Text = Format6(Now, "dd/mm/yyyy", 0, 0)
-        End If
         VisualBasic6_Support.Screen6.MousePointer = VBRUN.MousePointerConstants.vbHourglass
 
         glbSQL = "SELECT Sum (TributoDebito.vlTributo) AS SomaDevlTributo, "
