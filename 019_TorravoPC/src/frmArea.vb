@@ -119,7 +119,10 @@ TrataErro:
             Exit Sub
         End If
 
-        If Not supVerificaAutorizacao(Me.sbbButtonBar.Menu, Me.sbbButtonBar.ActiveButton.Name) Then Exit Sub
+        If Not supVerificaAutorizacao(Me.sbbButtonBar.Menu, Me.sbbButtonBar.ActiveButton.Name) Then
+            Screen6.MousePointer = MousePointerConstants.vbDefault
+            Exit Sub
+        End If
 
         ' The audit log entry and the delete share this transaction, so either both are kept or
         ' both are rolled back.

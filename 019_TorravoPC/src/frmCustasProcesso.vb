@@ -225,6 +225,7 @@ error_Renamed:
 
         locMSG = ""
         If Not supVerificaAutorizacao(CObj(sbbButtonBar.Menu), sbbButtonBar.ActiveButton.Name) Then
+            Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
             Exit Sub
         End If
         Dim seqcustas As Short

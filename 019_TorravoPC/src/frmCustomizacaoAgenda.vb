@@ -248,6 +248,7 @@ Trata_Erro:
         locMensagemCritica = ""
 
         If supVerificaAutorizacao(sbbButtonBar.Menu, sbbButtonBar.ActiveButton.Name) = False Then
+            Screen6.MousePointer = MousePointerConstants.vbDefault
             Exit Sub
         End If
 

@@ -66,6 +66,7 @@ Friend Class frmLogradouro
         'Verifica Autorizacao
         If Not supVerificaAutorizacao(sbbButtonBar.Menu,
                                              sbbButtonBar.ActiveButton.Name) Then
+            Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
             Exit Sub
         End If
 

@@ -45,7 +45,10 @@ Trata_Erro:
         If Not supPermiteExclusao(Me, False, True) Then Exit Sub
         If Not supConfirmaExclusao() Then Exit Sub
         Screen6.MousePointer = MousePointerConstants.vbHourglass
-        If Not supVerificaAutorizacao(sbbButtonBar.Menu, sbbButtonBar.ActiveButton.Name) Then Exit Sub
+        If Not supVerificaAutorizacao(sbbButtonBar.Menu, sbbButtonBar.ActiveButton.Name) Then
+            Screen6.MousePointer = MousePointerConstants.vbDefault
+            Exit Sub
+        End If
 
         supBeginTrans()
         glbSQL = "Select * from Municipio where cdMunicipio = " & Val(mskcdMunicipio.Text)
@@ -101,7 +104,10 @@ Trata_Erro:
         Screen6.MousePointer = MousePointerConstants.vbHourglass
 
         strmsgerro = ""
-        If Not supVerificaAutorizacao(sbbButtonBar.Menu, sbbButtonBar.ActiveButton.Name) Then Exit Sub
+        If Not supVerificaAutorizacao(sbbButtonBar.Menu, sbbButtonBar.ActiveButton.Name) Then
+            Screen6.MousePointer = MousePointerConstants.vbDefault
+            Exit Sub
+        End If
 
         supBeginTrans()
         ' If this call fails, the transaction is rolled back and the form cleared without saving

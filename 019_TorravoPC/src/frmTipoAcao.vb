@@ -102,6 +102,7 @@ Trata_Erro:
 
         'checa se tem autorização para exclusão
         If Not supVerificaAutorizacao(sbbButtonBar.Menu, sbbButtonBar.ActiveButton.Name) Then
+            VisualBasic6_Support.Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
             Exit Sub
         End If
 
@@ -167,7 +168,10 @@ Trata_Erro:
         VisualBasic6_Support.Screen6.MousePointer = VBRUN.MousePointerConstants.vbHourglass
         locMsg = ""
 
-        If Not supVerificaAutorizacao(sbbButtonBar.Menu, sbbButtonBar.ActiveButton.Name) Then Exit Sub
+        If Not supVerificaAutorizacao(sbbButtonBar.Menu, sbbButtonBar.ActiveButton.Name) Then
+            VisualBasic6_Support.Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
+            Exit Sub
+        End If
         'Inicio de Transação
         supBeginTrans()
 

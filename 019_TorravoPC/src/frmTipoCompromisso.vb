@@ -200,7 +200,10 @@ Trata_Erro:
 
         locMsgNovoCodigoUsuario = ""
 
-        If Not supVerificaAutorizacao(sbbButtonBar.Menu, sbbButtonBar.ActiveButton.Name) Then Exit Sub
+        If Not supVerificaAutorizacao(sbbButtonBar.Menu, sbbButtonBar.ActiveButton.Name) Then
+            VisualBasic6_Support.Screen6.MousePointer = 0
+            Exit Sub
+        End If
 
         supBeginTrans()
 

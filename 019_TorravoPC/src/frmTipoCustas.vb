@@ -122,7 +122,10 @@ L1:
         '-----------------------
         'Verifica autorizacao
         '-----------------------
-        If Not supVerificaAutorizacao(sbbButtonBar.Menu, sbbButtonBar.ActiveButton.Name) Then Exit Sub
+        If Not supVerificaAutorizacao(sbbButtonBar.Menu, sbbButtonBar.ActiveButton.Name) Then
+            Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
+            Exit Sub
+        End If
 
         Call supBeginTrans()
 

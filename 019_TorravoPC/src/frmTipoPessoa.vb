@@ -23,7 +23,10 @@ Friend Class frmTipoPessoa
         If Not supPermiteExclusao(Me, False, True) OrElse Not supConfirmaExclusao() Then Exit Sub
 
         Screen6.MousePointer = 11
-        If Not supVerificaAutorizacao(sbbButtonBar.Menu, sbbButtonBar.ActiveButton.Name) Then Exit Sub
+        If Not supVerificaAutorizacao(sbbButtonBar.Menu, sbbButtonBar.ActiveButton.Name) Then
+            Screen6.MousePointer = 0
+            Exit Sub
+        End If
         supBeginTrans()
 
         glbSQL = "Select * from TipoPessoa where intipoPessoa=" & mskinTipoPessoa.Text

@@ -30,7 +30,10 @@ Friend Class frmTipoPrefixoPasta
         Screen6.MousePointer = vbHourglass
 
         'Checar autorização do usuário:
-        If Not supVerificaAutorizacao(sbbButtonBar.Menu, sbbButtonBar.ActiveButton.Name) Then Exit Sub
+        If Not supVerificaAutorizacao(sbbButtonBar.Menu, sbbButtonBar.ActiveButton.Name) Then
+            Screen6.MousePointer = vbDefault
+            Exit Sub
+        End If
 
         'Inicia Transação de Banco:
         supBeginTrans()

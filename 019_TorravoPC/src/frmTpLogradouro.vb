@@ -66,6 +66,7 @@ TrataErro:
 
         '** Verifica se usuário tem Autorização para Realizar a Opção
         If Not supVerificaAutorizacao(sbbButtonBar.Menu, sbbButtonBar.ActiveButton.Name) Then
+            Screen6.MousePointer = 0
             Exit Sub
         End If
 

@@ -36,6 +36,7 @@ Friend Class frmUnidadeFederacao
         Screen6.MousePointer = MousePointerConstants.vbHourglass
 
         If Not supVerificaAutorizacao(sbbButtonBar.Menu, sbbButtonBar.ActiveButton.Name) Then
+            Screen6.MousePointer = MousePointerConstants.vbDefault
             Exit Sub
         End If
 
@@ -130,6 +131,7 @@ trata_erro:
         Screen6.MousePointer = MousePointerConstants.vbHourglass
 
         If Not supVerificaAutorizacao(sbbButtonBar.Menu, sbbButtonBar.ActiveButton.Name) Then
+            Screen6.MousePointer = MousePointerConstants.vbDefault
             Exit Sub
         End If
 

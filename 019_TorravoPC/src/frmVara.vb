@@ -355,6 +355,7 @@ IncluiNovaLinha_Error:
         End If
         Screen6.MousePointer = VBRUN.MousePointerConstants.vbHourglass
         If Not supVerificaAutorizacao(sbbButtonBar.Menu, sbbButtonBar.ActiveButton.Name) Then
+            Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
             Exit Sub
         End If
         ' An empty ProcuraVara result is taken to mean the record was deleted elsewhere after it
@@ -448,6 +449,7 @@ sbbButtonBar_Exclui_Error:
         End If
 
         If Not supVerificaAutorizacao(sbbButtonBar.Menu, sbbButtonBar.ActiveButton.Name) Then
+            Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
             Exit Sub
         End If
       
