@@ -494,7 +494,7 @@ Trata_Erro:
 
         If supValidaCampo(mskdtInicio) = True Then
 
-            If mskDtInicio.Text = "" Then
+            If mskDtInicio.Text <> "" Then
 
                 If VB6Methods.Format6(mskdtInicio.Text, "yyyy/mm/dd", 0, 0) > VB6Methods.Format6(Now, "yyyy/mm/dd", 0, 0) Then
 
@@ -504,7 +504,7 @@ Trata_Erro:
 
                 End If
 
-                If VB6Methods.Format6(mskdtInicio.Text, "yyyy/mm/dd", 0, 0) > VB6Methods.Format6(mskdtFim.Text, "yyyy/mm/dd", 0, 0) Then
+                If mskdtFim.Text <> "" AndAlso VB6Methods.Format6(mskdtInicio.Text, "yyyy/mm/dd", 0, 0) > VB6Methods.Format6(mskdtFim.Text, "yyyy/mm/dd", 0, 0) Then
 
                     Call supSMsgBox("Data inicial maior que data final " & mskdtFim.Text & "!", vbExclamation)
                     Call supVoltaCampo(mskdtFim)
