@@ -357,6 +357,7 @@ Trata_Erro:
 			mskCdArea.Text = CStr(TalmeRia.glbItemSelect)
 		Else
 			TalmeRia.supVoltaCampo((mskCdArea))
+			VisualBasic6_Support.Screen6.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
 			Exit Sub
 		End If
 
@@ -627,14 +628,14 @@ Trata_Erro:
 			
 			If TalmeRia.supValidaCampo(mskDtInicio) Then
 				
-				If mskDtInicio.Text = "" Then
+				If mskDtInicio.Text <> "" Then
 					If VBLibrary.VB6Methods.Format6(mskDtInicio.Text, "yyyy/mm/dd", 0, 0) > VBLibrary.VB6Methods.Format6(VB.Now, "yyyy/mm/dd", 0, 0) Then
 						TalmeRia.supSMsgBox("Data maior que data corrente!", vbExclamation)
 						TalmeRia.supVoltaCampo((mskDtInicio))
 						Exit Sub
 					End If
 					
-					If VBLibrary.VB6Methods.Format6(mskDtInicio.Text, "yyyy/mm/dd", 0, 0) > VBLibrary.VB6Methods.Format6(mskDtFim.Text, "yyyy/mm/dd", 0, 0) Then
+					If mskDtFim.Text <> "" And VBLibrary.VB6Methods.Format6(mskDtInicio.Text, "yyyy/mm/dd", 0, 0) > VBLibrary.VB6Methods.Format6(mskDtFim.Text, "yyyy/mm/dd", 0, 0) Then
                         TalmeRia.supSMsgBox("Data inicial maior que data final " & mskDtFim.Text & "!", vbExclamation)
                         TalmeRia.supVoltaCampo((mskDtFim))
 					End If
