@@ -101,9 +101,10 @@ Partial Friend Class frmGSucumbPrevXRealizada
 
         ' Closes the recordset and resets the pointer itself, because this path exits without
         ' passing through TrataErro.
-        If rdoGrafico.EOF Then
+        If rdoGrafico.EOF OrElse (VB6VariantMethods.IsNull6(rdoGrafico("SomaDeVLSUCUMBENCIACALCULADO").Value) AndAlso VB6VariantMethods.IsNull6(rdoGrafico("SomaDeVLSUCUMBENCIARECEBIDO").Value)) Then
             supSMsgBox("Não há dados suficientes para a composição do gráfico neste período!", vbExclamation)
             rdoGrafico.Close()
+            rdoGrafico = Nothing
             Screen6.MousePointer = 0
             supVoltaCampo(mskdtInicio)
             Exit Sub
@@ -119,6 +120,7 @@ Partial Friend Class frmGSucumbPrevXRealizada
         xxxGrafico.AdicionaItemMetodoAntigo(String.Format("@SUCUMBÊMCIA CALCULADA@ {0}", Val(rdoGrafico("SomaDeVLSUCUMBENCIACALCULADO").Value)))
         xxxGrafico.AdicionaItemMetodoAntigo(String.Format("@SUCUMBÊMCIA RECEBIDA@ {0}", Val(rdoGrafico("SomaDeVLSUCUMBENCIARECEBIDO").Value)))
         rdoGrafico.Close()
+        rdoGrafico = Nothing
 
         ' The fields are cleared before the chart opens, so the next report starts from an empty
         ' form.
@@ -141,6 +143,7 @@ TrataErro:
             Case 2
                 supLimpaForm(Me)
         End Select
+        If rdoGrafico IsNot Nothing Then rdoGrafico.Close()
 
     End Sub
 
@@ -259,6 +262,7 @@ TrataErro:
 
         Call funConsultaTabela("Area")
         If String.IsNullOrWhiteSpace(CStr(glbItemSelect)) Then
+            Screen6.MousePointer = 0
             supVoltaCampo(mskcdArea)
             Exit Sub
         End If
@@ -354,6 +358,7 @@ TrataErro:
         If glbItemSelect <> VB6VariantMethods.Null6 OrElse glbItemSelect <> "" Then
             mskcdAssunto.Text = CStr(glbItemSelect)
         Else
+            Screen6.MousePointer = 0
             supVoltaCampo(mskcdAssunto)
             Exit Sub
         End If
