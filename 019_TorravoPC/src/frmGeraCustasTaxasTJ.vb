@@ -74,6 +74,11 @@ label:
             If Not snpLoginTJ.EOF Then
                 locLoginTJ = snpLoginTJ("nmLogin").Value
                 locSenhaTJ = snpLoginTJ("nmSenha").Value
+                If snpMunicipioTJ.EOF Then
+                    snpLoginTJ.Close()
+                    snpMunicipioTJ.Close()
+                    GoTo label
+                End If
                 intCodMunicipio = snpMunicipioTJ("cdMunicipioTJ").Value
             Else
                 VB6Methods.Unload6(Me)
