@@ -35,9 +35,9 @@ Friend Class frmGeraMovArrecadacao
 			' "C:\App\PCAR0007.txt".
 			mskCaminhoArqGeracao.Text = App6.Path & If(Microsoft.VisualBasic.Right(App6.Path, 1) = "\", "", "\") & "PCAR" & Format6(locSequencia, "0000", 0, 0) & ".txt"
 			
-			' This replaces the Exporta state set from the EOF test above, so the final state
-			' depends only on supPermiteGravacao.
-			sbbButtonBar.ButtonEnabled("Exporta") = supPermiteGravacao(Me, False, False)
+			' This keeps the Exporta state set from the EOF test above and also requires
+			' supPermiteGravacao.
+			sbbButtonBar.ButtonEnabled("Exporta") = mskCaminhoArqGeracao.Enabled AndAlso supPermiteGravacao(Me, False, False)
 			
 		Else
 			' When the query fails, the field and buttons keep their previous state.
