@@ -53,6 +53,8 @@ Partial Friend Class frmGeracaoProcLote
 							Else
 								SendKeys("{HOME}", False)
 								Cancel = True
+								snpPessoa.Close()
+								Exit Sub
 							End If
 						Else
 							locProcesso_PessoaOutras(Row).cdPessoa = snpPessoa("cdPessoa").Value
