@@ -234,7 +234,7 @@ LocalErr:
 		' The array is 1-based and slot 0 is never filled, so UBound equals the number of
 		' certificates. Example: rows (year 1, no. 5), (1, 5), (1, 7) give locCertidao(1) with the
 		' first two rows summed, locCertidao(2) with the third, and 2 grid rows.
-		ReDim Preserve locCertidao(1)
+		ReDim locCertidao(1)
 		locContador = 1
 		Do While Not snpCertidao.EOF
 			If Not locPrimeiraCertidao Then
@@ -289,6 +289,19 @@ LocalErr:
 		If optAgrupaCertidoes(1).Value AndAlso locContadorCertidao > 1 Then
 			locCertidao(locContador).inbloqueada = True
 			locCertidaoBloqueada = True
+		End If
+		' With option 1 the rows come by cadastro, so a certificate of several cadastros may stand
+		' as separate entries: each of them is blocked too.
+		If optAgrupaCertidoes(1).Value Then
+			For locI As Integer = 1 To VB6ArrayMethods.UBound6(locCertidao, 1)
+				For locJ As Integer = locI + 1 To VB6ArrayMethods.UBound6(locCertidao, 1)
+					If locCertidao(locI).AnoCertidao = locCertidao(locJ).AnoCertidao AndAlso locCertidao(locI).nrCertidao = locCertidao(locJ).nrCertidao Then
+						locCertidao(locI).inbloqueada = True
+						locCertidao(locJ).inbloqueada = True
+						locCertidaoBloqueada = True
+					End If
+				Next
+			Next
 		End If
 		trgCertidao.Rows = VB6ArrayMethods.UBound6(locCertidao, 1)
 
@@ -438,6 +451,7 @@ text1:
 			lblAssunto.Caption = modPCPROJET.ProcuraAssunto(mskArea.Text, mskTipoAcao.Text, mskAssunto.Text)
 		Else
 			Call supSMsgBox("O sistema não está Customizado!", CSng(vbOKOnly + vbExclamation))
+			snpParametroSistema.Close()
 			Exit Sub
 		End If
 
