@@ -219,8 +219,8 @@ TrataErro:
         End If
         Dim wSucumbencia As Double
         wSucumbencia = 0
-        ' A Null percentage gives a fee of 0.
-        If Not IsNull(wRecordset("pcSucumbencia")) Then wSucumbencia = VBLibrary.VB6Methods.Round6(((PVALORCERTIDAO * wRecordset("pcSucumbencia").Value) / 100), 2)
+        ' A missing row or a Null percentage gives a fee of 0.
+        If Not wRecordset.EOF AndAlso Not IsNull(wRecordset("pcSucumbencia")) Then wSucumbencia = VBLibrary.VB6Methods.Round6(((PVALORCERTIDAO * wRecordset("pcSucumbencia").Value) / 100), 2)
         wRecordset.Close()
         funValorSucumbenciaCalculado = wSucumbencia
     End Function
