@@ -449,7 +449,6 @@ Public Class frmGeracaoProcessosEmLote
                         End If
                     End If
 
-                    PessoasProcesso(Row).Codigo = pessoa.Codigo
                     ' The value is replaced with the person code, so a row entered by CPF/CNPJ
                     ' still stores and shows the code.
                     Value = pessoa.Codigo.ToString()
@@ -470,6 +469,7 @@ Public Class frmGeracaoProcessosEmLote
                         End If
                     Next
 
+                    PessoasProcesso(Row).Codigo = pessoa.Codigo
                     PessoasProcesso(Row).DataNascimento = pessoa.DataNascimento
                     PessoasProcesso(Row).CpfCnpj = pessoa.CpfCnpj
                     PessoasProcesso(Row).Email = pessoa.Email
@@ -495,6 +495,7 @@ Public Class frmGeracaoProcessosEmLote
                     If Value = "3" OrElse Value = "4" Then
                         If Not Controlador.VerificaSePessoaEAdvogado(PessoasProcesso(Row).Codigo) Then
                             Call supSMsgBox("Pessoa não pode ser vinculada como Advogado, pois não possui número de OAB!", vbExclamation)
+                            Cancel = True
                             Exit Sub
                         End If
                     End If
@@ -531,9 +532,9 @@ Public Class frmGeracaoProcessosEmLote
                     PessoasProcesso(I - 1) = PessoasProcesso(I)
                 Next
 
-                ReDim Preserve PessoasProcesso(PessoasProcesso.Length - 1)
+                ReDim Preserve PessoasProcesso(PessoasProcesso.Length - 2)
 
-                If PessoasProcesso.Length <= 0 Then
+                If PessoasProcesso.Length <= 1 Then
                     Call IncluiNovaLinhaPessoaOutras()
                 Else
                     trgPessoaOutras.Rows = PessoasProcesso.Length - 1
@@ -750,6 +751,7 @@ Public Class frmGeracaoProcessosEmLote
 
         Dim codigoProcessosAtualizaAR As New StringBuilder()
 
+        Try
         Dim integracaoTgalnovio As IIntegracaoTgalnovioControlador
         integracaoTgalnovio = New IntegracaoTgalnovioControlador()
 
@@ -787,8 +789,10 @@ Public Class frmGeracaoProcessosEmLote
             supSMsgBox("Ocorreu um erro ao atualizar as informações das CDAs no GOVBR AR. Realize o Envio manual das informações pela funcionalidade Consulta Certidão de Dívida Ativa no GOVBR PC e entre em contato com o Suporte Técnico do sistema.", vbCritical)
         End Try
 
+        Finally
         Me.Enabled = True
         VisualBasic6_Support.Screen6.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
+        End Try
 
         supSMsgBox(String.Format("Processos integrados: {0}.{1}Processos com erro: {2}.", totalProcessosIntegrados, System.Environment.NewLine, totalProcessosNaoIntegrados), vbInformation)
 
