@@ -118,6 +118,7 @@ trataerro:
             Case 1 : Resume
             Case 2 : supLimpaForm(Me) : VisualBasic6_Support.Screen6.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
         End Select
+        MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
 
     End Sub
 
