@@ -692,6 +692,7 @@ Public Class frmGeracaoProcessosEmLote
             ' it modally.
             formGeracaoProcessosEmLoteResultado.MdiParent = Nothing
             formGeracaoProcessosEmLoteResultado.ShowDialog()
+            formGeracaoProcessosEmLoteResultado.Dispose()
 
             ' Executa integração com SAJ
             RealizaIntegracaoTJ(retornoProcessos)

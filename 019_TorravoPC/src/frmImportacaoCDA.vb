@@ -384,6 +384,7 @@ Public Class frmImportacaoCDA
             ' Exibe resultado da importação
             Dim frmResultado = New frmImportacaoResultado(certidoesImportadas)
             frmResultado.ShowDialog()
+            frmResultado.Dispose()
 
             ' Seleciona as CDAs que foram importadas com sucesso (sem exceção)
             Dim idsImportado = certidoesImportadas.Where(Function(x) String.IsNullOrWhiteSpace(x.Excecao)).Select(Function(x) x.ID).ToList()

@@ -477,6 +477,7 @@ Partial Class frmImportacaoPeticao
             ' cannot be shown modally.
             formPeticaoDetalhes.MdiParent = Nothing
             formPeticaoDetalhes.ShowDialog()
+            formPeticaoDetalhes.Dispose()
 
             ' The list is reloaded after the dialog closes, so it reflects what was imported.
             SolicitarPeticoes()
@@ -532,6 +533,8 @@ Partial Class frmImportacaoPeticao
                 _gridDataPeticao.Grid.RowIndex = 1
                 Call atualizaTotal()
             Else
+                sbbButtonBar.ButtonEnabled("Importar") = False
+                lblTotalizador.Text = "Quantidade: 0"
                 Call supSMsgBox("Nenhum registro encontrado.", vbExclamation)
             End If
 
