@@ -129,6 +129,7 @@ Public Class frmImportacaoPeticaoDetalhes
             ' The progress control is closed only after the result dialog is dismissed, and the
             ' form closes after that.
             resultado.ShowDialog()
+            resultado.Dispose()
 
             supLimpaForm(Nothing)
             ControleProgresso.Fechar()
