@@ -123,6 +123,7 @@ Class frmImprDoctoFormatado
                         If supFMsgBox("ATENÇÃO: Deseja que uma cópia do documento impresso seja automaticamente anexada a cada um dos respectivos processos?", vbYesNo + vbQuestion, 0) <> vbYes Then
                             funFormataDocumento(glbTipoDocumento, locCdFormulario, locNrSequencia, String.Empty, 0, "N")
                             supLimpaForm(Me)
+                            snpParametroSistema.Close()
                             Exit Sub
                         Else
                             glbContadorNumVias = 1
@@ -766,7 +767,7 @@ funErro:
 
             End If
 
-            snpProcesso.Close()
+            If snpProcesso IsNot Nothing Then snpProcesso.Close()
 
             Screen6.MousePointer = MousePointerConstants.vbDefault
 
@@ -811,16 +812,24 @@ funErro:
 
             ' A failed PDF conversion ends this case without storing it and without adding it to
             ' the not-found list.
-            If modSUFDLIB.supSalvaDocumentoComoPDF(App6.Path & "\DoctosSAJ_PINT" & inExtensaoPetInt, App6.Path & "\DoctosSAJ_PINT.pdf", 0) = False Then Exit Sub
+            If modSUFDLIB.supSalvaDocumentoComoPDF(App6.Path & "\DoctosSAJ_PINT" & inExtensaoPetInt, App6.Path & "\DoctosSAJ_PINT.pdf", 0) = False Then
+                snpProcesso.Close()
+                snpProcesso = Nothing
+                Exit Sub
+            End If
 
             If Not funGravaDocumentoProcesso(inTipoDiversa) Then
                 Screen6.MousePointer = MousePointerConstants.vbDefault
                 supSMsgBox("Ocorreu um erro durante geração da petição.", vbExclamation + vbOKOnly)
                 LimpaForm()
                 snpProcesso.Close()
+                snpProcesso = Nothing
                 Exit Sub
             End If
         End If
+
+        snpProcesso.Close()
+        snpProcesso = Nothing
 
         ' Only cases that the snapshot did not return are reported. Cases that failed while
         ' formatting or storing are not reported here.
@@ -997,14 +1006,18 @@ funErro:
                                 processo = ProcessoControlador.ObterPeloCodigo(Value)
                             End If
                         Catch
-                            ' A lookup exception ends validation without setting Cancel and
+                            ' A lookup exception ends validation with Cancel set and
                             ' without storing anything in locProcessos.
+                            supSMsgBox(supRetornaErroTraduzido(Err, True), 16)
+                            Cancel = True
                             Exit Sub
                         End Try
                         If IsNothing(processo) Then
                             Try
                                 processo = ProcessoControlador.ObterPeloNumeroDeDistribuicao(Value)
                             Catch
+                                supSMsgBox(supRetornaErroTraduzido(Err, True), 16)
+                                Cancel = True
                                 Exit Sub
                             End Try
                         End If
