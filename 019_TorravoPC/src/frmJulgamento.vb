@@ -77,13 +77,13 @@ Friend Class frmJulgamento
 
                 If cmbSituacao.ListIndex = 1 Then
                     Controlador.AtualizaPC(CInt(Val(parcdProcesso)), 0)
-                    Dim parametros = New DTOProcesso() With {.Codigo = CInt(mskProcesso.Text)}
+                    Dim parametros = New DTOProcesso() With {.Codigo = CInt(Val(parcdProcesso))}
                     ControladorProcesso.ExcluirDoAR(parametros)
                     ControladorProcesso.AtualizarDadosPeticionamentoNoAR(parametros)
                 End If
             End If
 
-            glbSqlLog = "INC - JULGAMENTO-cdProcesso:" & mskProcesso.Text
+            glbSqlLog = "INC - JULGAMENTO-cdProcesso:" & parcdProcesso
 
             If cmbJulgamento.ItemData(cmbJulgamento.ListIndex) = 0 Then
                 glbSqlLog = glbSqlLog & " cdJulgamento = Null"
@@ -228,13 +228,18 @@ TrataErro:
                 If Not String.IsNullOrEmpty(CStr(glbItemSelect)) Then
 
                     mskProcesso.Text = Val(CStr(glbItemSelect))
+                    snpProcesso.Close()
+                    glbSQL = "SELECT * FROM Processo WHERE Processo.cdProcesso = " & Val(mskProcesso.Text)
+                    If supCreateRecordset(glbSQL, 0, modTALMERIA.glbDatabase, modSUSQL.glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, modSUSQL.glbPlataforma, snpProcesso) = False Then Exit Sub
                     cmbJulgamento.ListIndex = 0
                     cmbSituacao.ListIndex = 0
                     lblDistribuicao.Caption = ""
 
                     Call mskProcesso_LostFocus_ApresentaDadosForm()
                 Else
+                    snpProcesso.Close()
                     Call supVoltaCampo(mskProcesso)
+                    Exit Sub
                 End If
             Else
 
@@ -259,6 +264,7 @@ TrataErro:
         ' If the joined-case check fails, the screen is reset and focus goes back, so Grava stays
         ' usable only for cases that pass it.
         If Not funVerificaJuntadaProcessos(CInt(mskProcesso.Text)) Then
+            sbbButtonBar.ButtonEnabled("Grava") = False
             cmbJulgamento.ListIndex = 0
             cmbSituacao.ListIndex = 0
             lblDistribuicao.Caption = ""
@@ -301,7 +307,10 @@ TrataErro:
 
         Screen6.MousePointer = vbHourglass
 
-        If supVerificaAutorizacao(sbbButtonBar.Menu, sbbButtonBar.ActiveButton.Name) = False Then Exit Sub
+        If supVerificaAutorizacao(sbbButtonBar.Menu, sbbButtonBar.ActiveButton.Name) = False Then
+            Screen6.MousePointer = vbDefault
+            Exit Sub
+        End If
 
         ' The main case and every annexed case are saved inside one transaction. A failure on any
         ' of them rolls all of them back.
@@ -336,6 +345,7 @@ TrataErro:
 
                 If FunGravaJulgamento(CStr(snpProcessosJuntados("CdProcessoJuntado").Value)) = False Then
                     Call supRollback()
+                    snpProcessosJuntados.Close()
                     GoTo Fim
                 End If
 
