@@ -222,6 +222,7 @@ Erro:
 
                     If Not String.IsNullOrEmpty(CType(glbItemSelect, String)) Then
                         LocIntCdProcesso = CInt(Val(CType(glbItemSelect, String)))
+                        snfProcesso.Close()
                         ' The query runs again by the chosen code, so snfProcesso holds only the
                         ' chosen process when the labels are loaded. The return value is not
                         ' checked.
@@ -870,6 +871,7 @@ Erro:
                         Exit Sub
 
                     Else
+                        snfProcesso.Close()
                         trgProcessosJuntados.ColumnIndex = 3
                         supVoltaCampo(trgProcessosJuntados)
 
@@ -1042,6 +1044,7 @@ Erro:
                             supSMsgBox("O processo juntado não pode ser igual ao processo principal.", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly)
 
                             Cancel = True
+                            snfProcesso.Close()
 
                         Else
 
@@ -1051,10 +1054,11 @@ Erro:
 
                                 If Me.glfContador <> Row Then
 
-                                    If LocIntCdProcesso = CType(glfMtzProcessosJuntados(Me.glfContador).CdProcJuntado, Double) Then
+                                    If LocIntCdProcesso = Val(glfMtzProcessosJuntados(Me.glfContador).CdProcJuntado) Then
 
                                         supSMsgBox("Processo já informado!", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly)
                                         Cancel = True
+                                        snfProcesso.Close()
                                         GoTo Sair
 
                                     End If
@@ -1087,6 +1091,8 @@ Erro:
 
                                 GoTo Sair
                             End If
+
+                            snfProcesso.Close()
                         End If
                     End If
                 End If
