@@ -99,6 +99,7 @@ TrataErro:
 
         Screen6.MousePointer = vbHourglass
         If Not supVerificaAutorizacao(sbbButtonBar.Menu, sbbButtonBar.ActiveButton.Name) Then
+            Screen6.MousePointer = vbDefault
             Exit Sub
         End If
 
