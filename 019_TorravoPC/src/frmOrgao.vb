@@ -237,6 +237,7 @@ On Error GoTo TrataErro
             ' Here lfRegExistente is the error flag filled by funExisteOrgao and funProximoCodigo;
             ' when set, the save is abandoned.
             If lfRegExistente Then
+                Call supRollback()
                 Call supSMsgBox("Ocorreu um problema ao carregar os dados do órgão.", vbCritical)
                 Call supLimpaForm(Me)
                 GoTo FechaObjetos
