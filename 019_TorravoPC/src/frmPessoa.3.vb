@@ -265,6 +265,7 @@ Partial Friend Class frmPessoa
             'Inclui o indicador de juiz
             '---------------------------------------------------------------------------
             glbSQL = glbSQL & ", inJuiz = Null"
+            glbSQL = glbSQL & ", inDeficienteFisico = NULL"
         End If
 
         ' Without this condition the UPDATE would change every row of Pessoa.
