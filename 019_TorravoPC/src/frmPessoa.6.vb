@@ -276,6 +276,7 @@ Trata_Erro:
                         ' not replaced.
                         If supFMsgBox("Este número de Contribuinte Global pertence a pessoa número " & snpPessoa("cdPessoa").Value & "." & Chr(10) & vbCrLf & Chr(13) & "Para consultar a pessoa número " & snpPessoa("cdPessoa").Value & " pressione [Sim]." & Chr(10) & vbCrLf & Chr(13) & "Para continuar na pessoa atual pressione [Não].", 36, 0) <> 6 Then
                             mskContrGlobal.Text = ""
+                            Call snpPessoa.Close()
                             Call supVoltaCampo(mskContrGlobal)
                             Exit Sub
                         End If
@@ -377,6 +378,8 @@ Trata_Erro:
                 glbSQL = glbSQL & "cdMunicipio = " & mskcdMunicipio(Index).Text
                 glbSQL = glbSQL & " AND cdLogradouro = " & mskcdLogradouro(Index).Text
                 glbSQL = glbSQL & " AND nrSegmento = " & msknrSegmento(Index).Text
+            Else
+                Exit Sub
             End If
 
             If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, rsPosLogra) Then Exit Sub
@@ -478,6 +481,7 @@ Trata_Erro:
                     Call supSMsgBox("Existe outra pessoa cadastrada com este número de " & parTipoValor & ". " & Chr(10) & "Pessoa: " & rsCPFCNPJ("cdPessoa").Value & "/" & rsCPFCNPJ("nmPessoa").Value, 48)
                     funCPFCNPJDuplicado = True
                 End If
+                Call rsCPFCNPJ.Close()
             End If
         End If
     End Function
