@@ -21,7 +21,7 @@ Partial Friend Class frmProcesso
             Case 2
                 If Val(Value) = 0 Then
                     supSMsgBox("Número da certidão não informado!", MsgBoxStyle.Exclamation)
-                    locProcesso_Certidao(Row).nrCertidao = CInt(Value)
+                    locProcesso_Certidao(Row).nrCertidao = CInt(Val(Value))
                     Cancel = True
                     Exit Sub
                 Else
@@ -117,8 +117,8 @@ Partial Friend Class frmProcesso
                         locProcesso_Certidao(Row).inOrigemDados = "I"
                     End If
 
-                    ' This runs even when no certificate data was found.
-                    CarregarPessoasDaCertidao(pCDA)
+                    ' This runs only when certificate data was found.
+                    If pCDA IsNot Nothing Then CarregarPessoasDaCertidao(pCDA)
                 End If
 
         End Select
@@ -213,9 +213,9 @@ goTratErro:
       Next
 
       If Not existe Then
-        ' The array grows only when the grid has no rows. With rows present, the author is written
-        ' into the last slot instead of being appended.
-        If trgPessoaClientes.Rows <= 0 Then
+        ' The array grows when the grid has no rows or the last slot already holds a person.
+        ' Otherwise the empty last slot is reused for the author.
+        If (trgPessoaClientes.Rows <= 0) OrElse locProcesso_PessoaClientes(locProcesso_PessoaClientes.Length - 1).cdPessoa <> 0 Then
           ReDim Preserve locProcesso_PessoaClientes(locProcesso_PessoaClientes.Length)
         End If
         With locProcesso_PessoaClientes(locProcesso_PessoaClientes.Length - 1)
@@ -393,7 +393,7 @@ goTratErro:
                 If Val(VB6Methods.Len6(Value)) > 7 Then
 
                     'Verifica se digitou CPF ou código da pessoa
-                    glbSQL = "Select cdPessoa, naPessoa, nrCnpjCpf from Pessoa " & "WHERE cdPessoa = " & If(IsNumeric(Value), Value, "0")
+                    glbSQL = "Select cdPessoa, naPessoa, nrCnpjCpf from Pessoa " & "WHERE nrCnpjCpf = " & If(IsNumeric(Value), Value, "0")
 
                     If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpPessoaCpfCpnj) Then
                         Exit Sub
@@ -413,6 +413,8 @@ goTratErro:
                             Else
                                 SendKeys("{HOME}", False)
                                 Cancel = True
+                                snpPessoaCpfCpnj.Close()
+                                Exit Sub
                             End If
                         Else
                             ' A single match replaces the typed text with the stored cdPessoa, so
