@@ -404,6 +404,7 @@ TrataErro:
                 glbSnapShot.Close()
                 Exit Function
             End If
+            glbSnapShot.Close()
         End If
 
         Return True
