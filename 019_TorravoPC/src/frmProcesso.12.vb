@@ -34,6 +34,7 @@ Partial Friend Class frmProcesso
                             If locProcesso_PessoaOutras(trgPessoaOutras.RowIndex).BloqueiaEdicao Then
                                 If locProcesso_PessoaOutras(trgPessoaOutras.RowIndex).cdPessoa <> Value Then
                                     supMsgBox("Não é possível alterar os dados dos réus de um processo de Execução Fiscal.", MsgBoxStyle.Exclamation, "")
+                                    Cancel = True
                                     Exit Sub
                                 End If
                             End If
@@ -44,8 +45,8 @@ Partial Friend Class frmProcesso
                     ''''''''''''''''''''''''''''''''''''''''''''''''
                     If Val(Len6(Value)) > 7 Then
                         ' Longer entries go through this lookup before being accepted. The query
-                        ' filters on cdPessoa using the numeric value of the entry.
-                        glbSQL = "Select cdPessoa, naPessoa, nrCnpjCpf from Pessoa WHERE cdPessoa = " & Val(Value)
+                        ' filters on nrCnpjCpf using the numeric value of the entry.
+                        glbSQL = "Select cdPessoa, naPessoa, nrCnpjCpf from Pessoa WHERE nrCnpjCpf = " & Val(Value)
                         If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpPessoaCpfCpnj) Then
                             Exit Sub
                         End If
@@ -66,6 +67,8 @@ Partial Friend Class frmProcesso
                                 Else
                                     modRotinas.SendKeys("{HOME}", False)
                                     Cancel = True
+                                    snpPessoaCpfCpnj.Close()
+                                    Exit Sub
                                 End If
                             Else
                                 ' With a single match, the typed entry is replaced by the stored
