@@ -92,12 +92,11 @@ Partial Class frmProcesso
             ' skipped, so it never counts as 60 or over.
             If glfTJETabParteProcesso(llfCtx).PessoaProcesso.Pessoa.inNaturezaJuridica = "F" Then
                 If glfTJETabParteProcesso(llfCtx).PessoaProcesso.Pessoa.dtNascimento <> #12:00:00 AM# Then
-                    ' The person counts as 60 or over when DateDiff6 returns 60 or more against
+                    ' The person counts as 60 or over when the 60th birthday falls on or before
                     ' the server date, not the local clock.
                     llfTJENroMaiorProbabilidade = llfTJENroMaiorProbabilidade _
-                        Or (DateDiff6("YYYY",
-                                     glfTJETabParteProcesso(llfCtx).PessoaProcesso.Pessoa.dtNascimento,
-                                     funRetornaDataServidor()) >= 60)
+                        Or (CDate(glfTJETabParteProcesso(llfCtx).PessoaProcesso.Pessoa.dtNascimento).AddYears(60) <=
+                                     CDate(funRetornaDataServidor()))
                 End If
                 llfTJEBeneficiarioFuncao = llfTJEBeneficiarioFuncao _
                         Or (glfTJETabParteProcesso(llfCtx).PessoaProcesso.Pessoa.inDeficienteFisico)
@@ -118,9 +117,8 @@ Partial Class frmProcesso
             If glfTJETabRepresentanteProcesso(llfCtx).PessoaProcesso.Pessoa.inNaturezaJuridica = "F" Then
                 If glfTJETabRepresentanteProcesso(llfCtx).PessoaProcesso.Pessoa.dtNascimento <> #12:00:00 AM# Then
                     llfTJENroMaiorProbabilidade = llfTJENroMaiorProbabilidade _
-                        Or (DateDiff6("YYYY",
-                                     glfTJETabRepresentanteProcesso(llfCtx).PessoaProcesso.Pessoa.dtNascimento,
-                                     funRetornaDataServidor()) >= 60)
+                        Or (CDate(glfTJETabRepresentanteProcesso(llfCtx).PessoaProcesso.Pessoa.dtNascimento).AddYears(60) <=
+                                     CDate(funRetornaDataServidor()))
                 End If
                 llfTJEBeneficiarioFuncao = llfTJEBeneficiarioFuncao Or (glfTJETabRepresentanteProcesso(llfCtx).PessoaProcesso.Pessoa.inDeficienteFisico)
             End If
