@@ -188,14 +188,14 @@ Partial Friend Class frmProcesso
 											End If
 											' When no grid row matches the stored certificate,
 											' this holds the origin of the last filled row
-											' scanned. That value, not the stored row's origin,
+											' scanned. The stored row's origin, not this value,
 											' decides below whether an unlink occurrence is
 											' written.
 											AnoCertidaoTabela = locProcesso_Certidao(locContador).inOrigemDados
 										Next 
 										
 										If locTemOutrosAnos = False Then
-											If AnoCertidaoTabela = "I" Then
+											If rdoCertidao("inOrigemDados").Value = "I" Then
 												' Marks that this call wrote an occurrence, which
 												' turns off the distribution-change fallback below.
 												locIsTrabalhado = True
@@ -222,6 +222,7 @@ Partial Friend Class frmProcesso
 								rdoCertidao.MoveNext()
 							Loop 
 						End If
+						rdoCertidao.Close()
 						
 						If VB6ArrayMethods.UBound6(locProcesso_Certidao, 1) > 0 Then
 							If locProcesso_Certidao(1).AnoCertidao <> 0 Then
@@ -248,6 +249,7 @@ Partial Friend Class frmProcesso
 											End If
 										End If
 									End If
+									rdoCertidao.Close()
 								Next 
 							End If
 						End If
@@ -390,6 +392,7 @@ TrataErro:
 		Dim rdoAdvogado As VBLibrary.DAORecordset
 		Dim locAutorReu As Boolean
 		Dim locClientes As Boolean
+		Dim locPreenchidas As Short
 		
 		On Error GoTo TrataErro
 		
@@ -399,6 +402,7 @@ TrataErro:
 		' inside these loops may use it. Rows with cdPessoa 0 or less are skipped here as empty.
 		For locContador = 1 To VB6ArrayMethods.UBound6(locProcesso_PessoaOutras, 1)
 			If locProcesso_PessoaOutras(locContador).cdPessoa > 0 Then
+				locPreenchidas = locPreenchidas + 1
 				If locProcesso_PessoaOutras(locContador).dsTipoPessoa = "" Then
 					Call supSMsgBox("Informe o tipo de pessoa!", vbExclamation)
 					Exit Function
@@ -414,8 +418,9 @@ TrataErro:
 			End If
 		Next 
 		
-		If VB6ArrayMethods.UBound6(locProcesso_PessoaOutras, 1) > 0 Then
+		If locPreenchidas > 0 Then
 			For locContador = 1 To VB6ArrayMethods.UBound6(locProcesso_PessoaOutras, 1)
+				If locProcesso_PessoaOutras(locContador).cdPessoa <= 0 Then GoTo PassaValidacao
 				' Counts rows marked "Sim" that have the same inTipoPessoa, the current row
 				' included. The flag must match "Sim" exactly.
 				For locContador2 = 1 To VB6ArrayMethods.UBound6(locProcesso_PessoaOutras, 1)
@@ -503,7 +508,7 @@ PassaValidacao:
 				locAutorReu = False
 			Next 
 		Else
-			' An empty grid fails outright.
+			' A grid with no filled row fails outright.
 			Call supSMsgBox("É obrigatório informar ao menos 1 Autor/Apelante ou 1 Réu/Apelado na grade Outras Pessoas.", vbExclamation)
 			GoTo ValidaPrincipal
 		End If
