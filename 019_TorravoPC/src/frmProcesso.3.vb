@@ -265,7 +265,6 @@ TrataErro:
 
         funIncluirCertidao = False
 
-        If VB6ArrayMethods.UBound6(locProcesso_Certidao, 1) > 0 Then
             glbSQL = "UPDATE Certidao SET "
             glbSQL = glbSQL & " cdProcesso = Null"
             glbSQL = glbSQL & " WHERE "
@@ -275,6 +274,7 @@ TrataErro:
                 Exit Function
             End If
 
+        If VB6ArrayMethods.UBound6(locProcesso_Certidao, 1) > 0 Then
             For locContador = 1 To VB6ArrayMethods.UBound6(locProcesso_Certidao, 1)
                 glbSQL = "UPDATE Certidao SET "
                 glbSQL = glbSQL & " cdProcesso = " & mskcdProcesso.Text
