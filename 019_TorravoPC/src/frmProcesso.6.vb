@@ -171,6 +171,7 @@ trataErro:
 
             glfinExecutandoFormLoad = False
         Catch ex As Exception
+            glfinExecutandoFormLoad = False
             Screen6.MousePointer = vbDefault
             Select Case supVerificaErro(Err)
                 Case vbCancel : supLimpaForm(Me)
