@@ -157,6 +157,7 @@ Trata_Erro:
                 If Not supCreateRecordset("SELECT cdProximoProcesso FROM ParametroSistema", 0,
                              glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpParametroSistema) Then Throw New Exception("Erro ao consultar os parâmetros do sistema.")
 
+                Try
                 ' If ParametroSistema has no row, no range check is made and the code is treated
                 ' as new.
                 If Not snpParametroSistema.EOF Then
@@ -176,7 +177,9 @@ Trata_Erro:
                         Call supVoltaCampo(mskcdProcesso)
                     End If
                 End If
-                snpParametroSistema.Close()
+                Finally
+                    snpParametroSistema.Close()
+                End Try
 
                 'Quando o processo for novo ira ocultar a label situação, e liberar o combo de sit do processo
                 cmbSituacaoProcesso.Visible = True
