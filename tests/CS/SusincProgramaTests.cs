@@ -78,6 +78,17 @@ namespace Tests.CS
         }
 
         [Fact]
+        public void ConfiguraStartsAnEmptyConfigurationWhenTheFileIsCorrupt()
+        {
+            File.WriteAllText(Util.Configuracao, "<?xml version=\"1.0\" encoding=\"utf-8\"?>\r\n<Configuracao><Modo>Admin</Mo");
+            // Read as a new run of the updater reads it (the settings are kept per process).
+            Assert.Equal("", Configuracao.Carregar(true).Usuario);
+
+            Atualizador("/c", "/usuario:adm");
+            Assert.Equal("adm", Configuracao.Carregar(true).Usuario);
+        }
+
+        [Fact]
         public void ConfiguraSchedulesTheSyncAndAnUnreadableHourRemovesIt()
         {
             try
