@@ -12,7 +12,7 @@ Imports Xunit
 ''' 014's controllers as 019's screens call them (ProcessoControlador, CertidaoDividaAtivaControlador), through 018's
 ''' services, on the program's database in the SQL Server replacement (stubs/SqlServer, port in SQLSERVER_STUB_PORT),
 ''' opened as LannoLia's session holds it (glbDataBaseODBC, glbDatabase). The seed holds processo 1; the CDAs of year
-''' 2031 are the test's own and are removed before and after.
+''' 2031 are the test's own and are removed before and after, as are person and municipality 9931.
 ''' </summary>
 Public Class IXRORAControladorTests
     Implements IDisposable
@@ -124,6 +124,55 @@ Public Class IXRORAControladorTests
         Assert.Equal(200.25, vinculada.ValorPrincipal)
         Assert.Equal(50.5, vinculada.ValorMulta)
         Assert.Empty(_host.Mensagens)
+    End Sub
+
+    ''' <summary>The first column of the query's first row, Nothing when NULL.</summary>
+    Private Shared Function Valor(comando As String) As Object
+        Dim registro = modSUSQL.glbDataBaseODBC.OpenRecordset(comando)
+        Try
+            Return If(registro.EOF OrElse modSUSQL.supIsNull(registro(0)), Nothing, registro(0).Value)
+        Finally
+            registro.Close()
+        End Try
+    End Function
+
+    <Fact>
+    Public Sub DevedorJaCadastradoComPisETituloEhAtualizadoPelaCda()
+        ' Bruno Lima was registered before his CDA, with his PIS (11 digits) and voter title (12 digits); the CDA,
+        ' newer, brings his address in a municipality already known.
+        If CInt(Valor("SELECT COUNT(*) FROM UnidadeFederacao WHERE sgUf = 'RJ'")) = 0 Then modSUSQL.glbDataBaseODBC.Execute("INSERT INTO UnidadeFederacao (sgUf, nmUf) VALUES ('RJ', 'Rio de Janeiro')")
+        modSUSQL.glbDataBaseODBC.Execute("INSERT INTO Municipio (cdMunicipio, nmMunicipio, sgUf) VALUES (9931, 'Velvaren 99', 'RJ')")
+        modSUSQL.glbDataBaseODBC.Execute("INSERT INTO Pessoa (cdPessoa, nmPessoa, naPessoa, inNaturezaJuridica, nrCnpjCpf, nrPis, nrTituloEleitoral, dtUltimaAtualizacao) " &
+                                         "VALUES (9931, 'Bruno de Lima', 'Bruno de Lima', 'F', 55566677788, 12345678901, 123456789012, '2030-01-01')")
+        Try
+            Dim xml = DirectCast(New XmlSerializer(GetType(CertidaoDividaAtivaXML)).Deserialize(New StringReader(CDAe)), CertidaoDividaAtivaXML)
+            xml.Dados.Last().PartePassiva.First().Endereco = New EnderecoCDAe With {.Logradouro = "Rua A", .Numero = "10", .Bairro = "Centro", .Cep = "20000000", .Municipio = "Velvaren 99", .Uf = "RJ"}
+            Dim pessoas = New CertidaoDividaAtivaControlador().ObterOuImportarPessoasCDA(New DTOCertidaoDividaAtiva With {.XML = xml, .DataAtualizacao = New Date(2031, 2, 1)})
+
+            ' The debtor is the registered person, renamed as the CDA has it, with the PIS and title kept.
+            Assert.Equal(9931, Assert.Single(pessoas).Codigo)
+            Assert.Equal("Bruno Lima", Valor("SELECT nmPessoa FROM Pessoa WHERE cdPessoa = 9931"))
+            Assert.Equal(12345678901.0, CDbl(Valor("SELECT nrPis FROM Pessoa WHERE cdPessoa = 9931")))
+            Assert.Equal(123456789012.0, CDbl(Valor("SELECT nrTituloEleitoral FROM Pessoa WHERE cdPessoa = 9931")))
+            Assert.Empty(_host.Mensagens)
+        Finally
+            modSUSQL.glbDataBaseODBC.Execute("DELETE FROM Endereco WHERE cdPessoa = 9931")
+            modSUSQL.glbDataBaseODBC.Execute("DELETE FROM Pessoa WHERE cdPessoa = 9931")
+            modSUSQL.glbDataBaseODBC.Execute("DELETE FROM Municipio WHERE cdMunicipio = 9931")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ProximoProcessoVazioRecomecaEmUm()
+        ' With no next process number in ParametroSistema, numbering starts at 1 and 2 is stored as the next.
+        Dim proximo As Object = Valor("SELECT cdProximoProcesso FROM ParametroSistema")
+        modSUSQL.glbDataBaseODBC.Execute("UPDATE ParametroSistema SET cdProximoProcesso = NULL")
+        Try
+            Assert.Equal(1, New IXRORA.Negocio.ParametrosSistemaLegadoServico().ObterProximoNumeroSequencia())
+            Assert.Equal(2, CInt(Valor("SELECT cdProximoProcesso FROM ParametroSistema")))
+        Finally
+            modSUSQL.glbDataBaseODBC.Execute("UPDATE ParametroSistema SET cdProximoProcesso = " & If(proximo Is Nothing, "NULL", CStr(proximo)))
+        End Try
     End Sub
 
     ''' <summary>A one-page PDF of the given size and /Rotate, as the AR's CDA files are read (plain objects).</summary>
