@@ -198,6 +198,7 @@ Public Class TorravoPCManutencoesTests
         Sql("DELETE FROM ProcessosJuntados WHERE cdProcessoPrincipal BETWEEN 9200 AND 9299 OR cdProcessoJuntado BETWEEN 9200 AND 9299")
         Sql("DELETE FROM Agenda WHERE cdPessoa BETWEEN 9200 AND 9299")
         Sql("DELETE FROM AgendaCustomizacao WHERE cdPessoa BETWEEN 9200 AND 9299")
+        Sql("DELETE FROM AgendaAutorizacao WHERE cdPessoaAgenda BETWEEN 9200 AND 9299")
         Sql("DELETE FROM PessoaUsuario WHERE cdPessoa BETWEEN 9200 AND 9299")
         Sql("DELETE FROM TipoArquivo WHERE cdArquivo = 920")
         Sql("DELETE FROM Municipio WHERE cdMunicipio = 9200")
@@ -676,6 +677,13 @@ Public Class TorravoPCManutencoesTests
         Assert.Equal(2, CInt(tela.trgAgenda.Rows))
         Dim lista As Control = grade.Controls.Find("picGrid", True).Single()
         Assert.NotEqual(TorravoPCSessao.Pixels(lista, horas(1)), TorravoPCSessao.Pixels(lista, horas(2)))
+        ' One at midnight is in its day's list too.
+        Sai(tela.mskhrAgenda, "0000")
+        Sai(tela.mskdsCompromisso, "Despacho")
+        tela.cmdGrava.PerformClick()
+        TorravoPCSessao.Espera(Function() False, 0)
+        Assert.Equal(String.Format("{0:MM/dd/yyyy} 00:00:00", dia), Linhas("SELECT dtCompromisso FROM Agenda WHERE cdPessoa = 9203 AND dsCompromisso = 'Despacho'"))
+        Assert.Equal(3, CInt(tela.trgAgenda.Rows))
         tela.cmdCancela.PerformClick()
         TorravoPCSessao.Espera(Function() False, 0)
 
@@ -687,6 +695,18 @@ Public Class TorravoPCManutencoesTests
         TorravoPCSessao.Espera(Function() False, 0)
         Assert.StartsWith("M0002 - Atenção! Este procedimento implicará na exclusão de todos os compromissos que estão sendo apresentados na tela", Msgs())
         Assert.Equal(0, CInt(Sql("SELECT COUNT(*) FROM Agenda WHERE cdPessoa = 9203")))
+
+        ' 9200's agenda open to 9203 (Customização da Agenda): pessoa 0 lists every agenda 9203 may see, and a day
+        ' clicked on the calendar shows that day's compromissos only, not 9203's own of another day.
+        Sql("INSERT INTO AgendaAutorizacao (cdPessoaAgenda, cdPessoaAutorizada, inManutencao) VALUES (9200, 9203, 'S')")
+        Dim codigo As Integer = CInt(Sql("SELECT COALESCE(MAX(cdAgenda), 0) FROM Agenda"))
+        Sql(String.Format("INSERT INTO Agenda (cdAgenda, dtCompromisso, dsCompromisso, cdPessoa, inTipoCompromisso, inBaixado) VALUES ({0}, '{1:yyyy-MM-dd} 10:00:00', 'Pericia', 9200, '2', 'N')", codigo + 1, dia))
+        Sql(String.Format("INSERT INTO Agenda (cdAgenda, dtCompromisso, dsCompromisso, cdPessoa, inTipoCompromisso, inBaixado) VALUES ({0}, '{1:yyyy-MM-dd} 10:00:00', 'Prazo do dia seguinte', 9203, '2', 'N')", codigo + 2, dia.AddDays(1)))
+        Sai(tela.mskcdPessoa, "0")
+        Assert.Equal("Todas as pessoas autorizadas", CStr(tela.lblnaPessoa.Caption))
+        TorravoPCSessao.Clica(calendario, New Drawing.Point(calendario.Width \ 2, calendario.Height * 2 \ 3))
+        Assert.True(TorravoPCSessao.Espera(Function() CDate(tela.Calendario.Value).Date = dia.Date, 5))
+        Assert.Equal(1, CInt(tela.trgAgenda.Rows))
         Fecha(tela)
     End Sub
 

@@ -142,6 +142,20 @@ Public Class TorravoUtilsTests
             Assert.True(texto.Enabled)
             Assert.True(botaoPrincipal.Enabled)
         End Using
+
+        ' A form shown inside the panel's own form is locked with its other controls and given back by Ocultar.
+        Using principal As New Form() With {.ClientSize = New Drawing.Size(600, 400)}
+            Dim interno As New Form() With {.TopLevel = False, .ClientSize = New Drawing.Size(300, 200), .Visible = True}
+            Dim progresso As New ControleProgresso()
+            principal.Controls.AddRange(New Control() {interno, progresso})
+            principal.Show()
+            Application.DoEvents()
+
+            progresso.Informacao = "Importando..."
+            Assert.False(interno.Enabled)
+            progresso.Ocultar()
+            Assert.True(interno.Enabled)
+        End Using
     End Sub
 
     <Fact>
@@ -328,6 +342,10 @@ Public Class TorravoUtilsTests
         Assert.Equal(New Date(1980, 2, 1), dados.Titular.DataNascimento.Value)
         Assert.Null(dados.Titular.Rg)
         Assert.Null(dados.Titular.OrgaoExpedidorRg)
+        ' A person's certificate (2.16.76.1.3.1) with an RG: its issuing body and UF, six characters, follow the 45.
+        Dim titular = CertificateHelper.GetCertificateData(CertificadoDeTeste(Tuple.Create("2.16.76.1.3.1", "01021980" & "12345678909" & "00000000000" & "000000012345678" & "SSP/SP"))).Titular
+        Assert.Equal("000000012345678", titular.Rg)
+        Assert.Equal("SSP/SP", titular.OrgaoExpedidorRg)
         Assert.Null(CertificateHelper.GetCertificateData(CertificadoDeTeste()).Cnpj)
     End Sub
 
