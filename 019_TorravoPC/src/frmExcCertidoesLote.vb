@@ -141,7 +141,6 @@ Partial Friend Class frmExcCertidoesLote
     Private Sub cmdExclui_Click() Handles cmdExclui.Click
         On Error GoTo TrataErro
         Dim locQtdeCertidoesSelecionads As Integer
-        Dim locTransacaoAberta As Boolean
 
         If Not supPermiteExclusao(Me, False, True) Then
             Exit Sub
@@ -180,11 +179,9 @@ Partial Friend Class frmExcCertidoesLote
         ' The transaction opens before the lock, so a failed lock is undone with the same
         ' rollback.
         supBeginTrans()
-        locTransacaoAberta = True
 
         If Not funBloqueiaQualquerBanco(Nothing, "Certidao") Then
             supRollback()
-            locTransacaoAberta = False
             GoTo Saida
         End If
 
@@ -204,7 +201,6 @@ Partial Friend Class frmExcCertidoesLote
                 ' certidão is left partly deleted.
                 If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, 4, glbPlataforma) > 0 Then
                     supRollback()
-                    locTransacaoAberta = False
                     GoTo TrataErroRow
                 End If
 
@@ -214,7 +210,6 @@ Partial Friend Class frmExcCertidoesLote
                 glbSQL = glbSQL & " AND nrCertidao = " & locCertidao(locContador).nrCertidao
                 If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, 4, glbPlataforma) > 0 Then
                     supRollback()
-                    locTransacaoAberta = False
                     GoTo TrataErroRow
                 End If
 
@@ -224,7 +219,6 @@ Partial Friend Class frmExcCertidoesLote
                 glbSQL = glbSQL & " AND nrCertidao = " & locCertidao(locContador).nrCertidao
                 If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, 4, glbPlataforma) > 0 Then
                     supRollback()
-                    locTransacaoAberta = False
                     GoTo TrataErroRow
                 End If
 
@@ -250,7 +244,6 @@ Partial Friend Class frmExcCertidoesLote
         prgBarra.Refresh()
         ' The commit comes only after every selected certidão has gone through all three deletes.
         supCommitTrans()
-        locTransacaoAberta = False
         VisualBasic6_Support.Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Call supSMsgBox("Certidões excluídas com sucesso!", vbInformation)
 
@@ -269,9 +262,6 @@ TrataErro:
             Case 2 'Para Sair da Rotina
                 supLimpaForm(Me)
         End Select
-        If locTransacaoAberta Then
-            supRollback()
-        End If
         Exit Sub
 
 
