@@ -23,17 +23,10 @@ namespace Torravo.DevReport.Manager
         /// <param name="connectionString">Texto de conexão para o servidor de banco de dados.</param>
         public Database(string connectionString)
         {
-            DatabaseCulture = new CultureInfo("en-US");
-
             var connectionStringOptions = new CustomConnection("None", connectionString);
             _connection = new SqlConnection(connectionStringOptions.ConnectionString);
             _connection.Open();
         }
-
-        /// <summary>
-        /// Locale para conversão de tipos de dados para o banco
-        /// </summary>
-        public CultureInfo DatabaseCulture { get; set; }
 
         /// <summary>
         /// Dispõe a classe <see cref="Database"/>
