@@ -22,9 +22,11 @@ Partial Class frmProcesso
             If locSGUFMunicipio = "SP" Then
                 '-- Carrego a variável com o valor da data de inclusão inicial
                 glfDtInclusao = If(snpProcesso.RecordCount = 1 And mskdtInclusao.Text = "", snpProcesso("dtInclusao").Value, mskdtInclusao.Text)
+                Dim locQtdProcesso As Integer = snpProcesso.RecordCount
+                snpProcesso.Close()
                 ' With more than one process under this distribution number, the number has to be
                 ' resolved to a single process before the year check runs.
-                If snpProcesso.RecordCount > 1 Then
+                If locQtdProcesso > 1 Then
                     ' The number is unchanged from the one already loaded, so there is nothing to
                     ' re-check.
                     If mskNrDistribuicao.Text = glfNrDistribuicao Then Exit Sub
@@ -53,6 +55,7 @@ Partial Class frmProcesso
                 ' declining clears the number.
                 If mskcdProcesso.Text <> "" And Val(mskcdProcesso.Text) <> Val(snpProcesso("cdProcesso").Value) Then
                     If supFMsgBox("Este número de distribuição pertence ao processo número " & snpProcesso("cdProcesso").Value & "." & Chr(10) & vbCrLf & Chr(13) & "Para consultar o processo número " & snpProcesso("cdProcesso").Value & " pressione [Sim]." & Chr(10) & vbCrLf & Chr(13) & "Para continuar no processo atual pressione [Não].", 36, 0) <> vbYes Then
+                        snpProcesso.Close()
                         mskNrDistribuicao.Text = ""
                         supVoltaCampo(mskNrDistribuicao)
                         Exit Sub
@@ -124,6 +127,7 @@ Err_Leave:
                         ' Restores the previous number, where "0" stands for no previous number.
                         mskNrDistribuicao.Text = If(glfNrDistribuicao = "0", "", glfNrDistribuicao)
                         FunVerificaAnoExercicio = False
+                        snpDistribuicao.Close()
                         Exit Function
                     Else
                         mskcdProcesso.Enabled = True
