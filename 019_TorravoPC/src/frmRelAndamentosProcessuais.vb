@@ -331,6 +331,8 @@ Friend Class frmRelAndamentosProcessuais
 			' The cutoff is written as a #MM/DD/YYYY# literal, the month-first form the # date
 			' syntax expects.
 			glbSQL = glbSQL & " < #" & VB6Methods.Format6(locData, "MM/DD/YYYY", 0, 0) & "#"
+			glbSQL = glbSQL & " AND NOT EXISTS (SELECT 1 FROM Andamento AS A2 WHERE A2.cdProcesso = Processo.cdProcesso"
+			glbSQL = glbSQL & " AND iif(A2.dtInicioFase is Null, A2.dtUltimoMovimento, A2.dtInicioFase) >= #" & VB6Methods.Format6(locData, "MM/DD/YYYY", 0, 0) & "#)"
 		Else
             glbSQL = glbSQL & " LEFT JOIN Andamento "
 			glbSQL = glbSQL & " ON Processo.cdProcesso = Andamento.cdProcesso"
@@ -352,6 +354,7 @@ Friend Class frmRelAndamentosProcessuais
 		' An empty result shows a message and creates no spreadsheet.
 		If snpProcesso.EOF Then 
 			supSMsgBox("Não existem Andamentos Processuais para os filtros relacionados!", +vbExclamation)
+			snpProcesso.Close()
 			Exit Sub 
 		End If 
 		
@@ -410,6 +413,8 @@ Friend Class frmRelAndamentosProcessuais
 			glbSQL = glbSQL & " and PessoaProcesso.inPrincipalPessoa = ""S"""
 			
 			If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, 2, glbPlataforma, snpAux) Then 
+				snpProcesso.Close()
+				VisualBasic6_Support.Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 				Exit Sub 
 			End If 
 			
@@ -437,6 +442,8 @@ Friend Class frmRelAndamentosProcessuais
 			
 			
 			If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, 2, glbPlataforma, snpFase) Then 
+				snpProcesso.Close()
+				VisualBasic6_Support.Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 				Exit Sub 
 			End If 
 			
@@ -466,6 +473,8 @@ Friend Class frmRelAndamentosProcessuais
 				glbSQL = glbSQL & " ORDER BY nrSequencia DESC"
 				
 				If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, 2, glbPlataforma, snpFase) Then 
+					snpProcesso.Close()
+					VisualBasic6_Support.Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 					Exit Sub 
 				End If 
 				
