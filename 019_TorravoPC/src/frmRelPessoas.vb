@@ -173,7 +173,7 @@ Public Function funFiltrosRelatorio() As Boolean
                 ' Pads the final name with "z" to 15 characters so the BETWEEN range covers every
                 ' name that starts with it. "SILVA" becomes "SILVAzzzzzzzzzz", which UCase turns
                 ' into "SILVAZZZZZZZZZZ". This also rewrites the text shown in the field.
-                If VB6Methods.Len6(Trim(msknmFinal.Text)) < 30 Then
+                If VB6Methods.Len6(Trim(msknmFinal.Text)) < 15 Then
                     msknmFinal.Text = Mid(msknmFinal.Text, 1, VB6Methods.Len6(Trim(msknmFinal.Text))) & VB6Methods.String6(15 - VB6Methods.Len6(Trim(msknmFinal.Text)), "z")
                 End If
 
@@ -211,6 +211,7 @@ Private Sub sbbButtonBar_Imprime() Handles sbbButtonBar.Imprime
 
   ' locWHERE is rebuilt from scratch on every print because the filters only ever append to it.
   locWHERE = retNull
+  Dim locRecordsetAberto As Boolean = False
 
     If optTipoRelatorio(1).Value Then
 
@@ -263,7 +264,7 @@ Private Sub sbbButtonBar_Imprime() Handles sbbButtonBar.Imprime
             glbSQL = glbSQL & " AND (Municipio.cdMunicipio = Bairro.cdMunicipio) "
         ElseIf glbPlataforma = 3 Then
 
-            glbSQL = glbSQL & " FROM ((((((Pessoa "
+            glbSQL = glbSQL & " FROM (((((Pessoa "
             glbSQL = glbSQL & " LEFT JOIN Endereco ON Pessoa.cdPessoa = Endereco.cdPessoa)"
             glbSQL = glbSQL & " LEFT JOIN Municipio ON Endereco.cdMunicipio = Municipio.cdMunicipio)"
             glbSQL = glbSQL & " LEFT JOIN PosicaoLogradouro"
@@ -310,6 +311,7 @@ Private Sub sbbButtonBar_Imprime() Handles sbbButtonBar.Imprime
     End If
     '--------------------------------------------------------------------------------------------------
     If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, 2, glbPlataforma, snpPessoa) Then Exit Sub
+    locRecordsetAberto = True
 
     ' An empty result clears the form and closes the recordset before any spreadsheet is started.
     If snpPessoa.EOF Then
@@ -344,7 +346,7 @@ Private Sub sbbButtonBar_Imprime() Handles sbbButtonBar.Imprime
     End If
 
 
-    ' Nothing is printed, and the recordset stays open, when the spreadsheet cannot be
+    ' Nothing is printed, and the recordset is closed, when the spreadsheet cannot be
     ' initialized.
     If supXLSInicializaRelatorio(6, locParametro, False) = True Then
 
@@ -418,6 +420,7 @@ Private Sub sbbButtonBar_Imprime() Handles sbbButtonBar.Imprime
             '-----------------------------------------------------------------------------------------------
         End While
         snpPessoa.Close()
+        locRecordsetAberto = False
 
         ' Widths apply to the five printed columns in the same order as the headers.
         Call supXLSAjustaColuna(1, 9)
@@ -430,6 +433,9 @@ Private Sub sbbButtonBar_Imprime() Handles sbbButtonBar.Imprime
 
         Call supXLSFinalizaRelatorio(glbQuebraPagina, "Relação de Pessoas", glbNmPrefeitura.Value, False, True)
 
+    Else
+        snpPessoa.Close()
+        locRecordsetAberto = False
     End If
 
     VisualBasic6_Support.Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
@@ -451,6 +457,8 @@ L0:
         Case 2
             Call supLimpaForm(Me)
     End Select
+
+    If locRecordsetAberto Then snpPessoa.Close()
 
     '------------------------------------------------------------------------------------------------------
 
