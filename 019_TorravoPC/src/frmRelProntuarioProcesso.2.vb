@@ -59,12 +59,12 @@ Inherits PrilaLio.SUForm
                 If parTipoCadastro <> snpCertidoes("cdTipoCadastro").Value Or parNrCadastro <> snpCertidoes("nrCadastro").Value Then
                     Call supXLSImprimeCelula("Cadastro:", locLinha, 1, "D", 10, XL_ESTILO.XL_NEGRITO)
                     Call supXLSAgrupaCelulas(locLinha, 1, locLinha, 2)
-                    Call supXLSImprimeCelula(snpCertidoes("nrCadastro").Value & " - " & snpCertidoes("naTipoCadastro").Value, locLinha, 4, "E", 10)
+                    Call supXLSImprimeCelula(snpCertidoes("nrCadastro").Value & " - " & snpCertidoes("naTipoCadastro").Value, locLinha, 3, "E", 10)
                     Call supXLSAgrupaCelulas(locLinha, 3, locLinha, 11)
                     Call supXLSPulaLinha(1, locLinha)
                     Call supXLSImprimeCelula("Proprietário:", locLinha, 1, "D", 10, XL_ESTILO.XL_NEGRITO)
                     Call supXLSAgrupaCelulas(locLinha, 1, locLinha, 2)
-                    Call supXLSImprimeCelula(snpCertidoes("nmProprietRazao"), locLinha, 4, "E", 10)
+                    Call supXLSImprimeCelula(snpCertidoes("nmProprietRazao"), locLinha, 3, "E", 10)
                     Call supXLSAgrupaCelulas(locLinha, 3, locLinha, 11)
                     Call supXLSPulaLinha(1, locLinha)
                     Call supXLSImprimeCelula("Endereço:", locLinha, 1, "D", 10, XL_ESTILO.XL_NEGRITO)
@@ -158,6 +158,10 @@ subImprimeEnderImovelCadastroErr:
                         ' parSalvaLinha is 0 only before the first certificate, so no empty
                         ' subtotal is written ahead of it.
                         If parSalvaLinha > 0 Then
+                            parSomaDevlTributoOriginalTotal += parSomaDevlTributoOriginal
+                            parSomaDevlJuroTotal += parSomaDevlJuro
+                            parSomaDevlCorrecaoTotal += parSomaDevlCorrecao
+                            parSomaDevlMultaTotal += parSomaDevlMulta
                             Call subImprimeCertidao_ImprimeLinhaTotal(parDataAnoCertidao, parNrCertidao, parSalvaLinha, pardtCertidao, parnmPessoa, parSomaDevlTributoOriginal, parSomaDevlJuro, parSomaDevlMulta, parSomaDevlCorrecao, parSomaDevlTributo)
                         End If
                         ' A row is reserved for this certificate and remembered. Its values are
@@ -170,10 +174,6 @@ subImprimeEnderImovelCadastroErr:
                     ' They are cleared only by subImprimeCertidao_ImprimeLinhaTotal.
                     Call subImprimeCertidao_SomaDebitosCertidao(lnqCertidao, parDataAnoCertidao, parNrCertidao, pardtCertidao, parnmPessoa, parSomaDevlTributoOriginal, parSomaDevlJuro, parSomaDevlMulta, parSomaDevlCorrecao, parSomaDevlTributo)
                     parSomaDevlTributoTotal += lnqCertidao.Valor
-                    parSomaDevlTributoOriginalTotal += parSomaDevlTributoOriginal
-                    parSomaDevlJuroTotal += parSomaDevlJuro
-                    parSomaDevlCorrecaoTotal += parSomaDevlCorrecao
-                    parSomaDevlMultaTotal += parSomaDevlMulta
                 Next
             Else
                 Call supXLSImprimeCelula("Não existem certidões para este processo!", locLinha, 1, "E", 10)
@@ -184,6 +184,10 @@ subImprimeEnderImovelCadastroErr:
                 Exit Sub
             End If
             'imprime última linha de total.
+            parSomaDevlTributoOriginalTotal += parSomaDevlTributoOriginal
+            parSomaDevlJuroTotal += parSomaDevlJuro
+            parSomaDevlCorrecaoTotal += parSomaDevlCorrecao
+            parSomaDevlMultaTotal += parSomaDevlMulta
             Call subImprimeCertidao_ImprimeLinhaTotal(parDataAnoCertidao, parNrCertidao, parSalvaLinha, pardtCertidao, parnmPessoa, parSomaDevlTributoOriginal, parSomaDevlJuro, parSomaDevlMulta, parSomaDevlCorrecao, parSomaDevlTributo)
 
             ' The grand total lands on the row after the last subtotal, because
