@@ -107,6 +107,7 @@ TrataErro:
             Case 2
                 Call supLimpaForm(Me)
         End Select
+        If snpCustasProcesso IsNot Nothing Then snpCustasProcesso.Close()
     End Sub
 
     ''' <summary>
@@ -209,6 +210,7 @@ TrataErro:
             Case 2
                 Call supLimpaForm(Me)
         End Select
+        If snpPessoasProcesso IsNot Nothing Then snpPessoasProcesso.Close()
     End Function
 
     ''' <summary>
