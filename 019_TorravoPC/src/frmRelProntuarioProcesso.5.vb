@@ -214,6 +214,7 @@ Partial Class frmRelProntuarioProcesso
         ' The recordset is closed before printing, so it is not left open while the rest of the
         ' sheet is written.
         rec.Close()
+        rec = Nothing
         'apresenta custa
         supXLSImprimeCelula(FormatCurrency(locValor), loclinhaProc, 11, "E", 10, 0,  ,  , 0,  ,  ,  ,  , False)
 
@@ -239,11 +240,12 @@ Partial Class frmRelProntuarioProcesso
 
             ' At most 5 chunks are printed, so any text after them is not shown.
             For locSoma1 = 1 To 5
-                ' A chunk is cut to 1000 characters and then ends at its last space, so words are
-                ' not split across rows.
+                ' A chunk is cut to 1000 characters and then ends at its last space, if it has one,
+                ' so words are not split across rows.
                 If Len(locTamanhoMaximo) > 1000 Then
                     locTamanhoMaximo = Mid(locTamanhoMaximo, 1, 1000)
                     locMsgErro = InStrRev(locTamanhoMaximo, " ")
+                    If CInt(locMsgErro) = 0 Then locMsgErro = 1000
                     locConta = locConta + 1000
                 ElseIf Len(locTamanhoMaximo) > 0 Then
                     ' With an empty search string, InStrRev gives the full length, so a remainder
@@ -290,6 +292,8 @@ funErro:
                 ' After a serious error the form is cleared and the function returns False.
                 Call supLimpaForm(Me)
         End Select
+
+        If Not rec Is Nothing Then rec.Close()
 
     End Function
 #End Region
