@@ -156,6 +156,7 @@ Trata_Erro_Final:
                     supVoltaCampo(mskcdProcessoInicial)
                     Exit Sub
                 Else
+                    snpProcesso.Close()
                     If Val(mskcdProcessoInicial.Text) > Val(mskcdProcessoFinal.Text) Then
                         supSMsgBox("O processo inicial não pode ser maior que o processo final.", vbExclamation)
                         supVoltaCampo(mskcdProcessoInicial)
@@ -291,6 +292,7 @@ Trata_Erro:
             Me.lstTipoPessoa.ItemData(Me.lstTipoPessoa.NewIndex) = snpTipoPessoa("inTipoPessoa").Value
             snpTipoPessoa.MoveNext()
         End While
+        snpTipoPessoa.Close()
     End Sub
 
     <System.Diagnostics.DebuggerNonUserCode()> _
