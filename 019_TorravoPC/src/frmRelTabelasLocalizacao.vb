@@ -367,9 +367,12 @@ TRATA_ERRO:
         ' orientation tags.
         locParametro = "<@" & VBLibrary.VB6Methods.Format6(VERSAO_ATUAL, "@@@.@@.@@") & "@><@" & UCase(glbNmPrefeitura.Value) & "@><@" & VBLibrary.VB6Methods.Format6(glbCdUsuario, "000") & ".XLS@><@" & VBLibrary.VB6Methods.Format6(Now, "hh:mm") & "@><ME:01,00><MD:01,00><MS:02,00><MI:05,00><CS:01,00><CI:00,00><ORIENT:1>"
         If glbIdImprimeLogoRelatorios = True Then locParametro = locParametro & "<LOGO>"
-        ' If initialization fails, the rows and finalization are skipped. Only the cursor is
-        ' restored and the form cleared.
-        If Not supXLSInicializaRelatorio(8, locParametro, False) Then GoTo FIM_RELATORIO
+        ' If initialization fails, the rows and finalization are skipped. Only the recordset is
+        ' closed, the cursor restored and the form cleared.
+        If Not supXLSInicializaRelatorio(8, locParametro, False) Then
+            snpRelatorio.Close()
+            GoTo FIM_RELATORIO
+        End If
         glbCabecLinIni = 0
         glbCabecColIni = 0
         glbCabecColFim = 0
@@ -605,6 +608,7 @@ TRATA_ERRO:
             Case 2
                 Call supLimpaForm(Me)
         End Select
+        snpRelatorio.Close()
 
     End Sub
 
