@@ -94,9 +94,9 @@ Partial Friend Class frmRelacaoCertidoes
                 ' Jet date literals between # are read month first whatever the locale, so the
                 ' typed DD/MM/YYYY value is rewritten as mm/dd/yyyy: day 5 of month 3 becomes
                 ' 03/05.
-                locWHERE = (locWHERE & " AND (certidao.dtEmissao BETWEEN #" & (VBLibrary.VB6Methods.Format6(Me.mskdtCertidaoInicial.FormattedText, "mm/dd/yyyy") & ("#" & (" AND #" & (VBLibrary.VB6Methods.Format6(Me.mskdtCertidaoFinal.FormattedText, "mm/dd/yyyy") & "#)")))))
+                locWHERE = (locWHERE & " AND (certidao.dtEmissao >= #" & VBLibrary.VB6Methods.Format6(Me.mskdtCertidaoInicial.FormattedText, "mm/dd/yyyy") & "#" & If(Me.mskdtCertidaoFinal.Text <> "", " AND certidao.dtEmissao <= #" & VBLibrary.VB6Methods.Format6(Me.mskdtCertidaoFinal.FormattedText, "mm/dd/yyyy") & "#", "") & ")")
             Else
-                locWHERE = (locWHERE & " HAVING (certidao.dtEmissao BETWEEN #" & (VBLibrary.VB6Methods.Format6(Me.mskdtCertidaoInicial.FormattedText, "mm/dd/yyyy") & ("#" & (" AND #" & (VBLibrary.VB6Methods.Format6(Me.mskdtCertidaoFinal.FormattedText, "mm/dd/yyyy") & "#)")))))
+                locWHERE = (locWHERE & " HAVING (certidao.dtEmissao >= #" & VBLibrary.VB6Methods.Format6(Me.mskdtCertidaoInicial.FormattedText, "mm/dd/yyyy") & "#" & If(Me.mskdtCertidaoFinal.Text <> "", " AND certidao.dtEmissao <= #" & VBLibrary.VB6Methods.Format6(Me.mskdtCertidaoFinal.FormattedText, "mm/dd/yyyy") & "#", "") & ")")
             End If
         End If
         If (Me.mskCdPessoa.Text <> "") Then
@@ -117,9 +117,9 @@ Partial Friend Class frmRelacaoCertidoes
             If (locWHERE <> "") Then
                 ' The value mask uses a comma as decimal separator while the SQL needs a dot, so
                 ' the number is reformatted: 1234,56 is written as 1234.56.
-                locWHERE = (locWHERE & " AND (SUM(TributoDebito.vlTributo) BETWEEN " & (TORRAVO.Utils.DoubleExtensions.ToUSCulture(Convert.ToDouble(Me.mskvlCertidaoInicial.Text)) & " AND " & (TORRAVO.Utils.DoubleExtensions.ToUSCulture(Convert.ToDouble(Me.mskvlCertidaoFinal.Text)) & ")")))
+                locWHERE = (locWHERE & " AND (SUM(TributoDebito.vlTributo) >= " & TORRAVO.Utils.DoubleExtensions.ToUSCulture(Convert.ToDouble(Me.mskvlCertidaoInicial.Text)) & If(Me.mskvlCertidaoFinal.Text <> "", " AND SUM(TributoDebito.vlTributo) <= " & TORRAVO.Utils.DoubleExtensions.ToUSCulture(Convert.ToDouble(Me.mskvlCertidaoFinal.Text)), "") & ")")
             Else
-                locWHERE = (locWHERE & " HAVING (SUM(TributoDebito.vlTributo) BETWEEN " & (TORRAVO.Utils.DoubleExtensions.ToUSCulture(Convert.ToDouble(Me.mskvlCertidaoInicial.Text)) & " AND " & (TORRAVO.Utils.DoubleExtensions.ToUSCulture(Convert.ToDouble(Me.mskvlCertidaoFinal.Text)) & ")")))
+                locWHERE = (locWHERE & " HAVING (SUM(TributoDebito.vlTributo) >= " & TORRAVO.Utils.DoubleExtensions.ToUSCulture(Convert.ToDouble(Me.mskvlCertidaoInicial.Text)) & If(Me.mskvlCertidaoFinal.Text <> "", " AND SUM(TributoDebito.vlTributo) <= " & TORRAVO.Utils.DoubleExtensions.ToUSCulture(Convert.ToDouble(Me.mskvlCertidaoFinal.Text)), "") & ")")
             End If
         End If
         ' Any other origin choice, including index 2 that subLimpa_Form selects, adds no origin
@@ -491,7 +491,7 @@ L0:
             ' and returns to the field. Several open the Pessoa_CPFCNPJ lookup preset with the
             ' typed value. One is replaced by the stored cdPessoa.
             If (VBLibrary.VB6Methods.Len6(Me.mskCdPessoa.Text) > 7) Then
-                glbSQL = ("SELECT cdPessoa FROM Pessoa WHERE cdPessoa = " & Me.mskCdPessoa.Text)
+                glbSQL = ("SELECT cdPessoa FROM Pessoa WHERE nrCnpjCpf = " & Me.mskCdPessoa.Text)
                 If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, objRecord) Then
                     VisualBasic6_Support.Screen6.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
                     Exit Sub
@@ -511,6 +511,7 @@ L0:
                     End If
 
                 Else
+                    objRecord.Close()
                     supSMsgBox("CPF/CNPJ não encontrado!", MsgBoxStyle.Exclamation)
                     supVoltaCampo(mskCdPessoa)
                     Exit Sub
