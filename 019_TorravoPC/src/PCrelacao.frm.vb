@@ -542,7 +542,7 @@ Trata_Erro:
                 ' ------------------------------------------------------------------
                 '   verifica quantas linhas o cpf digitado aparece
                 ' ------------------------------------------------------------------
-                glbSQL = "SELECT cdPessoa FROM Pessoa WHERE cdPessoa = " & Val(mskCdPessoa.Text)
+                glbSQL = "SELECT cdPessoa FROM Pessoa WHERE nrCnpjCpf = " & Val(mskCdPessoa.Text)
 
                 If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, rs) Then
                     Screen6.MousePointer = MousePointerConstants.vbDefault

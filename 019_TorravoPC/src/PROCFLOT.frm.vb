@@ -626,7 +626,7 @@ TrataErro:
                     Exit Sub
                 End If
                 glbSQL = "SELECT cdPessoa FROM Pessoa WHERE " & _
-                         "cdPessoa = " & mskCdPessoa.Text
+                         "nrCnpjCpf = " & mskCdPessoa.Text
                 If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, 2, glbPlataforma, rstPessoa) Then
                     Screen6.MousePointer = vbDefault
                     Exit Sub
@@ -650,6 +650,7 @@ TrataErro:
                         rstPessoa.Close()
                     End If
                 Else
+                    rstPessoa.Close()
                     Call supSMsgBox("CPF/CNPJ não encontrado!", vbExclamation)
                     Call supVoltaCampo(mskCdPessoa)
                     Exit Sub

@@ -165,7 +165,7 @@ L0:
                 End If
 
                 ' Formata o SQL para verificar se existe somente um codigo para o CPF/CNPJ
-                glbSQL = "SELECT cdPessoa FROM Pessoa WHERE cdPessoa = " & lngCdPessoa
+                glbSQL = "SELECT cdPessoa FROM Pessoa WHERE nrCnpjCpf = " & lngCdPessoa
                 If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpPessoa) Then
                     Screen6.MousePointer = MousePointerConstants.vbDefault
                     Exit Sub

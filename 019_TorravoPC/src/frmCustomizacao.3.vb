@@ -76,7 +76,7 @@ Partial Friend Class frmCustomizacao
 				GoTo TrataErro
 			End If
 
-			glbSQL = "SELECT cdPessoa FROM Pessoa WHERE cdPessoa = " & cdPessoaConsulta.ToString(Globalization.CultureInfo.InvariantCulture)
+			glbSQL = "SELECT cdPessoa FROM Pessoa WHERE nrCnpjCpf = " & cdPessoaConsulta.ToString(Globalization.CultureInfo.InvariantCulture)
             If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, rs) Then
 				GoTo TrataErro
 			End If
@@ -98,6 +98,7 @@ Partial Friend Class frmCustomizacao
 					rs.Close()
 				End If
 			Else
+				rs.Close()
                 supSMsgBox("CPF/CNPJ não encontrado!", vbExclamation + vbOKOnly)
 				supVoltaCampo(mskcdPessoa)
 				Exit Sub

@@ -406,7 +406,7 @@ TrataErro:
             ' Codes longer than seven characters go through a lookup first. Several matches open
             ' the "Pessoa_CPFCNPJ" picker, seeded through glbItemSelect.
             If Len6(mskCdPessoa.Text) > 7 Then
-                glbSQL = "SELECT cdPessoa FROM Pessoa WHERE cdPessoa = " & mskCdPessoa.Text
+                glbSQL = "SELECT cdPessoa FROM Pessoa WHERE nrCnpjCpf = " & mskCdPessoa.Text
                 If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, 2, glbPlataforma, snpPessoa) Then
                     VisualBasic6_Support.Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
                     Exit Sub
@@ -428,6 +428,7 @@ TrataErro:
                     End If
 
                 Else
+                    snpPessoa.Close()
                     supSMsgBox("CPF/CNPJ não encontrado!", vbExclamation + vbOKOnly)
                     supVoltaCampo(mskCdPessoa)
                     Exit Sub

@@ -1344,7 +1344,7 @@ Trata_Erro:
             ' This is the same lookup as in mskcdPessoaInicial_Leave, but the result is not copied
             ' to the other field.
             If Len(mskcdPessoaFinal.Text) > 7 Then
-                glbSQL = "SELECT cdPessoa FROM Pessoa WHERE cdPessoa = " & mskcdPessoaFinal.Text
+                glbSQL = "SELECT cdPessoa FROM Pessoa WHERE nrCnpjCpf = " & mskcdPessoaFinal.Text
 
                 If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, rsConsulta) Then
                     Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
@@ -1368,6 +1368,7 @@ Trata_Erro:
                         rsConsulta.Close()
                     End If
                 Else
+                    rsConsulta.Close()
                     supSMsgBox("CPF/CNPJ não encontrado!", vbExclamation)
                     supVoltaCampo(mskcdPessoaFinal)
                     Exit Sub
@@ -1460,7 +1461,7 @@ Trata_Erro:
             ' with its cdPessoa, and none stops with a message. Shorter entries go straight to
             ' ProcuraPessoa.
             If Len(mskcdPessoaInicial.Text) > 7 Then
-                glbSQL = "SELECT cdPessoa FROM Pessoa WHERE cdPessoa = " & mskcdPessoaInicial.Text
+                glbSQL = "SELECT cdPessoa FROM Pessoa WHERE nrCnpjCpf = " & mskcdPessoaInicial.Text
 
                 If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, rsConsulta) Then
                     Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
@@ -1484,6 +1485,7 @@ Trata_Erro:
                         rsConsulta.Close()
                     End If
                 Else
+                    rsConsulta.Close()
                     supSMsgBox("CPF/CNPJ não encontrado!", vbExclamation)
                     supVoltaCampo(mskcdPessoaInicial)
                     Exit Sub

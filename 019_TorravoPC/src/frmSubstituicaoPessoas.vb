@@ -237,6 +237,8 @@ Friend Class frmSubstituicaoPessoas
         ' The shared report row is renamed before printing. Limpa_Variaveis renames it back.
         If FunMudaNomeRelatorio(True) = False Then
 
+            lclsnpRelatorio.Close()
+            VisualBasic6_Support.Screen6.MousePointer = MousePointerConstants.vbDefault
             Exit Sub
 
         End If
@@ -260,6 +262,7 @@ Friend Class frmSubstituicaoPessoas
         If Not supXLSInicializaRelatorio(6, locCabecRelatorio, False) Then
 
             cmdCancela_Click()
+            lclsnpRelatorio.Close()
 
             GoTo Limpa_Variaveis
 
@@ -583,7 +586,7 @@ Trata_Erro:
         ' More than 7 characters takes the lookup path. No row gives "CPF/CNPJ não encontrado",
         ' and several rows open the picker seeded with the typed text.
         If VBLibrary.VB6Methods.Len6(mskCdPessoaSai.Text) > 7 Then
-            glbSQL = "SELECT cdPessoa FROM Pessoa WHERE cdPessoa = " & Val(mskCdPessoaSai.Text)
+            glbSQL = "SELECT cdPessoa FROM Pessoa WHERE nrCnpjCPF = " & Val(mskCdPessoaSai.Text)
 
             If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, 2, glbPlataforma, snpPessoaCPFCNPJ) Then
 
@@ -617,6 +620,7 @@ Trata_Erro:
 
             Else
 
+                snpPessoaCPFCNPJ.Close()
                 supSMsgBox("CPF/CNPJ não encontrado!", vbExclamation)
                 supVoltaCampo(mskCdPessoaSai)
 
@@ -732,7 +736,7 @@ Trata_Erro:
         End If
 
         If VBLibrary.VB6Methods.Len6(mskCdPessoaFica.Text) > 7 Then
-            glbSQL = "SELECT cdPessoa FROM Pessoa WHERE cdPessoa = " & Val(mskCdPessoaFica.Text)
+            glbSQL = "SELECT cdPessoa FROM Pessoa WHERE nrCnpjCPF = " & Val(mskCdPessoaFica.Text)
 
             If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, 2, glbPlataforma, snpPessoaCPFCNPJ) Then
 
@@ -765,6 +769,7 @@ Trata_Erro:
 
             Else
 
+                snpPessoaCPFCNPJ.Close()
                 supSMsgBox("CPF/CNPJ não encontrado!", vbExclamation)
                 supVoltaCampo(mskCdPessoaFica)
 
