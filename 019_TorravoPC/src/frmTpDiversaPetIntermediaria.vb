@@ -196,6 +196,7 @@ LB_Erro:
             msktpDiversa.Clear()
             mskcdPetInt.Clear()
             Call supVoltaCampo(msktpDiversa)
+            glbSnapShot.Close()
             Exit Sub
         End If
 
@@ -222,6 +223,8 @@ LB_Erro:
             sbbButtonBar.ButtonEnabled("Exclui") = True
             sbbButtonBar.ButtonEnabled("Grava") = True
             mskcdPetInt.Text = glbSnapShot!dsDocumento.Value
+        Else
+            sbbButtonBar.ButtonEnabled("Exclui") = False
         End If
 
         glbSnapShot.Close()
@@ -324,6 +327,7 @@ LB_Erro:
             Call supSMsgBox("Documento não encontrado.", vbInformation)
             msktpDiversa.Clear()
             Call supLimpaForm(Me)
+            glbSnapShot.Close()
             Exit Sub
         End If
         
