@@ -427,7 +427,7 @@ Err_mnuTipoPrefixoPasta_Click:
         On Error GoTo Err_mnuTpDiversaPetIntermediaria_Click
 
         On Error Resume Next
-        If supVerificaAutorizacao(mnuConsultaErrosIntegracao, "") = False Then
+        If supVerificaAutorizacao(mnuTpDiversaPetIntermediaria, "") = False Then
             Exit Sub
         End If
 
