@@ -132,7 +132,6 @@ Err_mnuTabela_MotivoArquiva_Click:
     Private Sub mnuConsultaErrosIntegracao_Click() Handles mnuConsultaErrosIntegracao.Click
         On Error GoTo Err_mnuConsultaErrosIntegracao_Click
 
-        On Error Resume Next
         If supVerificaAutorizacao(mnuConsultaErrosIntegracao, "") = False Then
             Exit Sub
         End If
@@ -156,7 +155,6 @@ Err_mnuConsultaErrosIntegracao_Click:
     Private Sub mnuDistribProcessos_Click() Handles mnuDistribProcessos.Click
         On Error GoTo Err_mnuDistribProcessos_Click
 
-        On Error Resume Next
         If supVerificaAutorizacao(mnuDistribProcessos, "") = False Then
             Exit Sub
         End If
@@ -180,7 +178,6 @@ Err_mnuDistribProcessos_Click:
     Private Sub mnuGeraCustaTaxaTJ_Click() Handles mnuGeraCustaTaxaTJ.Click
         On Error GoTo Err_mnuGeraCustaTaxaTJ_Click
 
-        On Error Resume Next
         If supVerificaAutorizacao(mnuGeraCustaTaxaTJ, "") = False Then
             Exit Sub
         End If
@@ -248,7 +245,6 @@ Err_mnuIntegraProcessosSAJ_Click:
     Private Sub mnuJUntadaProcessos_Click() Handles mnuJuntadaProcessos.Click
         On Error GoTo Err_mnuJUntadaProcessos_Click
 
-        On Error Resume Next
         If supVerificaAutorizacao(mnuJuntadaProcessos, "") = False Then
             Exit Sub
         End If
@@ -272,7 +268,6 @@ Err_mnuJUntadaProcessos_Click:
     Private Sub mnuManJulgamento_Click() Handles mnuManJulgamento.Click
         On Error GoTo Err_mnuManJulgamento_Click
 
-        On Error Resume Next
         If supVerificaAutorizacao(mnuManJulgamento, "") = False Then
             Exit Sub
         End If
@@ -313,7 +308,6 @@ Err_mnuManJulgamento_Click:
     Private Sub mnuRelAndamProcessuais_Click() Handles mnuRelAndamProcessuais.Click
         On Error GoTo Err_mnuRelAndamProcessuais_Click
 
-        On Error Resume Next
         If supVerificaAutorizacao(mnuRelAndamProcessuais, "") = False Then
             Exit Sub
         End If
@@ -354,7 +348,6 @@ Err_mnuRelAndamProcessuais_Click:
     Private Sub mnuSubstituicaoPessoas_Click() Handles mnuSubstituicaoPessoas.Click
         On Error GoTo Err_mnuSubstituicaoPessoas_Click
 
-        On Error Resume Next
         If supVerificaAutorizacao(mnuSubstituicaoPessoas, "") = False Then
             Exit Sub
         End If
@@ -378,7 +371,6 @@ Err_mnuSubstituicaoPessoas_Click:
     Private Sub mnuTipoCompromisso_Click() Handles mnuTipoCompromisso.Click
         On Error GoTo Err_mnuTipoCompromisso_Click
 
-        On Error Resume Next
         If supVerificaAutorizacao(mnuTipoCompromisso, "") = False Then
             Exit Sub
         End If
@@ -402,7 +394,6 @@ Err_mnuTipoCompromisso_Click:
     Private Sub mnuTipoPrefixoPasta_Click() Handles mnuTipoPrefixoPasta.Click
         On Error GoTo Err_mnuTipoPrefixoPasta_Click
 
-        On Error Resume Next
         If supVerificaAutorizacao(mnuTipoPrefixoPasta, "") = False Then
             Exit Sub
         End If
@@ -426,7 +417,6 @@ Err_mnuTipoPrefixoPasta_Click:
     Private Sub mnuTpDiversaPetIntermediaria_Click() Handles mnuTpDiversaPetIntermediaria.Click
         On Error GoTo Err_mnuTpDiversaPetIntermediaria_Click
 
-        On Error Resume Next
         If supVerificaAutorizacao(mnuTpDiversaPetIntermediaria, "") = False Then
             Exit Sub
         End If

@@ -175,6 +175,7 @@ TrataErro:
             If Not tlbTabela.EOF Then
                 supSMsgBox("Não é possível excluir o usuário. Existem vínculo deste usuário com uma pessoa!", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly)
                 Screen6.MousePointer = MousePointerConstants.vbDefault
+                tlbTabela.Close()
                 Exit Sub
             End If
 
@@ -190,6 +191,7 @@ TrataErro:
             If Not tlbTabela.EOF Then
                 supSMsgBox("Não é possível excluir o usuário. Existem vínculo deste usuário com um processo favorito!", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly)
                 Screen6.MousePointer = MousePointerConstants.vbDefault
+                tlbTabela.Close()
                 Exit Sub
             End If
 
@@ -259,6 +261,7 @@ TrataTexto:
         ' Cancel uses the VB6 convention: 0 lets the form close and any nonzero value keeps it
         ' open.
         Cancel = supMDIFormQueryUnload()
+        If Cancel <> 0 Then Exit Sub
 
         tlbControl = Screen6.ActiveControl
 
@@ -450,7 +453,6 @@ TrataErro:
     Private Sub mnuArqParCustomizacao_Click() Handles mnuArqParCustomizacao.Click
 
         On Error GoTo TrataErro
-        On Error Resume Next
 
         If Not supVerificaAutorizacao(mnuArqParCustomizacao, "") Then Exit Sub
 
@@ -481,7 +483,6 @@ TrataErro:
     Private Sub mnuArqParCustomizacaoAgenda_Click() Handles mnuArqParCustomizacaoAgenda.Click
 
         On Error GoTo TrataErro
-        On Error Resume Next
 
         If Not supVerificaAutorizacao(mnuArqParCustomizacaoAgenda, "") Then Exit Sub
 
@@ -514,7 +515,6 @@ TrataErro:
     Private Sub mnuArqParPessoaUsuario_Click() Handles mnuArqParPessoaUsuario.Click
 
         On Error GoTo TrataErro
-        On Error Resume Next
 
         If Not supVerificaAutorizacao(mnuArqParPessoaUsuario, "") Then Exit Sub
 
@@ -568,7 +568,6 @@ TrataErro:
     Private Sub mnuArqTabArea_Click() Handles mnuArqTabArea.Click
 
         On Error GoTo TrataErro
-        On Error Resume Next
 
         If Not supVerificaAutorizacao(mnuArqTabArea, "") Then Exit Sub
 
@@ -601,7 +600,6 @@ TrataErro:
     Private Sub mnuArqTabAssunto_Click() Handles mnuArqTabAssunto.Click
 
         On Error GoTo TrataErro
-        On Error Resume Next
 
         If Not supVerificaAutorizacao(mnuArqTabAssunto, "") Then Exit Sub
 
@@ -632,7 +630,6 @@ TrataErro:
     Private Sub mnuArqTabCustas_Click() Handles mnuArqTabCustas.Click
 
         On Error GoTo TrataErro
-        On Error Resume Next
 
         If Not supVerificaAutorizacao(mnuArqTabCustas, "") Then Exit Sub
 
@@ -664,7 +661,6 @@ TrataErro:
     Private Sub mnuArqTabFases_Click() Handles mnuArqTabFases.Click
 
         On Error GoTo TrataErro
-        On Error Resume Next
 
         If Not supVerificaAutorizacao(mnuArqTabFases, "") Then Exit Sub
 
@@ -695,7 +691,6 @@ TrataErro:
     Private Sub mnuArqTabLocBairro_Click() Handles mnuArqTabLocBairro.Click
 
         On Error GoTo TrataErro
-        On Error Resume Next
 
         If Not supVerificaAutorizacao(mnuArqTabLocBairro, "") Then Exit Sub
 
@@ -727,7 +722,6 @@ TrataErro:
     Private Sub mnuArqTabLocLogradouro_Click() Handles mnuArqTabLocLogradouro.Click
 
         On Error GoTo TrataErro
-        On Error Resume Next
 
         If Not supVerificaAutorizacao(mnuArqTabLocLogradouro, "") Then Exit Sub
 
@@ -760,7 +754,6 @@ TrataErro:
     Private Sub mnuArqTabLocMunicipio_Click() Handles mnuArqTabLocMunicipio.Click
 
         On Error GoTo TrataErro
-        On Error Resume Next
 
         If Not supVerificaAutorizacao(mnuArqTabLocMunicipio, "") Then Exit Sub
 
@@ -793,7 +786,6 @@ TrataErro:
     Private Sub mnuArqTabLocTPLograd_Click() Handles mnuArqTabLocTPLograd.Click
 
         On Error GoTo TrataErro
-        On Error Resume Next
 
         If Not supVerificaAutorizacao(mnuArqTabLocTPLograd, "") Then Exit Sub
 
@@ -827,7 +819,6 @@ TrataErro:
     Private Sub mnuArqTabLocUF_Click() Handles mnuArqTabLocUF.Click
 
         On Error GoTo TrataErro
-        On Error Resume Next
 
         If Not supVerificaAutorizacao(mnuArqTabLocUF, "") Then Exit Sub
 
@@ -860,7 +851,6 @@ TrataErro:
     Private Sub mnuArqTabOrgao_Click() Handles mnuArqTabOrgao.Click
 
         On Error GoTo TrataErro
-        On Error Resume Next
 
         If Not supVerificaAutorizacao(mnuArqTabOrgao, "") Then Exit Sub
 
@@ -893,7 +883,6 @@ TrataErro:
     Private Sub mnuArqTabTipo_Click() Handles mnuArqTabTipo.Click
 
         On Error GoTo TrataErro
-        On Error Resume Next
 
         If Not supVerificaAutorizacao(mnuArqTabTipo, "") Then Exit Sub
 
@@ -926,7 +915,6 @@ TrataErro:
     Private Sub mnuArqTabVara_Click() Handles mnuArqTabVara.Click
 
         On Error GoTo TrataErro
-        On Error Resume Next
 
         If Not supVerificaAutorizacao(mnuArqTabVara, "") Then Exit Sub
 
