@@ -255,10 +255,10 @@ Partial Class mdiPrincipal
         SuButtonBarButton1.Tag = "015100022000"
         SuButtonBarButton1.Text = "Processo"
         SuButtonBarButton2.Picture = My.Resources.Resources.SuButtonBarButton2_Picture
-        SuButtonBarButton2.Tag = "016100023000"
+        SuButtonBarButton2.Tag = "016100064000"
         SuButtonBarButton2.Text = "Custas do Processo"
         SuButtonBarButton3.Picture = My.Resources.Resources.SuButtonBarButton3_Picture
-        SuButtonBarButton3.Tag = "017100064000"
+        SuButtonBarButton3.Tag = "017100023000"
         SuButtonBarButton3.Text = "Andamento do Processo"
         SuButtonBarButton4.Picture = My.Resources.Resources.SuButtonBarButton4_Picture
         SuButtonBarButton4.SeparatorAfter = True
