@@ -27,6 +27,8 @@ Module modDATAHORA
 
         Catch ex As Exception
 
+            If Not rst Is Nothing Then rst.Close()
+
             funRetornaDataServidor = VB6Methods.CDate6(VB6Methods.Format6(Today, "DD/MM/YYYY"))
 
         End Try
