@@ -260,6 +260,8 @@ Partial Module modPCARCETIL
 
             End If
 
+            vtCPFDuplicado.Close()
+
         End If
 
     End Sub
@@ -310,10 +312,10 @@ Partial Module modPCARCETIL
         glbSQL = glbSQL & ", " & If(PARanDistribuicao = 0, "Null", CStr(PARanDistribuicao))
         glbSQL = glbSQL & ", " & If(parcdProcesso = 0, "Null", CStr(parcdProcesso))
         glbSQL = glbSQL & ", " & If(PARdtOcorrencia = "", "Null", " #" & VB6Methods.Format6(PARdtOcorrencia, "MM/DD/YYYY HH:MM:SS", 0, 0) & "# ")
-        glbSQL = glbSQL & ", " & If(PARnrDistribuicao = "", "Null", """" & PARnrDistribuicao & """")
-        glbSQL = glbSQL & ", " & If(PARnrOAB = "", "Null", """" & PARnrOAB & """")
+        glbSQL = glbSQL & ", " & If(PARnrDistribuicao = "", "Null", """" & Replace(PARnrDistribuicao, """", """""") & """")
+        glbSQL = glbSQL & ", " & If(PARnrOAB = "", "Null", """" & Replace(PARnrOAB, """", """""") & """")
         glbSQL = glbSQL & ", " & CStr(PARcdOcorrencia)
-        glbSQL = glbSQL & ", """ & PARdsOcorrencia & """"
+        glbSQL = glbSQL & ", """ & Replace(PARdsOcorrencia, """", """""") & """"
         glbSQL = glbSQL & ", ""M"""
         glbSQL = glbSQL & ")"
 
