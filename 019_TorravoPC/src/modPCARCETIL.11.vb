@@ -28,11 +28,13 @@ Partial Module modPCARCETIL
         glbSQL = "select * from ParametroSistema"
         If (Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, 2, glbPlataforma, rsSC)) = 0 Then
             If rsSC.EOF = True Then
+                Screen6.MousePointer = 0
                 Call supSMsgBox("O sistema não foi Parametrizado!", 48)
                 Call rsSC.Close()
                 Exit Function
             Else
                 If IsNull(rsSC("cdMunicipioPadrao")) = True Then
+                    Screen6.MousePointer = 0
                     Call supSMsgBox("É necessário informar o Município padrão na Customização do Sistema!", 48)
                     Call rsSC.Close()
                     Exit Function
@@ -49,6 +51,7 @@ Partial Module modPCARCETIL
             glbSQL = "SELECT * FROM Municipio WHERE cdMunicipio = " & locMunicipioPadrao
             If (Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, 2, glbPlataforma, rsDB)) = 0 Then
                 If rsDB.EOF Then
+                    Screen6.MousePointer = 0
                     Call supSMsgBox("Município Padrão não Cadastrado!", 48)
                     Call rsDB.Close()
                     Exit Function
@@ -69,6 +72,7 @@ Partial Module modPCARCETIL
 
             ' A file holding only the header is treated as empty.
             If VB6FileMethods.EOF6(locNumeroArquivo) = True Then
+                Screen6.MousePointer = 0
                 Call supSMsgBox("Arquivo de Importação de Tabela Acessórias Vazio!", 48)
                 VB6FileMethods.FileClose6(locNumeroArquivo)
 
@@ -77,12 +81,16 @@ Partial Module modPCARCETIL
 
             ' The header must carry record type 0 followed by the layout version.
             If Val(Left(locLinha, 1)) = 0 Then
-                If "0000" <> Mid(locLinha, 2, 5) Then
+                If "0000" <> Mid(locLinha, 2, 4) Then
+                    Screen6.MousePointer = 0
                     Call supSMsgBox("Versão do layout do aquivo (" & pnmArquivoImportacao & ") está incompatível com o layout atual (0000) do Sistema de Procuradoria!", 48)
+                    VB6FileMethods.FileClose6(locNumeroArquivo)
                     Exit Function
                 End If
             Else
+                Screen6.MousePointer = 0
                 Call supSMsgBox("Layout incompatível com o Sistema. Não existe versão no arquivo texto!", 48)
+                VB6FileMethods.FileClose6(locNumeroArquivo)
                 Exit Function
             End If
 
@@ -195,6 +203,7 @@ Partial Module modPCARCETIL
 ' message below.
 Erro_Trata:
         Call supRollback()
+        Screen6.MousePointer = 0
 
         VB6FileMethods.FileClose6(locNumeroArquivo)
         Call subVerificaSegmentos()
