@@ -283,9 +283,9 @@ ERRO:
                         y2.Close()
                         GoTo SAI
                     Else
-                        ' Copies the raw field rather than its Val result; with Option Strict Off
-                        ' the string is converted to Integer implicitly.
-                        locCdMunicipio = locRegLogradouro.cdMunicipio.Value
+                        ' Copies the Val result used in the query above; with Option Strict Off
+                        ' it is converted to Integer implicitly.
+                        locCdMunicipio = Val(Trim(locRegLogradouro.cdMunicipio.Value))
                         y2.Close()
                     End If
                 Else

@@ -60,7 +60,7 @@ Partial Module modPCARCETIL
 					GoTo proxRegistro
 				End If
 
-				vCdMun = locRegPosicaoLogradouro.cdMunicipio.Value
+				vCdMun = Val(Trim(locRegPosicaoLogradouro.cdMunicipio.Value))
 				rstMunicipio.Close()
 			Else
 				If Trim(locRegPosicaoLogradouro.nmMunicipio.Value) <> "" Then

@@ -159,7 +159,7 @@ Partial Module modPCARCETIL
             GoTo FUN_FIN
          End If
          ' The code is taken from the file only after it has been found in Municipio.
-         mun = locRegExecutado.cdMuncipio.Value
+         mun = Val(Trim(locRegExecutado.cdMuncipio.Value))
          rs_rec_acao.Close()
       Else
          If Trim(locRegExecutado.nmMuncipio.Value) <> "" Then
