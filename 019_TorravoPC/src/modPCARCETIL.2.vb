@@ -53,6 +53,7 @@ Partial Module modPCARCETIL
             If Not supCreateRecordset(glbSQL, 0, glbDatabase,
                                   glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_EXECUTE,
                                   glbPlataforma) Then
+                snpOcorrenciaCertidao.Close()
                 GoTo lblErro
             End If
         End If
@@ -317,7 +318,7 @@ lblErro:
                 'verifica se arquivo está compatível com a versão do sistema
                 If Left(locLinha, 1) = 0 Then
 
-                    If VERSAO_IMPORTA_CERTIDOES = Mid(locLinha, 2, 5) Then
+                    If VERSAO_IMPORTA_CERTIDOES = Mid(locLinha, 2, 4) Then
                         VB6.Screen6.MousePointer = VBRUN.MousePointerConstants.vbHourglass
                     Else
                         supSMsgBox("Versão do layout do aquivo (" & pnmArquivoImportacao _
@@ -412,8 +413,8 @@ lblErro:
         lognmArqSai = pnmArquivoSaida
         locArqSai = VB6FileMethods.FreeFile6(0)
 
-        ' From here on, Resume Next stays in effect for the rest of the function. Later file and
-        ' database errors do not stop execution.
+        ' From here on, Resume Next stays in effect until the detail records start. Errors while
+        ' processing the details or writing the trailer cancel and roll back the run.
         On Error Resume Next
         ' Opening the output path for Input is used as an existence test. It succeeds only when
         ' the file already exists.
@@ -474,6 +475,7 @@ lblErro:
             ' The flag is reset before the loop and checked after each detail. When it is set, the
             ' trailer is skipped and everything is rolled back.
             glbRelatorioCancelado = False
+            On Error GoTo funRetornoJuridicoErro
             supBeginTrans()
 
             Do While Not VB6FileMethods.EOF6(locArqEnt)
@@ -487,8 +489,10 @@ lblErro:
             Loop
 
             Dim locPosDir As Short
-            ' The search ignores case. The trailer takes the file name from "PCAR" onwards.
+            ' The search ignores case. The trailer takes the file name from "PCAR" onwards, or
+            ' from the last folder separator when "PCAR" is absent.
             locPosDir = InStr(1, pnmArquivoEntrada, "PCAR", vbTextCompare)
+            If locPosDir = 0 Then locPosDir = CShort(InStrRev(pnmArquivoEntrada, "\") + 1)
 
             ' The trailer is 4 + 15 + 8 = 27 characters. Example: "C:\ret\PCAR0001.TXT" gives the
             ' record type, then "PCAR0001.TXT" padded to 15 characters, then the server date as
@@ -497,7 +501,9 @@ lblErro:
                     & Mid(Mid(pnmArquivoEntrada, locPosDir) & Space(15), 1, 15) _
                     & VB6Methods.Format6(funRetornaDataHoraServidor(), "DDMMYYYY", 0, 0))
         End If
+funRetornoJuridicoCancela:
 funImportaCertidoesArL1:
+        On Error Resume Next
         If glbRelatorioCancelado Then
             supRollback()
         Else
@@ -519,6 +525,10 @@ funImportaCertidoesArL1:
         ' The function returns -1 even when cancelled. glbRelatorioCancelado tells the two
         ' outcomes apart.
         funRetornoJuridico = True
+        Exit Function
+funRetornoJuridicoErro:
+        glbRelatorioCancelado = True
+        Resume funRetornoJuridicoCancela
 
     End Function
 #End Region
