@@ -294,9 +294,9 @@ subGeraRegDetalheSaida:
 		' Operation 3 needs instalments still in state 2, and operations 4 and 5 need them in
 		' state 3. Any other code adds no state filter.
 		If Val(locRegRetorno.Operacao) = 3 Then
-			glbSQL = glbSQL & " AND Debito.stParcela = 2"
+			glbSQL = glbSQL & " AND Debito.stParcela = 2 "
 		ElseIf (Val(locRegRetorno.Operacao) = 4 Or Val(locRegRetorno.Operacao) = 5) Then
-			glbSQL = glbSQL & " AND Debito.stParcela = 3"
+			glbSQL = glbSQL & " AND Debito.stParcela = 3 "
 		End If
 
 		glbSQL = glbSQL & "AND DebitoCertidao.dtAnoCertidao = " & Val(PANOCERTIDAO) & " "
