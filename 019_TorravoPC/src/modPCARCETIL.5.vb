@@ -282,7 +282,7 @@ Partial Module modPCARCETIL
                             Else
                                 glbSQL = glbSQL & " dtEncerramento = #" & VB6Methods.Format6(locRegCadastro.dtEncerramento.Value, "MM/DD/YYYY", 0, 0) & "# "
                             End If
-                            glbSQL = glbSQL & ", dtAbertura = " & If(Trim(locRegCadastro.dtAbertura.Value) = "", "Null", "#" & VB6Methods.Format6(locRegCadastro.dtAbertura.Value, "MM/DD/YYYY", 0, 0) & "# ")
+                            glbSQL = glbSQL & ", dtAbertura = " & If(Trim(locRegCadastro.dtAbertura.Value) = "" Or locRegCadastro.dtAbertura.Value = "00/00/0000", "Null", "#" & VB6Methods.Format6(locRegCadastro.dtAbertura.Value, "MM/DD/YYYY", 0, 0) & "# ")
                             glbSQL = glbSQL & ", nrInscricaoEstad = " & If(Trim(locRegCadastro.nrInscricaoEstad.Value) = "", "Null", Chr(34) & supDuplicaAspas(Trim(locRegCadastro.nrInscricaoEstad.Value)) & Chr(34))
                             glbSQL = glbSQL & ", nrCrc = " & If(Trim(locRegCadastro.nrCrc.Value) = "", "Null", Chr(34) & supDuplicaAspas(Trim(locRegCadastro.nrCrc.Value)) & Chr(34))
                             ' A blank micro-enterprise flag is stored as a single space, not Null.

@@ -21,7 +21,7 @@ Private Function funTrataRegCadastro_InsereEstabelecimento() As Boolean
     Else
         glbSQL = glbSQL & ", #" & VB6Methods.Format6(locRegCadastro.dtEncerramento.Value, "MM/DD/YYYY", 0, 0) & "# "
     End If
-    glbSQL = glbSQL & ", " & If(Trim(locRegCadastro.dtAbertura.Value) = "", "Null", "#" & VB6Methods.Format6(locRegCadastro.dtAbertura.Value, "MM/DD/YYYY", 0, 0) & "# ")
+    glbSQL = glbSQL & ", " & If(Trim(locRegCadastro.dtAbertura.Value) = "" Or locRegCadastro.dtAbertura.Value = "00/00/0000", "Null", "#" & VB6Methods.Format6(locRegCadastro.dtAbertura.Value, "MM/DD/YYYY", 0, 0) & "# ")
     glbSQL = glbSQL & ", " & If(Trim(locRegCadastro.nrInscricaoEstad.Value) = "", "Null", """" & supDuplicaAspas(Trim(locRegCadastro.nrInscricaoEstad.Value)) & """")
     glbSQL = glbSQL & ", " & If(Trim(locRegCadastro.nrCrc.Value) = "", "Null", """" & supDuplicaAspas(Trim(locRegCadastro.nrCrc.Value)) & """")
     ' Unlike the other fields, a blank inMicroEmpresa is stored as a single space instead of Null,
