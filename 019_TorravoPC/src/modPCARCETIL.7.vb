@@ -142,6 +142,8 @@ Partial Module modPCARCETIL
             Exit Function
         End If
 
+        rdoTmp3.Close()
+
         'Verifica se o Débito já existe para a Certidão
         glbSQL = "SELECT nrCertidao From DebitoCertidao"
         glbSQL = glbSQL & " WHERE dtAnoCertidao = " & CStr(LocDtAnoCertidao)
@@ -233,8 +235,8 @@ Partial Module modPCARCETIL
         ' The debt key is kept only after the insert succeeds.
         LocdtAnoDebito = CShort(locRegDebito.dtAnoDebito.Value)
         LoccdDivida = CShort(locRegDebito.cdDivida.Value)
-        LoccdSubDivida = CShort(locRegDebito.cdSubDivida.Value)
-        LocnrParcela = CShort(locRegDebito.nrParcela.Value)
+        LoccdSubDivida = CShort(Val(Trim(locRegDebito.cdSubDivida.Value)))
+        LocnrParcela = CShort(Val(Trim(locRegDebito.nrParcela.Value)))
 
         Return True
 
