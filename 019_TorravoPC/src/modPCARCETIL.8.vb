@@ -118,7 +118,7 @@ Partial Module modPCARCETIL
       If Trim(locRegExecutado.inLocalExtra.Value) <> "N" Then
          If Trim(locRegExecutado.dsLogradouro.Value) = "" Then
             locDescOcorrencia = "Endereço do Executado não foi informado! ()" & Space(60 - Len6("Endereço do Executado não foi informado! ()")) & "Foi assumido na descrição do Logradouro a seguinte informação: Não infomado."
-            GoTo FUN_FIN
+            locRegExecutado.dsLogradouro.Value = "Não informado"
          End If
          If Trim(locRegExecutado.dsBairro.Value) = "" Then
             locDescOcorrencia = "Bairro Extra do Executado inválido! ()" & Space(60 - Len6("Bairro Extra do Executado Inválido! ()")) & "Certidão não importada!"
