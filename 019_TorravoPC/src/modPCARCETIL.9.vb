@@ -407,6 +407,7 @@ subTrataBlocoCertidao_RollBackTransaction:
         'ABORTA TRANSACAO
 
         Call supRollback()
+        locTODOSTributosZerados = True
         'GRAVA OCORRENCIA
 
         If Not funGravaOcorrenciaCertidao(funRetornaDataHoraServidor(), _
@@ -437,5 +438,6 @@ subTrataBlocoCertidao_Erro:
                 Call supLimpaForm(Nothing)
                 Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         End Select
+        locTODOSTributosZerados = True
     End Sub
 End Module
