@@ -99,6 +99,7 @@ Partial Module modPCARCETIL
     Private locRegRetorno As glbArquivoRetornoPCcetil
 
     Private locinRelatorioCriado As Short
+    Private locFalhaAbreBanco As Boolean
 
 
 #Region "Rotinas para leitura de registro"
@@ -172,7 +173,7 @@ Partial Module modPCARCETIL
                     WindowState, lpDirectory, 1)
         ' ShellExecute signals success with a value above 32. The value 31 means no application is
         ' associated with the file type, and it is handled separately below.
-        If lngRetVal < 31 Then
+        If lngRetVal < 31 Or lngRetVal = 32 Then
             supSMsgBox(" O seu aplicativo está com problemas. Verifique se o seu aplicativo esta corretamente instalado!(Error " & CStr(lngRetVal) & ")", 48)
             funChamaAplicativoAssociado = False
             Exit Function
@@ -336,6 +337,7 @@ L1:
             Case 1
                 Resume
             Case 2
+                If Not snpOcorrenciaCertidao Is Nothing Then snpOcorrenciaCertidao.Close()
                 supLimpaForm(Nothing)
                 Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
                 Exit Function
@@ -367,6 +369,7 @@ L1:
         VB6FileMethods.FileOpen6(lngArquivo, pnmArquivoImportacao, OpenMode.Input, OpenAccess.Default, OpenShare.Default, -1)
 
         strLinha = VB6FileMethods.FileLineInput6(lngArquivo)
+        VB6FileMethods.FileClose6(lngArquivo)
         ' The header must start with VERSAO_RETORNO_CERT_IMP_PC_AR. Any other first four
         ' characters end the function with a message and False.
         If Mid(strLinha, 1, 4) = VERSAO_RETORNO_CERT_IMP_PC_AR Then
@@ -432,6 +435,7 @@ L1:
         ' is closed on this path.
         If Not funAbreBancoDeDados("ARCETIL.INI", "INTEGRACAOPC") Then   'Abrir conexão com o bando da Integração.
 
+            If locFalhaAbreBanco Then Exit Function
             Call funAtualizacaoARPC_MensagemFinal(pinOpcao, pnmArquivoX, pnmArquivoY, pqtCDAGeradas)
             Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
             funAtualizacaoARPC = True
@@ -443,7 +447,7 @@ L1:
 
             If supCreateRecordset(glbSQL, 512, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) Then
 
-                ' An empty ParametroSistema and inRetornoAR = "N" both leave the result False.
+                ' An empty ParametroSistema leaves the result False.
                 ' glbRetornoAR is set only in the last branch.
                 If glbSnapShot.EOF Then
                     glbSnapShot.Close()
@@ -454,6 +458,7 @@ L1:
                     'mesma matriz
                     glbSnapShot.Close()
                     Call funAtualizacaoARPC_MensagemFinal(pinOpcao, pnmArquivoX, pnmArquivoY, pqtCDAGeradas)
+                    funAtualizacaoARPC = True
                 Else
                     lngNumeroArquivo = CInt(glbSnapShot("nrVersaoIntegracaoAR").Value)   'Versão da integração AR
                     glbRetornoAR = True   'Variável global
@@ -636,7 +641,7 @@ Finaliza:
                 Else
                     glbSnapShot.Close()
 
-                    ' objBanco is put back only when funGeraMovArrecadacao succeeds.
+                    ' objBanco is put back after each step that replaces it, before the connection is closed.
                     objBanco = glbDataBaseODBC_xxJALBENIA   'Guardando globalmente o banco de dados A.R. que foi modificado dentro da funRetornoJuridico()
 
                     'Chamando rotina para montar o movimento AR
@@ -655,6 +660,7 @@ Finaliza:
                             End If
                         End If
                     End If
+                    glbDataBaseODBC_xxJALBENIA = objBanco  'Retornando banco original do A.R.
                 End If
             End If
 
@@ -671,6 +677,7 @@ Finaliza:
         Dim strDSN As String
 
         funAbreBancoDeDados = False
+        locFalhaAbreBanco = False
         ' A name containing a backslash is used as a full path. Otherwise the file is looked up in
         ' the application folder, and a separator is added only when App6.Path lacks one.
         If InStr(parINI, "\") > 0 Then
@@ -687,6 +694,7 @@ Finaliza:
             If Not supAbreBancoDadosODBC(parINI, parSecao, glbDataBaseODBC_xxJALBENIA) Then   'Abrir conexão com o bando da Integração.
                 Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
                 supSMsgBox("O banco de dados da integração não foi encontrado!", 48)
+                locFalhaAbreBanco = True
                 Exit Function
             End If
 
