@@ -296,6 +296,7 @@ TrataErro:
             Case 1
                 Resume
             Case 2
+                If Not dbAux Is Nothing Then dbAux.Close()
                 supLimpaForm(Nothing)
                 Exit Function
         End Select
