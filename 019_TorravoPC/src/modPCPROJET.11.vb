@@ -851,7 +851,7 @@ Partial Module modPCPROJET
 
             glbSQL = " UPDATE  FD_FormataCampoQuery " & vbCrLf & _
                    "                        SET     tpCampo = 10" & vbCrLf & _
-                   "                        WHERE   CAST(nmCampo AS VARCHAR(100)) = 'cdTipoCadastro'"
+                   "                        WHERE   CAST(nmCampo AS VARCHAR(100)) = 'naTipoCadastro'"
 
             If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then GoTo funAlteraBase5040100_Erro
 
@@ -863,7 +863,7 @@ Partial Module modPCPROJET
 
             glbSQL = " UPDATE  FD_FormataCampoQuery " & vbCrLf & _
                    "                        SET     tpCampo = 10" & vbCrLf & _
-                   "                        WHERE   LCASE(nmCampo) = 'cdtipocadastro'"
+                   "                        WHERE   LCASE(nmCampo) = 'natipocadastro'"
 
 
             If Not supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then GoTo funAlteraBase5040100_Erro
