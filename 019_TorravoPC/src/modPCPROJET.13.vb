@@ -163,7 +163,7 @@ TrataErro:
         ' becomes 0. Only a number reaches the SQL.
         glbSQL = "Select DSEMAIL FROM ORGAO WHERE CDORGAO = " & Val(PORGAO)
         If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) = -1 Then
-            If Not glbSnapShot.EOF And glbSnapShot("dsemail").Value <> "Null" Then
+            If Not glbSnapShot.EOF AndAlso glbSnapShot("dsemail").Value <> "Null" Then
                 ProcuraEmailOrgao = glbSnapShot("dsEmail").Value
             End If
             ' Closed only after a successful open, whether or not a row came back.
@@ -185,7 +185,7 @@ TrataErro:
         glbSQL = "Select DSEMAIL FROM VARA WHERE CDORGAO = " & Val(PORGAO)
         glbSQL = glbSQL & " And CDVARA = " & Val(PVARA)
         If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) = -1 Then
-            If Not glbSnapShot.EOF And glbSnapShot("dsemail").Value <> "Null" Then
+            If Not glbSnapShot.EOF AndAlso glbSnapShot("dsemail").Value <> "Null" Then
                 ProcuraEmailVara = glbSnapShot("dsEmail").Value
             End If
             glbSnapShot.Close()
@@ -204,7 +204,7 @@ TrataErro:
         ProcuraHomePageOrgao = ""
         glbSQL = "Select DSHOMEPAGE FROM ORGAO WHERE CDORGAO = " & Val(PORGAO)
         If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma) = -1 Then
-            If Not glbSnapShot.EOF And glbSnapShot("dshomepage").Value <> "Null" Then
+            If Not glbSnapShot.EOF AndAlso glbSnapShot("dshomepage").Value <> "Null" Then
                 ProcuraHomePageOrgao = glbSnapShot("dsHomePage").Value
             End If
             glbSnapShot.Close()
@@ -235,8 +235,8 @@ TrataErro:
                 Else
                     ProcuraInstancia = "Instância Especial"
                 End If
-                glbSnapShot.Close()
             End If
+            glbSnapShot.Close()
         Else
             ' A failed open goes to the same handler as a runtime error.
             GoTo TrataErro
