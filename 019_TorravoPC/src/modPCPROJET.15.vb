@@ -409,6 +409,7 @@ On Error GoTo funAlteraBase5040600_Error
             End If
             
             rsProcesso.Close
+            rsProcesso = Nothing
 
         End If
 
@@ -425,6 +426,7 @@ LimpaFase:
 FechaFase:
     
     rsFase.Close
+    rsFase = Nothing
     
     ' This fails if the backfill left any row null. Platform 3 uses MODIFY, while the others use
     ' ALTER COLUMN with the type restated.
@@ -505,6 +507,9 @@ funAlteraBase5040600_Error:
         Case 2:
             Call supLimpaForm(Nothing)
     End Select
+
+    If Not rsProcesso Is Nothing Then rsProcesso.Close
+    If Not rsFase Is Nothing Then rsFase.Close
 
 End Function
 
