@@ -15,8 +15,8 @@ Partial Module modPCPROJET
 
         On Error GoTo Trata_Erro
 
-        ' DISTINCT removes the repeats produced when the main defendant has several Endereco
-        ' rows. Address text comes from the last Versao in the certificate XML, not from
+        ' One Endereco row per defendant is taken, type '1' first, and a defendant with none
+        ' still keeps the certificates. Address text comes from the last Versao in the certificate XML, not from
         ' Endereco. nmLogradouro and naLogradouro read the same XML node. Under DISTINCT, any
         ' ORDER BY column must also be in the select list.
         glbCadastroCertProc = String.Format("SELECT	DISTINCT 		
@@ -53,8 +53,9 @@ Partial Module modPCPROJET
                                             ON	PessoaProcesso.cdProcesso = PROCESSO.cdProcesso				
                                         INNER JOIN PESSOA 
                                             ON	PESSOA.cdPessoa = PessoaProcesso.cdPessoa
-                                        INNER JOIN Endereco
-                                            ON	Endereco.cdPessoa = PESSOA.cdPessoa
+                                        OUTER APPLY (SELECT TOP 1 E.cdMunicipio, E.cdLogradouro FROM Endereco E
+                                                WHERE E.cdPessoa = PESSOA.cdPessoa
+                                                ORDER BY IIF(E.inTipoEndereco = '1', 0, 1), E.cdMunicipio, E.cdLogradouro) AS Endereco
                                         LEFT OUTER JOIN Municipio  
                                             ON	Municipio.cdMunicipio = Endereco.cdMunicipio
                                         LEFT OUTER JOIN Logradouro
@@ -151,8 +152,8 @@ Trata_Erro:
 
         On Error GoTo Trata_Erro
 
-        ' Endereco is a LEFT JOIN. The IS NULL test keeps defendants with no address row, and
-        ' those with an address keep only type '1'. Person types 2 and 15 are both accepted
+        ' Endereco is a LEFT JOIN whose ON clause keeps only type '1' or NULL-type rows, so a
+        ' defendant with no such row is kept with empty address. Person types 2 and 15 are both accepted
         ' here, unlike the certificate queries, which use 2. When inLocalExtra is 'N', street,
         ' district and CEP come from the street tables. Any other value, including NULL, uses
         ' the free-text fields on Endereco.
@@ -189,6 +190,10 @@ Trata_Erro:
                                     ON  PessoaProcesso.cdPessoa = Pessoa.cdPessoa
                                 LEFT JOIN Endereco 
                                     ON  Pessoa.cdPessoa = Endereco.cdPessoa
+                                        AND (
+                                            Endereco.inTipoEndereco IS NULL
+                                            OR Endereco.inTipoEndereco = '1'
+                                        )
                                 LEFT JOIN Municipio 
                                     ON  Endereco.cdMunicipio = Municipio.cdMunicipio
                                 LEFT JOIN PosicaoLogradouro
@@ -205,11 +210,7 @@ Trata_Erro:
                                     ON  PosicaoLogradouro.cdTpLogradouro = TipoLogradouro.cdTpLogradouro
                         WHERE   PessoaProcesso.cdProcesso = {0}
                                 AND PessoaProcesso.inTipoPessoa IN (2, 15)
-                                AND PessoaProcesso.inPrincipalPessoa = 'S'
-                                AND (
-                                    Endereco.inTipoEndereco IS NULL
-                                    OR Endereco.inTipoEndereco = '1'
-                                )", Val(parcdProcesso))
+                                AND PessoaProcesso.inPrincipalPessoa = 'S'", Val(parcdProcesso))
 
         Exit Sub
 Trata_Erro:
