@@ -147,6 +147,7 @@ TrataErro:
             Case 2
                 supLimpaForm()
         End Select
+        funProxCodArquivo = 0
 
     End Function
 
