@@ -242,7 +242,7 @@ Partial Module modPCPROJET
                     ' Lists only the people whose agenda the person in glbItemSelect is authorised
                     ' to see.
                     glbSQL = glbSQL & " WHERE AGENDAAUTORIZACAO.CDPESSOAAUTORIZADA = " & Val(glbItemSelect)
-                    glbNomeColunas = "[Nome] [Código]"
+                    glbNomeColunas = "[Código] [Nome]"
                     glbTamanhoColunas = "7 45"
 
                 Case "Pessoa_CPFCNPJ"
@@ -379,7 +379,7 @@ Partial Module modPCPROJET
                     glbSQL = glbSQL & "INNER JOIN TipoPessoa ON "
                     glbSQL = glbSQL & "PessoaProcesso.inTipoPessoa = TipoPessoa.inTipoPessoa "
                     glbSQL = glbSQL & "Where PessoaProcesso.cdPessoa = " & Val(glbItemSelect)
-                    glbSQL = glbSQL & "GROUP BY PessoaProcesso.cdProcesso, Processo.nrDistribuicao, "
+                    glbSQL = glbSQL & " GROUP BY PessoaProcesso.cdProcesso, Processo.nrDistribuicao, "
                     glbSQL = glbSQL & "PessoaProcesso.inTipoPessoa, PessoaProcesso.inPrincipalPessoa, "
                     glbSQL = glbSQL & "Area.dsArea, TipoAcao.dsTipoAcao, Assunto.dsAssunto, TipoPessoa.dsTipoPessoa"
                     glbNomeColunas = "[Processo] [Núm. da Distribuição] [Envolvimento] [Principal] [Área] [Tipo de Ação] [Assunto]"
