@@ -262,9 +262,9 @@ TrataErro:
                 ' distribution number comes back as an empty string.
                 funProcuraNrDistribuicao = IIf(IsNull(rsProcesso("nrDistribuicao")), "", rsProcesso("nrDistribuicao").Value)
             End If
+            rsProcesso.Close()
         End If
 
-        rsProcesso.Close()
         Exit Function
 
 TrataErro:
@@ -375,9 +375,9 @@ TrataErro:
                 ' Null date.
                 funProcuraDTDistribuicao = IIf(IsNull(rsProcesso("dtDistribuicao")), "", rsProcesso("dtDistribuicao").Value)
             End If
+            rsProcesso.Close()
         End If
 
-        rsProcesso.Close()
         Exit Function
 
 TrataErro:
