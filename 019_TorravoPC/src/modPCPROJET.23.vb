@@ -88,7 +88,7 @@ Partial Module modPCPROJET
         '-------------------------------------------------------------------------------------------
         'Apaga o arquivo PCCONVER.TXT no diretório da aplicação
         strNomeArquivo = App6.Path & "\PCCONVER.TXT"
-        strNomeArquivoWinDir = Dir6("PCCONVER.TXT")
+        strNomeArquivoWinDir = Dir6(strNomeArquivo)
 
         If strNomeArquivoWinDir <> "" Then
             Kill(strNomeArquivo)
@@ -1881,6 +1881,8 @@ Partial Module modPCPROJET
         If intVersao <> VERSAO_ATUAL Then
             funControleVersao = 0
             supSMsgBox("  ERRO - Após todas as conversões a versão do Banco de Dados é incompatível com a versão do Executável!", 16)
+            FileClose6(strNumArquivo)
+            objProgresso.EscondeJanela()
             Exit Function
         End If
 
@@ -1950,9 +1952,13 @@ Trata_Erro:
                 Resume
             Case 2
                 ' For 2 the form cleanup runs. For 2 or any other result the function then ends,
-                ' returning whatever funControleVersao held when the error was raised.
+                ' with the summary file closed and 0 returned.
                 modTALMERIA.supLimpaForm(Nothing)
         End Select
+        funControleVersao = 0
+        If strNumArquivo <> "" Then
+            FileClose6(strNumArquivo)
+        End If
 
     End Function
 
