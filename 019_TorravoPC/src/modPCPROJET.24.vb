@@ -37,11 +37,15 @@ Partial Module modPCPROJET
             supSMsgBox("Não é possível excluir o usuário. Existem vínculo deste usuário com uma pessoa!", _
                         MsgBoxStyle.Exclamation)
 
+            rdoQry.Close()
+
             Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 
             Exit Function
 
         End If
+
+        rdoQry.Close()
 
         ' True converts to Short -1, so callers get -1 to allow deletion and 0 to refuse.
         funExcluiRegistroUsuario = True
