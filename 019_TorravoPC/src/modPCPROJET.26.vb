@@ -49,11 +49,20 @@ FunFinalizaImpressroa_TornaImpressoraPadrao:
 
         Exit Function
 
-' This label falls through into the next one. A failed restore therefore also shows the
-' default-printer message and clears both printer names.
+' After a failed restore the default printer is still switched back, and the function
+' returns False.
 FunFinalizaImpressora_Restaura:
         LannoLia.modTALMERIA.supSMsgBox("Não Consegui Voltar as Configurações da Impressora Atual", 16)
         ReDim glbParametrosImpressoraAtual(1)
+
+        If GlbnmImpressoraPadrao <> "" Then
+            If Not LannoLia.modSUCFGPRN.supTornaImpressoraPadrao(GlbnmImpressoraPadrao) Then
+                GoTo FunFinalizaImpressora_TornaImpressraPadraoCancel
+            End If
+            GlbnmImpressoraPadrao = ""
+        End If
+
+        Exit Function
 
 FunFinalizaImpressora_TornaImpressraPadraoCancel:
         LannoLia.modTALMERIA.supSMsgBox("Não Consegui Voltar para Impressora Padrão", 16)
