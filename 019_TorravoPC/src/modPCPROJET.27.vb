@@ -401,11 +401,17 @@ trataerro:
 L_Erro:
         ' Resume Next keeps cleanup going when no transaction is open or a file can't be deleted.
         On Error Resume Next
+        ds.Close()
         supRollback()
 
         'Se houver ocorrido algum erro na geração dos documentos entao os arquivos auxiliares serão deletados
         subExcluiDocumentos(App6.Path & "\DoctosSAJ_PI", dsExtensaoPI)
         subExcluiDocumentos(App6.Path & "\DoctosSAJ_CDA", dsExtensaoCDA)
+        If idsCdasAdicionados IsNot Nothing Then
+            For Each idCdaExcluir As KeyValuePair(Of Integer, String) In idsCdasAdicionados
+                subExcluiDocumentos(String.Format("{0}\DoctosSAJ_CDA_{1}", App6.Path, idCdaExcluir.Value), ".pdf")
+            Next
+        End If
 
     End Function
 
