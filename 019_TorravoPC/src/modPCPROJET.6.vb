@@ -427,17 +427,13 @@ Trata_Erro:
 
             If Not supConsultaSQL(lsql, 512, glbDataBaseODBC, rcProcesso) Then
                 Throw New Exception("Não foi possível consultar os processos com CNPJ zerados.")
-            Else
-                ' Returning here also skips the street-name widening below. It is needed because
-                ' Do...Loop Until runs its body once before testing EOF, so an empty set would
-                ' otherwise read a missing row.
-                If rcProcesso.RecordCount = 0 Then Return True
             End If
 
             ' The lookup runs before the transaction starts, so a failed query has nothing to roll
             ' back.
             supBeginTrans()
-            Do
+            ' EOF is tested before each pass, so an empty set skips straight to the widening below.
+            Do Until rcProcesso.EOF
                 xprocessoControlador.ExcluirVinculoProcessoPessoaTipoReuComCPFZerado(rcProcesso!cdProcesso.Value)
                 For Each xcda In xprocessoControlador.ObterCertidoesVinculadasAoProcesso(rcProcesso!cdProcesso.Value)
                     ' The certificate's persons are cleared, then re-added from the list read
@@ -456,8 +452,9 @@ Trata_Erro:
                     End If
                 Next
                 rcProcesso.MoveNext()
-            Loop Until rcProcesso.EOF
+            Loop
             rcProcesso.Close()
+            rcProcesso = Nothing
 
             ' Both columns are widened to 60 characters in a single batch, so either failure
             ' throws.
@@ -473,6 +470,8 @@ Trata_Erro:
             ' thrown above.
             supSMsgBox(Err.Description, vbCritical)
             Return False
+        Finally
+            If rcProcesso IsNot Nothing Then rcProcesso.Close()
         End Try
 
     End Function
@@ -488,7 +487,7 @@ Trata_Erro:
 
             sql = "ALTER TABLE CERTIDAO_DIVIDA_ATIVA ADD NR_VERSAO_SAJ SMALLINT NULL"
             ' The new column must exist before the update below refers to it.
-            If supExecutaSQL(sql, 512, glbDataBaseODBC) = False Then Return False
+            If supExecutaSQL(sql, 512, glbDataBaseODBC) = False Then supRollback() : Return False
 
             ' Copies NR_VERSAO only for certificates tied to an active ('A'), judicial ('J'),
             ' distributed process that has a SAJ_Integracao row. All other certificates keep NULL.
