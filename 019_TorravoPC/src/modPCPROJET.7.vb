@@ -47,6 +47,7 @@ TrataErro:
 
         ' Copy, delete and reinsert share one transaction, so a failure midway does not leave the
         ' table empty.
+Reinicia:
         Call supBeginTrans()
 
         ' DISTINCT collapses rows that repeat the same four values, so the copy keeps one row per
@@ -64,6 +65,7 @@ TrataErro:
         ' The table is emptied only after the copy into temp395421 has succeeded, so the distinct
         ' rows already exist elsewhere before anything is deleted.
         If Not (supExecutaSQL("DELETE FROM SAJTipoDiversa_FDFormataDocumento", 512, glbDataBaseODBC)) Then
+            Call supRollback()
             Return False
         End If
 
@@ -86,7 +88,7 @@ TrataErro:
         Screen6.MousePointer = MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1
-                Resume
+                Resume Reinicia
             Case 2
                 Call supLimpaForm(Nothing)
         End Select
@@ -133,7 +135,7 @@ TrataErro:
         ' depend only on RetornaListaDeCamposDeEnderecoDosReusDoProcesso.
         Dim formatacaoCampoQuerys As List(Of FD_FormataCampoQuery) = RetornaListaDeCamposDeEnderecoDosReusDoProcesso()
         Dim txt As String = ""
-        For i As Integer = 1 To formatacaoCampoQuerys.Count
+        For i As Integer = 0 To formatacaoCampoQuerys.Count - 1
             If i = formatacaoCampoQuerys.Count Then Exit For
 
             ' All INSERT statements are joined into one batch and sent in a single call. If any
@@ -387,14 +389,19 @@ TrataErro:
                 Throw New Exception(" Ocorreu um problema ao consultar os dados de petições a serem atualizadas no GOVBR AR. ")
             End If
 
-            Do While Not rs.EOF
-                ' Each selected process is loaded by its code and its petition data is sent again.
-                ' The recordset must still be open here, because it is closed only after the loop.
-                Dim processo = processoControlador.ObterPeloCodigo(CInt(rs("CDPROCESSO").Value))
-                processoControlador.AtualizarDadosPeticionamentoNoAR(processo)
+            Try
+                Do While Not rs.EOF
+                    ' Each selected process is loaded by its code and its petition data is sent again.
+                    ' The recordset must still be open here, because it is closed only after the loop.
+                    Dim processo = processoControlador.ObterPeloCodigo(CInt(rs("CDPROCESSO").Value))
+                    processoControlador.AtualizarDadosPeticionamentoNoAR(processo)
 
-                rs.MoveNext()
-            Loop
+                    rs.MoveNext()
+                Loop
+            Catch
+                rs.Close()
+                Throw
+            End Try
 
             ' The recordset is closed before the schema change that follows.
             rs.Close()
