@@ -188,7 +188,12 @@ Partial Public Class BravoVex
         'Se se não é campo alfanúmero faz do KeyRight
         If Mid(parMask, parCursor + 1, 1) <> "&" Then
             ' A literal under the cursor sends it to the next editable slot after it.
-            txtNormal.SelStart = InStr(txtNormal.SelStart + 1, parMask, "&") - 1
+            parPosAux = InStr(txtNormal.SelStart + 1, parMask, "&")
+            If parPosAux = 0 Then
+                KeyAscii = 0
+                Exit Sub
+            End If
+            txtNormal.SelStart = parPosAux - 1
             parCursor = txtNormal.SelStart
         End If
 
@@ -444,7 +449,7 @@ zzzFormatText:
                     parPos = 1
                     While Asc(Mid(parText, parPos, 1)) >= 48 AndAlso Asc(Mid(parText, parPos, 1)) <= 57
                         parPos = parPos + 1
-                        If parPos = VB6Methods.Len6(parText) Then Exit While
+                        If parPos > VB6Methods.Len6(parText) Then Exit While
                     End While
 
                     parPos = parPos - 1
