@@ -38,6 +38,7 @@ DeleteSelection:
                                 Me.txtNormal.SelLength = dCount - 1
                                 KeyCode = Keys.Delete
                                 SkipOne = True
+                                KeyAscii = -1
                             Else
                                 Exit Sub
                             End If
