@@ -180,6 +180,7 @@ Partial Public Class BravoVex
         End If
 
         Do
+            mstr_MascaraNumerica = ""
             'Pego apenas a parte numerica da mascara
             For mint_Contador As Integer = 1 To VB6Methods.Len6(Mask)
                 Select Case Mid(Mask, mint_Contador, 1)
