@@ -47,6 +47,8 @@ Partial Public Class BravoVex
                 ' example, "1.234,5" becomes "12345".
                 If zzzIsRunTime() AndAlso StripFormatation AndAlso Not String.IsNullOrEmpty(value) Then
 
+                    numberResult = ""
+
                     For count = 1 To Len6(value)
 
                         If IsNumeric6(Mid(value, count, 1)) Then
@@ -79,6 +81,7 @@ Partial Public Class BravoVex
 
                     If Len6(value) > Me.MaxLength AndAlso Me.MaxLength > 0 Then
                         value = Strings.Left(value, Me.MaxLength)
+                        txtNormal.Text = value
                     Else
                         txtNormal.Text = value
                     End If
