@@ -29,7 +29,7 @@ Friend NotInheritable Class SUControlCollection
 
     Public ReadOnly Property IsReadOnly() As Boolean Implements IList.IsReadOnly
         Get
-            Return True
+            Return False
         End Get
     End Property
 
