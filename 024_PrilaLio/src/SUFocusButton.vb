@@ -19,7 +19,7 @@ Public Class SUFocusButton
     Private Shared s_renderer As VisualStyleRenderer
 
     Shared Sub New()
-        If VisualStyleInformation.IsSupportedByOS AndAlso VisualStyleInformation.IsEnabledByUser Then
+        If VisualStyleInformation.IsSupportedByOS AndAlso VisualStyleInformation.IsEnabledByUser AndAlso VisualStyleRenderer.IsSupported Then
             Dim el As VisualStyleElement = VisualStyleElement.Button.PushButton.Normal
             s_renderer = New VisualStyleRenderer(el.ClassName, el.Part, 1)
         End If
