@@ -112,10 +112,10 @@ Partial Public Class SUGrid
                                 r_Cancel = False
                                 OnCellValidate(m_editedRow, m_editedColumn, VB6SpecialMethods.ByVal6(mskEdit.Text), r_Cancel)
                             End If
-                            ' If the handler cancels, the function returns True here. The editors
+                            ' If the handler cancels, the function returns False here. The editors
                             ' stay as they are and the empty-row drop below is skipped.
                             If r_Cancel Then
-                                zzzValidateCurrentCell = True
+                                zzzValidateCurrentCell = False
                                 Exit Function
                             End If
                         End If
