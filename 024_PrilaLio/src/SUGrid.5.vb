@@ -103,9 +103,9 @@ Partial Public Class SUGrid
 				' Slots past the last real row are blanked. For example, with 25 rows, top 20 and
 				' 10 visible rows, BottomRow is 25 and slots 7 to 10 are cleared.
 				For cont = Me.BottomRow - m_topRow + 2 To m_visibleRows
-					' The start slot goes negative when the top row lies more than one past the
-					' last row; those negative slots are skipped.
-					If cont >= 0 Then
+					' The start slot drops to zero or below when the top row lies more than one
+					' past the last row; those slots are skipped.
+					If cont >= 1 Then
 						For j As Integer = 1 To m_buffer.Columns
 							m_buffer.Item(cont, j) = String.Empty
 						Next
