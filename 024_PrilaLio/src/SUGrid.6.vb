@@ -276,7 +276,9 @@ Partial Public Class SUGrid
                             ' m_buffer is indexed by visible line, not by absolute row.
                             l_text = m_buffer(l_line, l_column)
                         Case SUGridToolTipType.Recordset
+                            If Me.DataMode = SUGridDataMode.Linked Then zzzSetBookMark(l_index)
                             l_text = CStr(m_recordset(ColumnToolTipText(l_column)).Value)
+                            If Me.DataMode = SUGridDataMode.Linked AndAlso RowIndex <> 0 Then zzzSetBookMark(RowIndex)
                         Case SUGridToolTipType.FetchEvent
                             ' In bound mode the recordset is moved to the hovered row so the
                             ' handler reads that record. It is moved back only when there is a
@@ -793,7 +795,7 @@ naoFoiEmborro:
             If String.IsNullOrEmpty(Header) = False Then Y = Y - m_titleHeight
 
             l_line = zzzRowOnPoint(Y)
-            If l_line <> 0 AndAlso l_line <= Rows Then
+            If l_line <> 0 AndAlso l_line + TopRow - 1 <= Rows Then
                 Dim l_row As Integer
                 Dim l_cancel As Boolean = False
 
