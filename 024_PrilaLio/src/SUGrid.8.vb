@@ -35,8 +35,10 @@ Partial Public Class SUGrid
             parText = Strings.Left(parText, (InStr(parText, vbCrLf, CompareMethod.Binary) - 1))
         End If
 
+        Dim l_ownFont As Font = Nothing
         If parFontStyle <> SUGridFontStyle.None Then
-            parFont = zzzDrawElementTextNewFont(parFont, parFontStyle)
+            l_ownFont = zzzDrawElementTextNewFont(parFont, parFontStyle)
+            parFont = l_ownFont
         End If
 
         ' NoPrefix draws "&" as a plain character instead of a mnemonic underline.
@@ -58,6 +60,7 @@ Partial Public Class SUGrid
         Dim l_rc As New Rectangle(parCC.ToPixelsX(X1 + 45, False), parCC.ToPixelsY(Y1, False, False), parCC.ToPixelsX(parWidth - 90, False), parCC.ToPixelsY(parHeight - 15, False, False))
 
         TextRenderer.DrawText(parGR, parText, parFont, l_rc, parForeColor, l_flags)
+        If l_ownFont IsNot Nothing Then l_ownFont.Dispose()
 
     End Sub
 
@@ -418,7 +421,7 @@ Partial Public Class SUGrid
         If (mskEdit.DataType = BravoVexDataType.Numeric) AndAlso InStr(parColumn.Mask, "\") = 0 Then
             If String.IsNullOrWhiteSpace(parColumn.Mask) Then
                 ' Se coluna é número e máscara está vazia (0002168)
-                mskEdit.Mask = VB6Methods.String6(parColumn.Length, "#")
+                l_mask = VB6Methods.String6(parColumn.Length, "#")
             Else
                 If NumberFormat = SUGridNumberFormat.enUS Then
                     ' Only enUS masks are converted; ptBR masks pass unchanged.
@@ -941,7 +944,7 @@ Partial Public Class SUGrid
                 Else
                     parRow = l_row
 
-                    parColumn = l_col
+                    parColumn = m_visibleColumns(l_col)
                 End If
             Else
                 l_col = l_col - 1
