@@ -100,7 +100,7 @@ Partial Public Class SUGrid
         ' Rows on screen are read from the display buffer. Other rows are read through ColumnText.
         For LCColPos = 1 To Me.Columns
             If LCRowVisible Then
-                LCRowData(LCColPos) = m_buffer(zzzVisibleRowIndex(RowIndex), LCColPos)
+                LCRowData(LCColPos) = m_buffer(zzzVisibleRowIndex(parRow), LCColPos)
             Else
                 LCRowData(LCColPos) = ColumnText(LCColPos)
             End If
@@ -399,7 +399,7 @@ Partial Public Class SUGrid
                 If .ColumnType = SUGridColumnType.Bound Then
                     Dim LCText As String
                     LCText = String.Empty
-                    If LCLinha <= Rows Then
+                    If parRow <= Rows Then
                         With m_recordset.Fields(.Field)
                             If Not VB6VariantMethods.IsNull6(.Value) Then
                                 If Not String.IsNullOrWhiteSpace(Column(LCRow).Mask) Then
@@ -1130,6 +1130,7 @@ Partial Public Class SUGrid
         ReferenceRow = parRow
 
         If Not Me.Editable OrElse parRow = 0 Then
+            ReferenceRow = LCOldReferenceRow
             zzzValidateColumns = 0
             Exit Function
         End If
@@ -1146,6 +1147,7 @@ Partial Public Class SUGrid
         Next
 
         If Not LCHasRequired Then
+            ReferenceRow = LCOldReferenceRow
             zzzValidateColumns = 0
             Exit Function
         End If
