@@ -678,14 +678,15 @@ Public Class SUGridColumn
 			Me.ZeroIsValid = .ZeroIsValid
 
 			' Copy VList Items
-			If (.VListCount > 0) Then
-				Me.VListDefault = .VListDefault
-				Me.VListCycle = .VListCycle
-				Me.VListTranslate = .VListTranslate
-				Me.VListType = .VListType
+			Me.VListDefault = .VListDefault
+			Me.VListCycle = .VListCycle
+			Me.VListTranslate = .VListTranslate
+			Me.VListType = .VListType
+			Me.VListValidate = .VListValidate
 
-				' Copy items
-				Me.VListCount = .VListCount
+			' Copy items
+			Me.VListCount = .VListCount
+			If (.VListCount > 0) Then
 				For z As Integer = 1 To .VListCount
 					Me.VListData(z) = .VListData(z)
 					Me.VListText(z) = .VListText(z)
