@@ -159,7 +159,7 @@ Public Class SUMdiForm
     ''' </summary>
     Public Shared Sub SaveScreenshot()
 
-        Dim bm As New Bitmap(Screen.PrimaryScreen.Bounds.Width, Screen.PrimaryScreen.Bounds.Height)
+        Using bm As New Bitmap(Screen.PrimaryScreen.Bounds.Width, Screen.PrimaryScreen.Bounds.Height)
 
         Using g As Graphics = Graphics.FromImage(bm)
 
@@ -169,7 +169,7 @@ Public Class SUMdiForm
 
         End Using ' Release all resources
 
-        Dim sf As New SaveFileDialog()
+        Using sf As New SaveFileDialog()
         sf.Title = "Salvar Captura de Tela"
         sf.Filter = "Arquivo de imagem (*.png)|*.png"
         sf.DefaultExt = "png"
@@ -182,6 +182,8 @@ Public Class SUMdiForm
         If sf.ShowDialog() = DialogResult.OK Then
             bm.Save(sf.FileName, ImageFormat.Png)
         End If
+        End Using
+        End Using
 
     End Sub
 
