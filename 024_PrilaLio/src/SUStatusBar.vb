@@ -107,7 +107,7 @@ Partial Public Class SUStatusBar
         Set(ByVal Value As String)
             m_userName = Value
             ' The value is always stored, but only a panel already named "Usuário" gets the text;
-            ' InitPanels creates that panel without it.
+            ' InitPanels creates that panel with the stored value.
             Dim painel As SUStatusBarPanel = Panels.Item(PANEL_USUARIO)
             If painel IsNot Nothing Then
                 painel.Text = Value
@@ -153,7 +153,7 @@ Partial Public Class SUStatusBar
 
         ' A ordem dos add cuida de incluir os painéis na ordem correta.
         Panels.Add(New SUStatusBarPanel With {.Name = "Descrição", .HasBorder = False, .Width = 3000})
-        Panels.Add(New SUStatusBarPanel With {.Name = PANEL_USUARIO, .RightOriented = True, .Width = 1500, .AutoSize = True})
+        Panels.Add(New SUStatusBarPanel With {.Name = PANEL_USUARIO, .RightOriented = True, .Text = m_userName, .Width = 1500, .AutoSize = True})
         Panels.Add(New SUStatusBarPanel With {.Name = PANEL_ENTER_TAB, .RightOriented = True, .Text = PANEL_ENTER_TAB, .Width = 1050, .AutoSize = True})
         Panels.Add(New SUStatusBarPanel With {.Name = PANEL_PLATAFORMA, .RightOriented = True, .Text = "SQL Server", .Width = 920, .AutoSize = True})
         Panels.Add(New SUStatusBarPanel With {.Name = PANEL_VERSAO, .RightOriented = True, .Width = 1500, .AutoSize = True})
@@ -262,13 +262,13 @@ Partial Public Class SUStatusBar
             If parPanel.Text <> "" AndAlso parPanel.Picture Is Nothing = False Then
                 ' Largura da figura fora dos limites, o Windows faz o corte.
                 Dim lngFigura As Single = ScaleX(parPanel.Picture.Width, vbPixels, vbTwips)
-                ' Text width plus picture width capped at the previous Width - 60, plus 30; e.g.
+                ' Text width plus picture width capped at the previous Width - 60, plus 90; e.g.
                 ' text 600 twips and a 16 px picture (240 twips at 96 DPI) with width 1500 give
-                ' 870.
+                ' 930.
                 parPanel.Width = _
                     zzzTextWidth(parPanel.Text) + _
                     If(lngFigura > parPanel.Width - 60, parPanel.Width - 60, VB6Methods.Round6(lngFigura, 0)) + _
-                    30
+                    90
 
                 ' Painel somente com figura
             ElseIf parPanel.Picture Is Nothing = False Then
