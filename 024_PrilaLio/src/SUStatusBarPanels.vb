@@ -16,7 +16,7 @@ Public Class SUStatusBarPanels
                        Optional ByVal Picture As System.Drawing.Image = Nothing, Optional ByVal Text As String = "", Optional ByVal Width As Short = 500, Optional ByVal AutoSize As Boolean = False, Optional ByVal Enabled As Boolean = True, Optional ByVal Visible As Boolean = True) As SUStatusBarPanel
 
       'If Order is not set, or larger than the number of panels, add it to the end
-      If Order <= 0 OrElse Order > Me.Count + 1 Then Order = CType(Me.Count, Short)
+      If Order <= 0 OrElse Order > Me.Count + 1 Then Order = CType(Me.Count + 1, Short)
 
       Dim newPanel As New SUStatusBarPanel
       newPanel.Name = Name
@@ -31,9 +31,9 @@ Public Class SUStatusBarPanels
       newPanel.ToolTipText = ""
       newPanel.Enabled = Enabled
 
-      ' Out-of-range orders were already turned into Count above. For example, with 3 panels an
-      ' Order of 0 or 9 becomes 3 and the panel is appended.
-      If Me.Count = 0 OrElse Order = Me.Count Then
+      ' Out-of-range orders were already turned into Count + 1 above. For example, with 3 panels an
+      ' Order of 0 or 9 becomes 4 and the panel is appended.
+      If Me.Count = 0 OrElse Order = Me.Count + 1 Then
          Me.Add(newPanel)
       Else
          ' This goes through the overload below, so the panel gets its change handler and a redraw
