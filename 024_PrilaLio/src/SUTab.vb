@@ -35,13 +35,13 @@ Public Class SUTab
     Public Sub New()
     End Sub
 
-    Protected Overrides Sub OnDeselecting(ByVal e As TabControlCancelEventArgs)
+    Protected Overrides Sub OnSelecting(ByVal e As TabControlCancelEventArgs)
         Dim nextIndex As Short = e.TabPageIndex
         Dim cancel As Boolean = e.Cancel
         RaiseEvent Changing(nextIndex, cancel)
-        ' Written back before calling the base, so base Deselecting handlers see the cancel
+        ' Written back before calling the base, so base Selecting handlers see the cancel
         ' decision.
         e.Cancel = cancel
-        MyBase.OnDeselecting(e)
+        MyBase.OnSelecting(e)
     End Sub
 End Class
