@@ -270,7 +270,7 @@ Public Shadows ReadOnly Property Index() As Short Implements IVB6Component.Index
         Do
             ctrControl = ctrControl.Parent
             If TypeOf ctrControl Is VB6SSTab Then Return ctrControl
-        Loop Until TypeOf ctrControl Is Form
+        Loop Until ctrControl Is Nothing OrElse TypeOf ctrControl Is Form
 
         Return Nothing
 
