@@ -210,9 +210,19 @@ Public Class SoldeMexItems
         Dim pnl As Panel = zzzGetPanelControl(Me.Panel, parItem)
 
         If pnl IsNot Nothing Then
+            Dim oldHeight As Integer = pnl.Height
+            Dim oldControls(pnl.Controls.Count - 1) As Control
+            pnl.Controls.CopyTo(oldControls, 0)
             ' Removes the old row controls before rebuilding them for the new type.
             pnl.Controls.Clear()
+            For Each ctrl As Control In oldControls
+                If ctrl Is parItem.Control Then Continue For
+                Dim fnt As Font = If(TypeOf ctrl Is Label, ctrl.Font, Nothing)
+                ctrl.Dispose()
+                If fnt IsNot Nothing Then fnt.Dispose()
+            Next
             zzzAddItem(pnl, parItem, parItemType)
+            If Me.Panel.Status = SoldeMexState.Expanded Then Me.Panel.Height += pnl.Height - oldHeight
         End If
     End Sub
 
@@ -256,6 +266,11 @@ Public Class SoldeMexItems
         If pnl IsNot Nothing Then
             For Each ctrl As Control In pnl.Controls
                 If TypeOf ctrl Is Label Then ctrl.ForeColor = parTextColor
+                Dim lnk As LinkLabel = TryCast(ctrl, LinkLabel)
+                If lnk IsNot Nothing Then
+                    lnk.LinkColor = parTextColor
+                    lnk.ActiveLinkColor = parTextColor
+                End If
             Next
         End If
     End Sub
@@ -277,6 +292,13 @@ Public Class SoldeMexItems
 
     Private Sub zzzRemoveItem(ByVal parItem As SoldeMexItem)
         If Me.Panel Is Nothing Then Exit Sub
+
+        RemoveHandler parItem.TextChanged, AddressOf ExplorerBarItem_TextChanged
+        RemoveHandler parItem.TextColorChanged, AddressOf ExplorerBarItem_TextColorChanged
+        RemoveHandler parItem.IconIndexChanged, AddressOf ExplorerBarItem_IconIndexChanged
+        RemoveHandler parItem.ItemTypeChanged, AddressOf ExplorerBarItem_ItemTypeChanged
+        RemoveHandler parItem.BoldChanged, AddressOf ExplorerBarItem_BoldChanged
+        RemoveHandler parItem.ControlChanged, AddressOf ExplorerBarItem_ControlChanged
 
         Dim pnl As Panel = zzzGetPanelControl(Me.Panel, parItem)
 
