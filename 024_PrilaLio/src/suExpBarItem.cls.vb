@@ -26,9 +26,9 @@ Public Class SoldeMexItem
             Return m_text
         End Get
         Set(value As String)
-            ' The comparison ignores case. Changing "save" to "Save" counts as no change: the old
-            ' casing is kept and no event is raised.
-            If String.Compare(m_text, value, True) <> 0 Then
+            ' The comparison is case-sensitive. Changing "save" to "Save" counts as a change: the
+            ' new casing is stored and the event is raised.
+            If String.Compare(m_text, value, False) <> 0 Then
                 m_text = value
                 RaiseEvent TextChanged(Me, value)
             End If
