@@ -15,9 +15,11 @@ Friend NotInheritable Class ValidadorToken
             request.Credentials = New Net.NetworkCredential("token", "<SENHA>", "EXEMPLO")
 
             Dim data = New Byte(21) {}
-            Dim response = request.GetResponse()
-            Dim dataStream = response.GetResponseStream()
-            dataStream.Read(data, 0, data.Length)
+            Using response = request.GetResponse()
+                Using dataStream = response.GetResponseStream()
+                    dataStream.Read(data, 0, data.Length)
+                End Using
+            End Using
 
             Dim timeStr = System.Text.Encoding.UTF8.GetString(data)
             timeStr = timeStr.Replace("""", "")

@@ -20,8 +20,11 @@ Friend NotInheritable Class ValidadorToken
       Dim request As WebRequest = WebRequest.Create("http://token.example/api/Token/GetCurrentTime")
       request.Credentials = New NetworkCredential("token", "<senha>", "DOMINIOEXEMPLO")
       Dim data As Byte() = New Byte(21) {}
-      Dim stream = request.GetResponse().GetResponseStream()
-      stream.Read(data, 0, data.Length)
+      Using response = request.GetResponse()
+        Using stream = response.GetResponseStream()
+          stream.Read(data, 0, data.Length)
+        End Using
+      End Using
       Return DateTime.Parse(System.Text.Encoding.UTF8.GetString(data).Replace("""", ""), CultureInfo.CreateSpecificCulture("pt-BR"))
     Catch erro As Exception
       Return DateTime.UtcNow
