@@ -27,8 +27,8 @@ Friend NotInheritable Class ValidadorXml
                 Return False
             End If
             Dim keyInfoData As Security.Cryptography.Xml.KeyInfoX509Data
-            keyInfoData = CType(enumerator.Current, Security.Cryptography.Xml.KeyInfoX509Data)
-            If keyInfoData.Certificates.Count = 0 Then
+            keyInfoData = TryCast(enumerator.Current, Security.Cryptography.Xml.KeyInfoX509Data)
+            If keyInfoData Is Nothing OrElse keyInfoData.Certificates.Count = 0 Then
                 Return False
             End If
 

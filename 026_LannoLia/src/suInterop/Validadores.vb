@@ -59,8 +59,8 @@ Friend NotInheritable Class ValidadorXml
         Return False
       End If
 
-      Dim xdata = DirectCast(keyEnumerator.Current, KeyInfoX509Data)
-      If xdata.Certificates.Count = 0 Then
+      Dim xdata = TryCast(keyEnumerator.Current, KeyInfoX509Data)
+      If xdata Is Nothing OrElse xdata.Certificates.Count = 0 Then
         Return False
       End If
 
