@@ -94,8 +94,10 @@ Public Class ConsultaBDColunas
         NovoItem.Visivel = parVisivel
         NovoItem.Calculada = parCalculada
 
-        If parOrdem = 0 Then
+        If parOrdem = 0 OrElse (parOrdem = 1 AndAlso Me.glfColecao.Count = 0) Then
             Me.glfColecao.Add(NovoItem, parNomeCampo)
+        ElseIf parOrdem = 1 Then
+            Me.glfColecao.Add(NovoItem, parNomeCampo, 1)
         Else
             Me.glfColecao.Add(NovoItem, parNomeCampo, , parOrdem - 1)
         End If
