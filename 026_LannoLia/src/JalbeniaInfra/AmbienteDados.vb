@@ -24,9 +24,9 @@ Public Class AmbienteDados
         End Get
         Set(ByVal Value As DAOWorkspace)
             ' Nothing is ignored, so this setter cannot clear the workspace; the getter reads
-            ' glbWorkSpaceTransacao, not the value written here.
+            ' glbWorkSpaceTransacao, the value written here.
             If Value Is Nothing = False Then
-                glbWorkSpace = Value
+                glbWorkSpaceTransacao = Value
             End If
         End Set
     End Property
