@@ -11,8 +11,8 @@ Public Class CampoBinary
     Public Overrides Property Texto As String
         Get
             If Me.Saida = enuSaidaCampo.eBanco Then
-                ' For SQL the value is wrapped in double quotes exactly as stored.
-                Return ("""" & Me.glfValor & """")
+                ' For SQL the value is wrapped in double quotes, with embedded double quotes doubled.
+                Return ("""" & Replace(Me.glfValor, """", """""") & """")
             Else
                 Return Me.glfValor
             End If
