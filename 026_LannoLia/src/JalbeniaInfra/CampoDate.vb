@@ -125,14 +125,16 @@ Public Class CampoDate
         Set(value As Date)
             Me.glfValor = value
             Me.Estado = enuEstado.eInformado
-            ' The type is inferred from the value's text in the current culture: "/" and ":"
-            ' together mean date and time; if neither appears and the zero-date flag is off, the
+            ' The type is inferred from the value's parts: a date part and a time of day
+            ' together mean date and time; if neither is set and the zero-date flag is off, the
             ' previous type is kept.
-            If InStr(value.ToString, "/") > 0 And InStr(value.ToString, ":") > 0 Then
+            Dim glvTemData As Boolean = value.Date <> #12/30/1899# AndAlso value.Date <> Date.MinValue
+            Dim glvTemHora As Boolean = value.TimeOfDay <> TimeSpan.Zero
+            If glvTemData And glvTemHora Then
                 Me.glfTipoData = enuTipoData.eDataHora
-            ElseIf InStr(value.ToString, "/") > 0 Or glfDataZero Then
+            ElseIf glvTemData Or glfDataZero Then
                 Me.glfTipoData = enuTipoData.eData
-            ElseIf InStr(value.ToString, ":") > 0 Then
+            ElseIf glvTemHora Then
                 Me.glfTipoData = enuTipoData.eHora
             End If
 
