@@ -174,9 +174,11 @@ Public Class Integrador
 
         Dim lcResultado As String
 
-        lcResultado = zzzExecuta(lfServico, lcNmComando, lnVersaoComando, parContratoXML)
-
-        lfServico.Finaliza()
+        Try
+            lcResultado = zzzExecuta(lfServico, lcNmComando, lnVersaoComando, parContratoXML)
+        Finally
+            lfServico.Finaliza()
+        End Try
 
         Return lcResultado
 
