@@ -827,6 +827,8 @@ Public Class MontaSql
                 MontaCampoBinary = MontaCampoBinary & parCampo.Nome & " IS NOT NULL"
             ElseIf parCampo.UsaLike = True Then
                 MontaCampoBinary = MontaCampoBinary & parCampo.Nome & " LIKE {fn CONVERT(" & parCampo.Texto & ",SQL_BINARY)} "
+            Else
+                MontaCampoBinary = MontaCampoBinary & parCampo.Nome & " = {fn CONVERT(" & parCampo.Texto & ",SQL_BINARY)} "
             End If
         End If
 
