@@ -192,9 +192,11 @@ Namespace JalbeniaInfra
          Dim lfRs As DAORecordset
 
          lfRs = parRecordset
+         Dim lfComandoSql As String = glfComandoSql
          ' This clears fields and counters only; the XML is replaced by the base shape further
          ' down, after the fields are read.
          Me.IncializaRecordset()
+         glfComandoSql = lfComandoSql
 
          ' carrega os campos
          For Each lfFld As DAOField In lfRs.Fields
