@@ -709,7 +709,7 @@ Friend Class Mirror_clsLIB
         End Sub
 
         Public Sub supLimpaForm(Optional parForm As VB6Form = Nothing)
-            modTALMERIA.supLimpaForm(Nothing)
+            modTALMERIA.supLimpaForm(parForm)
         End Sub
 
         Public Sub supLimpaObjetosForm(ByVal parForm As VB6Form)
