@@ -534,7 +534,10 @@ Partial Class frmEditorRegras
 
                     ' An unchanged operator exits here, before the type checks below, so it is not
                     ' checked again.
-                    If glfCondicoes(Row).Operador = Value Then Exit Sub
+                    If glfCondicoes(Row).Operador = Value Then
+                        glfBloqueiaSaidaGrid = False
+                        Exit Sub
+                    End If
 
                     Call zzzPermiteGravacao("OPERADOR")
 
@@ -603,8 +606,8 @@ Partial Class frmEditorRegras
                     glfCondicoes(Row).Fecha = Value
             End Select
 
-            ' This is reached only when the column's checks finish without an early exit. Any
-            ' early exit keeps the flag set and the grid cannot be left.
+            ' This is reached only when the column's checks finish without an early exit. An
+            ' early exit for a rejected cell keeps the flag set and the grid cannot be left.
             glfBloqueiaSaidaGrid = False
 
         Catch e As Exception
