@@ -62,6 +62,7 @@ Public Class SUSearchMenu
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
         If disposing Then
             m_listBoxHost.Dispose()
+            m_dropDown.Dispose()
             Application.RemoveMessageFilter(Me)
         End If
         MyBase.Dispose(disposing)
