@@ -176,11 +176,13 @@ Public Class clrAssinantesGD
     End Sub
     Public Sub trgAssinantes_ClickOnPoint(row As Integer, col As Short, botao As Short, ByRef cancel As Boolean, selected As Short)
         Try
-            ' Moves the container to the clicked row, inverts the clicked column's value read as a
-            ' boolean, then redraws only that row.
-            glfGridData.Dados.Index = row
-            glfGridData.Dados(col).AsBoolean = Not glfGridData.Dados(col).AsBoolean
-            glfGridData.Grid.Refresh(row)
+            ' Moves the container to the clicked row, inverts the lembrar column's value read as a
+            ' boolean when that column is clicked, then redraws only that row.
+            If col = 5 Then
+                glfGridData.Dados.Index = row
+                glfGridData.Dados(col).AsBoolean = Not glfGridData.Dados(col).AsBoolean
+                glfGridData.Grid.Refresh(row)
+            End If
         Catch ex As Exception
             Call supTrataErro(Err, "")
         End Try
@@ -221,7 +223,8 @@ Public Class clrAssinantesGD
                 End If
 
                 ' If the query itself fails, the sub exits without cancelling the edit.
-                If Not supConsultaSQL("SELECT nmCompletoUsuario, dsEmail, nrCPFCGC FROM Usuario WHERE cdUsuario = " & Value & " AND inIntegradoGD <> 0", 512, Nothing, reg) Then Exit Sub
+                If Not supConsultaSQL("SELECT nmCompletoUsuario, dsEmail, nrCPFCGC FROM Usuario WHERE cdUsuario = " & Value & " AND inIntegradoGD <> 0" &
+                                      " AND NOT (dtExpiracaoAnterior + ABS(nrDiasExpiracao) <= GETDATE() AND nrDiasExpiracao < 0)", 512, Nothing, reg) Then Exit Sub
                 If Not reg.EOF Then
                     ' Index is set back to Row because Locate may have moved it.
                     dados.Index = Row
@@ -234,10 +237,11 @@ Public Class clrAssinantesGD
                     Call supSMsgBox("Usuário não encontrado ou habilitado para assinar documentos.", 48)
                     Cancel = True
                 End If
-                reg.Close()
             End If
         Catch ex As Exception
             Call supTrataErro(Err, "")
+        Finally
+            If reg IsNot Nothing Then reg.Close()
         End Try
     End Sub
 
