@@ -77,7 +77,7 @@ Partial Public Class clrAutorizacaoTemporaria
 		' recuperar todas as permissões de gravacao e exclusão de usuários subordinados ao informado
 		strSQL = "SELECT tpPermissao, chOpcao, cdUsuario, inAutorizacaoGravacao, inAutorizacaoExclusao, inAutorizacao"
 		strSQL = strSQL & " FROM PermissaoGravacaoExclusao"
-		strSQL = strSQL & " WHERE (inAutorizacao = -1"
+		strSQL = strSQL & " WHERE ((inAutorizacao = -1"
 		strSQL = strSQL & "  AND (cdUsuarioAutorizador = " & parcdAutorizador & " OR cdUsuarioAutorizador IS NULL)"
 		strSQL = strSQL & " )"
 		strSQL = strSQL & " OR (NOT inAutorizacaoGravacao IS NULL"
@@ -85,7 +85,7 @@ Partial Public Class clrAutorizacaoTemporaria
 		strSQL = strSQL & " )"
 		strSQL = strSQL & " OR (NOT inAutorizacaoExclusao IS NULL"
 		strSQL = strSQL & "  AND (cdAutorizadorExclusao = " & parcdAutorizador & " OR cdAutorizadorExclusao IS NULL)"
-		strSQL = strSQL & " )"
+		strSQL = strSQL & " ))"
 		strSQL = strSQL & " AND cdUsuario <> " & parcdAutorizador
 		With parRetorno
 			Return .LoadFromSQL(strSQL, Nothing, 512, False)
