@@ -553,6 +553,8 @@ Partial Public Class clrAutorizacaoTemporaria
 								Do While Not objConsultaMenu.EOF
 
 									' recuperar nome do menu
+									strOpcao = ""
+									strTipoPermissao = ""
 									For intMenu = 1 To VB6ArrayMethods.UBound6(arrMenus, 1)
 
 										' verificar menu
@@ -625,6 +627,7 @@ Finaliza:
 
 		Catch ex As Exception
 			If supTrataErro(Err, "") Then Stop
+			If supAmbienteDesktop() Then Form.Show(VBRUN.FormShowConstants.vbModal)
 		End Try
 
 	End Sub
