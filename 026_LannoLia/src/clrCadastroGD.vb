@@ -140,12 +140,18 @@ Public Class clrCadastroGD
     '[FUNCTIONS]
     '
     Private Sub zzzCarregaSetores()
-        Dim parClass As clsGestaoDocumentos : parClass = New clsGestaoDocumentos
-        ' glfSetores is written on a worker thread and read on the UI thread in
-        ' zzzPreencheSetores.
-        glfSetores = parClass.ListaSetor()
+        Try
+            Dim parClass As clsGestaoDocumentos : parClass = New clsGestaoDocumentos
+            ' glfSetores is written on a worker thread and read on the UI thread in
+            ' zzzPreencheSetores.
+            glfSetores = parClass.ListaSetor()
 
-        Me.Form.BeginInvoke(New Action(Sub() zzzPreencheSetores()))
+            Me.Form.BeginInvoke(New Action(Sub() zzzPreencheSetores()))
+        Catch Exception As Exception
+            'A mensagem eh exibida na thread da tela
+            Dim parErro As String = Exception.Message
+            Me.Form.BeginInvoke(New Action(Sub() supSMsgBox("Não foi possível carregar a lista de setores." + Environment.NewLine + Environment.NewLine + parErro, MB_ALERTA)))
+        End Try
     End Sub
     Private Sub zzzPreencheSetores()
         Try
