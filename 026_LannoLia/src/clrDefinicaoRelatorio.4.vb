@@ -256,7 +256,11 @@ Partial Public Class clrDefinicaoRelatorio
 
         Try
 
-            mskPos3.Text = (mskTitulo3.TextBox.SelStart + If(glfSelStart <= mskTitulo3.TextBox.SelStart, mskTitulo3.TextBox.SelLength, 0) + 1)
+            If supAmbienteDesktop() Then
+
+                mskPos3.Text = (mskTitulo3.TextBox.SelStart + If(glfSelStart <= mskTitulo3.TextBox.SelStart, mskTitulo3.TextBox.SelLength, 0) + 1)
+
+            End If
 
         Catch ex As Exception
 
