@@ -425,8 +425,9 @@ Partial Public Class clrDefinicaoRelatorio
                 mskMascara.Text = glfColunas.Fields("inFormato").AsString
                 cboAlinTitCol.ListIndex = glfColunas.Fields("inAlinhamentoTitulo").AsInteger
                 cboAlinDadCol.ListIndex = glfColunas.Fields("inAlinhamentoDados").AsInteger
-                ' An "S" flag, or one whose first character has code 0, counts as visible.
-                chkColunaVisivel.Value = If((glfColunas.Fields("inColunaVisivel").AsString = "S") Or (Asc(glfColunas.Fields("inColunaVisivel").AsString) = 0), vbChecked, vbUnchecked)
+                ' An "S" flag, an empty one, or one whose first character has code 0, counts as
+                ' visible.
+                chkColunaVisivel.Value = If((glfColunas.Fields("inColunaVisivel").AsString = "S") OrElse (Len(glfColunas.Fields("inColunaVisivel").AsString) = 0 OrElse Asc(glfColunas.Fields("inColunaVisivel").AsString) = 0), vbChecked, vbUnchecked)
                 chkTraduzValores.Value = If((glfColunas.Fields("inTraduzValores").AsString = "S"), vbChecked, vbUnchecked)
                 ' The insert button switches to its alter caption so it edits the selected column.
                 cmdInsCol.Text = AlteraColuna
