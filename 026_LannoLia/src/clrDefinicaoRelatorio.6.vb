@@ -192,8 +192,8 @@ Partial Public Class clrDefinicaoRelatorio
                         Do While Not glfMatrizSequenciaPCL.EOF
                             ' Index <> Row skips the row being edited, so confirming an unchanged
                             ' number is not reported as a duplicate. The comparison uses the typed
-                            ' text, trimmed.
-                            If glfMatrizSequenciaPCL.Fields("nrSequencia").AsString = Trim(Value) And glfMatrizSequenciaPCL.Index <> Row Then
+                            ' text converted the same way it is stored.
+                            If glfMatrizSequenciaPCL.Fields("nrSequencia").AsString = CStr(Val(Value)) And glfMatrizSequenciaPCL.Index <> Row Then
                                 supSMsgBox("Sequência já informada.", vbExclamation + vbOKOnly)
                                 ' HOME moves the caret to the start of the text. Cancel then
                                 ' rejects the value and keeps the user on this cell.
@@ -219,12 +219,12 @@ Partial Public Class clrDefinicaoRelatorio
 
                     If Not supAmbienteDesktop() Then
                         'X> Linha
-                        mskWUploadPCL.Caption = "Arquivo referente à sequência " & glfMatrizSequenciaPCL.Fields("nrSequencia").TrimString
+                        mskWUploadPCL.Caption = "Arquivo referente à sequência " & CStr(Val(Value))
                     End If
 
                     ' Val drops leading zeros and anything after the digits, and an empty cell
-                    ' becomes 0, so "007" is stored as "7". The duplicate check and the default
-                    ' code above both ran on the text before this step.
+                    ' becomes 0, so "007" is stored as "7". The default code above ran on the
+                    ' text before this step.
                     Value = Val(Value)
 
                     'X> Formata de acordo com alguma necessidade do campo
