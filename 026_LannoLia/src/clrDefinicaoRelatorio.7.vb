@@ -282,7 +282,7 @@ Partial Public Class clrDefinicaoRelatorio
                 Return False
             End If
 
-            If Trim(mskTamFonDados.Text) = "" Then
+            If Val(mskTamFonDados.Text) = 0 Then
                 supSMsgBox("O tamanho da fonte da linha de dados não pode ser nula.", vbExclamation)
                 supVoltaCampo(mskTamFonDados)
                 Return False
@@ -385,6 +385,7 @@ Partial Public Class clrDefinicaoRelatorio
             Loop
 
             VB6FileMethods.FileClose6(wwwFreeFile)
+            wwwFreeFile = 0
 
             supSMsgBox("O número de macro (" & Mid(parValue, 8, InStr(UCase(parValue),
                 "Y") - 8) & ") não se encontra no arquivo informado.", vbExclamation)
@@ -393,6 +394,7 @@ Partial Public Class clrDefinicaoRelatorio
 
         Catch ex As Exception
 
+            If wwwFreeFile <> 0 Then VB6FileMethods.FileClose6(wwwFreeFile)
             If supTrataErro(Err, "") Then Stop
             Return 0
 
