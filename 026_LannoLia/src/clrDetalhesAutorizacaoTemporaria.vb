@@ -93,6 +93,8 @@ Public Class clrDetalhesAutorizacaoTemporaria
                 ' rsMenuAutorizacao is reloaded for each user, so it holds only that user's menus.
                 While Not rsMenuAutorizacao.EOF
 
+                    strTituloOpcao = ""
+                    strTpAutorizacao = ""
                     'Traduz o nome do Menu para mentor exibção do usuário
                     For intMenu = 1 To VBLibrary.VB6ArrayMethods.UBound6(vetMenu, 1)
                         If rsMenuAutorizacao.FieldByName("chOpcao").AsString = vetMenu(intMenu).idMenu Then
