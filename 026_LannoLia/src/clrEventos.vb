@@ -302,7 +302,7 @@ Sai:
          sbbButtonBar.Buttons(BOTAO_IMPRIME).Visible = True
          sbbButtonBar.Buttons(BOTAO_REAPRESENTA).Visible = True
          sbbButtonBar.Buttons(BOTAO_CONDICOES).Visible = True
-         sbbButtonBar.Buttons(BOTAO_EXCLUI).Visible = True
+         sbbButtonBar.Buttons(BOTAO_EXCLUI).Visible = supUsuarioAdministrador(0)
          sbbButtonBar.Buttons(BOTAO_ESTATISTICAS).Visible = True
          conListagem.Visible = True
          conCondicoes.Visible = False
@@ -464,7 +464,7 @@ Sai:
             'Zera o grid, de modo que não será possível clicar duas vezes em "Exclui".
             trgEventos.Rows = 0
             trgEventos.Refresh(0)
-            If Not xxxApaga_Log(glfNrEventosApagar) Then Exit Sub
+            If glfNrEventosApagar <> "" AndAlso Not xxxApaga_Log(glfNrEventosApagar) Then Exit Sub
             ' A new query rebuilds glfLogs and the delete list from what remains.
             sbbButtonBar_Consulta()
          End If
@@ -1198,14 +1198,14 @@ Sai:        trgEventos.Visible = True
          For Each R0 As LogConsultaModel In glfLogs
             wUsuario = 0
             For wTrgRow = 1 To VB6ArrayMethods.UBound6(glfEstatisticaUsuario, 2)
-               ' Rows are grouped by the dsOpcao text, compared without regard to case. Row 0
+               ' Rows are grouped by the nmUsuario text, compared without regard to case. Row 0
                ' of the array is never used.
-               If StrComp(R0.dsOpcao, glfEstatisticaUsuario(1, wTrgRow), vbTextCompare) = 0 Then wUsuario = wTrgRow
+               If StrComp(R0.nmUsuario, glfEstatisticaUsuario(1, wTrgRow), vbTextCompare) = 0 Then wUsuario = wTrgRow
             Next wTrgRow
             If wUsuario = 0 Then
                'Coloca o nome do usuário no próximo elemento da estrutura que conterá as estatísticas.
                ReDim Preserve glfEstatisticaUsuario(5, VB6ArrayMethods.UBound6(glfEstatisticaUsuario, 2) + 1)
-               glfEstatisticaUsuario(1, VB6ArrayMethods.UBound6(glfEstatisticaUsuario, 2)) = R0.dsOpcao
+               glfEstatisticaUsuario(1, VB6ArrayMethods.UBound6(glfEstatisticaUsuario, 2)) = R0.nmUsuario
                glfEstatisticaUsuario(2, VB6ArrayMethods.UBound6(glfEstatisticaUsuario, 2)) = "0"
                glfEstatisticaUsuario(3, VB6ArrayMethods.UBound6(glfEstatisticaUsuario, 2)) = "0"
                glfEstatisticaUsuario(4, VB6ArrayMethods.UBound6(glfEstatisticaUsuario, 2)) = "0"
@@ -1313,6 +1313,7 @@ Erro:
          ' The event number must be read before Rows is zeroed, because ColumnText reads the
          ' grid's current row.
          wNrEvento = trgEventos.ColumnText(1)
+         If Val(trgEventos.ColumnText(2)) = 7 Then Exit Sub
          trgEventos.Rows = 0
          trgEventos.Refresh(0)
          If Not xxxApaga_Log(wNrEvento) Then Exit Sub
