@@ -206,6 +206,7 @@ Partial Public Class clrFormatacaoDocumento
             Loop
 
             lrsGenerica.Close()
+            lrsGenerica = Nothing
 
             supMouseDefault()
 
@@ -216,6 +217,8 @@ Partial Public Class clrFormatacaoDocumento
             End If
 
         Catch ex As Exception
+            If lrsGenerica IsNot Nothing Then lrsGenerica.Close()
+            supMouseDefault()
             If supTrataErro(Err, "") Then Stop
         End Try
     End Sub
@@ -276,6 +279,7 @@ Partial Public Class clrFormatacaoDocumento
                     GoTo final
                 ElseIf liResposta = vbCancel Then
                     ' Cancel leaves the editing session open.
+                    If supAmbienteDesktop() Then timConsultaEditor.Enabled = True
                     supMouseDefault()
                     Exit Sub
                 End If
