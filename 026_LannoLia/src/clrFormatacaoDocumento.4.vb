@@ -150,6 +150,7 @@ Erro_BotaoFormata:
             End If
 
             If rsFormataDocumentoP.EOF Then
+                rsFormataDocumentoP.Close()
                 supSMsgBox("Erro de integridade: as informações do documento em formatação não foram encontradas no sistema.", vbExclamation + vbOKOnly)
                 cmdVolta_Click()
                 Exit Sub
