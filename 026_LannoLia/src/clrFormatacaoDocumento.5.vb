@@ -71,6 +71,7 @@ locTrata:
             End If
 
             locRsQuery.Close()
+            locRsQuery = Nothing
 
             ' 9998 tags the fixed user-data category. For example, queries 12 and 15 give
             ' "<0012><0015><9998>".
@@ -94,6 +95,11 @@ locTrata:
 
             If supTrataErro(Err, "") Then Stop
 
+        Finally
+            If locRsQuery IsNot Nothing Then
+                locRsQuery.Close()
+            End If
+
         End Try
 
     End Function
@@ -104,6 +110,7 @@ locTrata:
         Dim locPropriedades As Object()
         Dim locUrl As String
         Dim locMascara As typOpenOffice
+        Dim locCarregado As Boolean = False
 
         Try
 
@@ -121,6 +128,7 @@ locTrata:
 
                 Return False
             End If
+            locCarregado = True
 
             ' Setting the variable to Nothing after this release keeps the Finally block from
             ' disposing the document a second time.
@@ -178,6 +186,7 @@ locTrata:
             locSfDocumento = Nothing
 
             supDescarregaOpenOffice(locMascara)
+            locCarregado = False
 
             Dim locTexto As String = File.ReadAllText(locCaminho)
             ' Only this exact attribute text is matched, and any other shading style stays in the
@@ -209,6 +218,10 @@ locTrata:
                 System.Runtime.InteropServices.Marshal.FinalReleaseComObject(locSfDocumento)
             End If
 
+            If locCarregado Then
+                supDescarregaOpenOffice(locMascara)
+            End If
+
             If Not String.IsNullOrEmpty(Replace(locCaminho, "htm", "tmp")) Then
                 supExcluiArquivo(Replace(locCaminho, "htm", "tmp"))
             End If
@@ -230,6 +243,7 @@ locTrata:
         Dim locArray() As Byte
 
         locArray = CType(locConversor.ConvertTo(locImagem, GetType(Byte())), Byte())
+        locImagem.Dispose()
         zzzConverteImagemBase64 = System.Convert.ToBase64String(locArray)
     End Function
 
@@ -238,6 +252,7 @@ locTrata:
 
         Dim locWord As System.Object = Nothing
         Dim locDocumento As System.Object = Nothing
+        Dim locJaAberta As Boolean = False
 
         Try
 
@@ -248,7 +263,7 @@ locTrata:
                 Return False
             End If
 
-            Dim locJaAberta As Boolean = False
+            locJaAberta = False
 
             If Not supCarregaWord(locWord, locJaAberta) Then
 
@@ -306,7 +321,7 @@ locTrata:
             ' Each reference is cleared once released so that the Finally block does not close or
             ' quit a second time.
             locDocumento = Nothing
-            locWord.Quit()
+            If Not locJaAberta Then locWord.Quit() Else locWord.Visible = True
             System.Runtime.InteropServices.Marshal.FinalReleaseComObject(locWord)
             locWord = Nothing
 
@@ -334,7 +349,7 @@ locTrata:
             End If
 
             If locWord IsNot Nothing Then
-                locWord.Quit()
+                If Not locJaAberta Then locWord.Quit() Else locWord.Visible = True
                 System.Runtime.InteropServices.Marshal.FinalReleaseComObject(locWord)
             End If
 

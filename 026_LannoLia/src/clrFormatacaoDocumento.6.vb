@@ -16,6 +16,7 @@ Partial Public Class clrFormatacaoDocumento
       Dim locDocumento As Object
       Dim locTypeOpenOffice As typOpenOffice
       Dim locWordApp As Object = Nothing
+      Dim locBoolTemp As Boolean = False
       Dim locDocumentoOO As Object = Nothing
       Dim locSearch As Object = Nothing
       Dim locArgs As Object()
@@ -30,7 +31,6 @@ Partial Public Class clrFormatacaoDocumento
             Return False
          End If
 
-         Dim locBoolTemp As Boolean = False
          If Not supCarregaWord(locWordApp, locBoolTemp) Then
             supSMsgBox("Não foi possível carregar o Microsoft Word, verifique se ele está corretamente instalado.", vbExclamation)
             Return False
@@ -73,7 +73,7 @@ Partial Public Class clrFormatacaoDocumento
          Marshal.FinalReleaseComObject(locDocumento)
 
          locDocumento = Nothing
-         locWordApp.Quit()
+         If Not locBoolTemp Then locWordApp.Quit() Else locWordApp.Visible = True
          Marshal.FinalReleaseComObject(locWordApp)
          locWordApp = Nothing
 
@@ -139,9 +139,13 @@ Partial Public Class clrFormatacaoDocumento
          ' Objects already released on success were set to Nothing, so this cleanup runs only for
          ' objects left open by a failure.
          If locDocumentoOO IsNot Nothing Then CallByName(locDocumentoOO, "dispose", VbMethod) : Marshal.FinalReleaseComObject(locDocumentoOO)
+         If locTypeOpenOffice.Desktop IsNot Nothing Then supDescarregaOpenOffice(locTypeOpenOffice)
          ' Saved = True stops Close from asking to save the document.
          If locDocumento IsNot Nothing Then locDocumento.Saved = True : locDocumento.Close() : Marshal.FinalReleaseComObject(locDocumento)
-         If locWordApp IsNot Nothing Then locWordApp.Quit() : Marshal.FinalReleaseComObject(locWordApp)
+         If locWordApp IsNot Nothing Then
+            If Not locBoolTemp Then locWordApp.Quit() Else locWordApp.Visible = True
+            Marshal.FinalReleaseComObject(locWordApp)
+         End If
          ' The temporary copy is deleted whether or not the conversion succeeded.
          If Not String.IsNullOrEmpty(locNmArquivo) Then supExcluiArquivo(locNmArquivo)
       End Try

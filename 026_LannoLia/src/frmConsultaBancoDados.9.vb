@@ -181,13 +181,14 @@ Partial Class frmConsultaBancoDados
     Private Function zzzExportaParaDOC() As Boolean
         Const WD_FORMAT_DOCUMENT As Integer = 0
         Dim locWord As Object = Nothing
+        Dim locJaAberta As Boolean = False
         Dim locDocumento As Object
         Dim locTabela As Object
         Dim locLinhas As List(Of String())
 
         Try
             If Not zzzExibeDialogoSalvar("doc", "Microsoft Word") Then Return False
-            If Not modSUFDLIB.supCarregaWord(locWord) Then
+            If Not modSUFDLIB.supCarregaWord(locWord, locJaAberta) Then
                 glbGenericas.EmiteMensagem("O Microsoft Word não está instalado no computador ou a sua instalação está corrompida.", MsgBoxStyle.Exclamation)
                 Return False
             End If
@@ -208,7 +209,7 @@ Partial Class frmConsultaBancoDados
             If supTrataErro(Err, "") Then Stop
             Return False
         Finally
-            If locWord IsNot Nothing Then locWord.Quit()
+            If locWord IsNot Nothing AndAlso Not locJaAberta Then locWord.Quit()
         End Try
     End Function
 

@@ -140,6 +140,7 @@ Partial Public Module modSUPRINT
         Dim locArquivoDOC As String
         Dim locHandle As Integer
         Dim locWord As Object = Nothing
+        Dim locJaAberta As Boolean = False
         Dim locDocumento As Object = Nothing
         Dim locLinha As String
         Dim locNegrito As Boolean
@@ -153,7 +154,7 @@ Partial Public Module modSUPRINT
         End If
 
         Try
-            If Not modSUFDLIB.supCarregaWord(locWord) Then Return ""
+            If Not modSUFDLIB.supCarregaWord(locWord, locJaAberta) Then Return ""
             locDocumento = locWord.Documents.Add()
             locDocumento.Content.Font.Name = FONTE_COURIER_NEW
             locDocumento.Content.Font.Size = 10
@@ -202,7 +203,7 @@ Partial Public Module modSUPRINT
             If supTrataErro(Err, "") Then Stop
             Return ""
         Finally
-            If locWord IsNot Nothing Then locWord.Quit()
+            If locWord IsNot Nothing AndAlso Not locJaAberta Then locWord.Quit()
         End Try
     End Function
 
