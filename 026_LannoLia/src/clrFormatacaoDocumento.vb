@@ -96,10 +96,11 @@ Inherits SUControlador
 
   Public Sub cmdCancelar_Click()
     Try
+      Dim blnTimerAtivo As Boolean = timConsultaEditor.Enabled
       Select Case glbtpFormatador
         Case T_Formatador.tpFor_MSWord
-          ' The timer is stopped before the editor checks and is not re-enabled anywhere in this
-          ' method.
+          ' The timer is stopped before the editor checks and is restored to its previous state
+          ' if the cancel is not confirmed.
           timConsultaEditor.Enabled = False
           ' Or evaluates both operands, so zzzDocumentoValidoWord runs even when the instance
           ' check has already failed.
@@ -129,6 +130,8 @@ Inherits SUControlador
         ' answer is given, so a later finalize does not see a stale cancel.
         glfCampo = "#CANCELADO#"
         Call cmdOpenFinalizaFormatacao_Click()
+      Else
+        timConsultaEditor.Enabled = blnTimerAtivo
       End If
       glfCampo = ""
     Catch objException As Exception

@@ -671,6 +671,7 @@ Partial Public Class clrFormatacaoDocumento
                         Exit Sub
                     End If
                     If Not supDocumentoValidoOpenOffice(glfDocumentoOpenOffice) Then
+                        timConsultaEditor.Enabled = False
                         cmdCancelar_Click()
                     End If
             End Select
