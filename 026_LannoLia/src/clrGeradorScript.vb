@@ -219,10 +219,11 @@ Public Class clrGeradorScript
                                                     parScript As String) As String
 
         If supInStr(parDescricao, "Por: ") Then
-            ' Keeps only the text before the first "Por: ", matched case-insensitively, so the
-            ' trailing line break stays. Any "Por: " the user typed in the description also cuts
+            ' Keeps only the text before the first "Por: ", matched case-insensitively, and drops
+            ' the line break that precedes it. Any "Por: " the user typed in the description also cuts
             ' it there.
             parDescricao = Left(parDescricao, InStr(1, parDescricao, "Por: ", vbTextCompare) - 1)
+            If Right(parDescricao, 2) = vbCrLf Then parDescricao = Left(parDescricao, Len(parDescricao) - 2)
         End If
 
         cboDatabase.ListIndex = CShort(Val(parBanco)) - 1
