@@ -88,8 +88,8 @@ Partial Public Class clrGruposUsuarios
                     ' The "Usuários sem grupo" node has no row in GrupoUsuarios. Any other group
                     ' without a row is dropped from the tree. Either way the frame shows the
                     ' no-group defaults and is read-only.
+                    RecordSet_GruposUsuarios.Close()
                     If Not (Node.Key = "Grupo: Usuários sem grupo") Then
-                        RecordSet_GruposUsuarios.Close()
                         Me.tvwGruposUsuarios.Nodes.Remove(Node.Key)
                     End If
 
