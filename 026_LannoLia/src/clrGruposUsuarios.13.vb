@@ -136,8 +136,9 @@ Partial Public Class clrGruposUsuarios
           Case MsgBoxResult.Yes
             sbbButtonBar_Grava()
             ' An empty cmdSenha.Tag after the save attempt means the user still has no password,
-            ' so the move to another node is refused.
-            If cmdSenha.Tag = "" Then
+            ' and a Grava button still enabled means the save stopped before writing, so the move
+            ' to another node is refused.
+            If cmdSenha.Tag = "" OrElse sbbButtonBar.Buttons(BOTAO_GRAVA).Enabled Then
               Return False
             End If
             If parNode IsNot Nothing Then
