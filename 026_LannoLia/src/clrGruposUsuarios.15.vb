@@ -96,8 +96,8 @@ Partial Public Class clrGruposUsuarios
                             End If
 
                         ElseIf lclTbl.Fields("tpAutorizador").Value = 1S _
-                        And lclTbl.Fields("cdUsuarioAutorizador").Value > 0 _
-                        And Not supIsNull(lclTbl.Fields("cdUsuarioAutorizador")) Then
+                        AndAlso Not supIsNull(lclTbl.Fields("cdUsuarioAutorizador")) _
+                        AndAlso lclTbl.Fields("cdUsuarioAutorizador").Value > 0 Then
 
                             '--------------------------------
                             'verifica se o usuário pode autorizar
@@ -145,7 +145,7 @@ Partial Public Class clrGruposUsuarios
                     'verifica Autorizacao de Gravacao
 
                     If Not supIsNull(lclTbl.Fields("inAutorizacaoGravacao")) _
-                    And lclTbl.Fields("inAutorizacaoGravacao").Value Then
+                    AndAlso lclTbl.Fields("inAutorizacaoGravacao").Value Then
                         ' Write approval is tested only when inAutorizacaoGravacao is set. The
                         ' authorizer type and code come from the write-specific columns, not the
                         ' plain ones.
@@ -178,6 +178,9 @@ Partial Public Class clrGruposUsuarios
                             & " WHERE P.tpPermissao = " & 1 _
                             & " AND P.chOpcao = '" & Replace(lclTbl.Fields("chOpcao").Value & "", "'", "''") & "'" _
                             & " AND P.inGravacaoNegada = 'S'" _
+                            & " AND P.cdUsuario NOT IN (SELECT N.cdUsuario FROM PermissaoNegada N" _
+                            & " WHERE N.tpPermissao = " & 1 _
+                            & " AND N.chOpcao = '" & Replace(lclTbl.Fields("chOpcao").Value & "", "'", "''") & "')" _
                             & " AND G.cdGrupoUsuarios = " & lclTbl.Fields("cdAutorizadorGravacao").Value, 512, Nothing, "Total", 0)
 
                             ' Refusal needs every member of the authorizing group to be blocked,
@@ -194,8 +197,8 @@ Partial Public Class clrGruposUsuarios
                             End If
 
                         ElseIf lclTbl.Fields("tpAutorizadorGravacao").Value = 1S _
-                        And lclTbl.Fields("cdAutorizadorGravacao").Value > 0 _
-                        And Not supIsNull(lclTbl.Fields("cdAutorizadorGravacao")) Then
+                        AndAlso Not supIsNull(lclTbl.Fields("cdAutorizadorGravacao")) _
+                        AndAlso lclTbl.Fields("cdAutorizadorGravacao").Value > 0 Then
                             '--------------------------------
                             'verifica se o usuário pode autorizar
                             If Not zzzExisteUsuarioGrupo(1, lclTbl.Fields("cdAutorizadorGravacao").Value, lclNmUsuario) Then
@@ -236,7 +239,10 @@ Partial Public Class clrGruposUsuarios
                             & " FROM PermissaoGravacaoExclusao" _
                             & " WHERE tpPermissao = " & 1 _
                             & " AND chOpcao = '" & Replace(lclTbl.Fields("chOpcao").Value & "", "'", "''") & "'" _
-                            & " AND inGravacaoNegada = 'S'", 512, Nothing, "Total", 0)
+                            & " AND inGravacaoNegada = 'S'" _
+                            & " AND cdUsuario NOT IN (SELECT cdUsuario FROM PermissaoNegada" _
+                            & " WHERE tpPermissao = " & 1 _
+                            & " AND chOpcao = '" & Replace(lclTbl.Fields("chOpcao").Value & "", "'", "''") & "')", 512, Nothing, "Total", 0)
                             '--------------------------------
                             'verifica se há usuários para autorizar o grupo
                             If lclTotalPermissao = lclTotalPermissaoNegada + lclTotalPermissaoNegadaGravacao Then
@@ -251,7 +257,7 @@ Partial Public Class clrGruposUsuarios
                     'verifica Autorizacao de Exclusao
 
                     If Not supIsNull(lclTbl.Fields("inAutorizacaoExclusao")) _
-                    And lclTbl.Fields("inAutorizacaoExclusao").Value Then
+                    AndAlso lclTbl.Fields("inAutorizacaoExclusao").Value Then
                         ' Delete approval follows the same three cases as writing, using the
                         ' deletion columns.
                         If lclTbl.Fields("tpAutorizadorExclusao").Value = 2S Then
@@ -283,6 +289,9 @@ Partial Public Class clrGruposUsuarios
                             & " WHERE P.tpPermissao = " & 1 _
                             & " AND P.chOpcao = '" & Replace(lclTbl.Fields("chOpcao").Value & "", "'", "''") & "'" _
                             & " AND P.inExclusaoNegada = 'S'" _
+                            & " AND P.cdUsuario NOT IN (SELECT N.cdUsuario FROM PermissaoNegada N" _
+                            & " WHERE N.tpPermissao = " & 1 _
+                            & " AND N.chOpcao = '" & Replace(lclTbl.Fields("chOpcao").Value & "", "'", "''") & "')" _
                             & " AND G.cdGrupoUsuarios = " & lclTbl.Fields("cdAutorizadorExclusao").Value, 512, Nothing, "Total", 0)
 
                             If lclQtdUsuarios = lclQtdNegadas + lclTotalNegadaExcl Then
@@ -293,8 +302,8 @@ Partial Public Class clrGruposUsuarios
                                 Return False
                             End If
                         ElseIf lclTbl.Fields("tpAutorizadorExclusao").Value = 1S _
-                        And lclTbl.Fields("cdAutorizadorExclusao").Value > 0 _
-                        And Not supIsNull(lclTbl.Fields("cdAutorizadorExclusao")) Then
+                        AndAlso Not supIsNull(lclTbl.Fields("cdAutorizadorExclusao")) _
+                        AndAlso lclTbl.Fields("cdAutorizadorExclusao").Value > 0 Then
                             '--------------------------------
                             'verifica se o usuário pode autorizar
                             If Not zzzExisteUsuarioGrupo(1, lclTbl.Fields("cdAutorizadorExclusao").Value, lclNmUsuario) Then
@@ -336,7 +345,10 @@ Partial Public Class clrGruposUsuarios
                             & " FROM PermissaoGravacaoExclusao" _
                             & " WHERE tpPermissao = " & 1 _
                             & " AND chOpcao = '" & Replace(lclTbl.Fields("chOpcao").Value & "", "'", "''") & "'" _
-                            & " AND inExclusaoNegada = 'S'", 512, Nothing, "Total", 0)
+                            & " AND inExclusaoNegada = 'S'" _
+                            & " AND cdUsuario NOT IN (SELECT cdUsuario FROM PermissaoNegada" _
+                            & " WHERE tpPermissao = " & 1 _
+                            & " AND chOpcao = '" & Replace(lclTbl.Fields("chOpcao").Value & "", "'", "''") & "')", 512, Nothing, "Total", 0)
                             '--------------------------------
                             'verifica se há usuários para autorizar o grupo
                             If lclTotalPermissao = lclTotalPermissaoNegada + lclTotalPermissaoNegadaExclusao Then
