@@ -87,7 +87,7 @@ Partial Public Class clrGruposUsuarios
                                 rsUsuario.Close()
                                 Return False
                             End If
-                        ElseIf rsPermissao("tpAutorizador").Value = 1S And rsPermissao("cdUsuarioAutorizador").Value > 0 And Not modSUSQL.supIsNull(rsPermissao("cdUsuarioAutorizador")) Then
+                        ElseIf rsPermissao("tpAutorizador").Value = 1S AndAlso Not modSUSQL.supIsNull(rsPermissao("cdUsuarioAutorizador")) AndAlso rsPermissao("cdUsuarioAutorizador").Value > 0 Then
                             ' The warnings that follow use nmAutorizador as the authorizer's name.
                             If Not zzzExisteUsuarioGrupo(1, CInt(rsPermissao("cdUsuarioAutorizador").Value), nmAutorizador) Then
                                 modTALMERIA.supSMsgBox(parInicioMensagem & " porque, após isso, o usuário " & nmUsuario & " não poderia ser autorizado.", 48)
@@ -137,7 +137,7 @@ Partial Public Class clrGruposUsuarios
                     End If
 
                     'Autorização de gravação
-                    If Not modSUSQL.supIsNull(rsPermissao("inAutorizacaoGravacao")) And rsPermissao("inAutorizacaoGravacao").Value Then
+                    If Not modSUSQL.supIsNull(rsPermissao("inAutorizacaoGravacao")) AndAlso rsPermissao("inAutorizacaoGravacao").Value Then
                         If rsPermissao("tpAutorizadorGravacao").Value = 2S Then
                             If Not zzzExisteUsuarioGrupo(2, CInt(rsPermissao("cdAutorizadorGravacao").Value), nmAutorizador) Then
                                 modTALMERIA.supSMsgBox(parInicioMensagem & " porque, após isso, o usuário " & nmUsuario & " não poderia ser autorizado.", 48)
@@ -160,7 +160,8 @@ Partial Public Class clrGruposUsuarios
                                                                    " AND P.chOpcao = '" & Replace(Convert.ToString(rsPermissao("chOpcao").Value), "'", "''") & "'" & _
                                                                    " AND G.cdGrupoUsuarios = " & rsPermissao("cdAutorizadorGravacao").Value & _
                                                                    " AND G.cdUsuario <> " & rsUsuario("cdUsuario").Value, 512, Nothing, "Total", 0))
-                            ' Members whose saving is denied for this option.
+                            ' Members whose saving is denied for this option and who have no general
+                            ' denial for it.
                             intNegadosGravacaoExclusao = CInt(modSUSQL.supValorSQL("SELECT COUNT(P.cdUsuario) AS Total" & _
                                                                                    " FROM PermissaoGravacaoExclusao P" & _
                                                                                    " INNER JOIN GrupoUsuarios_Usuario G" & _
@@ -168,6 +169,7 @@ Partial Public Class clrGruposUsuarios
                                                                                    " WHERE P.tpPermissao = " & 1 & _
                                                                                    " AND P.chOpcao = '" & Replace(Convert.ToString(rsPermissao("chOpcao").Value), "'", "''") & "'" & _
                                                                                    " AND P.inGravacaoNegada = 'S'" & _
+                                                                                   " AND NOT EXISTS (SELECT N.cdUsuario FROM PermissaoNegada N WHERE N.cdUsuario = P.cdUsuario AND N.tpPermissao = " & 1 & " AND N.chOpcao = '" & Replace(Convert.ToString(rsPermissao("chOpcao").Value), "'", "''") & "')" & _
                                                                                    " AND G.cdGrupoUsuarios = " & rsPermissao("cdAutorizadorGravacao").Value & _
                                                                                    " AND G.cdUsuario <> " & rsUsuario("cdUsuario").Value, 512, Nothing, "Total", 0))
                             ' Both kinds of denial together are compared with the member count.
@@ -179,7 +181,7 @@ Partial Public Class clrGruposUsuarios
                                 rsUsuario.Close()
                                 Return False
                             End If
-                        ElseIf rsPermissao("tpAutorizadorGravacao").Value = 1S And rsPermissao("cdAutorizadorGravacao").Value > 0 And Not modSUSQL.supIsNull(rsPermissao("cdAutorizadorGravacao")) Then
+                        ElseIf rsPermissao("tpAutorizadorGravacao").Value = 1S AndAlso Not modSUSQL.supIsNull(rsPermissao("cdAutorizadorGravacao")) AndAlso rsPermissao("cdAutorizadorGravacao").Value > 0 Then
                             If Not zzzExisteUsuarioGrupo(1, CInt(rsPermissao("cdAutorizadorGravacao").Value), nmAutorizador) Then
                                 modTALMERIA.supSMsgBox(parInicioMensagem & " porque, após isso, o usuário " & nmUsuario & " não poderia ser autorizado.", 48)
                                 rsPermissao.Close()
@@ -230,6 +232,7 @@ Partial Public Class clrGruposUsuarios
                                                                                    " WHERE tpPermissao = " & 1 & _
                                                                                    " AND chOpcao = '" & Replace(Convert.ToString(rsPermissao("chOpcao").Value), "'", "''") & "'" & _
                                                                                    " AND inGravacaoNegada = 'S'" & _
+                                                                                   " AND NOT EXISTS (SELECT N.cdUsuario FROM PermissaoNegada N WHERE N.cdUsuario = PermissaoGravacaoExclusao.cdUsuario AND N.tpPermissao = " & 1 & " AND N.chOpcao = '" & Replace(Convert.ToString(rsPermissao("chOpcao").Value), "'", "''") & "')" & _
                                                                                    " AND cdUsuario <> " & rsUsuario("cdUsuario").Value, 512, Nothing, "Total", 0))
                             If intTotal = intNegados + intNegadosGravacaoExclusao Then
                                 modTALMERIA.supSMsgBox(parInicioMensagem & " porque, após isso, não haveria usuários para autorizar o usuário " & nmUsuario & ".", 48)
@@ -241,7 +244,7 @@ Partial Public Class clrGruposUsuarios
                     End If
 
                     'Autorização de exclusão
-                    If Not modSUSQL.supIsNull(rsPermissao("inAutorizacaoExclusao")) And rsPermissao("inAutorizacaoExclusao").Value Then
+                    If Not modSUSQL.supIsNull(rsPermissao("inAutorizacaoExclusao")) AndAlso rsPermissao("inAutorizacaoExclusao").Value Then
                         If rsPermissao("tpAutorizadorExclusao").Value = 2S Then
                             If Not zzzExisteUsuarioGrupo(2, CInt(rsPermissao("cdAutorizadorExclusao").Value), nmAutorizador) Then
                                 modTALMERIA.supSMsgBox(parInicioMensagem & " porque, após isso, o usuário " & nmUsuario & " não poderia ser autorizado.", 48)
@@ -263,7 +266,8 @@ Partial Public Class clrGruposUsuarios
                                                                    " AND P.chOpcao = '" & Replace(Convert.ToString(rsPermissao("chOpcao").Value), "'", "''") & "'" & _
                                                                    " AND G.cdGrupoUsuarios = " & rsPermissao("cdAutorizadorExclusao").Value & _
                                                                    " AND G.cdUsuario <> " & rsUsuario("cdUsuario").Value, 512, Nothing, "Total", 0))
-                            ' Members whose deleting is denied for this option.
+                            ' Members whose deleting is denied for this option and who have no
+                            ' general denial for it.
                             intNegadosGravacaoExclusao = CInt(modSUSQL.supValorSQL("SELECT COUNT(P.cdUsuario) AS Total" & _
                                                                                    " FROM PermissaoGravacaoExclusao P" & _
                                                                                    " INNER JOIN GrupoUsuarios_Usuario G" & _
@@ -271,6 +275,7 @@ Partial Public Class clrGruposUsuarios
                                                                                    " WHERE P.tpPermissao = " & 1 & _
                                                                                    " AND P.chOpcao = '" & Replace(Convert.ToString(rsPermissao("chOpcao").Value), "'", "''") & "'" & _
                                                                                    " AND P.inExclusaoNegada = 'S'" & _
+                                                                                   " AND NOT EXISTS (SELECT N.cdUsuario FROM PermissaoNegada N WHERE N.cdUsuario = P.cdUsuario AND N.tpPermissao = " & 1 & " AND N.chOpcao = '" & Replace(Convert.ToString(rsPermissao("chOpcao").Value), "'", "''") & "')" & _
                                                                                    " AND G.cdGrupoUsuarios = " & rsPermissao("cdAutorizadorExclusao").Value & _
                                                                                    " AND G.cdUsuario <> " & rsUsuario("cdUsuario").Value, 512, Nothing, "Total", 0))
                             ' Refuses when general denials plus delete denials reach the member
@@ -282,7 +287,7 @@ Partial Public Class clrGruposUsuarios
                                 rsUsuario.Close()
                                 Return False
                             End If
-                        ElseIf rsPermissao("tpAutorizadorExclusao").Value = 1S And rsPermissao("cdAutorizadorExclusao").Value > 0 And Not modSUSQL.supIsNull(rsPermissao("cdAutorizadorExclusao")) Then
+                        ElseIf rsPermissao("tpAutorizadorExclusao").Value = 1S AndAlso Not modSUSQL.supIsNull(rsPermissao("cdAutorizadorExclusao")) AndAlso rsPermissao("cdAutorizadorExclusao").Value > 0 Then
                             If Not zzzExisteUsuarioGrupo(1, CInt(rsPermissao("cdAutorizadorExclusao").Value), nmAutorizador) Then
                                 modTALMERIA.supSMsgBox(parInicioMensagem & " porque, após isso, o usuário " & nmUsuario & " não poderia ser autorizado.", 48)
                                 rsPermissao.Close()
@@ -329,6 +334,7 @@ Partial Public Class clrGruposUsuarios
                                                                                    " WHERE tpPermissao = " & 1 & _
                                                                                    " AND chOpcao = '" & Replace(Convert.ToString(rsPermissao("chOpcao").Value), "'", "''") & "'" & _
                                                                                    " AND inExclusaoNegada = 'S'" & _
+                                                                                   " AND NOT EXISTS (SELECT N.cdUsuario FROM PermissaoNegada N WHERE N.cdUsuario = PermissaoGravacaoExclusao.cdUsuario AND N.tpPermissao = " & 1 & " AND N.chOpcao = '" & Replace(Convert.ToString(rsPermissao("chOpcao").Value), "'", "''") & "')" & _
                                                                                    " AND cdUsuario <> " & rsUsuario("cdUsuario").Value, 512, Nothing, "Total", 0))
                             If intTotal = intNegados + intNegadosGravacaoExclusao Then
                                 modTALMERIA.supSMsgBox(parInicioMensagem & " porque, após isso, não haveria usuários para autorizar o usuário " & nmUsuario & ".", 48)
@@ -354,15 +360,25 @@ Partial Public Class clrGruposUsuarios
 
         Catch ex As Exception
             ' Errors are handed to supTrataErro. When it returns True, execution breaks into an
-            ' attached debugger. Either way the result is False, so the change is refused. The
-            ' recordsets are not closed on this path.
+            ' attached debugger. Either way the result is False, so the change is refused. Any
+            ' recordset still open is closed on this path.
             If modTALMERIA.supTrataErro(Err, "") Then
                 Debugger.Break()
             End If
+            zzzFechaRecordset(rsPermissao)
+            zzzFechaRecordset(rsUsuario)
             Return False
         End Try
 
     End Function
+
+    Private Sub zzzFechaRecordset(parRecordset As VBLibrary.DAORecordset)
+        If parRecordset Is Nothing Then Exit Sub
+        Try
+            parRecordset.Close()
+        Catch
+        End Try
+    End Sub
 
 #End Region
 
