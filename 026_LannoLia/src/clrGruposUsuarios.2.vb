@@ -105,6 +105,7 @@ Partial Public Class clrGruposUsuarios
         vlLog = supDuplicaApostrofo(vlLog)
 
         If Not supLogAtualizacao("GruposUsuarios", vlLog) Then
+            vlResultADO.Close()
             Call supRollback()
             Return vlRetorno
         End If
@@ -136,6 +137,7 @@ Partial Public Class clrGruposUsuarios
             ' password or the integrated login changed. If it fails, everything rolls back,
             ' including the first log entry.
             If Not supLogAtualizacao("<NAO_REMOVIVEL>GruposUsuarios", vlLog) Then
+                vlResultADO.Close()
                 Call supRollback()
                 Return vlRetorno
             End If
