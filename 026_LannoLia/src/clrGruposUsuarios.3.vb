@@ -84,14 +84,13 @@ Partial Public Class clrGruposUsuarios
 				End If
 
 				' A Nothing callback gives Nothing here, which If treats as False, so the insert
-				' goes ahead. A callback returning False rolls back and restarts the search from
-				' the lowest code.
+				' goes ahead. A callback returning False rolls back and returns 0.
 				If Not parEventoInclui?.Invoke(1, 1, cdUsuarioLivre) Then
 					If Not inTransacao Then
 						supRollback()
 					End If
 
-					Continue While
+					Return 0
 				End If
 
 				sql = "INSERT INTO Usuario ("
@@ -151,14 +150,14 @@ Partial Public Class clrGruposUsuarios
 				sql = sql & ", " & 0 ' cdArquivoTermo
 				sql = sql & ")"
 
-				' A failed insert rolls back and restarts the whole search instead of returning.
+				' A failed insert rolls back and returns 0.
 				If Not supExecutaSQL(sql, 640, Nothing) Then
 
 					If Not inTransacao Then
 						supRollback()
 					End If
 
-					Continue While
+					Return 0
 				End If
 
 				' Atualiza o cadastro de usuários por grupo.
@@ -170,7 +169,7 @@ Partial Public Class clrGruposUsuarios
 						supRollback()
 					End If
 
-					Continue While
+					Return 0
 				End If
 
 				' Copia as permissões de acesso do grupo de usuários.
@@ -178,8 +177,8 @@ Partial Public Class clrGruposUsuarios
 				If Not supConsultaSQL(sql, 512, Nothing, rsPermissaoNegada) Then
 					If Not inTransacao Then
 						supRollback()
-						Return 0
 					End If
+					Return 0
 				End If
 				Do While Not rsPermissaoNegada.EOF
 					sql = "INSERT INTO PermissaoNegada (cdUsuario, chOpcao, tpPermissao) VALUES (" & cdUsuarioLivre & ", '" & Replace(rsPermissaoNegada("chOpcao").Value & "", "'", "''") & "', " & 1 & ")"
@@ -202,8 +201,8 @@ Partial Public Class clrGruposUsuarios
 				If Not supConsultaSQL(sql, 512, Nothing, rsPermissaoGravacaoExclusao) Then
 					If Not inTransacao Then
 						supRollback()
-						Return 0
 					End If
+					Return 0
 				End If
 				Do While Not rsPermissaoGravacaoExclusao.EOF
 					sql = "INSERT INTO PermissaoGravacaoExclusao ("
@@ -284,13 +283,13 @@ Partial Public Class clrGruposUsuarios
 				End If
 
 				' The second callback runs after every insert but before commit, so returning
-				' False still discards all the rows and restarts the search.
+				' False still rolls back a local transaction and returns 0.
 				If Not parEventoInclui?.Invoke(2, 1, cdUsuarioLivre) Then
 					If Not inTransacao Then
 						supRollback()
 					End If
 
-					Continue While
+					Return 0
 				End If
 				Exit While
 			End While
