@@ -186,11 +186,13 @@ Partial Public Class clrGruposUsuarios
             inUsuariosGravacaoExclusao = supValorSQL(("SELECT COUNT(cdUsuario) AS Total FROM PermissaoGravacaoExclusao" &
                                                       " WHERE PermissaoGravacaoExclusao.tpPermissao = " & 1) &
                                                      " AND PermissaoGravacaoExclusao.chOpcao = 'GruposUsuarios'" &
-                                                     " AND PermissaoGravacaoExclusao.inGravacaoNegada = 'S'", 512,
+                                                     " AND PermissaoGravacaoExclusao.inGravacaoNegada = 'S'" &
+                                                     " AND PermissaoGravacaoExclusao.cdUsuario NOT IN (SELECT cdUsuario FROM PermissaoNegada" &
+                                                     " WHERE tpPermissao = 1 AND chOpcao = 'GruposUsuarios')", 512,
                                                      Nothing, "Total", 0)
 
-            ' Every user listed as denied the GruposUsuarios option, plus every user with writing
-            ' denied there, is counted. If those add up to all users, nobody could still edit
+            ' Every user listed as denied the GruposUsuarios option, plus every other user with
+            ' writing denied there, is counted. If those add up to all users, nobody could still edit
             ' groups. Example: 10 users, 7 denied and 3 with writing denied gives 10 = 7 + 3, so
             ' the change is rejected.
             If inUsuarios = inGruposUsuarios + inUsuariosGravacaoExclusao Then
@@ -397,7 +399,9 @@ Partial Public Class clrGruposUsuarios
 
         On Error GoTo TrataErro
         ' The picture is always scaled to 64x64, whatever its original size or aspect.
-        picImagem.Picture = VB6Methods.LoadPicture6(dlgArquivo.FileName, Nothing, Nothing, Nothing, Nothing).GetThumbnailImage(cINTWIDTHIMAGEM, cINTHEIGHTIMAGEM, Function() False, IntPtr.Zero)
+        Dim imgOriginal As System.Drawing.Image = VB6Methods.LoadPicture6(dlgArquivo.FileName, Nothing, Nothing, Nothing, Nothing)
+        picImagem.Picture = imgOriginal.GetThumbnailImage(cINTWIDTHIMAGEM, cINTHEIGHTIMAGEM, Function() False, IntPtr.Zero)
+        imgOriginal.Dispose()
         ' Tag marks the picture as new, as opposed to "Limpa" for a removed one.
         picImagem.Tag = "Nova"
         Exit Sub
