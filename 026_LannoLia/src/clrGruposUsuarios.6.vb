@@ -187,6 +187,7 @@ Partial Public Class clrGruposUsuarios
             ' association.
             If Not zzzEventoAltera(1, 1, mskcdUsuario.Text) Then
                 Call supRollback()
+                Call supMouseDefault()
                 Exit Sub
             End If
 
@@ -218,6 +219,7 @@ Partial Public Class clrGruposUsuarios
 
             If Not zzzEventoAltera(2, 1, mskcdUsuario.Text) Then
                 Call supRollback()
+                Call supMouseDefault()
                 Exit Sub
             End If
 
