@@ -373,6 +373,7 @@ L6:
         Dim inExisteTransacao As Boolean
 
         Dim inNuGrupoUsuarios As Short
+        Dim inNuAnterior As Short
 
         ssql = ""
 
@@ -447,6 +448,9 @@ L0:
         ' group was added.
         mnuNovoGrupoUsuarios.Tag = ""
 
+        If inNuGrupoUsuarios = inNuAnterior Then Exit Sub
+        inNuAnterior = inNuGrupoUsuarios
+
         Do
 
             On Error Resume Next
@@ -519,8 +523,8 @@ L0:
 
                         If Not inExisteTransacao Then
                             supRollback()
-                            Exit Sub
                         End If
+                        Exit Sub
 
                     End If
 
