@@ -270,6 +270,7 @@ Partial Public Class clrGruposUsuarios
 					If rsGrupos.EOF Then
 
 						If Not zzzLimpaPermissoes(tvwGruposUsuarios.SelectedItem.Tag, 1) Then
+							rsGrupos.Close()
 							supRollback()
 							GoTo Fim
 						End If
@@ -277,6 +278,7 @@ Partial Public Class clrGruposUsuarios
 						If Not supConsultaSQL("SELECT nmCompletoUsuario, nrCPFCGC, nmUsuario, cdArquivoTermo, nrMatricula" &
 																" FROM Usuario WHERE cdUsuario = " & tvwGruposUsuarios.SelectedItem.Tag,
 																512, Nothing, rs) Then
+							rsGrupos.Close()
 							supRollback()
 							GoTo Fim
 						End If
@@ -285,6 +287,8 @@ Partial Public Class clrGruposUsuarios
 						' file is deleted.
 						If Val(rs("cdArquivoTermo").Value & "") > 0 Then
 							If Not supExcluiArquivoBanco(rs("cdArquivoTermo").Value) Then
+								rs.Close()
+								rsGrupos.Close()
 								supRollback()
 								GoTo Fim
 							End If
@@ -303,11 +307,13 @@ Partial Public Class clrGruposUsuarios
 						rs.Close()
 
 						If Not supLogAtualizacao("GruposUsuarios", strEvento) Then
+							rsGrupos.Close()
 							supRollback()
 							GoTo Fim
 						End If
 
 						If Not supExecutaSQL("DELETE FROM Usuario WHERE cdUsuario = " & tvwGruposUsuarios.SelectedItem.Tag, 512, Nothing) Then
+							rsGrupos.Close()
 							supRollback()
 							GoTo Fim
 						End If
@@ -343,6 +349,8 @@ Partial Public Class clrGruposUsuarios
 					tvwGruposUsuarios.Nodes.Remove(tvwGruposUsuarios.SelectedItem.Key)
 					tvwGruposUsuarios_NodeClick(glfNode)
 					tvwGruposUsuarios.SelectedItem = glfNode
+				Else
+					supRollback()
 				End If
 			End If
 
