@@ -88,7 +88,10 @@ Partial Public Class clrGruposUsuarios
 
             strSQL = strSQL & " ORDER BY Usuario.nmUsuario"
 
-            If Not supConsultaSQL(strSQL, 512, Nothing, rsUsuariosDoGrupo) Then Exit Sub
+            If Not supConsultaSQL(strSQL, 512, Nothing, rsUsuariosDoGrupo) Then
+              rsGruposUsuarios.Close()
+              GoTo Fim
+            End If
 
             Do Until rsUsuariosDoGrupo.EOF
               Call zzzImprimeUsuario(rsUsuariosDoGrupo)
@@ -117,7 +120,7 @@ Partial Public Class clrGruposUsuarios
             strSQL = strSQL & " WHERE Usuario.cdUsuario = GrupoUsuarios_Usuario.cdUsuario"
             strSQL = strSQL & " AND GrupoUsuarios_Usuario.cdGrupoUsuarios = " & CLng(tvwGruposUsuarios.SelectedItem.Tag)
             strSQL = strSQL & " ORDER BY Usuario.nmUsuario"
-            If Not supConsultaSQL(strSQL, 512, Nothing, rsUsuariosDoGrupo) Then Exit Sub
+            If Not supConsultaSQL(strSQL, 512, Nothing, rsUsuariosDoGrupo) Then GoTo Fim
 
             Do Until rsUsuariosDoGrupo.EOF
               Call zzzImprimeUsuario(rsUsuariosDoGrupo)
@@ -150,7 +153,7 @@ Partial Public Class clrGruposUsuarios
 
           strSQL = strSQL & " FROM Usuario"
           strSQL = strSQL & " WHERE cdUsuario = " & CLng(tvwGruposUsuarios.SelectedItem.Tag)
-          If Not supConsultaSQL(strSQL, 512, Nothing, rsUsuarios) Then Exit Sub
+          If Not supConsultaSQL(strSQL, 512, Nothing, rsUsuarios) Then GoTo Fim
 
           Call zzzImprimeUsuario(rsUsuarios)
           rsUsuarios.Close()
@@ -244,7 +247,7 @@ Fim:
         ' "Usuários sem grupo", and on the root.
         If .DropHighlight Is Nothing Then
         ElseIf .DropHighlight Is glfNodeDragDrop Then
-        ElseIf (.DropHighlight.Text = USUARIO_SEM_GRUPO) Or (.DropHighlight.Parent.Text = USUARIO_SEM_GRUPO) Then
+        ElseIf (.DropHighlight.Text = USUARIO_SEM_GRUPO) OrElse (.DropHighlight.Parent IsNot Nothing AndAlso .DropHighlight.Parent.Text = USUARIO_SEM_GRUPO) Then
         ElseIf .DropHighlight.Text = "Grupos de usuários" Then
           ' Não faz nada (neste passo, a condição "Drop em um níel ascendente" foi verificado e ignorado explicitamente)
         Else
