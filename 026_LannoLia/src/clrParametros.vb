@@ -24,7 +24,7 @@ Public Class clrParametros
 
     Private Declare Function SQLAllocEnv Lib "odbc32.dll" (ByRef hEnv As IntPtr) As Int16
     Private Declare Function SQLDataSources Lib "odbc32.dll" (ByVal hEnv As IntPtr, ByVal fDirection As Int16, ByVal szDSN As String, ByVal cbDSNMax As Int16, ByRef pcbDSN As Int16, ByVal szDescription As String, ByVal cbDescriptionMax As Int16, ByRef pcbDescription As Int16) As Int16
-    Private Declare Function SQLFreeEnv Lib "odbc32.dll" (ByRef hEnv As IntPtr) As Int16
+    Private Declare Function SQLFreeEnv Lib "odbc32.dll" (ByVal hEnv As IntPtr) As Int16
     Private Declare Function SQLGetInstalledDrivers Lib "odbccp32.dll" (ByVal lpszBuf As String, ByVal cbBufMax As Int16, ByRef pcbBufOut As Int16) As Int16
 
     Private Const SQL_ERROR      As Int16 = -1
@@ -1163,8 +1163,6 @@ trataErro:
 
                     End If
 
-                    glfConexoes.Fields("Status").AsInteger = STATUS_ORIGINAL
-
                 End If
 
                 glfConexoes.MoveNext()
@@ -1211,6 +1209,16 @@ trataErro:
             End If
 
             supCommitTrans()
+
+            glfConexoes.MoveFirst()
+
+            Do Until glfConexoes.EOF
+
+                glfConexoes.Fields("Status").AsInteger = STATUS_ORIGINAL
+
+                glfConexoes.MoveNext()
+
+            Loop
 
             glbTempoEspera = mskTempoProtecaoTela.Text * 60
 
