@@ -428,6 +428,7 @@ Public Class clrSobre
 
     Private Function zzzAtualizaNovidades(parSiglaProduto As String, parArquivo As String, ByVal parExibirTodas As Boolean) As Boolean
         Dim wNovidades As New clsContainer
+        Dim wEmTransacao As Boolean = False
 
         Try
             ' A path without a drive colon is taken as relative to the application folder. Outside
@@ -456,12 +457,14 @@ Public Class clrSobre
             ' One transaction for the whole file: if any insert fails, none of the file's notes
             ' are kept.
             supBeginTrans()
+            wEmTransacao = True
             wNovidades.MoveFirst()
             Do While Not wNovidades.EOF
                 ' Every note in the file is stamped with the running release, whatever the file
                 ' says.
                 wNovidades.Fields("Release").AsString = glbGenericas.VersaoRelease
                 If Not xxxInsere_SU_Novidade_INE(parSiglaProduto, wNovidades) Then
+                    wEmTransacao = False
                     supRollback()
                     zzzAtualizaNovidades = False
                     GoTo SAIDA
@@ -470,10 +473,15 @@ Public Class clrSobre
             Loop
 
             supCommitTrans()
+            wEmTransacao = False
 
             zzzAtualizaNovidades = True
 
         Catch ex As Exception
+            If wEmTransacao Then
+                wEmTransacao = False
+                supRollback()
+            End If
             If supTrataErro(Err, "") Then
                 Stop
             End If
