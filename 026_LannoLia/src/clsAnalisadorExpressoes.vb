@@ -617,7 +617,7 @@ header_ValorNulo_ValorNumero_ValorString_ValorData_ValorBooleano:
                                     parOperandos(lwInd - 3).Tipo = TipoItem.ValorString
                                     parOperandos(lwInd - 3).Valor = CStr(lwOperando1)
                                 Case "CVar"
-                                    parOperandos(lwInd - 3).Tipo = TipoItem.ValorDesconhecido
+                                    parOperandos(lwInd - 3).Tipo = TipoItem.ValorString
                                     parOperandos(lwInd - 3).Valor = lwOperando1
                                 Case "CVDate"
                                     parOperandos(lwInd - 3).Tipo = TipoItem.ValorData
@@ -751,9 +751,12 @@ header_Operador:
                  AndAlso lwUltimaFuncao = "" Then
 
                     Select Case lwUltimoOperador
-                        Case "+", "&"
+                        Case "+"
                             parOperandos(lwInd - 2).Tipo = TipoItem.ValorNumero
                             lwResultado = lwOperando1 + lwOperando2
+                        Case "&"
+                            parOperandos(lwInd - 2).Tipo = TipoItem.ValorString
+                            lwResultado = lwOperando1 & lwOperando2
                         Case "-"
                             parOperandos(lwInd - 2).Tipo = TipoItem.ValorNumero
                             lwResultado = lwOperando1 - lwOperando2
@@ -1294,25 +1297,9 @@ End_While:
                     OrElse CStr(parOperandos(lwInd).Valor) = "<" _
                      OrElse CStr(parOperandos(lwInd).Valor) = ">" Then
 
-                    If parOperandos(lwInd - 1).Tipo = TipoItem.FechaParentese Then
-                        lwContador = 0
-                        For lwContador2 = lwInd - 1 To 1 Step -1
-                            If parOperandos(lwContador2).Tipo = TipoItem.AbreParentese Then
-                                lwContador = lwContador - 1
-                            ElseIf parOperandos(lwContador2).Tipo = TipoItem.FechaParentese Then
-                                lwContador = lwContador + 1
-                            End If
-                            If lwContador = 0 Then Exit For
-                        Next
-                        If lwContador2 > 1 Then
-                            If parOperandos(lwContador2 - 1).Tipo = TipoItem.Funcao Then
-                                lwContador2 = lwContador2 - 1
-                            End If
-                        End If
-                        lwContador = lwContador2
-                    Else
-                        lwContador = lwInd - 1
-                    End If
+                    ' The left operand runs back to a logical operator, a comparison, a comma or
+                    ' an unmatched "(", so sums and differences stay inside it.
+                    lwContador = zzzFimOperando(parOperandos, lwInd - 1, -1) + 1
                     ReDim Preserve parOperandos(UBound6(parOperandos) + 1)
                     For lwContador2 = UBound6(parOperandos) To lwContador Step -1
                         parOperandos(lwContador2).Tipo = parOperandos(lwContador2 - 1).Tipo
@@ -1321,30 +1308,26 @@ End_While:
                     parOperandos(lwContador).Tipo = TipoItem.AbreParentese
                     parOperandos(lwContador).Valor = "("
                     lwInd = lwInd + 1
-                    If parOperandos(lwInd + 1).Tipo = TipoItem.Funcao Then
-                        lwInd = lwInd + 1
-                    End If
-                    If parOperandos(lwInd + 1).Tipo = TipoItem.AbreParentese Then
-                        lwContador = 0
-                        For lwContador2 = lwInd + 1 To UBound6(parOperandos)
-                            If parOperandos(lwContador2).Tipo = TipoItem.FechaParentese Then
-                                lwContador = lwContador - 1
-                            ElseIf parOperandos(lwContador2).Tipo = TipoItem.AbreParentese Then
-                                lwContador = lwContador + 1
-                            End If
-                            If lwContador = 0 Then Exit For
-                        Next
-                        lwContador = lwContador2
-                    Else
-                        lwContador = lwInd + 1
-                    End If
-                    ReDim Preserve parOperandos(UBound6(parOperandos) + 1)
-                    For lwContador2 = UBound6(parOperandos) To lwContador + 1 Step -1
+                    ' The right operand runs forward to a logical operator, a comparison, a comma
+                    ' or an unmatched ")", or to the end of the expression.
+                    lwContador = zzzFimOperando(parOperandos, lwInd + 1, 1) - 1
+                    ' Evaluation runs left to right, so the right operand gets its own pair too:
+                    ' 10 = a + 1 becomes ( 10 = ( a + 1 ) ).
+                    ReDim Preserve parOperandos(UBound6(parOperandos) + 3)
+                    For lwContador2 = UBound6(parOperandos) To lwContador + 4 Step -1
+                        parOperandos(lwContador2).Tipo = parOperandos(lwContador2 - 3).Tipo
+                        parOperandos(lwContador2).Valor = parOperandos(lwContador2 - 3).Valor
+                    Next
+                    For lwContador2 = lwContador + 1 To lwInd + 2 Step -1
                         parOperandos(lwContador2).Tipo = parOperandos(lwContador2 - 1).Tipo
                         parOperandos(lwContador2).Valor = parOperandos(lwContador2 - 1).Valor
                     Next
-                    parOperandos(lwContador + 1).Tipo = TipoItem.FechaParentese
-                    parOperandos(lwContador + 1).Valor = ")"
+                    parOperandos(lwInd + 1).Tipo = TipoItem.AbreParentese
+                    parOperandos(lwInd + 1).Valor = "("
+                    parOperandos(lwContador + 2).Tipo = TipoItem.FechaParentese
+                    parOperandos(lwContador + 2).Valor = ")"
+                    parOperandos(lwContador + 3).Tipo = TipoItem.FechaParentese
+                    parOperandos(lwContador + 3).Valor = ")"
                     lwInd = lwInd + 1
                 End If
             End If
@@ -1376,6 +1359,29 @@ End_While:
             Exit Function
         End If
 
+    End Function
+    ''' <summary>
+    ''' Walks from parInicio by parPasso (-1 back, 1 forward) to the end of a comparison's operand: a
+    ''' logical operator, a comparison or a comma outside brackets, or an unmatched bracket. Returns that
+    ''' item's index, or the index past the last item looked at.
+    ''' </summary>
+    Private Function zzzFimOperando(ByRef parOperandos() As Item, ByVal parInicio As Integer, ByVal parPasso As Integer) As Integer
+        Dim lwNivel As Integer = 0
+        Dim lwInd As Integer
+        For lwInd = parInicio To If(parPasso < 0, 1, UBound6(parOperandos)) Step parPasso
+            If parOperandos(lwInd).Tipo = TipoItem.AbreParentese Then
+                lwNivel = lwNivel + parPasso
+            ElseIf parOperandos(lwInd).Tipo = TipoItem.FechaParentese Then
+                lwNivel = lwNivel - parPasso
+            End If
+            If lwNivel < 0 OrElse (lwNivel = 0 AndAlso _
+             (parOperandos(lwInd).Tipo = TipoItem.OperadorLogico _
+              OrElse parOperandos(lwInd).Tipo = TipoItem.OperadorComparacao _
+              OrElse parOperandos(lwInd).Tipo = TipoItem.Virgula)) Then
+                Exit For
+            End If
+        Next
+        Return lwInd
     End Function
     '******************************************************************************************
     '** Objetivo: Função que converte um parValor para o tipo passado como argumento atravéz
@@ -1462,14 +1468,19 @@ End_While:
             Select Case lwCampo.Type
 
                 Case DAOEnums.DataTypeEnum.dbBoolean
-                    lwTipoCampo = TipoItem.ValorBooleano
-                    ' A Boolean field becomes the text "True" or "False", which
-                    ' zzzConverteValorTipo turns back into a Boolean.
-                    lwValor = If(CInt(lwCampo.Value) = 0, "False", "True")
+                    If IsNull6(lwCampo.Value) Then
+                        lwTipoCampo = TipoItem.ValorNulo
+                        lwValor = "Null"
+                    Else
+                        lwTipoCampo = TipoItem.ValorBooleano
+                        ' A Boolean field becomes the text "True" or "False", which
+                        ' zzzConverteValorTipo turns back into a Boolean.
+                        lwValor = If(CInt(lwCampo.Value) = 0, "False", "True")
+                    End If
 
                 Case DAOEnums.DataTypeEnum.dbByte, DAOEnums.DataTypeEnum.dbInteger, DAOEnums.DataTypeEnum.dbLong, _
                 DAOEnums.DataTypeEnum.dbCurrency, DAOEnums.DataTypeEnum.dbSingle, DAOEnums.DataTypeEnum.dbDouble, _
-                DAOEnums.DataTypeEnum.dbGUID, DAOEnums.DataTypeEnum.dbBigInt, DAOEnums.DataTypeEnum.dbNumeric, _
+                DAOEnums.DataTypeEnum.dbBigInt, DAOEnums.DataTypeEnum.dbNumeric, _
                 DAOEnums.DataTypeEnum.dbDecimal, DAOEnums.DataTypeEnum.dbFloat
                     If IsNull6(lwCampo.Value) Then
                         lwTipoCampo = TipoItem.ValorNulo
@@ -1493,7 +1504,8 @@ End_While:
                         lwValor = "#" & CStr(lwCampo.Value) & "#"
                     End If
 
-                Case DAOEnums.DataTypeEnum.dbText, DAOEnums.DataTypeEnum.dbMemo, DAOEnums.DataTypeEnum.dbChar
+                Case DAOEnums.DataTypeEnum.dbText, DAOEnums.DataTypeEnum.dbMemo, DAOEnums.DataTypeEnum.dbChar, _
+                DAOEnums.DataTypeEnum.dbGUID
                     If IsNull6(lwCampo.Value) Then
                         lwTipoCampo = TipoItem.ValorNulo
                         lwValor = "Null"
@@ -1503,6 +1515,8 @@ End_While:
                     End If
 
                 Case DAOEnums.DataTypeEnum.dbBinary, DAOEnums.DataTypeEnum.dbLongBinary, DAOEnums.DataTypeEnum.dbVarBinary
+                    ' A binary field has no value to substitute, so its name stays unknown.
+                    Continue For
 
                 ' Any other field type aborts the whole substitution, and the position is restored
                 ' before returning.
