@@ -325,7 +325,7 @@ Public Class clsAutenticacao : Implements ITestavel
                 End If
             End If
 
-            If Len6(tbUsuario.Fields("dsSenha").AsString) < 40 And IsNumeric6(tbUsuario.Fields("dsSenha").AsString) Then
+            If Not parIntegrado And Not supLoginUnificadoAtivo() And Len6(tbUsuario.Fields("dsSenha").AsString) < 40 And IsNumeric6(tbUsuario.Fields("dsSenha").AsString) Then
                 stSenhaCriptografada = supCriptografaSenhaUsuario(tbUsuario.Fields("cdUsuario").AsInteger, UCase(parSenha))
 
                 If Not xxxAtualiza_Usuario_dsSenha(tbUsuario.Fields("cdUsuario").AsInteger, stSenhaCriptografada) Then
@@ -563,6 +563,14 @@ Public Class clsAutenticacao : Implements ITestavel
 
             Return fgUsuarioDesabilitado
         Catch ex As Exception
+            Try
+                If fgAtivo IsNot Nothing Then fgAtivo.Close()
+            Catch
+            End Try
+            Try
+                If objADO IsNot Nothing Then objADO.Close()
+            Catch
+            End Try
             Return zzzErro(23, ERRO_23_AD_ERRO_SISTEMA)
         End Try
     End Function
