@@ -62,9 +62,9 @@ Public Class clsCodigoBarras
             For cont = 1 To VB6Methods.Len6(parString)
                 Num = Left(parString, 2)
                 ' Len6 here measures the remaining text, so a lone final digit goes through the
-                ' single-character branch. Dots, commas and minus signs are rejected so that Val
-                ' always reads exactly two digits.
-                If Not VB6Methods.Len6(parString) = 1 And VB6Methods.IsNumeric6(Num) And InStr(Num, ".") = 0 And InStr(Num, ",") = 0 And InStr(Num, "-") = 0 Then
+                ' single-character branch. Dots, commas, spaces, plus and minus signs are rejected
+                ' so that Val always reads exactly two digits.
+                If Not VB6Methods.Len6(parString) = 1 And VB6Methods.IsNumeric6(Num) And InStr(Num, ".") = 0 And InStr(Num, ",") = 0 And InStr(Num, "-") = 0 And InStr(Num, " ") = 0 And InStr(Num, "+") = 0 Then
                     ' A mode symbol is emitted only when the mode changes. tipo_atual starts at 0,
                     ' so the first symbol always emits one.
                     If tipo_atual <> 2 Then
@@ -112,8 +112,8 @@ Public Class clsCodigoBarras
                     ' The symbol value is the character's position in this list minus one, so a
                     ' space is 0. A character not in the list makes InStr return 0, giving offset
                     ' -1. Mid then raises and control passes to the Catch block.
-                    Code = Code & Mid("?hCZCg4i4s8h5e5p9dBeBpEd1l5^5k2h6Z6gDcB^Bk@dDVI]HhLZLgIdMVMc?[?rFY0t8[8r1q9W9o>qEWEo1_1u9]2[2r:YJY>uE]@W@o@]H[HrNYIWIoOUKUBwTU0j0z4\4y<Z<g1f1x5X5w=V=cGcBXRUGV;U0n4a4m3d7V7cPdSVSc?`AYQY0b0v8`3W3oPWPo2`3]H`P]>x>f>l", (InStr(" !""#$%&'()*+,-./0123456789:;<=>?@ABCDEFGHIJKLMNOPQRSTUVWXYZ[\]^_ abcdefghijklmnopqrstuvwxyz{|}~", Left(parString, 1)) - 1) * 2 + 1, 2)
-                    Soma = Soma + ((InStr(" !""#$%&'()*+,-./0123456789:;<=>?@ABCDEFGHIJKLMNOPQRSTUVWXYZ[\]^_ abcdefghijklmnopqrstuvwxyz{|}~", Left(parString, 1)) - 1) * Peso)
+                    Code = Code & Mid("?hCZCg4i4s8h5e5p9dBeBpEd1l5^5k2h6Z6gDcB^Bk@dDVI]HhLZLgIdMVMc?[?rFY0t8[8r1q9W9o>qEWEo1_1u9]2[2r:YJY>uE]@W@o@]H[HrNYIWIoOUKUBwTU0j0z4\4y<Z<g1f1x5X5w=V=cGcBXRUGV;U0n4a4m3d7V7cPdSVSc?`AYQY0b0v8`3W3oPWPo2`3]H`P]>x>f>l", (InStr(" !""#$%&'()*+,-./0123456789:;<=>?@ABCDEFGHIJKLMNOPQRSTUVWXYZ[\]^_`abcdefghijklmnopqrstuvwxyz{|}~", Left(parString, 1)) - 1) * 2 + 1, 2)
+                    Soma = Soma + ((InStr(" !""#$%&'()*+,-./0123456789:;<=>?@ABCDEFGHIJKLMNOPQRSTUVWXYZ[\]^_`abcdefghijklmnopqrstuvwxyz{|}~", Left(parString, 1)) - 1) * Peso)
                     Peso = Peso + 1
                     ' Only one character is consumed in this mode, and cont advances by the loop
                     ' alone.
