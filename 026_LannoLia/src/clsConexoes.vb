@@ -55,7 +55,7 @@ Public Class clsConexoes
         End Try
     End Sub
 
-    Friend Function AbreScript(ByVal parCaminho As String,
+    Friend Function AbreScript(ByRef parCaminho As String,
                                ByRef parData As String,
                                ByRef parDescricao As String,
                                ByRef parBanco As String,
