@@ -304,6 +304,7 @@ Public Class clsConfiguracaoRelatorio
                 impressorasCadastradas.Add(CStr(rec("nmImpressora").Value))
                 'Se não, exclui a mesma
             ElseIf Not supExecutaSQL("DELETE FROM Impressora" & " WHERE nmImpressora = '" & supDuplicaApostrofo(rec("nmImpressora").Value) & "'" & " AND nmComputador = '" & nmComputador & "'", 512, Nothing) Then
+                rec.Close()
                 Exit Sub
             End If
 
