@@ -483,7 +483,7 @@ Public Class clsContainer
 					If apaga Then Exit Do
 					lco_Campos.MoveNext()
 				Loop
-				If apaga Then Exit Do
+				If Not apaga Then Exit Do
 				lco_Filtro.MoveNext()
 			Loop
 			If apaga Then
@@ -1208,7 +1208,7 @@ Public Class clsContainer
 					strJSON.AdicionaF(DirectCast(valor, clsContainer).ToJSON)
 				Else
 					strJSON.AdicionaF("""")
-					strJSON.AdicionaF(Replace(campo.AsString, """", "\"""))
+					strJSON.AdicionaF(Replace(Replace(Replace(Replace(campo.AsString, "\", "\\"), """", "\"""), vbCr, "\r"), vbLf, "\n"))
 					strJSON.AdicionaF("""")
 				End If
 			Next
@@ -1555,9 +1555,12 @@ Public Class clsContainer
 	Private Function zzzLeArquivoTexto(ByVal parNomeArquivo As String) As String
 		Dim arqTexto As VB6TextStream
 
-		arqTexto = New VB6FileSystemObject().OpenTextFile(parNomeArquivo, Scripting.IOMode.ForReading, True, TriState.False)
-		zzzLeArquivoTexto = arqTexto.ReadAll
-		arqTexto.Close()
+		arqTexto = New VB6FileSystemObject().OpenTextFile(parNomeArquivo, Scripting.IOMode.ForReading, False, TriState.False)
+		Try
+			zzzLeArquivoTexto = arqTexto.ReadAll
+		Finally
+			arqTexto.Close()
+		End Try
 	End Function
 
 	''' <summary>
