@@ -765,7 +765,7 @@ Public Class clsContainerField
         ' separator goes before every item except the first, so one row gives no separator and no
         ' rows give "".
         For glfIndex = 1 To glfCount
-            If lo_Montador.Comprimento > 0 Then lo_Montador.AdicionaF(parSeparador)
+            If glfIndex > 1 Then lo_Montador.AdicionaF(parSeparador)
 
             If DataType = enuContainerDataType.enuLong Then
                 lo_Montador.AdicionaF(CStr(AsInteger))
