@@ -44,6 +44,10 @@ Public Class clsCriptografia
                 ' A digit's value is its zero-based position in the alphabet. A character not in
                 ' the alphabet gives -1, since InStr returns 0.
                 intPos = CShort(InStr(strStringCriptografia, Mid$(parValor, intCont, 1)) - 1)
+                If intPos < 0 Or intPos >= parBase Then
+                    ConverteBaseNDecimal = ""
+                    Exit Function
+                End If
 
                 ReDim Preserve strValor(VB6ArrayMethods.UBound6(strValor, 1) + 1)
                 strValor(VB6ArrayMethods.UBound6(strValor, 1)) = CStr(intPos)
