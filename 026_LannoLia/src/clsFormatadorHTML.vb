@@ -31,7 +31,7 @@ Friend Class clsFormatadorHtml
     ''' Greedy and Singleline, so it captures everything between &lt;body&gt; and the last
     ''' &lt;/body&gt;. Without a match the model is empty and later pages have no fields.
     ''' </summary>
-    Public Shared ReadOnly shaModeloRegex As Regex = New Regex("<body>(.*)</body>", RegexOptions.Singleline)
+    Public Shared ReadOnly shaModeloRegex As Regex = New Regex("<body[^>]*>(.*)</body>", RegexOptions.Singleline Or RegexOptions.IgnoreCase)
     ''' <summary>
     ''' Greedy, so several row blocks become one row spanning from the first start marker to the
     ''' last end marker.
@@ -271,8 +271,12 @@ Friend Class clsFormatadorHtml
 
         Dim wInfo As New ProcessStartInfo(wCaminhoConverter, """" & parOrigem & """ """ & parDestino & """")
         wInfo.WindowStyle = ProcessWindowStyle.Minimized
-        ' Not awaited: True means the converter started, not that the PDF exists.
-        Process.Start(wInfo)
+        ' Awaited: True means the converter has finished.
+        Using wProcesso = Process.Start(wInfo)
+            If wProcesso IsNot Nothing Then
+                wProcesso.WaitForExit()
+            End If
+        End Using
 
         Return True
     End Function
