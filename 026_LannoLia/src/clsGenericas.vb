@@ -1294,6 +1294,7 @@ Erro_ProcuraArquivo:
 
                 If supTypeOfMaskEdBox(parControl) Then
 
+                    locCNPJCPF = ""
                     For i = 1 To CShort(Len6(CType(parControl, Object).FormattedText))
 
                         If IsNumeric6(Mid$(CType(parControl, Object).FormattedText, i, 1)) Then
@@ -1819,7 +1820,7 @@ Erro_ProcuraArquivo:
                 locClientFile = New clsContainer
 
                 locComando = "SELECT dsLog AS XML FROM SU_LogRemoto"
-                locComando = locComando & " WHERE dtLog >= '" & Format6(Now, "MM/DD/YYYY") & "'"
+                locComando = locComando & " ORDER BY dtLog"
 
                 If Not locClientFile.LoadFromSQL(locComando, Nothing, 640, False) Then Exit Sub
 
@@ -1828,6 +1829,8 @@ Erro_ProcuraArquivo:
                     If supExecutaSQL("DELETE FROM SU_LogRemoto", 640, Nothing) Then
                         While locClientFile.EOF = False
 
+                            glfLogRemoto.Insert()
+                            glfLogRemoto.Fields("XML").AsString = locClientFile.Fields("XML").AsString
                             zzzLogRemotoAsync(Replace(locClientFile.Fields("XML").AsString, "</Host>", "*</Host>"))
                             locClientFile.MoveNext()
 
@@ -1856,7 +1859,7 @@ Erro_ProcuraArquivo:
 
                 End While
 
-                glfLogRemoto.DeleteAll()
+                If glfLogRemoto.EOF Then glfLogRemoto.DeleteAll()
 
             End If
 
