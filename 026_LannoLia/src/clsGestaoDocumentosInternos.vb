@@ -35,10 +35,10 @@ Partial Public Class clsGestaoDocumentos
             ' Other providers fetch a new OpenID Connect token with the password grant each time a
             ' client is created.
             Dim mParameters As New NameValueCollection()
-            mParameters.Add("client_id", "YOUR_CLIENT_ID")
+            mParameters.Add("client_id", supRetornaPropriedade("ClienteAuth", "YOUR_CLIENT_ID"))
             mParameters.Add("grant_type", "password")
-            mParameters.Add("username", "administrador")
-            mParameters.Add("password", "YOUR_PASSWORD")
+            mParameters.Add("username", supRetornaPropriedade("UsuarioAuth", "administrador"))
+            mParameters.Add("password", supRetornaPropriedade("SenhaAuth", "YOUR_PASSWORD"))
             mParameters.Add("client_secret", supRetornaPropriedade("SegredoAuth", "YOUR_CLIENT_SECRET"))
             ' This Content-Type applies to the token request. zzzInicializaMultiPart later
             ' replaces it by indexer assignment.
@@ -92,7 +92,7 @@ Partial Public Class clsGestaoDocumentos
         ' Only "key":"string" pairs match, so numbers, booleans and nulls are skipped. Nested keys
         ' are flattened, and later duplicates overwrite earlier ones. For example,
         ' {"id":"12","n":3} sets only id.
-        For Each mMatch As Match In Regex.Matches(parJSON, """(.*?)""\s?:\s?""(.*?)""")
+        For Each mMatch As Match In Regex.Matches(parJSON, """((?:[^""\\]|\\.)*)""\s?:\s?""((?:[^""\\]|\\.)*)""")
             Dim mField As String = mMatch.Groups(1).Value
             If Not String.IsNullOrEmpty(mField) Then
                 parRetorno.Fields(mField).AsString = mMatch.Groups(2).Value
