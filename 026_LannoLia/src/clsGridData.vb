@@ -297,7 +297,7 @@ For zzIndice = 1 To TotalColunas
         ' Boolean columns are never editable through the grid; they are toggled by a click and by
         ' the space bar instead.
         .Column(zzIndice).Editable = Editavel And zzColuna.Editavel And Not zzColuna.TipoColuna = enuGridColumnType.enuColBoolean
-        .Column(zzIndice).HelpButton = zzColuna.ExibirBotaoConsulta
+        .Column(zzIndice).HelpButton = zzColuna.ExibirBotaoConsulta And glfEditavel
         .Column(zzIndice).LeaveIfEmpty = zzColuna.SaiVazio
         .Column(zzIndice).LeaveIfZero = zzColuna.SaiZerado
         .Column(zzIndice).Required = zzColuna.Obrigatorio
@@ -740,11 +740,13 @@ Try
 
     If VB6ArrayMethods.UBound6(zzOrderBy, 1) > 1 Then
         With Context
-            .PrintFont = New Font("Verdana", 5.5)
-            .CurrentX = zzPosX + 45
-            .CurrentY = zzPosY + 60
-            .Print(CStr(zzOrdem))
-            .PrintFont = Nothing
+            Using zzFonte As New Font("Verdana", 5.5)
+                .PrintFont = zzFonte
+                .CurrentX = zzPosX + 45
+                .CurrentY = zzPosY + 60
+                .Print(CStr(zzOrdem))
+                .PrintFont = Nothing
+            End Using
         End With
     End If
 '--------------------------------------------------------------------------------
@@ -964,6 +966,7 @@ If OrderBy = "" Then Exit Sub
 zzOrderBy = zzzRetornaListaOrderBy(OrderBy)
 For zzIndice = 1 To VB6ArrayMethods.UBound6(zzOrderBy, 1)
     zzIndiceColuna = zzzRetornaIndiceColuna(zzOrderBy(zzIndice).Nome, False)
+    If zzIndiceColuna = 0 Then Continue For
     zzColuna = glfColunas(zzIndiceColuna)
     ' Sorted columns are widened to title length plus 2 to fit the sort icon. A 5-character title
     ' with width 6 becomes 7. The new width is stored in the column definition, so later rebuilds
