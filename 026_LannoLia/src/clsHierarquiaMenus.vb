@@ -140,6 +140,7 @@ Public Class clsHierarquiaMenus
                     ' non-separator menus and k skips rows whose id differs, such as module rows.
                     ' The pairing relies on both lists following the same order. If no row
                     ' matches, the index passes the end and the error goes to L3.
+L0:
                     If Replace(CType(glbMDI.Controls6(i).Tag, String), "@", "") = parTabela(j + k).idMenu Then
                         If Not CType(glbMDI.Controls6(i), VB6Menu).Visible Then
                             ' A hidden menu blanks its own name and those of the deeper rows that
@@ -157,7 +158,7 @@ Public Class clsHierarquiaMenus
                     Else
 LINHA:
                         k = k + 1
-                        GoTo L1
+                        GoTo L0
                     End If
                 End If
 L1:
@@ -169,6 +170,8 @@ L2:
         Next i
 
         '+++ RETIRA MENUS INVISÍVEIS DA ESTRUTURA.
+L5:
+        On Error GoTo L4
         i = 1
         ' Starts at 1 because row 0 is always an empty placeholder. After a removal i stays put,
         ' since the next row has shifted into slot i.
@@ -191,9 +194,8 @@ L2:
 
         Exit Sub
 L3:
-        If Not supModoIDE() Then Exit Sub
-        Stop
-        Exit Sub
+        If supModoIDE() Then Stop
+        Resume L5
 L4:
         If supTrataErro(Err, "") Then Stop
     End Sub
