@@ -219,13 +219,13 @@ Friend Class clsImpressoraPDF
                 Case 0
                     Return "Arial"
                 Case 1
-                    Return "Courier"
+                    Return "Courier New"
                 Case 2
-                    Return "Times"
+                    Return "Times New Roman"
                 Case 3
                     Return "Symbol"
                 Case 4
-                    Return "Zapfdingbats"
+                    Return "ZapfDingbats"
                 Case Else
                     Return ""
             End Select
@@ -517,7 +517,17 @@ Saida:
     ''' without scale conversion.
     ''' </summary>
     Private Sub clsImpressora_Ponto(ByVal Step1 As Boolean, ByVal X As Single, ByVal Y As Single, ByVal Color As Integer) Implements clsImpressora.Ponto
+        Dim parCorLinha As Integer = glfCorLinha
+        If Step1 Then
+            X += glfPDF.CurrentX
+            Y += glfPDF.CurrentY
+        End If
+        If Color = &H80000000 Then
+            Color = clsImpressora_ForeColor
+        End If
+        zzzConfiguraCorLinha(Color)
         glfPDF.DesenhaLinha(X, Y, X + 0.5, Y)
+        zzzConfiguraCorLinha(parCorLinha)
     End Sub
 
     Private ReadOnly Property clsImpressora_Port As String Implements clsImpressora.Port
@@ -766,7 +776,7 @@ Saida:
             ' For a name outside this list, the width is measured in Courier. The switch and the
             ' restore both go through the FontName setter, so the PDF font is reconfigured twice.
             ' The barcode font name is recomputed from the restored name.
-            If clsImpressora_FontName <> "Arial" And clsImpressora_FontName <> "Courier" And clsImpressora_FontName <> "Times New Roman" And clsImpressora_FontName <> "Symbol" And clsImpressora_FontName <> "ZapfDingbats" Then
+            If clsImpressora_FontName <> "Arial" And clsImpressora_FontName <> "Courier New" And clsImpressora_FontName <> "Times New Roman" And clsImpressora_FontName <> "Symbol" And clsImpressora_FontName <> "ZapfDingbats" Then
                 parFonteOriginal = clsImpressora_FontName
                 clsImpressora_FontName = "Courier"
             End If
