@@ -60,6 +60,7 @@ Imports LannoLia.JalbeniaInfra
 
 	Public Function Executa(parContratoXML As String) As String
 		Try
+			Call zzzLimpaErro()
 			supForcaUsarBancoTransacao()
 			' Needs a successful Conecta first. Without it the call fails and the failure goes to
 			' NumeroErro and DescricaoErro.
