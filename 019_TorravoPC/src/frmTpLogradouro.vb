@@ -463,7 +463,7 @@ TrataErro:
         If Not snpTipoLograd.EOF Then
             msknmTipoLograd.Text = snpTipoLograd("NmTpLogradouro").Value
             msknaTipoLograd.Text = snpTipoLograd("naTpLogradouro").Value
-            mskcdTpLogTJ.Text = snpTipoLograd("cdTpLogradouroTJ").Value
+            mskcdTpLogTJ.Text = If(IsNull(snpTipoLograd("cdTpLogradouroTJ")), "", snpTipoLograd("cdTpLogradouroTJ").Value)
             sbbButtonBar.ButtonEnabled("Exclui") = True
             locAlterou = -1
         End If
