@@ -65,6 +65,8 @@ Friend Class frmUnidadeFederacao
             Exit Sub
         End If
 
+        snpRecordset.Close()
+
         locInAlteracao = 2
 
         ' Logging comes before the DELETE. A failed log aborts before any row is changed.
