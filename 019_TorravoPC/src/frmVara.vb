@@ -236,10 +236,11 @@ Carrega_TrueGrid_Error:
                 Call supSMsgBox("Código do TJ já informado!", vbExclamation + vbOKOnly)
                 Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
                 Call supVoltaCampo(mskcdServentiaTJ)
+                snpVara.Close()
                 Exit Function
             End If
-            snpVara.Close()
         End If
+        snpVara.Close()
         funVerificaTJ = True
 
         Exit Function
@@ -977,7 +978,7 @@ mskcdVara_Enter_Error:
 
         If Not glbSnapShot.EOF Then
             mskdsVara.Text = CType(glbSnapShot("dsVara").Value, String)
-            mskcdServentiaTJ.Text = CType(glbSnapShot("cdServentiaTJ").Value, String)
+            mskcdServentiaTJ.Text = If(IsNull(glbSnapShot("cdServentiaTJ").Value), "", CType(glbSnapShot("cdServentiaTJ").Value, String))
             mskdsEmail.Text = CType(glbSnapShot("dsEmail").Value, String)
 
             ' The e-mail icon is clickable only when the loaded record has an address. Image 1 is
