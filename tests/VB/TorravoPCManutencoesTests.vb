@@ -631,6 +631,10 @@ Public Class TorravoPCManutencoesTests
     <Fact>
     Public Sub SubstituicaoPessoas()
         Dim tela As Object = Abre("mnuSubstituicaoPessoas", "frmSubstituicaoPessoas")
+        ' A CPF typed for the code (more than 7 digits) brings the one pessoa that has it.
+        Sai(tela.mskCdPessoaSai, "39053344705")
+        Assert.Equal("", Msgs())
+        Assert.Equal({"9203", "Procurador Manut"}, {CStr(tela.mskCdPessoaSai.Text), CStr(tela.mskCdPessoaSai.Description)})
         ' The second registration of the réu (9202) leaves; its processo passes to 9201 (typed again where the focus is
         ' sent back: leaving for the other field would refuse the pair there too, back and forth).
         Sai(tela.mskCdPessoaSai, "9202")

@@ -327,6 +327,13 @@ Public Class TorravoPCRelatoriosTests
         Assert.Equal("Bruno Réu 93", Linha(linhas, "9.303")(3))
         Assert.Equal(3, linhas.Where(Function(l) l.Contains("Citação 93")).Count())
         Assert.Equal({"", "1", "", "Citação 93", "25/03/1993", "25/03/1993", "", "15"}, linhas.First(Function(l) l.Contains("Citação 93")).Take(8).Select(Function(t) t.Trim()))
+        ' Without andamento for more than 30 days: 9301, with one of today, is not among them.
+        Sql("INSERT INTO Andamento (cdProcesso, nrSequencia, cdFase, dtInicioFase, dtTerminoFase, qtPrazoFase) VALUES (9301, 2, 9301, @p0, @p0, 15)", Today)
+        tela.mskSelecionarUltimosAndamentos.Text = "30"
+        linhas = Imprime(tela)
+        Assert.DoesNotContain(linhas, Function(l) l.Any(Function(t) t.Trim() = "9.301"))
+        Linha(linhas, "9.302")
+        Linha(linhas, "9.303")
         ' Processos of vara 9301 without andamentos (9304 has no parties): none; the program says so.
         antes = _host.Mensagens.Count
         tela.mskcdVara.Text = "9301"
