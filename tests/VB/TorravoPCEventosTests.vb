@@ -310,14 +310,17 @@ Public Class TorravoPCEventosTests
         TorravoPCApoioConsultas.Sql("INSERT INTO Divida (cdTipoCadastro, cdDivida, dsDivida) VALUES (3, 9601, 'Taxa 96')")
         TorravoPCApoioConsultas.Sql("INSERT INTO Tributo (cdTipoCadastro, cdTributo, dsTributo, naTributo, sgTributo, cdTipoTributo) VALUES (3, 9601, 'Tributo 96', 'Trib 96', 'T96', 'T')")
         arquivo = Path.Combine(TorravoPCSessao.Sessao.Pasta, "Cert141226100100.txt")
-        File.WriteAllLines(arquivo, {"00003",
-            Registro("1", 1, "Executado Noventa e Seis", 150, "Executado 96", 30, "F", 1, "96000000001", 14, "", 93, "1", 1, "1", 1, "", 108,
-                     "9501", 7, "", 50, "S", 1, "", 168, "Centro", 30, "Rua Noventa e Seis", 50, "", 23),
-            Registro("2", 1, "2026", 4, "9601", 7, "14/12/2026", 10),
-            Registro("3", 1, "3", 1, "9601", 15, "0", 1, "", 21, "Proprietário 96", 150, "", 51, "1", 1, "", 100),
-            Registro("4", 1, "2025", 4, "9601", 4, "0", 4, "1", 4, "10/01/2025", 10, "15/01/2025", 10, "1", 4, "2", 4, "9601", 7,
+        Dim bloco = Function(nome As String, cpf As String, rua As String, certidao As String) {
+            Registro("1", 1, nome, 150, "Executado 96", 30, "F", 1, cpf, 14, "", 93, "1", 1, "1", 1, "", 108,
+                     "9501", 7, "", 50, "S", 1, "", 168, "Centro", 30, rua, 50, "", 23),
+            Registro("2", 1, "2026", 4, certidao, 7, "14/12/2026", 10),
+            Registro("3", 1, "3", 1, certidao, 15, "0", 1, "", 21, "Proprietário 96", 150, "", 51, "1", 1, "", 100),
+            Registro("4", 1, "2025", 4, "9601", 4, "0", 4, "1", 4, "10/01/2025", 10, "15/01/2025", 10, "1", 4, "2", 4, certidao, 7,
                      "20/01/2025", 10, "1", 4, "05/01/2025", 10, "", 12),
-            Registro("5", 1, "9601", 4, "000000000012345", 15, "000000000010000", 15, "", 60)}, Text.Encoding.Default)
+            Registro("5", 1, "9601", 4, "000000000012345", 15, "000000000010000", 15, "", 60)}
+        ' The second certidão's executado has no street.
+        File.WriteAllLines(arquivo, {"00003"}.Concat(bloco("Executado Noventa e Seis", "96000000001", "Rua Noventa e Seis", "9601")) _
+            .Concat(bloco("Executado Noventa e Sete", "96000000002", "", "9602")), Text.Encoding.Default)
         antes = _host.Mensagens.Count
         _host.Resposta = vbNo
         tela.txtCaminhoArqImportacao.Text = arquivo
@@ -330,6 +333,8 @@ Public Class TorravoPCEventosTests
         Assert.Equal("Proprietário 96", TorravoPCApoioConsultas.Sql("SELECT nmProprietRazao FROM Cadastro WHERE cdTipoCadastro = 3 AND nrCadastro = 9601"))
         Assert.Equal(9601, CInt(TorravoPCApoioConsultas.Sql("SELECT nrInscricao FROM DebitoCertidao WHERE dtAnoCertidao = 2026 AND nrCertidao = 9601 AND dtAnoDebito = 2025 AND cdDivida = 9601")))
         Assert.Equal(123.45D, CDec(TorravoPCApoioConsultas.Sql("SELECT vlTributo FROM TributoDebito WHERE dtAnoCertidao = 2026 AND nrCertidao = 9601 AND cdTributo = 9601")))
+        ' A second certidão, its executado (address S) with no street: imported, the street taken as "Não informado".
+        Assert.Equal("Não informado", TorravoPCApoioConsultas.Sql("SELECT dsLogradouro FROM Endereco WHERE cdPessoa = (SELECT cdPessoa FROM Certidao WHERE dtAnoCertidao = 2026 AND nrCertidao = 9602)"))
         Assert.True(TorravoPCSessao.Falhas.Count = 0, String.Join(vbLf, TorravoPCSessao.Falhas))
         TorravoPCSessao.FechaTela(tela)
     End Sub

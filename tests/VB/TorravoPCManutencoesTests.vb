@@ -301,9 +301,13 @@ Public Class TorravoPCManutencoesTests
     ''' Execução Fiscal).</summary>
     <Fact>
     Public Sub ProcessoCarregaAsPartes()
+        ' An órgão and vara with no row of their own (920/1): the processo loads with no message but the warning of the
+        ' fields asked for and not filled (no pasta here).
+        Sql("UPDATE Processo SET cdOrgao = 920, cdVara = 1 WHERE cdProcesso = 9201")
         Dim tela As Object = Abre("mnuManProcessos", "frmProcesso")
         Digita(tela.mskcdProcesso, "9201")
         Assert.DoesNotContain("Os parametros de customização da Execução Fiscal Judicial não foram encontrados", TorravoPCSessao.Mensagens)
+        Assert.True(TorravoPCSessao.Mensagens.Count = 1, Msgs())
         Assert.Equal(1, CInt(tela.trgPessoaOutras.Rows))
         Fecha(tela)
     End Sub
