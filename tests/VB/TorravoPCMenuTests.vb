@@ -258,7 +258,9 @@ Public Class TorravoPCMenuTests
 
     ''' <summary>
     ''' Grupos de Usuários: a right click on a group opens its popup menu, whose Novo usuário adds a user to it; a right
-    ''' click on that user opens the user's, whose Remover usuário removes it (the host says Yes).
+    ''' click on that user opens the user's, whose Remover usuário removes it (the host says Yes). The group has a rule
+    ''' stored before the authorisation columns of saving and deleting were added (NULL there), and its new users get the
+    ''' rule without those columns: removing one user while another has it passes the integrity check.
     ''' </summary>
     <Fact>
     Public Sub GruposDeUsuariosPopupAddsAndRemovesAUser()
@@ -274,16 +276,22 @@ Public Class TorravoPCMenuTests
                         Clica(arvore, arvore.Nodes.Find("Grupo: Usuários", True)(0).Bounds, 3)
                         escolhe(f.mnuNovoUsuario)
                         adicionados = CInt(Sql(contagem))
+                        Clica(arvore, arvore.Nodes.Find("Grupo: Usuários", True)(0).Bounds, 3)
+                        escolhe(f.mnuNovoUsuario)
+                        Clica(arvore, arvore.SelectedNode.Bounds, 3)
+                        escolhe(f.mnuRemoverUsuario)
                         Clica(arvore, arvore.SelectedNode.Bounds, 3)
                         escolhe(f.mnuRemoverUsuario)
                         XDoTool("windowfocus --sync " & tela.Handle.ToInt64() & " key Escape")
                     End Sub)
         Try
+            Sql("INSERT INTO PermissaoGravacaoExclusao (tpPermissao, cdUsuario, chOpcao, inGravacaoNegada, inExclusaoNegada, inAutorizacao) VALUES (2, 2, '100003000', 'S', 'N', 0)")
             AbreMenu("mnuSuporte", "mnuGruposUsuarios")
             Assert.Empty(TorravoPCSessao.Falhas)
             Assert.Equal(1, adicionados)
             Assert.Equal(0, CInt(Sql(contagem)))
         Finally
+            Sql("DELETE FROM PermissaoGravacaoExclusao WHERE chOpcao = '100003000'")
             For Each tabela In {"GrupoUsuarios_Usuario", "Usuario"}
                 Sql("DELETE FROM " & tabela & " WHERE cdUsuario IN (SELECT cdUsuario FROM Usuario WHERE nmUsuario LIKE 'NOVO%')")
             Next
