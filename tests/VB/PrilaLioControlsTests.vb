@@ -19,6 +19,7 @@ Public Class PrilaLioControlsTests
         Public WithEvents sbbButtonBar As SUButtonBar
         Public WithEvents mskDtNascimento As BravoVex
         Public WithEvents mskcdPessoa As BravoVex
+        Public WithEvents mskNrDDD As BravoVex
         Public WithEvents trgPessoas As SUGrid
         Public WithEvents xpbMenu As SoldeMex
         Public ReadOnly Log As New List(Of String)
@@ -27,10 +28,11 @@ Public Class PrilaLioControlsTests
             sbbButtonBar = New SUButtonBar()
             mskDtNascimento = New BravoVex()
             mskcdPessoa = New BravoVex()
+            mskNrDDD = New BravoVex()
             trgPessoas = New SUGrid()
             xpbMenu = New SoldeMex()
             Dim layout As New SUGridLayout()
-            For Each c As ISupportInitialize In New Object() {sbbButtonBar, mskDtNascimento, mskcdPessoa, trgPessoas}
+            For Each c As ISupportInitialize In New Object() {sbbButtonBar, mskDtNascimento, mskcdPessoa, mskNrDDD, trgPessoas}
                 c.BeginInit()
             Next
             SuspendLayout()
@@ -56,6 +58,11 @@ Public Class PrilaLioControlsTests
             mskcdPessoa.Location = New System.Drawing.Point(10, 80)
             mskcdPessoa.Name = "mskcdPessoa"
             mskcdPessoa.Size = New System.Drawing.Size(200, 20)
+            mskNrDDD.Caption = "DDD"
+            mskNrDDD.Mask = "(&&)"
+            mskNrDDD.Location = New System.Drawing.Point(220, 80)
+            mskNrDDD.Name = "mskNrDDD"
+            mskNrDDD.Size = New System.Drawing.Size(60, 20)
             layout.Columns.Add(New SUGridColumn With {.ColumnType = SUGridColumnType.Bound, .DataType = SUGridColumnDataType.Numeric, .Field = "cdPessoa", .Header = "Código", .Mask = "###0", .Width = 8})
             layout.Columns.Add(New SUGridColumn With {.ColumnType = SUGridColumnType.Bound, .DataType = SUGridColumnDataType.Alphanumeric, .Field = "naPessoa", .Header = "Nome", .Width = 30})
             trgPessoas.Layouts.Add(layout)
@@ -68,10 +75,11 @@ Public Class PrilaLioControlsTests
             xpbMenu.Size = New System.Drawing.Size(95, 120)
             Controls.Add(xpbMenu)
             Controls.Add(trgPessoas)
+            Controls.Add(mskNrDDD)
             Controls.Add(mskcdPessoa)
             Controls.Add(mskDtNascimento)
             Controls.Add(sbbButtonBar)
-            For Each c As ISupportInitialize In New Object() {sbbButtonBar, mskDtNascimento, mskcdPessoa, trgPessoas}
+            For Each c As ISupportInitialize In New Object() {sbbButtonBar, mskDtNascimento, mskcdPessoa, mskNrDDD, trgPessoas}
                 c.EndInit()
             Next
             ResumeLayout(False)
@@ -155,12 +163,18 @@ Public Class PrilaLioControlsTests
     <Fact>
     Public Sub BravoVexTakesTypedKeysThroughItsMaskAndItsButtonRaisesButtonClick()
         Dim f As New Tela()
+        Dim falhas As New List(Of Exception)
+        Dim anota As Threading.ThreadExceptionEventHandler = Sub(o, e) falhas.Add(e.Exception)
+        AddHandler Application.ThreadException, anota
         Try
             ShowFocused(f)
             f.mskDtNascimento.Focus()
             Application.DoEvents()
             XDoTool("type --delay 20 10031980")
             Assert.Equal("10/03/1980", f.mskDtNascimento.Text)
+            ' Backspace over "/1" removes the digit after the slash, as Delete does.
+            XDoTool("key Home Right Right Right Right Right shift+Right shift+Right BackSpace")
+            Assert.Equal("10/03/9800", f.mskDtNascimento.Text)
 
             ' A numeric field refuses letters; F2 in a field with a help button raises ButtonClick.
             f.mskcdPessoa.Focus()
@@ -169,7 +183,17 @@ Public Class PrilaLioControlsTests
             Assert.Equal("123", f.mskcdPessoa.Text)
             XDoTool("key F2")
             Assert.Equal({"ButtonClick"}, f.Log)
+
+            ' A key typed on the mask's closing literal is refused, with no exception out of KeyPress.
+            f.mskNrDDD.Focus()
+            Application.DoEvents()
+            XDoTool("type --delay 20 12")
+            XDoTool("key Left")
+            XDoTool("type 3")
+            Assert.Equal("12", f.mskNrDDD.Text)
+            Assert.Empty(falhas)
         Finally
+            RemoveHandler Application.ThreadException, anota
             f.Dispose()
         End Try
     End Sub
