@@ -164,10 +164,7 @@ namespace Foundation.Bootstrap
         public void EnableTasks()
         {
             _assembliesToLoad.AddRange(_tasksAssemblies);
-            _assembliesToLoad.AddRange(_messageBusAssemblies);
-
-            if (_persistenceAssemblies.Any(x => _assembliesToLoad.Contains(x)))
-                _assembliesToLoad.AddRange(_messagingPersistenceAssemblies);
+            EnableMessageBus();
         }
 
         public void EnableCustomWebPages()

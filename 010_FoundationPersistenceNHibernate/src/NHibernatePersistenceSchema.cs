@@ -285,8 +285,6 @@ namespace Foundation.Persistence.NHibernate
 
                     currentSession.SaveOrUpdate(convertedMetadata);
                     currentSession.Flush();
-                    currentSession.Close();
-                    currentSession.Dispose();
                 }
             }
             }

@@ -641,13 +641,13 @@ Public Class CertidaoDividaAtivaServico : Implements ICertidaoDividaAtivaServico
         Dim resultado As DTOResultadoProcessamentoCDA = Nothing
 
         For Each cda As Dominio.CertidaoDividaAtiva In cdas
+            ' The result row is created before the deletion is attempted, so a failure is
+            ' recorded against that certificate. The other certificates are still processed.
             resultado = New DTOResultadoProcessamentoCDA() With {.ID = cda.ID, .Ano = cda.Ano, .Numero = cda.Numero, .Valor = cda.ValorTotal}
             Try
                 pControleProgresso.Informacao = $"Excluindo dados da Certidão de Dívida Ativa {cda.Ano}/{cda.Numero}..."
 
-                ' The result row is created before the deletion is attempted, so a failure is
-                ' recorded against that certificate. The other certificates are still processed.
-                resultado = New DTOResultadoProcessamentoCDA() With {.ID = cda.ID, .Ano = cda.Ano, .Numero = cda.Numero, .Nome = cda.XML.Dados.LastOrDefault()?.PartePassiva.LastOrDefault()?.NomeRazaoSocial, .Valor = cda.ValorTotal}
+                resultado.Nome = cda.XML.Dados.LastOrDefault()?.PartePassiva.LastOrDefault()?.NomeRazaoSocial
                 ExcluirDadosCDA(cda)
             Catch ex As Exception
                 resultado.Excecao = ex.Message
@@ -1190,20 +1190,17 @@ Public Class CertidaoDividaAtivaServico : Implements ICertidaoDividaAtivaServico
 
             LogHelper.Add(pArquivoLog, String.Format("Certidões convertidas com sucesso: {0}{1}Certidões com falha: {2}", quantidadeSucesso, Environment.NewLine, quantidadeErro))
 
-            daoRecordset.Close()
-
         Catch ex As ServiceModel.EndpointNotFoundException
             ' The endpoint failure is rethrown to the caller after the recordset is closed. Any
             ' other error is only written to the log, and the log is shown anyway.
             pControleProgresso.Ocultar()
-            daoRecordset.Close()
 
             Throw ex
         Catch ex As Exception
-            If daoRecordset IsNot Nothing Then daoRecordset.Close()
             LogHelper.Add(pArquivoLog, ex.Message)
         Finally
             pControleProgresso.Ocultar()
+            If daoRecordset IsNot Nothing Then daoRecordset.Close()
         End Try
 
         FileHelper.Show(pArquivoLog)
@@ -1503,8 +1500,9 @@ Public Class CertidaoDividaAtivaServico : Implements ICertidaoDividaAtivaServico
             ' petition with every certificate the process service links to it. Later rows of the
             ' same process append that row's certificate only when it is not already in the list.
             If listaPeticionamentoContract.ContainsKey(pRecordSet("NR_PETICAO").Value) Then
-                If Not CType(listaPeticionamentoContract(pRecordSet("NR_PETICAO").Value).CertidoesDividaAtiva, List(Of DRAVIREL.Integracao.Contracts.CertidaoDividaAtivaContract)).Exists(Function(c) c.Ano = pRecordSet("ANO_CDA").Value AndAlso c.Numero = pRecordSet("NR_CDA").Value) Then
-                CType(listaPeticionamentoContract(pRecordSet("NR_PETICAO").Value).CertidoesDividaAtiva, List(Of DRAVIREL.Integracao.Contracts.CertidaoDividaAtivaContract)).Add(New DRAVIREL.Integracao.Contracts.CertidaoDividaAtivaContract() With {
+                Dim certidoes = CType(listaPeticionamentoContract(pRecordSet("NR_PETICAO").Value).CertidoesDividaAtiva, List(Of DRAVIREL.Integracao.Contracts.CertidaoDividaAtivaContract))
+                If Not certidoes.Exists(Function(c) c.Ano = pRecordSet("ANO_CDA").Value AndAlso c.Numero = pRecordSet("NR_CDA").Value) Then
+                certidoes.Add(New DRAVIREL.Integracao.Contracts.CertidaoDividaAtivaContract() With {
                                                                                                     .Ano = pRecordSet("ANO_CDA").Value,
                                                                                                     .Numero = pRecordSet("NR_CDA").Value
                                                                                                     })

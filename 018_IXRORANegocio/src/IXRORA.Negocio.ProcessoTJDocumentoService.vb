@@ -222,12 +222,9 @@ Namespace IXRORA.Negocio
                     ' The edit reaches the database only at this Update; an exception before it leaves
                     ' the stored row unchanged.
                     raProcessoTJ.Update(DAOUpdate.dbUpdateRegular, False)
-                Catch
+                Finally
                     raProcessoTJ.Close()
-                    Throw
                 End Try
-
-                raProcessoTJ.Close()
 
             Catch ex As Exception
                 Throw New Exception(String.Format("Ocorreu um problema ao atualizar documentos do processo: {0} ", ex.Message))

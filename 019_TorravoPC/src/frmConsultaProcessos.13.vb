@@ -264,6 +264,7 @@ TrataErro:
                     Exit Sub
                 End If
             End If
+            locSnpAgendaCustomizacao.Close()
 
             glbSQL = "SELECT * from Agenda "
             glbSQL = glbSQL & " WHERE cdPessoa = " & locSnpPessoaUsuario("cdPessoa").Value
@@ -286,7 +287,6 @@ TrataErro:
                 ' when it holds no matching appointment.
                 If snpAgenda.EOF = False Then
                     Call subAbreAgenda(CShort(Row))
-                    locSnpAgendaCustomizacao.Close()
                     locSnpPessoaUsuario.Close()
 
                 Else
@@ -331,7 +331,6 @@ TrataErro:
                                     If snpAgenda.EOF = False Then
                                         Call subAbreAgenda(CShort(Row))
                                         locSnpAgendaAutorizacao.Close()
-                                        locSnpAgendaCustomizacao.Close()
                                         locSnpPessoaUsuario.Close()
                                         Exit Sub
                                     End If
@@ -343,7 +342,6 @@ TrataErro:
                     End If
 
                     locSnpAgendaAutorizacao.Close()
-                    locSnpAgendaCustomizacao.Close()
                     locSnpPessoaUsuario.Close()
 
                     ' Reached only when no authorizing owner's agenda contains the appointment,

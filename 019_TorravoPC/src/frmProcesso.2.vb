@@ -29,7 +29,6 @@ Partial Friend Class frmProcesso
 		Dim locInOrigemDados As String
 		Dim locTemOutrosAnos As Boolean
 		Dim locIsTrabalhado As Boolean
-		Dim AnoCertidaoTabela As String
 		
 		On Error GoTo TrataErro
 		
@@ -174,8 +173,6 @@ Partial Friend Class frmProcesso
 								If VB6ArrayMethods.UBound6(locProcesso_Certidao, 1) > 0 Then
 									If locProcesso_Certidao(1).AnoCertidao <> 0 Then
 										
-										AnoCertidaoTabela = ""
-										
 										For locContador = 1 To VB6ArrayMethods.UBound6(locProcesso_Certidao, 1)
 											If locProcesso_Certidao(locContador).AnoCertidao = 0 Then
 												Exit For
@@ -186,12 +183,6 @@ Partial Friend Class frmProcesso
 												locTemOutrosAnos = True
 												Exit For
 											End If
-											' When no grid row matches the stored certificate,
-											' this holds the origin of the last filled row
-											' scanned. The stored row's origin, not this value,
-											' decides below whether an unlink occurrence is
-											' written.
-											AnoCertidaoTabela = locProcesso_Certidao(locContador).inOrigemDados
 										Next 
 										
 										If locTemOutrosAnos = False Then

@@ -312,10 +312,10 @@ Partial Module modPCARCETIL
         glbSQL = glbSQL & ", " & If(PARanDistribuicao = 0, "Null", CStr(PARanDistribuicao))
         glbSQL = glbSQL & ", " & If(parcdProcesso = 0, "Null", CStr(parcdProcesso))
         glbSQL = glbSQL & ", " & If(PARdtOcorrencia = "", "Null", " #" & VB6Methods.Format6(PARdtOcorrencia, "MM/DD/YYYY HH:MM:SS", 0, 0) & "# ")
-        glbSQL = glbSQL & ", " & If(PARnrDistribuicao = "", "Null", """" & Replace(PARnrDistribuicao, """", """""") & """")
-        glbSQL = glbSQL & ", " & If(PARnrOAB = "", "Null", """" & Replace(PARnrOAB, """", """""") & """")
+        glbSQL = glbSQL & ", " & If(PARnrDistribuicao = "", "Null", """" & supDuplicaAspas(PARnrDistribuicao) & """")
+        glbSQL = glbSQL & ", " & If(PARnrOAB = "", "Null", """" & supDuplicaAspas(PARnrOAB) & """")
         glbSQL = glbSQL & ", " & CStr(PARcdOcorrencia)
-        glbSQL = glbSQL & ", """ & Replace(PARdsOcorrencia, """", """""") & """"
+        glbSQL = glbSQL & ", """ & supDuplicaAspas(PARdsOcorrencia) & """"
         glbSQL = glbSQL & ", ""M"""
         glbSQL = glbSQL & ")"
 

@@ -501,7 +501,6 @@ lblErro:
                     & Mid(Mid(pnmArquivoEntrada, locPosDir) & Space(15), 1, 15) _
                     & VB6Methods.Format6(funRetornaDataHoraServidor(), "DDMMYYYY", 0, 0))
         End If
-funRetornoJuridicoCancela:
 funImportaCertidoesArL1:
         On Error Resume Next
         If glbRelatorioCancelado Then
@@ -528,7 +527,7 @@ funImportaCertidoesArL1:
         Exit Function
 funRetornoJuridicoErro:
         glbRelatorioCancelado = True
-        Resume funRetornoJuridicoCancela
+        Resume funImportaCertidoesArL1
 
     End Function
 #End Region

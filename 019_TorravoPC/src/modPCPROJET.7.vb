@@ -136,8 +136,6 @@ TrataErro:
         Dim formatacaoCampoQuerys As List(Of FD_FormataCampoQuery) = RetornaListaDeCamposDeEnderecoDosReusDoProcesso()
         Dim txt As String = ""
         For i As Integer = 0 To formatacaoCampoQuerys.Count - 1
-            If i = formatacaoCampoQuerys.Count Then Exit For
-
             ' All INSERT statements are joined into one batch and sent in a single call. If any
             ' statement fails, the transaction covers them all.
             txt += String.Format("INSERT INTO FD_FORMATACAMPOQUERY (nrQuery, nrCampo, nmCampo, dsCampoUsuario, tpCampo)" & vbNewLine &

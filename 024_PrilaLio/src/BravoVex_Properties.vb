@@ -79,12 +79,8 @@ Partial Public Class BravoVex
                 ' skips zzzUpdateText and the final text box assignment.
                 If Me.MultiLine Then
 
-                    If Len6(value) > Me.MaxLength AndAlso Me.MaxLength > 0 Then
-                        value = Strings.Left(value, Me.MaxLength)
-                        txtNormal.Text = value
-                    Else
-                        txtNormal.Text = value
-                    End If
+                    If Len6(value) > Me.MaxLength AndAlso Me.MaxLength > 0 Then value = Strings.Left(value, Me.MaxLength)
+                    txtNormal.Text = value
 
                     m_text = value
 

@@ -33,9 +33,8 @@ namespace Foundation.Specification.RuleEngine.ConcreteRules
         {
             var valuePrecision = objectToValidate.GetPrecision();
             var valueScale = objectToValidate.GetScale();
-            // Both limits must hold for a pass.
-            var passed = valuePrecision <= _rulePrecision && valueScale <= _ruleScale
-                         && valuePrecision - valueScale <= _rulePrecision - _ruleScale;
+            // Both the scale and the integer digits must fit, which also keeps the precision within its limit.
+            var passed = valueScale <= _ruleScale && valuePrecision - valueScale <= _rulePrecision - _ruleScale;
             // Message already contains the numbers, so these arguments only matter for a custom
             // message with {0}, {1} or {2} placeholders.
             var message = string.Format(Message,
