@@ -176,13 +176,11 @@ Public Class clrAssinantesGD
     End Sub
     Public Sub trgAssinantes_ClickOnPoint(row As Integer, col As Short, botao As Short, ByRef cancel As Boolean, selected As Short)
         Try
-            ' Moves the container to the clicked row, inverts the lembrar column's value read as a
-            ' boolean when that column is clicked, then redraws only that row.
-            If col = 5 Then
-                glfGridData.Dados.Index = row
-                glfGridData.Dados(col).AsBoolean = Not glfGridData.Dados(col).AsBoolean
-                glfGridData.Grid.Refresh(row)
-            End If
+            ' Moves the container to the clicked row, inverts the clicked column's value read as a
+            ' boolean, then redraws only that row.
+            glfGridData.Dados.Index = row
+            glfGridData.Dados(col).AsBoolean = Not glfGridData.Dados(col).AsBoolean
+            glfGridData.Grid.Refresh(row)
         Catch ex As Exception
             Call supTrataErro(Err, "")
         End Try
