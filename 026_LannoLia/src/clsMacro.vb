@@ -1,3 +1,4 @@
+Imports System.Text.RegularExpressions
 Imports System.Windows.Forms
 Imports VBLibrary
 Imports VBLibrary.VB6Methods
@@ -660,7 +661,7 @@ errError:
                         If UBound6(xMatch2, 1) > 0 Then
                             Select Case xMatch2(1)
                                 Case "Count" : xRetorno = xRetorno & glfSequenciasRec.Fields(xMatch2(0)).Count & xMatch1(1)
-                                Case Else : xRetorno = xRetorno & "." & xChave(xi)
+                                Case Else : xRetorno = xRetorno & "{" & xChave(xi)
                             End Select
                         Else
                             ' Braces with no ":" or "." are put back as written.
@@ -702,8 +703,8 @@ errError:
         Dim xValor As String
 
         xValor = zzzRetornaValor(parAcoes)
-        xValor = Replace(xValor, "{", "{{}")
-        xValor = Replace(xValor, "}", "{}}")
+        xValor = Regex.Replace(xValor, "[{}]", "{$0}")
+        xValor = Replace(xValor, "~", "{~}")
         xValor = Replace(xValor, "(", "{(}")
         xValor = Replace(xValor, ")", "{)}")
         xValor = Replace(xValor, "%", "{%}")
@@ -909,7 +910,7 @@ errError:
             xiiAux = glfSequenciasInicio.Fields(xFonteDados).AsInteger
             xfAux = glfSequenciasFinal.Fields(xFonteDados).AsInteger
 
-            If xiiAux < glfMacro And xfAux >= glfMacro And xiiAux > xii And xfAux < xfinal Then
+            If xiiAux < glfMacro And xfAux >= glfMacro And xiiAux > xii And xfAux <= xfinal Then
                 xAcoes.Index = xiiAux
                 If Not xAcoes.Fields("Excecao").AsInteger Then
                     xii = xiiAux
@@ -986,7 +987,7 @@ errError:
         xValor = zzzRetornaValor(parAcoes)
         xForm = zzzFormAtivo()
         xComboBox = xForm.Controls6(xNomeCombo)
-        For xi = 0 To xComboBox.ListCount
+        For xi = 0 To xComboBox.ListCount - 1
             If Trim(xComboBox.List(xi)) = xValor Then
                 xComboBox.ListIndex = xi
                 My.Computer.Keyboard.SendKeys("{TAB}")
@@ -1035,7 +1036,7 @@ errError:
             xForm = zzzFormAtivo()
             If xForm.Name <> parNomeForm Then
                 If parExcecao Then
-                    glfErro = "Formulário ativo inesperado.\nEsperado: " & parNomeForm & "\nAtivo: " & xForm.Name
+                    glfErro = "Formulário ativo inesperado." & vbCrLf & "Esperado: " & parNomeForm & vbCrLf & "Ativo: " & xForm.Name
                 End If
                 zzzValidaFormAtivo = False
                 Exit Function
@@ -1060,7 +1061,7 @@ errError:
         parMatch = Replace(parMatch, "%", "*")
         xMatch = Split6(parMatch, "*", -1, CompareMethod.Binary)
         For xiMatch = 0 To UBound6(xMatch, 1)
-            xPosicao = InStr(parTexto, xMatch(xiMatch))
+            xPosicao = If(xiMatch > 0 AndAlso xiMatch = UBound6(xMatch, 1) AndAlso xMatch(xiMatch) <> "", InStrRev(parTexto, xMatch(xiMatch)), InStr(parTexto, xMatch(xiMatch)))
             If xPosicao = 0 Then
                 zzzValidaMensagem = False
                 Exit Function
