@@ -150,7 +150,7 @@ Public Class clsMensagem
 
         Get
 
-            Return glfFormulario.Caption
+            Return glfFormulario.lblMensagem.Caption
 
         End Get
 
@@ -1293,7 +1293,7 @@ Public Class clsMensagem
 
                     ReDim Preserve glfArrayWordWrap(UBound6(glfArrayWordWrap, 1) + 1)
 
-                    ' Only the last line gets the remainder carried over from a split word.
+                    ' The last line is stored with any remainder still pending.
                     glfArrayWordWrap(UBound6(glfArrayWordWrap, 1) - 1) = glfEspacoSobra & glfStringUnir
 
                     Exit For
@@ -1333,9 +1333,11 @@ Public Class clsMensagem
 
                     End If
 
-                    glfStringUnir = ""
+                    glfStringUnir = glfEspacoSobra
 
-                    glfTamanhoLinha = 0
+                    glfTamanhoLinha = glfFormulario.TextWidth(Trim(glfEspacoSobra))
+
+                    glfEspacoSobra = ""
 
                 End If
 
