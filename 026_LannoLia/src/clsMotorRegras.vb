@@ -426,7 +426,7 @@ Public Class clsMotorRegras
 
         Catch ex As Exception
             Call zzzAtribuiErro(Err)
-
+            Throw
         End Try
 
     End Function
@@ -1225,16 +1225,19 @@ Public Class clsMotorRegras
                         sql &= ", nrVersao = " & regras("nrVersao").Value + 1
                         sql = sql & " WHERE cdRegra = '" & supDuplicaApostrofo(cdRegra) & "'"
                         If Not supExecutaSQL(sql, 512, glfBancoDados) Then
+                            regras.Close()
                             Return False
                         End If
 
                         ' --- ATUALIZA A INTEGRIDADE DA REGRA
                         If Not GravaIntegridadeRegra(cdRegra) Then
+                            regras.Close()
                             Return False
                         End If
 
                         ' -- GRAVA O HISTORICO DE ALTERACAO
                         If Not GravaHistorico(cdRegra) Then
+                            regras.Close()
                             Return False
                         End If
 
@@ -1518,6 +1521,7 @@ Public Class clsMotorRegras
 
                 ' --- CARREGA O XML DA REGRA
                 If Not parXML.TryLoadXml(xmlOriginal) Then
+                    regras.Close()
                     Return False
                 End If
                 condicoes = parXML.SelectSingleNode("Regra/Condicoes").ChildNodes
@@ -1557,7 +1561,9 @@ Public Class clsMotorRegras
 
             regras.Close()
 
-            zzzMontaErro(regraOriginal)
+            If regraIdentica Then
+                zzzMontaErro(regraOriginal)
+            End If
 
             Return regraIdentica
 
@@ -1935,9 +1941,11 @@ Public Class clsMotorRegras
 
                 ' -- PREENCHE OS DADOS DO ITEM
                 If Not zzzCriaCamposXml(parXML, item, conteudo) Then
+                    conteudo.Close()
                     Return False
                 End If
             End If
+            conteudo.Close()
 
         Next linha
 
