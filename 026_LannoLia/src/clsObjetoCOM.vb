@@ -38,7 +38,7 @@ Friend Class clsObjetoCOM
         If Not glfDisposed Then
             ' A COM object is fully released even when disposing is False. A managed IDisposable
             ' is disposed only when disposing is True.
-            If System.Runtime.InteropServices.Marshal.IsComObject(glfObjeto) Then
+            If glfObjeto IsNot Nothing AndAlso System.Runtime.InteropServices.Marshal.IsComObject(glfObjeto) Then
                 System.Runtime.InteropServices.Marshal.FinalReleaseComObject(glfObjeto)
             Else
                 If disposing Then
