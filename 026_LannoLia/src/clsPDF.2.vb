@@ -60,8 +60,8 @@ Partial Public Class clsPDF
 
         'Tirar o CR/LF do final do texto (ja ha um analisador mais abaixo para caso um CR/LF escondido seja encontrado, qdo os dados
         'sao elencados caracter por caracter).
-        If wTamanhoMaximo > 0 AndAlso Right(parTexto, wTamanhoMaximo - 1) = vbCrLf Then
-            wTamanhoMaximo = wTamanhoMaximo - 1
+        If wTamanhoMaximo > 0 AndAlso Right(parTexto, 2) = vbCrLf Then
+            wTamanhoMaximo = wTamanhoMaximo - 2
         End If
 
         wBordaOriginal = ""
@@ -76,12 +76,12 @@ Partial Public Class clsPDF
         Else
             wBordaAlterada = ""
             If InStr(1, glfTipoBorda, "L", CompareMethod.Text) <> 0 Then
-                wBordaAlterada = wBordaAlterada & 4
+                wBordaAlterada = wBordaAlterada & "L"
             End If
             If InStr(1, glfTipoBorda, "R", CompareMethod.Text) <> 0 Then
-                wBordaAlterada = wBordaAlterada & 5
+                wBordaAlterada = wBordaAlterada & "R"
             End If
-            wBordaOriginal = If(InStr(1, glfTipoBorda, "T", CompareMethod.Text) <> 0, wBordaAlterada = wBordaAlterada & 2, wBordaAlterada)
+            wBordaOriginal = If(InStr(1, glfTipoBorda, "T", CompareMethod.Text) <> 0, wBordaAlterada & "T", wBordaAlterada)
         End If
 
         ' A value of -1 means no space has been found yet on the current line.
@@ -103,7 +103,7 @@ Partial Public Class clsPDF
                 glfTipoBorda = wBordaOriginal
 
                 Call zzzImprimeCelula2(Mid(parTexto, wPosicaoFim, wPosicaoInicial - wPosicaoFim), _
-                                            parMargenEsqueda, wLimpaCelula, wComprimentoMaximo, _
+                                            parMargenEsqueda - glfMargemCelula, wLimpaCelula, wComprimentoMaximo, _
                                             parDistanciaEntreLinhas, "")
                 ' The next line starts where the previous one ended vertically.
                 wLimpaCelula = glfYCorrente
@@ -122,6 +122,7 @@ Partial Public Class clsPDF
                     wBordaOriginal = wBordaAlterada
                 End If
 
+                Continue While
             End If
 
             'Achou um caracter de espaco em branco
@@ -149,7 +150,7 @@ Partial Public Class clsPDF
                     ' was not advanced, so that character is measured again as the first one of
                     ' the next line.
                     Call zzzImprimeCelula2(Mid(parTexto, wPosicaoFim, wPosicaoInicial - wPosicaoFim), _
-                                           parMargenEsqueda, wLimpaCelula, wComprimentoMaximo, _
+                                           parMargenEsqueda - glfMargemCelula, wLimpaCelula, wComprimentoMaximo, _
                                            parDistanciaEntreLinhas, "")
                     wLimpaCelula = glfYCorrente
 
@@ -617,15 +618,15 @@ ConfiguraFonte:
         End Select
         Call zzzImprimeStream(glfTemporarioStream, glfEstiloLinha)
 
+        'Configurar a largura da linha (comando w) do retangulo
+        Call zzzImprimeStream(glfTemporarioStream, zzzFormataDouble(glfLarguraLinha * glfUnidadeMedidaPadrao, 2) & " w")
+
         ' Sabendo o ponto esquerda-superior, a coordenada Y deve ser levada para a coordenada do PDF (esta
         ' variando de baixo para cima). Altura nao entra no calculo acima
         Call zzzImprimeStream(glfTemporarioStream, zzzFormataDouble(parMargemEsquerda * glfUnidadeMedidaPadrao, 2) & " " & _
                     zzzFormataDouble(glfAlturaPagina(glfPaginaIndex - 1) - parMargemSuperior * glfUnidadeMedidaPadrao, 2) & " " & _
                     zzzFormataDouble(parLargura * glfUnidadeMedidaPadrao, 2) & " " & _
                     zzzFormataDouble(-1 * parAltura * glfUnidadeMedidaPadrao, 2) & " re " & wModo)
-
-        'Configurar a largura da linha (comando w) do retangulo
-        Call zzzImprimeStream(glfTemporarioStream, zzzFormataDouble(glfLarguraLinha * glfUnidadeMedidaPadrao, 2) & " w S")
 
         'Configura o link sobre a area do retangulo
         ConfiguraCorTexto = enuCor.suNenhumaCor
