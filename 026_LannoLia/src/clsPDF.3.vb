@@ -133,8 +133,8 @@ Partial Public Class clsPDF
         End If
 
         'Formata o texto à ser impresso de acordo com o que o stream do PDF exige.
-        impTexto = Replace(parTexto, "\", "\\")
-        impTexto = Replace(impTexto, "\\", "\\\\")
+        impTexto = parTexto
+        impTexto = Replace(impTexto, "\", "\\")
         ' A literal string in a PDF stream is wrapped in ( ), so a bare parenthesis in the text
         ' would end the Tj operand early.
         impTexto = Replace(impTexto, "(", "\(")
@@ -272,10 +272,10 @@ Partial Public Class clsPDF
             'Configura os links
             Call zzzConfiguraLink(parURLLink, "IMAGE", parMargemEsquerda, parMargemSuperior)
             'última posição do objeto
-            glfXCorrente = (parMargemEsquerda + parLargura) * glfUnidadeMedidaPadrao
-            ' Here the position is stored multiplied by glfUnidadeMedidaPadrao, unlike in
+            glfXCorrente = (parMargemEsquerda + parLargura)
+            ' Here the position is stored in document units, as in
             ' ImprimeLinha.
-            glfYCorrente = (parMargemSuperior + parAltura) * glfUnidadeMedidaPadrao
+            glfYCorrente = (parMargemSuperior + parAltura)
 
         End If
 
