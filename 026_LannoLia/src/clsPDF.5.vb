@@ -51,9 +51,9 @@ Partial Public Class clsPDF
         Dim lxTamanho As Integer
         ' Leaves only the page content between "stream" and "endstream". It removes the header
         ' measured into glfTamanhoStream1, the 6 characters of "endobj" held in glfTamanhoStream2,
-        ' the two keywords and 6 more. For example, 200 characters with a 40 character header give
-        ' 200 - 40 - 6 - 6 - 9 - 6 = 133.
-        lxTamanho = Len6(glfObjetoStream) - glfTamanhoStream1 - glfTamanhoStream2 - Len6("Stream") - Len6("endstream") - 6
+        ' the two keywords and 4 more. For example, 200 characters with a 40 character header give
+        ' 200 - 40 - 6 - 6 - 9 - 4 = 135.
+        lxTamanho = Len6(glfObjetoStream) - glfTamanhoStream1 - glfTamanhoStream2 - Len6("Stream") - Len6("endstream") - 4
 
         'Cria um objeto contendo o tamanho do stream da página anterior
         glfNumeroContent = glfNumeroObjetoAtual
@@ -204,7 +204,7 @@ Partial Public Class clsPDF
         Dim xlVetorCriaPais() As Object
 
         'Caso existam bookmarks...
-        If xlNumeroMarcadores Then
+        If xlNumeroMarcadores >= 0 Then
 
             'Configura os valores associados
             Dim xlLevelAnterior, xlConta, xlPai, xlNumeroOutline, xlIndicePrevLevel As Short
@@ -240,7 +240,7 @@ Partial Public Class clsPDF
                 End If
 
                 'Se há uma mudança do nível...
-                If glfPropriedadeMarcadores(xlConta).suLevel <= xlLevelAnterior And xlConta > 1 Then
+                If glfPropriedadeMarcadores(xlConta).suLevel <= xlLevelAnterior And xlConta > 0 Then
                     xlIndicePrevLevel = xlVetorCriaPais(glfPropriedadeMarcadores(xlConta).suLevel)
                     glfPropriedadeMarcadores(xlIndicePrevLevel).suNext = xlConta
                     glfPropriedadeMarcadores(xlIndicePrevLevel).suTipoNext = True
@@ -263,7 +263,7 @@ Partial Public Class clsPDF
                 glfObjetoStream = ""
                 zzzImprimeStream(glfObjetoStream, CStr(glfNumeroObjetoAtual) + " 0 obj")
                 zzzImprimeStream(glfObjetoStream, "<<")
-                zzzImprimeStream(glfObjetoStream, "/Title (" + glfPropriedadeMarcadores(xlConta).suTitulo + ")")
+                zzzImprimeStream(glfObjetoStream, "/Title (" + zzzEscapaTexto(glfPropriedadeMarcadores(xlConta).suTitulo) + ")")
                 ' Outline objects are numbered xlNumeroOutline plus the marker index, so every
                 ' index stored in suParent, suPrev, suNext, suFirst and suLast becomes an object
                 ' number by that addition. For example, with xlNumeroOutline 50 and markers 0 to
@@ -307,7 +307,7 @@ Partial Public Class clsPDF
             zzzImprimeStream(glfObjetoStream, CStr(glfNumeroObjetoAtual) + " 0 obj")
             zzzImprimeStream(glfObjetoStream, "<<")
             zzzImprimeStream(glfObjetoStream, "/Type /Outlines /First " + CStr(xlNumeroOutline) + " 0 R")
-            zzzImprimeStream(glfObjetoStream, CStr("/Last " & xlNumeroOutline + xlVetorCriaPais(1) & " 0 R"))
+            zzzImprimeStream(glfObjetoStream, CStr("/Last " & xlNumeroOutline + xlVetorCriaPais(0) & " 0 R"))
             zzzImprimeStream(glfObjetoStream, ">>")
             zzzImprimeStream(glfObjetoStream, "endobj")
             zzzImprimeObjeto(glfObjetoStream)
@@ -541,21 +541,31 @@ Partial Public Class clsPDF
         glfObjetoStream = ""
         zzzImprimeStream(glfObjetoStream, CStr(glfNumeroObjetoAtual) + " 0 obj")
         zzzImprimeStream(glfObjetoStream, "<<")
-        zzzImprimeStream(glfObjetoStream, "/Producer (" + glfProdutor + ")")
-        zzzImprimeStream(glfObjetoStream, "/Author (" + glfAutor + ")")
+        zzzImprimeStream(glfObjetoStream, "/Producer (" + zzzEscapaTexto(glfProdutor) + ")")
+        zzzImprimeStream(glfObjetoStream, "/Author (" + zzzEscapaTexto(glfAutor) + ")")
         ' The time zone offset is fixed at -03'00' whatever the machine's zone. The modification
         ' date repeats the creation date.
         zzzImprimeStream(glfObjetoStream, "/CreationDate (D:" + Format6(glfDataCriacao, "YYYYMMDDHHNNSS") + "-03'00')")
-        zzzImprimeStream(glfObjetoStream, "/Creator (" + glfCriador + ")")
-        zzzImprimeStream(glfObjetoStream, "/Keywords (" + glfPalavrasChaves + ")")
-        zzzImprimeStream(glfObjetoStream, "/Subject (" + glfAssunto + ")")
-        zzzImprimeStream(glfObjetoStream, "/Title (" + glfTitulo + ")")
+        zzzImprimeStream(glfObjetoStream, "/Creator (" + zzzEscapaTexto(glfCriador) + ")")
+        zzzImprimeStream(glfObjetoStream, "/Keywords (" + zzzEscapaTexto(glfPalavrasChaves) + ")")
+        zzzImprimeStream(glfObjetoStream, "/Subject (" + zzzEscapaTexto(glfAssunto) + ")")
+        zzzImprimeStream(glfObjetoStream, "/Title (" + zzzEscapaTexto(glfTitulo) + ")")
         zzzImprimeStream(glfObjetoStream, "/ModDate (D:" + Format6(glfDataCriacao, "YYYYMMDDHHNNSS") + "-03'00')")
         zzzImprimeStream(glfObjetoStream, ">>")
         zzzImprimeStream(glfObjetoStream, "endobj")
         zzzImprimeObjeto(glfObjetoStream)
 
     End Sub
+    '*******************************************************************************************************
+    'Routine/Function.....: zzzEscapaTexto
+    'Descrição............: Prepara um texto para uma string literal do PDF
+    '*******************************************************************************************************
+    Private Function zzzEscapaTexto(parTexto As String) As String
+
+        If parTexto Is Nothing Then Return ""
+        Return parTexto.Replace("\", "\\").Replace("(", "\(").Replace(")", "\)")
+
+    End Function
     '*******************************************************************************************************
     'Routine/Function.....: zzzConfiguraLink
     'Descrição............: Configura o link de uma página.
