@@ -60,13 +60,13 @@ Partial Public Class clsPDF
                 If TypeName6(glfArrayListaLinksPagina(parIndex - 1, wrIndex)(4)) = "String" And glfArrayListaLinksPagina(parIndex - 1, wrIndex)(4) <> "" Then
                     wrStringLink = glfArrayListaLinksPagina(parIndex - 1, wrIndex)(4)
                     wrStringLink = Replace(wrStringLink, "\", "\\")
-                    wrStringLink = Replace(wrStringLink, "\\", "\\\\")
                     ' An unescaped parenthesis would end the PDF literal string early, so both
                     ' kinds are escaped.
                     wrStringLink = Replace(wrStringLink, "(", "\(")
                     wrStringLink = Replace(wrStringLink, ")", "\)")
-                    wrLinksPagina = wrLinksPagina & "/A <</S /URI /URI (" & wrStringLink & ")>>>>" & vbLf
+                    wrLinksPagina = wrLinksPagina & "/A <</S /URI /URI (" & wrStringLink & ")>>"
                 End If
+                wrLinksPagina = wrLinksPagina & ">>" & vbLf
             Next
 
             zzzImprimeStream(glfObjetoStream, wrLinksPagina & "]")
@@ -256,7 +256,7 @@ Partial Public Class clsPDF
         zzzImprimeStream(wrStream, "        xmlns:pdfaid=""http://www.aiim.org/pdfa/ns/id/""")
         zzzImprimeStream(wrStream, "      dc:format=""application/pdf""")
         zzzImprimeStream(wrStream, "      pdf:Producer=""TORRAVO""")
-        zzzImprimeStream(wrStream, "      pdf:Keywords=""" & glfPalavrasChaves & """")
+        zzzImprimeStream(wrStream, "      pdf:Keywords=""" & zzzEscapaXml(glfPalavrasChaves) & """")
         zzzImprimeStream(wrStream, "      xmp:CreateDate=""" & wrDataFormatada & """")
         zzzImprimeStream(wrStream, "      xmp:ModifyDate=""" & wrDataFormatada & """")
         zzzImprimeStream(wrStream, "      xmp:CreatorTool=""TORRAVO""")
@@ -265,22 +265,22 @@ Partial Public Class clsPDF
         zzzImprimeStream(wrStream, "      pdfaid:conformance=""B"">")
         zzzImprimeStream(wrStream, "      <dc:creator>")
         zzzImprimeStream(wrStream, "        <rdf:Seq>")
-        zzzImprimeStream(wrStream, "          <rdf:li>" & glfCriador & "</rdf:li>")
+        zzzImprimeStream(wrStream, "          <rdf:li>" & zzzEscapaXml(glfCriador) & "</rdf:li>")
         zzzImprimeStream(wrStream, "        </rdf:Seq>")
         zzzImprimeStream(wrStream, "      </dc:creator>")
         zzzImprimeStream(wrStream, "      <dc:subject>")
         zzzImprimeStream(wrStream, "        <rdf:Bag>")
-        zzzImprimeStream(wrStream, "          <rdf:li>" & glfPalavrasChaves & "</rdf:li>")
+        zzzImprimeStream(wrStream, "          <rdf:li>" & zzzEscapaXml(glfPalavrasChaves) & "</rdf:li>")
         zzzImprimeStream(wrStream, "        </rdf:Bag>")
         zzzImprimeStream(wrStream, "      </dc:subject>")
         zzzImprimeStream(wrStream, "      <dc:description>")
         zzzImprimeStream(wrStream, "        <rdf:Alt>")
-        zzzImprimeStream(wrStream, "          <rdf:li xml:lang=""x-default"">" & glfAssunto & "</rdf:li>")
+        zzzImprimeStream(wrStream, "          <rdf:li xml:lang=""x-default"">" & zzzEscapaXml(glfAssunto) & "</rdf:li>")
         zzzImprimeStream(wrStream, "        </rdf:Alt>")
         zzzImprimeStream(wrStream, "      </dc:description>")
         zzzImprimeStream(wrStream, "      <dc:title>")
         zzzImprimeStream(wrStream, "        <rdf:Alt>")
-        zzzImprimeStream(wrStream, "          <rdf:li xml:lang=""x-default"">" & glfTitulo & "</rdf:li>")
+        zzzImprimeStream(wrStream, "          <rdf:li xml:lang=""x-default"">" & zzzEscapaXml(glfTitulo) & "</rdf:li>")
         zzzImprimeStream(wrStream, "        </rdf:Alt>")
         zzzImprimeStream(wrStream, "      </dc:title>")
         zzzImprimeStream(wrStream, "    </rdf:Description>")
@@ -318,6 +318,13 @@ Partial Public Class clsPDF
         zzzImprimeObjeto(glfObjetoStream)
 
     End Sub
+
+    Private Function zzzEscapaXml(ByVal parTexto As String) As String
+        parTexto = Replace(parTexto, "&", "&amp;")
+        parTexto = Replace(parTexto, "<", "&lt;")
+        parTexto = Replace(parTexto, """", "&quot;")
+        Return Replace(parTexto, ">", "&gt;")
+    End Function
 
     Private Function zzzContaCaracteres(ByVal parString As String, ByVal parStringProcura As String) As Int16
         Dim wrCont As Integer
@@ -359,6 +366,7 @@ Partial Public Class clsPDF
 
         'LOOP PARA AGRUPAR OS DIGITOS DO CODIGO DE BARRAS
         For wrIndexBarras = 1 To Len6(parCodigoBarras) Step 2
+            wrListaBarras = ""
             wrNumeroBarra = Mid(parCodigoBarras, wrIndexBarras, 2)
             'LOOP PARA CONVERTER OS DIGITOS AGRUPADOS EM NUMEROS BASEADOS NA FONTE CODE-128
             For wrDezenaBarra = 1 To Len6(wrBarras) Step 2
