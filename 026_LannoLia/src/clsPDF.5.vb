@@ -133,26 +133,25 @@ Partial Public Class clsPDF
     'Routine/Function.....: zzzChecaCodigoChar
     'Descrição............: Insere um "char" no arquivo de barras
     '********************************************************************************************************
-    Private Function zzzChecaCodigoChar(parPosicao As Short, parMargemSuperior As Double, parTamanho As Double, parResolucao As Double, parCodigoBarras As String) As Short
+    Private Function zzzChecaCodigoChar(parPosicao As Double, parMargemSuperior As Double, parTamanho As Double, parResolucao As Double, parCodigoBarras As String) As Double
 
         'Obtêm o valor referente ao char
         Dim parValor As String = zzzObtemValorChar(parCodigoBarras)
 
         'Insere a primeira barra
         zzzInsereBarra(parPosicao, parMargemSuperior, zzzTamanhoBarra(parResolucao, Mid$(parValor, 1, 1)), parTamanho)
-        ' CShort raises an overflow if the position passes 32767.
-        parPosicao = CShort(parPosicao + zzzTamanhoBarra(parResolucao, Mid$(parValor, 1, 1)))
-        parPosicao = CShort(parPosicao + zzzTamanhoBarra(parResolucao, Mid$(parValor, 2, 1)))
+        parPosicao = parPosicao + zzzTamanhoBarra(parResolucao, Mid$(parValor, 1, 1))
+        parPosicao = parPosicao + zzzTamanhoBarra(parResolucao, Mid$(parValor, 2, 1))
 
         'Insere a segunda barra
         zzzInsereBarra(parPosicao, parMargemSuperior, zzzTamanhoBarra(parResolucao, Mid$(parValor, 3, 1)), parTamanho)
-        parPosicao = CShort(parPosicao + zzzTamanhoBarra(parResolucao, Mid$(parValor, 3, 1)))
-        parPosicao = CShort(parPosicao + zzzTamanhoBarra(parResolucao, Mid$(parValor, 4, 1)))
+        parPosicao = parPosicao + zzzTamanhoBarra(parResolucao, Mid$(parValor, 3, 1))
+        parPosicao = parPosicao + zzzTamanhoBarra(parResolucao, Mid$(parValor, 4, 1))
 
         'Insere a terceira barra
         zzzInsereBarra(parPosicao, parMargemSuperior, zzzTamanhoBarra(parResolucao, Mid$(parValor, 5, 1)), parTamanho)
-        parPosicao = CShort(parPosicao + zzzTamanhoBarra(parResolucao, Mid$(parValor, 5, 1)))
-        parPosicao = CShort(parPosicao + zzzTamanhoBarra(parResolucao, Mid$(parValor, 6, 1)))
+        parPosicao = parPosicao + zzzTamanhoBarra(parResolucao, Mid$(parValor, 5, 1))
+        parPosicao = parPosicao + zzzTamanhoBarra(parResolucao, Mid$(parValor, 6, 1))
 
         'Retorna ao programa principal
         zzzChecaCodigoChar = parPosicao

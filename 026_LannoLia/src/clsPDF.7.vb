@@ -53,9 +53,9 @@ Partial Public Class clsPDF
 
 		' Posição Inicial das barras
 		Dim lfStreamLinha As String = ""
-		' This is a Short, so every addition below is rounded to a whole unit and the rounding
-		' adds up bar by bar. The Regular version keeps a Double.
-		Dim lfXparaBarras As Short = zzzInicioCodigoBarras(parMargemEsquerda, _
+		' This is a Double, so every addition below keeps fractional bar widths, as in the
+		' Regular version.
+		Dim lfXparaBarras As Double = zzzInicioCodigoBarras(parMargemEsquerda, _
 													parMargemSuperior, _
 													parAltura, _
 													parResolucao)
@@ -362,7 +362,6 @@ Partial Public Class clsPDF
 		' Backslashes are doubled before parentheses are escaped; in the other order the backslash
 		' added in front of each parenthesis would itself be doubled. Unescaped parentheses would
 		' break the balanced "( ) Tj" string in the content stream.
-		lfTextoCelula = Replace(lfTextoCelula, Chr(92) & Chr(92), Chr(92) & Chr(92) & Chr(92) & Chr(92))
 		lfTextoCelula = Replace(lfTextoCelula, Chr(40), Chr(92) & Chr(40))
 		lfTextoCelula = Replace(lfTextoCelula, Chr(41), Chr(92) & Chr(41))
 
@@ -514,11 +513,10 @@ Partial Public Class clsPDF
 
 		' Set a cor do  Texto
 		If glfCorTexto <> "" Then
-			' q saves the graphics state so the text colour ends at the matching Q. Only this
-			' branch writes the underline line.
+			' q saves the graphics state so the text colour ends at the matching Q.
 			zzzImprimeStream(glfTemporarioStream, "q " & glfCorTexto & " ")
-			If glfSublinhado Then zzzImprimeStream(glfTemporarioStream, lfTextoSublinhador)
 		End If
+		If glfSublinhado Then zzzImprimeStream(glfTemporarioStream, lfTextoSublinhador)
 
 		' Imprimir texto
 		zzzImprimeStream(glfTemporarioStream, "BT")

@@ -260,10 +260,9 @@ Partial Public Class clsPDF
     ''' <summary>
     ''' Draws bars of 2, 1 and 3 units with spaces of 1, 2 and 2 after them, each width being the
     ''' digit times parResolucao. At resolution 1 the position advances by 11, the same as
-    ''' TamanhoInicial in zzzTamanhoCodigoBarras, so change both together. The Short return rounds
-    ''' the final position.
+    ''' TamanhoInicial in zzzTamanhoCodigoBarras, so change both together.
     ''' </summary>
-    Private Function zzzInicioCodigoBarras(ByVal parPosicaoBarra As Double, ByVal parMargemSuperior As Double, ByVal parTamanho As Double, ByVal parResolucao As Double) As Short
+    Private Function zzzInicioCodigoBarras(ByVal parPosicaoBarra As Double, ByVal parMargemSuperior As Double, ByVal parTamanho As Double, ByVal parResolucao As Double) As Double
 
         zzzInsereBarra(parPosicaoBarra, parMargemSuperior, zzzTamanhoBarra(parResolucao, "2"), parTamanho)
         parPosicaoBarra = parPosicaoBarra + zzzTamanhoBarra(parResolucao, "2")
