@@ -242,6 +242,7 @@ Partial Public Class clsPDF
                Loop
                '
                If vlNumeroSegmentos + 3 > vlUltimoByte Then Exit Do
+               vlIdentificador = zzzConverteInteiroParaHexadecimal(vlArquivoBinario, vlNumeroSegmentos)
                vlTamanhoSegmento = zzzValor(vlArquivoBinario, vlNumeroSegmentos + 2)
             End If
             '
