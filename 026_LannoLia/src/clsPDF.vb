@@ -369,9 +369,9 @@ Partial Public Class clsPDF
             Select Case glfUnidadeMedidaPadrao
                 Case 1
                     ConfiguraMedida = "pt"
-                Case 2.834645669291339
+                Case RATE_MILIMETERS
                     ConfiguraMedida = "mm"
-                Case 28.346456692913385
+                Case RATE_CENTIMETERS, 28.346456692913385
                     ConfiguraMedida = "cm"
             End Select
         End Get
@@ -490,7 +490,7 @@ Partial Public Class clsPDF
 
     Public WriteOnly Property ConfiguraZoom() As String
         Set(ByVal valZoom As String)
-            If valZoom = enuVisualizacao.suCelula Or valZoom = enuVisualizacao.suPadrao Or valZoom = enuVisualizacao.suPagina Or valZoom = 3 Or (VBLibrary.VB6Methods.IsNumeric6(valZoom) And (valZoom <> enuVisualizacao.suCelula Or valZoom <> enuVisualizacao.suPadrao Or valZoom <> enuVisualizacao.suPagina Or valZoom <> 3)) Then
+            If VBLibrary.VB6Methods.IsNumeric6(valZoom) AndAlso (valZoom = enuVisualizacao.suCelula Or valZoom = enuVisualizacao.suPadrao Or valZoom = enuVisualizacao.suPagina Or valZoom = 3 Or (VBLibrary.VB6Methods.IsNumeric6(valZoom) And (valZoom <> enuVisualizacao.suCelula Or valZoom <> enuVisualizacao.suPadrao Or valZoom <> enuVisualizacao.suPagina Or valZoom <> 3))) Then
                 ' Any numeric string is accepted. Int floors it, so "150.9" becomes 150 and "-1.5"
                 ' becomes -2, and a result above 32767 does not fit the Short field and raises an
                 ' overflow.
@@ -570,6 +570,8 @@ Partial Public Class clsPDF
                 vlstEnderecoFisico = Left(valNomeDocumento, VBLibrary.VB6Methods.Len6(valNomeDocumento) - VBLibrary.VB6Methods.Len6(vlstPath(VBLibrary.VB6ArrayMethods.UBound6(vlstPath, 1))))
 
                 glfArquivoCriado = glfFso.BuildPath(vlstEnderecoFisico, vlstNomeArquivo)
+
+                If glfArquivoPDF IsNot Nothing Then glfArquivoPDF.Close()
 
                 ' The file is opened as soon as the path is assigned. Overwrite is True, so an
                 ' existing file with this name is emptied, and the False argument writes ASCII
@@ -697,7 +699,16 @@ Partial Public Class clsPDF
 
     Public ReadOnly Property ObtemUnidadeMedida() As enuUnidadeString
         Get
-            ObtemUnidadeMedida = glfUnidadeMedidaPadrao
+            Select Case glfUnidadeMedidaPadrao
+                Case 1
+                    ObtemUnidadeMedida = enuUnidadeString.suPontos
+                Case RATE_MILIMETERS
+                    ObtemUnidadeMedida = enuUnidadeString.suMilimetros
+                Case RATE_CENTIMETERS, 28.346456692913385
+                    ObtemUnidadeMedida = enuUnidadeString.suCentimetros
+                Case Else
+                    ObtemUnidadeMedida = glfUnidadeMedidaPadrao
+            End Select
         End Get
 
     End Property
