@@ -13,6 +13,8 @@ Public Class clsProtecaoTela
     ' VARIÁVEIS LOCAIS
     '----------------------------------------------------------------
     Private glfHabilitada As Boolean
+    Private Shared glfDelegateMouse As SetWindowsHookEx_CBK
+    Private Shared glfDelegateKeyBoard As SetWindowsHookEx_CBK
     '----------------------------------------------------------------
     ' APIs
     '----------------------------------------------------------------
@@ -72,8 +74,10 @@ Public Class clsProtecaoTela
 
             ' Hook id 7 is WH_MOUSE and 2 is WH_KEYBOARD. Both are bound to the current thread, so
             ' only input aimed at this thread's windows is seen.
-            glbHookMouse = SetWindowsHookEx(7, AddressOf MouseProc, App6.hInstance, App6.ThreadID)
-            glbHookKeyBoard = SetWindowsHookEx(2, AddressOf KeyboardProc, 0, App6.ThreadID)
+            glfDelegateMouse = AddressOf MouseProc
+            glfDelegateKeyBoard = AddressOf KeyboardProc
+            glbHookMouse = SetWindowsHookEx(7, glfDelegateMouse, App6.hInstance, App6.ThreadID)
+            glbHookKeyBoard = SetWindowsHookEx(2, glfDelegateKeyBoard, 0, App6.ThreadID)
             ' Idle time is measured from this tick count, so the timer starts counting from the
             ' moment the hooks are set.
             glbUltimoHorario = GetTickCount()
