@@ -211,6 +211,7 @@ Public Class clsRelatorioDesenvolvimento
     Private Function zzzChamaSupReExec(ByVal parCaminhoArquivo As String, ByVal parOpcoes As String, ByVal parModal As Boolean, parAction As Action) As Boolean
         Dim mintRetorno As Integer
         Dim mstrComando As String = "", mstrConnectionTB As String = ""
+        Dim mstrParametros As String = glfParametros
         Dim mstrArquivoResposta As String = "", mstrComandoCompleto As String = ""
         Dim mlstFilenameXml As New List(Of Tuple(Of String, String))
         Dim mqrySaida As SimpleDataSet
@@ -227,7 +228,7 @@ Public Class clsRelatorioDesenvolvimento
             '---------------------------------------------------------------------------------------------------------------------------------------
             If InStr(glfParametros, "<PUBLICA_TB|") > 0 Then
                 mstrConnectionTB = supRetornaConexaoSistema("TB")
-                If mstrConnectionTB <> "" Then glfParametros &= "<CONEXAO_TB:" & mstrConnectionTB & ">"
+                If mstrConnectionTB <> "" Then mstrParametros &= "<CONEXAO_TB:" & mstrConnectionTB & ">"
             End If
             '---------------------------------------------------------------------------------------------------------------------------------------
             ' CONFIGURAÇÃO DAS VARIÁVEIS PARA O REPORT
@@ -328,7 +329,7 @@ Public Class clsRelatorioDesenvolvimento
             mstrComando &= " /cnn:" & zzzCriptografaDado(mstrConexoes, True)
             mstrComando &= " /out:" & zzzCriptografaDado(parCaminhoArquivo, False)
             mstrComando &= " /fmt:" & zzzCriptografaDado(parOpcoes, False)
-            mstrComando &= " /par:" & zzzCriptografaDado(glfParametros, False)
+            mstrComando &= " /par:" & zzzCriptografaDado(mstrParametros, False)
             mstrComando &= " /err:" & zzzCriptografaDado(mstrArquivoResposta, False)
 
             ' The value is copied so cleanup uses the setting in force at launch, even if the
@@ -373,6 +374,7 @@ Public Class clsRelatorioDesenvolvimento
                     Catch ex As Exception
                         ' Exceptions inside the task are reported through Concluido and do not
                         ' reach the caller.
+                        mintRetorno = -1
                         OnConcluido(New ConcluidoEventArgs(False, ex.ToString))
                     End Try
                 End Sub)
