@@ -137,6 +137,9 @@ Friend Class clsServidorCOM
       Dim tipoObjeto As Type = TypesWithProgID.GetValue(progID, Nothing)
       If tipoObjeto Is Nothing Then
         tipoObjeto = Type.GetTypeFromProgID(progID, False)
+        If tipoObjeto IsNot Nothing Then
+          Return Activator.CreateInstance(tipoObjeto)
+        End If
       End If
 
       If tipoObjeto IsNot Nothing Then
