@@ -248,24 +248,28 @@ Public Class clsTALMERIAWin
 	Public Overridable Function supFechaTodosForms(parMensagem As String) As Boolean Implements ISULIB.supFechaTodosForms
 
 		Dim lFazPergunta As Short
+		Dim lIndice As Integer
 
 		If parMensagem = "" Then
 			parMensagem = "Os procedimentos de salvamento, verificação ou restauração da cópia de segurança exigem o fechamento de todas as janelas abertas. Confirma o fechamento dessas janelas?"
 		End If
 
 		On Error Resume Next
+		lIndice = glbObjetoForms.Count
 		Do While glbObjetoForms.Count <> 1
+			lIndice = Math.Min(lIndice, glbObjetoForms.Count) - 1
+			If lIndice < 0 Then Exit Do
 			If supTemMDI() Then
-				If glbObjetoForms(glbObjetoForms.Count - 1).hWnd = glbMDI.hWnd Then Continue Do
+				If glbObjetoForms(lIndice).hWnd = glbMDI.hWnd Then Continue Do
 			End If
-			If TypeOf glbObjetoForms(glbObjetoForms.Count - 1) Is VB6Form Then
+			If TypeOf glbObjetoForms(lIndice) Is VB6Form Then
 				If Not lFazPergunta Then
 					If supFMsgBox(parMensagem, vbExclamation + vbYesNo, vbYes) <> vbYes Then
 						Return False
 					End If
 					lFazPergunta = True
 				End If
-				VB6Methods.Unload6(glbObjetoForms(glbObjetoForms.Count - 1))
+				VB6Methods.Unload6(glbObjetoForms(lIndice))
 				VB6Methods.DoEvents6()
 			End If
 		Loop
