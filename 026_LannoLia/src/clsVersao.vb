@@ -707,6 +707,7 @@ Public Class clsVersao
                     ' One failed drop rolls back every drop already made in this call and returns
                     ' False.
                     If Not zzzExecutaSQL(fllcSQL, 640) Then
+                        flRecordset.Close()
                         supRollback()
 
                         zzzTrataDependenciaTabela = False
@@ -725,6 +726,10 @@ Public Class clsVersao
             zzzTrataDependenciaTabela = True
         Catch
             zzzMensagemErro(Err())
+            Try
+                If flRecordset IsNot Nothing Then flRecordset.Close()
+            Catch
+            End Try
             zzzTrataDependenciaTabela = False
         End Try
     End Function
@@ -1818,6 +1823,8 @@ zzzTrataErro:
             End If
             'Finaliza transação
             supCommitTrans()
+        Else
+            flRecordset.Close()
         End If
         Return zzzAtualizaVersaoSuporte(9)
     End Function
@@ -1877,6 +1884,7 @@ zzzTrataErro:
 
         Dim vlAtuais As Double
         Dim flcNrSerie As String
+        Dim flTransacao As Boolean
 
 
         Try
@@ -1891,6 +1899,7 @@ zzzTrataErro:
 
                 'Inicia transação
                 supBeginTrans()
+                flTransacao = True
 
                 'Cria campo novo
                 flcSQL = "ALTER TABLE Parametros ADD dsSenhaAtivacaoModulos VARCHAR (12) NULL"
@@ -1982,6 +1991,7 @@ zzzTrataErro:
 
                 'Encerra transação
                 supCommitTrans()
+                flTransacao = False
             Else
                 flrstATStdParam.Close()
             End If
@@ -1991,6 +2001,11 @@ zzzTrataErro:
             zzzVersao12 = zzzAtualizaVersaoSuporte(13)
         Catch
             zzzMensagemErro(Err())
+            If flTransacao Then supRollback()
+            Try
+                If flrstATStdParam IsNot Nothing Then flrstATStdParam.Close()
+            Catch
+            End Try
             zzzVersao12 = False
         End Try
 
@@ -2217,8 +2232,8 @@ zzzTrataErro:
             ' keys added below reuse those names and cover chOpcao and cdUsuario, which are
             ' altered just before. Each call opens its own transaction inside the one above, hence
             ' the flag.
-            If Not zzzTrataDependenciaTabela("PermissaoNegada", "", 2) Then supRollback() : Return False
-            If Not zzzTrataDependenciaTabela("PermissaoGravacaoExclusao", "", 2) Then supRollback() : Return False
+            If Not zzzTrataDependenciaTabela("PermissaoNegada", "", 2) Then glbIgnoraMensagemTransacoesAninhadas = flIgnoraAninha : supRollback() : Return False
+            If Not zzzTrataDependenciaTabela("PermissaoGravacaoExclusao", "", 2) Then glbIgnoraMensagemTransacoesAninhadas = flIgnoraAninha : supRollback() : Return False
             glbIgnoraMensagemTransacoesAninhadas = flIgnoraAninha
             'Modifica as chaves nessas tabelas
             flcSQL = "ALTER TABLE PermissaoNegada ALTER COLUMN tpPermissao SMALLINT NOT NULL"
@@ -2356,6 +2371,7 @@ zzzTrataErro:
         ' below takes the name chUsuario and needs cdUsuario free of the old index, so the drop
         ' must come first. The nested transaction is why the flag is raised around the call.
         If Not zzzTrataDependenciaTabela("Usuario", "cdUsuario", 2) Then
+            glbIgnoraMensagemTransacoesAninhadas = flIgnoraAninha
             supRollback() : Return False
         End If
         glbIgnoraMensagemTransacoesAninhadas = flIgnoraAninha
@@ -2395,6 +2411,7 @@ zzzTrataErro:
         ' Filtering on nmImpressora removes the step-20 key, which includes that column. The
         ' column can then be widened and the key made again under its old name.
         If Not zzzTrataDependenciaTabela("Impressora", "nmImpressora", 2) Then
+            glbIgnoraMensagemTransacoesAninhadas = flIgnoraAninha
             supRollback() : Return False
         End If
         glbIgnoraMensagemTransacoesAninhadas = flIgnoraAninha
