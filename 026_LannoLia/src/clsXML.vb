@@ -44,8 +44,7 @@ Public Class clsXML
     End Property
 
     Function CarregaDocumento(ByVal parDocumentoXML As String) As Boolean
-        Me.glfDocumento.TryLoad(parDocumentoXML)
-        Return True
+        Return Me.glfDocumento.TryLoad(parDocumentoXML)
     End Function
 
     Friend Function CarregaXML(ByVal parXML As String) As Boolean
