@@ -216,11 +216,13 @@ Class clsGraficoInterno
                     glfFormGrafico.grpPadrao.IndexStyle = IndexStyleConstants.gphEnhanced
                     glfFormGrafico.grpPadrao.NumSets = pro_val
 
-                    ' Every assignment other than 1 adds one more "Valor" column, right-aligned
-                    ' and as wide as column 2. Column 2 must already exist. Assigning 2, then 3,
-                    ' adds two columns.
-                    glfFormGrafico.lvwDados.ColumnHeaders.Add(-1, Nothing, "Valor", -1.0F, 0, 0).Width = glfFormGrafico.lvwDados.ColumnHeaders.Item(2).Width
-                    glfFormGrafico.lvwDados.ColumnHeaders.Item(glfFormGrafico.lvwDados.ColumnHeaders.Count).Alignment = VBLibrary.MSComctlLib.ListColumnAlignmentConstants.lvwColumnRight
+                    ' Every assignment other than 1 adds at least one more "Valor" column, right-aligned
+                    ' and as wide as column 2, and keeps adding until there is one per series.
+                    ' Column 2 must already exist. Assigning 2, then 3, adds two columns.
+                    Do
+                        glfFormGrafico.lvwDados.ColumnHeaders.Add(-1, Nothing, "Valor", -1.0F, 0, 0).Width = glfFormGrafico.lvwDados.ColumnHeaders.Item(2).Width
+                        glfFormGrafico.lvwDados.ColumnHeaders.Item(glfFormGrafico.lvwDados.ColumnHeaders.Count).Alignment = VBLibrary.MSComctlLib.ListColumnAlignmentConstants.lvwColumnRight
+                    Loop While glfFormGrafico.lvwDados.ColumnHeaders.Count < pro_val + 1
 
                     ' This runs before glfNumeroSeries is updated, so the Legenda setter still
                     ' sees the old count. Going from 1 to 2 series in a line style therefore
