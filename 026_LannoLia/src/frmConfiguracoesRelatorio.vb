@@ -372,6 +372,29 @@ erro:
             End If
          End If
 
+         ' A PCL printer cannot be used for file or PDF output. PCL printing is flagged only when
+         ' the PCL button is enabled.
+         If cmdCompatibilidadePCL.Enabled Then
+            If zzzImpressoraPCL(cboImpressora.Text) Then
+               If optSaida(OPT_ARQUIVO).Value Or optSaida(OPT_PDF).Value Then
+                  supSMsgBox("Esse relatório foi configurado para ser impresso utilizando a linguagem PCL. O aplicativo não permitirá a impressão desse relatório diretamente para arquivo.", vbExclamation)
+                  optSaida(OPT_IMPRESSORA).Value = True
+                  supVoltaCampo(optSaida(OPT_IMPRESSORA))
+                  If Me.Tag = "#DIRETO#" Then
+                     GoTo Saida
+                  Else
+                     Exit Sub
+                  End If
+               Else
+                  glbImprimeRelatorioPCL = True
+               End If
+            Else
+               glbImprimeRelatorioPCL = False
+            End If
+         Else
+            glbImprimeRelatorioPCL = False
+         End If
+
          ' Closes any open document before Impressora is possibly replaced by the PDF object.
          Impressora.EndDoc()
 
@@ -468,25 +491,6 @@ erro:
             .nrOrigemPapel = VB6VariantMethods.Empty6
             .nrTipoPapel = VB6VariantMethods.Empty6
          End With
-
-         ' A PCL printer cannot be used for file or PDF output. PCL printing is flagged only when
-         ' the PCL button is enabled.
-         If cmdCompatibilidadePCL.Enabled Then
-            If zzzImpressoraPCL(cboImpressora.Text) Then
-               If optSaida(OPT_ARQUIVO).Value Or optSaida(OPT_PDF).Value Then
-                  supSMsgBox("Esse relatório foi configurado para ser impresso utilizando a linguagem PCL. O aplicativo não permitirá a impressão desse relatório diretamente para arquivo.", vbExclamation)
-                  optSaida(OPT_IMPRESSORA).Value = True
-                  supVoltaCampo(optSaida(OPT_IMPRESSORA))
-                  Exit Sub
-               Else
-                  glbImprimeRelatorioPCL = True
-               End If
-            Else
-               glbImprimeRelatorioPCL = False
-            End If
-         Else
-            glbImprimeRelatorioPCL = False
-         End If
 
 
          If optSaida(OPT_ARQUIVO).Value Then
