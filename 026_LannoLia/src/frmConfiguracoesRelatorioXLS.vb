@@ -217,8 +217,9 @@ L0:     If supTrataErro(Err, "") <> 0 Then Stop
             dlgNomeArquivo.DialogTitle = "Nome do arquivo a ser gerado"
             dlgNomeArquivo.InitDir = glbPathDatabase
             dlgNomeArquivo.Flags = 2048
+            dlgNomeArquivo.FileName = ""
             dlgNomeArquivo.ShowSave()
-            If Not dlgNomeArquivo.CancelError Then
+            If dlgNomeArquivo.FileName <> "" Then
                 mskNmArquivo.Text = dlgNomeArquivo.FileName
             End If
         Catch ex As Exception
