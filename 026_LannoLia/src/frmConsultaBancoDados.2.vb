@@ -70,7 +70,7 @@ Partial Friend Class frmConsultaBancoDados
     Private Sub cmbCondicao_Click(ByRef Index As Short)
         Try
             Dim TipoColuna As suTipoColunaConsulta
-            TipoColuna = glfConsulta.Colunas(glfConsultaAtual)(glfCondicoes(Index).NomeCampo).TipoCampo
+            TipoColuna = glfConsulta.Colunas(glfConsultaAtual)(glfCondicoes(glfLinhaAtual).NomeCampo).TipoCampo
             ' Condition items 6 and up are for alphanumeric columns only. Memo columns accept only
             ' those, and fall back to item 8.
             If Not (TipoColuna = suTipoColunaConsulta.suText) And Not (TipoColuna = suTipoColunaConsulta.suMemo) And cmbCondicao(Index).ListIndex > 5 Then
@@ -228,9 +228,9 @@ Partial Friend Class frmConsultaBancoDados
                 ' A memo field gets item 8, matching the only conditions that cmbCondicao_Click
                 ' allows for memo.
                 If glfConsulta.Colunas(glfConsultaAtual)(cmbNomeCampo(Index).ItemData(cmbNomeCampo(Index).ListIndex)).TipoCampo = suTipoColunaConsulta.suMemo Then
-                    cmbCondicao(glfLinhaAtual).ListIndex = 8
+                    cmbCondicao(Index).ListIndex = 8
                 Else
-                    cmbCondicao(glfLinhaAtual).ListIndex = 0
+                    cmbCondicao(Index).ListIndex = 0
                 End If
                 glfCondicoes(glfLinhaAtual).NomeCampo = glfConsulta.Colunas(glfConsultaAtual)(cmbNomeCampo(Index).ItemData(cmbNomeCampo(Index).ListIndex)).NomeCampo
                 glfCondicoes(glfLinhaAtual).Descricao = cmbNomeCampo(Index).List(cmbNomeCampo(Index).ListIndex)
