@@ -177,6 +177,8 @@ ErrorHandler:
             glfPropriedades(glfConsultaAtual, glfColunaAtual).Classificacao = If(Index = 1, "DESC", "")
           End If
           If Not supConsultaSQL(strSQL, 0, databaseClassificacao, rsColuna) Then
+            supMouseDefault()
+            picMenu.Visible = False
             Exit Sub
           End If
           ' After a requery row positions are no longer the same rows, so the current bookmark is
