@@ -36,6 +36,7 @@ Partial Friend Class frmConsultaBancoDados
                 Exit Function
             End If
             rsRecordSet.Close()
+            rsRecordSet = Nothing
 
             'Pega as propriedades para o pai
             slSQL = "SELECT * FROM ConsultaCustomizada"
@@ -97,6 +98,7 @@ Partial Friend Class frmConsultaBancoDados
                                 slValor = CStr(rsSegRecordSet("vlPropriedade").Value)
                             End If
                             rsSegRecordSet.Close()
+                            rsSegRecordSet = Nothing
                             ' An empty value means nothing was saved for that code, so the grid
                             ' keeps its own setting.
                             If slValor <> "" Then
@@ -175,6 +177,7 @@ Partial Friend Class frmConsultaBancoDados
                     ReDim Preserve glfCondicoesSalva(glfConsulta.NumeroConsultas, CInt(rsSegRecordSet("TOTAL").Value))
                 End If
                 rsSegRecordSet.Close()
+                rsSegRecordSet = Nothing
                 ' ilCont is reused here. It now takes the number of saved conditions of the parent
                 ' query, read from the first code that returns rows.
                 ilCont = 0
@@ -253,6 +256,7 @@ Partial Friend Class frmConsultaBancoDados
                             Next ilSegColuna
                         End If
                         rsSegRecordSet.Close()
+                        rsSegRecordSet = Nothing
                     Next ilSegPropriedade
                 Next ilPriColuna
 
@@ -277,7 +281,7 @@ Partial Friend Class frmConsultaBancoDados
                             If glfConsulta.Condicoes(ilPriColuna).Total = 0 Then
                                 glfConsulta.Condicoes(ilPriColuna).Adiciona(glfCondicoesSalva(ilPriColuna, ilSegColuna).NomeCampo, CStr(If(supIsNull(glfCondicoesSalva(ilPriColuna, ilSegColuna).Valor), "", glfCondicoesSalva(ilPriColuna, ilSegColuna).Valor)), CType(CInt(glfCondicoesSalva(ilPriColuna, ilSegColuna).Agrupamento), suAgrupamento), CType(CInt(glfCondicoesSalva(ilPriColuna, ilSegColuna).Condicao), suCondicao), glfCondicoesSalva(ilPriColuna, ilSegColuna).ParentesesAntes, glfCondicoesSalva(ilPriColuna, ilSegColuna).ParentesesDepois)
                             Else
-                                glfConsulta.Condicoes(ilPriColuna).Adiciona(glfCondicoesSalva(ilPriColuna, ilSegColuna).NomeCampo, CStr(glfCondicoesSalva(ilPriColuna, ilSegColuna).Valor), suAgrupamento.suOu, CType(CInt(glfCondicoesSalva(ilPriColuna, ilSegColuna).Condicao), suCondicao), glfCondicoesSalva(ilPriColuna, ilSegColuna).ParentesesAntes, glfCondicoesSalva(ilPriColuna, ilSegColuna).ParentesesDepois)
+                                glfConsulta.Condicoes(ilPriColuna).Adiciona(glfCondicoesSalva(ilPriColuna, ilSegColuna).NomeCampo, CStr(If(supIsNull(glfCondicoesSalva(ilPriColuna, ilSegColuna).Valor), "", glfCondicoesSalva(ilPriColuna, ilSegColuna).Valor)), suAgrupamento.suOu, CType(CInt(glfCondicoesSalva(ilPriColuna, ilSegColuna).Condicao), suCondicao), glfCondicoesSalva(ilPriColuna, ilSegColuna).ParentesesAntes, glfCondicoesSalva(ilPriColuna, ilSegColuna).ParentesesDepois)
                             End If
                         Next ilSegColuna
                     Next ilPriColuna
@@ -316,6 +320,7 @@ Partial Friend Class frmConsultaBancoDados
                         ReDim Preserve glfMarcacao(glfConsulta.NumeroConsultas, CInt(rsSegRecordSet("Total").Value))
                     End If
                     rsSegRecordSet.Close()
+                    rsSegRecordSet = Nothing
                 End If
 
                 For ilPriColuna = 1 To glfConsulta.NumeroConsultas
@@ -353,9 +358,10 @@ Partial Friend Class frmConsultaBancoDados
                         rsSegRecordSet.MoveNext()
                     Loop
                     rsSegRecordSet.Close()
+                    rsSegRecordSet = Nothing
                 Next ilPriColuna
 
-                ' These flags and the delete button are set only when saved properties were found.
+                ' PropriedadeCarregada and the delete button are set only when saved properties were found.
                 glfEstadoPropriedade.CarregandoPropriedade = False
                 glfEstadoPropriedade.PropriedadeCarregada = True
                 sbbButtonBar.ButtonEnabled("Exclui as propriedades da consulta") = True
@@ -364,6 +370,7 @@ Partial Friend Class frmConsultaBancoDados
 
             End If
             rsRecordSet.Close()
+            rsRecordSet = Nothing
             zzzCarregaPropriedades = True
 
         Catch ex As Exception
@@ -374,6 +381,10 @@ Partial Friend Class frmConsultaBancoDados
             End If
             Return False
 
+        Finally
+            glfEstadoPropriedade.CarregandoPropriedade = False
+            If rsSegRecordSet IsNot Nothing Then rsSegRecordSet.Close()
+            If rsRecordSet IsNot Nothing Then rsRecordSet.Close()
         End Try
 
     End Function
