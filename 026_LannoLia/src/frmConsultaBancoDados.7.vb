@@ -107,7 +107,7 @@ TrataErro:
             For intColuna = 1 To trgConsulta.Columns
                 strTexto = trgConsulta.ColumnText(intColuna)
                 If InStr(strTexto, ";", CompareMethod.Binary) > 0 Then
-                    strTexto = """" & strTexto & """"
+                    strTexto = """" & Replace(strTexto, """", """""") & """"
                 End If
                 strLinha = strLinha & strTexto & ";"
             Next
@@ -117,6 +117,9 @@ TrataErro:
         zzzExportaParaCSV = True
         Exit Function
 TrataErro:
+        If intArquivo <> 0 Then
+            VBLibrary.VB6FileMethods.FileClose6(intArquivo)
+        End If
         If modTALMERIA.supTrataErro(Err, "") Then
             Stop
         End If
@@ -144,6 +147,7 @@ TrataErro:
         modGenericas.supMouseHourglass()
         Me.Refresh()
         For lngLinha = 1 To trgConsulta.Rows
+            trgConsulta.ReferenceRow = lngLinha
             strLinha = ""
             For intColuna = 1 To trgConsulta.Columns
                 strLinha = strLinha & trgConsulta.ColumnText(intColuna) & " "
