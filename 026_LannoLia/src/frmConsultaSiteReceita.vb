@@ -298,7 +298,7 @@ Friend Class frmConsultaSiteReceita
                 ilgPosicao = InStr(ilgPosicao, strHTML, "<b>", vbTextCompare) + 3
 
                 'Procura próximo </b> para Calcular Onde Termina o Nome
-                ilgFinal = InStr(ilgPosicao, strHTML, "</b>", vbTextCompare) - 1
+                ilgFinal = InStr(ilgPosicao, strHTML, "</b>", vbTextCompare)
 
                 'Calcula o Nome
                 glfNome = Trim(Mid(strHTML, ilgPosicao, ilgFinal - ilgPosicao))
