@@ -357,6 +357,7 @@ Partial Public Class frmConsultaTabela
 
             'Zera o campo atual para montar o próximo.
             lfAtual = ""
+            lfAchouAbreColchetes = False
           End If
         End If
       Next lfI
@@ -414,7 +415,7 @@ Partial Public Class frmConsultaTabela
             lfAchouAbreColchetes = True
           End If
 
-          If lfCharAux = "]" Or (lfCharAux = " " And Not lfAchouAbreColchetes) Then
+          If lfCharAux = "]" Or (lfCharAux = " " And Trim(lfCampoAux) <> "" And Not lfAchouAbreColchetes) Then
 
             lfCampoAux = Trim(lfCampoAux)
 
@@ -433,6 +434,7 @@ Partial Public Class frmConsultaTabela
             parColunas.Fields(COL_TITULO).AsString = Trim(lfCampoAux)
 
             lfCampoAux = ""
+            lfAchouAbreColchetes = False
           End If
         Next lfI
       End With
@@ -529,7 +531,7 @@ Partial Public Class frmConsultaTabela
 
         ' Unlike the titles, the last character also ends a field, so a final name needs no
         ' trailing space.
-        If lfCharAux = "]" Or (lfCharAux = " " And Not lfAchouAbreColchetes) Or Len6(parRetorno) = lfI Then
+        If lfCharAux = "]" Or (lfCharAux = " " And Trim(lfCampoAux) <> "" And Not lfAchouAbreColchetes) Or Len6(parRetorno) = lfI Then
 
           'Cria uma nova linha no Container.
           parColunas.Insert()
@@ -542,6 +544,7 @@ Partial Public Class frmConsultaTabela
           glfQuantidadeRetorno += 1
 
           lfCampoAux = ""
+          lfAchouAbreColchetes = False
         End If
       Next lfI
 
