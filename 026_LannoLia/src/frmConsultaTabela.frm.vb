@@ -662,6 +662,7 @@ Reabilita:
 
                 If InStr(snfRegistros(glfCampoPesquisa).Value, parTexto, vbTextCompare) <> 1 Then
                     snfRegistros.FindFirst(glfCampoPesquisa & " LIKE """ & If(chkPesquisa.Value = VBRUN.CheckBoxConstants.vbChecked, "*", "") & UCase(supDuplicaAspas(parTexto)) & "*""")
+                    If snfRegistros.NoMatch Then snfRegistros.MoveFirst()
                 End If
 
                 ' AbsolutePosition counts from 0 and grid rows count from 1.
@@ -684,7 +685,7 @@ Reabilita:
                         Exit Function
                     End If
                     If InStr(1, UCase(trgLista.ColumnText(glfColunaPesquisa)), UCase(parTexto), vbTextCompare) Then
-                        trgLista.RowIndex = Registro
+                        If Registro <> 0 Then trgLista.RowIndex = Registro
                         zzzPesquisaGrid = False
                         Exit Function
                     Else
