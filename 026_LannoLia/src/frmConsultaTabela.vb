@@ -438,7 +438,7 @@ ErrorHandler:
                             trgLista.ColumnIndex = lbfCol
                             trgLista.Refresh(0)
                         ElseIf glfTipoConsulta = enuTipoConsulta.eContainer Then
-                            glfContainer.OrderBy(trgLista.ColumnField(lbfCol))
+                            glfContainer.OrderBy(trgLista.ColumnField(lbfCol) & IIf(Index = 1, " DESC", ""))
                             trgLista.RowIndex = 1
                             trgLista.ColumnIndex = lbfCol
                             trgLista.Refresh(0)
