@@ -243,7 +243,9 @@ Friend Class frmDetalhesExcecao
                 tmpDescricaoErro = Replace(tmpDescricaoErro, "Descrição do Erro: " & vbCrLf, "")
                 tmpDescricaoErro = Replace(tmpDescricaoErro, "Comando SQL: " & vbCrLf, "  Comando SQL: ")
                 tmpDescricaoErro = Replace(tmpDescricaoErro, "String de Conexão:", "  String de Conexão:")
-                tmpDescricaoErro = Strings.Left(tmpDescricaoErro, InStr(tmpDescricaoErro, "Nome do Sistema:") - 1)
+                If InStr(tmpDescricaoErro, "Nome do Sistema:") > 0 Then
+                    tmpDescricaoErro = Strings.Left(tmpDescricaoErro, InStr(tmpDescricaoErro, "Nome do Sistema:") - 1)
+                End If
             End If
 
             'log 2017.02 MANTIS 1447
