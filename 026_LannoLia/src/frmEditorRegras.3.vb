@@ -421,6 +421,8 @@ continueBloco:
 
 Err_Tratamento:
         If supTrataErro(Err, "") Then Stop
+        On Error Resume Next
+        If Not objRecordset Is Nothing Then objRecordset.Close()
         Return False
 
     End Function
