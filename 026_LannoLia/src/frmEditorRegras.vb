@@ -477,6 +477,7 @@ Partial Friend Class frmEditorRegras
 
 			If Not zzzGrava(tvwRegras.SelectedItem) Then
 				supSMsgBox("Não foi possível realizar a gravação.", vbOKOnly + vbExclamation)
+				Exit Sub
 			End If
 
 			' The saved rule's icon and text are refreshed from the form's values only after
