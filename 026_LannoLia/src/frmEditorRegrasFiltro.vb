@@ -173,6 +173,7 @@ Friend Class frmEditorRegrasFiltro
                     glfCondicoes(intCont - 1).Campo = glfCondicoes(intCont).Campo
                     glfCondicoes(intCont - 1).Operador = glfCondicoes(intCont).Operador
                     glfCondicoes(intCont - 1).Valor = glfCondicoes(intCont).Valor
+                    glfCondicoes(intCont - 1).Descricao = glfCondicoes(intCont).Descricao
                 Next
 
             End If
@@ -270,7 +271,11 @@ Friend Class frmEditorRegrasFiltro
                 ' Indexes 1 to Count mirror the Filtros items in order.
                 ReDim glfCondicoes(glfFiltros.Count)
                 For lngCont As Short = 1 To glfFiltros.Count
-                    glfCondicoes(lngCont) = glfFiltros(lngCont)
+                    glfCondicoes(lngCont) = New clsCondicao()
+                    glfCondicoes(lngCont).Campo = glfFiltros(lngCont).Campo
+                    glfCondicoes(lngCont).Operador = glfFiltros(lngCont).Operador
+                    glfCondicoes(lngCont).Valor = glfFiltros(lngCont).Valor
+                    glfCondicoes(lngCont).Descricao = glfFiltros(lngCont).Descricao
                 Next lngCont
             Else
                 ReDim glfCondicoes(1)
