@@ -274,8 +274,8 @@ Friend Class frmEditorRegrasTeste
 
             strScript = funMontaScript(objRs.FieldByName("dsVbs").AsString)
 
-            ' Errors from Reset, AddObject or AddCode are caught here. Number 1024 or 1025 marks
-            ' the rule as aborted; any other number goes unchecked and Executa still runs.
+            ' Errors from Reset, AddObject or AddCode are caught here. Any error number marks
+            ' the rule as aborted, and Executa is not run.
             On Error Resume Next
 
             With objScript.Objeto
@@ -289,7 +289,7 @@ Friend Class frmEditorRegrasTeste
 
                 .AddCode(strScript)
 
-                If Err.Number = 1024 Or Err.Number = 1025 Then
+                If Err.Number <> 0 Then
 
                     Call zzzRegistra(strRegra, "Execução abortada", IMG_ABORTOU)
 
