@@ -15,6 +15,8 @@ Partial Public Class clrFormatacaoDocumento
             Select Case glbtpFormatador
                 Case 1
                     mlHabilitaBotoes = zzzAtivaDocumentoWord()
+                Case 2
+                    mlHabilitaBotoes = True
                 Case 3
                     mlHabilitaBotoes = supDocumentoValidoOpenOffice(glfDocumentoOpenOffice)
             End Select
@@ -327,7 +329,7 @@ Partial Public Class clrFormatacaoDocumento
                 End If
 
                 If Not xxxAltera_FD_FormataDocumento(vlCodDocumento, vlDia, vlMes, vlTpFormatador) Then
-                    Call cmdVolta_Click()
+                    Call zzzAlternaApresentacaoFormulario(False)
                     Exit Sub
                 End If
 
@@ -517,6 +519,7 @@ Partial Public Class clrFormatacaoDocumento
         Dim vlMesFormata As Short
         Dim vlLinha As String
         Dim vlSequencia As Short
+        Dim vlEmTransacao As Boolean
 
         Dim vlRs As VBLibrary.DAORecordset
 
@@ -546,6 +549,7 @@ Partial Public Class clrFormatacaoDocumento
             ' The three deletions and the log entry form one unit, and any failure rolls all of
             ' them back.
             Call supBeginTrans()
+            vlEmTransacao = True
 
             'Exclusão do Arquivo Físico (associado ao Banco de Dados).
             '
@@ -587,6 +591,7 @@ Partial Public Class clrFormatacaoDocumento
             ' The physical files are deleted only after the commit, so a rollback never loses
             ' them. If a file deletion fails after this point, the database rows are already gone.
             Call supCommitTrans()
+            vlEmTransacao = False
 
             ' Both extensions are tried whatever the template's editor is, and a missing file is
             ' simply skipped.
@@ -603,6 +608,11 @@ Partial Public Class clrFormatacaoDocumento
 
 
         Catch expException As System.Exception
+
+            If vlEmTransacao Then
+                vlEmTransacao = False
+                Call supRollback()
+            End If
 
             If supTrataErro(Err, "") Then
                 Stop
