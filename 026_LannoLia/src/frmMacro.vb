@@ -298,6 +298,7 @@ Friend Class frmMacro
                     If lcoMacro.Fields("Tipo").AsInteger = enuMacroAcao.MacroAcaoMouse Then
                         supSMsgBox("Após clicar OK, selecione o formulário desejado, posicione o cursor do mouse no alvo e pressione a tecla F12 para capturar a coordenada.", vbInformation)
                         glfMacro.CapturaMouse()
+                        strTemp = lcoMacro.Fields(strOpcao(shtRow)).AsString
                     Else
                         ' With RetornaPadraoCancelado set, cancelling returns the current value,
                         ' so the field is unchanged. TamanhoMaximo 1000 matches the 1000-character
@@ -315,6 +316,7 @@ Friend Class frmMacro
             End Select
 
             ' Writing column 2 directly keeps the cell in step without a refetch.
+            If lcoMacro.Fields(strOpcao(trgOpcoes.RowIndex)).AsString <> strTemp Then zzzMacroAlterada(True)
             lcoMacro.Fields(strOpcao(trgOpcoes.RowIndex)).AsString = strTemp
             trgOpcoes.ColumnText(2) = strTemp
         Catch ex As Exception
@@ -564,7 +566,7 @@ Friend Class frmMacro
     Private Sub tvwMacro_Click() Handles tvwMacro.Click
         Try
             If tvwMacro.SelectedItem IsNot Nothing Then
-                zzzSelecionaMacro(CShort(tvwMacro.SelectedItem.Index))
+                zzzSelecionaMacro(CShort(Mid(tvwMacro.SelectedItem.Key, 2)))
             End If
             zzzLimpaAjuda()
         Catch ex As Exception
@@ -574,7 +576,7 @@ Friend Class frmMacro
 
     Private Sub tvwMacro_NodeClick(ByVal Node As VB6Node) Handles tvwMacro.NodeClick
         Try
-            zzzSelecionaMacro(CShort(Node.Index))
+            zzzSelecionaMacro(CShort(Mid(Node.Key, 2)))
             zzzLimpaAjuda()
         Catch ex As Exception
             If supTrataErro(Err, "") Then Stop
