@@ -206,7 +206,7 @@ trata_erro:
 
             ReDim glfListaForm(0)
 
-            glfModoDebug = False
+            If glfTipoExecucao <> enuTipoExecucao.Execucao Then glfModoDebug = False
         Catch ex As Exception
             If supTrataErro(Err) Then Stop
 
