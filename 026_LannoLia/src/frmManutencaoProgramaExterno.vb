@@ -239,6 +239,8 @@ label:
 
                 ' Every row of this executable is removed first, so the inserts below can renumber
                 ' from 1 without clashing with old codes.
+                supBeginTrans()
+
                 If Not supExecutaSQL("DELETE FROM ProgramaExterno" & " WHERE nmExecutavel = '" & zzzExecutavel() & "'", 512, Nothing) Then
                     supRollback()
                     Exit Sub
@@ -250,14 +252,18 @@ label:
                 For intCont = 2 To .Nodes.Count
                     lclNode = .Nodes.Item(intCont)
                     If Not supExecutaSQL("INSERT INTO ProgramaExterno (cdProgramaExterno, dsProgramaExterno, dsLinhaComando, nmExecutavel)" & " VALUES (" & intCont - 1 & ", '" & supDuplicaApostrofo(Trim(Mid(lclNode.Text, InStr(lclNode.Text, "-") + 1))) & "', '" & supDuplicaApostrofo(lclNode.Tag) & "', '" & zzzExecutavel() & "')", 512, Nothing) Then
+                        supRollback()
                         Exit Sub
                     End If
                 Next
+
+                supCommitTrans()
             End With
             sbbButtonBar.Buttons.Item("Grava").Enabled = False
 
             VB6Methods.Unload6(Me)
         Catch ex As Exception
+            If glbInTransacao Then Call supRollback()
             If supTrataErro(Err, "") Then
                 Stop
             End If
@@ -272,6 +278,7 @@ label:
             mskNome.Text = mskNome.Tag
             mskLinhaComando.Text = mskLinhaComando.Tag
             chkParametrosSistema.Value = Val(chkParametrosSistema.Tag)
+            chkDescriptografado.Value = Val(chkDescriptografado.Tag)
             sbbButtonBar.Buttons.Item("Grava").Enabled = False
 
             Call supVoltaCampo(mskNome)

@@ -132,7 +132,8 @@ Friend Class frmProgramasExternos
                 .mskLinhaComando.Text = strLinhaComando
                 .chkParametrosSistema.Tag = If(blnParametrosSistema, VBLibrary.VBRUN.CheckBoxConstants.vbChecked, VBLibrary.VBRUN.CheckBoxConstants.vbUnchecked)
                 .chkParametrosSistema.Value = CInt(Val(.chkParametrosSistema.Tag))
-                .chkDescriptografado.Value = If(blnDescriptografado, VBLibrary.VBRUN.CheckBoxConstants.vbChecked, VBLibrary.VBRUN.CheckBoxConstants.vbUnchecked)
+                .chkDescriptografado.Tag = If(blnDescriptografado, VBLibrary.VBRUN.CheckBoxConstants.vbChecked, VBLibrary.VBRUN.CheckBoxConstants.vbUnchecked)
+                .chkDescriptografado.Value = CInt(Val(.chkDescriptografado.Tag))
                 .MostraJanela(tvwProgramas)
             End With
 
