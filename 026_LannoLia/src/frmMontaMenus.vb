@@ -134,7 +134,7 @@ Partial Public Class frmMontaMenus
                                         ' 0, 5 gives 2 and 10 gives 4. Only the order matters.
                                         Dim nivel As Integer = (VB6Methods.Len6(.Text) - VB6Methods.Len6(LTrim(.Text)) - 1) \ 2
 
-                                        For m As Integer = .Row + 1 To CShort(.Rows)
+                                        For m As Integer = .Row + 1 To CShort(.Rows) - 1
 
                                             .Row = m
 
