@@ -292,13 +292,6 @@ Friend Class frmPersonalizacaoBarraBotoes
 
             If Not zzzVerificaConsistencias() Then Exit Sub
 
-            If supTemMDI() Then
-                objThisButtonBar = glbMDI.Controls6("sbbButtonBar")
-                For intButtonBar = objThisButtonBar.Buttons.Count To 1 Step -1
-                    objThisButtonBar.Buttons.Remove(intButtonBar)
-                Next
-            End If
-
             ' The DELETE and all the INSERTs run in one transaction. Any failed statement rolls
             ' back the whole saved layout.
             Call supBeginTrans()
@@ -340,17 +333,29 @@ Friend Class frmPersonalizacaoBarraBotoes
                         Exit Sub
                     End If
 
-                    If Not objThisButtonBar Is Nothing Then objThisButtonBar.Buttons.Add(objItem.Text, , , , , zzzImageList().ListImages(objItem.SmallIcon).Picture, objItem.Key)
-
-                Else
-                    ' A separator row marks the last button added to the live bar.
-                    ' zzzVerificaConsistencias has already rejected a leading separator, so at
-                    ' least one button exists here.
-                    If Not objThisButtonBar Is Nothing Then objThisButtonBar.Buttons(objThisButtonBar.Buttons.Count).SeparatorAfter = objItem.Tag <> ""
                 End If
             Next
 
             Call supCommitTrans()
+
+            ' The live toolbar is rebuilt only once the layout is stored.
+            If supTemMDI() Then
+                objThisButtonBar = glbMDI.Controls6("sbbButtonBar")
+                For intButtonBar = objThisButtonBar.Buttons.Count To 1 Step -1
+                    objThisButtonBar.Buttons.Remove(intButtonBar)
+                Next
+
+                For Each objItem In lvwBotoes.ListItems
+                    If Not objItem.Tag = TAG_SEPARADOR Then
+                        objThisButtonBar.Buttons.Add(objItem.Text, , , , , zzzImageList().ListImages(objItem.SmallIcon).Picture, objItem.Key)
+                    Else
+                        ' A separator row marks the last button added to the live bar.
+                        ' zzzVerificaConsistencias has already rejected a leading separator, so at
+                        ' least one button exists here.
+                        objThisButtonBar.Buttons(objThisButtonBar.Buttons.Count).SeparatorAfter = objItem.Tag <> ""
+                    End If
+                Next
+            End If
 
             sbbButtonBar.Buttons("Grava").Enabled = False
             sbbButtonBar.Buttons("Restaura").Enabled = True
@@ -594,7 +599,7 @@ TrataErro:
             ' with the items of the menu handle.
             Call zzzMontaMenus(GetMenu(glbMDI.hWnd), intIndiPrincipio)
 
-            If Not supConsultaSQL("SELECT * FROM PersonalizacaoBarraBotoes" & " WHERE cdUsuario = " & glbCdUsuario & " AND nmModulo = '" & supDuplicaApostrofo(glbObjetoApp.EXEName) & "'", 512, Nothing, rsTemp) Then Exit Sub
+            If Not supConsultaSQL("SELECT * FROM PersonalizacaoBarraBotoes" & " WHERE cdUsuario = " & glbCdUsuario & " AND nmModulo = '" & supDuplicaApostrofo(glbObjetoApp.EXEName) & "'" & " ORDER BY cdBotao", 512, Nothing, rsTemp) Then Exit Sub
 
             ' If the user has no saved rows, the default set is shown. Grava is enabled so the
             ' defaults can be stored, and Restaura is disabled because there is nothing to
