@@ -170,7 +170,7 @@ Friend Class frmProgramasExternos
                 .mskLinhaComando.Locked = True
                 .chkParametrosSistema.Value = If(blnParametrosSistema, VBLibrary.VBRUN.CheckBoxConstants.vbChecked, VBLibrary.VBRUN.CheckBoxConstants.vbUnchecked)
                 .chkParametrosSistema.Enabled = False
-                .chkDescriptografado.Value = CInt(blnDescriptografado)
+                .chkDescriptografado.Value = If(blnDescriptografado, VBLibrary.VBRUN.CheckBoxConstants.vbChecked, VBLibrary.VBRUN.CheckBoxConstants.vbUnchecked)
                 .MostraJanela(tvwProgramas)
             End With
 
@@ -316,26 +316,6 @@ Friend Class frmProgramasExternos
                 shtDestino = glfNodeDragDrop.Index - 1
                 shtOrigem = tvwProgramas.DropHighlight.Index - 1
 
-                ' The temporary node keeps the target's text, tag and image while the two nodes
-                ' exchange them. Its key "AUX" must not already be in use.
-                nodAux = tvwProgramas.Nodes.Add(Nothing, 2, "AUX", tvwProgramas.DropHighlight.Text, tvwProgramas.DropHighlight.Image, 0)
-                nodAux.Tag = tvwProgramas.DropHighlight.Tag
-                ' Each node keeps its own number prefix ("N -") and takes the other's name. Keys
-                ' are not swapped, so key "P" & N still matches position N.
-                strText2 = Strings.Left(nodAux.Text, InStr(nodAux.Text, "-")) & Mid$(glfNodeDragDrop.Text, InStr(glfNodeDragDrop.Text, "-") + 1)
-                strText1 = Strings.Left(glfNodeDragDrop.Text, InStr(glfNodeDragDrop.Text, "-")) & Mid$(nodAux.Text, InStr(nodAux.Text, "-") + 1)
-
-                tvwProgramas.DropHighlight.Text = strText2
-                glfNodeDragDrop.Text = strText1
-
-                tvwProgramas.DropHighlight.Tag = glfNodeDragDrop.Tag
-                glfNodeDragDrop.Tag = nodAux.Tag
-
-                tvwProgramas.DropHighlight.Image = glfNodeDragDrop.Image
-                glfNodeDragDrop.Image = nodAux.Image
-
-                tvwProgramas.Nodes.Remove(nodAux.Index)
-
                 modSUSQL.supBeginTrans()
                 ' The parked code is one past the current maximum, so it cannot clash with an
                 ' existing row. All three updates share one transaction, so either all of the swap
@@ -366,6 +346,26 @@ Friend Class frmProgramasExternos
                 End If
 
                 modSUSQL.supCommitTrans()
+
+                ' The temporary node keeps the target's text, tag and image while the two nodes
+                ' exchange them. Its key "AUX" must not already be in use.
+                nodAux = tvwProgramas.Nodes.Add(Nothing, 2, "AUX", tvwProgramas.DropHighlight.Text, tvwProgramas.DropHighlight.Image, 0)
+                nodAux.Tag = tvwProgramas.DropHighlight.Tag
+                ' Each node keeps its own number prefix ("N -") and takes the other's name. Keys
+                ' are not swapped, so key "P" & N still matches position N.
+                strText2 = Strings.Left(nodAux.Text, InStr(nodAux.Text, "-")) & Mid$(glfNodeDragDrop.Text, InStr(glfNodeDragDrop.Text, "-") + 1)
+                strText1 = Strings.Left(glfNodeDragDrop.Text, InStr(glfNodeDragDrop.Text, "-")) & Mid$(nodAux.Text, InStr(nodAux.Text, "-") + 1)
+
+                tvwProgramas.DropHighlight.Text = strText2
+                glfNodeDragDrop.Text = strText1
+
+                tvwProgramas.DropHighlight.Tag = glfNodeDragDrop.Tag
+                glfNodeDragDrop.Tag = nodAux.Tag
+
+                tvwProgramas.DropHighlight.Image = glfNodeDragDrop.Image
+                glfNodeDragDrop.Image = nodAux.Image
+
+                tvwProgramas.Nodes.Remove(nodAux.Index)
 
                 nodAux = Nothing
                 tvwProgramas.SelectedItem = tvwProgramas.DropHighlight
@@ -587,6 +587,7 @@ Friend Class frmProgramasExternos
         If System.IO.File.Exists(parLinhaComando) Then
             Dim IconeWindows As System.Drawing.Icon = System.Drawing.Icon.ExtractAssociatedIcon(parLinhaComando)
             imlTreeView.ListImages.Add(imlTreeView.ListImages.Count + 1, parLinhaComando, IconeWindows.ToBitmap())
+            IconeWindows.Dispose()
             zzzImagem = parLinhaComando
         Else
             zzzImagem = "Aplicativo"
