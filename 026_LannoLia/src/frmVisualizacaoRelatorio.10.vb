@@ -340,6 +340,7 @@ Final:
 
         Call zzzLimpaSelecao(False)
 
+        sbbButtonBar.ButtonEnabled("Diminui zoom") = True
         sbbButtonBar.ButtonEnabled("Largura da página") = True
         sbbButtonBar.ButtonEnabled("Localiza próxima") = True
         sbbButtonBar.ButtonEnabled("Localiza") = True
@@ -493,6 +494,7 @@ Final:
             If dlgPesquisa.FileName = glfNomeArquivo Then
                 ' Não pode exportar o arquivo sobre ele mesmo
                 supSMsgBox("Não é possível realizar a exportação sobre o arquivo original.", vbExclamation)
+                Call zzzMostraOcultaBotoesBarraBotoes(True)
             Else
                 ' The last three characters are replaced, so the label always ends in "HTM"
                 ' whatever case was typed.
@@ -573,6 +575,7 @@ Final:
             If dlgPesquisa.FileName = glfNomeArquivo Then
                 ' Não pode exportar o arquivo sobre ele mesmo
                 supSMsgBox("Não é possível realizar a exportação sobre o arquivo original.", vbExclamation)
+                Call zzzMostraOcultaBotoesBarraBotoes(True)
             Else
                 ' Faz a exportação
                 Call zzzLimpaSelecao(True)

@@ -61,6 +61,7 @@ Partial Friend Class frmVisualizacaoRelatorio
 			zzzMostraOcultaBotoesBarraBotoes(True)
 		ElseIf dlgPesquisa.FileName = glfNomeArquivo Then
 			modTALMERIA.supSMsgBox("Não é possível realizar a exportação sobre o arquivo original.", 48)
+			zzzMostraOcultaBotoesBarraBotoes(True)
 		Else
 			zzzLimpaSelecao(True)
 			' The last three characters of whatever name the user typed become "PDF". For example,
@@ -121,6 +122,7 @@ Partial Friend Class frmVisualizacaoRelatorio
 			zzzMostraOcultaBotoesBarraBotoes(True)
 		ElseIf dlgPesquisa.FileName = glfNomeArquivo Then
 			modTALMERIA.supSMsgBox("Não é possível realizar a exportação sobre o arquivo original.", 48)
+			zzzMostraOcultaBotoesBarraBotoes(True)
 		Else
 			zzzLimpaSelecao(True)
 			lblNomeArquivo.Caption = Strings.Left(dlgPesquisa.FileName, VB6Methods.Len6(dlgPesquisa.FileName) - 3) & "TXT"
@@ -181,6 +183,7 @@ Partial Friend Class frmVisualizacaoRelatorio
 				zzzMostraOcultaBotoesBarraBotoes(True)
 			ElseIf dlgPesquisa.FileName = glfNomeArquivo Then
 				modTALMERIA.supSMsgBox("Não é possível realizar a exportação sobre o arquivo original.", 48)
+				zzzMostraOcultaBotoesBarraBotoes(True)
 			Else
 				' Only Word export offers a page range. That is why the panel is taller and the
 				' buttons sit lower than in the PDF and text layouts.
