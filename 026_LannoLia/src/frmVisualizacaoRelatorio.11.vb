@@ -4,13 +4,15 @@ Partial Friend Class frmVisualizacaoRelatorio
     Private Function zzzBuscaImagemNoArquivo(ByVal parArquivo As Integer, ByVal parLinha As String,
                                              ByVal parID As String, ByVal parPagina As Short) As String
 
+        Dim locΊArquivoBin As Integer
+        Dim locΊCanalBytes As Integer
+
         Try
 
             ' Returns the path of a temporary file holding the decoded image bytes, "" when no
             ' bytes were written, or Nothing if an error is caught. A positive parArquivo is an
             ' already open channel positioned inside an image block; otherwise the report file is
             ' opened and scanned from the start of page parPagina.
-            Dim locΊArquivoBin As Integer
             Dim locΊID_Inicial As String = ""
             Dim locΊLinhaTexto As String = ""
             Dim locΊBytes As String = ""
@@ -51,7 +53,7 @@ Partial Friend Class frmVisualizacaoRelatorio
                 locΊAbriuImagem = False
             End If
 
-            Dim locΊCanalBytes As Integer = VBLibrary.VB6FileMethods.FreeFile6(0)
+            locΊCanalBytes = VBLibrary.VB6FileMethods.FreeFile6(0)
             Dim locΊArquivoOK As Boolean = False
 
             locΊArquivoTemp = supGetTempFileName(supGetTempPath(), "", 0)
@@ -135,6 +137,8 @@ zzzContinuaBusca:
 
         Catch ex As Exception
 
+            If locΊCanalBytes > 0 Then VBLibrary.VB6FileMethods.FileClose6(locΊCanalBytes)
+            If locΊArquivoBin > 0 And Not locΊArquivoBin = glfArquivo Then VBLibrary.VB6FileMethods.FileClose6(locΊArquivoBin)
             If supTrataErro(Err(), "") Then Stop
             Exit Function
 
@@ -220,6 +224,7 @@ zzzContinuaBusca:
                 locΊLinha = supDesembString(locΊLinha)
                 ' Lines with the <N> marker are dropped and never reach the output.
                 Do While InStr(locΊLinha, ChrW(14) & "<N>", vbBinaryCompare) > 0
+                    If VBLibrary.VB6FileMethods.EOF6(glfArquivo) Then GoTo zzzLeLinha
                     locΊLinha = VBLibrary.VB6FileMethods.FileLineInput6(glfArquivo)
                     locΊLinha = supDesembString(locΊLinha)
                 Loop
@@ -312,6 +317,11 @@ zzzLeLinha:
 
             Loop
 
+            ' A merged line still held when the file ends is written under the same options.
+            If Not locΊNovaLinha = "" And (chkExportarCabecalhoRodape.Value Or Not locΊEstaEmItalico) And (chkExportarLinhasBranco.Value Or Trim(locΊNovaLinha) <> "") Then
+                Call zzzExportaTextoSemFormatacao_ImprimeLinha(locΊNovaLinha, locΊAbriuImagem, locΊArquivoTexto)
+            End If
+
             VBLibrary.VB6FileMethods.FileClose6(locΊArquivoTexto)
             ' After a completed export the view returns to the first page with navigation
             ' disabled.
@@ -350,13 +360,14 @@ zzzLeLinha:
         ' A separate instance opens and prints the file, so this form's open report and state are
         ' untouched.
         Dim locΊFrmLocal As New frmVisualizacaoRelatorio
+        Dim locΊImpressoraPadrao As VBLibrary.VB6Printer
 
         Try
 
             Dim locΊBuscouImpressora As Boolean
             Dim locΊContador As Short
             Dim locΊExibeMensagem As Boolean
-            Dim locΊImpressoraPadrao, locΊPrinter As VBLibrary.VB6Printer
+            Dim locΊPrinter As VBLibrary.VB6Printer
 
             parImpressora = Trim(parImpressora)
             ' A blank printer name means the current printer.
@@ -435,6 +446,8 @@ zzzImpressoraDeFax:
 
 
         Catch ex As Exception
+
+            If locΊImpressoraPadrao IsNot Nothing Then Impressora.DefaultPrinter = locΊImpressoraPadrao
 
             If locΊFrmLocal IsNot Nothing Then
                 Call VBLibrary.VB6Methods.Unload6(locΊFrmLocal) : locΊFrmLocal = Nothing
