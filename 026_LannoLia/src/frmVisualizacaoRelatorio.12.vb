@@ -199,6 +199,7 @@ Partial Friend Class frmVisualizacaoRelatorio
             
         Catch ex As System.Exception
 
+            Me.MousePointer = VBRUN.MousePointerConstants.vbDefault
             If supTrataErro(Err(), "") Then
                 Stop
             End If
