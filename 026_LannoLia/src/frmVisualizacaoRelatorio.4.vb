@@ -306,9 +306,9 @@ Partial Friend Class frmVisualizacaoRelatorio
                     lblNomeImpressora.Caption = lblNomeImpressora.Caption & ".HTM"
 
                     glbNomeArquivoDisco = glfNomeArquivo
-                    ' Every converter reports failure by returning a non-empty string. An empty
-                    ' string counts as a clean run.
-                    Dim strErro As String = supConverteFormatoRELparaHTML(glfPanoFundo.Caminho, ScaleY(glfPanoFundo.CoordenadaX, VBRUN.ScaleModeConstants.vbMillimeters, VBRUN.ScaleModeConstants.vbPixels), ScaleX(glfPanoFundo.CoordenadaX, VBRUN.ScaleModeConstants.vbMillimeters, VBRUN.ScaleModeConstants.vbPixels), ScaleY(glfPanoFundo.Altura + glfPanoFundo.CoordenadaY, VBRUN.ScaleModeConstants.vbMillimeters, VBRUN.ScaleModeConstants.vbPixels), ScaleX(glfPanoFundo.Comprimento + glfPanoFundo.CoordenadaX, VBRUN.ScaleModeConstants.vbMillimeters, VBRUN.ScaleModeConstants.vbPixels), lblNomeImpressora.Caption)
+                    ' Every converter returns the file it wrote, and an empty string when it failed
+                    ' or was cancelled; blnErroExportacao holds the success.
+                    Dim strErro As String = supConverteFormatoRELparaHTML(glfPanoFundo.Caminho, ScaleY(glfPanoFundo.CoordenadaY, VBRUN.ScaleModeConstants.vbMillimeters, VBRUN.ScaleModeConstants.vbPixels), ScaleX(glfPanoFundo.CoordenadaX, VBRUN.ScaleModeConstants.vbMillimeters, VBRUN.ScaleModeConstants.vbPixels), ScaleY(glfPanoFundo.Altura + glfPanoFundo.CoordenadaY, VBRUN.ScaleModeConstants.vbMillimeters, VBRUN.ScaleModeConstants.vbPixels), ScaleX(glfPanoFundo.Comprimento + glfPanoFundo.CoordenadaX, VBRUN.ScaleModeConstants.vbMillimeters, VBRUN.ScaleModeConstants.vbPixels), lblNomeImpressora.Caption)
                     If strErro <> "" Then
                         blnErroExportacao = True
                     End If
@@ -553,6 +553,16 @@ Partial Friend Class frmVisualizacaoRelatorio
             zzzDisponibilizaCampos(True, 0)
 
             glfCancelaESC = False
+
+            panImprimindo.Visible = False
+
+            If Not Me.Visible Then
+                If Me.MDIChild Then
+                    Show(0, Nothing)
+                Else
+                    Show(If(Modal, 0, 1), Nothing)
+                End If
+            End If
 
         End Try
 
