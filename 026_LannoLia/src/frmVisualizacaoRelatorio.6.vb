@@ -558,6 +558,7 @@ L26:
 							zzzConta = zzzConta - 1
 						End If
 					Next zzzContador1
+					zzzConta = zzzConta - 1
 				End While
 
 				'Meio caminho
