@@ -42,7 +42,11 @@ Friend Partial Class frmVisualizacaoRelatorio
                 fraRodape.Left = 0
                 fraStatus.Left = 0
                 fraStatus.Top = -100
-                fraStatus.Height += 20
+                Static statusAjustado As Boolean
+                If Not statusAjustado Then
+                    fraStatus.Height += 20
+                    statusAjustado = True
+                End If
                 lblStatus.Top = 130
                 fraRodape.Top = picPai.Height - fraRodape.Height
                 fraRodape.Width = picPai.Width
