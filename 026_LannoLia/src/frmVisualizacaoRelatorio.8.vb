@@ -75,7 +75,7 @@ Partial Friend Class frmVisualizacaoRelatorio
 		fraCantoInfDir.Left = picFilho1.Width - fraCantoInfDir.Width
 		fraCantoInfDir.Top = picFilho1.Height - fraCantoInfDir.Height
 		picVertical.Left = picFilho1.Width - picVertical.Width
-		If picFilho1.ScaleHeight - fraCantoInfDir.Height + 0.05 < 0 Then
+		If picFilho1.ScaleHeight - fraCantoInfDir.Height + 0.02 < 0 Then
 			picVertical.Height = 0
 		Else
 			picVertical.Height = picFilho1.ScaleHeight - fraCantoInfDir.Height + 0.02
@@ -166,7 +166,7 @@ Partial Friend Class frmVisualizacaoRelatorio
 		picCantoInfEsquerdo.ForeColor = System.Drawing.SystemColors.Window
 		picCantoInfEsquerdo.Line(GraphicsOptions.None, picVertical.Width - 0.15, fraStatus.Height / 567 - 0.1, picVertical.Width + 1, fraStatus.Height / 567 - 0.1, Nothing)
 		picCantoInfEsquerdo.Line(GraphicsOptions.None, picVertical.Width - 0.15, fraStatus.Height / 567 - 0.1, picVertical.Width - 0.15, fraStatus.Height / 567 - 1, Nothing)
-		picCantoInfEsquerdo.Line(GraphicsOptions.None, 0, 0, 0, picCantoInfEsquerdo.Width, Nothing)
+		picCantoInfEsquerdo.Line(GraphicsOptions.None, 0, 0, 0, picCantoInfEsquerdo.ScaleHeight, Nothing)
 		picCantoInfEsquerdo.Line(GraphicsOptions.None, 0, picCantoInfEsquerdo.ScaleHeight - 0.02, picCantoInfEsquerdo.ScaleWidth, picCantoInfEsquerdo.ScaleHeight - 0.02, Nothing)
 		
 		picCantoInfDireito.Cls()
