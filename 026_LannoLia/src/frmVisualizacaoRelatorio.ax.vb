@@ -41,7 +41,7 @@ Partial Friend Class frmVisualizacaoRelatorio
 			' Only the name after the last backslash is offered, so the dialog opens in InitDir.
 			' For example, "C:\rel\X.LST" gives "X.LST", and then "X.PDF".
 			glfArquivoSalvar = Strings.Right(glfNomeArquivo, VB6Methods.Len6(glfNomeArquivo) - InStrRev(glfNomeArquivo, "\"))
-			glfArquivoSalvar = Replace(glfArquivoSalvar, Strings.Right(glfArquivoSalvar, 3), "PDF")
+			glfArquivoSalvar = Strings.Left(glfArquivoSalvar, VB6Methods.Len6(glfArquivoSalvar) - 3) & "PDF"
 		ElseIf UCase(Strings.Right(glfNomeArquivo, 4)) <> ".PDF" Then
 			glfArquivoSalvar = glfNomeArquivo & ".PDF"
 		End If
