@@ -50,7 +50,7 @@ Partial Public Class frmVisualizacaoRelatorioXLS
         Dim oMemberHolder = Nothing
 
         Dim oComponent = Nothing
-        Dim args(3)
+        Dim args(2)
 
         Dim strExtensao As String
         Dim shtPlanilha As Short
@@ -107,8 +107,12 @@ Partial Public Class frmVisualizacaoRelatorioXLS
         dlgSelectFile.ShowOpen()
 
         If Err.Number = 32755 Then
+            ChDrive(Strings.Left(strDir, 2))
+            ChDir(strDir)
             Exit Sub
         End If
+
+        On Error GoTo ErrorHandler
 
         strFile = dlgSelectFile.FileName
 
@@ -120,7 +124,9 @@ Partial Public Class frmVisualizacaoRelatorioXLS
 
             Dim oExcel = CreateObject6("Excel.Application", "")
 
+            On Error Resume Next
             Dim biFalse = oExcel.Workbooks.Open(FileName:=strFile, Password:="<SENHA_PLANILHA>", WriteResPassword:="<SENHA_ESCRITA>")
+            On Error GoTo ErrorHandler
 
             ' Nothing from Open is treated as a password mismatch.
             If biFalse Is Nothing Then
@@ -194,6 +200,7 @@ Partial Public Class frmVisualizacaoRelatorioXLS
 
         ' The first two characters of the saved path are its drive, e.g. "C:". The drive is
         ' restored before the directory.
+        On Error Resume Next
         ChDrive(Strings.Left(strDir, 2))
         ChDir(strDir)
 
