@@ -349,7 +349,7 @@ Friend Module modGenericas
         RetornoLinhaRodape = RetornoLinhaRodape & " - Emissão: " & Format6(mTermino, "DD/MM/YYYY \à\s H\hN\m\i\n")
 
         'Duração da impressão
-        RetornoLinhaRodape = RetornoLinhaRodape & " - Duração: " & DateDiff6("h", parInicio, mTermino) & "h" & Format6(mDuracao, "NN\mSS\s\e\g")
+        RetornoLinhaRodape = RetornoLinhaRodape & " - Duração: " & (DateDiff6("s", parInicio, mTermino) \ 3600) & "h" & Format6(mDuracao, "NN\mSS\s\e\g")
 
         'Inclui no rodapé o código do usuário que solicitou o relatório.
         RetornoLinhaRodape = RetornoLinhaRodape & " (" & glbCdUsuario & ")"
@@ -445,9 +445,12 @@ Friend Module modGenericas
 
         ' LOF6 is converted to Integer, so files over 2 GB do not fit; the whole file is read as
         ' one string.
-        Dim mTexto As String = FileInputString6(mNumeroArquivo, CType(LOF6(mNumeroArquivo), Integer))
-
-        FileClose6(mNumeroArquivo)
+        Dim mTexto As String
+        Try
+            mTexto = FileInputString6(mNumeroArquivo, CType(LOF6(mNumeroArquivo), Integer))
+        Finally
+            FileClose6(mNumeroArquivo)
+        End Try
 
         Return mTexto
     End Function
