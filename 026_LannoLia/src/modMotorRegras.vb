@@ -29,7 +29,7 @@ Module modMotorRegras
   Public Const TIPO_STRING = "STRING"
 
   Public Const LIMITE_POS_LONG = 2147483647
-  Public Const LIMITE_NEG_LONG = -214748368
+  Public Const LIMITE_NEG_LONG = -2147483648
 
 #End Region
 
