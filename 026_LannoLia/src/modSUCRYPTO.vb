@@ -207,7 +207,7 @@ Public Module modSUCRYPTO
 
         ElseIf Len(wrkSenhaBD) = 40 AndAlso Len(parSenha) = 40 Then
             ' Senha default
-            supValidaSenhaUsuario = (supTextoIguais(wrkSenhaBD, parSenha))
+            supValidaSenhaUsuario = (supCriptografaSenhaUsuarioForte(wrkUsuario, parSenha) = wrkSenhaBD)
 
         ElseIf Len(wrkSenhaBD) > 10 Then
             ' Nova criptografia baseada em SHA-1
@@ -535,7 +535,7 @@ Public Module modSUCRYPTO
             Exit Function
         End If
 
-        If VB6ArrayMethods.UBound6(parOrigem, 1) = 0 Then
+        If VB6ArrayMethods.UBound6(parOrigem, 1) < 0 Then
             supCriptografaXORArray = False
             Exit Function
         End If
@@ -563,7 +563,7 @@ Public Module modSUCRYPTO
             Exit Function
         End If
 
-        If VB6ArrayMethods.UBound6(parOrigem, 1) = 0 Then
+        If VB6ArrayMethods.UBound6(parOrigem, 1) < 0 Then
             supDescriptografaXORArray = False
             Exit Function
         End If
