@@ -267,6 +267,7 @@ Partial Public Module modSUEXCEL
                                 arrPrimeiroCabecalho(intIndLoop).insertTextContent(objCursor, objCampo, True)
                                 strLinhaRodape = Mid(strLinhaRodape, 16, Len6(strLinhaRodape))
                             ElseIf Left(UCase(strLinhaRodape), 15) = "<@PAGINAATUAL@>" Then
+                                objPrimeiroCabecalho.FirstPageNumber = glbnrPaginaInicial
                                 objCampo = glfCalc.CreateInstance("com.sun.star.text.TextField.PageNumber")
                                 arrPrimeiroCabecalho(intIndLoop).insertTextContent(objCursor, objCampo, True)
                                 strLinhaRodape = Mid(strLinhaRodape, 16, Len6(strLinhaRodape))
