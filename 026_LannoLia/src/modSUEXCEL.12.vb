@@ -162,6 +162,7 @@ Partial Public Module modSUEXCEL
             ' Any failure while reading ends here and the function returns False. This includes a
             ' null in a column read without a null check.
             If supTrataErro(Err, "") Then Stop
+            If objRec IsNot Nothing Then objRec.Close()
             Return False
         End Try
 
