@@ -93,7 +93,7 @@ Partial Public Module modSUEXCEL
                      "FROM Usuario " & _
                      "WHERE cdUsuario = " & glbCdUsuario
             If Not supConsultaSQL(glbSQL, 512, Nothing, vlSalva) Then
-                Exit Function
+                GoTo L0
             End If
             If vlSalva.EOF Then
                 ' 1 is Excel, 2 is LibreOffice Calc and 3 is the in-memory EPPlus workbook. A user
@@ -330,8 +330,9 @@ L1:
             End If
         Else
             ' Resume re-runs the failing statement when the handler asks to retry. The running
-            ' flag has already been cleared above.
+            ' flag is set again before resuming.
             If zzzTrataExecucaoInterrompida(Err, "supXLSInicializaRelatorio") Then
+                glfRelatorioExecutando = -1
                 Resume
             End If
             If vlCancelando Then
