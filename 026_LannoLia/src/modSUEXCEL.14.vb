@@ -61,6 +61,7 @@ Partial Public Module modSUEXCEL
                 ' The drawing is named "logo", so only one such picture is expected on each sheet.
                 vetPictureEPPlus = glfEPPlusPlanilhaAtual.Drawings.AddPicture("logo", vetImagemEPPlus)
                 vetPictureEPPlus.SetPosition(1, 1)
+                vetImagemEPPlus.Dispose()
 
         End Select
 
@@ -308,11 +309,11 @@ Trata_Erro:
         If glfExecucaoInterrompida Then Exit Sub
 
         If glfPlanilha = 2 Then
-            glfPlanilhaAtual.GetRows().InsertByIndex(parPosicao, 1)
+            glfPlanilhaAtual.GetRows().InsertByIndex(parPosicao - 1, 1)
         ElseIf glfPlanilha = 1 Then
             ' Selecting the whole row and inserting with xlDown pushes existing rows down.
             glfWorkSheet.Rows(parPosicao & ":" & parPosicao).Select()
-            glfExcel.Selection.Insert(Shift:=Excel.XlDirection.xlDown, CopyOrigin:=Excel.XlDirection.xlDown)
+            glfExcel.Selection.Insert(Shift:=Excel.XlDirection.xlDown, CopyOrigin:=Excel.XlInsertFormatOrigin.xlFormatFromLeftOrAbove)
         ElseIf glfPlanilha = 3 Then
             glfEPPlusPlanilhaAtual.InsertRow(parPosicao, 1)
         End If

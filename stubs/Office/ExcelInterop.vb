@@ -9,4 +9,9 @@ Namespace Microsoft.Office.Interop.Excel
         xlUp = -4162
     End Enum
 
+    Public Enum XlInsertFormatOrigin
+        xlFormatFromLeftOrAbove = 0
+        xlFormatFromRightOrBelow = 1
+    End Enum
+
 End Namespace
