@@ -272,7 +272,9 @@ Partial Public Module modSUEXCEL
                 Select Case parInterna
                     Case XL_BORDAINTERNA.XL_BORDAINT_HORIZONTAL
                         If parLinhaInicial <> parLinhaFinal Then
+                            objCelulaR1.Borders(12).ColorIndex = parCorBordaInterna
                             objCelulaR1.Borders(12).Weight = parEspessuraInterna
+                            objCelulaR1.Borders(12).LineStyle = parEstiloBordaInterna
                         End If
 
                     Case XL_BORDAINTERNA.XL_BORDAINT_VERTICAL
@@ -284,7 +286,9 @@ Partial Public Module modSUEXCEL
 
                     Case XL_BORDAINTERNA.XL_BORDAINT_AMBAS
                         If parLinhaInicial <> parLinhaFinal Then
+                            objCelulaR1.Borders(12).ColorIndex = parCorBordaInterna
                             objCelulaR1.Borders(12).Weight = parEspessuraInterna
+                            objCelulaR1.Borders(12).LineStyle = parEstiloBordaInterna
                         End If
 
                         If parColunaInicial <> parColunaFinal Then
