@@ -178,7 +178,8 @@ Public Module modSUEXCEL
                 If InStr(1, locCabecalhoRodape, "<@NOMECLIENTE@>") > 0 Then locCabecalhoRodape = Replace(locCabecalhoRodape, "<@NOMECLIENTE@>", UCase(parNomeCliente))
                 If InStr(1, locCabecalhoRodape, "<@TITULO@>") > 0 Then locCabecalhoRodape = Replace(locCabecalhoRodape, "<@TITULO@>", parTitulo)
                 If InStr(1, locCabecalhoRodape, "<@NOMEARQUIVO@>") > 0 Then locCabecalhoRodape = Replace(locCabecalhoRodape, "<@NOMEARQUIVO@>", XL_NOMEARQUIVO)
-                If InStr(1, locCabecalhoRodape, "<@PAGINAATUAL@>") > 0 Then locCabecalhoRodape = Replace(locCabecalhoRodape, "<@PAGINAATUAL@>", XL_PAGINA)
+                ' EPPlus has no first page number: the "+n" offset of the fixed layout starts the pages there.
+                If InStr(1, locCabecalhoRodape, "<@PAGINAATUAL@>") > 0 Then locCabecalhoRodape = Replace(locCabecalhoRodape, "<@PAGINAATUAL@>", XL_PAGINA & If(glbnrPaginaInicial > 1, "+" & CStr(glbnrPaginaInicial - 1), ""))
                 If InStr(1, locCabecalhoRodape, "<@PAGINAFINAL@>") > 0 Then locCabecalhoRodape = Replace(locCabecalhoRodape, "<@PAGINAFINAL@>", XL_PAGINAS)
                 If InStr(1, locCabecalhoRodape, "<@DATA@>") > 0 Then locCabecalhoRodape = Replace(locCabecalhoRodape, "<@DATA@>", XL_DATA)
                 If InStr(1, locCabecalhoRodape, "<@HORA@>") > 0 Then locCabecalhoRodape = Replace(locCabecalhoRodape, "<@HORA@>", XL_HORA)
