@@ -46,7 +46,7 @@ Partial Public Module modSUEXCEL
         Dim objCelulaR1 As Object
         Dim objCelulaR2 As Object
 
-        Dim iCont As Short, iContB As Integer
+        Dim iCont As Integer, iContB As Integer
 
         Dim bHoriz As Boolean
         Dim bVert As Boolean

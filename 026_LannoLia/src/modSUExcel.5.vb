@@ -272,7 +272,7 @@ TrataErro:
     Dim lobjCellProp As Object
 
     Dim lIntInteriorCor As Object
-    Dim lIntAux As Short
+    Dim lIntAux As Integer
     Dim cellStyle As OfficeOpenXml.Style.ExcelFill
     Dim id As Integer
 
@@ -372,7 +372,7 @@ TrataErro:
         Case Else
           cellStyle.PatternType = OfficeOpenXml.Style.ExcelFillStyle.None
       End Select
-      cellStyle.BackgroundColor.SetColor(cor)
+      If cellStyle.PatternType <> OfficeOpenXml.Style.ExcelFillStyle.None Then cellStyle.BackgroundColor.SetColor(cor)
       cellStyle = Nothing
     End If
 
