@@ -98,7 +98,7 @@ Public Module modSUFDLIB
                                                Optional ByVal parSomenteVisualizar As Boolean = False, _
                                                Optional ByVal parInvisilvel As Boolean = False) As Object
 
-        Dim vntProperties(2)            As Object
+        Dim vntProperties(1)            As Object
 
         vntProperties(0) = supCriaPropriedadeOpenOffice(parOpenOffice, "ReadOnly", parSomenteLeitura)
         vntProperties(1) = supCriaPropriedadeOpenOffice(parOpenOffice, "Preview", parSomenteVisualizar)
@@ -595,7 +595,7 @@ Public Module modSUFDLIB
 
         End If
 
-        ReDim vntPropriedades(shtArg \ 2)
+        ReDim vntPropriedades(shtArg \ 2 - 1)
 
         'Aqui o programa acerta o vetor de entrada para o Dispatcher. 
         For shtConta = 0 To shtArg - 1 Step 2
@@ -808,7 +808,7 @@ Public Module modSUFDLIB
 
         On Error Resume Next
 
-        vntBitMapContainer.insertByName(strNomeLink, Left(eURL, Len(eURL) - 1))
+        vntBitMapContainer.insertByName(strNomeLink, eURL)
 
         ' Errors other than 1001 are raised again. With 1001 the code goes on and reads back
         ' whatever is stored under strNomeLink.
