@@ -22,7 +22,7 @@ Module modPCPROJET
         If (VB6Methods.Len6(parString) / 2) <> (VB6Methods.Len6(parString) \ 2) Then
 
             VB6Methods.MsgBox6("M0400 - O valor para o Código de Barras é inválido! Somente um número par de caracteres é aceito.", vbExclamation, Nothing)
-        ElseIf Not VB6Methods.IsNumeric6(parString) Then
+        ElseIf Not VB6Methods.IsNumeric6(parString) OrElse parString Like "*[!0-9]*" Then
             VB6Methods.MsgBox6("M0401 - O valor para o Código de Barras não é numérico!", vbExclamation, Nothing)
         Else
 

@@ -152,7 +152,7 @@ Public Class clsCodigoBarras
             ' Nothing.
             If VB6Methods.Len6(parString) Mod 2 <> 0 Then
                 Call modTALMERIA.supMsgBox("O código é inválido. Somente um número par de caracteres é aceito.", MsgBoxStyle.Exclamation, "")
-            ElseIf Not VB6Methods.IsNumeric6(parString) Then
+            ElseIf Not VB6Methods.IsNumeric6(parString) OrElse parString Like "*[!0-9]*" Then
                 Call modTALMERIA.supMsgBox("O valor não é numérico.", MsgBoxStyle.Exclamation, "")
             Else
                 ' Step 2 relies on the even length checked above. The Short counter limits the

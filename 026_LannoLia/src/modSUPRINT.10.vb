@@ -22,7 +22,7 @@ Partial Public Module modSUPRINT
         ' would read an empty second digit, which CShort cannot convert.
         If Len6(parnrCodigoBarras) Mod 2 <> 0 Then
             supSMsgBox("O valor para o Código de Barras é inválido. Somente um número par de caracteres é aceito.", vbOKOnly + vbExclamation)
-        ElseIf Not IsNumeric6(parnrCodigoBarras) Then
+        ElseIf Not IsNumeric6(parnrCodigoBarras) OrElse parnrCodigoBarras Like "*[!0-9]*" Then
             supSMsgBox("O conteúdo do Código de Barras deve ser um valor numérico.", vbOKOnly + vbExclamation)
         Else
             ' When glbImprimeRelatorioPCL is False, each digit pair becomes two barcode font
