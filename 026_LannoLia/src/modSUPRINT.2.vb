@@ -130,6 +130,8 @@ Partial Public Module modSUPRINT
 
         Catch ex As Exception
             If supTrataErro(Err, "") Then Stop
+            If intArquivoDestino <> 0 Then Call FileClose6(intArquivoDestino)
+            If intArquivoOrigem <> 0 Then Call FileClose6(intArquivoOrigem)
         End Try
     End Function
 
@@ -157,6 +159,7 @@ Partial Public Module modSUPRINT
         Dim blnFonteLinha As Short
         Dim strTamanhoDaFonteNaOrientacaoLandscape As String = ""
         Dim strTamanhoFonte As String = ""
+        Dim strEspacamentoLinha As String = ""
 
         Try
             ' The result stays empty on any failure, including an error caught below.
@@ -199,6 +202,8 @@ Partial Public Module modSUPRINT
 
             If xxxConsulta_ParametrosRelatorioPCL_dsArquivo(glfParametrosRelatorio.cdRelatorio, glfSequenciaPCL, rdocmd) = False Then
                 supConverteFormatoRELparaPCL = ""
+                Call FileClose6(intArquivoDestino)
+                Call FileClose6(intArquivoOrigem)
                 Exit Function
             End If
 
@@ -302,12 +307,15 @@ Partial Public Module modSUPRINT
                     Select Case Left(strLinha, 6)
                         Case Chr(14) & "<1/4>"
                             Call FilePrint6(intArquivoDestino, strESC.Value & "&l4D")
+                            strEspacamentoLinha = strESC.Value & "&l4D"
                             blnFonteLinha = 0
                         Case Chr(14) & "<1/6>"
                             Call FilePrint6(intArquivoDestino, strESC.Value & "&l6D")
+                            strEspacamentoLinha = strESC.Value & "&l6D"
                             blnFonteLinha = 0
                         Case Chr(14) & "<1/8>"
                             Call FilePrint6(intArquivoDestino, strESC.Value & "&l8D")
+                            strEspacamentoLinha = strESC.Value & "&l8D"
                             blnFonteLinha = 0
                     End Select
 
@@ -407,6 +415,7 @@ Partial Public Module modSUPRINT
                         Call FilePrint6(intArquivoDestino, strESC.Value & "&a1.2L")
                         Call FilePrint6(intArquivoDestino, strESC.Value & "&l0L")
                         Call FilePrint6(intArquivoDestino, strESC.Value & "(0N")
+                        Call FilePrint6(intArquivoDestino, strEspacamentoLinha)
                     End If
 
                     ' The line after <CR> is the overlay. It is read now, not printed, and not
@@ -465,6 +474,9 @@ Partial Public Module modSUPRINT
 
         Catch ex As Exception
             If supTrataErro(Err, "") Then Stop
+            If intArquivoPCL <> 0 Then Call FileClose6(intArquivoPCL)
+            If intArquivoDestino <> 0 Then Call FileClose6(intArquivoDestino)
+            If intArquivoOrigem <> 0 Then Call FileClose6(intArquivoOrigem)
         End Try
 
     End Function
