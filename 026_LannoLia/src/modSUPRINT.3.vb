@@ -49,6 +49,7 @@ Partial Public Module modSUPRINT
     FileOpen6(pos, parConfiguracaoRelatorio.EnderecoArquivoREL, OpenMode.Input, OpenAccess.Default, OpenShare.Default, -1)
 
     If Not supNomeImpressoraPadrao(nomeImpressora) Then
+      FileClose6(pos)
       Exit Function
     End If
 
@@ -163,7 +164,7 @@ Partial Public Module modSUPRINT
           UtilizaUnidadeTwips = True
 
           If supInStr(LinhaAtual, "ID=") And supInStr(LinhaAtual, "PAGINADEFINICAO=") Then
-            identificador = RTrim(Mid(LinhaAtual, InStr(LinhaAtual, "ID=") + Len6("ID="), InStr(LinhaAtual, "PAGINADEFINICAO=") - Len6(Mid(LinhaAtual, InStr(LinhaAtual, "PAGINADEFINICAO="))))) ' Identifica a marca a ser impressa
+            identificador = RTrim(Mid(LinhaAtual, InStr(LinhaAtual, "ID=") + Len6("ID="), InStr(LinhaAtual, "PAGINADEFINICAO=") - (InStr(LinhaAtual, "ID=") + Len6("ID=")))) ' Identifica a marca a ser impressa
           ElseIf supInStr(LinhaAtual, "ID=") Then
             identificador = Left(Mid(LinhaAtual, InStr(LinhaAtual, "ID=") + 3), Len6(Mid(LinhaAtual, InStr(LinhaAtual, "ID=") + 3)) - 1)       ' Identifica a marca a ser impressa
           End If
@@ -173,8 +174,8 @@ Partial Public Module modSUPRINT
             If identificador = listaImagens(i1).Id Then
               FonteEncontrada = True
               caminhoLocalTemp = listaImagens(i1).Caminho
-              listaImagens(UBound6(listaImagens, 1)).Pagina = paginaImagem
-              listaImagens(UBound6(listaImagens, 1)).Id = identificador
+              listaImagens(i1).Pagina = paginaImagem
+              listaImagens(i1).Id = identificador
               Exit For
             End If
           Next i1
@@ -357,7 +358,11 @@ Partial Public Module modSUPRINT
 
             If arquivoPDFEsperadoTMP <> "" Then
               If Not LannoLia.supArquivoExiste(arquivoPDFEsperadoTMP) Then
-                ImagemPronta = LoadPicture6(Trim(Figura.Item(identificador)), Nothing, Nothing, Nothing, Nothing)
+                If i1 > UBound6(listaImagens, 1) Then
+                  ImagemPronta = LoadPicture6(Trim(Figura.Item(identificador)), Nothing, Nothing, Nothing, Nothing)
+                Else
+                  ImagemPronta = LoadPicture6(Trim(listaImagens(i1).Caminho), Nothing, Nothing, Nothing, Nothing)
+                End If
                 ImagemPronta.Save(arquivoPDFEsperadoTMP, System.Drawing.Imaging.ImageFormat.Jpeg)
               End If
               coordenadaX = CSng(Impressora.ScaleX(coordenadaX, ScaleModeConstants.vbMillimeters, ScaleModeConstants.vbPoints) + 17.00786)
@@ -367,6 +372,7 @@ Partial Public Module modSUPRINT
 
               GerenciadorPDF.IncluiImage(arquivoPDFEsperadoTMP, coordenadaX, coordenadaY, largura, altura, enuUnidadeString.suPontos, "")
             End If
+            On Error GoTo Erro_supConvertFormatoIMGparaPDF
           End If
           identificador = ""
           coordenadaX = 0
@@ -482,6 +488,8 @@ Partial Public Module modSUPRINT
     Exit Function
 
 Erro_supConvertFormatoIMGparaPDF:
+    If c1 <> 0 Then FileClose6(c1)
+    If pos <> 0 Then FileClose6(pos)
     If supTrataErro(Err, "") Then Stop
   End Function
 

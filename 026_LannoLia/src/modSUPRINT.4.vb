@@ -243,7 +243,7 @@ Partial Public Module modSUPRINT
                     End If
 
                     If supInStr(strLinha, Chr(14) & "<BYTESIMAGEM") Then
-                        strArquivoImagem = RTrim(Mid(strLinha, InStr(strLinha, "ID=") + Len6("ID="), InStr(strLinha, "PAGINADEFINICAO=") - Len6(Mid(strLinha, InStr(strLinha, "PAGINADEFINICAO=")))))
+                        strArquivoImagem = RTrim(Mid(strLinha, InStr(strLinha, "ID=") + Len6("ID="), InStr(strLinha, "PAGINADEFINICAO=") - (InStr(strLinha, "ID=") + Len6("ID="))))
 
                         iTMP = CShort(Replace(Mid(strLinha, InStr(strLinha, "PAGINADEFINICAO=") + Len6("PAGINADEFINICAO="), InStrRev(strLinha, ">") - Len6(Mid(strLinha, InStrRev(strLinha, ">")))), ">", ""))
 
