@@ -44,6 +44,7 @@ Partial Public Module modSUPRINT
         Dim avalProps(3) As Object
         Dim strImagemAux As String = ""
         Dim strCaracter As String = ""
+        Dim bolOfficeCarregado As Boolean
 
         Try
             supConverteFormatoRELparaSXW = ""
@@ -60,7 +61,11 @@ Partial Public Module modSUPRINT
             intHandleSaida = FreeFile6(0)
             FileOpen6(intHandleSaida, parNomeArquivoREL, OpenMode.Input, OpenAccess.Default, OpenShare.Default, -1)
 
-            If supCarregaOpenOffice(openOffice) = False Then GoTo fim
+            If supCarregaOpenOffice(openOffice) = False Then
+                FileClose6(intHandleSaida)
+                GoTo fim
+            End If
+            bolOfficeCarregado = True
 
             avalProps(0) = supCriaPropriedadeOpenOffice(openOffice, "ReadOnly", False)
             avalProps(1) = supCriaPropriedadeOpenOffice(openOffice, "Preview", False)
@@ -102,7 +107,7 @@ Partial Public Module modSUPRINT
                 If parImprimeLinhasEmBranco = False Then
                     ' Empty lines are skipped unless blank lines were requested, and cancelling
                     ' stops the skip at once.
-                    Do While strLinha = ""
+                    Do While strLinha = "" AndAlso Not EOF6(intHandleSaida)
                         strLinha = zzzLineInput(intHandleSaida)
                         If glbRelatorioCancelado = True Then Exit Do
                     Loop
@@ -264,6 +269,7 @@ Partial Public Module modSUPRINT
                         ' A file was opened only for a new image, so the close is skipped when the
                         ' ID was found.
                         If bolAchouImagem = False Then FileClose6(byHandleImagem)
+                        byHandleImagem = 0
                         bolCriaHINT = False
                         bolAchouImagem = False
                         tyfImagem(UBound6(tyfImagem, 1)).Caminho = strCaminhoImagem
@@ -342,7 +348,13 @@ Partial Public Module modSUPRINT
                     End If
                 End If
             Loop Until EOF6(intHandleSaida)
+            If byHandleImagem <> 0 Then
+                FileClose6(byHandleImagem)
+                byHandleImagem = 0
+                supExcluiArquivo(strCaminhoImagem)
+            End If
             FileClose6(intHandleSaida)
+            intHandleSaida = 0
 
             cursorText = Nothing
             rangeObject = Nothing
@@ -385,6 +397,7 @@ Partial Public Module modSUPRINT
             avalProps(2) = Nothing
 
             supDescarregaOpenOffice(openOffice)
+            bolOfficeCarregado = False
 
             ' Temporary image files are deleted whether or not the run was cancelled.
             For iREL = 0 To UBound6(tyfImagem, 1) - 1
@@ -408,6 +421,17 @@ fim:
             If Not iSXW Is Nothing Then
                 iSXW.Close(False)
                 iSXW = Nothing
+            End If
+            If byHandleImagem <> 0 Then
+                FileClose6(byHandleImagem)
+                supExcluiArquivo(strCaminhoImagem)
+            End If
+            If intHandleSaida <> 0 Then FileClose6(intHandleSaida)
+            If bolOfficeCarregado Then supDescarregaOpenOffice(openOffice)
+            If tyfImagem IsNot Nothing Then
+                For iREL = 0 To UBound6(tyfImagem, 1) - 1
+                    supExcluiArquivo(tyfImagem(iREL).Caminho)
+                Next
             End If
         End Try
     End Function
