@@ -171,6 +171,9 @@ Partial Public Module modSUPRINT
                     FileOpen6(inNumeroBytes, glbFontName, OpenMode.Binary, OpenAccess.Read, OpenShare.Default, -1)
 
                     If Err().Number > 0 Then
+                        EndPagePrinter(hPrinter)
+                        EndDocPrinter(hPrinter)
+                        ClosePrinter(hPrinter)
                         supSMsgBox("Não foi possível abrir o arquivo " & glbFontName & ". O relatório não será impresso.", vbExclamation)
                         GoTo Saida
                     End If
@@ -184,6 +187,7 @@ Partial Public Module modSUPRINT
 
                         'Envia o dado para impressão
                         If WritePrinter(hPrinter, strFontName.Value, Len6(strFontName.Value), lngLen) = 0 Then
+                            FileClose6(inNumeroBytes)
                             EndPagePrinter(hPrinter)
                             EndDocPrinter(hPrinter)
                             ClosePrinter(hPrinter)
