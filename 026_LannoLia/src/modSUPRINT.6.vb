@@ -97,8 +97,8 @@ Partial Public Module modSUPRINT
     End Function
 
     Public Function supImprimeFiguraAnterior(ByVal parPicture As VB6PictureBox, ByVal parX As Single, ByVal parY As Single, ByVal parComprimento As Single, ByVal parAltura As Single) As Boolean
-        Dim inCurrentX As Short
-        Dim inCurrentY As Short
+        Dim inCurrentX As Single
+        Dim inCurrentY As Single
         Dim scaleMode As Short
 
         Try
@@ -107,9 +107,9 @@ Partial Public Module modSUPRINT
             scaleMode = Impressora.ScaleMode
             Impressora.ScaleMode = VBRUN.ScaleModeConstants.vbMillimeters
             Impressora.PaintPicture(parPicture.Picture, parX, parY, parComprimento, parAltura)
+            Impressora.ScaleMode = scaleMode
             Impressora.CurrentX = inCurrentX
             Impressora.CurrentY = inCurrentY
-            Impressora.ScaleMode = scaleMode
             supImprimeFiguraAnterior = True
         Catch objException As Exception
             If supTrataErro(Err, "") Then
@@ -374,7 +374,7 @@ Partial Public Module modSUPRINT
 
 
                 objColuna.inVisivel = If(parTrueGrid.ColumnVisible(inColuna), "S", "N")
-                Select Case parTrueGrid.ColumnStyle(inColuna) And &H60
+                Select Case parTrueGrid.ColumnStyle(inColuna) And &H30
                     Case &H10
                         objColuna.inAlinhaTitulo = 0
                     Case &H20
