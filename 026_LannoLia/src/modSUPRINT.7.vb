@@ -236,6 +236,7 @@ parametros_inicializados:
         glfTamanhoFonteDefault = CShort(glfParametrosRelatorio.nrTamanhoFonteDados)
 
         If supLeEquivalencia(glfFonteDefault, glfTamanhoFonteDefault) <> True Then
+            zzzAlteraNumeroCopias(glfNrCopias)
             GoTo finaliza_erro
         End If
 
@@ -273,7 +274,7 @@ parametros_inicializados:
             On Error GoTo finaliza_erro
             If VB6FileMethods.LOF6(glfNumeroFile) > 0 Then
                 'Grava o formfeed para refrescar o papel da nova página
-                zzzPrint(glfNumeroFile, VB6Methods.Str6(AscW(ControlChars.FormFeed)))
+                zzzPrint(glfNumeroFile, ControlChars.FormFeed)
             End If
 
             If glfNumeroFile <> 0 Then
@@ -292,6 +293,7 @@ parametros_inicializados:
         'LEVANTA ERROS RELACIONADOS A PERMISSÕES
         If Not zzzVerificaFontes(enuVerificacaoFonte.suVerificaTudo) Then
             zzzAlteraNumeroCopias(glfNrCopias)
+            GoTo finaliza_erro
         End If
 
         'VERIFICA A CONSISTÊNCIA DO PAPEL DE PAREDE NA CONFIGURAÇÃO DO RELATÓRIO
@@ -348,7 +350,7 @@ parametros_inicializados:
 finaliza_erro:
         On Error Resume Next
         VB6Methods.Unload6(frmCancelaRelatorio)
-        VB6FileMethods.FileClose6(glfNumeroFile)
+        If glfNumeroFile > 0 Then VB6FileMethods.FileClose6(glfNumeroFile)
         supInicializaAmbiente = False
         Exit Function
 

@@ -299,7 +299,7 @@ Partial Public Module modSUPRINT
             ' When the file already has content, a separator is written first so this report's
             ' header follows the earlier data.
             If VB6FileMethods.LOF6(glfNumeroFile) > 0 Then
-                zzzPrint((glfNumeroFile), VB6Methods.Str6(12S))
+                zzzPrint((glfNumeroFile), ControlChars.FormFeed)
             End If
 
             If glfNumeroFile <> 0 Then
