@@ -292,6 +292,8 @@ Partial Public Module modSUPRINT
                     On Error GoTo ErrorHandler
                     Err.Raise(vbObjectError, , "Erro na criação do arquivo de saída.")
                 End If
+                On Error GoTo ErrorHandler
+                VB6FileMethods.FileOpen6(glfNumeroFile, glbNomeArquivoDisco, OpenMode.Append, OpenAccess.Default, OpenShare.Default, -1)
             End If
 
             On Error GoTo ErrorHandler
@@ -314,6 +316,8 @@ Partial Public Module modSUPRINT
 
         If Not zzzVerificaFontes(enuVerificacaoFonte.suVerificaTudo) Then
             zzzAlteraNumeroCopias(glfNrCopias)
+            supInicializaAmbienteSilencioso = False
+            Exit Function
         End If
 
         Dim lngScaleMode As Short
@@ -652,8 +656,7 @@ FimErro:
 L1:
         If supTrataErro(Err, "") Then Stop
 
-        supMouseDefault()
-        supInicializaRelatorio = False
+        GoTo FimErro
     End Function
 
     ''' <summary>
