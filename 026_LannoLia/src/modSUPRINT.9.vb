@@ -131,14 +131,14 @@ Partial Public Module modSUPRINT
                         fnrPosicao = ((rcsColunas.nrTamanhoColuna - Len6(rcsColunas.dsTitulo)) / 2)
                         ' A difference of 0 or 1 rounds to 0, which is not a valid Mid$ start, so
                         ' the title starts at 1.
-                        If fnrPosicao = 0 Then fnrPosicao = 1
+                        If fnrPosicao <= 0 Then fnrPosicao = 1
                         Mid$(glfStringTrabalho, fnrPosicao) = rcsColunas.dsTitulo
                     Case enuAlinhaColunaTitulo.Direita
                         ' The title is placed so its last character lands on the column's last
                         ' position: width 10 and title 4 give 7, covering 7 to 10. An empty title
                         ' starts at the last position and writes nothing.
                         fnrPosicao = If(Len6(rcsColunas.dsTitulo) = 0, Len6(glfStringTrabalho), Len6(glfStringTrabalho) - (Len6(rcsColunas.dsTitulo) - 1))
-                        If fnrPosicao = 0 Then fnrPosicao = 1
+                        If fnrPosicao <= 0 Then fnrPosicao = 1
                         Mid$(glfStringTrabalho, fnrPosicao) = rcsColunas.dsTitulo
                 End Select
                 'SEPARADOR DE COLUNAS
@@ -202,7 +202,7 @@ Partial Public Module modSUPRINT
                             Mid$(glfStringTrabalho, 1) = glfTextoColuna
                         Case enuAlinhaColunaDados.Centro
                             fnrPosicao = ((rcsColunas.nrTamanhoColuna - Len6(glfTextoColuna)) / 2)
-                            If fnrPosicao = 0 Then fnrPosicao = 1
+                            If fnrPosicao <= 0 Then fnrPosicao = 1
                             Mid$(glfStringTrabalho, fnrPosicao) = glfTextoColuna
                         Case enuAlinhaColunaDados.Direita
                             fnrPosicao = Len6(glfStringTrabalho) - (Len6(glfTextoColuna) - 1)
