@@ -58,6 +58,7 @@ Partial Public Module modTALMERIA
                     ' For year-only masks the whole text is the year, and "01/01/" is prepended so
                     ' DateValue parses January 1 of that year.
                     strMascara = "01/01/"
+                    If parCampo.Mask = "YY" Then GoTo Validado
                 Else
                     GoTo Invalid
                 End If
@@ -102,6 +103,7 @@ Partial Public Module modTALMERIA
                 ElseIf parCampo.EditMask(parCampo.ColumnIndex) = "YYYY" Or parCampo.EditMask(parCampo.ColumnIndex) = "YY" Then
                     lngAno = strData
                     strMascara = "01/01/"
+                    If parCampo.EditMask(parCampo.ColumnIndex) = "YY" Then GoTo Validado
                 Else
                     GoTo Invalid
                 End If
@@ -118,6 +120,7 @@ Partial Public Module modTALMERIA
         If lngAno > Year(Today) + 500 Then GoTo Invalid
 
 Validado:
+        Err.Clear()
         If supTypeOfTextBox(parCampo) Then
             zzzAtribuiByRef(parDataRetorno, DateValue(parCampo.Text))
         Else
@@ -127,6 +130,8 @@ Validado:
                 zzzAtribuiByRef(parDataRetorno, DateValue(strMascara & parCampo.FormattedText))
             End If
         End If
+
+        If Err.Number <> 0 Then GoTo Invalid
 
         supValidaDataEx = True
 
