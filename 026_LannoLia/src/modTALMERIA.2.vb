@@ -186,7 +186,7 @@ Partial Public Module modTALMERIA
 
                 Else
 
-                    If wIndice1 = VBLibrary.VB6Methods.Len6(parMascara) Then Exit While
+                    If wIndice1 >= VBLibrary.VB6Methods.Len6(parMascara) Then Exit While
 
                 End If
 
@@ -281,6 +281,8 @@ Partial Public Module modTALMERIA
 
         wSQL = supConverteSQL(If(String.IsNullOrEmpty(wSQL), glbNomeTabela, wSQL), 2, 2)
 
+        Try
+
         If Not supConsultaSQL(wSQL, 128, wDataBase, wRecordSet) Then Throw New Exception(glbMensagemErroODBC)
 
         Do While Not wRecordSet.EOF
@@ -317,9 +319,13 @@ Partial Public Module modTALMERIA
 
         Loop
 
-        wRecordSet.Close()
+        Finally
 
-        If wFechaBanco Then wDataBase.Close()
+            If wRecordSet IsNot Nothing Then wRecordSet.Close()
+
+            If wFechaBanco Then wDataBase.Close()
+
+        End Try
 
         Return wResultado
 
