@@ -61,13 +61,13 @@ Partial Public Module modTALMERIA
                         Exit Sub
                     Else
                         'UPGRADE_WARNING: Couldn't resolve default property of object CampoAux.SelStart. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
-                        StartTemp = CampoAux.SelStart
+                        StartTemp = CampoAux.SelStart + CampoAux.SelLength
                         'UPGRADE_WARNING: Couldn't resolve default property of object CampoAux.Text. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                         'UPGRADE_WARNING: Couldn't resolve default property of object CampoAux.SelStart. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                         'UPGRADE_WARNING: Couldn't resolve default property of object CampoAux.Text. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                         'UPGRADE_WARNING: Couldn't resolve default property of object CampoAux.SelStart. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                         'UPGRADE_WARNING: Couldn't resolve default property of object CampoAux.Text. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
-                        CampoAux.Text = Left(CampoAux.Text, CampoAux.SelStart - 1) & Right(CampoAux.Text, VBLibrary.VB6Methods.Len6(CampoAux.Text) - CampoAux.SelStart)
+                        CampoAux.Text = Left(CampoAux.Text, StartTemp - 1) & Right(CampoAux.Text, VBLibrary.VB6Methods.Len6(CampoAux.Text) - StartTemp)
                         'UPGRADE_WARNING: Couldn't resolve default property of object CampoAux.Text. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                         If CampoAux.Text <> "" Then
                             'UPGRADE_WARNING: Couldn't resolve default property of object CampoAux.Text. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
@@ -191,7 +191,7 @@ Partial Public Module modTALMERIA
                 'UPGRADE_WARNING: Couldn't resolve default property of object CampoAux.Text. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                 CampoAux.Text = supEditaMascara(supTiraMascara(CampoAux.Text, PosSelStart), parMascara)
                 'UPGRADE_WARNING: Couldn't resolve default property of object CampoAux.SelStart. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
-                CampoAux.SelStart = StartTemp + 1
+                CampoAux.SelStart = StartTemp + 1 + If(Mid(parMascara, StartTemp + 1, 1) = ".", 1, 0)
                 ' Inserting before the end is done by hand: the key goes in at the caret, the text
                 ' is re-masked, the caret moves one right and the key is zeroed so the control
                 ' does not insert it again. When the caret is at the end, the key is left for the
@@ -222,7 +222,7 @@ Partial Public Module modTALMERIA
 
     Public Function supDiretorioExiste(ByVal parCaminho As String) As Boolean
         ' No exception handling here, so errors from Dir6 reach the caller.
-        supDiretorioExiste = (VBLibrary.VB6Methods.Dir6(parCaminho, FileAttribute.Directory) <> "")
+        supDiretorioExiste = (VBLibrary.VB6Methods.Dir6(parCaminho, FileAttribute.Directory) <> "") AndAlso Directory.Exists(Replace(parCaminho, "\", Path.DirectorySeparatorChar))
     End Function
 
     ''' <summary>
