@@ -743,7 +743,7 @@ Partial Public Module modTALMERIA
 
         For intI = 0 To UBound(strParametros)
             If InStr(strParametros(intI), "=") > 0 Then
-                strValor = VB6Methods.Split6(strParametros(intI), "=", -1, CompareMethod.Binary)
+                strValor = VB6Methods.Split6(strParametros(intI), "=", 2, CompareMethod.Binary)
                 If UCase(Trim(strValor(0))) = strPropriedade Then
                     strValor(1) = parValor
                     strParametros(intI) = Join(strValor, "=")
