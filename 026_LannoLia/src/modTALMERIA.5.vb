@@ -215,7 +215,7 @@ Partial Public Module modTALMERIA
                 Case Else
                     If Mid(parData, 1, 2) > "31" Or Val(Mid(parData, 1, 2)) < 1 Then Return False
             End Select
-            If (Mid(parData, 1, 5) = "29/02") And Not ((CShort(Mid(parData, 7, 10)) / 4) = (CShort(Mid(parData, 7, 10)) \ 4)) Then Return False
+            If (Mid(parData, 1, 5) = "29/02") And Not ((CShort(Mid(parData, 7, 10)) Mod 4 = 0) And ((CShort(Mid(parData, 7, 10)) Mod 100 <> 0) Or (CShort(Mid(parData, 7, 10)) Mod 400 = 0))) Then Return False
 
             Return True
         Catch ex As Exception
@@ -234,6 +234,8 @@ Partial Public Module modTALMERIA
 
         Dim intArquivo As Short, binBloco As Byte(), bytBloco As Short, bytResto As Short
         Dim intSize As Integer
+
+        If File.Exists(parCaminho) Then File.Delete(parCaminho)
 
         intArquivo = FreeFile6()
         FileOpen6(intArquivo, parCaminho, OpenMode.Binary, OpenAccess.Write, OpenShare.LockWrite)
