@@ -50,6 +50,9 @@ Partial Public Module modTALMERIA
 TrataErro:
         Call supSMsgBox("Não foi possível atribuir as permissões ao usuário." & vbCr & vbCr & _
                         supRetornaErroTraduzido(Err, True), 16)
+        On Error GoTo -1
+        On Error Resume Next
+        If rs IsNot Nothing Then rs.Close()
     End Sub
 
     ' PROCEDIMENTO PARA LIMPAR OS DADOS DO FORMULÁRIO
@@ -562,8 +565,10 @@ TrataErro:
 
             If Not xxxConsulta_Usuario_Por_Nome_Senha(strnmUsuario, strnmSenha, rsUsuario) Then Exit Function
 
-            ' When no user matches, the function still returns True and leaves the global user
+            ' When no user matches, the function returns False and leaves the global user
             ' fields unchanged.
+            If rsUsuario.EOF Then Exit Function
+
             If Not rsUsuario.EOF Then
                 ' CShort throws for codes above 32767, and that exception is handled by the
                 ' Catch below.
