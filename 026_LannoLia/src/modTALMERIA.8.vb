@@ -177,7 +177,7 @@ Partial Public Module modTALMERIA
                 Dim vgPeek As Integer
                 Do
                     vgPeek = PeekMessage(glbMsgWindows, vgHandle, 0, 0, PM_REMOVE)
-                Loop While vgPeek <> 0 And vgPeek <> 1 And glbMsgWindows.message <> &HF
+                Loop While vgPeek <> 0 And glbMsgWindows.message <> &HF
             End If
 
         Catch ex As Exception
