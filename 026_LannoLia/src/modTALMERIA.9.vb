@@ -365,12 +365,11 @@ Partial Public Module modTALMERIA
                 End If
             Next
 
-            ' The length rule uses the digits only, but the full string, separators included, is
-            ' what gets validated.
+            ' The length rule and the validation both use the digits only.
             If Len6(strAux) > 11 Then
-                supValidaCGCCPFString = supValidaCGCString(parCGCCPF)
+                supValidaCGCCPFString = supValidaCGCString(strAux)
             Else
-                supValidaCGCCPFString = supValidaCPFString(parCGCCPF, False)
+                supValidaCGCCPFString = supValidaCPFString(strAux, False)
             End If
 
         Catch ex As System.Exception
