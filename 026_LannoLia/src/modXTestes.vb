@@ -101,11 +101,11 @@ Module modXTestes
         Dim rsDados As VBLibrary.DAORecordset
         Dim frq As VBLibrary.DAORecordset
 
-        rsMarcadores.Close()
-        rsNumeros.Close()
-        rsValores.Close()
-        rsDados.Close()
-        frq.Close()
+        If rsMarcadores IsNot Nothing Then rsMarcadores.Close()
+        If rsNumeros IsNot Nothing Then rsNumeros.Close()
+        If rsValores IsNot Nothing Then rsValores.Close()
+        If rsDados IsNot Nothing Then rsDados.Close()
+        If frq IsNot Nothing Then frq.Close()
     End Sub
     Private Sub zzzTesta_frmGruposUsuarios()
         Dim frm As New frmGruposUsuarios
