@@ -24,7 +24,7 @@ Friend NotInheritable Class AssinadorPdf
       Dim se = lojaAtual.Certificates.GetEnumerator()
       While se.MoveNext()
         Dim c = se.Current
-        If String.Equals(c.FriendlyName, certificado, StringComparison.OrdinalIgnoreCase) OrElse c.SubjectName.Name.IndexOf(certificado, StringComparison.OrdinalIgnoreCase) > 0 Then
+        If String.Equals(c.FriendlyName, certificado, StringComparison.OrdinalIgnoreCase) OrElse c.SubjectName.Name.IndexOf(certificado, StringComparison.OrdinalIgnoreCase) >= 0 Then
           cert = c
           store = lojaAtual
           Exit While
