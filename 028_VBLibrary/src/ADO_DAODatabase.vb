@@ -41,7 +41,7 @@ Friend NotInheritable Class ADO_DAODatabase
     Dim arr() As String = connect.Split(New Char() {";"c})
     For i As Integer = 0 To arr.Length - 1
       If arr(i).IndexOf("="c) >= 0 Then
-        Dim metaInfo() As String = arr(i).Split(New Char() {"="c})
+        Dim metaInfo() As String = arr(i).Split(New Char() {"="c}, 2)
         sections.Add(metaInfo(0).Trim().ToUpper(), metaInfo(1).Trim())
       End If
     Next
