@@ -835,8 +835,8 @@ Friend NotInheritable Class DAO_DAOQueryDef : Implements IDAOQueryDef
 	End Sub
 
 	Public Sub Execute(Optional options As Object = Nothing) Implements IDAOQueryDef.Execute
-		' The call goes through D._QueryDef, and options is passed to Execute as received.
-		DirectCast(_obj, D._QueryDef).Execute(options)
+		' The call goes through D._QueryDef, and options goes through Functions.FixMissing first.
+		DirectCast(_obj, D._QueryDef).Execute(Functions.FixMissing(options))
 	End Sub
 
 	Public Function GetObject() As Object Implements IDAOObject.GetObject
