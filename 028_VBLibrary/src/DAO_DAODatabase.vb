@@ -102,6 +102,11 @@ Friend NotInheritable Class DAO_DAODatabase
         ' driver prompt and not read-only, and replaces the wrapped object with it.
         Dim workspace = CType(_workspace.GetObject, DAO.Workspace)
         _obj = workspace.OpenDatabase(String.Empty, DAOEnums.DriverPromptEnum.dbDriverNoPrompt, False, _obj.Connect)
+        _connection = Nothing
+        _recordsets = Nothing
+        _querydefs = Nothing
+        _relations = Nothing
+        _tabledefs = Nothing
     End Sub
 
     Public Sub Release() Implements IDAODatabase.Release
