@@ -391,7 +391,8 @@ Public Class VB6CommonDialog
 		Dim dlg As SaveFileDialog = SaveFileDialog
 		If dlg Is Nothing Then dlg = New SaveFileDialog
 		InitializeFileDialog(dlg)
-		dlg.CheckFileExists = (Flags And MSComDlg.FileDialogFlagsConstants.cdlOFNCreatePrompt) <> 0
+		dlg.CheckFileExists = (Flags And MSComDlg.FileDialogFlagsConstants.cdlOFNFileMustExist) <> 0
+		dlg.CreatePrompt = (Flags And MSComDlg.FileDialogFlagsConstants.cdlOFNCreatePrompt) <> 0
 		dlg.OverwritePrompt = (Flags And MSComDlg.FileDialogFlagsConstants.cdlOFNOverwritePrompt) <> 0
 		If ShowCommonDialog(dlg) Then ProcessFileResult(dlg)
 	End Sub
