@@ -35,7 +35,14 @@ Imports System.Collections.Specialized
         ' A dot or comma marks a full or assembly-qualified type name, and an unknown name throws
         ' here.
         If (name.IndexOf("."c) >= 0) OrElse (name.IndexOf(","c) >= 0) Then
-            formObj = Activator.CreateInstance(Type.GetType(name, throwOnError:=True, ignoreCase:=True))
+            Dim formType As Type = Nothing
+            If name.IndexOf(","c) < 0 Then
+                formType = If(_clientAssembly, Assembly.GetCallingAssembly).GetType(name, throwOnError:=False, ignoreCase:=True)
+            End If
+            If formType Is Nothing Then
+                formType = Type.GetType(name, throwOnError:=True, ignoreCase:=True)
+            End If
+            formObj = Activator.CreateInstance(formType)
         Else
             Dim clientAssembly As Assembly
             If _clientType IsNot Nothing Then
