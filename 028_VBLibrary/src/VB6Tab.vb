@@ -185,7 +185,7 @@ Public Class VB6Tab
             Return (Collection.ParentControl.SelectedItem Is Me)
         End Get
         Set(ByVal Value As Boolean)
-            Collection.ParentControl.SelectedItem = Me
+            If Value Then Collection.ParentControl.SelectedItem = Me
         End Set
     End Property
     '-------------------------------------------------------------------
