@@ -36,8 +36,9 @@ Public Class VB6UserDocument
                 Dim clientorig As New Point(0, 0)
                 clientorig = PointToScreen(clientorig)
                 ' Then to bitmap coordinates
-                Dim left = clientorig.X - .Left
-                Dim top = clientorig.Y - .Top
+                Dim ctlorig As Point = If(.Parent Is Nothing, .Location, .Parent.PointToScreen(.Location))
+                Dim left = clientorig.X - ctlorig.X
+                Dim top = clientorig.Y - ctlorig.Y
                 ' Then draw a Rectangle using the above weird coordinates to extract the image from the bitmap.
                 Using g As Graphics = Graphics.FromImage(bi)
                     rect = New Rectangle(left, top, daiw, daih)
