@@ -51,6 +51,10 @@ Public Class VB6Winsock
         Invoke("Bind", New Object() {LocalPort, LocalIP})
     End Sub
 
+    Public Sub Bind(LocalPort As Integer, LocalIP As String)
+        Invoke("Bind", New Object() {LocalPort, LocalIP})
+    End Sub
+
     Public Sub Close()
         Invoke("Close")
     End Sub
