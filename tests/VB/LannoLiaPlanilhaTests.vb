@@ -95,6 +95,8 @@ Public Class LannoLiaPlanilhaTests
         Assert.Equal(-1S, modSUEXCEL.supXLSInicializaRelatorio(RELATORIO, ""))
         modSUEXCEL.supXLSImprimeCelula("Nome", 1, 1)
         modSUEXCEL.supXLSImprimeCelula("Idade", 1, 2)
+        ' A colour with no pattern (xlNone) must not stop the report.
+        modSUEXCEL.supXLSPintaCelulas(1, 1, 1, 2, enuIndiceCores.CINZA_25, -4142)
         modSUEXCEL.supXLSImprimeCelula("Ana Souza", 2, 1)
         modSUEXCEL.supXLSImprimeCelula(44, 2, 2)
         modSUEXCEL.supXLSImprimeCelula("Bruno Lima", 3, 1)
