@@ -88,12 +88,13 @@ Public Class TorravoPCEventosTests
     ''' aoConfigurar, which chooses the output and presses OK or Cancela; the report's font (Courier New) is not on this
     ''' machine, so the program asks whether to change it and, on Yes, opens the font window (frmNomeFonte), where the
     ''' user takes the fixed-pitch font it offers (counted in _fontes); the report's viewer goes to aoVisualizar. A modal
-    ''' window blocks the call that shows it: each is answered from a timer. Returns the messages of the print.
+    ''' window blocks the call that shows it: each is answered from a timer. Returns the messages of the print. mais: further
+    ''' rows of the table (SQL values, each after a comma).
     ''' </summary>
-    Private Function ImprimeConsulta(aoConfigurar As Action(Of Object), Optional aoVisualizar As Action(Of Object) = Nothing) As String
+    Private Function ImprimeConsulta(aoConfigurar As Action(Of Object), Optional aoVisualizar As Action(Of Object) = Nothing, Optional mais As String = "") As String
         Dim mensagens As String = Nothing
         TorravoPCApoioConsultas.Sql("DELETE FROM TipoPrefixoPasta WHERE cdTipoPrefixoPasta BETWEEN 9500 AND 9599")
-        TorravoPCApoioConsultas.Sql("INSERT INTO TipoPrefixoPasta (cdTipoPrefixoPasta, dsTipoPrefixoPasta) VALUES (9501, 'PX9501'), (9502, 'PX9502')")
+        TorravoPCApoioConsultas.Sql("INSERT INTO TipoPrefixoPasta (cdTipoPrefixoPasta, dsTipoPrefixoPasta) VALUES (9501, 'PX9501'), (9502, 'PX9502')" & mais)
         modTALMERIA.supAtribuiPropriedade("ConsultaBancoDados", True)
         Dim configura = AoAbrir("frmConfiguracoesRelatorio", Sub(c) aoConfigurar(c))
         Dim visualiza = AoAbrir("frmVisualizacaoRelatorio", Sub(v) aoVisualizar?.Invoke(v))
@@ -189,13 +190,15 @@ Public Class TorravoPCEventosTests
                                                       TorravoPCSessao.XDoTool("key ctrl+a type " & arquivo)
                                                       TorravoPCApoioConsultas.ClicaX(c.chkVisualiza)
                                                       TorravoPCApoioConsultas.ClicaX(c.cmdOK)
-                                                  End Sub)
+                                                  End Sub, mais:=", (9503, 'C:\tmp')")
         Assert.Equal("Atualmente a fonte Courier New não pode ser utilizada para a impressão PDF nativa do sistema. A fonte Courier New será utilizada em seu lugar. Poderão ocorrer diferenças no leiaute do relatório.", mensagens)
         Using pdf = UglyToad.PdfPig.PdfDocument.Open(arquivo)
             Dim letras = pdf.GetPage(1).Letters
             Dim linhas = letras.Select(Function(l) l.StartBaseLine.Y).Distinct().OrderByDescending(Function(y) y).ToList()
             Dim menor = Enumerable.Range(1, linhas.Count - 1).Min(Function(i) linhas(i - 1) - linhas(i))
             Assert.True(menor >= letras.Max(Function(l) l.PointSize), String.Join(" ", linhas) & " / " & String.Join(" ", letras.Select(Function(l) l.PointSize).Distinct()))
+            ' A backslash in the text is printed once.
+            Assert.Contains("C:\tmp", pdf.GetPage(1).Text)
         End Using
     End Sub
 
