@@ -243,16 +243,22 @@ Public Class TorravoPCEventosTests
     ''' </summary>
     <Fact>
     Public Sub ConsultaBancoDadosExportaTexto()
-        TorravoPCApoioConsultas.Sql("INSERT INTO TipoPrefixoPasta (cdTipoPrefixoPasta, dsTipoPrefixoPasta) VALUES (9503, 'Ação')")
+        TorravoPCApoioConsultas.Sql("INSERT INTO TipoPrefixoPasta (cdTipoPrefixoPasta, dsTipoPrefixoPasta) VALUES (9503, 'Ação'), (9504, 'A;""B""')")
         Dim arquivo As String = Path.Combine(_host.Pasta, "prefixos.txt")
         Dim estendida = AoAbrir("frmConsultaTabela", Sub(f) TorravoPCApoioConsultas.ClicaX(CObj(f).cmdConsultaEstendida))
-        Dim exporta = AoAbrir("frmConsultaBancoDados", Sub(f) CObj(f).sbbButtonBar.Buttons("Exporta para Texto").Execute())
+        ' Each export's save dialog takes the file queued for it, then the CSV.
+        Dim arquivos As New Queue(Of String)
+        Dim exporta = AoAbrir("frmConsultaBancoDados", Sub(f)
+                                                           arquivos.Enqueue(arquivo)
+                                                           CObj(f).sbbButtonBar.Buttons("Exporta para Texto").Execute()
+                                                           arquivos.Enqueue(Path.ChangeExtension(arquivo, "csv"))
+                                                           CObj(f).sbbButtonBar.Buttons("Exporta para CSV").Execute()
+                                                       End Sub)
         Dim salva As New Timer With {.Interval = 100}
         AddHandler salva.Tick, Sub()
                                    Dim dialogo = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(x) x.Visible AndAlso x.Text = "Exportar o relatório para o arquivo...")
-                                   If dialogo Is Nothing Then Return
-                                   salva.Stop()
-                                   TorravoPCSessao.XDoTool("windowfocus --sync " & dialogo.Handle.ToInt64() & " key ctrl+a type " & arquivo)
+                                   If dialogo Is Nothing OrElse arquivos.Count = 0 Then Return
+                                   TorravoPCSessao.XDoTool("windowfocus --sync " & dialogo.Handle.ToInt64() & " key ctrl+a type " & arquivos.Dequeue())
                                    TorravoPCApoioConsultas.ClicaX(dialogo.Controls.OfType(Of Button)().Single(Function(b) b.Text = "Save"))
                                End Sub
         salva.Start()
@@ -273,6 +279,8 @@ Public Class TorravoPCEventosTests
         Dim texto As String = Text.Encoding.GetEncoding(1252).GetString(File.ReadAllBytes(arquivo))
         Assert.StartsWith("Código Descrição" & vbLf, texto)
         Assert.Contains(vbLf & "9503   Ação" & vbLf, texto)
+        ' In CSV a value holding the separator is quoted, its quotes doubled.
+        Assert.Contains(vbCrLf & "9504;""A;""""B"""""";" & vbCrLf, File.ReadAllText(Path.ChangeExtension(arquivo, "csv")))
     End Sub
 
     <Fact>
