@@ -211,7 +211,6 @@ Private Sub sbbButtonBar_Imprime() Handles sbbButtonBar.Imprime
 
   ' locWHERE is rebuilt from scratch on every print because the filters only ever append to it.
   locWHERE = retNull
-  Dim locRecordsetAberto As Boolean = False
 
     If optTipoRelatorio(1).Value Then
 
@@ -311,7 +310,6 @@ Private Sub sbbButtonBar_Imprime() Handles sbbButtonBar.Imprime
     End If
     '--------------------------------------------------------------------------------------------------
     If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, 2, glbPlataforma, snpPessoa) Then Exit Sub
-    locRecordsetAberto = True
 
     ' An empty result clears the form and closes the recordset before any spreadsheet is started.
     If snpPessoa.EOF Then
@@ -420,7 +418,6 @@ Private Sub sbbButtonBar_Imprime() Handles sbbButtonBar.Imprime
             '-----------------------------------------------------------------------------------------------
         End While
         snpPessoa.Close()
-        locRecordsetAberto = False
 
         ' Widths apply to the five printed columns in the same order as the headers.
         Call supXLSAjustaColuna(1, 9)
@@ -435,7 +432,6 @@ Private Sub sbbButtonBar_Imprime() Handles sbbButtonBar.Imprime
 
     Else
         snpPessoa.Close()
-        locRecordsetAberto = False
     End If
 
     VisualBasic6_Support.Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
@@ -458,7 +454,7 @@ L0:
             Call supLimpaForm(Me)
     End Select
 
-    If locRecordsetAberto Then snpPessoa.Close()
+    If snpPessoa IsNot Nothing Then snpPessoa.Close()
 
     '------------------------------------------------------------------------------------------------------
 

@@ -178,15 +178,15 @@ Trata_Erro:
                             supSMsgBox("Processo não cadastrado!", vbExclamation)
                             supVoltaCampo(mskcdProcessoFinal)
                             Exit Sub
-                        ElseIf Val(mskcdProcessoInicial.Text) > 0 And Val(mskcdProcessoFinal.Text) > 0 Then
+                        End If
+                        snpProcesso.Close()
+                        If Val(mskcdProcessoInicial.Text) > 0 And Val(mskcdProcessoFinal.Text) > 0 Then
                             If Val(mskcdProcessoFinal.Text) < Val(mskcdProcessoInicial.Text) Then
-                                snpProcesso.Close()
                                 supSMsgBox("O processo final não pode ser menor que o processo inicial.", vbExclamation)
                                 supVoltaCampo(mskcdProcessoFinal)
                                 Exit Sub
                             End If
                         End If
-                        snpProcesso.Close()
                         ' A valid range disables the distribution-number filter.
                         mskNrDistribuicao.Clear()
                         mskNrDistribuicao.Enabled = False

@@ -265,8 +265,6 @@ TrataTexto:
 
         tlbControl = Screen6.ActiveControl
 
-        Cancel = 0
-
         ' When no password was ever entered, the window closes without asking.
         If glbInformouSenha = False Then
             Exit Sub

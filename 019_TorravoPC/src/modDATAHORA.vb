@@ -21,15 +21,15 @@ Module modDATAHORA
 
             DataServidor = VB6Methods.CDate6(VB6Methods.Format6(rst("dtServidor").Value, "DD/MM/YYYY"))
 
-            rst.Close()
-
             funRetornaDataServidor = DataServidor
 
         Catch ex As Exception
 
-            If Not rst Is Nothing Then rst.Close()
-
             funRetornaDataServidor = VB6Methods.CDate6(VB6Methods.Format6(Today, "DD/MM/YYYY"))
+
+        Finally
+
+            If Not rst Is Nothing Then rst.Close()
 
         End Try
 

@@ -81,9 +81,9 @@ Partial Module modPCARCETIL
 
             ' The header must carry record type 0 followed by the layout version.
             If Val(Left(locLinha, 1)) = 0 Then
-                If "0000" <> Mid(locLinha, 2, 4) Then
+                If VERSAO_IMPORTA_TABACCESS <> Mid(locLinha, 2, 4) Then
                     Screen6.MousePointer = 0
-                    Call supSMsgBox("Versão do layout do aquivo (" & pnmArquivoImportacao & ") está incompatível com o layout atual (0000) do Sistema de Procuradoria!", 48)
+                    Call supSMsgBox("Versão do layout do aquivo (" & pnmArquivoImportacao & ") está incompatível com o layout atual (" & VERSAO_IMPORTA_TABACCESS & ") do Sistema de Procuradoria!", 48)
                     VB6FileMethods.FileClose6(locNumeroArquivo)
                     Exit Function
                 End If

@@ -113,8 +113,9 @@ Partial Module modPCARCETIL
       
       Dim mun As Integer
 
-      ' "S" requires free-text street and neighbourhood. "N" requires a registered street code and
-      ' segment, which are checked against PosicaoLogradouro further down.
+      ' "S" requires a free-text neighbourhood; a blank street is stored as "Não informado". "N"
+      ' requires a registered street code and segment, which are checked against PosicaoLogradouro
+      ' further down.
       If Trim(locRegExecutado.inLocalExtra.Value) <> "N" Then
          If Trim(locRegExecutado.dsLogradouro.Value) = "" Then
             locDescOcorrencia = "Endereço do Executado não foi informado! ()" & Space(60 - Len6("Endereço do Executado não foi informado! ()")) & "Foi assumido na descrição do Logradouro a seguinte informação: Não infomado."

@@ -686,15 +686,13 @@ Public Class SUGridColumn
 
 			' Copy items
 			Me.VListCount = .VListCount
-			If (.VListCount > 0) Then
-				For z As Integer = 1 To .VListCount
-					Me.VListData(z) = .VListData(z)
-					Me.VListText(z) = .VListText(z)
-					' Only the Image reference is assigned, so both columns share the same picture
-					' object.
-					Me.VListPicture(z) = .VListPicture(z)
-				Next
-			End If
+			For z As Integer = 1 To .VListCount
+				Me.VListData(z) = .VListData(z)
+				Me.VListText(z) = .VListText(z)
+				' Only the Image reference is assigned, so both columns share the same picture
+				' object.
+				Me.VListPicture(z) = .VListPicture(z)
+			Next
 		End With
 	End Sub
 

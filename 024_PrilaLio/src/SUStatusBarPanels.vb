@@ -33,7 +33,7 @@ Public Class SUStatusBarPanels
 
       ' Out-of-range orders were already turned into Count + 1 above. For example, with 3 panels an
       ' Order of 0 or 9 becomes 4 and the panel is appended.
-      If Me.Count = 0 OrElse Order = Me.Count + 1 Then
+      If Order = Me.Count + 1 Then
          Me.Add(newPanel)
       Else
          ' This goes through the overload below, so the panel gets its change handler and a redraw

@@ -83,8 +83,8 @@ Public Class SoldeMexBars
             ' A bar added while ExplorerBar was Nothing has no panel, so nothing matches and
             ' nothing is removed.
             Dim lPanel As Control = ExplorerBar.Controls("ebi" & bar.Key)
-            ExplorerBar.Controls.RemoveByKey("ebi" & bar.Key)
             If lPanel IsNot Nothing Then
+                ExplorerBar.Controls.Remove(lPanel)
                 ' Controls hosted by Control entries belong to the caller and are not disposed.
                 For Each itm As SoldeMexItem In bar.Items
                     If itm.Control IsNot Nothing AndAlso lPanel.Contains(itm.Control) Then itm.Control.Parent = Nothing

@@ -263,8 +263,6 @@ locTrata:
                 Return False
             End If
 
-            locJaAberta = False
-
             If Not supCarregaWord(locWord, locJaAberta) Then
 
                 supSMsgBox("Não foi possível carregar o Microsoft Word, verifique se ele está corretamente instalado.", vbExclamation)

@@ -426,16 +426,8 @@ Partial Public Class clrGruposUsuarios
       ' The cursor is restored and False is returned. The message is shown here, so callers need
       ' not show one.
       glfDadosAD = Nothing
-      Try
-        If pRecordset IsNot Nothing Then pRecordset.Close()
-      Catch
-        'Já fechado
-      End Try
-      Try
-        If pConnection IsNot Nothing Then pConnection.Close()
-      Catch
-        'Já fechada
-      End Try
+      zzzFechaRecordset(pRecordset)
+      zzzFechaRecordset(pConnection)
       Call supMouseDefault()
       supSMsgBox("Não foi possível consultar os dados no Active Directory.", MsgBoxStyle.Exclamation)
       zzzCarregaDadosAD = False

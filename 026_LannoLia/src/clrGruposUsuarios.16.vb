@@ -372,7 +372,7 @@ Partial Public Class clrGruposUsuarios
 
     End Function
 
-    Private Sub zzzFechaRecordset(parRecordset As VBLibrary.DAORecordset)
+    Private Sub zzzFechaRecordset(parRecordset As Object)
         If parRecordset Is Nothing Then Exit Sub
         Try
             parRecordset.Close()

@@ -475,7 +475,7 @@ L0:
                     supRollback()
                     ' Without an outer transaction, a failed insert is rolled back and the number
                     ' is recomputed from L0, so a code taken in the meantime is skipped on the
-                    ' retry.
+                    ' retry; when L0 gives the same code again, the check after it ends the retry.
                     GoTo L0
                 End If
 

@@ -264,13 +264,15 @@ Partial Public Class clrGruposUsuarios
 						GoTo Fim
 					End If
 
+					Dim inSemGrupo As Boolean = rsGrupos.EOF
+					rsGrupos.Close()
+
 					' No other membership left means the user itself goes too: permissions, term
 					' file, log entry and the Usuario row. Otherwise only the link to this group
 					' was removed.
-					If rsGrupos.EOF Then
+					If inSemGrupo Then
 
 						If Not zzzLimpaPermissoes(tvwGruposUsuarios.SelectedItem.Tag, 1) Then
-							rsGrupos.Close()
 							supRollback()
 							GoTo Fim
 						End If
@@ -278,7 +280,6 @@ Partial Public Class clrGruposUsuarios
 						If Not supConsultaSQL("SELECT nmCompletoUsuario, nrCPFCGC, nmUsuario, cdArquivoTermo, nrMatricula" &
 																" FROM Usuario WHERE cdUsuario = " & tvwGruposUsuarios.SelectedItem.Tag,
 																512, Nothing, rs) Then
-							rsGrupos.Close()
 							supRollback()
 							GoTo Fim
 						End If
@@ -288,7 +289,6 @@ Partial Public Class clrGruposUsuarios
 						If Val(rs("cdArquivoTermo").Value & "") > 0 Then
 							If Not supExcluiArquivoBanco(rs("cdArquivoTermo").Value) Then
 								rs.Close()
-								rsGrupos.Close()
 								supRollback()
 								GoTo Fim
 							End If
@@ -307,19 +307,15 @@ Partial Public Class clrGruposUsuarios
 						rs.Close()
 
 						If Not supLogAtualizacao("GruposUsuarios", strEvento) Then
-							rsGrupos.Close()
 							supRollback()
 							GoTo Fim
 						End If
 
 						If Not supExecutaSQL("DELETE FROM Usuario WHERE cdUsuario = " & tvwGruposUsuarios.SelectedItem.Tag, 512, Nothing) Then
-							rsGrupos.Close()
 							supRollback()
 							GoTo Fim
 						End If
 					End If
-
-					rsGrupos.Close()
 
 					If Not VerificaIntegridade("Não é possível remover") Then
 						supRollback()

@@ -1287,7 +1287,7 @@ End_While:
 
         ' Wrapping comparisons turns each one into a single value before And, Or and the other
         ' logical operators are applied, since those are never wrapped. For example, a = 1 Or b =
-        ' 2 becomes ( a = 1 ) Or ( b = 2 ).
+        ' 2 becomes ( a = ( 1 ) ) Or ( b = ( 2 ) ).
         Do While lwInd < UBound6(parOperandos)
             If parOperandos(lwInd).Tipo = TipoItem.OperadorComparacao Then
                 If CStr(parOperandos(lwInd).Valor) = "=" _

@@ -28,8 +28,9 @@ Friend Class clsFormatadorHtml
     ''' </summary>
     Public Shared ReadOnly shaCamposRegex As Regex = New Regex("\[(\w+):(\d{2}):(\w+)\]")
     ''' <summary>
-    ''' Greedy and Singleline, so it captures everything between &lt;body&gt; and the last
-    ''' &lt;/body&gt;. Without a match the model is empty and later pages have no fields.
+    ''' Greedy and Singleline, so it captures everything between the &lt;body&gt; tag (with any
+    ''' attributes, in any case) and the last &lt;/body&gt;. Without a match the model is empty and
+    ''' later pages have no fields.
     ''' </summary>
     Public Shared ReadOnly shaModeloRegex As Regex = New Regex("<body[^>]*>(.*)</body>", RegexOptions.Singleline Or RegexOptions.IgnoreCase)
     ''' <summary>

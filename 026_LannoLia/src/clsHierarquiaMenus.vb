@@ -161,10 +161,6 @@ LINHA:
                         GoTo L0
                     End If
                 End If
-L1:
-                If Replace(CType(glbMDI.Controls6(i).Tag, String), "@", "") <> parTabela(j + k).idMenu Then
-                    GoTo LINHA
-                End If
             End If
 L2:
         Next i

@@ -703,13 +703,7 @@ errError:
         Dim xValor As String
 
         xValor = zzzRetornaValor(parAcoes)
-        xValor = Regex.Replace(xValor, "[{}]", "{$0}")
-        xValor = Replace(xValor, "~", "{~}")
-        xValor = Replace(xValor, "(", "{(}")
-        xValor = Replace(xValor, ")", "{)}")
-        xValor = Replace(xValor, "%", "{%}")
-        xValor = Replace(xValor, "^", "{^}")
-        xValor = Replace(xValor, "+", "{+}")
+        xValor = Regex.Replace(xValor, "[{}~()%^+]", "{$0}")
         ' DEL removes the character at the caret, and TAB leaves the field as a user would.
         My.Computer.Keyboard.SendKeys("{DEL}")
         My.Computer.Keyboard.SendKeys(xValor)

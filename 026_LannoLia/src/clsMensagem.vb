@@ -1293,8 +1293,8 @@ Public Class clsMensagem
 
                     ReDim Preserve glfArrayWordWrap(UBound6(glfArrayWordWrap, 1) + 1)
 
-                    ' The last line is stored with any remainder still pending.
-                    glfArrayWordWrap(UBound6(glfArrayWordWrap, 1) - 1) = glfEspacoSobra & glfStringUnir
+                    ' The last line is stored; a split word's remainder is already in glfStringUnir.
+                    glfArrayWordWrap(UBound6(glfArrayWordWrap, 1) - 1) = glfStringUnir
 
                     Exit For
 

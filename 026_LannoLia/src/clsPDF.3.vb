@@ -133,12 +133,7 @@ Partial Public Class clsPDF
         End If
 
         'Formata o texto à ser impresso de acordo com o que o stream do PDF exige.
-        impTexto = parTexto
-        impTexto = Replace(impTexto, "\", "\\")
-        ' A literal string in a PDF stream is wrapped in ( ), so a bare parenthesis in the text
-        ' would end the Tj operand early.
-        impTexto = Replace(impTexto, "(", "\(")
-        impTexto = Replace(impTexto, ")", "\)")
+        impTexto = zzzEscapaTexto(parTexto)
 
         mStr = ""
 
@@ -375,7 +370,7 @@ Partial Public Class clsPDF
         glfItalico = False
 
         'Unidadeo de medida padrão para o documento
-        glfUnidadeMedidaPadrao = 28.346456692913385
+        glfUnidadeMedidaPadrao = RATE_CENTIMETERS_PADRAO
 
         'Margens padrão para um documento
         glfMargem = glfUnidadeMedidaPadrao / 28.35

@@ -561,6 +561,9 @@ Partial Public Class clsPDF
     '*******************************************************************************************************
     Private Function zzzEscapaTexto(parTexto As String) As String
 
+        ' Backslashes are doubled before parentheses are escaped; in the other order the backslash
+        ' added in front of each parenthesis would itself be doubled. An unescaped parenthesis
+        ' would end the literal string early.
         If parTexto Is Nothing Then Return ""
         Return parTexto.Replace("\", "\\").Replace("(", "\(").Replace(")", "\)")
 

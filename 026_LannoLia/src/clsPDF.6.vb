@@ -58,12 +58,7 @@ Partial Public Class clsPDF
                 ' A zero border keeps the link area invisible.
                 wrLinksPagina = wrLinksPagina & "<</Type /Annot /Subtype /Link /Rect [" & wrLinkTexto & "] /Border [0 0 0] "
                 If TypeName6(glfArrayListaLinksPagina(parIndex - 1, wrIndex)(4)) = "String" And glfArrayListaLinksPagina(parIndex - 1, wrIndex)(4) <> "" Then
-                    wrStringLink = glfArrayListaLinksPagina(parIndex - 1, wrIndex)(4)
-                    wrStringLink = Replace(wrStringLink, "\", "\\")
-                    ' An unescaped parenthesis would end the PDF literal string early, so both
-                    ' kinds are escaped.
-                    wrStringLink = Replace(wrStringLink, "(", "\(")
-                    wrStringLink = Replace(wrStringLink, ")", "\)")
+                    wrStringLink = zzzEscapaTexto(glfArrayListaLinksPagina(parIndex - 1, wrIndex)(4))
                     wrLinksPagina = wrLinksPagina & "/A <</S /URI /URI (" & wrStringLink & ")>>"
                 End If
                 wrLinksPagina = wrLinksPagina & ">>" & vbLf

@@ -358,12 +358,7 @@ Partial Public Class clsPDF
 		Dim lfLarguraEspacoSpool As Short
 		Dim lfOperador As String = ""
 		Dim lfStream As String = ""
-		Dim lfTextoCelula As String = Replace(parTexto, Chr(92), Chr(92) & Chr(92))
-		' Backslashes are doubled before parentheses are escaped; in the other order the backslash
-		' added in front of each parenthesis would itself be doubled. Unescaped parentheses would
-		' break the balanced "( ) Tj" string in the content stream.
-		lfTextoCelula = Replace(lfTextoCelula, Chr(40), Chr(92) & Chr(40))
-		lfTextoCelula = Replace(lfTextoCelula, Chr(41), Chr(92) & Chr(41))
+		Dim lfTextoCelula As String = zzzEscapaTexto(parTexto)
 
 		' Achar numeração da fonte
 		If glfNomeFonte = "" Then

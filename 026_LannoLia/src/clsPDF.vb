@@ -41,6 +41,8 @@ Partial Public Class clsPDF
 
     Private Const RATE_MILIMETERS As Double = 2.834643
     Private Const RATE_CENTIMETERS As Double = 28.34643
+    ' The unit a new document starts with (InicializaPdf), centimetres with more digits.
+    Private Const RATE_CENTIMETERS_PADRAO As Double = 28.346456692913385
 
     'versao/////////////////////////////////////////////////////////////////////////////////////////////
     Private Const VERSAO_PDF = "1.4"
@@ -371,7 +373,7 @@ Partial Public Class clsPDF
                     ConfiguraMedida = "pt"
                 Case RATE_MILIMETERS
                     ConfiguraMedida = "mm"
-                Case RATE_CENTIMETERS, 28.346456692913385
+                Case RATE_CENTIMETERS, RATE_CENTIMETERS_PADRAO
                     ConfiguraMedida = "cm"
             End Select
         End Get
@@ -490,16 +492,11 @@ Partial Public Class clsPDF
 
     Public WriteOnly Property ConfiguraZoom() As String
         Set(ByVal valZoom As String)
-            If VBLibrary.VB6Methods.IsNumeric6(valZoom) AndAlso (valZoom = enuVisualizacao.suCelula Or valZoom = enuVisualizacao.suPadrao Or valZoom = enuVisualizacao.suPagina Or valZoom = 3 Or (VBLibrary.VB6Methods.IsNumeric6(valZoom) And (valZoom <> enuVisualizacao.suCelula Or valZoom <> enuVisualizacao.suPadrao Or valZoom <> enuVisualizacao.suPagina Or valZoom <> 3))) Then
+            If VBLibrary.VB6Methods.IsNumeric6(valZoom) Then
                 ' Any numeric string is accepted. Int floors it, so "150.9" becomes 150 and "-1.5"
                 ' becomes -2, and a result above 32767 does not fit the Short field and raises an
                 ' overflow.
-                If VBLibrary.VB6Methods.IsNumeric6(valZoom) Then
-
-                    glfVisualizaZoom = Int(valZoom)
-                Else
-                    glfVisualizaZoom = valZoom
-                End If
+                glfVisualizaZoom = Int(valZoom)
             Else
                 glfVisualizaZoom = 0
             End If
@@ -704,7 +701,7 @@ Partial Public Class clsPDF
                     ObtemUnidadeMedida = enuUnidadeString.suPontos
                 Case RATE_MILIMETERS
                     ObtemUnidadeMedida = enuUnidadeString.suMilimetros
-                Case RATE_CENTIMETERS, 28.346456692913385
+                Case RATE_CENTIMETERS, RATE_CENTIMETERS_PADRAO
                     ObtemUnidadeMedida = enuUnidadeString.suCentimetros
                 Case Else
                     ObtemUnidadeMedida = glfUnidadeMedidaPadrao

@@ -275,9 +275,9 @@ Partial Friend Class frmConsultaBancoDados
                             If glfCondicoesSalva(ilPriColuna, ilSegColuna).NomeCampo = "" Then
                                 Exit For
                             End If
-                            ' With no default conditions, the saved grouping and value are kept,
-                            ' and a null value becomes an empty string. Otherwise the condition is
-                            ' added with suOu grouping, whatever was saved.
+                            ' A null value becomes an empty string. With no default conditions the
+                            ' saved grouping is kept; otherwise the condition is added with suOu
+                            ' grouping, whatever was saved.
                             If glfConsulta.Condicoes(ilPriColuna).Total = 0 Then
                                 glfConsulta.Condicoes(ilPriColuna).Adiciona(glfCondicoesSalva(ilPriColuna, ilSegColuna).NomeCampo, CStr(If(supIsNull(glfCondicoesSalva(ilPriColuna, ilSegColuna).Valor), "", glfCondicoesSalva(ilPriColuna, ilSegColuna).Valor)), CType(CInt(glfCondicoesSalva(ilPriColuna, ilSegColuna).Agrupamento), suAgrupamento), CType(CInt(glfCondicoesSalva(ilPriColuna, ilSegColuna).Condicao), suCondicao), glfCondicoesSalva(ilPriColuna, ilSegColuna).ParentesesAntes, glfCondicoesSalva(ilPriColuna, ilSegColuna).ParentesesDepois)
                             Else

@@ -152,9 +152,6 @@ TrataErro:
             For intColuna = 1 To trgConsulta.Columns
                 strLinha = strLinha & trgConsulta.ColumnText(intColuna) & " "
             Next
-            If trgConsulta.ReferenceRow <> trgConsulta.Rows Then
-                trgConsulta.ReferenceRow += 1
-            End If
         Next
         modTALMERIA.glbGenericas.EmiteMensagem("Exportação concluída com sucesso.", MsgBoxStyle.Information)
         zzzExportaParaXML = True

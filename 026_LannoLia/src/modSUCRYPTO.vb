@@ -205,10 +205,6 @@ Public Module modSUCRYPTO
             ' Criptografia padrão antiga
             supValidaSenhaUsuario = (supCriptografaSenhaUsuarioAntigo(wrkUsuario, UCase(parSenha)) = wrkSenhaBD)
 
-        ElseIf Len(wrkSenhaBD) = 40 AndAlso Len(parSenha) = 40 Then
-            ' Senha default
-            supValidaSenhaUsuario = (supCriptografaSenhaUsuarioForte(wrkUsuario, parSenha) = wrkSenhaBD)
-
         ElseIf Len(wrkSenhaBD) > 10 Then
             ' Nova criptografia baseada em SHA-1
             supValidaSenhaUsuario = (supCriptografaSenhaUsuarioForte(wrkUsuario, parSenha) = wrkSenhaBD)

@@ -175,7 +175,6 @@ Partial Public Module modSUPRINT
               FonteEncontrada = True
               caminhoLocalTemp = listaImagens(i1).Caminho
               listaImagens(i1).Pagina = paginaImagem
-              listaImagens(i1).Id = identificador
               Exit For
             End If
           Next i1

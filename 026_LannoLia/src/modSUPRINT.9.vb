@@ -129,8 +129,8 @@ Partial Public Module modSUPRINT
                         ' title 3 give 4; width 9 and title 4 give 2. Width 10 and title 4 give 3,
                         ' so the title covers positions 3 to 6.
                         fnrPosicao = ((rcsColunas.nrTamanhoColuna - Len6(rcsColunas.dsTitulo)) / 2)
-                        ' A difference of 0 or 1 rounds to 0, which is not a valid Mid$ start, so
-                        ' the title starts at 1.
+                        ' A start at or below zero (a difference of 0 or 1, or a title wider than
+                        ' its column) is not a valid Mid$ start, so the title starts at 1.
                         If fnrPosicao <= 0 Then fnrPosicao = 1
                         Mid$(glfStringTrabalho, fnrPosicao) = rcsColunas.dsTitulo
                     Case enuAlinhaColunaTitulo.Direita

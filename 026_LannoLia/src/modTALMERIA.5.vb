@@ -215,7 +215,8 @@ Partial Public Module modTALMERIA
                 Case Else
                     If Mid(parData, 1, 2) > "31" Or Val(Mid(parData, 1, 2)) < 1 Then Return False
             End Select
-            If (Mid(parData, 1, 5) = "29/02") And Not ((CShort(Mid(parData, 7, 10)) Mod 4 = 0) And ((CShort(Mid(parData, 7, 10)) Mod 100 <> 0) Or (CShort(Mid(parData, 7, 10)) Mod 400 = 0))) Then Return False
+            Dim intAno As Short = CShort(Mid(parData, 7, 10))
+            If (Mid(parData, 1, 5) = "29/02") And Not ((intAno Mod 4 = 0) And ((intAno Mod 100 <> 0) Or (intAno Mod 400 = 0))) Then Return False
 
             Return True
         Catch ex As Exception

@@ -569,13 +569,11 @@ TrataErro:
             ' fields unchanged.
             If rsUsuario.EOF Then Exit Function
 
-            If Not rsUsuario.EOF Then
-                ' CShort throws for codes above 32767, and that exception is handled by the
-                ' Catch below.
-                glbCdUsuario = CShort(rsUsuario.Fields("cdUsuario").AsInteger)
-                glbnmCompletoUsuario = rsUsuario.Fields("nmCompletoUsuario").AsString
-                glbnmUsuario = rsUsuario.Fields("nmUsuario").AsString
-            End If
+            ' CShort throws for codes above 32767, and that exception is handled by the
+            ' Catch below.
+            glbCdUsuario = CShort(rsUsuario.Fields("cdUsuario").AsInteger)
+            glbnmCompletoUsuario = rsUsuario.Fields("nmCompletoUsuario").AsString
+            glbnmUsuario = rsUsuario.Fields("nmUsuario").AsString
 
             glbInUtilizacaoLog = xxxRetorna_Parametros_inUtilizacaoLog(glbInUtilizacaoLog)
 

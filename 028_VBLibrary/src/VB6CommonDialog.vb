@@ -96,6 +96,7 @@ Public Class VB6CommonDialog
 		dlg.ValidateNames = (Flags And MSComDlg.FileDialogFlagsConstants2.cdlOFNNoValidate) = 0
 		dlg.RestoreDirectory = 0 <> (Flags And MSComDlg.FileDialogFlagsConstants.cdlOFNNoChangeDir)
 		dlg.CheckPathExists = 0 <> (Flags And MSComDlg.FileDialogFlagsConstants.cdlOFNPathMustExist)
+		dlg.CheckFileExists = (Flags And MSComDlg.FileDialogFlagsConstants.cdlOFNFileMustExist) <> 0
 		' Cleared before every show so that ProcessFileResult's setting reflects only this
 		' result.
 		Flags = Flags And Not MSComDlg.FileDialogFlagsConstants.cdlOFNExtensionDifferent
@@ -275,7 +276,6 @@ Public Class VB6CommonDialog
 		If dlg Is Nothing Then dlg = New OpenFileDialog
 		InitializeFileDialog([dlg])
 		dlg.Multiselect = (Flags And MSComDlg.FileDialogFlagsConstants.cdlOFNAllowMultiselect) <> 0
-		dlg.CheckFileExists = (Flags And MSComDlg.FileDialogFlagsConstants.cdlOFNFileMustExist) <> 0
 		dlg.ShowReadOnly = 0 = (Flags And MSComDlg.FileDialogFlagsConstants.cdlOFNHideReadOnly)
 		dlg.ReadOnlyChecked = 0 <> (Flags And MSComDlg.FileDialogFlagsConstants.cdlOFNReadOnly)
 		If ShowCommonDialog(dlg) Then
@@ -391,7 +391,6 @@ Public Class VB6CommonDialog
 		Dim dlg As SaveFileDialog = SaveFileDialog
 		If dlg Is Nothing Then dlg = New SaveFileDialog
 		InitializeFileDialog(dlg)
-		dlg.CheckFileExists = (Flags And MSComDlg.FileDialogFlagsConstants.cdlOFNFileMustExist) <> 0
 		dlg.CreatePrompt = (Flags And MSComDlg.FileDialogFlagsConstants.cdlOFNCreatePrompt) <> 0
 		dlg.OverwritePrompt = (Flags And MSComDlg.FileDialogFlagsConstants.cdlOFNOverwritePrompt) <> 0
 		If ShowCommonDialog(dlg) Then ProcessFileResult(dlg)

@@ -112,6 +112,7 @@ Namespace JalbeniaInfra
             ' Fields, count, position and command are cleared before parsing, whatever the parse
             ' result.
             IncializaRecordset()
+            glfComandoSql = ""
             If glfXml.TryLoadXml(parValue) Then
                glfComandoSql = glfXml.SelectSingleNode(XPATH_COMANDO_SQL).InnerText
 
@@ -192,11 +193,9 @@ Namespace JalbeniaInfra
          Dim lfRs As DAORecordset
 
          lfRs = parRecordset
-         Dim lfComandoSql As String = glfComandoSql
          ' This clears fields and counters only; the XML is replaced by the base shape further
          ' down, after the fields are read.
          Me.IncializaRecordset()
-         glfComandoSql = lfComandoSql
 
          ' carrega os campos
          For Each lfFld As DAOField In lfRs.Fields
@@ -432,7 +431,6 @@ Namespace JalbeniaInfra
       ''' </summary>
       ''' <remarks>Adicionada para manter compatibilidade de versão</remarks>
       Private Sub IncializaRecordset()
-         glfComandoSql = ""
          glfPosicao = 0
          glfTotal = 0
          glfCampos.Limpa()
