@@ -199,6 +199,7 @@ Partial Public Class clrGruposUsuarios
             wsSQL.Append(")")
             If Not supExecutaSQL(wsSQL.ToString, 512, Nothing) Then
                 Call supRollback()
+                Call supMouseDefault()
                 Exit Sub
             End If
 

@@ -552,6 +552,7 @@ SAIDA:
             supCommitTrans()
 
         Catch ex As Exception
+            If glbInTransacao Then Call supRollback()
             If supTrataErro(Err, "") Then
                 Stop
             End If

@@ -227,7 +227,7 @@ Friend Class clsFormatadorHtml
         If String.IsNullOrEmpty(glfDocumentoFinal) Then
             glfDocumentoFinal = glfDocumento
         Else
-            glfDocumentoFinal = Replace(glfDocumentoFinal, "</body>", "<p style=""page-break-before: always"">" & glfDocumento & "</body>")
+            glfDocumentoFinal = Replace(glfDocumentoFinal, "</body>", "<p style=""page-break-before: always"">" & glfDocumento & "</body>", 1, -1, CompareMethod.Text)
         End If
     End Sub
 

@@ -1225,19 +1225,16 @@ Public Class clsMotorRegras
                         sql &= ", nrVersao = " & regras("nrVersao").Value + 1
                         sql = sql & " WHERE cdRegra = '" & supDuplicaApostrofo(cdRegra) & "'"
                         If Not supExecutaSQL(sql, 512, glfBancoDados) Then
-                            regras.Close()
                             Return False
                         End If
 
                         ' --- ATUALIZA A INTEGRIDADE DA REGRA
                         If Not GravaIntegridadeRegra(cdRegra) Then
-                            regras.Close()
                             Return False
                         End If
 
                         ' -- GRAVA O HISTORICO DE ALTERACAO
                         If Not GravaHistorico(cdRegra) Then
-                            regras.Close()
                             Return False
                         End If
 
@@ -1256,6 +1253,9 @@ Public Class clsMotorRegras
         Catch ex As Exception
             Call zzzAtribuiErro(Err)
             Return False
+        Finally
+            ' Every exit closes the rules, also when building a rule's script throws.
+            If regras IsNot Nothing Then regras.Close()
         End Try
     End Function
 
