@@ -4,7 +4,7 @@ Imports LannoLia
 Imports Xunit
 
 ''' <summary>
-''' Events of issue 20 joined to their handlers, behind the licence check (TorravoPCSessao), on rows of codes 9500-9699:
+''' Events joined to their handlers, behind the licence check (TorravoPCSessao), on rows of codes 9500-9699:
 ''' frmConsultaBancoDados (026) printing a query's result through its button bar's Imprime, frmImportaCertidoes' Grava
 ''' importing a certidões file (and refusing one of another layout version), and frmConsultaProcessos refusing a start
 ''' code above the end code on leaving either field.

@@ -388,7 +388,7 @@ Public Class TorravoPCManutencoesTests
     <Fact>
     Public Sub Pessoa()
         Dim tela As Object = Abre("mnuManPessoas", "frmPessoa")
-        ' A code nobody has: a new pessoa (issue 20, mskcdPessoa.Leave), which Grava inserts under that code.
+        ' A code nobody has: a new pessoa (mskcdPessoa.Leave), which Grava inserts under that code.
         Sai(tela.mskcdPessoa, "9204")
         Assert.False(CBool(tela.mskcdPessoa.Enabled))
         Sai(tela.msknmPessoa, "Advogada Manutencoes")
