@@ -97,12 +97,12 @@ namespace Foundation.Persistence.NHibernate.CustomDataTypes
                 {
                     offset += read;
                 }
-                IDataParameter dataParameter = (IDataParameter)cmd.Parameters[index];
+                IDataParameter dataParameter = cmd.Parameters[index];
                 dataParameter.Value = photo;
             }
             else
             {
-                IDataParameter dataParameter = (IDataParameter)cmd.Parameters[index];
+                IDataParameter dataParameter = cmd.Parameters[index];
                 dataParameter.Value = DBNull.Value;
             }
         }
