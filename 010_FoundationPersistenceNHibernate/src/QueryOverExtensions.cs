@@ -61,18 +61,15 @@ namespace Foundation.Persistence.NHibernate
 
             var sessionField = concreteRepository.GetPrivateField("_session");
 
-            var session = (NHibernateSession)sessionField.GetValue(concreteRepository);
-            return session;
+            return (NHibernateSession)sessionField.GetValue(concreteRepository);
         }
 
         private static IQueryOver<TRoot, TRoot> ProjectToInterface<TRoot>(IQueryOver<TRoot, TRoot> queryOver, Type concreteType) where TRoot : class
         {
             // AliasToBean builds instances of the concrete type, so each projected column must
             // carry an alias equal to a property name on that type.
-            var root = queryOver.SelectList(list => list.GetProjection<TRoot>(concreteType))
+            return queryOver.SelectList(list => list.GetProjection<TRoot>(concreteType))
                 .TransformUsing(Transformers.AliasToBean(concreteType));
-
-            return root;
         }
 
         private static QueryOverProjectionBuilder<T> GetProjection<T>(this QueryOverProjectionBuilder<T> list, Type concreteType)

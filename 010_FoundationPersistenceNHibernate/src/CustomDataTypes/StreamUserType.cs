@@ -76,9 +76,7 @@ namespace Foundation.Persistence.NHibernate.CustomDataTypes
 
             // The column value is cast to a byte array and wrapped in a MemoryStream.
             var byteArray = (byte[])streamReference;
-            Stream stream = new System.IO.MemoryStream(byteArray);
-
-            return stream;
+            return new System.IO.MemoryStream(byteArray);
         }
 
         public void NullSafeSet(DbCommand cmd, object value, int index, ISessionImplementor session)

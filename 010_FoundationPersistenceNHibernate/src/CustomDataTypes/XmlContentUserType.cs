@@ -76,8 +76,7 @@ namespace Foundation.Persistence.NHibernate.CustomDataTypes
             }
 
             // DisableFormatting keeps Content on one line, with no indentation added on read.
-            var content = new XmlContent { Content = doc.ToString(SaveOptions.DisableFormatting) };
-            return content;
+            return new XmlContent { Content = doc.ToString(SaveOptions.DisableFormatting) };
         }
 
         public void NullSafeSet(DbCommand cmd, object value, int index, ISessionImplementor session)

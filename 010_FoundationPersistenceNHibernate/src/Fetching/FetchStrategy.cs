@@ -270,9 +270,7 @@ namespace Foundation.Persistence.NHibernate.Fetching
             // GetMethod by name alone needs a single public overload with this name on
             // EagerFetchingExtensionMethods, otherwise it throws an ambiguous-match exception.
             MethodInfo method = typeof(EagerFetchingExtensionMethods).GetMethod(methodName);
-            MethodInfo genericMethod = method.MakeGenericMethod(genericMethodParams);
-
-            return genericMethod;
+            return method.MakeGenericMethod(genericMethodParams);
         }
     }
 }
