@@ -465,11 +465,11 @@ Public MustInherit Class IntegracaoTgalnovioServico
             If VB6.IsNothing6(r.idDocumento) AndAlso Not VB6.IsNothing6(r.Any) AndAlso r.Any.Name.Equals("documentoVinculado") Then
               r.idDocumento = r.Any.Attributes("idDocumento").Value
               r.nivelSigilo = CInt(r.Any.Attributes("nivelSigilo").Value)
-              r.tipoDocumentoLocal = CStr(r.Any.Attributes("tipoDocumentoLocal").Value)
-              r.descricao = CStr(r.Any.Attributes("descricao").Value)
-              r.tipoDocumento1 = CStr(r.Any.Attributes("tipoDocumento").Value)
+              r.tipoDocumentoLocal = r.Any.Attributes("tipoDocumentoLocal").Value
+              r.descricao = r.Any.Attributes("descricao").Value
+              r.tipoDocumento1 = r.Any.Attributes("tipoDocumento").Value
               r.dataHora = r.Any.Attributes("dataHora").Value
-              r.idDocumentoVinculado = CStr(r.Any.Attributes("idDocumentoVinculado").Value)
+              r.idDocumentoVinculado = r.Any.Attributes("idDocumentoVinculado").Value
               r.outroParametro = AnyParametro(r.Any).ToArray()
               r.conteudo = AnyConteudo(r.Any)
             End If
@@ -483,7 +483,7 @@ Public MustInherit Class IntegracaoTgalnovioServico
                                         .DataHora = Date.ParseExact(r.dataHora, "yyyyMMddHHmmss", CultureInfo.InvariantCulture()),
                                         .DocumentoPai = If(VB6.IsNothing6(r.idDocumentoVinculado), Nothing, r.idDocumentoVinculado),
                                         .Pagina = CInt(r.outroParametro.Where(Function(x) x.nome.Equals("NUMERO_FOLHA_VIRTUAL")).FirstOrDefault().valor),
-                                        .Conteudo = CType(r.conteudo, Byte())
+                                        .Conteudo = r.conteudo
                                     }) Then
               Throw New Exception("Não foi possível gravar documento oriundo do TJ no banco de dados.")
             End If

@@ -578,7 +578,7 @@ Namespace IXRORA.Negocio
                 locPessoa.EstadoCivil = CType(locDAORecordSet("cdEstadoCivil").Value, Short)
                 locPessoa.CodigoNacionalidade = CType(locDAORecordSet("cdNacionalidade").Value, Short)
                 locPessoa.UFNaturalidade = New UnidadeFederacao With _
-                    {.Sigla = CType(CType(locDAORecordSet("sgEstadoNaturalidade").Value, String), String)}
+                    {.Sigla = CType(locDAORecordSet("sgEstadoNaturalidade").Value, String)}
                 ' supIsNull guards inSexo, so a null column gives Nothing. The other text columns
                 ' are cast directly.
                 locPessoa.Sexo = CStr(If(supIsNull(locDAORecordSet("inSexo")), Nothing, locDAORecordSet("inSexo").Value))
