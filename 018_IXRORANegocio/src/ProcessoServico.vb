@@ -865,8 +865,7 @@ Partial Public Class ProcessoServico
         Dim parametros As ParametrosExecucaoFiscal = Me.ParametrosSistemaLegadoServico.ObterParametrosExecucaoFiscal()
         ' All three codes must match the configured parameters. For example, area 3, tipo de ação
         ' 7 and assunto 0 match only a configuration with exactly those values.
-        Dim retorno As Boolean = (parametros.Area = pArea AndAlso parametros.Assunto = pAssunto AndAlso parametros.TipoAcao = pTipoAcao)
-        Return retorno
+        Return parametros.Area = pArea AndAlso parametros.Assunto = pAssunto AndAlso parametros.TipoAcao = pTipoAcao
 
     End Function
 
