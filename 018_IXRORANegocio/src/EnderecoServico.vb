@@ -76,7 +76,7 @@ Public Class EnderecoServico
                             FROM    Endereco 
                             WHERE   cdPessoa = {endereco.Pessoa.Codigo} 
                                     AND intipoendereco = {endereco.TipoEndereco.GetValue()}"
-                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, CType(4, TipoRecordset), glbPlataforma) Then
+                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
                     Throw New Exception("Ocorreu um problema ao Adicionar/Atualizar o endereço da pessoa!")
                 End If
 
@@ -114,7 +114,7 @@ Public Class EnderecoServico
                                 'S'
                             )"
 
-                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, CType(4, TipoRecordset), glbPlataforma) Then
+                If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
                     Throw New Exception("Ocorreu um problema ao Adicionar/Atualizar o endereço da pessoa!")
                 End If
             Next
