@@ -547,7 +547,7 @@ Public MustInherit Class IntegracaoTgalnovioServico
     ' runs.
     For Each cda As CertidaoDividaAtiva In (From x In Processo.Certidoes
                                             Where x.ArquivoPDF Is Nothing)
-      Me.CertidaoDividaAtivaServico.AtualizarCDA(DirectCast(cda, EntidadeBase).ID, True)
+      Me.CertidaoDividaAtivaServico.AtualizarCDA(cda.ID, True)
     Next
 
     Return DocumentoProcessoServico.CarregarDocumentosProcesso(Processo.Codigo, New List(Of TipoDocumento) From {
