@@ -95,7 +95,7 @@ namespace Torravo.Susinc
 
         public void RunAs(string path, string args, string username, string password)
         {
-            System.Threading.Thread pacote = new System.Threading.Thread(() =>
+            System.Threading.Thread thread = new System.Threading.Thread(() =>
             {
                 string user = username;
                 string domain = "";
@@ -133,7 +133,7 @@ namespace Torravo.Susinc
                 }
                 OnFinished();
             });
-            pacote.Start();
+            thread.Start();
         }
     }
 }

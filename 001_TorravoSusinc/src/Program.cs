@@ -106,14 +106,14 @@ namespace Torravo.Susinc
 
         private static void ProcessarArgumentos(string[] args)
         {
-            bool naoTrasnferirSistema = false;
+            bool naoTransferirSistema = false;
             // Any first argument that isn't a switch is taken as the program to start after
             // syncing.
             switch (args[0])
             {
                 case "/t":
                 case "/transfere":
-                    TrasnfereArquivos();
+                    TransfereArquivos();
                     break;
                 case "/s":
                 case "/sincroniza":
@@ -134,7 +134,7 @@ namespace Torravo.Susinc
                 case "/n":
                 case "/nulo":
                 case "/null":
-                    naoTrasnferirSistema = true;
+                    naoTransferirSistema = true;
                     // "/n" falls into the default path to sync without starting any program.
                     goto default;
                 default:
@@ -156,7 +156,7 @@ namespace Torravo.Susinc
                         ChamaSincroniza();
 
                         // Deve fazer isso antes do susinc ser executado novamente.
-                        if (!naoTrasnferirSistema)
+                        if (!naoTransferirSistema)
                         {
                             ChamaSistema(args[0]);
                         }
@@ -166,7 +166,7 @@ namespace Torravo.Susinc
             }
         }
 
-        private static void TrasnfereArquivos()
+        private static void TransfereArquivos()
         {
             var conf = Configuracao.Carregar();
             DownloadArquivos.Iniciar(conf, null);
@@ -369,10 +369,10 @@ namespace Torravo.Susinc
         private static void Forca()
         {
             var instaladores = Instaladores.Carregar();
-            foreach (var cete in instaladores.Lista.Values)
+            foreach (var instalador in instaladores.Lista.Values)
             {
                 // Resetting every date to MinValue marks all installers as never run.
-                cete.Data = DateTime.MinValue;
+                instalador.Data = DateTime.MinValue;
             }
             instaladores.Salvar();
         }
