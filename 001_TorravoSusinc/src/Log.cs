@@ -23,8 +23,7 @@ namespace Torravo.Susinc
             if (fileInfo.Exists && fileInfo.Length > (1024 * 1024))
             {
                 var lines = File.ReadAllLines(_fileName);
-                var originalLength = lines.Length;
-                var middle = originalLength / 2;
+                var middle = lines.Length / 2;
                 File.WriteAllLines(_fileName, lines.Skip(middle).ToArray());
             }
         }

@@ -382,8 +382,7 @@ namespace Torravo.Susinc
             // Value is everything after the first colon, so "/pastalocal:C:\x" yields "C:\x";
             // without a colon the whole argument returns.
             int pos = arg.IndexOf(':') + 1;
-            var value = arg.Substring(pos);
-            return value;
+            return arg.Substring(pos);
         }
 
         private static void ChamaSincroniza()
