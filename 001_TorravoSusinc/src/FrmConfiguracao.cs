@@ -264,8 +264,8 @@ namespace Torravo.Susinc {
             // exist.
             if (File.Exists(Log.FileName))
             {
-                // Mono 6.8 fails Process.Start of a document with "Access denied" before it tries xdg-open
-                // (mono/mono#17204): there the log is handed to xdg-open itself, with the path's backslashes
+                // Mono 6.8 fails Process.Start of a document with "Access denied" before it tries xdg-open:
+                // there the log is handed to xdg-open itself, with the path's backslashes
                 // as MONO_IOMAP reads them.
                 if (Environment.OSVersion.Platform == PlatformID.Unix)
                     Process.Start("xdg-open", "\"" + Log.FileName.Replace('\\', '/') + "\"");
