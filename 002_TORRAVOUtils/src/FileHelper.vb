@@ -8,8 +8,8 @@ Public Class FileHelper
 
         ' A missing file is ignored silently; an existing one opens in its associated program.
         If IO.File.Exists(fileName) Then
-            ' Mono 6.8 fails Process.Start of a document with "Access denied" before it tries xdg-open
-            ' (mono/mono#17204): there the file is handed to xdg-open itself, with the path's backslashes
+            ' Mono 6.8 fails Process.Start of a document with "Access denied" before it tries xdg-open:
+            ' there the file is handed to xdg-open itself, with the path's backslashes
             ' as MONO_IOMAP reads them.
             If Environment.OSVersion.Platform = PlatformID.Unix Then
                 Process.Start("xdg-open", """" & fileName.Replace("\", "/") & """")
