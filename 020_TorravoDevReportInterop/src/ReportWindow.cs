@@ -136,7 +136,7 @@ namespace Torravo.DevReport.Interop
             // This path skips the System and Connection check done in Show, and does not pass the
             // added connections or variables.
             _reportWindow = new Manager.ReportWindow(System, Connection, IsClient, UserCode, SerialNumber);
-            var lista = _reportWindow.GetReportyList();
+            var lista = _reportWindow.GetReportList();
 
             var categorias = new Dictionary<string, CategoryInterop>();
 

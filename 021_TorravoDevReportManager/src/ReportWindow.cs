@@ -66,7 +66,7 @@ namespace Torravo.DevReport.Manager
             Util.SystemVariables.Add(key, value);
         }
 
-        public List<Dictionary<string, string>> GetReportyList()
+        public List<Dictionary<string, string>> GetReportList()
         {
             SqlUtil.Configure(_database, _connections);
             return SqlUtil.DatabaseConnection.GetReportDictList(true, "");
