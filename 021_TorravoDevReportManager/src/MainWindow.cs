@@ -143,19 +143,19 @@ namespace Torravo.DevReport.Manager
         {
             try
             {
-                pnlSelectedReport.Visible = level == 2;
+                pnlSelectedReport.Visible = level == ReportLevel;
 
-                mnuEdit.Enabled = level == 2;
-                mnuCopy.Enabled = level == 2;
-                mnuRun.Enabled = level == 2;
-                mnuRemove.Enabled = level != 0;
+                mnuEdit.Enabled = level == ReportLevel;
+                mnuCopy.Enabled = level == ReportLevel;
+                mnuRun.Enabled = level == ReportLevel;
+                mnuRemove.Enabled = level != RootLevel;
 
                 tsbEdit.Enabled = mnuEdit.Enabled;
                 tsbCopy.Enabled = mnuCopy.Enabled;
                 tsbRun.Enabled = mnuRun.Enabled;
                 tsbRemove.Enabled = mnuRemove.Enabled;
 
-                if (level == 2)
+                if (level == ReportLevel)
                 {
                     // Report nodes are named with the report id.
                     var report = SqlUtil.DatabaseConnection.GetReport(trvReportList.SelectedNode.Name);
@@ -172,7 +172,7 @@ namespace Torravo.DevReport.Manager
             {
                 // For a category or report, a failure rebuilds the tree instead of showing an
                 // error; the rebuild comes back here through SelectNode.
-                if (level > 0)
+                if (level > RootLevel)
                 {
                     UpdateReportList();
                 }
@@ -214,7 +214,7 @@ namespace Torravo.DevReport.Manager
             }
 
             trvReportList.SelectedNode = null;
-            UpdateSelectedItemWindow(0);
+            UpdateSelectedItemWindow(RootLevel);
         }
 
         private void mnuRun_Click(object sender, EventArgs e)
@@ -288,7 +288,7 @@ namespace Torravo.DevReport.Manager
             // node name to be numeric.
             var parentCategory = trvReportList.SelectedNode == null
                 ? -1
-                : Convert.ToInt64((trvReportList.SelectedNode.Level == 2
+                : Convert.ToInt64((trvReportList.SelectedNode.Level == ReportLevel
                     ? trvReportList.SelectedNode.Parent
                     : trvReportList.SelectedNode).Name);
 
@@ -353,7 +353,7 @@ namespace Torravo.DevReport.Manager
                 {
                     // Removing a category deletes the reports in it. Any other level goes to
                     // DeleteReport with the node name as the report id.
-                    if (trvReportList.SelectedNode.Level == 1)
+                    if (trvReportList.SelectedNode.Level == CategoryLevel)
                     {
                         if (
                             MessageBoxUtil.Question(
@@ -391,7 +391,7 @@ namespace Torravo.DevReport.Manager
                     var report = SqlUtil.DatabaseConnection.GetReport(trvReportList.SelectedNode.Name);
                     if (report.Valid)
                     {
-                        using (var editWindow = new EditReport("Editar Relatório", Convert.ToInt64((trvReportList.SelectedNode.Level == 1 ? trvReportList.SelectedNode : trvReportList.SelectedNode.Parent).Name),
+                        using (var editWindow = new EditReport("Editar Relatório", Convert.ToInt64((trvReportList.SelectedNode.Level == CategoryLevel ? trvReportList.SelectedNode : trvReportList.SelectedNode.Parent).Name),
                             report) { NewReport = false })
                             editWindow.ShowDialog(this);
 
@@ -559,7 +559,7 @@ namespace Torravo.DevReport.Manager
 
         private void trvReportList_NodeMouseDoubleClick(object sender, TreeNodeMouseClickEventArgs e)
         {
-            if (e.Node.Level == 2)
+            if (e.Node.Level == ReportLevel)
             {
                 RunReport();
             }
@@ -573,11 +573,11 @@ namespace Torravo.DevReport.Manager
         {
             if (trvReportList.SelectedNode != null)
             {
-                if (trvReportList.SelectedNode.Level == 2 && e.KeyCode == Keys.Return)
+                if (trvReportList.SelectedNode.Level == ReportLevel && e.KeyCode == Keys.Return)
                 {
                     RunReport();
                 }
-                else if (trvReportList.SelectedNode.Level == 1 && e.KeyCode == Keys.F2)
+                else if (trvReportList.SelectedNode.Level == CategoryLevel && e.KeyCode == Keys.F2)
                 {
                     trvReportList.SelectedNode.BeginEdit();
                 }
@@ -626,7 +626,7 @@ namespace Torravo.DevReport.Manager
         {
             // Only category labels can be renamed, and not by non-administrators on a client
             // installation.
-            if (e.Node.Level != 1 || (Util.IsClient && !Util.IsUserAdmin))
+            if (e.Node.Level != CategoryLevel || (Util.IsClient && !Util.IsUserAdmin))
             {
                 e.CancelEdit = true;
             }
@@ -637,7 +637,7 @@ namespace Torravo.DevReport.Manager
         /// </summary>
         private void trvReportList_AfterCollapse(object sender, TreeViewEventArgs e)
         {
-            if (e.Node.Level != 2)
+            if (e.Node.Level != ReportLevel)
             {
                 e.Node.ImageKey = @"categoryClose";
                 e.Node.SelectedImageKey = e.Node.ImageKey;
@@ -646,7 +646,7 @@ namespace Torravo.DevReport.Manager
 
         private void trvReportList_AfterExpand(object sender, TreeViewEventArgs e)
         {
-            if (e.Node.Level != 2)
+            if (e.Node.Level != ReportLevel)
             {
                 e.Node.ImageKey = @"categoryOpen";
                 e.Node.SelectedImageKey = e.Node.ImageKey;
@@ -678,13 +678,13 @@ namespace Torravo.DevReport.Manager
                 var draggedNode = (TreeNode) e.Data.GetData(typeof(TreeNode));
                 var destinationNode = trvReportList.GetNodeAt(trvReportList.PointToClient(new System.Drawing.Point(e.X, e.Y)));
 
-                if (destinationNode.Level == 0)
+                if (destinationNode.Level == RootLevel)
                 {
                     return;
 
                 }
 
-                if (destinationNode.Level == 2)
+                if (destinationNode.Level == ReportLevel)
                 {
                     destinationNode = destinationNode.Parent;
                 }
@@ -719,7 +719,7 @@ namespace Torravo.DevReport.Manager
             // and the root are selected but not dragged.
             trvReportList.SelectedNode = nodeToDrag;
 
-            if (nodeToDrag.Level == 2)
+            if (nodeToDrag.Level == ReportLevel)
             {
                 DoDragDrop(nodeToDrag, DragDropEffects.Move);
             }
@@ -732,7 +732,7 @@ namespace Torravo.DevReport.Manager
                 var destinationNode = trvReportList.GetNodeAt(trvReportList.PointToClient(new System.Drawing.Point(e.X, e.Y)));
                 // Empty space and the root get no drop effect, so no drop arrives there. A report
                 // under the pointer stands for its category.
-                if (destinationNode == null || destinationNode.Level == 0)
+                if (destinationNode == null || destinationNode.Level == RootLevel)
                 {
                     e.Effect = DragDropEffects.None;
                     return;
@@ -740,7 +740,7 @@ namespace Torravo.DevReport.Manager
 
                 e.Effect = DragDropEffects.Move;
 
-                if (destinationNode.Level == 2)
+                if (destinationNode.Level == ReportLevel)
                 {
                     destinationNode = destinationNode.Parent;
                 }
@@ -893,12 +893,12 @@ namespace Torravo.DevReport.Manager
             IEnumerable reports = node.Nodes;
             switch (node.Level)
             {
-                case 0:
+                case RootLevel:
                     reports = reports.Cast<TreeNode>()
                         .SelectMany(categoryNode => categoryNode.Nodes.Cast<TreeNode>(), (categoryNode, reportNode) =>
                             reportNode).ToList();
                     break;
-                case 2:
+                case ReportLevel:
                     reports = new[] { node };
                     break;
             }
