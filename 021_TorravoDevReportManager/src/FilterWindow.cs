@@ -570,18 +570,18 @@ namespace Torravo.DevReport.Manager
                             var mb = (MaskedTextBox)sender;
                             // Blocks typing past the type's length limit, unless the key is a
                             // control key or replaces a selection.
-                            e.Handled = e.Handled || (mb.Text.Length >= GetFieldMaxLenght(filterType) && !Char.IsControl(e.KeyChar) && mb.SelectionLength == 0);
+                            e.Handled = e.Handled || (mb.Text.Length >= GetFieldMaxLength(filterType) && !Char.IsControl(e.KeyChar) && mb.SelectionLength == 0);
                         };
                         field.TextChanged += (sender, e) =>
                         {
-                            var maxLenght = GetFieldMaxLenght(filterType);
+                            var maxLength = GetFieldMaxLength(filterType);
                             var mb = (MaskedTextBox)sender;
                             var selectionStart = mb.SelectionStart;
                             // Pasted or assigned text is cut to the limit, and the caret position
                             // is restored.
-                            if (mb.Text.Length >= maxLenght)
+                            if (mb.Text.Length >= maxLength)
                             {
-                                mb.Text = mb.Text.Substring(0, maxLenght);
+                                mb.Text = mb.Text.Substring(0, maxLength);
                                 mb.SelectionStart = selectionStart;
                             }
                         };
@@ -615,7 +615,7 @@ namespace Torravo.DevReport.Manager
                 field.Text = string.Empty;
 
                 var queryType = QueryType.SQL;
-                var qyery = string.Empty;
+                var query = string.Empty;
                 if (filterType == "Image")
                 {
                     queryType = QueryType.Image;
@@ -623,7 +623,7 @@ namespace Torravo.DevReport.Manager
                 else
                 {
                     queryType = QueryType.SQL;
-                    qyery = matcher.Match(((StiExpression)stiVariable).Value).Groups[1].Value;
+                    query = matcher.Match(((StiExpression)stiVariable).Value).Groups[1].Value;
                 }
 
                 var btnField = new Button();
@@ -647,11 +647,11 @@ namespace Torravo.DevReport.Manager
                 {
                     if (e.KeyCode == Keys.F2)
                     {
-                        QueryButtonClick(field, stiVariable.Alias, queryType, qyery);
+                        QueryButtonClick(field, stiVariable.Alias, queryType, query);
                     }
                 };
 
-                btnField.Click += (sender, e) => QueryButtonClick(field, stiVariable.Alias, queryType, qyery);
+                btnField.Click += (sender, e) => QueryButtonClick(field, stiVariable.Alias, queryType, query);
             }
 
             var filter = new Filter
@@ -679,7 +679,7 @@ namespace Torravo.DevReport.Manager
         /// The maximum number of characters typed per type. DateTime 10 fits dd/MM/yyyy and
         /// TimeSpan 8 fits hh:mm:ss. Types not listed get 32767.
         /// </summary>
-        private int GetFieldMaxLenght(string t)
+        private int GetFieldMaxLength(string t)
         {
             switch (t)
             {
