@@ -230,7 +230,7 @@ namespace Torravo.DevReport.Report
         }
 
         /// <summary>
-        /// Adiciona individualmente uma variável ao relatório StimuPaint.
+        /// Adiciona individualmente uma variável ao relatório Stimulsoft.
         /// Caso já exista uma, ela será substituída.
         /// </summary>
         private void AddVariable(string key, object value)
