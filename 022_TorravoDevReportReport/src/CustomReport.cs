@@ -260,10 +260,10 @@ namespace Torravo.DevReport.Report
         /// </summary>
         public void SetFooterMark()
         {
-            var var = Report.Dictionary.Variables[Variable.TORRAVORodape];
+            var rodape = Report.Dictionary.Variables[Variable.TORRAVORodape];
 
-            if (var != null)
-                FooterMark = ((StiExpression)var).Value;
+            if (rodape != null)
+                FooterMark = ((StiExpression)rodape).Value;
 
             if (!String.IsNullOrEmpty(FooterMark) && Report.Pages.Count > 0)
             {
