@@ -18,8 +18,7 @@ namespace Torravo.DevReport.Report
             {
 
                 case ConnectionType.SqlServer:
-                    var converter = new OdbcConnectionConverter(name, connectionString);
-                    ConnectionString = converter.ToSqlConnectionString();
+                    ConnectionString = new OdbcConnectionConverter(name, connectionString).ToSqlConnectionString();
                     break;
                 case ConnectionType.XmlDataSet:
                     ConnectionString = connectionString;
