@@ -42,8 +42,7 @@ namespace Torravo.Integrador
 
         public T Criar<T>(string progId)
         {
-            var obj = _servidor.CriaObjetoCOM(progId);
-            return (T)obj;
+            return (T)_servidor.CriaObjetoCOM(progId);
         }
 
         public Container CriarContainer()
