@@ -58,15 +58,15 @@ namespace Torravo.Integrador
         {
             // The COM field object itself is the cache key, so two names returning the same object
             // share one wrapper.
-            var nameField = _obj.get_Fields(name);
+            var comField = _obj.get_Fields(name);
 
             Field field;
 
-            if (!_fields.TryGetValue(nameField, out field))
+            if (!_fields.TryGetValue(comField, out field))
             {
-                field = new Field(nameField);
+                field = new Field(comField);
 
-                _fields.Add(nameField, field);
+                _fields.Add(comField, field);
             }
 
             return field;
