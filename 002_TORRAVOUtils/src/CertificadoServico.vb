@@ -95,7 +95,7 @@ Public Class CertificadoServico : Implements ICertificadoServico
             assinador.SigningKey = CertificadoDigital.PrivateKey
             assinador.Signature.Id = assinaturaId
 
-            Dim referencia = New Reference(String.Concat(Convert.ToString("#"), uriTagAssinada))
+            Dim referencia = New Reference(String.Concat("#", uriTagAssinada))
 
             ' The enveloped transform leaves the appended Signature out of the digest;
             ' canonicalisation runs after it.

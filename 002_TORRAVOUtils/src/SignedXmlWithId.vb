@@ -25,7 +25,7 @@ Public Class SignedXmlWithId : Inherits SignedXml
         If element Is Nothing Then
             ' Falls back to any element with an "Id" attribute when the base lookup finds none.
             ' The id goes into the XPath as is, so it must not contain a double quote.
-            element = TryCast(doc.SelectSingleNode(Convert.ToString("//*[@Id=""") & id & """]"), XmlElement)
+            element = TryCast(doc.SelectSingleNode("//*[@Id=""" & id & """]"), XmlElement)
         End If
         Return element
     End Function
