@@ -7,8 +7,7 @@ Public Class DataHoraServico : Implements IDataHoraServico
     Public Function RetornaDataHoraServidor() As Date Implements IDataHoraServico.RetornaDataHoraServidor
 
         ' Takes the time from the database server's GETDATE() instead of the workstation clock.
-        Dim dtServidor = supValorSQL("SELECT GETDATE() AS DataServidor", 512, glbDataBaseODBC, "DataServidor", Date.MinValue)
-        Return CDate(dtServidor)
+        Return CDate(supValorSQL("SELECT GETDATE() AS DataServidor", 512, glbDataBaseODBC, "DataServidor", Date.MinValue))
     End Function
 
 #End Region
