@@ -14,9 +14,9 @@ Public Class ZipHelper
     End Sub
 
     Public Shared Sub ExtractZip(zipToUnpack As String, targetDir As String)
-        Using zipFile1 = Ionic.Zip.ZipFile.Read(zipToUnpack)
+        Using zipArchive = Ionic.Zip.ZipFile.Read(zipToUnpack)
             Dim e As Ionic.Zip.ZipEntry
-            For Each e In zipFile1
+            For Each e In zipArchive
                 ' An entry whose resolved path leaves targetDir throws. Entries earlier in the
                 ' archive have already been extracted by then.
                 If Not IsInsideDirectory(targetDir, e.FileName) Then
