@@ -71,7 +71,7 @@ namespace Torravo.DevReport.Interop
                     // "pdf" both work.
                     for (int i = 0; i < formatos.Length; i++)
                     {
-                        if (string.Equals(formatos.GetValue(i).ToString(), format, StringComparison.OrdinalIgnoreCase))
+                        if (string.Equals(formatos[i], format, StringComparison.OrdinalIgnoreCase))
                         {
                             // Settings stay null for formats other than Pdf, so those formats
                             // export with the library defaults.
