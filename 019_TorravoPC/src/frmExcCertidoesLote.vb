@@ -172,7 +172,7 @@ Partial Friend Class frmExcCertidoesLote
         End If
 
         ' 6 is the Yes answer of a Yes/No box; anything else cancels.
-        If supFMsgBox("As Certidões selecionadas serão excluídas. Deseja realmente excluir?", vbQuestion + vbYesNo, 0) <> 6 Then
+        If supFMsgBox("As Certidões selecionadas serão excluídas. Deseja realmente excluir?", vbQuestion + vbYesNo, 0) <> vbYes Then
             GoTo Saida
         End If
 

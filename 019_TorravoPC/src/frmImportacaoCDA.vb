@@ -390,7 +390,7 @@ Public Class frmImportacaoCDA
             Dim idsImportado = certidoesImportadas.Where(Function(x) String.IsNullOrWhiteSpace(x.Excecao)).Select(Function(x) x.ID).ToList()
 
             ' Para as CDAs importadas, gerar o processo em lote se o usuário assim desejar...
-            If idsImportado.Count > 0 AndAlso supFMsgBox("Deseja gerar lote de processos para as Certidões de Dívida Ativa Importadas?", vbYesNo Or vbQuestion, 7) = vbYes Then
+            If idsImportado.Count > 0 AndAlso supFMsgBox("Deseja gerar lote de processos para as Certidões de Dívida Ativa Importadas?", vbYesNo Or vbQuestion, vbNo) = vbYes Then
                 Dim frmGeracaoProcessosLote = New frmGeracaoProcessosEmLote(idsImportado)
 
                 frmGeracaoProcessosLote.Parent = Me.Parent

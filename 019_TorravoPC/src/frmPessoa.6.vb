@@ -274,7 +274,7 @@ Trata_Erro:
                         ' Style 36 is a Yes/No question box, and 6 is the Yes answer. Any other
                         ' answer clears the number and keeps focus here, so the current person is
                         ' not replaced.
-                        If supFMsgBox("Este número de Contribuinte Global pertence a pessoa número " & snpPessoa("cdPessoa").Value & "." & Chr(10) & vbCrLf & Chr(13) & "Para consultar a pessoa número " & snpPessoa("cdPessoa").Value & " pressione [Sim]." & Chr(10) & vbCrLf & Chr(13) & "Para continuar na pessoa atual pressione [Não].", 36, 0) <> 6 Then
+                        If supFMsgBox("Este número de Contribuinte Global pertence a pessoa número " & snpPessoa("cdPessoa").Value & "." & Chr(10) & vbCrLf & Chr(13) & "Para consultar a pessoa número " & snpPessoa("cdPessoa").Value & " pressione [Sim]." & Chr(10) & vbCrLf & Chr(13) & "Para continuar na pessoa atual pressione [Não].", vbQuestion + vbYesNo, 0) <> vbYes Then
                             mskContrGlobal.Text = ""
                             Call snpPessoa.Close()
                             Call supVoltaCampo(mskContrGlobal)

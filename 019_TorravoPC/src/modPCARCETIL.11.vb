@@ -183,7 +183,7 @@ Partial Module modPCARCETIL
 
             If VB6FileMethods.FileLen6(locnomeArqLOG) > 0 Then
                 Screen6.MousePointer = 0
-                If supFMsgBox("ATENÇÃO! Houveram erros de Importação." & Chr(10) & "O arquivo " & locnomeArqLOG & " de LOG foi gerado." & Chr(10) & "Deseja abrir este arquivo agora?", 36, 0) = 6 Then
+                If supFMsgBox("ATENÇÃO! Houveram erros de Importação." & Chr(10) & "O arquivo " & locnomeArqLOG & " de LOG foi gerado." & Chr(10) & "Deseja abrir este arquivo agora?", vbQuestion + vbYesNo, 0) = vbYes Then
                     Screen6.MousePointer = 11
                     Call funChamaAplicativoAssociado(parForm, locnomeArqLOG, 0)
                 End If
