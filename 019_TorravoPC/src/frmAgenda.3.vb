@@ -103,7 +103,7 @@ Partial Friend Class frmAgenda
         If snpAgenda.EOF Then
             Call supSMsgBox("Não há nenhuma agenda a ser impressa!", vbOKOnly + vbExclamation)
             Call supLimpaForm(Me)
-            VisualBasic6_Support.Screen6.MousePointer = 0
+            VisualBasic6_Support.Screen6.MousePointer = MousePointerConstants.vbDefault
             snpAgenda.Close()
             Exit Sub
         End If
@@ -270,13 +270,13 @@ Partial Friend Class frmAgenda
             supXLSFinalizaRelatorio(glbQuebraPagina, "Custas por Processos", glbNmPrefeitura.Value, False, True)
         End If
 
-        VisualBasic6_Support.Screen6.MousePointer = 0
+        VisualBasic6_Support.Screen6.MousePointer = MousePointerConstants.vbDefault
 
         Call supLimpaForm(Me)
         Exit Sub
 
 TrataErro:
-        VisualBasic6_Support.Screen6.MousePointer = 0
+        VisualBasic6_Support.Screen6.MousePointer = MousePointerConstants.vbDefault
         ' Result 1 retries the failing statement with Resume. Result 2 clears the form. Any other
         ' result leaves the routine.
         Select Case supVerificaErro(Err)

@@ -29,7 +29,7 @@ Partial Friend Class frmMunicipio
         glbSnapShot.Close()
         Exit Function
 Trata_Erro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1
                 ' supVerificaErro returning 1 retries the failing statement, and returning 2
@@ -55,7 +55,7 @@ Trata_Erro:
         If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpMunicipio) Then
             supRollback()
             supLimpaForm(Me)
-            Screen6.MousePointer = 0
+            Screen6.MousePointer = MousePointerConstants.vbDefault
             Exit Sub
         End If
         ' The record was found when the code field was left, but it may have gone since. In that
@@ -65,7 +65,7 @@ Trata_Erro:
             snpMunicipio.Close()
             supRollback()
             supLimpaForm(Me)
-            Screen6.MousePointer = 0
+            Screen6.MousePointer = MousePointerConstants.vbDefault
             Exit Sub
         End If
         snpMunicipio.Close()
@@ -73,16 +73,16 @@ Trata_Erro:
         locInAlteracao = 2
         ' The log entry is written after the transaction begins and before the DELETE. Any failure
         ' rolls back, clears the form and leaves the record in place.
-        If Not supLogAtualizacao(mdiPrincipal.mnuArqTabLocMunicipio, "EXC MUNICIPIO-" & "cdMunicipio:" & mskcdMunicipio.Text) Then supRollback() : supLimpaForm(Me) : Screen6.MousePointer = 0 : Exit Sub
+        If Not supLogAtualizacao(mdiPrincipal.mnuArqTabLocMunicipio, "EXC MUNICIPIO-" & "cdMunicipio:" & mskcdMunicipio.Text) Then supRollback() : supLimpaForm(Me) : Screen6.MousePointer = MousePointerConstants.vbDefault : Exit Sub
         glbSQL = "Delete from Municipio where cdMunicipio = " & Val(mskcdMunicipio.Text)
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then supRollback() : supLimpaForm(Me) : Screen6.MousePointer = 0 : Exit Sub
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then supRollback() : supLimpaForm(Me) : Screen6.MousePointer = MousePointerConstants.vbDefault : Exit Sub
 
         supCommitTrans()
         supLimpaForm(Me)
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = MousePointerConstants.vbDefault
         Exit Sub
 Trata_Erro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1
                 Resume
@@ -174,7 +174,7 @@ Trata_Erro:
             If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then snpMunicipio.Close() : supRollback() : GoTo Grava_Erro
         End If
 Grava_Fim:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = MousePointerConstants.vbDefault
         ' The new-code message appears before the commit, so the user sees the code that is saved.
         If strmsgerro <> "" Then supSmsgBox(strmsgerro, vbInformation)
         supCommitTrans()
@@ -184,7 +184,7 @@ Grava_Fim:
 ' the pointer.
 Grava_Erro:
         supLimpaForm(Me)
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = MousePointerConstants.vbDefault
         Exit Sub
 Trata_Erro:
         Select Case supVerificaErro(Err)
@@ -192,7 +192,7 @@ Trata_Erro:
                 Resume
             Case 2
                 supLimpaForm(Me)
-                Screen6.MousePointer = 0
+                Screen6.MousePointer = MousePointerConstants.vbDefault
         End Select
     End Sub
     Private Sub sbbButtonBar_Limpa() Handles sbbButtonBar.Limpa
@@ -202,7 +202,7 @@ Trata_Erro:
         supVoltaCampo(mskcdMunicipio)
         Exit Sub
 Trata_Erro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1
                 Resume
@@ -221,10 +221,10 @@ Trata_Erro:
         Me.Left = ((mdiPrincipal.ScaleWidth / 2) - (Me.Width / 2))
         supTornaLabelTransparente(Me)
         Limpa_Form()
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = MousePointerConstants.vbDefault
         Exit Sub
 Trata_Erro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1
                 Resume
@@ -251,7 +251,7 @@ Trata_Erro:
 
         Exit Sub
 Trata_Erro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1
                 Resume
@@ -278,10 +278,10 @@ Trata_Erro:
             ' A lookup closed without a choice clears the form.
             supLimpaForm(Me)
         End If
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = MousePointerConstants.vbDefault
         Exit Sub
 Trata_Erro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1
                 Resume
@@ -311,7 +311,7 @@ Trata_Erro:
         snpMunicipio.Close()
         Exit Sub
 Trata_Erro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1
                 Resume
@@ -329,7 +329,7 @@ Trata_Erro:
         locAlterou = True
         Exit Sub
 Trata_Erro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1
                 Resume
@@ -344,7 +344,7 @@ Trata_Erro:
         If supCampoPreenchido(mskdsMunicipio) Then Exit Sub
         Exit Sub
 Trata_Erro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1
                 Resume
@@ -364,10 +364,10 @@ Trata_Erro:
             msksguf.Text = glbItemSelect
             SendKeys("{TAB}", False)
         End If
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = MousePointerConstants.vbDefault
         Exit Sub
 Trata_Erro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1
                 Resume
@@ -388,7 +388,7 @@ Trata_Erro:
         End If
         Exit Sub
 Trata_Erro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1
                 Resume
@@ -413,7 +413,7 @@ Trata_Erro:
         End If
         Exit Sub
 Trata_Erro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1
                 Resume

@@ -83,7 +83,7 @@ Partial Class frmProcesso
         Exit Sub
 
 Err_Leave:
-        VisualBasic6_Support.Screen6.MousePointer = 0
+        VisualBasic6_Support.Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 
         ' An error code of 1 makes Resume rerun the statement that failed; 2 clears the whole
         ' form.
@@ -182,7 +182,7 @@ Err_Leave:
 
         Exit Sub
 Err_Leave:
-        VisualBasic6_Support.Screen6.MousePointer = 0
+        VisualBasic6_Support.Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 
         Select Case supVerificaErro(Err)
             Case 1
@@ -206,7 +206,7 @@ Err_Leave:
         Exit Sub
 Err_Click:
 
-        VisualBasic6_Support.Screen6.MousePointer = 0
+        VisualBasic6_Support.Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 
         Select Case supVerificaErro(Err)
             Case 1
@@ -260,7 +260,7 @@ Err_Click:
         Exit Sub
 Err_Chama:
 
-        VisualBasic6_Support.Screen6.MousePointer = 0
+        VisualBasic6_Support.Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 
         Select Case supVerificaErro(Err)
             Case 1
@@ -287,7 +287,7 @@ Err_Chama:
         Exit Sub
 Err_Chama:
 
-        VisualBasic6_Support.Screen6.MousePointer = 0
+        VisualBasic6_Support.Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 
         Select Case supVerificaErro(Err)
             Case 1
@@ -313,7 +313,7 @@ Err_Chama:
         Exit Sub
 Err_Chama:
 
-        VisualBasic6_Support.Screen6.MousePointer = 0
+        VisualBasic6_Support.Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 
         Select Case supVerificaErro(Err)
             Case 1
@@ -410,7 +410,7 @@ Err_Chama:
 
                 End If
 
-                VisualBasic6_Support.Screen6.MousePointer = 0
+                VisualBasic6_Support.Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 
                 locClickButton = False
             End If
@@ -485,7 +485,7 @@ Err_Chama:
         Exit Sub
 Err_Fetch:
 
-        VisualBasic6_Support.Screen6.MousePointer = 0
+        VisualBasic6_Support.Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 
         Select Case supVerificaErro(Err)
             Case 1

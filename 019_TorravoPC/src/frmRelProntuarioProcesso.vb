@@ -352,7 +352,7 @@ Trata_Erro:
                               TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, _
                               snpTemp) > 0 Then
 
-            VisualBasic6_Support.Screen6.MousePointer = 0
+            VisualBasic6_Support.Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 
             Exit Sub
 
