@@ -165,9 +165,9 @@ Partial Friend Class frmAgenda
 
 
                 'Próximas colunas com os dados
-                supXLSImprimeCelula(CStr(VB6Methods.Format6(snpAgenda!dtCompromisso.Value, "dd/mm/yyyy", 0, 0)), locLinha, 1, "E", 8, 0, "", 0, 0, "", XL_FORMATO.XL_DATA_HORA)
-                supXLSImprimeCelula(CStr(VB6Methods.Format6(snpAgenda!dtCompromisso.Value, "hh:mm", 0, 0)), locLinha, 2, "E", 8, 0, "", 0, 0, "", XL_FORMATO.XL_HORA1)
-                supXLSImprimeCelula(CStr(Replace(snpAgenda!dsCompromisso.Value, vbCrLf, " ")), locLinha, 3, "E", 8, 0, "", 0, 0, "", 0, "", False)
+                supXLSImprimeCelula(VB6Methods.Format6(snpAgenda!dtCompromisso.Value, "dd/mm/yyyy", 0, 0), locLinha, 1, "E", 8, 0, "", 0, 0, "", XL_FORMATO.XL_DATA_HORA)
+                supXLSImprimeCelula(VB6Methods.Format6(snpAgenda!dtCompromisso.Value, "hh:mm", 0, 0), locLinha, 2, "E", 8, 0, "", 0, 0, "", XL_FORMATO.XL_HORA1)
+                supXLSImprimeCelula(Replace(snpAgenda!dsCompromisso.Value, vbCrLf, " "), locLinha, 3, "E", 8, 0, "", 0, 0, "", 0, "", False)
                 supXLSPulaLinha(1, locLinha)
                 supXLSImprimeCelula(ProcuraPessoa(snpAgenda!cdPessoa.Value), locLinha, 3, "E", 8, 0, "", 0, 0)
 

@@ -790,7 +790,7 @@ error_Renamed:
                 If Value = "" Then
                     locCustasProcesso(Row).dtInclusao = CStr(VB.Now)
                 Else
-                    locCustasProcesso(Row).dtInclusao = CStr(Value)
+                    locCustasProcesso(Row).dtInclusao = Value
                 End If
             Case 4
 

@@ -104,7 +104,7 @@ PegaErro:
         If locAlterou = False Then
             ' The log is written before the insert. If either step fails, the rollback undoes
             ' both.
-            If Not supLogAtualizacao(mdiPrincipal.mnuArqParPessoaUsuario, "INC PESSOAUSUARIO-cdPessoa:" & mskcdPessoa.Text & ", CdUsuario:" & CStr(mskcdUsuario.Text)) Then
+            If Not supLogAtualizacao(mdiPrincipal.mnuArqParPessoaUsuario, "INC PESSOAUSUARIO-cdPessoa:" & mskcdPessoa.Text & ", CdUsuario:" & mskcdUsuario.Text) Then
                 supRollback() : Exit Sub
             End If
             glbSQL = "INSERT INTO PessoaUsuario ("
@@ -118,7 +118,7 @@ PegaErro:
                 supRollback() : Exit Sub
             End If
         Else
-            If Not supLogAtualizacao(mdiPrincipal.mnuArqParPessoaUsuario, "ALT PESSOAUSUARIO-cdPessoa:" & mskcdPessoa.Text & ", CdUsuario:" & CStr(mskcdUsuario.Text)) Then
+            If Not supLogAtualizacao(mdiPrincipal.mnuArqParPessoaUsuario, "ALT PESSOAUSUARIO-cdPessoa:" & mskcdPessoa.Text & ", CdUsuario:" & mskcdUsuario.Text) Then
                 supRollback() : Exit Sub
             End If
             glbSQL = "UPDATE PessoaUsuario SET "

@@ -75,7 +75,7 @@ Trata_Erro:
         End If
 
         'Mostra a descrição do Assunto
-        mskcdAssunto.Description = modPCPROJET.ProcuraAssunto(CType(mskCdArea.Text, String), CType(mskCdTipoAcao.Text, String), CType(mskcdAssunto.Text, String))
+        mskcdAssunto.Description = modPCPROJET.ProcuraAssunto(mskCdArea.Text, mskCdTipoAcao.Text, mskcdAssunto.Text)
 
         'Se o Assunto não estiver cadastrado retorna na variável ""
         If mskcdAssunto.Description = "" Then

@@ -278,8 +278,8 @@ trata_erro:
                 glbSQL = glbSQL & ", " & CStr(0)
                 glbSQL = glbSQL & ", " & CStr(0)
 
-                glbSQL = glbSQL & ", " & Chr(34) & CStr("N") & Chr(34)
-                glbSQL = glbSQL & ", " & Chr(34) & CStr("N") & Chr(34)
+                glbSQL = glbSQL & ", " & Chr(34) & "N" & Chr(34)
+                glbSQL = glbSQL & ", " & Chr(34) & "N" & Chr(34)
 
                 If i = CShort(9) Then
                     glbSQL = glbSQL & ", " & Chr(34) & "Prontuário da Pessoa" & Chr(34)
