@@ -122,9 +122,7 @@ Public Class frmRelPrecatorios
 
             ' The stored PWD goes through supDescriptografaXOR, keyed by the user name, before it
             ' enters the string.
-            Dim connectionString As String = String.Format("DRIVER={0};SERVER={1};DATABASE={2};UID={3};PWD={4};", driver, server, database, user, supDescriptografaXOR(pwd, user))
-
-            Return connectionString
+            Return String.Format("DRIVER={0};SERVER={1};DATABASE={2};UID={3};PWD={4};", driver, server, database, user, supDescriptografaXOR(pwd, user))
 
         Catch ex As Exception
             ' On error the message is shown here and String.Empty is returned, so Imprime then
