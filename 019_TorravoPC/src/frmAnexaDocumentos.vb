@@ -815,7 +815,7 @@ ErrorHandler:
 		CObj(modSUFORMS.frmCaminhoArquivo).lblArquivo.Enabled = True
 		CObj(modSUFORMS.frmCaminhoArquivo).filArquivo.Enabled = True
 		CObj(modSUFORMS.frmCaminhoArquivo).lblNmArquivo.Caption = ""
-		CType(modSUFORMS.frmCaminhoArquivo, VB6Form).Show(1, Nothing)
+		CType(modSUFORMS.frmCaminhoArquivo, VB6Form).Show(vbModal, Nothing)
         ' A backslash is added only when the folder does not end in one: "C:\" gives "C:\a.doc",
         ' and "C:\Docs" gives "C:\Docs\a.doc". Nothing changes when no file was picked.
         If CObj(modSUFORMS.frmCaminhoArquivo).filArquivo.FileName <> "" Then mskcamArquivo.Text = Trim(CObj(modSUFORMS.frmCaminhoArquivo).dirDiretorio.Path) & If(Strings.Right(CObj(modSUFORMS.frmCaminhoArquivo).dirDiretorio.Path, 1) = "\", "", "\") & CObj(modSUFORMS.frmCaminhoArquivo).filArquivo.FileName

@@ -440,7 +440,7 @@ TrataErro:
         locCdProcesso = parcdProcesso
         locCdPetIntermediariaSAJ = parcdPeticaoIntermediariaSAJ
 
-        Me.Show(0, Nothing)
+        Me.Show(vbModeless, Nothing)
         Exit Sub
 TrataErro:
         Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault

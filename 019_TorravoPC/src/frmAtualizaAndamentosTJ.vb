@@ -796,7 +796,7 @@ ERRO:
         modSUFORMS.frmCaminhoArquivo.lblArquivo.Enabled = False
         modSUFORMS.frmCaminhoArquivo.filArquivo.Enabled = True
         modSUFORMS.frmCaminhoArquivo.lblNmArquivo.Caption = ""
-        modSUFORMS.frmCaminhoArquivo.Show(1)
+        modSUFORMS.frmCaminhoArquivo.Show(vbModal)
         ' The dialog closed through OK when cmdOk is its active control. Only then is the chosen
         ' path taken.
         If modSUFORMS.frmCaminhoArquivo.ActiveControl Is modSUFORMS.frmCaminhoArquivo.cmdOk Then

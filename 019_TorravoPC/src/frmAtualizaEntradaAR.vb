@@ -134,7 +134,7 @@ TrataErro:
 		modSUFORMS.frmCaminhoArquivo.filArquivo.Enabled = True
 		modSUFORMS.frmCaminhoArquivo.lblNmArquivo.Caption = ""
 		' Mode 1 shows the dialog modally, so the path below is read only after it closes.
-		modSUFORMS.frmCaminhoArquivo.Show(1, Nothing)
+		modSUFORMS.frmCaminhoArquivo.Show(vbModal, Nothing)
 		mskCaminhoArqImportacao.Text = Trim(modSUFORMS.frmCaminhoArquivo.dirDiretorio.Path) & "\" & modSUFORMS.frmCaminhoArquivo.filArquivo.FileName
 		
 		supVoltaCampo(mskCaminhoArqImportacao)

@@ -1438,7 +1438,7 @@ Form_Load_Err:
             modSUFORMS.frmCaminhoArquivo.lblArquivo.Enabled = False
             modSUFORMS.frmCaminhoArquivo.filArquivo.Enabled = True
             modSUFORMS.frmCaminhoArquivo.lblNmArquivo.Caption = ""
-            modSUFORMS.frmCaminhoArquivo.Show(1, Nothing)
+            modSUFORMS.frmCaminhoArquivo.Show(vbModal, Nothing)
             mskCaminhoArqImportacao.Text = Trim(modSUFORMS.frmCaminhoArquivo.dirDiretorio.Path) _
                                            & "\" _
                                            & modSUFORMS.frmCaminhoArquivo.filArquivo.FileName
@@ -1449,7 +1449,7 @@ Form_Load_Err:
             modSUFORMS.frmCaminhoArquivo.lblArquivo.Enabled = False
             modSUFORMS.frmCaminhoArquivo.filArquivo.Enabled = True
             modSUFORMS.frmCaminhoArquivo.lblNmArquivo.Caption = ""
-            modSUFORMS.frmCaminhoArquivo.Show(1, Nothing)
+            modSUFORMS.frmCaminhoArquivo.Show(vbModal, Nothing)
             mskCaminhoArqImportacao.Text = Trim(modSUFORMS.frmCaminhoArquivo.dirDiretorio.Path) _
                                            & "\" _
                                            & modSUFORMS.frmCaminhoArquivo.filArquivo.FileName

@@ -309,7 +309,7 @@ TrataErro:
             glbContextIDFuncao = mdiPrincipal.mnuManAgenda.HelpContextID
             supLePermissoesFuncao(mdiPrincipal.mnuManAgenda)
             supLog(mdiPrincipal.mnuManAgenda, "")
-            frmAgenda.Show(0, Nothing)
+            frmAgenda.Show(vbModeless, Nothing)
         End If
         Exit Sub
 

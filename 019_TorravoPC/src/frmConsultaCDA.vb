@@ -737,7 +737,7 @@ Public Class frmConsultaCDA
                 If supVerificaAutorizacao(mdiPrincipal.mnuImportacaoCDA, "") = True Then
 
                     ' Opens only for users authorized on the import menu.
-                    frmImportacaoCDA.Show(0, Nothing)
+                    frmImportacaoCDA.Show(vbModeless, Nothing)
                 End If
 
             Case "Envia"
@@ -1063,7 +1063,7 @@ Public Class frmConsultaCDA
         ' Shares this form's MDI parent and is not modal, so this grid is not refreshed when it
         ' closes.
         frm.MdiParent = Me.MdiParent
-        frm.Show(0, Nothing)
+        frm.Show(vbModeless, Nothing)
     End Sub
 
     Private Sub AtualizaCDA()

@@ -119,7 +119,7 @@ Partial Friend Class frmConsultaProcessos
             glbContextIDFuncao = mdiPrincipal.mnuManAgenda.HelpContextID
             supLePermissoesFuncao(mdiPrincipal.mnuManAgenda)
             supLog(mdiPrincipal.mnuManAgenda, "")
-            frmAgenda.Show(0, Nothing)
+            frmAgenda.Show(vbModeless, Nothing)
         End If
     End Sub
 

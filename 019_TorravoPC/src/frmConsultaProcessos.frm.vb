@@ -865,7 +865,7 @@ L0:
         frmConsultaDocAnexado.Left = mdiPrincipal.ScaleWidth / 2 - 1070
         ' Style 1 opens the form modally, so this handler waits until the documents form is
         ' closed.
-        frmConsultaDocAnexado.Show(1, Nothing)
+        frmConsultaDocAnexado.Show(vbModal, Nothing)
 
         Exit Sub
 L0:

@@ -554,7 +554,7 @@ Trata_Erro:
         If subVerificaUsuarioVinculado() = False Then
 
         Else
-            Me.Show(0, Nothing)
+            Me.Show(vbModeless, Nothing)
         End If
 
     End Sub

@@ -69,7 +69,7 @@ Friend Class frmImportaTabelasAcessorias
         frmCaminhoArquivo.lblArquivo.Enabled = False
         frmCaminhoArquivo.filArquivo.Enabled = False
         frmCaminhoArquivo.lblNmArquivo.Caption = "TabAcess.txt"
-        frmCaminhoArquivo.Show(1, Nothing)
+        frmCaminhoArquivo.Show(vbModal, Nothing)
 
         ' The modal dialog gives no result code. The path is accepted only when OK was the active
         ' control as the dialog closed.

@@ -201,7 +201,7 @@ Err_Leave:
         frmConsultaDocAnexado.Left = mdiPrincipal.ScaleWidth / 2 - 1920
 
         ' Shown modally (1), so this form waits until the documents window is closed.
-        frmConsultaDocAnexado.Show(1, Nothing)
+        frmConsultaDocAnexado.Show(vbModal, Nothing)
 
         Exit Sub
 Err_Click:

@@ -84,7 +84,7 @@ Partial Friend Class mdiPrincipal
         Call supLePermissoesFuncao(mnuArqTabNivelSigilo)
         Call supLog(mnuArqTabNivelSigilo, "")
 
-        frmNivelSigilo.Show(0, Nothing)
+        frmNivelSigilo.Show(vbModeless, Nothing)
 
         Exit Sub
 
@@ -140,7 +140,7 @@ Err_mnuTabela_MotivoArquiva_Click:
         Call supLePermissoesFuncao(mnuConsultaErrosIntegracao)
         Call supLog(mnuConsultaErrosIntegracao, "")
 
-        frmErroIntegraSAJ.Show(0, Nothing)
+        frmErroIntegraSAJ.Show(vbModeless, Nothing)
 
         Exit Sub
 
@@ -163,7 +163,7 @@ Err_mnuConsultaErrosIntegracao_Click:
         Call supLePermissoesFuncao(mnuDistribProcessos)
         Call supLog(mnuDistribProcessos, "")
 
-        frmDistribuicaoProcessos.Show(0, Nothing)
+        frmDistribuicaoProcessos.Show(vbModeless, Nothing)
 
         Exit Sub
 
@@ -186,7 +186,7 @@ Err_mnuDistribProcessos_Click:
         Call supLePermissoesFuncao(mnuGeraCustaTaxaTJ)
         Call supLog(mnuGeraCustaTaxaTJ, "")
 
-        frmGeraCustasTaxasTJ.Show(0, Nothing)
+        frmGeraCustasTaxasTJ.Show(vbModeless, Nothing)
 
         Exit Sub
 
@@ -230,7 +230,7 @@ Err_mnuGeraCustaTaxaTJ_Click:
         Call supLePermissoesFuncao(mnuIntegraProcessosSAJ)
         Call supLog(mnuIntegraProcessosSAJ, "")
 
-        frmIntegraProcSAJ.Show(0, Nothing)
+        frmIntegraProcSAJ.Show(vbModeless, Nothing)
 
         Exit Sub
 
@@ -253,7 +253,7 @@ Err_mnuIntegraProcessosSAJ_Click:
         Call supLePermissoesFuncao(mnuJuntadaProcessos)
         Call supLog(mnuJuntadaProcessos, "")
 
-        frmJuntadaProcessos.Show(0, Nothing)
+        frmJuntadaProcessos.Show(vbModeless, Nothing)
 
         Exit Sub
 
@@ -276,7 +276,7 @@ Err_mnuJUntadaProcessos_Click:
         Call supLePermissoesFuncao(mnuManJulgamento)
         Call supLog(mnuManJulgamento, "")
 
-        frmJulgamento.Show(0, Nothing)
+        frmJulgamento.Show(vbModeless, Nothing)
 
         Exit Sub
 
@@ -316,7 +316,7 @@ Err_mnuManJulgamento_Click:
         Call supLePermissoesFuncao(mnuRelAndamProcessuais)
         Call supLog(mnuRelAndamProcessuais, "")
 
-        frmRelAndamentosProcessuais.Show(0, Nothing)
+        frmRelAndamentosProcessuais.Show(vbModeless, Nothing)
 
         Exit Sub
 
@@ -356,7 +356,7 @@ Err_mnuRelAndamProcessuais_Click:
         Call supLePermissoesFuncao(mnuSubstituicaoPessoas)
         Call supLog(mnuSubstituicaoPessoas, "")
 
-        frmSubstituicaoPessoas.Show(0, Nothing)
+        frmSubstituicaoPessoas.Show(vbModeless, Nothing)
 
         Exit Sub
 
@@ -379,7 +379,7 @@ Err_mnuSubstituicaoPessoas_Click:
         Call supLePermissoesFuncao(mnuTipoCompromisso)
         Call supLog(mnuTipoCompromisso, "")
 
-        frmTipoCompromisso.Show(0, Nothing)
+        frmTipoCompromisso.Show(vbModeless, Nothing)
 
         Exit Sub
 
@@ -402,7 +402,7 @@ Err_mnuTipoCompromisso_Click:
         Call supLePermissoesFuncao(mnuTipoPrefixoPasta)
         Call supLog(mnuTipoPrefixoPasta, "")
 
-        frmTipoPrefixoPasta.Show(0, Nothing)
+        frmTipoPrefixoPasta.Show(vbModeless, Nothing)
 
         Exit Sub
 
@@ -425,7 +425,7 @@ Err_mnuTipoPrefixoPasta_Click:
         Call supLePermissoesFuncao(mnuTpDiversaPetIntermediaria)
         Call supLog(mnuTpDiversaPetIntermediaria, "")
 
-        frmTpDiversaPetIntermediaria.Show(0, Nothing)
+        frmTpDiversaPetIntermediaria.Show(vbModeless, Nothing)
 
         Exit Sub
 

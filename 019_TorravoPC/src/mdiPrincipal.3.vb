@@ -400,7 +400,7 @@ TrataErro:
         Call supLog(mnuArqForCadastramento, "")
 
         ' Show(0, ...) opens the form modeless, so the main window stays usable while it is open.
-        modSUFORMS.frmFormatacaoDocumento.Show(0, Nothing)
+        modSUFORMS.frmFormatacaoDocumento.Show(vbModeless, Nothing)
 
         Exit Sub
 
@@ -430,7 +430,7 @@ TrataErro:
 
         Call supLog(mnuArqForImpressao, "")
 
-        frmImprDoctoFormatado.Show(0, Nothing)
+        frmImprDoctoFormatado.Show(vbModeless, Nothing)
 
         Exit Sub
 
@@ -461,7 +461,7 @@ TrataErro:
 
         Call supLog(mnuArqParCustomizacao, "")
 
-        frmCustomizacao.Show(0, Nothing)
+        frmCustomizacao.Show(vbModeless, Nothing)
 
         Exit Sub
 
@@ -523,7 +523,7 @@ TrataErro:
 
         Call supLog(mnuArqParPessoaUsuario, "")
 
-        frmPessoaUsuario.Show(0, Nothing)
+        frmPessoaUsuario.Show(vbModeless, Nothing)
 
         Exit Sub
 
@@ -576,7 +576,7 @@ TrataErro:
         Call supLog(mnuArqTabArea, "")
 
         ' Show(0, ...) opens the lookup form modeless, as with the other table menus.
-        frmArea.Show(0, Nothing)
+        frmArea.Show(vbModeless, Nothing)
 
         Exit Sub
 
@@ -608,7 +608,7 @@ TrataErro:
 
         Call supLog(mnuArqTabAssunto, "")
 
-        frmAssunto.Show(0, Nothing)
+        frmAssunto.Show(vbModeless, Nothing)
 
         Exit Sub
 
@@ -638,7 +638,7 @@ TrataErro:
 
         Call supLog(mnuArqTabCustas, "")
 
-        frmTipoCustas.Show(0, Nothing)
+        frmTipoCustas.Show(vbModeless, Nothing)
 
         Exit Sub
 
@@ -669,7 +669,7 @@ TrataErro:
 
         Call supLog(mnuArqTabFases, "")
 
-        frmFase.Show(0, Nothing)
+        frmFase.Show(vbModeless, Nothing)
 
         Exit Sub
 
@@ -699,7 +699,7 @@ TrataErro:
 
         Call supLog(mnuArqTabLocBairro, "")
 
-        frmBairro.Show(0, Nothing)
+        frmBairro.Show(vbModeless, Nothing)
 
         Exit Sub
 
@@ -730,7 +730,7 @@ TrataErro:
 
         Call supLog(mnuArqTabLocLogradouro, "")
 
-        frmLogradouro.Show(0, Nothing)
+        frmLogradouro.Show(vbModeless, Nothing)
 
         Exit Sub
 
@@ -762,7 +762,7 @@ TrataErro:
 
         Call supLog(mnuArqTabLocMunicipio, "")
 
-        frmMunicipio.Show(0, Nothing)
+        frmMunicipio.Show(vbModeless, Nothing)
 
         Exit Sub
 
@@ -794,7 +794,7 @@ TrataErro:
 
         Call supLog(mnuArqTabLocTPLograd, "")
 
-        frmTpLogradouro.Show(0, Nothing)
+        frmTpLogradouro.Show(vbModeless, Nothing)
 
         Exit Sub
 
@@ -827,7 +827,7 @@ TrataErro:
 
         Call supLog(mnuArqTabLocUF, "")
 
-        frmUnidadeFederacao.Show(0, Nothing)
+        frmUnidadeFederacao.Show(vbModeless, Nothing)
 
         Exit Sub
 
@@ -859,7 +859,7 @@ TrataErro:
 
         Call supLog(mnuArqTabOrgao, "")
 
-        frmOrgao.Show(0, Nothing)
+        frmOrgao.Show(vbModeless, Nothing)
 
         Exit Sub
 
@@ -891,7 +891,7 @@ TrataErro:
 
         Call supLog(mnuArqTabTipo, "")
 
-        frmTipoAcao.Show(0, Nothing)
+        frmTipoAcao.Show(vbModeless, Nothing)
 
         Exit Sub
 
@@ -923,7 +923,7 @@ TrataErro:
 
         Call supLog(mnuArqTabVara, "")
 
-        frmVara.Show(0, Nothing)
+        frmVara.Show(vbModeless, Nothing)
 
         Exit Sub
 

@@ -23,7 +23,7 @@ Partial Class mdiPrincipal
 
         Call supLog(mnuAtualizaMovArqAR, "")
 
-        frmAtualizaEntradaAR.Show(0, Nothing)
+        frmAtualizaEntradaAR.Show(vbModeless, Nothing)
 
         Exit Sub
 
@@ -132,7 +132,7 @@ Erro:
 
         Call supLog(mnuConCompromissos, "")
 
-        frmConsCompromissos.Show(0, Nothing)
+        frmConsCompromissos.Show(vbModeless, Nothing)
 
         Exit Sub
 
@@ -159,7 +159,7 @@ Erro:
 
         Call supLog(mnuConProcesso, "")
 
-        frmConsultaProcessos.Show(0, Nothing)
+        frmConsultaProcessos.Show(vbModeless, Nothing)
 
         Exit Sub
 
@@ -258,7 +258,7 @@ Erro:
 
         Call supLog(mnuIntegAtualizaAndamento, "")
 
-        frmAtualizaAndamentosTJ.Show(0, Nothing)
+        frmAtualizaAndamentosTJ.Show(vbModeless, Nothing)
 
         Exit Sub
 
@@ -285,7 +285,7 @@ Erro:
 
         Call supLog(mnuIntegAtualizaProcessos, "")
 
-        frmAtualizaEntradaTJ.Show(0, Nothing)
+        frmAtualizaEntradaTJ.Show(vbModeless, Nothing)
 
         Exit Sub
 
@@ -312,7 +312,7 @@ Erro:
 
         Call supLog(mnuIntegEmiteDoctos, "")
 
-        frmImprDoctosIniciais.Show(0, Nothing)
+        frmImprDoctosIniciais.Show(vbModeless, Nothing)
 
         Exit Sub
 
@@ -339,7 +339,7 @@ Erro:
 
         Call supLog(mnuIntegGeraProcessos, "")
 
-        frmGeraExecucaoFiscal.Show(0, Nothing)
+        frmGeraExecucaoFiscal.Show(vbModeless, Nothing)
 
         Exit Sub
 
@@ -363,7 +363,7 @@ Erro:
 
         Call supLog(mnuConsultaCDA, "")
 
-        frmConsultaCDA.Show(0, Nothing)
+        frmConsultaCDA.Show(vbModeless, Nothing)
     End Sub
 
     Private Sub mnuIntegReenviaProcessosTJ_Click() Handles mnuIntegReenviaProcessosTJ.Click
@@ -378,7 +378,7 @@ Erro:
 
         Call supLog(mnuIntegReenviaProcessosTJ, "")
 
-        frmLiberaProcEnvio.Show(0, Nothing)
+        frmLiberaProcEnvio.Show(vbModeless, Nothing)
 
         Exit Sub
 
@@ -457,7 +457,7 @@ Erro:
 
         Call supLog(mnuManAgenda, "")
 
-        frmAgenda.Show(0, Nothing)
+        frmAgenda.Show(vbModeless, Nothing)
 
         Exit Sub
 
@@ -484,7 +484,7 @@ Erro:
 
         Call supLog(mnuManAndamento, "")
 
-        frmAndamento.Show(0, Nothing)
+        frmAndamento.Show(vbModeless, Nothing)
 
         Exit Sub
 
@@ -511,7 +511,7 @@ Erro:
 
         Call supLog(mnuManAnexaDocumentos, "")
 
-        frmAnexaDocumentos.Show(0, Nothing)
+        frmAnexaDocumentos.Show(vbModeless, Nothing)
 
         Exit Sub
 
@@ -538,7 +538,7 @@ Erro:
 
         Call supLog(mnuManCustasProcesso, "")
 
-        frmCustasProcesso.Show(0, Nothing)
+        frmCustasProcesso.Show(vbModeless, Nothing)
 
         Exit Sub
 
@@ -565,7 +565,7 @@ Erro:
 
         Call supLog(mnuManPessoas, "")
 
-        frmPessoa.Show(0, Nothing)
+        frmPessoa.Show(vbModeless, Nothing)
 
         Exit Sub
 
@@ -592,7 +592,7 @@ Erro:
 
         Call supLog(mnuManProcessos, "")
 
-        frmProcesso.Show(0, Nothing)
+        frmProcesso.Show(vbModeless, Nothing)
 
         Exit Sub
 

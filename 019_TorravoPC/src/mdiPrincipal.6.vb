@@ -13,7 +13,7 @@ Partial Friend Class mdiPrincipal
         glbContextIDFuncao = mnuImportaPeticoes.HelpContextID
         Call supLePermissoesFuncao(mnuImportaPeticoes)
         Call supLog(mnuImportaPeticoes, "")
-        frmImportacaoPeticao.Show(0, Nothing)
+        frmImportacaoPeticao.Show(vbModeless, Nothing)
     End Sub
     Private Sub mnuSincronizaCDA_Click() Handles mnuSincronizaCDA.Click
 
@@ -51,7 +51,7 @@ Partial Friend Class mdiPrincipal
         Call supLePermissoesFuncao(mnuConProcesso)
         Call supLog(mnuConProcesso, "")
 
-        frmConsultaProcessosTJ.Show(0, Nothing)
+        frmConsultaProcessosTJ.Show(vbModeless, Nothing)
         Exit Sub
 
 Trata_Erro:

@@ -362,7 +362,7 @@ FunImprimeRelatorio_Err:
             clsAbertura.MostraJanelaAbertura()
             clsAbertura = Nothing
 
-            mdiPrincipal.Show(0, Nothing)
+            mdiPrincipal.Show(vbModeless, Nothing)
 
             If Not LannoLia.modTALMERIA.supAutenticacao Then Exit Sub
 
@@ -387,7 +387,7 @@ FunImprimeRelatorio_Err:
                     ' A value of "S" opens the appointments window at startup. vcRegistros is
                     ' closed only in this branch, where it was created.
                     If vcRegistros("inagendainicio").Value = "S" Then
-                        frmConsCompromissos.Show(0, Nothing)
+                        frmConsCompromissos.Show(vbModeless, Nothing)
                     End If
                 End If
                 vcRegistros.Close()
@@ -527,7 +527,7 @@ FunImprimeRelatorio_Err:
 
             ' Exibe a tela com as certidões desatualizadas.
             Dim FormConsultaCDA As New frmConsultaCDA(certidoesAtualizacao)
-            FormConsultaCDA.Show(0, Nothing)
+            FormConsultaCDA.Show(vbModeless, Nothing)
 
         Catch exServico As EndpointNotFoundException
 
