@@ -349,8 +349,7 @@ trata_erro:
             If Not String.IsNullOrWhiteSpace(caminhoArquivo) Then
 
                 Dim msg As String = "Arquivo salvo!" & Environment.NewLine & "Deseja visualizar o arquivo agora?"
-                Dim res As Integer = supFMsgBox(msg, vbYesNo + vbInformation, 0)
-                If res = vbYes Then
+                If supFMsgBox(msg, vbYesNo + vbInformation, 0) = vbYes Then
                     TORRAVO.Utils.FileHelper.Show(caminhoArquivo)
                 End If
             End If
@@ -365,8 +364,7 @@ trata_erro:
             If Not String.IsNullOrWhiteSpace(caminhoArquivo) Then
 
                 Dim msg As String = "Arquivo salvo!" & Environment.NewLine & "Deseja visualizar o arquivo agora?"
-                Dim res As Integer = supFMsgBox(msg, vbYesNo + vbInformation, 0)
-                If res = vbYes Then
+                If supFMsgBox(msg, vbYesNo + vbInformation, 0) = vbYes Then
                     TORRAVO.Utils.FileHelper.Show(caminhoArquivo)
                 End If
             End If
