@@ -325,14 +325,14 @@ Partial Public Class clsPDF
     End Sub
 
     ''' <summary>
-    ''' parImagem is 1-based against the 0-based glfArrayImagens. suIn_6 holds the JPEG data, passed
+    ''' parImagem is 1-based against the 0-based glfArrayImagens. suConteudo holds the JPEG data, passed
     ''' through DCTDecode unchanged, so /Length is its character count and each character must stand
     ''' for one byte.
     ''' </summary>
     Private Sub zzzInsereImagem(ByVal parImagem As Short)
         Dim aryString As String
 
-        aryString = glfArrayImagens(parImagem - 1).suIn_6
+        aryString = glfArrayImagens(parImagem - 1).suConteudo
 
         glfNumeroObjetoAtual += 1
         glfObjetoStream = ""
@@ -341,11 +341,11 @@ Partial Public Class clsPDF
         Call zzzImprimeStream(glfObjetoStream, "/Type /XObject")
         Call zzzImprimeStream(glfObjetoStream, "/Subtype /Image")
         Call zzzImprimeStream(glfObjetoStream, "/Filter [/DCTDecode ]")
-        Call zzzImprimeStream(glfObjetoStream, "/Width " & glfArrayImagens(parImagem - 1).suIn_1)
-        Call zzzImprimeStream(glfObjetoStream, "/Height " & glfArrayImagens(parImagem - 1).suIn_2)
-        Call zzzImprimeStream(glfObjetoStream, "/ColorSpace /" & glfArrayImagens(parImagem - 1).suIn_3)
-        Call zzzImprimeStream(glfObjetoStream, "/BitsPerComponent " & glfArrayImagens(parImagem - 1).suIn_4)
-        Call zzzImprimeStream(glfObjetoStream, "/Length " & VB6Methods.Len6(glfArrayImagens(parImagem - 1).suIn_6))
+        Call zzzImprimeStream(glfObjetoStream, "/Width " & glfArrayImagens(parImagem - 1).suLargura)
+        Call zzzImprimeStream(glfObjetoStream, "/Height " & glfArrayImagens(parImagem - 1).suAltura)
+        Call zzzImprimeStream(glfObjetoStream, "/ColorSpace /" & glfArrayImagens(parImagem - 1).suEspacoCor)
+        Call zzzImprimeStream(glfObjetoStream, "/BitsPerComponent " & glfArrayImagens(parImagem - 1).suBitsComponente)
+        Call zzzImprimeStream(glfObjetoStream, "/Length " & VB6Methods.Len6(glfArrayImagens(parImagem - 1).suConteudo))
         ' The name carries the same 1-based image number.
         Call zzzImprimeStream(glfObjetoStream, "/Name /ImgJPEG" & CStr(parImagem))
         Call zzzImprimeStream(glfObjetoStream, ">>")

@@ -43,14 +43,14 @@ Partial Public Class clsPDF
    ''' file contents, 7 density unit, 8 file size.
    ''' </summary>
    Friend Structure tyfImagem
-      Dim suIn_1 As Object ' Long
-      Dim suIn_2 As Object ' Long
-      Dim suIn_3 As Object ' String
-      Dim suIn_4 As Object ' Long
-      Dim suIn_5 As Object ' String
-      Dim suIn_6 As Object ' String
-      Dim suIn_7 As Object ' String
-      Dim suIn_8 As Object ' Long
+      Dim suLargura As Object ' Long
+      Dim suAltura As Object ' Long
+      Dim suEspacoCor As Object ' String
+      Dim suBitsComponente As Object ' Long
+      Dim suFiltro As Object ' String
+      Dim suConteudo As Object ' String
+      Dim suUnidadeDensidade As Object ' String
+      Dim suTamanhoArquivo As Object ' Long
    End Structure
 
    Friend Structure tyfPropriedadeMarcador
@@ -204,7 +204,7 @@ Partial Public Class clsPDF
             Exit Function
          End If
          '
-         glfArrayImagens(glfNumeroImagens).suIn_8 = vlTamanhoArquivo
+         glfArrayImagens(glfNumeroImagens).suTamanhoArquivo = vlTamanhoArquivo
          '
          ReDim Preserve vlArquivoBinario(0, 0 To vlTamanhoArquivo - 1)
          '
@@ -216,7 +216,7 @@ Partial Public Class clsPDF
          '
          If zzzConverteInteiroParaHexadecimal(vlArquivoBinario, 0) <> "FFD8" _
           Or zzzConverteInteiroParaHexadecimal(vlArquivoBinario, vlSegmentoFimImagem) <> "FFD9" Then
-            ' Returns False without adding image data, though suIn_8 is already set.
+            ' Returns False without adding image data, though suTamanhoArquivo is already set.
             Call supSMsgBox("O arquivo de imagem informado é inválido.", vbInformation)
             Call CloseHandle(vlHandle)
             zzzVerificaEstruturaJPG = False
@@ -256,11 +256,11 @@ Partial Public Class clsPDF
                   vlTamanho = vlArquivoBinario(0, vlNumeroSegmentos + 11)
                   Select Case vlTamanho
                      Case 0
-                        glfArrayImagens(glfNumeroImagens).suIn_7 = "Dots"
+                        glfArrayImagens(glfNumeroImagens).suUnidadeDensidade = "Dots"
                      Case 1
-                        glfArrayImagens(glfNumeroImagens).suIn_7 = "Dots/inch (DPI)"
+                        glfArrayImagens(glfNumeroImagens).suUnidadeDensidade = "Dots/inch (DPI)"
                      Case 2
-                        glfArrayImagens(glfNumeroImagens).suIn_7 = "Dots/cm"
+                        glfArrayImagens(glfNumeroImagens).suUnidadeDensidade = "Dots/cm"
                      ' Any unit outside 0 to 2 rejects the whole image.
                      Case Else
                         'Arquivo Inválido
@@ -277,9 +277,9 @@ Partial Public Class clsPDF
                   '
                   If vlNumeroSegmentos + 9 > vlUltimoByte Then Exit Do
                   ' Offsets after the marker: length at 2, precision at 4, lines at 5, columns at
-                  ' 7, component count at 9. So suIn_1 is the width and suIn_2 the height.
-                  glfArrayImagens(glfNumeroImagens).suIn_1 = zzzValor(vlArquivoBinario, vlNumeroSegmentos + 7)
-                  glfArrayImagens(glfNumeroImagens).suIn_2 = zzzValor(vlArquivoBinario, vlNumeroSegmentos + 5)
+                  ' 7, component count at 9. Columns give suLargura and lines suAltura.
+                  glfArrayImagens(glfNumeroImagens).suLargura = zzzValor(vlArquivoBinario, vlNumeroSegmentos + 7)
+                  glfArrayImagens(glfNumeroImagens).suAltura = zzzValor(vlArquivoBinario, vlNumeroSegmentos + 5)
                   '
                   vlQuantidadeCores = (vlArquivoBinario(0, vlNumeroSegmentos + 9))
                   ' Component count times 8: 1 gives 8 (gray), 3 gives 24 (RGB), 4 gives 32
@@ -288,15 +288,15 @@ Partial Public Class clsPDF
                   '
                   Select Case vlCorGray
                      Case 8
-                        glfArrayImagens(glfNumeroImagens).suIn_3 = "DeviceGray"
+                        glfArrayImagens(glfNumeroImagens).suEspacoCor = "DeviceGray"
                      Case 24
-                        glfArrayImagens(glfNumeroImagens).suIn_3 = "DeviceRGB"
+                        glfArrayImagens(glfNumeroImagens).suEspacoCor = "DeviceRGB"
                      Case 32
-                        glfArrayImagens(glfNumeroImagens).suIn_3 = "DeviceCMYK"
+                        glfArrayImagens(glfNumeroImagens).suEspacoCor = "DeviceCMYK"
                      Case Else
                         ' For any other count, the colour space stays unset and the product is
                         ' kept as the bit count.
-                        glfArrayImagens(glfNumeroImagens).suIn_4 = vlCorGray
+                        glfArrayImagens(glfNumeroImagens).suBitsComponente = vlCorGray
                   End Select
                Case Else
                   '
@@ -309,38 +309,38 @@ Partial Public Class clsPDF
          '
          Dim vlBitsPorPixel As Integer
          '
-         If Not String.IsNullOrEmpty(glfArrayImagens(glfNumeroImagens).suIn_4) Then
+         If Not String.IsNullOrEmpty(glfArrayImagens(glfNumeroImagens).suBitsComponente) Then
             ' Only set for an unrecognised component count. Otherwise 8 bits per component is
             ' used.
-            vlBitsPorPixel = glfArrayImagens(glfNumeroImagens).suIn_4
+            vlBitsPorPixel = glfArrayImagens(glfNumeroImagens).suBitsComponente
          Else
             vlBitsPorPixel = 8
-            glfArrayImagens(glfNumeroImagens).suIn_4 = 8
+            glfArrayImagens(glfNumeroImagens).suBitsComponente = 8
          End If
          '
-         glfArrayImagens(glfNumeroImagens).suIn_5 = "DCTDecode"
-         glfArrayImagens(glfNumeroImagens).suIn_6 = ""
+         glfArrayImagens(glfNumeroImagens).suFiltro = "DCTDecode"
+         glfArrayImagens(glfNumeroImagens).suConteudo = ""
          '
          Call VB6FileMethods.FileOpen6(vlArquivoTemporario, parNomeArquivo, OpenMode.Binary, OpenAccess.Default, OpenShare.Default, -1)
          ' The buffer is sized to the file so FileGet6 reads the whole file as a string.
          vlConteudo = VB6Methods.String6(vlTamanhoArquivo, " ")
          Call VB6FileMethods.FileGet6(vlArquivoTemporario, vlConteudo, -1, Nothing)
-         ' suIn_6 was just cleared, so it holds exactly this one file's contents.
-         glfArrayImagens(glfNumeroImagens).suIn_6 = glfArrayImagens(glfNumeroImagens).suIn_6 & vlConteudo
+         ' suConteudo was just cleared, so it holds exactly this one file's contents.
+         glfArrayImagens(glfNumeroImagens).suConteudo = glfArrayImagens(glfNumeroImagens).suConteudo & vlConteudo
          Call VB6FileMethods.FileClose6({vlArquivoTemporario})
          '
          With glfArrayImagens(glfNumeroImagens)
             ' Order the caller relies on: width, height, colour space, bits, filter, data, density
             ' unit, file size.
             zzzVerificaEstruturaJPG = VB6Methods.Array6(
-             .suIn_1,
-             .suIn_2,
-             .suIn_3,
+             .suLargura,
+             .suAltura,
+             .suEspacoCor,
              vlBitsPorPixel,
-             .suIn_5,
-             .suIn_6,
-             .suIn_7,
-             .suIn_8)
+             .suFiltro,
+             .suConteudo,
+             .suUnidadeDensidade,
+             .suTamanhoArquivo)
          End With
          '
       End If
