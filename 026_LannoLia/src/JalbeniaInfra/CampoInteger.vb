@@ -24,10 +24,8 @@ Public Class CampoInteger
     <System.Runtime.InteropServices.DispId(0)>
     Public Overrides Property Texto As String
         Get
-            Dim objLocal As String
             ' The text is the same for every Saida, so this field has no database-specific form.
-            objLocal = CStr(glfValor)
-            Return objLocal
+            Return CStr(glfValor)
         End Get
         Set(ByVal sValor As String)
             sValor = Trim(sValor)
