@@ -267,7 +267,7 @@ ErrorHandler:
             glfPropriedades(glfConsultaAtual, i).OrdemColunas = ""
           Next i
           For i = 1 To glfConsulta.Colunas(glfConsultaAtual).Total
-            glfPropriedades(glfConsultaAtual, i).OrdemColunas = CStr(trgConsulta.ColumnOrder(CShort(i)))
+            glfPropriedades(glfConsultaAtual, i).OrdemColunas = CStr(trgConsulta.ColumnOrder(i))
           Next i
           glfPropriedades(glfConsultaAtual, 1).Alterado = True
           sbbButtonBar.ButtonEnabled("Grava as propriedades da consulta") = True
@@ -281,7 +281,7 @@ ErrorHandler:
             glfPropriedades(glfConsultaAtual, i).OrdemColunas = ""
           Next i
           For i = 1 To glfConsulta.Colunas(glfConsultaAtual).Total
-            glfPropriedades(glfConsultaAtual, i).OrdemColunas = CStr(trgConsulta.ColumnOrder(CShort(i)))
+            glfPropriedades(glfConsultaAtual, i).OrdemColunas = CStr(trgConsulta.ColumnOrder(i))
           Next i
           glfPropriedades(glfConsultaAtual, 1).Alterado = True
           sbbButtonBar.ButtonEnabled("Grava as propriedades da consulta") = True

@@ -207,7 +207,7 @@ Friend Class frmMacro
                     ' equalling position, which zzzAtualizaListaAcoes guarantees.
                     lcoAcoes.Index = CShort(lngItemNode - 1)
                     lcoAcoes.Fields("Ordem").AsInteger += 1
-                    lcoAcoes.Index = CShort(lngItemNode)
+                    lcoAcoes.Index = lngItemNode
                     lcoAcoes.Fields("Ordem").AsInteger -= 1
                     lcoAcoes.OrderBy("Ordem")
                     ' When both nodes report the same FullPath, only the captions are swapped and
@@ -228,7 +228,7 @@ Friend Class frmMacro
                     ' Nodes.Count, so row + 1 exists.
                     lcoAcoes.Index = CShort(lngItemNode + 1)
                     lcoAcoes.Fields("Ordem").AsInteger -= 1
-                    lcoAcoes.Index = CShort(lngItemNode)
+                    lcoAcoes.Index = lngItemNode
                     lcoAcoes.Fields("Ordem").AsInteger += 1
                     lcoAcoes.OrderBy("Ordem")
                     If tvwAcoes.Nodes.Item(lngItemNode).FullPath = tvwAcoes.Nodes.Item(lngItemNode + 1).FullPath Then
@@ -657,7 +657,7 @@ Friend Class frmMacro
                     objNode = tvwMacro.Nodes.Add(Nothing, VB6TreeNodeRelationshipConstants.tvwNext, "M" & intItem, glfMacro.Macros.Fields("Nome").AsString, 0, 0)
                     If intContador = parSelecao Then
                         objNode.Selected = True
-                        zzzSelecionaMacro(CShort(intContador))
+                        zzzSelecionaMacro(intContador)
                     End If
                 End If
             Next
