@@ -271,21 +271,19 @@ Partial Public Class clrFormatacaoDocumento
 			If xxxExiste_FD_FormataArquivo(parTipo, parNumero, parSequencia, parFormatador) Then
 				' Caso este tipo de formatador já estejar gravado no banco
 				If parQuestionar Then
-					' 4 + 256 + 32 is Yes/No with the second button as default and a question
-					' icon; 7 is the No answer.
 					parResposta = supFMsgBox("Já existe um documento salvo no banco de dados. " & _
-											 "Deseja substitui-lo? A operação não poderá ser revertida.", 0 + 4 + 256 + 32, 0)
+											 "Deseja substitui-lo? A operação não poderá ser revertida.", vbYesNo + vbDefaultButton2 + vbQuestion, 0)
 
 					If parSerie Then
 						' Answering Yes here sets parQuestionar to False, so later calls reuse
 						' parResposta without asking.
-						parQuestionar = (supFMsgBox("Deseja executar a mesma ação para todos os casos posteriores?", 0 + 4 + 256 + 32, 0) = 7)
+						parQuestionar = (supFMsgBox("Deseja executar a mesma ação para todos os casos posteriores?", vbYesNo + vbDefaultButton2 + vbQuestion, 0) = vbNo)
 					End If
 				End If
 
-				' With no question asked, the stored parResposta decides; 7 leaves the
+				' With no question asked, the stored parResposta decides; vbNo leaves the
 				' existing record in place.
-				If parResposta = 7 Then
+				If parResposta = vbNo Then
 					zzzImportaDocumento = False
 					Exit Function
 				End If

@@ -24,7 +24,7 @@ Partial Public Module modTALMERIA
     End Select
 
     If xisCorrigivel = 1 Then
-      If supFMsgBox(xdsErro, 36, 7) = 6 Then
+      If supFMsgBox(xdsErro, vbYesNo + vbQuestion, vbNo) = vbYes Then
         supVerificaErro = xisCorrigivel
         Exit Function
       Else
