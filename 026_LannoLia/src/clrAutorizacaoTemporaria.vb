@@ -893,7 +893,7 @@ Finaliza:
 		Try
 
 			' verificar se o usuário digitou um espaço
-			If KeyAscii = 32 Then
+			If KeyAscii = Keys.Space Then
 				' trapacear
 				tvwPermissoes_DblClick()
 			End If

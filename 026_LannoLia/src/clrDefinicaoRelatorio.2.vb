@@ -92,7 +92,7 @@ L0:
         Try
             ' ESC first closes the placeholder panel and returns focus to the title it serves; the
             ' form closes only when the panel is hidden.
-            If KeyAscii = 27 Then     'ESC
+            If KeyAscii = vbEscape Then     'ESC
                 If panMacros.Visible Then
                     Select Case panMacros.Tag
                         Case "TITULO-1"
@@ -346,7 +346,7 @@ L0:
         Try
             ' The ListIndex check skips Enter when nothing is selected, because List and ItemData
             ' would be read at index -1.
-            If KeyAscii = 13 And lstMacros.ListIndex >= 0 Then
+            If KeyAscii = Keys.Enter And lstMacros.ListIndex >= 0 Then
                 lstMacros.Selected(lstMacros.ListIndex) = True
                 lstMacros_DblClick()
             End If

@@ -819,7 +819,7 @@ Sai:        trgEventos.Visible = True
 
 
       ' 32 is the space key.
-      If KeyCode = 32 Then tvwEventos_DblClick()
+      If KeyCode = Keys.Space Then tvwEventos_DblClick()
 
    End Sub
    Public Sub tvwEventos_MouseDown(ByRef Button As Short, ByRef Shift As Short, ByRef x As Single, ByRef y As Single)

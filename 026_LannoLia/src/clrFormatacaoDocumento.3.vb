@@ -293,7 +293,7 @@ Partial Public Class clrFormatacaoDocumento
         Try
             ' 13 is the Enter key, which opens the document by the same path as a double click, as
             ' the message at the type node tells the user.
-            If KeyAscii = 13 AndAlso tvwDocumentos.SelectedItem IsNot Nothing Then
+            If KeyAscii = Keys.Enter AndAlso tvwDocumentos.SelectedItem IsNot Nothing Then
                 tvwDocumentos_DblClick()
             End If
         Catch exExcecao As Exception

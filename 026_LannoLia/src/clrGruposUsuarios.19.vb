@@ -287,7 +287,7 @@ Partial Public Class clrGruposUsuarios
 
     ''' <summary>Enter in the filter rebuilds the tree with the users whose name has the text.</summary>
     Public Sub mskFiltro_KeyDown(ByRef KeyCode As Short, ByRef Shift As Short)
-        If KeyCode = 13 Then sbbButtonBar_OutrosEventos(BOTAO_ATUALIZA)
+        If KeyCode = Keys.Enter Then sbbButtonBar_OutrosEventos(BOTAO_ATUALIZA)
     End Sub
 
     ''' <summary>Expiry in days: the number of days can be given and access can be blocked once expired.</summary>

@@ -883,7 +883,7 @@ End Try
 End Sub
 
 Private Sub glfGrid_KeyDown(ByRef KeyCode As Short, ByRef Shift As Short) Handles glfGrid.KeyDown
-If KeyCode = 32 Then   ' verifica se foi barra de espaço
+If KeyCode = Keys.Space Then   ' verifica se foi barra de espaço
     ' age quando há tecla Shift/Ctrl pressionada ou quando a coluna atual não é editável pelo grid
     If Not (((Shift And 1) = 0) And ((Shift And 2) = 0)) OrElse Not glfGrid.Column(glfGrid.ColumnIndex).Editable Then
         Dim zzIndice As Short

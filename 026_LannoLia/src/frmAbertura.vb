@@ -15,9 +15,9 @@ Friend Class frmAbertura
     Private Sub Form_KeyDown(ByRef KeyCode As Short, ByRef Shift As Short) Handles MyBase.KeyDown
         If supModoDesenvolvimento Then
             timUnload.Enabled = False
-            ' Any key except code 19 closes the splash, and the timer is stopped first so it
+            ' Any key except Pause closes the splash, and the timer is stopped first so it
             ' cannot also fire.
-            If KeyCode <> 19 Then VBLibrary.VB6Methods.Unload6(Me)
+            If KeyCode <> Keys.Pause Then VBLibrary.VB6Methods.Unload6(Me)
         End If
     End Sub
 

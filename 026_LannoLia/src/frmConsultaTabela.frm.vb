@@ -322,7 +322,7 @@ Reabilita:
 
     Private Sub trgLista_KeyPress(ByRef KeyAscii As Short) Handles trgLista.KeyPress
 
-        If KeyAscii = 13 Then
+        If KeyAscii = Keys.Enter Then
             cmdBtnOk.Value = True
         End If
 

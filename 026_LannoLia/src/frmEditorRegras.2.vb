@@ -273,8 +273,8 @@ Partial Friend Class frmEditorRegras
         ' The previous node is recorded before any rename changes the selection.
         Call zzzAtribuiNodeAnterior()
 
-        ' Key code 113 is F2; only group nodes can be renamed this way.
-        If KeyCode = 113 And zzzEhGrupoRegra(tvwRegras.SelectedItem) Then
+        ' Only group nodes can be renamed this way.
+        If KeyCode = Keys.F2 And zzzEhGrupoRegra(tvwRegras.SelectedItem) Then
 
             Dim strNovoNome As String = Trim(supInputBox("Informe o novo nome:", "Grupo", tvwRegras.SelectedItem.Text, "Tamanho=50"))
 

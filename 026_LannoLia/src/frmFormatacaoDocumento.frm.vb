@@ -408,9 +408,9 @@ Partial Public Class clrFormatacaoDocumento
     End Sub
     Public Sub Form_KeyDown(ByRef KeyCode As Short, ByRef Shift As Short)
 
-        ' Shift 7 is Ctrl+Alt+Shift and KeyCode 67 is "C". This key combination sets the cancel
+        ' Shift 7 is Ctrl+Alt+Shift. This key combination sets the cancel
         ' marker in glfCampo.
-        If Shift = 7 And KeyCode = 67 Then
+        If Shift = 7 And KeyCode = Keys.C Then
             glfCampo = "#CANCELADO#"
         End If
 

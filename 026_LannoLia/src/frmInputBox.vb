@@ -156,7 +156,7 @@ Private Sub mskInputBox_KeyDown(ByRef KeyCode As Short, ByRef Shift As Short) Ha
 Try
     ' Enter (13) saves only in single-line mode, so Enter can still add a line break in a
     ' multiline box.
-    If Not mskInputBox.MultiLine And KeyCode = 13 Then sbbButtonBar.Buttons("Grava").Execute()
+    If Not mskInputBox.MultiLine And KeyCode = Keys.Enter Then sbbButtonBar.Buttons("Grava").Execute()
 Catch excecao As Exception
     If supTrataErro(Err, "") Then Stop
 End Try

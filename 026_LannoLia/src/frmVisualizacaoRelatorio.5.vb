@@ -41,19 +41,18 @@ Partial Friend Class frmVisualizacaoRelatorio
                 If glfNrColunasFolha > hsbHorizontal.Max Then
                     hsbHorizontal.Enabled = True
                 End If
-            ElseIf Shift = 1 And KeyCode = System.Windows.Forms.Keys.Add Then
+            ElseIf Shift = vbShiftMask And KeyCode = System.Windows.Forms.Keys.Add Then
                 If (glfTipoVisualizacao = enuTipoVisualizacao.GRAFICA) And (sbbButtonBar.ButtonEnabled("Aumenta zoom") = True) Then
                     sbbButtonBar_OutrosEventos("Aumenta zoom")
                 End If
-            ElseIf Shift = 1 And KeyCode = System.Windows.Forms.Keys.Subtract Then
+            ElseIf Shift = vbShiftMask And KeyCode = System.Windows.Forms.Keys.Subtract Then
                 If (glfTipoVisualizacao = enuTipoVisualizacao.GRAFICA) And (sbbButtonBar.ButtonEnabled("Diminui zoom") = True) Then
                     sbbButtonBar_OutrosEventos("Diminui zoom")
                 End If
             End If
 
-            ' Ctrl+F exactly (Shift = 2, key 70) runs the search button, and only when that button
-            ' is enabled.
-            If Shift = 2 And KeyCode = 70 Then
+            ' Ctrl+F exactly runs the search button, and only when that button is enabled.
+            If Shift = vbCtrlMask And KeyCode = System.Windows.Forms.Keys.F Then
                 If sbbButtonBar.ButtonEnabled("Localiza") = True Then
                     sbbButtonBar_OutrosEventos("Localiza")
                 End If

@@ -104,7 +104,7 @@ Partial Public Module modTALMERIA
             KeyCode = 0
           End If
 
-        ElseIf KeyCode = 45 Then
+        ElseIf KeyCode = Keys.Insert Then
           KeyCode = 0
         End If
 
