@@ -154,9 +154,9 @@ Friend Class clsNotificacaoGD
                 ' starting a browser. The URL goes into the page as Base64 and is decoded by atob
                 ' when the link is clicked.
                 If ambiente = Suporte.Aplicacao.Ambiente.RenteVex AndAlso IO.Directory.Exists("\\tsclient\WebFile") Then
-                    Dim strXtSProxPath = Convert.ToBase64String(System.Text.Encoding.[Default].GetBytes(strUrl))
+                    Dim strUrlBase64 = Convert.ToBase64String(System.Text.Encoding.[Default].GetBytes(strUrl))
                     Dim strHTML = "<html><body>" &
-                                  "<a href=""javascript:void(0)"" onclick=""location.href=atob('" & strXtSProxPath & "')"">Clique aqui para abrir a sua lista de documentos pendentes para assinatura</a>" &
+                                  "<a href=""javascript:void(0)"" onclick=""location.href=atob('" & strUrlBase64 & "')"">Clique aqui para abrir a sua lista de documentos pendentes para assinatura</a>" &
                                   "</body></html>"
                     ' The file is overwritten on every click.
                     IO.File.WriteAllText("\\tsclient\WebFile\notificacoes.html", strHTML)
