@@ -4,8 +4,8 @@ Partial Friend Class frmVisualizacaoRelatorio
     Private Function zzzBuscaImagemNoArquivo(ByVal parArquivo As Integer, ByVal parLinha As String,
                                              ByVal parID As String, ByVal parPagina As Short) As String
 
-        Dim locΊArquivoBin As Integer
-        Dim locΊCanalBytes As Integer
+        Dim locArquivoBin As Integer
+        Dim locCanalBytes As Integer
 
         Try
 
@@ -13,105 +13,105 @@ Partial Friend Class frmVisualizacaoRelatorio
             ' bytes were written, or Nothing if an error is caught. A positive parArquivo is an
             ' already open channel positioned inside an image block; otherwise the report file is
             ' opened and scanned from the start of page parPagina.
-            Dim locΊID_Inicial As String = ""
-            Dim locΊLinhaTexto As String = ""
-            Dim locΊBytes As String = ""
-            Dim locΊAbriuImagem As Short
-            Dim locΊPaginaAtual, locΊContador As Integer
-            Dim locΊArquivoTemp As String = ""
+            Dim locID_Inicial As String = ""
+            Dim locLinhaTexto As String = ""
+            Dim locBytes As String = ""
+            Dim locAbriuImagem As Short
+            Dim locPaginaAtual, locContador As Integer
+            Dim locArquivoTemp As String = ""
 
             If parArquivo > 0 Then
-                locΊArquivoBin = parArquivo
+                locArquivoBin = parArquivo
                 ' parID and parPagina are reset to match the initial empty ID and page 0, so data
                 ' lines are written from the current position until a new block header changes
                 ' them.
-                locΊAbriuImagem = True
+                locAbriuImagem = True
                 parID = ""
                 parPagina = 0
             Else
-                locΊArquivoBin = VBLibrary.VB6FileMethods.FreeFile6(0)
-                VBLibrary.VB6FileMethods.FileOpen6(locΊArquivoBin, glfNomeArquivo, OpenMode.Input, OpenAccess.Read, OpenShare.Default, -1)
-                VBLibrary.VB6FileMethods.FileSeek6(locΊArquivoBin, 1)
-                locΊContador = 1
-                locΊAbriuImagem = False
+                locArquivoBin = VBLibrary.VB6FileMethods.FreeFile6(0)
+                VBLibrary.VB6FileMethods.FileOpen6(locArquivoBin, glfNomeArquivo, OpenMode.Input, OpenAccess.Read, OpenShare.Default, -1)
+                VBLibrary.VB6FileMethods.FileSeek6(locArquivoBin, 1)
+                locContador = 1
+                locAbriuImagem = False
                 ' Lines from an image's opening marker up to, but not including, its closing
                 ' marker are not counted, so NrLinhaInicial is measured in lines outside image
                 ' blocks.
-                Do While locΊContador <= glfMatrizPaginas(parPagina).NrLinhaInicial
-                    locΊLinhaTexto = VBLibrary.VB6FileMethods.FileLineInput6(locΊArquivoBin)
-                    If InStr(1, locΊLinhaTexto, ChrW(14) & "<BYTESIMAGEM", vbTextCompare) > 0 Then
-                        locΊAbriuImagem = True
+                Do While locContador <= glfMatrizPaginas(parPagina).NrLinhaInicial
+                    locLinhaTexto = VBLibrary.VB6FileMethods.FileLineInput6(locArquivoBin)
+                    If InStr(1, locLinhaTexto, ChrW(14) & "<BYTESIMAGEM", vbTextCompare) > 0 Then
+                        locAbriuImagem = True
                     Else
-                        If InStr(1, locΊLinhaTexto, ChrW(14) & "<\BYTESIMAGEM>", vbTextCompare) > 0 Then
-                            locΊAbriuImagem = False
+                        If InStr(1, locLinhaTexto, ChrW(14) & "<\BYTESIMAGEM>", vbTextCompare) > 0 Then
+                            locAbriuImagem = False
                         End If
                     End If
-                    If locΊAbriuImagem = False Then locΊContador = locΊContador + 1
+                    If locAbriuImagem = False Then locContador = locContador + 1
                 Loop
                 ' Nothing is written while skipping ahead to a block header whose ID and page
                 ' match.
-                locΊAbriuImagem = False
+                locAbriuImagem = False
             End If
 
-            locΊCanalBytes = VBLibrary.VB6FileMethods.FreeFile6(0)
-            Dim locΊArquivoOK As Boolean = False
+            locCanalBytes = VBLibrary.VB6FileMethods.FreeFile6(0)
+            Dim locArquivoOK As Boolean = False
 
-            locΊArquivoTemp = supGetTempFileName(supGetTempPath(), "", 0)
-            VBLibrary.VB6FileMethods.FileOpen6(locΊCanalBytes, locΊArquivoTemp, OpenMode.Binary, OpenAccess.Default, OpenShare.Default, -1)
+            locArquivoTemp = supGetTempFileName(supGetTempPath(), "", 0)
+            VBLibrary.VB6FileMethods.FileOpen6(locCanalBytes, locArquivoTemp, OpenMode.Binary, OpenAccess.Default, OpenShare.Default, -1)
 
             ' parLinha carries bytes already read by the caller; they are written first, ahead of
             ' the lines that follow in the file.
             If parLinha = "" Then GoTo zzzContinuaBusca
 
-            locΊBytes = ""
+            locBytes = ""
             ' Each pair of hex digits becomes one byte, e.g. "4A0F" gives the bytes 0x4A and 0x0F.
-            For locΊContador = 1 To VBLibrary.VB6Methods.Len6(parLinha) Step 2
-                locΊBytes = locΊBytes & VBLibrary.VB6VariantMethods.Chr6(Val("&H" & Mid(parLinha, locΊContador, 2)))
-            Next locΊContador
+            For locContador = 1 To VBLibrary.VB6Methods.Len6(parLinha) Step 2
+                locBytes = locBytes & VBLibrary.VB6VariantMethods.Chr6(Val("&H" & Mid(parLinha, locContador, 2)))
+            Next locContador
             'Grava os bytes no arquivo temporário;
-            VBLibrary.VB6FileMethods.FilePut6(locΊCanalBytes, locΊBytes, -1, Nothing)
-            locΊArquivoOK = True
+            VBLibrary.VB6FileMethods.FilePut6(locCanalBytes, locBytes, -1, Nothing)
+            locArquivoOK = True
 
 zzzContinuaBusca:
 
-            Do While Not VBLibrary.VB6FileMethods.EOF6(locΊArquivoBin)
+            Do While Not VBLibrary.VB6FileMethods.EOF6(locArquivoBin)
 
-                locΊLinhaTexto = VBLibrary.VB6FileMethods.FileLineInput6(locΊArquivoBin)
-                locΊLinhaTexto = supDesembString(locΊLinhaTexto)
+                locLinhaTexto = VBLibrary.VB6FileMethods.FileLineInput6(locArquivoBin)
+                locLinhaTexto = supDesembString(locLinhaTexto)
 
                 ' Only lines without "<" are hex data; marker lines are never written as bytes.
-                If locΊAbriuImagem And (locΊID_Inicial = parID) And (locΊPaginaAtual = parPagina) And (InStr(locΊLinhaTexto, "<", vbBinaryCompare) <= 0) Then
-                    locΊBytes = ""
-                    For locΊContador = 1 To VBLibrary.VB6Methods.Len6(locΊLinhaTexto) Step 2
-                        locΊBytes = locΊBytes & VBLibrary.VB6VariantMethods.Chr6(Val("&H" & Mid(locΊLinhaTexto, locΊContador, 2)))
-                    Next locΊContador
+                If locAbriuImagem And (locID_Inicial = parID) And (locPaginaAtual = parPagina) And (InStr(locLinhaTexto, "<", vbBinaryCompare) <= 0) Then
+                    locBytes = ""
+                    For locContador = 1 To VBLibrary.VB6Methods.Len6(locLinhaTexto) Step 2
+                        locBytes = locBytes & VBLibrary.VB6VariantMethods.Chr6(Val("&H" & Mid(locLinhaTexto, locContador, 2)))
+                    Next locContador
                     'Grava os bytes no arquivo temporário;
-                    VBLibrary.VB6FileMethods.FilePut6(locΊCanalBytes, locΊBytes, -1, Nothing)
-                    locΊArquivoOK = True
+                    VBLibrary.VB6FileMethods.FilePut6(locCanalBytes, locBytes, -1, Nothing)
+                    locArquivoOK = True
                 End If
 
-                If InStr(1, locΊLinhaTexto, ChrW(14) & "<BYTESIMAGEM", vbTextCompare) > 0 Then
-                    locΊAbriuImagem = True
+                If InStr(1, locLinhaTexto, ChrW(14) & "<BYTESIMAGEM", vbTextCompare) > 0 Then
+                    locAbriuImagem = True
                     ' The ID value ends at the next space, or at ">" when it is the last
                     ' attribute.
-                    If InStr(locΊLinhaTexto, "ID=", vbBinaryCompare) > 0 Then
-                        If InStr(InStr(locΊLinhaTexto, "ID=", vbBinaryCompare), locΊLinhaTexto, " ", vbBinaryCompare) > 0 Then
-                            locΊID_Inicial = Mid(locΊLinhaTexto, InStr(locΊLinhaTexto, "ID=", vbBinaryCompare) + 3, InStr(InStr(locΊLinhaTexto, "ID=", vbBinaryCompare), locΊLinhaTexto, " ", vbBinaryCompare) - InStr(locΊLinhaTexto, "ID=", vbBinaryCompare) - 3)
+                    If InStr(locLinhaTexto, "ID=", vbBinaryCompare) > 0 Then
+                        If InStr(InStr(locLinhaTexto, "ID=", vbBinaryCompare), locLinhaTexto, " ", vbBinaryCompare) > 0 Then
+                            locID_Inicial = Mid(locLinhaTexto, InStr(locLinhaTexto, "ID=", vbBinaryCompare) + 3, InStr(InStr(locLinhaTexto, "ID=", vbBinaryCompare), locLinhaTexto, " ", vbBinaryCompare) - InStr(locLinhaTexto, "ID=", vbBinaryCompare) - 3)
                         Else
-                            locΊID_Inicial = Mid(locΊLinhaTexto, InStr(locΊLinhaTexto, "ID=", vbBinaryCompare) + 3, InStr(InStr(locΊLinhaTexto, "ID=", vbBinaryCompare), locΊLinhaTexto, ">", vbBinaryCompare) - InStr(locΊLinhaTexto, "ID=", vbBinaryCompare) - 3)
+                            locID_Inicial = Mid(locLinhaTexto, InStr(locLinhaTexto, "ID=", vbBinaryCompare) + 3, InStr(InStr(locLinhaTexto, "ID=", vbBinaryCompare), locLinhaTexto, ">", vbBinaryCompare) - InStr(locLinhaTexto, "ID=", vbBinaryCompare) - 3)
                         End If
                     End If
-                    If InStr(locΊLinhaTexto, "PAGINADEFINICAO=", vbBinaryCompare) > 0 Then
-                        If InStr(InStr(locΊLinhaTexto, "PAGINADEFINICAO=", vbBinaryCompare), locΊLinhaTexto, " ", vbBinaryCompare) > 0 Then
+                    If InStr(locLinhaTexto, "PAGINADEFINICAO=", vbBinaryCompare) > 0 Then
+                        If InStr(InStr(locLinhaTexto, "PAGINADEFINICAO=", vbBinaryCompare), locLinhaTexto, " ", vbBinaryCompare) > 0 Then
                             ' The text is converted implicitly to Integer; a non-numeric value
                             ' raises and ends in the Catch.
-                            locΊPaginaAtual = Mid(locΊLinhaTexto, InStr(locΊLinhaTexto, "PAGINADEFINICAO=", vbBinaryCompare) + VBLibrary.VB6Methods.Len6("PAGINADEFINICAO="), InStr(InStr(locΊLinhaTexto, "PAGINADEFINICAO=", vbBinaryCompare), locΊLinhaTexto, " ", vbBinaryCompare) - InStr(locΊLinhaTexto, "PAGINADEFINICAO=", vbBinaryCompare) - VBLibrary.VB6Methods.Len6("PAGINADEFINICAO="))
+                            locPaginaAtual = Mid(locLinhaTexto, InStr(locLinhaTexto, "PAGINADEFINICAO=", vbBinaryCompare) + VBLibrary.VB6Methods.Len6("PAGINADEFINICAO="), InStr(InStr(locLinhaTexto, "PAGINADEFINICAO=", vbBinaryCompare), locLinhaTexto, " ", vbBinaryCompare) - InStr(locLinhaTexto, "PAGINADEFINICAO=", vbBinaryCompare) - VBLibrary.VB6Methods.Len6("PAGINADEFINICAO="))
                         Else
-                            locΊPaginaAtual = Mid(locΊLinhaTexto, InStr(locΊLinhaTexto, "PAGINADEFINICAO=", vbBinaryCompare) + VBLibrary.VB6Methods.Len6("PAGINADEFINICAO="), InStr(InStr(locΊLinhaTexto, "PAGINADEFINICAO=", vbBinaryCompare), locΊLinhaTexto, ">", vbBinaryCompare) - InStr(locΊLinhaTexto, "PAGINADEFINICAO=", vbBinaryCompare) - VBLibrary.VB6Methods.Len6("PAGINADEFINICAO="))
+                            locPaginaAtual = Mid(locLinhaTexto, InStr(locLinhaTexto, "PAGINADEFINICAO=", vbBinaryCompare) + VBLibrary.VB6Methods.Len6("PAGINADEFINICAO="), InStr(InStr(locLinhaTexto, "PAGINADEFINICAO=", vbBinaryCompare), locLinhaTexto, ">", vbBinaryCompare) - InStr(locLinhaTexto, "PAGINADEFINICAO=", vbBinaryCompare) - VBLibrary.VB6Methods.Len6("PAGINADEFINICAO="))
                         End If
                     End If
-                ElseIf InStr(1, locΊLinhaTexto, ChrW(14) & "<\BYTESIMAGEM>", vbTextCompare) > 0 Then
-                    locΊAbriuImagem = False
+                ElseIf InStr(1, locLinhaTexto, ChrW(14) & "<\BYTESIMAGEM>", vbTextCompare) > 0 Then
+                    locAbriuImagem = False
                     ' With a caller's channel only the first block is read, leaving the channel
                     ' just past its closing marker.
                     If parArquivo > 0 Then
@@ -122,13 +122,13 @@ zzzContinuaBusca:
             Loop
 
             ' glfArquivo belongs to the form and stays open for further reads.
-            If Not locΊArquivoBin = glfArquivo Then
-                VBLibrary.VB6FileMethods.FileClose6(locΊArquivoBin)
+            If Not locArquivoBin = glfArquivo Then
+                VBLibrary.VB6FileMethods.FileClose6(locArquivoBin)
             End If
-            VBLibrary.VB6FileMethods.FileClose6(locΊCanalBytes)
+            VBLibrary.VB6FileMethods.FileClose6(locCanalBytes)
 
-            If locΊArquivoOK Then
-                zzzBuscaImagemNoArquivo = locΊArquivoTemp
+            If locArquivoOK Then
+                zzzBuscaImagemNoArquivo = locArquivoTemp
             Else
                 zzzBuscaImagemNoArquivo = ""
             End If
@@ -137,8 +137,8 @@ zzzContinuaBusca:
 
         Catch ex As Exception
 
-            If locΊCanalBytes > 0 Then VBLibrary.VB6FileMethods.FileClose6(locΊCanalBytes)
-            If locΊArquivoBin > 0 And Not locΊArquivoBin = glfArquivo Then VBLibrary.VB6FileMethods.FileClose6(locΊArquivoBin)
+            If locCanalBytes > 0 Then VBLibrary.VB6FileMethods.FileClose6(locCanalBytes)
+            If locArquivoBin > 0 And Not locArquivoBin = glfArquivo Then VBLibrary.VB6FileMethods.FileClose6(locArquivoBin)
             If supTrataErro(Err(), "") Then Stop
             Exit Function
 
@@ -184,107 +184,107 @@ zzzContinuaBusca:
 
     Private Function zzzExportaTextoSemFormatacao(ByVal parNomeArquivo As String) As Boolean
 
-        Dim locΊArquivoTexto As Short
+        Dim locArquivoTexto As Short
 
         Try
 
-            locΊArquivoTexto = VBLibrary.VB6FileMethods.FreeFile6(0)
+            locArquivoTexto = VBLibrary.VB6FileMethods.FreeFile6(0)
             ' The last three characters are replaced, e.g. "REL001.SUR" becomes "REL001.TXT"; a
             ' name shorter than three characters raises.
-            VBLibrary.VB6FileMethods.FileOpen6(locΊArquivoTexto, Microsoft.VisualBasic.Left(parNomeArquivo, VBLibrary.VB6Methods.Len6(parNomeArquivo) - 3) & "TXT", OpenMode.Output, OpenAccess.Default, OpenShare.Default, -1)
+            VBLibrary.VB6FileMethods.FileOpen6(locArquivoTexto, Microsoft.VisualBasic.Left(parNomeArquivo, VBLibrary.VB6Methods.Len6(parNomeArquivo) - 3) & "TXT", OpenMode.Output, OpenAccess.Default, OpenShare.Default, -1)
 
             ' The export always rereads the shared report channel from its first line.
             VBLibrary.VB6FileMethods.FileSeek6(glfArquivo, 1)
-            Dim locΊPagina As Integer = 1
-            Dim locΊEstaEmItalico As Boolean = False
-            Dim locΊLinha As String = ""
-            Dim locΊAbriuImagem As Boolean
-            Dim locΊPrimeiroRegistro As Boolean
-            Dim locΊContador As Short
-            Dim locΊTamanhoLinha1 As Short
-            Dim locΊNovaLinha As String = ""
+            Dim locPagina As Integer = 1
+            Dim locEstaEmItalico As Boolean = False
+            Dim locLinha As String = ""
+            Dim locAbriuImagem As Boolean
+            Dim locPrimeiroRegistro As Boolean
+            Dim locContador As Short
+            Dim locTamanhoLinha1 As Short
+            Dim locNovaLinha As String = ""
 
             Do Until VBLibrary.VB6FileMethods.EOF6(glfArquivo)
 
-                lblProgresso.Caption = "Página " & locΊPagina & " de " & VBLibrary.VB6ArrayMethods.UBound6(glfMatrizPaginas, 1)
+                lblProgresso.Caption = "Página " & locPagina & " de " & VBLibrary.VB6ArrayMethods.UBound6(glfMatrizPaginas, 1)
 
                 ' Lets the cancel action set glfCancelaExportacao while the loop runs; the flag is
                 ' cleared so the next export starts uncancelled.
                 VBLibrary.VB6Methods.DoEvents6()
                 If glfCancelaExportacao Then
                     glfCancelaExportacao = False
-                    VBLibrary.VB6FileMethods.FileClose6(locΊArquivoTexto)
+                    VBLibrary.VB6FileMethods.FileClose6(locArquivoTexto)
                     Call supExcluiArquivo(lblNomeArquivo.Caption)
                     'Para excluir o arquivo que está por trás da impressão que ficou pela metade;
                     zzzExportaTextoSemFormatacao = False
                     Exit Function
                 End If
 
-                locΊLinha = VBLibrary.VB6FileMethods.FileLineInput6(glfArquivo)
-                locΊLinha = supDesembString(locΊLinha)
+                locLinha = VBLibrary.VB6FileMethods.FileLineInput6(glfArquivo)
+                locLinha = supDesembString(locLinha)
                 ' Lines with the <N> marker are dropped and never reach the output.
-                Do While InStr(locΊLinha, ChrW(14) & "<N>", vbBinaryCompare) > 0
+                Do While InStr(locLinha, ChrW(14) & "<N>", vbBinaryCompare) > 0
                     If VBLibrary.VB6FileMethods.EOF6(glfArquivo) Then GoTo zzzLeLinha
-                    locΊLinha = VBLibrary.VB6FileMethods.FileLineInput6(glfArquivo)
-                    locΊLinha = supDesembString(locΊLinha)
+                    locLinha = VBLibrary.VB6FileMethods.FileLineInput6(glfArquivo)
+                    locLinha = supDesembString(locLinha)
                 Loop
 
                 ' After a <CR> line, the next line is overlaid on the held one: each space in the
                 ' held line takes the character at the same position, and extra characters are
                 ' appended. Held "AB  E" with "  CD" gives "ABCDE".
-                If locΊPrimeiroRegistro Then
+                If locPrimeiroRegistro Then
                     'Para não considerar varredura no texto todo;
                     'Para imprimir o texto com justificação;
-                    locΊPrimeiroRegistro = False
-                    If VBLibrary.VB6Methods.Len6(locΊNovaLinha) > VBLibrary.VB6Methods.Len6(locΊLinha) Then
-                        locΊTamanhoLinha1 = VBLibrary.VB6Methods.Len6(locΊNovaLinha)
+                    locPrimeiroRegistro = False
+                    If VBLibrary.VB6Methods.Len6(locNovaLinha) > VBLibrary.VB6Methods.Len6(locLinha) Then
+                        locTamanhoLinha1 = VBLibrary.VB6Methods.Len6(locNovaLinha)
                     Else
-                        locΊTamanhoLinha1 = VBLibrary.VB6Methods.Len6(locΊLinha)
+                        locTamanhoLinha1 = VBLibrary.VB6Methods.Len6(locLinha)
                     End If
-                    For locΊContador = 1 To locΊTamanhoLinha1
-                        If Mid(locΊNovaLinha, locΊContador, 1) = " " Then
-                            Mid(locΊNovaLinha, locΊContador, 1) = Mid(locΊLinha, locΊContador, 1)
-                        ElseIf Mid(locΊNovaLinha, locΊContador, 1) = "" Then
-                            locΊNovaLinha = locΊNovaLinha & Mid(locΊLinha, locΊContador, 1)
+                    For locContador = 1 To locTamanhoLinha1
+                        If Mid(locNovaLinha, locContador, 1) = " " Then
+                            Mid(locNovaLinha, locContador, 1) = Mid(locLinha, locContador, 1)
+                        ElseIf Mid(locNovaLinha, locContador, 1) = "" Then
+                            locNovaLinha = locNovaLinha & Mid(locLinha, locContador, 1)
                         End If
-                    Next locΊContador
+                    Next locContador
                     ' The merged line is held, not written, until the next line is read.
                     GoTo zzzLeLinha
                 End If
 
                 ' The marker is compared in lower case, so "<I>" and "<i>" both set italic.
-                If Microsoft.VisualBasic.Left(LCase(locΊLinha), 4) = ChrW(14) & LCase("<I>") Then
-                    locΊEstaEmItalico = True
-                ElseIf Microsoft.VisualBasic.Left(LCase(locΊLinha), 4) = ChrW(14) & LCase("<F>") Then
-                    locΊEstaEmItalico = False
-                ElseIf InStr(locΊLinha, ChrW(14), vbBinaryCompare) > 0 And InStr(locΊLinha, "<BYTESIMAGEM", vbBinaryCompare) > 0 Then
-                    locΊAbriuImagem = True
-                ElseIf InStr(locΊLinha, ChrW(14), vbBinaryCompare) > 0 And InStr(locΊLinha, "<\BYTESIMAGEM>", vbBinaryCompare) > 0 Then
-                    locΊAbriuImagem = False
-                ElseIf InStr(locΊLinha, ChrW(14), vbBinaryCompare) > 0 And InStr(locΊLinha, "<CR>", vbBinaryCompare) > 0 Then
+                If Microsoft.VisualBasic.Left(LCase(locLinha), 4) = ChrW(14) & LCase("<I>") Then
+                    locEstaEmItalico = True
+                ElseIf Microsoft.VisualBasic.Left(LCase(locLinha), 4) = ChrW(14) & LCase("<F>") Then
+                    locEstaEmItalico = False
+                ElseIf InStr(locLinha, ChrW(14), vbBinaryCompare) > 0 And InStr(locLinha, "<BYTESIMAGEM", vbBinaryCompare) > 0 Then
+                    locAbriuImagem = True
+                ElseIf InStr(locLinha, ChrW(14), vbBinaryCompare) > 0 And InStr(locLinha, "<\BYTESIMAGEM>", vbBinaryCompare) > 0 Then
+                    locAbriuImagem = False
+                ElseIf InStr(locLinha, ChrW(14), vbBinaryCompare) > 0 And InStr(locLinha, "<CR>", vbBinaryCompare) > 0 Then
                     ' The <CR> line itself is never written; it only arms the merge of the
                     ' following line.
-                    locΊPrimeiroRegistro = True
+                    locPrimeiroRegistro = True
                     GoTo zzzLeLinha
                 End If
 
                 'Substitui todo o espaço vazio da primeira linha do parágrafo para imprimir a linha justificada, quando tiver;
-                If Not locΊNovaLinha = "" Then
+                If Not locNovaLinha = "" Then
                     'Para imprimir linha completa;
-                    If VBLibrary.VB6Methods.Len6(locΊNovaLinha) > VBLibrary.VB6Methods.Len6(locΊLinha) Then
-                        locΊTamanhoLinha1 = VBLibrary.VB6Methods.Len6(locΊNovaLinha)
+                    If VBLibrary.VB6Methods.Len6(locNovaLinha) > VBLibrary.VB6Methods.Len6(locLinha) Then
+                        locTamanhoLinha1 = VBLibrary.VB6Methods.Len6(locNovaLinha)
                     Else
-                        locΊTamanhoLinha1 = VBLibrary.VB6Methods.Len6(locΊLinha)
+                        locTamanhoLinha1 = VBLibrary.VB6Methods.Len6(locLinha)
                     End If
-                    For locΊContador = 1 To locΊTamanhoLinha1
-                        If Mid(locΊNovaLinha, locΊContador, 1) = " " Then
-                            Mid(locΊNovaLinha, locΊContador, 1) = Mid(locΊLinha, locΊContador, 1)
-                        ElseIf Mid(locΊNovaLinha, locΊContador, 1) = "" Then
-                            locΊNovaLinha = locΊNovaLinha & Mid(locΊLinha, locΊContador, 1)
+                    For locContador = 1 To locTamanhoLinha1
+                        If Mid(locNovaLinha, locContador, 1) = " " Then
+                            Mid(locNovaLinha, locContador, 1) = Mid(locLinha, locContador, 1)
+                        ElseIf Mid(locNovaLinha, locContador, 1) = "" Then
+                            locNovaLinha = locNovaLinha & Mid(locLinha, locContador, 1)
                         End If
-                    Next locΊContador
-                    locΊLinha = locΊNovaLinha
-                    locΊNovaLinha = ""
+                    Next locContador
+                    locLinha = locNovaLinha
+                    locNovaLinha = ""
                 End If
 
                 ' Italic lines are written only when the header and footer option is checked;
@@ -295,34 +295,34 @@ zzzContinuaBusca:
                     'chkExportarCabecalhoRodape = Cabeçalho paginação;
                     'chkExportarLinhasBranco = Linhas em branco;
                     '1 - Quando selecionar as duas opções, imprimi normalmente as linhas em branco;
-                    Call zzzExportaTextoSemFormatacao_ImprimeLinha(locΊLinha, locΊAbriuImagem, locΊArquivoTexto)
+                    Call zzzExportaTextoSemFormatacao_ImprimeLinha(locLinha, locAbriuImagem, locArquivoTexto)
                 ElseIf chkExportarCabecalhoRodape.Value And Not chkExportarLinhasBranco.Value Then
                     '2 - Quando marcar apenas cabecalho e rodape, então não imprime as linhas totalmente em branco apenas cabecalho e rodape e as outras linhas que não forem espaço em branco, conteudo do texto;
-                    If Trim(locΊLinha) <> "" Then
-                        Call zzzExportaTextoSemFormatacao_ImprimeLinha(locΊLinha, locΊAbriuImagem, locΊArquivoTexto)
+                    If Trim(locLinha) <> "" Then
+                        Call zzzExportaTextoSemFormatacao_ImprimeLinha(locLinha, locAbriuImagem, locArquivoTexto)
                     End If
                 ElseIf Not chkExportarCabecalhoRodape.Value And chkExportarLinhasBranco.Value Then
-                    If locΊEstaEmItalico = False Then
-                        Call zzzExportaTextoSemFormatacao_ImprimeLinha(locΊLinha, locΊAbriuImagem, locΊArquivoTexto)
+                    If locEstaEmItalico = False Then
+                        Call zzzExportaTextoSemFormatacao_ImprimeLinha(locLinha, locAbriuImagem, locArquivoTexto)
                     End If
-                ElseIf Not locΊEstaEmItalico And Trim(locΊLinha) <> "" Then
-                    Call zzzExportaTextoSemFormatacao_ImprimeLinha(locΊLinha, locΊAbriuImagem, locΊArquivoTexto)
+                ElseIf Not locEstaEmItalico And Trim(locLinha) <> "" Then
+                    Call zzzExportaTextoSemFormatacao_ImprimeLinha(locLinha, locAbriuImagem, locArquivoTexto)
                 End If
 
                 ' The page number feeds only the progress label; lines skipped by GoTo never
                 ' advance it.
-                If InStr(locΊLinha, vbFormFeed, vbBinaryCompare) <> 0 Then locΊPagina = locΊPagina + 1    'Quebra de página;
+                If InStr(locLinha, vbFormFeed, vbBinaryCompare) <> 0 Then locPagina = locPagina + 1    'Quebra de página;
 
 zzzLeLinha:
 
             Loop
 
             ' A merged line still held when the file ends is written under the same options.
-            If Not locΊNovaLinha = "" And (chkExportarCabecalhoRodape.Value Or Not locΊEstaEmItalico) And (chkExportarLinhasBranco.Value Or Trim(locΊNovaLinha) <> "") Then
-                Call zzzExportaTextoSemFormatacao_ImprimeLinha(locΊNovaLinha, locΊAbriuImagem, locΊArquivoTexto)
+            If Not locNovaLinha = "" And (chkExportarCabecalhoRodape.Value Or Not locEstaEmItalico) And (chkExportarLinhasBranco.Value Or Trim(locNovaLinha) <> "") Then
+                Call zzzExportaTextoSemFormatacao_ImprimeLinha(locNovaLinha, locAbriuImagem, locArquivoTexto)
             End If
 
-            VBLibrary.VB6FileMethods.FileClose6(locΊArquivoTexto)
+            VBLibrary.VB6FileMethods.FileClose6(locArquivoTexto)
             ' After a completed export the view returns to the first page with navigation
             ' disabled.
             Call zzzMostraOcultaBotoesBarraBotoes(False)
@@ -335,7 +335,7 @@ zzzLeLinha:
 
         Catch ex As Exception
 
-            VBLibrary.VB6FileMethods.FileClose6(locΊArquivoTexto)
+            VBLibrary.VB6FileMethods.FileClose6(locArquivoTexto)
             If supTrataErro(Err(), "") Then Stop
             zzzExportaTextoSemFormatacao = False
 
@@ -359,15 +359,15 @@ zzzLeLinha:
 
         ' A separate instance opens and prints the file, so this form's open report and state are
         ' untouched.
-        Dim locΊFrmLocal As New frmVisualizacaoRelatorio
-        Dim locΊImpressoraPadrao As VBLibrary.VB6Printer
+        Dim locFrmLocal As New frmVisualizacaoRelatorio
+        Dim locImpressoraPadrao As VBLibrary.VB6Printer
 
         Try
 
-            Dim locΊBuscouImpressora As Boolean
-            Dim locΊContador As Short
-            Dim locΊExibeMensagem As Boolean
-            Dim locΊPrinter As VBLibrary.VB6Printer
+            Dim locBuscouImpressora As Boolean
+            Dim locContador As Short
+            Dim locExibeMensagem As Boolean
+            Dim locPrinter As VBLibrary.VB6Printer
 
             parImpressora = Trim(parImpressora)
             ' A blank printer name means the current printer.
@@ -382,54 +382,54 @@ zzzLeLinha:
             End If
 
             'Busca a impressora padrão;
-            For Each locΊPrinter In VisualBasic6_Support.Printers6
+            For Each locPrinter In VisualBasic6_Support.Printers6
                 ' The current default printer is kept so it can be restored after printing.
-                If StrComp(Impressora.DeviceName, locΊPrinter.DeviceName, CompareMethod.Text) = 0 Then
-                    locΊImpressoraPadrao = locΊPrinter
+                If StrComp(Impressora.DeviceName, locPrinter.DeviceName, CompareMethod.Text) = 0 Then
+                    locImpressoraPadrao = locPrinter
                 End If
             Next
 
-            Call VBLibrary.VB6Methods.Load6(locΊFrmLocal)
-            Call locΊFrmLocal.AbreArquivo(parArquivo, locΊExibeMensagem)
+            Call VBLibrary.VB6Methods.Load6(locFrmLocal)
+            Call locFrmLocal.AbreArquivo(parArquivo, locExibeMensagem)
 
-            If locΊExibeMensagem Then
-                If StrComp(locΊFrmLocal.NomeImpressora, parImpressora, CompareMethod.Text) <> 0 Then
+            If locExibeMensagem Then
+                If StrComp(locFrmLocal.NomeImpressora, parImpressora, CompareMethod.Text) <> 0 Then
                     If supFMsgBox("A impressora selecionada não é igual à impressora especificada no arquivo. A impressão poderá resultar diferente do que é esperado. Deseja continuar?", 36, 6) = vbNo Then GoTo zzzSair
                 End If
             End If
 
             ' The chosen printer is made the default because printing goes through the default
             ' printer.
-            For Each locΊPrinter In VisualBasic6_Support.Printers6
-                If StrComp(locΊPrinter.DeviceName, parImpressora, CompareMethod.Text) = 0 Then
-                    Impressora.DefaultPrinter = locΊPrinter
-                    locΊBuscouImpressora = True
+            For Each locPrinter In VisualBasic6_Support.Printers6
+                If StrComp(locPrinter.DeviceName, parImpressora, CompareMethod.Text) = 0 Then
+                    Impressora.DefaultPrinter = locPrinter
+                    locBuscouImpressora = True
                     Exit For
                 End If
             Next
 
             ' A name not found among the installed printers prints nothing.
-            If locΊBuscouImpressora = False Then GoTo zzzImpressoraDeFax
+            If locBuscouImpressora = False Then GoTo zzzImpressoraDeFax
 
             'Adicionada opção para imprimir X cópias do relatório;
-            For locΊContador = 1 To parCopias
+            For locContador = 1 To parCopias
 
                 ' The copy number is passed as text for each pass.
-                Call locΊFrmLocal.ImprimeRelatorio(parInicio, parFim, CStr(locΊContador), parArquivo, parOrientacao)
+                Call locFrmLocal.ImprimeRelatorio(parInicio, parFim, CStr(locContador), parArquivo, parOrientacao)
 
                 ' A cancel during any copy stops the remaining copies.
-                If locΊFrmLocal.ImpressaoCancelada Then Exit For
+                If locFrmLocal.ImpressaoCancelada Then Exit For
 
-            Next locΊContador
+            Next locContador
 
-            Impressora.DefaultPrinter = locΊImpressoraPadrao
-            locΊImpressoraPadrao = Impressora.DefaultPrinter
+            Impressora.DefaultPrinter = locImpressoraPadrao
+            locImpressoraPadrao = Impressora.DefaultPrinter
 
 zzzSair:
 
             ' The local form is unloaded on every exit path, including errors.
-            If locΊFrmLocal IsNot Nothing Then
-                Call VBLibrary.VB6Methods.Unload6(locΊFrmLocal) : locΊFrmLocal = Nothing
+            If locFrmLocal IsNot Nothing Then
+                Call VBLibrary.VB6Methods.Unload6(locFrmLocal) : locFrmLocal = Nothing
             End If
 
             Exit Sub
@@ -438,8 +438,8 @@ zzzImpressoraDeFax:
 
             Call supMsgBox("A impressora informada não é uma impressora válida.", vbExclamation, "")
 
-            If locΊFrmLocal IsNot Nothing Then
-                Call VBLibrary.VB6Methods.Unload6(locΊFrmLocal) : locΊFrmLocal = Nothing
+            If locFrmLocal IsNot Nothing Then
+                Call VBLibrary.VB6Methods.Unload6(locFrmLocal) : locFrmLocal = Nothing
             End If
 
             Exit Sub
@@ -447,10 +447,10 @@ zzzImpressoraDeFax:
 
         Catch ex As Exception
 
-            If locΊImpressoraPadrao IsNot Nothing Then Impressora.DefaultPrinter = locΊImpressoraPadrao
+            If locImpressoraPadrao IsNot Nothing Then Impressora.DefaultPrinter = locImpressoraPadrao
 
-            If locΊFrmLocal IsNot Nothing Then
-                Call VBLibrary.VB6Methods.Unload6(locΊFrmLocal) : locΊFrmLocal = Nothing
+            If locFrmLocal IsNot Nothing Then
+                Call VBLibrary.VB6Methods.Unload6(locFrmLocal) : locFrmLocal = Nothing
             End If
 
             ' Any failure, including a cancel that raises, shows this one message.
