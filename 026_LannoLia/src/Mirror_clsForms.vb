@@ -19,92 +19,70 @@ Friend Class Mirror_clsForms
         <VBLibrary.VB6TranslateAttribute("modSUFORMS.frmAutorizacao", VBLibrary.VB6WarningID.None)>
         Public ReadOnly Property frmAutorizacao As frmAutorizacao
             Get
-                Dim e As frmAutorizacao = Nothing
-                e = e
-                Return e
+                Return Nothing
             End Get
         End Property
 
         <VBLibrary.VB6TranslateAttribute("modSUFORMS.frmCaminhoArquivo", VBLibrary.VB6WarningID.None)>
         Public ReadOnly Property frmCaminhoArquivo As frmCaminhoArquivo
             Get
-                Dim e As frmCaminhoArquivo = Nothing
-                e = e
-
-                Return e
+                Return Nothing
             End Get
         End Property
 
         <VBLibrary.VB6TranslateAttribute("modSUFORMS.frmCancelaRelatorio", VBLibrary.VB6WarningID.None)>
         Public ReadOnly Property frmCancelaRelatorio As frmCancelaRelatorio
             Get
-                Dim e As frmCancelaRelatorio = Nothing
-                e = e
-
-                Return e
+                Return Nothing
             End Get
         End Property
 
         <VBLibrary.VB6TranslateAttribute("modSUFORMS.frmConfiguracoesRelatorio", VBLibrary.VB6WarningID.None)>
         Public ReadOnly Property frmConfiguracoesRelatorio As frmConfiguracoesRelatorio
             Get
-                Dim e As frmConfiguracoesRelatorio = Nothing
-                e = e
-                Return e
+                Return Nothing
             End Get
         End Property
 
         <VBLibrary.VB6TranslateAttribute("modSUFORMS.frmConfiguracoesRelatorioXLS", VBLibrary.VB6WarningID.None)>
         Public ReadOnly Property frmConfiguracoesRelatorioXLS As frmConfiguracoesRelatorioXLS
             Get
-                Dim e As frmConfiguracoesRelatorioXLS = Nothing
-                e = e
-                Return e
+                Return Nothing
             End Get
         End Property
 
         <VBLibrary.VB6TranslateAttribute("modSUFORMS.frmConsultaTabela", VBLibrary.VB6WarningID.None)>
         Public ReadOnly Property frmConsultaTabela As frmConsultaTabela
             Get
-                Dim e As frmConsultaTabela = Nothing
-                e = e
-                Return e
+                Return Nothing
             End Get
         End Property
 
         <VBLibrary.VB6TranslateAttribute("modSUFORMS.frmCopiaSeguranca", VBLibrary.VB6WarningID.None)>
         Public ReadOnly Property frmCopiaSeguranca As frmCopiaSeguranca
             Get
-                Dim e As frmCopiaSeguranca = Nothing
-                e = e
-                Return e
+                Return Nothing
             End Get
         End Property
 
         <VBLibrary.VB6TranslateAttribute("modSUFORMS.frmDefinicaoRelatorio", VBLibrary.VB6WarningID.None)>
         Public ReadOnly Property frmDefinicaoRelatorio As frmDefinicaoRelatorio
             Get
-                Dim e As frmDefinicaoRelatorio = Nothing
-                e = e
-                Return e
+                Return Nothing
             End Get
         End Property
 
         <VBLibrary.VB6TranslateAttribute("modSUFORMS.frmEquivalenciaFontes", VBLibrary.VB6WarningID.None)>
         Public ReadOnly Property frmEquivalenciaFontes As frmEquivalenciaFontes
             Get
-                Dim e As frmEquivalenciaFontes = Nothing
-                e = e
-                Return e
+                Return Nothing
             End Get
         End Property
 
         <VBLibrary.VB6TranslateAttribute("modSUFORMS.frmFormatacaoDocumento", VBLibrary.VB6WarningID.None)>
         Public ReadOnly Property frmFormatacaoDocumento As frmFormatacaoDocumento
             Get
-                Dim e As frmFormatacaoDocumento = Nothing
-                e = e
-                Return e
+                Return Nothing
             End Get
         End Property
 
@@ -112,9 +90,7 @@ Friend Class Mirror_clsForms
         <VBLibrary.VB6TranslateAttribute("modSUFORMS.frmHierarquiaMenus", VBLibrary.VB6WarningID.None)>
         Public ReadOnly Property frmHierarquiaMenus As frmHierarquiaMenus
             Get
-                Dim e As frmHierarquiaMenus = Nothing
-                e = e
-                Return e
+                Return Nothing
             End Get
         End Property
 
@@ -122,9 +98,7 @@ Friend Class Mirror_clsForms
         <VBLibrary.VB6TranslateAttribute("modSUFORMS.frmImpressaoFormatacaoDocumento", VBLibrary.VB6WarningID.None)>
         Public ReadOnly Property frmImpressaoFormatacaoDocumento As frmImpressaoFormatacaoDocumento
             Get
-                Dim e As frmImpressaoFormatacaoDocumento = Nothing
-                e = e
-                Return e
+                Return Nothing
             End Get
         End Property
 
@@ -132,9 +106,7 @@ Friend Class Mirror_clsForms
         <VBLibrary.VB6TranslateAttribute("modSUFORMS.frmInserirCampos", VBLibrary.VB6WarningID.None)>
         Public ReadOnly Property frmInserirCampos As frmInserirCampos
             Get
-                Dim e As frmInserirCampos = Nothing
-                e = e
-                Return e
+                Return Nothing
             End Get
         End Property
 
@@ -142,9 +114,7 @@ Friend Class Mirror_clsForms
         <VBLibrary.VB6TranslateAttribute("modSUFORMS.frmNomeFonte", VBLibrary.VB6WarningID.None)>
         Public ReadOnly Property frmNomeFonte As frmNomeFonte
             Get
-                Dim e As frmNomeFonte = Nothing
-                e = e
-                Return e
+                Return Nothing
             End Get
         End Property
 
@@ -152,9 +122,7 @@ Friend Class Mirror_clsForms
         <VBLibrary.VB6TranslateAttribute("modSUFORMS.frmMontaMenus", VBLibrary.VB6WarningID.None)>
         Public ReadOnly Property frmMontaMenus As frmMontaMenus
             Get
-                Dim e As frmMontaMenus = Nothing
-                e = e
-                Return e
+                Return Nothing
             End Get
         End Property
 
@@ -162,9 +130,7 @@ Friend Class Mirror_clsForms
         <VBLibrary.VB6TranslateAttribute("modSUFORMS.frmPathDatabase", VBLibrary.VB6WarningID.None)>
         Public ReadOnly Property frmPathDatabase As frmPathDatabase
             Get
-                Dim e As frmPathDatabase = Nothing
-                e = e
-                Return e
+                Return Nothing
             End Get
         End Property
 
@@ -172,19 +138,14 @@ Friend Class Mirror_clsForms
         <VBLibrary.VB6TranslateAttribute("modSUFORMS.frmSenha", VBLibrary.VB6WarningID.None)>
         Public ReadOnly Property frmSenha As frmSenha
             Get
-                Dim e As frmSenha = Nothing
-                e = e
-                Return e
+                Return Nothing
             End Get
         End Property
 
         <VBLibrary.VB6TranslateAttribute("modSUFORMS.frmVisualizacaoRelatorioXLS", VBLibrary.VB6WarningID.None)>
         Public ReadOnly Property frmVisualizacaoRelatorioXLS As frmVisualizacaoRelatorioXLS
             Get
-                Dim e As frmVisualizacaoRelatorioXLS = Nothing
-                e = e
-
-                Return e
+                Return Nothing
             End Get
         End Property
 
