@@ -90,7 +90,7 @@ Partial Public Class SUGrid
                 If frm IsNot Nothing Then
                     Dim scaleMode As VBRUN.ScaleModeConstants
 
-                    scaleMode = DirectCast(frm.ScaleMode, VBRUN.ScaleModeConstants)
+                    scaleMode = frm.ScaleMode
                     ' A parent ScaleMode of 0 is treated as twips.
                     If scaleMode = 0 Then scaleMode = VBRUN.ScaleModeConstants.vbTwips
 
@@ -115,7 +115,7 @@ Partial Public Class SUGrid
                 If frm IsNot Nothing Then
                     Dim scaleMode As VBRUN.ScaleModeConstants
 
-                    scaleMode = DirectCast(frm.ScaleMode, VBRUN.ScaleModeConstants)
+                    scaleMode = frm.ScaleMode
                     If scaleMode = 0 Then scaleMode = VBRUN.ScaleModeConstants.vbTwips
 
                     ' The column's Left is relative to picGrid, which sits inside fraContainer.
@@ -141,7 +141,7 @@ Partial Public Class SUGrid
                 If frm IsNot Nothing Then
                     Dim scaleMode As VBRUN.ScaleModeConstants
 
-                    scaleMode = DirectCast(frm.ScaleMode, VBRUN.ScaleModeConstants)
+                    scaleMode = frm.ScaleMode
                     If scaleMode = 0 Then scaleMode = VBRUN.ScaleModeConstants.vbTwips
 
                     ' m_rowTop is indexed by position among visible rows, not by RowIndex, so the
@@ -166,7 +166,7 @@ Partial Public Class SUGrid
                 If frm IsNot Nothing Then
                     Dim scaleMode As VBRUN.ScaleModeConstants
 
-                    scaleMode = DirectCast(frm.ScaleMode, VBRUN.ScaleModeConstants)
+                    scaleMode = frm.ScaleMode
                     If scaleMode = 0 Then scaleMode = VBRUN.ScaleModeConstants.vbTwips
 
                     If scaleMode = VBRUN.ScaleModeConstants.vbTwips Then
