@@ -72,7 +72,7 @@ Imports System.Collections.Specialized
 
     Friend Shared Sub AddLoadedForm(form As VB6Form)
         ' The guard keeps the list free of duplicates and stops repeat notifications.
-        If s_loadedForms.Contains(CType(form, Form)) = False Then
+        If s_loadedForms.Contains(form) = False Then
 
             s_loadedForms.Add(form)
             NotifyCollectionChanged(NotifyCollectionChangedAction.Add, form)
@@ -145,7 +145,7 @@ Imports System.Collections.Specialized
     End Function
 
     Friend Shared Sub RemoveLoadedForm(form As VB6Form)
-        If s_loadedForms.Contains(CType(form, Form)) Then
+        If s_loadedForms.Contains(form) Then
             s_loadedForms.Remove(form)
             NotifyCollectionChanged(NotifyCollectionChangedAction.Remove, form)
         End If
