@@ -123,7 +123,7 @@ Partial Public Class BravoVex
                     End If
                 End If
         End Select
-        If SelectionMode <> 0 Then
+        If SelectionMode <> BravoVexSelectionMode.Never Then
             ' BeginInvoke defers the selection until the Enter handling has returned, so later
             ' focus processing does not override it.
             MyBase.FindForm().BeginInvoke(New MethodInvoker(Sub() SelectAll()))
@@ -137,18 +137,18 @@ Partial Public Class BravoVex
         If KeyCode > 0 Then
             ' A locked field still passes Escape, Alt+F4 and F2, so the form can be closed or help
             ' opened.
-            If Locked AndAlso KeyCode <> 27 AndAlso Not (KeyCode = 115 AndAlso Shift = 4) AndAlso KeyCode <> 113 Then
+            If Locked AndAlso KeyCode <> Keys.Escape AndAlso Not (KeyCode = Keys.F4 AndAlso Shift = VBRUN.ShiftConstants.vbAltMask) AndAlso KeyCode <> Keys.F2 Then
                 KeyCode = 0
             Else
                 ' With a mask set, Shift+Insert paste is always blocked, so the clipboard check
                 ' below only applies to unmasked alphanumeric fields.
-                If KeyCode = 45 AndAlso Shift = 1 AndAlso Not String.IsNullOrEmpty(Mask) Then
+                If KeyCode = Keys.Insert AndAlso Shift = VBRUN.ShiftConstants.vbShiftMask AndAlso Not String.IsNullOrEmpty(Mask) Then
                     KeyCode = 0
                     Return
                 End If
                 Select Case DataType
                     Case BravoVexDataType.Alphanumeric
-                        If KeyCode = 45 AndAlso Shift = 1 AndAlso Not zzzValidateClipboardText() Then
+                        If KeyCode = Keys.Insert AndAlso Shift = VBRUN.ShiftConstants.vbShiftMask AndAlso Not zzzValidateClipboardText() Then
                             KeyCode = 0
                             Return
                         End If
@@ -162,7 +162,7 @@ Partial Public Class BravoVex
                 End Select
             End If
             ' F2 opens help even when Locked, because the lock branch above never clears key 113.
-            If KeyCode = 113 AndAlso HelpButton Then
+            If KeyCode = Keys.F2 AndAlso HelpButton Then
                 zzzQueueClickButton()
             End If
         End If
@@ -173,7 +173,7 @@ Partial Public Class BravoVex
         ' 0.
         VB6KeyPressEventDispatcher.Raise(Me, "KeyPress", KeyAscii)
         If KeyAscii > 0 Then
-            If Not Locked OrElse KeyAscii = 27 Then
+            If Not Locked OrElse KeyAscii = Keys.Escape Then
                 ' Ctrl+V is rejected when zzzValidateClipboardText fails, before any type-specific
                 ' handling.
                 If KeyAscii = 22 AndAlso Not zzzValidateClipboardText() Then
@@ -242,7 +242,7 @@ Partial Public Class BravoVex
     End Sub
 
     Private Sub txtNormal_Validate(ByRef Cancel As Boolean) Handles txtNormal.Validate
-        If SelectionMode <> 0 Then
+        If SelectionMode <> BravoVexSelectionMode.Never Then
             SelectAll()
         End If
     End Sub
@@ -261,8 +261,8 @@ Partial Public Class BravoVex
     End Sub
 
     Private Sub UserControl_KeyPress(ByRef KeyAscii As Short) Handles Me.KeyPress
-        If KeyAscii = 9 Then
-            If SelectionMode <> 0 Then
+        If KeyAscii = Keys.Tab Then
+            If SelectionMode <> BravoVexSelectionMode.Never Then
                 SelectAll()
             End If
             If SelectionMode = BravoVexSelectionMode.Always OrElse (Scrollbars = BravoVexScrollbars.None AndAlso SelectionMode = BravoVexSelectionMode.IfNotMultilineScrollable) Then

@@ -28,7 +28,7 @@ Partial Public Class BravoVex
             If String.IsNullOrEmpty(Me.Mask) Then
                 ' Only printable keys are blocked at MaxLength. Backspace, KeyDown calls with
                 ' KeyAscii -1 and typing over a selection still pass.
-                If Me.MaxLength <> 0 AndAlso VB6Methods.Len6(txtNormal.Text) = Me.MaxLength AndAlso KeyAscii <> -1 AndAlso KeyAscii <> 8 AndAlso txtNormal.SelLength <= 0 Then
+                If Me.MaxLength <> 0 AndAlso VB6Methods.Len6(txtNormal.Text) = Me.MaxLength AndAlso KeyAscii <> -1 AndAlso KeyAscii <> Keys.Back AndAlso txtNormal.SelLength <= 0 Then
                     'se a máscara está vazia, mas o MaxLength foi preenchido, não deixa ultrapassar o tamanho máximo
                     KeyAscii = 0
                     Return
@@ -55,14 +55,14 @@ Partial Public Class BravoVex
             parCursor = txtNormal.SelStart
             parOffset = 0
 
-            If KeyAscii = 13 Then
+            If KeyAscii = Keys.Enter Then
                 KeyAscii = 0
                 Exit Sub
 
             ElseIf KeyAscii = -1 Then 'SE KeyAscii FOI ZERADO NO KeyDown, ENTÃO IRÁ TRATAR A TECLA PRESSIONADA
 
                 'DELETE
-                If KeyCode = 46 Then
+                If KeyCode = Keys.Delete Then
                     KeyCode = 0
                     KeyAscii = 0
                     If String.IsNullOrEmpty(parText) Then Exit Sub
@@ -89,7 +89,7 @@ Partial Public Class BravoVex
                 End If
                 Exit Sub
 
-            ElseIf KeyAscii = 8 Then 'BACKSPACE
+            ElseIf KeyAscii = Keys.Back Then 'BACKSPACE
 
                 KeyAscii = 0
                 If (parCursor <= 0 AndAlso txtNormal.SelLength <= 0) OrElse String.IsNullOrEmpty(parText) Then Exit Sub

@@ -65,7 +65,7 @@ DeleteSelection:
                 Else
                     Exit Sub
                 End If
-            ElseIf KeyAscii = 8 Then 'backspace
+            ElseIf KeyAscii = Keys.Back Then 'backspace
                 If Len6(Me.txtNormal.Text) = Me.txtNormal.SelLength Then
                     Me.txtNormal.Text = String.Empty
                     Exit Sub

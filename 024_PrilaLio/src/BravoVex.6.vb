@@ -33,7 +33,7 @@ Partial Public Class BravoVex
 
             If KeyAscii = -1 Then 'Delete
 
-                If KeyCode <> 46 Then Return
+                If KeyCode <> Keys.Delete Then Return
                 KeyCode = 0
 
                 If String.IsNullOrEmpty(mstr_Texto) Then Return 'Nao existe mascara
@@ -45,7 +45,7 @@ Partial Public Class BravoVex
                     txtNormal.SelStart += 1
                     If mint_TamanhoSelecao > 1 Then
                         txtNormal.SelLength = mint_TamanhoSelecao - 1
-                        KeyCode = 46
+                        KeyCode = Keys.Delete
                         mbln_Processar = True
                     Else
                         Return
@@ -63,7 +63,7 @@ Partial Public Class BravoVex
                     mint_PosicaoCursor = mint_PosicaoCursor - 1
                     KeyAscii = 0
                 End If
-            ElseIf KeyAscii = 8 Then 'Backspace
+            ElseIf KeyAscii = Keys.Back Then 'Backspace
 
                 If txtNormal.SelLength = VB6Methods.Len6(txtNormal.Text) Then 'Todo o texto selecionado, zera o mask
                     txtNormal.Text = String.Empty

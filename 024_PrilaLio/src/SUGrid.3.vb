@@ -28,7 +28,7 @@ Partial Public Class SUGrid
         Set(value As DAODatabase)
             ' Switches to Linked only when a nonzero mode is already set. A zero mode is left as
             ' it is.
-            If DataMode <> 0 Then
+            If DataMode <> SUGridDataMode.Linked Then
                 DataMode = SUGridDataMode.Linked
             End If
 
@@ -439,7 +439,7 @@ Partial Public Class SUGrid
                 ' column into Unbound and keeps any other type.
                 If Not String.IsNullOrWhiteSpace(value) Then
                     Col.ColumnType = SUGridColumnType.Bound
-                ElseIf Col.ColumnType = 0 Then
+                ElseIf Col.ColumnType = SUGridColumnType.Bound Then
                     Col.ColumnType = SUGridColumnType.Unbound
                 End If
 
@@ -879,7 +879,7 @@ Partial Public Class SUGrid
                         buffer = zzzAvaliaExpressao(zzzGetExpression(ReferenceRow, .Expression))
                     End With
                 End If
-            ElseIf DataMode = 0 Then
+            ElseIf DataMode = SUGridDataMode.Linked Then
                 If UserLayout Then
                     If ColumnType(Index) = SUGridColumnType.Unbound Then
                         ' m_bookmarks is indexed by row number, so ReferenceRow must be within the
@@ -916,7 +916,7 @@ Partial Public Class SUGrid
 
             With Column(Index)
                 ' Columns of type 0 and calculated columns take no written text.
-                If .ColumnType = 0 OrElse
+                If .ColumnType = SUGridColumnType.Bound OrElse
                     .ColumnType = SUGridColumnType.Calculated Then
 
                     Return

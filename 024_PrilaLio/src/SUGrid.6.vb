@@ -204,12 +204,12 @@ Partial Public Class SUGrid
             End If
 
             If l_cancel = False Then
-                If Button = 2 AndAlso HasPopUpMenu Then
+                If Button = VBRUN.MouseButtonConstants.vbRightButton AndAlso HasPopUpMenu Then
                     MenuShow(-1000, -1000)
                     Exit Sub
                 End If
 
-                If line > 0 AndAlso Button = 1 Then
+                If line > 0 AndAlso Button = VBRUN.MouseButtonConstants.vbLeftButton Then
                     m_dragColumn = m_visibleColumns.Item(m_clickColumn)
                     m_dragRow = m_clickRow
                 End If
@@ -300,7 +300,7 @@ Partial Public Class SUGrid
             ' data cell. For non-editable cells OnCellDrag fires once and the state is reset. For
             ' editable cells m_drag stays set until the next reset, which also keeps tooltips
             ' hidden.
-            If m_dragRow <= Rows AndAlso m_drag = False AndAlso Button = 1 AndAlso m_dragRow >= 1 AndAlso m_dragColumn >= 1 Then
+            If m_dragRow <= Rows AndAlso m_drag = False AndAlso Button = VBRUN.MouseButtonConstants.vbLeftButton AndAlso m_dragRow >= 1 AndAlso m_dragColumn >= 1 Then
                 m_drag = True
 
                 If ColumnEditable(m_dragColumn) = False OrElse Editable = False Then
@@ -802,7 +802,7 @@ naoFoiEmborro:
                 l_row = l_line + TopRow - 1
                 OnClickOnPoint(l_row, 0, Button, l_cancel)
                 If l_cancel = False Then
-                    If Button = 2 Then
+                    If Button = VBRUN.MouseButtonConstants.vbRightButton Then
                         If HasPopUpMenu Then MenuShow(-1000, -1000)
                     Else
                         ' Click and DblClick on the selector are raised only when the current cell

@@ -1021,7 +1021,7 @@ Partial Public Class SUGrid
         ' 0555            04/03/2010              read-only não trata navegação todas as rotinas (incluíndo o parâmetro Editable agora)
         ' 0           29/08/2011              row e column passam para zzzHandleKey
 
-        If (Rows = 0) AndAlso KeyCode <> 45 Then Exit Sub
+        If (Rows = 0) AndAlso KeyCode <> KeyCodeConstants.vbKeyInsert Then Exit Sub
         ' With no rows, only Insert (key code 45) gets past the check above. The paging keys
         ' act only when there are more rows than fit. They move TopRow, move RowIndex only in
         ' a read-only grid, and leave KeyCode unconsumed.
@@ -1065,7 +1065,7 @@ Partial Public Class SUGrid
 
         ' Arrow, Insert and Delete navigation runs with Shift or in a read-only grid. In an
         ' editable grid it runs otherwise only when the mouse is on the selector.
-        If Shift = 1 OrElse Not Editable Then
+        If Shift = ShiftConstants.vbShiftMask OrElse Not Editable Then
 
 
             Select Case KeyCode
