@@ -18,20 +18,20 @@ Public Class VB6UserDocument
         ' To print a picture of the user control first draw the whole control
         ' into a bitmap
         With CType(Me, UserControl)
-            Dim datw = .Width
-            Dim dath = .Height
+            Dim controlWidth = .Width
+            Dim controlHeight = .Height
             ' Bitmap throws ArgumentException when width or height is zero, so a control or client
             ' area that is collapsed to zero size makes this method fail instead of printing
             ' nothing.
-            Using bm As New Bitmap(datw, dath)
-                Dim rect As New Rectangle(0, 0, datw, dath)
+            Using bm As New Bitmap(controlWidth, controlHeight)
+                Dim rect As New Rectangle(0, 0, controlWidth, controlHeight)
                 ' DrawToBitmap renders the whole control, including any border, so the client area
                 ' sits at an offset inside bm and must be cut out below.
                 DrawToBitmap(bm, rect)
                 ' Then create the target bitmap using only the client area size
-                Dim daiw = Me.ClientSize.Width
-                Dim daih = Me.ClientSize.Height
-                Dim bi As New Bitmap(daiw, daih)
+                Dim clientWidth = Me.ClientSize.Width
+                Dim clientHeight = Me.ClientSize.Height
+                Dim bi As New Bitmap(clientWidth, clientHeight)
                 ' Translate client origin to screen coordinates
                 Dim clientorig As New Point(0, 0)
                 clientorig = PointToScreen(clientorig)
@@ -41,7 +41,7 @@ Public Class VB6UserDocument
                 Dim top = clientorig.Y - ctlorig.Y
                 ' Then draw a Rectangle using the above weird coordinates to extract the image from the bitmap.
                 Using g As Graphics = Graphics.FromImage(bi)
-                    rect = New Rectangle(left, top, daiw, daih)
+                    rect = New Rectangle(left, top, clientWidth, clientHeight)
                     ' GraphicsUnit.Pixel keeps the source rectangle in bm pixels, so the copy is
                     ' not rescaled by the bitmaps' DPI.
                     g.DrawImage(bm, 0, 0, rect, GraphicsUnit.Pixel)
