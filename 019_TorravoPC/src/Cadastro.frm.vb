@@ -84,7 +84,7 @@ Trata_Erro:
         ' The mouse pointer is reset so a busy cursor does not stay after the error. Result 1
         ' retries the failing statement, result 2 clears the form, and anything else exits
         ' returning False.
-        VisualBasic6_Support.Screen6.MousePointer = 0
+        VisualBasic6_Support.Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1 : Resume
             Case 2 : Call zzzLimpaForm()
@@ -248,7 +248,7 @@ Trata_Erro:
         Exit Sub
 
 Trata_Erro:
-        VisualBasic6_Support.Screen6.MousePointer = 0
+        VisualBasic6_Support.Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1 : Resume
             Case 2 : Call zzzLimpaForm()
@@ -290,7 +290,7 @@ Trata_Erro:
         Exit Sub
 
 Trata_Erro:
-        VisualBasic6_Support.Screen6.MousePointer = 0
+        VisualBasic6_Support.Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1 : Resume
             Case 2 : Call zzzLimpaForm()

@@ -67,7 +67,7 @@ Partial Friend Class frmConsArqOcorrCert
         Exit Sub
 
 Trata_Erro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         ' A result of 1 retries the failing statement and 2 clears the form.
         Select Case supVerificaErro(Err)
             Case 1
@@ -80,11 +80,11 @@ Trata_Erro:
     Private Sub sbbButtonBar_Consulta() Handles sbbButtonBar.Consulta
         On Error GoTo Trata_Erro
 
-        Screen6.MousePointer = 11
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbHourglass
 
         Call Carrega_TrueGrid()
 
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 
         Exit Sub
 Trata_Erro:
@@ -94,7 +94,7 @@ Trata_Erro:
                 Resume
             Case 2
                 Call supLimpaForm(Me)
-                Screen6.MousePointer = 0
+                Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         End Select
     End Sub
 
@@ -106,7 +106,7 @@ Trata_Erro:
         Exit Sub
 
 Trata_Erro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1
                 Resume
@@ -135,7 +135,7 @@ Trata_Erro:
         Exit Sub
 
 Trata_Erro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1
                 Resume
@@ -158,12 +158,12 @@ Trata_Erro:
         ' Clearing also puts the filter back on its first option.
         optSituacao.Item(0).Value = True
 
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 
         Exit Sub
 
 Trata_Erro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 
         Select Case supVerificaErro(Err)
 
@@ -194,7 +194,7 @@ Trata_Erro:
 
         Exit Sub
 Trata_Erro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1
                 Resume

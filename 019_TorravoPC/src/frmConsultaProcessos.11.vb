@@ -19,7 +19,7 @@ Partial Friend Class frmConsultaProcessos
 
         locRetorno = False
 
-        Screen6.MousePointer = 11
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbHourglass
 
         ' The title is printed on row 2, and locLinha then tracks the next free row for later
         ' output.
@@ -52,7 +52,7 @@ Partial Friend Class frmConsultaProcessos
 
         Else
 
-            Screen6.MousePointer = 0
+            Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
             supLimpaForm(Me)
 
         End If
@@ -200,7 +200,7 @@ Partial Friend Class frmConsultaProcessos
 
 TratarErro:
 
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 
         ' A result of 1 retries the line that failed, and a result of 2 clears the whole form.
         Select Case supVerificaErro(Err)
@@ -222,7 +222,7 @@ TratarErro:
         ' control has focus are ignored.
         If GetFocus <> cmdPrimeiraSequencia.hWnd Then Exit Sub
 
-        Screen6.MousePointer = 11
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbHourglass
 
         ' Progress navigation is blocked only at BOF. Otherwise it moves to the first progress
         ' entry and shows it.
@@ -235,13 +235,13 @@ TratarErro:
 
         End If
 
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 
         Exit Sub
 
 TratarErro:
 
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 
         Select Case supVerificaErro(Err)
             Case 1
@@ -259,7 +259,7 @@ TratarErro:
 
         If GetFocus <> cmdPrimeiroProcesso.hWnd Then Exit Sub
 
-        Screen6.MousePointer = 11
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbHourglass
 
         snpProcesso.MoveFirst()
 
@@ -270,13 +270,13 @@ TratarErro:
             PreencheCampos()
         End If
 
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 
         Exit Sub
 
 TratarErro:
 
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 
         Select Case supVerificaErro(Err)
             Case 1
@@ -293,7 +293,7 @@ TratarErro:
 
         If GetFocus <> cmdProcessoAnterior.hWnd Then Exit Sub
 
-        Screen6.MousePointer = 11
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbHourglass
 
         If snpProcesso.BOF = False Then
             snpProcesso.MovePrevious()
@@ -312,13 +312,13 @@ TratarErro:
             supSMsgBox("Inicio de arquivo!", vbExclamation)
         End If
 
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 
         Exit Sub
 
 TratarErro:
 
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 
         Select Case supVerificaErro(Err)
             Case 1
@@ -336,7 +336,7 @@ TratarErro:
 
         If GetFocus <> cmdProcessoPosterior.hWnd Then Exit Sub
 
-        Screen6.MousePointer = 11
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbHourglass
 
         If snpProcesso.EOF = False Then
             snpProcesso.MoveNext()
@@ -354,13 +354,13 @@ TratarErro:
             snpProcesso.MoveLast(0)
         End If
 
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 
         Exit Sub
 
 TratarErro:
 
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 
         Select Case supVerificaErro(Err)
             Case 1
@@ -385,7 +385,7 @@ TratarErro:
 
 TratarErro:
 
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 
         Select Case supVerificaErro(Err)
             Case 1
@@ -407,7 +407,7 @@ TratarErro:
 
 TratarErro:
 
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 
         Select Case supVerificaErro(Err)
             Case 1
@@ -429,7 +429,7 @@ TratarErro:
 
 TratarErro:
 
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 
         Select Case supVerificaErro(Err)
             Case 1
@@ -446,7 +446,7 @@ TratarErro:
 
         If GetFocus <> cmdUltimoProcesso.hWnd Then Exit Sub
 
-        Screen6.MousePointer = 11
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbHourglass
         snpProcesso.MoveLast(0)
         If snpProcesso.EOF = True Then
             supSMsgBox("Final de arquivo!", vbExclamation)
@@ -455,13 +455,13 @@ TratarErro:
             PreencheCampos()
         End If
 
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 
         Exit Sub
 
 TratarErro:
 
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 
         Select Case supVerificaErro(Err)
             Case 1
@@ -483,7 +483,7 @@ TratarErro:
 
 TratarErro:
 
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 
         Select Case supVerificaErro(Err)
             Case 1
@@ -505,7 +505,7 @@ TratarErro:
 
 TratarErro:
 
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 
         Select Case supVerificaErro(Err)
             Case 1

@@ -37,7 +37,7 @@ Partial Friend Class frmConsultaProcessos
         glbSQL = locSentenca.ToString()
 
         If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpPessoa) Then
-            VisualBasic6_Support.Screen6.MousePointer = 0
+            VisualBasic6_Support.Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
             Exit Function
         End If
 
@@ -87,7 +87,7 @@ Partial Friend Class frmConsultaProcessos
         Return True
 
 TrataErro: 
-        VisualBasic6_Support.Screen6.MousePointer = 0
+        VisualBasic6_Support.Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err())
             ' Resume retries the statement that failed. Any other result ends the function with
             ' False.

@@ -66,7 +66,7 @@ Partial Friend Class frmGSucumbPrevXRealizada
             Exit Sub
         End If
 
-        Screen6.MousePointer = 11
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbHourglass
 
         glbSQL = "SELECT SUM(PROCESSO.vlSucumbenciaCalculado) AS SomaDeVLSUCUMBENCIACALCULADO, "
         glbSQL = glbSQL & " SUM(PROCESSO.vlSucumbenciaRecebido) AS SomaDeVLSUCUMBENCIARECEBIDO "
@@ -105,7 +105,7 @@ Partial Friend Class frmGSucumbPrevXRealizada
             supSMsgBox("Não há dados suficientes para a composição do gráfico neste período!", vbExclamation)
             rdoGrafico.Close()
             rdoGrafico = Nothing
-            Screen6.MousePointer = 0
+            Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
             supVoltaCampo(mskdtInicio)
             Exit Sub
         End If
@@ -126,7 +126,7 @@ Partial Friend Class frmGSucumbPrevXRealizada
         ' form.
         supLimpaForm(Me)
 
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 
         ' Mostra o gráfico
         xxxGrafico.MostraGrafico()
@@ -134,7 +134,7 @@ Partial Friend Class frmGSucumbPrevXRealizada
         Exit Sub
 
 TrataErro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1
                 ' A result of 1 from supVerificaErro retries the failing statement; 2 clears the
@@ -216,7 +216,7 @@ TrataErro:
         Exit Sub
 
 TrataErro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1
                 Resume
@@ -244,7 +244,7 @@ TrataErro:
 
 TrataErro:
 
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1
                 Resume
@@ -258,11 +258,11 @@ TrataErro:
 
         On Error GoTo TrataErro
 
-        Screen6.MousePointer = 11
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbHourglass
 
         Call funConsultaTabela("Area")
         If String.IsNullOrWhiteSpace(CStr(glbItemSelect)) Then
-            Screen6.MousePointer = 0
+            Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
             supVoltaCampo(mskcdArea)
             Exit Sub
         End If
@@ -276,13 +276,13 @@ TrataErro:
             SendKeys("{TAB}", False)
         End If
 
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 
         Exit Sub
 
 TrataErro:
 
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1
                 Resume
@@ -320,7 +320,7 @@ TrataErro:
 
 TrataErro:
 
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1
                 Resume
@@ -347,7 +347,7 @@ TrataErro:
         End If
 
         DoEvents6()
-        Screen6.MousePointer = 11
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbHourglass
 
         ' glbItemSelect carries the lookup key in, here Área and Tipo de Ação joined by @, and is
         ' read afterwards as the picked code.
@@ -358,7 +358,7 @@ TrataErro:
         If glbItemSelect <> VB6VariantMethods.Null6 OrElse glbItemSelect <> "" Then
             mskcdAssunto.Text = CStr(glbItemSelect)
         Else
-            Screen6.MousePointer = 0
+            Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
             supVoltaCampo(mskcdAssunto)
             Exit Sub
         End If
@@ -369,12 +369,12 @@ TrataErro:
             SendKeys("{TAB}", False)
         End If
 
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 
         Exit Sub
 TrataErro:
 
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1
                 Resume
@@ -438,7 +438,7 @@ TrataErro:
 
 TrataErro:
 
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1
                 Resume
@@ -469,12 +469,12 @@ TrataErro:
             SendKeys("{TAB}", False)
         End If
 
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 
         Exit Sub
 TrataErro:
 
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1
                 Resume
@@ -514,7 +514,7 @@ TrataErro:
         Exit Sub
 TrataErro:
 
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1
                 Resume
@@ -573,7 +573,7 @@ TrataErro:
 
 TrataErro:
 
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1
                 Resume
@@ -590,7 +590,7 @@ TrataErro:
         mskdtInicio.Text = DateSerial(Year(Today), Month(Today), 1)
         Exit Sub
 TrataErro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1
                 Resume
@@ -638,7 +638,7 @@ TrataErro:
 
 TrataErro:
 
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1
                 Resume

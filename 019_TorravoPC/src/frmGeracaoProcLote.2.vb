@@ -7,7 +7,7 @@ Partial Class frmGeracaoProcLote
     Private Sub mskNrCertidaoFin_ClickButton() Handles mskNrCertidaoFin.ButtonClick
         On Error GoTo TRATA_ERRO
 
-        Screen6.MousePointer = 11
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbHourglass
 
         Call funConsultaTabela("Pessoa")
 
@@ -18,7 +18,7 @@ Partial Class frmGeracaoProcLote
 
             If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpCertidao) Then
 
-                Screen6.MousePointer = 0
+                Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
                 Exit Sub
 
             Else
@@ -89,7 +89,7 @@ Partial Class frmGeracaoProcLote
                             Call supVoltaCampo(mskNrCertidaoFin)
                         End If
 
-                        Screen6.MousePointer = 0
+                        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
                         Exit Sub
                     End If
                 End If
@@ -98,11 +98,11 @@ Partial Class frmGeracaoProcLote
             Call supVoltaCampo(mskNrCertidaoFin)
         End If
 
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Exit Sub
 
 TRATA_ERRO:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 
         ' When supVerificaErro returns 1, Resume retries the failing statement. When it returns 2,
         ' the form is cleared. Any other result ends the handler and leaves the form as it is.
@@ -117,7 +117,7 @@ TRATA_ERRO:
     Private Sub mskNrCertidaoIni_ClickButton() Handles mskNrCertidaoIni.ButtonClick
         On Error GoTo TRATA_ERRO
 
-        Screen6.MousePointer = 11
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbHourglass
 
         Call funConsultaTabela("Pessoa")
 
@@ -126,7 +126,7 @@ TRATA_ERRO:
 
             If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpCertidao) Then
 
-                Screen6.MousePointer = 0
+                Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
                 Exit Sub
 
             Else
@@ -182,7 +182,7 @@ TRATA_ERRO:
                             Call supVoltaCampo(mskNrCertidaoIni)
                         End If
 
-                        Screen6.MousePointer = 0
+                        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
                         Exit Sub
                     End If
                 End If
@@ -191,11 +191,11 @@ TRATA_ERRO:
             Call supVoltaCampo(mskNrCertidaoIni)
         End If
 
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Exit Sub
 
 TRATA_ERRO:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 
         Select Case supVerificaErro(Err)
             Case 1
@@ -218,7 +218,7 @@ TRATA_ERRO:
         glbSQL = glbSQL & " AND dtAnoCertidao = " & PANOCERTIDAO
 
         If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpCertidaoAno) Then
-            Screen6.MousePointer = 0
+            Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
             Exit Function
 
         Else
@@ -234,7 +234,7 @@ TRATA_ERRO:
 
 
 TRATA_ERRO:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1
                 Resume
@@ -257,11 +257,11 @@ TRATA_ERRO:
             Call SendKeys("{TAB}", False)
         End If
 
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Exit Sub
 
 TRATA_ERRO:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1
                 Resume
@@ -294,7 +294,7 @@ TRATA_ERRO:
 
         Exit Sub
 TRATA_ERRO:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1
                 Resume
@@ -313,7 +313,7 @@ TRATA_ERRO:
                             vbExclamation)
             Call Limpa_Form()
             Call supVoltaCampo(mskAnoCertidao)
-            Screen6.MousePointer = 0
+            Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
             Exit Sub
         End If
 
@@ -326,7 +326,7 @@ TRATA_ERRO:
                 Call supVoltaCampo(mskAnoCertidao)
 
             Case Is = 1
-                Screen6.MousePointer = 11
+                Screen6.MousePointer = VBRUN.MousePointerConstants.vbHourglass
 
                 ' funMontaSQLCertidao fills locSQL from the argument fields.
                 If funMontaSQLCertidao() = False Then Exit Sub
@@ -343,14 +343,14 @@ TRATA_ERRO:
 
                 If snpCertidao.EOF Then
                     Call supSMsgBox("Não existem Certidões com essas informações!", vbExclamation)
-                    Screen6.MousePointer = 0
+                    Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
                     snpCertidao.Close()
                     Call Limpa_Form()
                     Call supVoltaCampo(mskAnoCertidao)
                     Exit Sub
                 End If
 
-                Screen6.MousePointer = 0
+                Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
                 picArgumentos.Visible = False
                 picCertidoes.Visible = True
                 picGeracao.Visible = False
@@ -379,7 +379,7 @@ TRATA_ERRO:
                 ' snpCertidao.
                 Call SubInserenaGrid()
 
-                Screen6.MousePointer = 0
+                Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
                 Exit Sub
             Case Is = 2
                 picArgumentos.Visible = False
@@ -409,7 +409,7 @@ TRATA_ERRO:
         Exit Sub
 
 TRATA_ERRO:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1
                 Resume
@@ -434,7 +434,7 @@ TRATA_ERRO:
         Exit Sub
 
 TRATA_ERRO:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1
                 Resume
@@ -455,7 +455,7 @@ TRATA_ERRO:
         Exit Sub
 
 TRATA_ERRO:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1
                 Resume
@@ -477,7 +477,7 @@ TRATA_ERRO:
         Exit Sub
 
 TRATA_ERRO:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1
                 Resume
@@ -504,7 +504,7 @@ TRATA_ERRO:
         Exit Sub
 
 TRATA_ERRO:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1
                 Resume
@@ -519,9 +519,9 @@ TRATA_ERRO:
                 ' Column 7 opens the mail client only when an e-mail is registered. A click on an
                 ' empty cell does nothing.
                 If locProcesso_PessoaOutras(Row).dsEmail <> "" Then
-                    Screen6.MousePointer = 11
+                    Screen6.MousePointer = VBRUN.MousePointerConstants.vbHourglass
                     Call funChamaAplicativoAssociado(Me, "mailto:" & locProcesso_PessoaOutras(Row).dsEmail, 0)
-                    Screen6.MousePointer = 0
+                    Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
                 End If
         End Select
     End Sub
@@ -566,7 +566,7 @@ TRATA_ERRO:
         Exit Sub
 
 TRATA_ERRO:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1
                 Resume

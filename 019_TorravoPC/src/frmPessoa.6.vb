@@ -18,11 +18,11 @@ Partial Friend Class frmPessoa
             mskcdMunicipio(Index).Text = CStr(glbItemSelect)
             Call SendKeys("{TAB}", False)
         End If
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Exit Sub
 
 Trata_Erro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         ' A result of 1 resumes at the failing statement and tries it again. A result of 2 clears
         ' the whole form. The other error handlers in this form follow the same pattern.
         Select Case supVerificaErro(Err())
@@ -54,7 +54,7 @@ Trata_Erro:
         Exit Sub
 
 Trata_Erro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err())
             Case 1
                 Resume
@@ -72,11 +72,11 @@ Trata_Erro:
             Call SendKeys("{Tab}", False)
         End If
 
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Exit Sub
 
 Trata_Erro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err())
             Case 1
                 Resume
@@ -121,7 +121,7 @@ Trata_Erro:
         Exit Sub
 
 Trata_Erro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err())
             Case 1
                 Resume
@@ -201,7 +201,7 @@ Trata_Erro:
         Exit Sub
 
 Trata_Erro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err())
             Case 1
                 Resume
@@ -223,7 +223,7 @@ Trata_Erro:
         Exit Sub
 
 Trata_Erro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err())
             Case 1
                 Resume
@@ -241,11 +241,11 @@ Trata_Erro:
             Call SendKeys("{Tab}", False)
         End If
 
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Exit Sub
 
 Trata_Erro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err())
             Case 1
                 Resume
@@ -301,7 +301,7 @@ Trata_Erro:
         Exit Sub
 
 Trata_Erro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err())
             Case 1
                 Resume
@@ -331,7 +331,7 @@ Trata_Erro:
         Exit Sub
 
 Trata_Erro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err())
             Case 1
                 Resume
@@ -419,7 +419,7 @@ Trata_Erro:
         Exit Sub
 
 Trata_Erro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err())
             Case 1
                 Resume
@@ -449,7 +449,7 @@ Trata_Erro:
         Exit Sub
 
 Trata_Erro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err())
             Case 1
                 Resume
@@ -505,7 +505,7 @@ Trata_Erro:
         Exit Sub
 
 Trata_Erro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err())
             Case 1
                 Resume
@@ -523,7 +523,7 @@ Trata_Erro:
         Exit Sub
 
 Trata_Erro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err())
             Case 1
                 Resume
@@ -536,7 +536,7 @@ Trata_Erro:
         On Error GoTo Trata_Erro
         ' Pointer 11 is the hourglass, shown while the state lookup runs. It is reset to 0 on both
         ' the normal path and the error path.
-        Screen6.MousePointer = 11
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbHourglass
         Call funConsultaTabela("UnidadeFederacao")
         Call supVoltaCampo(msksgEstadoNaturalidade)
 
@@ -545,11 +545,11 @@ Trata_Erro:
             Call SendKeys("{TAB}", False)
         End If
 
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Exit Sub
 
 Trata_Erro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err())
             Case 1
                 Resume
@@ -573,7 +573,7 @@ Trata_Erro:
         Exit Sub
 
 Trata_Erro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err())
             Case 1
                 Resume

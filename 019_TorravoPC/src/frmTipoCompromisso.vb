@@ -24,7 +24,7 @@ Friend Class frmTipoCompromisso
 		Exit Sub
 		
 Trata_Erro: 
-		VisualBasic6_Support.Screen6.MousePointer = 0
+		VisualBasic6_Support.Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 		
 		Select Case supVerificaErro(Err)
 			Case 1 'refaz instrução
@@ -47,13 +47,13 @@ Trata_Erro:
             modRotinas.SendKeys("{TAB}", False)
         Else
             supVoltaCampo((mskcdCompromisso))
-            VisualBasic6_Support.Screen6.MousePointer = 0
+            VisualBasic6_Support.Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         End If
 		
 		Exit Sub
 		
 Trata_Erro: 
-		VisualBasic6_Support.Screen6.MousePointer = 0
+		VisualBasic6_Support.Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 		
 		Select Case supVerificaErro(Err)
 			Case 1 'refaz instrução
@@ -95,12 +95,12 @@ Trata_Erro:
         End If
         snpTipoCompromisso.Close()
         mskcdCompromisso.Enabled = False
-        VisualBasic6_Support.Screen6.MousePointer = 0
+        VisualBasic6_Support.Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 		
 		Exit Sub
 		
 Trata_Erro: 
-		VisualBasic6_Support.Screen6.MousePointer = 0
+		VisualBasic6_Support.Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 		
 		Select Case supVerificaErro(Err)
 			Case 1 'refaz instrução
@@ -196,12 +196,12 @@ Trata_Erro:
 
         If Not supCampoPreenchido((mskdsCompromisso)) Then Exit Sub
 
-        VisualBasic6_Support.Screen6.MousePointer = 11
+        VisualBasic6_Support.Screen6.MousePointer = VBRUN.MousePointerConstants.vbHourglass
 
         locMsgNovoCodigoUsuario = ""
 
         If Not supVerificaAutorizacao(sbbButtonBar.Menu, sbbButtonBar.ActiveButton.Name) Then
-            VisualBasic6_Support.Screen6.MousePointer = 0
+            VisualBasic6_Support.Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
             Exit Sub
         End If
 
@@ -277,7 +277,7 @@ Trata_Erro:
 
         supLimpaForm(Me)
 
-        VisualBasic6_Support.Screen6.MousePointer = 0
+        VisualBasic6_Support.Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 
         Exit Sub
 
@@ -288,7 +288,7 @@ Trata_Erro:
                 Resume
             Case 2 'retorna ao objeto inicializando o form e seus controles
                 supLimpaForm(Me)
-                VisualBasic6_Support.Screen6.MousePointer = 0
+                VisualBasic6_Support.Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         End Select
     End Sub
 	
@@ -304,7 +304,7 @@ Trata_Erro:
 		
 Trata_Erro: 
 		
-		VisualBasic6_Support.Screen6.MousePointer = 0
+		VisualBasic6_Support.Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 		Select Case supVerificaErro(Err)
 			'RESUME:
 			Case 1
@@ -322,7 +322,7 @@ Trata_Erro:
 		
 		subPoeHelpContexIdObjetos(Me)
 		
-		VisualBasic6_Support.Screen6.MousePointer = 11
+		VisualBasic6_Support.Screen6.MousePointer = VBRUN.MousePointerConstants.vbHourglass
 		
 		supAtribuiPermissaoBotoes((Me))
 		
@@ -334,13 +334,13 @@ Trata_Erro:
 		
 		Call Limpa_Form()
 		
-		VisualBasic6_Support.Screen6.MousePointer = 0
+		VisualBasic6_Support.Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 		
 		Exit Sub
 		
 Trata_Erro: 
 		
-		VisualBasic6_Support.Screen6.MousePointer = 0
+		VisualBasic6_Support.Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 		Select Case supVerificaErro(Err)
 			'RESUME:
 			Case 1
@@ -381,7 +381,7 @@ Trata_Erro:
 		
 Trata_Erro: 
 		
-		VisualBasic6_Support.Screen6.MousePointer = 0
+		VisualBasic6_Support.Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 		Select Case supVerificaErro(Err)
 			'RESUME:
 			Case 1
@@ -414,7 +414,7 @@ Trata_Erro:
 		
 Trata_Erro: 
 		
-		VisualBasic6_Support.Screen6.MousePointer = 0
+		VisualBasic6_Support.Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 		Select Case supVerificaErro(Err)
 			'RESUME:
 			Case 1

@@ -22,9 +22,9 @@ Friend Class frmTipoPessoa
 
         If Not supPermiteExclusao(Me, False, True) OrElse Not supConfirmaExclusao() Then Exit Sub
 
-        Screen6.MousePointer = 11
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbHourglass
         If Not supVerificaAutorizacao(sbbButtonBar.Menu, sbbButtonBar.ActiveButton.Name) Then
-            Screen6.MousePointer = 0
+            Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
             Exit Sub
         End If
         supBeginTrans()
@@ -62,11 +62,11 @@ Friend Class frmTipoPessoa
 
 Sair:
         Call supLimpaForm(Me)
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Exit Sub
 
 TrataErro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             ' 1 retries the failing statement and 2 clears the form. Every handler in this form
             ' follows the same rule.
@@ -94,7 +94,7 @@ TrataErro:
         ' abandons the save.
         If Not funBloqueiaQualquerBanco(Nothing, "TipoPessoa") Then Call supRollback() : GoTo Sair
 
-        Screen6.MousePointer = 11
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbHourglass
         If Not locAlterou Then
             glbSQL = "Select * from TipoPessoa where inTipoPessoa=" & mskinTipoPessoa.Text
             If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpTipoPessoa) Then Call supRollback() : GoTo Sair
@@ -151,7 +151,7 @@ TrataErro:
             End If
         End If
 
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Call supCommitTrans()
         ' Shown only after the commit, so the message names the code actually stored.
         If msg <> "" Then Call supSMsgBox(msg, vbInformation)
@@ -160,11 +160,11 @@ TrataErro:
 
 Sair:
         Call supLimpaForm(Me)
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Exit Sub
 
 TrataErro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1 : Resume
             Case 2 : Call supLimpaForm(Me)
@@ -179,7 +179,7 @@ TrataErro:
         Exit Sub
 
 TrataErro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1 : Resume
             Case 2 : Call supLimpaForm(Me)
@@ -198,11 +198,11 @@ TrataErro:
 
         Call Limpa_Form()
 
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Exit Sub
 
 TrataErro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1 : Resume
             Case 2 : Call supLimpaForm(Me)
@@ -232,7 +232,7 @@ TrataErro:
         Exit Function
 
 TrataErro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1 : Resume
             Case 2 : Call supLimpaForm(Me)
@@ -253,7 +253,7 @@ TrataErro:
         Exit Sub
 
 TrataErro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1 : Resume
             Case 2 : Call supLimpaForm(Me)
@@ -281,7 +281,7 @@ TrataErro:
         Exit Sub
 
 TrataErro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1 : Resume
             Case 2 : Call supLimpaForm(Me)
@@ -294,7 +294,7 @@ TrataErro:
         On Error GoTo TrataErro
 
         If Not supValidaCampo(mskinTipoPessoa) OrElse Not supCampoPreenchido(mskinTipoPessoa) Then Exit Sub
-        Screen6.MousePointer = 11
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbHourglass
 
         glbSQL = "Select * from TipoPessoa where inTipoPessoa = " & mskinTipoPessoa.Text
         If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, snpTipoPessoa) Then Exit Sub
@@ -312,7 +312,7 @@ TrataErro:
             sbbButtonBar.ButtonEnabled("Exclui") = True
             sbbButtonBar.ButtonEnabled("Grava") = True
         End If
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         snpTipoPessoa.Close()
         ' The code is locked once loaded, so Grava and Exclui act on the row shown. Limpa_Form
         ' unlocks it.
@@ -320,7 +320,7 @@ TrataErro:
         Exit Sub
 
 TrataErro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1 : Resume
             Case 2 : Call supLimpaForm(Me)
@@ -338,7 +338,7 @@ TrataErro:
         Exit Sub
 
 TrataErro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1 : Resume
             Case 2 : Call supLimpaForm(Me)

@@ -36,7 +36,7 @@ Partial Friend Class frmTpLogradouro
         Exit Function
 
 TrataErro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         ' Case 1 re-runs the failing statement through Resume; case 2 clears the form.
         Select Case supVerificaErro(Err)
             Case 1
@@ -62,11 +62,11 @@ TrataErro:
             Exit Sub
         End If
 
-        Screen6.MousePointer = 11
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbHourglass
 
         '** Verifica se usuário tem Autorização para Realizar a Opção
         If Not supVerificaAutorizacao(sbbButtonBar.Menu, sbbButtonBar.ActiveButton.Name) Then
-            Screen6.MousePointer = 0
+            Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
             Exit Sub
         End If
 
@@ -109,20 +109,20 @@ TrataErro:
 
         Call supLimpaForm(Me)
 
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 
         Exit Sub
 
 RotErro:
         Call supLimpaForm(Me)
 
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 
         Exit Sub
 
 TrataErro:
 
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 
         Select Case supVerificaErro(Err)
             Case 1
@@ -180,7 +180,7 @@ TrataErro:
             Call supRollback()
             GoTo RotErro
         Else
-            Screen6.MousePointer = 11
+            Screen6.MousePointer = VBRUN.MousePointerConstants.vbHourglass
 
             ' locAlterou is 0 for a new record (set by Limpa_Form) and -1 once an existing code
             ' was loaded in mskCdTipoLograd_Leave; only new records get their code checked and
@@ -278,7 +278,7 @@ TrataErro:
             End If
 
             snpTipoLograd.Close()
-            Screen6.MousePointer = 0
+            Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
             Call supCommitTrans()
             If locMensagem <> "" Then
                 supSMsgBox(locMensagem, vbInformation)
@@ -292,7 +292,7 @@ TrataErro:
 RotErro:
         Call supLimpaForm(Me)
 
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 
         Exit Sub
 
@@ -319,7 +319,7 @@ TrataErro:
 
 TrataErro:
 
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 
         Select Case supVerificaErro(Err)
             Case 1
@@ -350,13 +350,13 @@ TrataErro:
 
         Call Limpa_Form()
 
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 
         Exit Sub
 
 TrataErro:
 
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 
         Select Case supVerificaErro(Err)
             Case 1
@@ -401,7 +401,7 @@ TrataErro:
 
 TrataErro:
 
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 
         Select Case supVerificaErro(Err)
             Case 1
@@ -429,7 +429,7 @@ TrataErro:
         Exit Sub
 
 TrataErro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 
         Select Case supVerificaErro(Err)
             Case 1
@@ -450,7 +450,7 @@ TrataErro:
         '** Verifica se algum campo foi preenchido
         If Not supCampoPreenchido(mskCdTipoLograd) Then Exit Sub
 
-        Screen6.MousePointer = 11
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbHourglass
 
         glbSQL = "Select * from TipoLogradouro where cdTpLogradouro = " & mskCdTipoLograd.Text
 
@@ -468,7 +468,7 @@ TrataErro:
             locAlterou = -1
         End If
 
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 
         snpTipoLograd.Close()
         sbbButtonBar.ButtonEnabled("Grava") = True
@@ -480,7 +480,7 @@ TrataErro:
 
 TrataErro:
 
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 
         Select Case supVerificaErro(Err)
             Case 1
@@ -511,7 +511,7 @@ TrataErro:
         Exit Sub
 
 TrataErro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 
         Select Case supVerificaErro(Err)
             Case 1
@@ -548,7 +548,7 @@ TrataErro:
         Exit Sub
 
 TrataErro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 
         Select Case supVerificaErro(Err)
             Case 1

@@ -28,7 +28,7 @@ Partial Class mdiPrincipal
         Exit Sub
 
 Erro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1
                 Resume
@@ -102,7 +102,7 @@ Erro:
         Exit Sub
 
 Erro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1
                 Resume
@@ -137,7 +137,7 @@ Erro:
         Exit Sub
 
 Erro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1
                 Resume
@@ -164,7 +164,7 @@ Erro:
         Exit Sub
 
 Erro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1
                 Resume
@@ -189,7 +189,7 @@ Erro:
         Exit Sub
 
 Erro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1
                 Resume
@@ -215,7 +215,7 @@ Erro:
         Exit Sub
 
 Erro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1
                 Resume
@@ -263,7 +263,7 @@ Erro:
         Exit Sub
 
 Erro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1
                 Resume
@@ -290,7 +290,7 @@ Erro:
         Exit Sub
 
 Erro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1
                 Resume
@@ -317,7 +317,7 @@ Erro:
         Exit Sub
 
 Erro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1
                 Resume
@@ -344,7 +344,7 @@ Erro:
         Exit Sub
 
 Erro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1
                 Resume
@@ -383,7 +383,7 @@ Erro:
         Exit Sub
 
 Erro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1
                 Resume
@@ -435,7 +435,7 @@ Erro1:
         Exit Sub
 
 Erro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1
                 Resume
@@ -462,7 +462,7 @@ Erro:
         Exit Sub
 
 Erro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1
                 Resume
@@ -489,7 +489,7 @@ Erro:
         Exit Sub
 
 Erro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1
                 Resume
@@ -516,7 +516,7 @@ Erro:
         Exit Sub
 
 Erro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1
                 Resume
@@ -543,7 +543,7 @@ Erro:
         Exit Sub
 
 Erro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1
                 Resume
@@ -570,7 +570,7 @@ Erro:
         Exit Sub
 
 Erro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1
                 Resume
@@ -597,7 +597,7 @@ Erro:
         Exit Sub
 
 Erro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1
                 Resume

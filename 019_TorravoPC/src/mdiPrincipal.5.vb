@@ -63,7 +63,7 @@ Partial Friend Class mdiPrincipal
 ' handler with no further action.
 Trata_Erro:
 
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 
         Select Case supVerificaErro(Err)
             Case 1
@@ -101,7 +101,7 @@ Trata_Erro:
 
 Trata_Erro:
 
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 
         Select Case supVerificaErro(Err)
             Case 1
@@ -134,7 +134,7 @@ Trata_Erro:
 
         Exit Sub
 Trata_Erro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1
 
@@ -163,7 +163,7 @@ Trata_Erro:
 
         Exit Sub
 Trata_Erro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1
 
@@ -192,7 +192,7 @@ Trata_Erro:
 
         Exit Sub
 Trata_Erro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1
 
@@ -222,7 +222,7 @@ Trata_Erro:
 
         Exit Sub
 Trata_Erro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1
 
@@ -251,7 +251,7 @@ Trata_Erro:
 
         Exit Sub
 Trata_Erro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1
 
@@ -281,7 +281,7 @@ Trata_Erro:
 
         Exit Sub
 Trata_Erro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1
 
@@ -310,7 +310,7 @@ Trata_Erro:
 
         Exit Sub
 Trata_Erro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1
 
@@ -339,7 +339,7 @@ Trata_Erro:
 
         Exit Sub
 Trata_Erro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1
 
@@ -368,7 +368,7 @@ Trata_Erro:
 
         Exit Sub
 Trata_Erro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1
 
@@ -397,7 +397,7 @@ Trata_Erro:
 
         Exit Sub
 Trata_Erro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1
 
@@ -426,7 +426,7 @@ Trata_Erro:
 
         Exit Sub
 Trata_Erro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1
 
@@ -455,7 +455,7 @@ Trata_Erro:
         Exit Sub
 
 Trata_Erro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 
         Select Case supVerificaErro(Err)
             Case 1
@@ -498,7 +498,7 @@ Trata_Erro:
 
         Exit Sub
 Trata_Erro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1
 
@@ -527,7 +527,7 @@ Trata_Erro:
 
         Exit Sub
 Trata_Erro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1
 
@@ -556,7 +556,7 @@ Trata_Erro:
 
         Exit Sub
 Trata_Erro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1
 
@@ -670,7 +670,7 @@ Trata_Erro:
 
         Exit Sub
 Trata_Erro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1
 
@@ -744,7 +744,7 @@ Trata_Erro:
 
         Exit Sub
 Trata_Erro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1
 
@@ -788,7 +788,7 @@ Trata_Erro:
 
         Exit Sub
 Trata_Erro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1
 

@@ -22,19 +22,19 @@ Partial Module modPCARCETIL
 
         ' 11 is the hourglass cursor; every path that shows a dialog after the import resets it to
         ' 0 first.
-        Screen6.MousePointer = 11
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbHourglass
         funImportaTabelasAcessoriasAR = False
 
         glbSQL = "select * from ParametroSistema"
         If (Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, 2, glbPlataforma, rsSC)) = 0 Then
             If rsSC.EOF = True Then
-                Screen6.MousePointer = 0
+                Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
                 Call supSMsgBox("O sistema não foi Parametrizado!", 48)
                 Call rsSC.Close()
                 Exit Function
             Else
                 If IsNull(rsSC("cdMunicipioPadrao")) = True Then
-                    Screen6.MousePointer = 0
+                    Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
                     Call supSMsgBox("É necessário informar o Município padrão na Customização do Sistema!", 48)
                     Call rsSC.Close()
                     Exit Function
@@ -51,7 +51,7 @@ Partial Module modPCARCETIL
             glbSQL = "SELECT * FROM Municipio WHERE cdMunicipio = " & locMunicipioPadrao
             If (Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, 2, glbPlataforma, rsDB)) = 0 Then
                 If rsDB.EOF Then
-                    Screen6.MousePointer = 0
+                    Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
                     Call supSMsgBox("Município Padrão não Cadastrado!", 48)
                     Call rsDB.Close()
                     Exit Function
@@ -72,7 +72,7 @@ Partial Module modPCARCETIL
 
             ' A file holding only the header is treated as empty.
             If VB6FileMethods.EOF6(locNumeroArquivo) = True Then
-                Screen6.MousePointer = 0
+                Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
                 Call supSMsgBox("Arquivo de Importação de Tabela Acessórias Vazio!", 48)
                 VB6FileMethods.FileClose6(locNumeroArquivo)
 
@@ -82,13 +82,13 @@ Partial Module modPCARCETIL
             ' The header must carry record type 0 followed by the layout version.
             If Val(Left(locLinha, 1)) = 0 Then
                 If VERSAO_IMPORTA_TABACCESS <> Mid(locLinha, 2, 4) Then
-                    Screen6.MousePointer = 0
+                    Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
                     Call supSMsgBox("Versão do layout do aquivo (" & pnmArquivoImportacao & ") está incompatível com o layout atual (" & VERSAO_IMPORTA_TABACCESS & ") do Sistema de Procuradoria!", 48)
                     VB6FileMethods.FileClose6(locNumeroArquivo)
                     Exit Function
                 End If
             Else
-                Screen6.MousePointer = 0
+                Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
                 Call supSMsgBox("Layout incompatível com o Sistema. Não existe versão no arquivo texto!", 48)
                 VB6FileMethods.FileClose6(locNumeroArquivo)
                 Exit Function
@@ -182,14 +182,14 @@ Partial Module modPCARCETIL
             VB6FileMethods.FileClose6(locNumArqLog)
 
             If VB6FileMethods.FileLen6(locnomeArqLOG) > 0 Then
-                Screen6.MousePointer = 0
+                Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
                 If supFMsgBox("ATENÇÃO! Houveram erros de Importação." & Chr(10) & "O arquivo " & locnomeArqLOG & " de LOG foi gerado." & Chr(10) & "Deseja abrir este arquivo agora?", vbQuestion + vbYesNo, 0) = vbYes Then
-                    Screen6.MousePointer = 11
+                    Screen6.MousePointer = VBRUN.MousePointerConstants.vbHourglass
                     Call funChamaAplicativoAssociado(parForm, locnomeArqLOG, 0)
                 End If
             End If
 
-            Screen6.MousePointer = 0
+            Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
             ' The commit runs only after the log prompt is answered, so the transaction stays open
             ' while the dialog is shown.
             Call supCommitTrans()
@@ -203,7 +203,7 @@ Partial Module modPCARCETIL
 ' message below.
 Erro_Trata:
         Call supRollback()
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 
         VB6FileMethods.FileClose6(locNumeroArquivo)
         Call subVerificaSegmentos()
@@ -325,7 +325,7 @@ Erro_Trata:
                 Resume
             Case 2
                 Call supLimpaForm(Nothing)
-                Screen6.MousePointer = 0
+                Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         End Select
     End Function
 

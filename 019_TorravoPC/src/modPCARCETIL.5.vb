@@ -361,7 +361,7 @@ ErroExecucao:
         Select Case supVerificaErro(Err)
             Case 1 : Resume
             Case 2 : supLimpaForm(Nothing)
-                Screen6.MousePointer = 0
+                Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         End Select
 
         Exit Function

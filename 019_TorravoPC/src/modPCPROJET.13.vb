@@ -82,7 +82,7 @@ Partial Module modPCPROJET
 
         Exit Sub
 TrataErro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         ' Resume re-runs the statement that failed, so the retry repeats for as long as the check
         ' keeps returning 1.
         Select Case supVerificaErro(Err)
@@ -147,7 +147,7 @@ TrataErro:
 
         Exit Sub
 TrataErro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1 : Resume
             Case 2 : supLimpaForm(Nothing)
@@ -171,7 +171,7 @@ TrataErro:
         End If
         Exit Function
 TrataErro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         If supVerificaErro(Err) = 1 Then
             Resume
         End If
@@ -192,7 +192,7 @@ TrataErro:
         End If
         Exit Function
 TrataErro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         If supVerificaErro(Err) = 1 Then
             Resume
         End If
@@ -211,7 +211,7 @@ TrataErro:
         End If
         Exit Function
 TrataErro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         If supVerificaErro(Err) = 1 Then
             Resume
         End If
@@ -243,7 +243,7 @@ TrataErro:
         End If
         Exit Function
 TrataErro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         If supVerificaErro(Err) = 1 Then
             Resume
         End If
@@ -277,7 +277,7 @@ TrataErro:
 TrataErro:
         ' Restores the pointer before the error check, so it does not stay set from the failed
         ' work.
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1 : Resume
             Case 2 : supLimpaForm(Nothing)

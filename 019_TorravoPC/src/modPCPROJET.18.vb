@@ -72,7 +72,7 @@ Partial Module modPCPROJET
         Exit Sub
 Trata_Erro:
         ' Restores the default cursor before the error is reported.
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         ' A result of 1 runs the failing statement again through Resume, and 2 calls
         ' supLimpaForm. Any other result leaves the sub, and the global keeps whatever text
         ' was built up to the error.
@@ -136,7 +136,7 @@ Trata_Erro:
         ' appears once per party.
         Exit Sub
 Trata_Erro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1 : Resume
             Case 2 : supLimpaForm(Nothing)
@@ -214,7 +214,7 @@ Trata_Erro:
 
         Exit Sub
 Trata_Erro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1 : Resume
             Case 2 : supLimpaForm(Nothing)
@@ -237,7 +237,7 @@ Trata_Erro:
 
         Exit Sub
 Trata_Erro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1 : Resume
             Case 2 : supLimpaForm(Nothing)
@@ -414,7 +414,7 @@ Trata_Erro:
 
         Exit Sub
 Trata_Erro:
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1 : Resume
             Case 2 : supLimpaForm(Nothing)

@@ -101,7 +101,7 @@ Partial Module modPCPROJET
 
 TrataErro:
         ' Resets the cursor so a busy pointer is not left showing after the error.
-        VisualBasic6_Support.Screen6.MousePointer = 0
+        VisualBasic6_Support.Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1
                 ' Resume runs the statement that failed again. Case 2 clears the form. Any other
@@ -140,7 +140,7 @@ TrataErro:
         Exit Function
 
 TrataErro:
-        VisualBasic6_Support.Screen6.MousePointer = 0
+        VisualBasic6_Support.Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1
                 Resume
@@ -264,7 +264,7 @@ TrataErro:
         Exit Function
 
 TrataErro:
-        VisualBasic6_Support.Screen6.MousePointer = 0
+        VisualBasic6_Support.Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Select Case supVerificaErro(Err)
             Case 1
                 Resume

@@ -377,7 +377,7 @@ Partial Module modPCPROJET
 funAlteraBase5060102_Err:
         ' Resets the mouse pointer to the default so that a busy cursor does not stay on screen
         ' after the failure.
-        Screen6.MousePointer = 0
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         ' A result of 1 retries and a result of 2 clears the form and gives up. Any other result
         ' falls through to End Function. Every path out of the handler returns 0.
         Select Case supVerificaErro(Err)

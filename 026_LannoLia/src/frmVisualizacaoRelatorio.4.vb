@@ -242,7 +242,7 @@ Partial Friend Class frmVisualizacaoRelatorio
             glfCancelaESC = True
 
             'ajusta propriedades
-            MousePointer = 11
+            MousePointer = VBRUN.MousePointerConstants.vbHourglass
 
             ' These controls stay disabled while the export runs so it cannot be started twice.
             ' They are re-enabled after the export and also in the Catch.
