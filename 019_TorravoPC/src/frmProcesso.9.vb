@@ -54,7 +54,7 @@ Partial Class frmProcesso
                 ' is already on screen, switching to the other one needs the user's consent, and
                 ' declining clears the number.
                 If mskcdProcesso.Text <> "" And Val(mskcdProcesso.Text) <> Val(snpProcesso("cdProcesso").Value) Then
-                    If supFMsgBox("Este número de distribuição pertence ao processo número " & snpProcesso("cdProcesso").Value & "." & Chr(10) & vbCrLf & Chr(13) & "Para consultar o processo número " & snpProcesso("cdProcesso").Value & " pressione [Sim]." & Chr(10) & vbCrLf & Chr(13) & "Para continuar no processo atual pressione [Não].", 36, 0) <> vbYes Then
+                    If supFMsgBox("Este número de distribuição pertence ao processo número " & snpProcesso("cdProcesso").Value & "." & Chr(10) & vbCrLf & Chr(13) & "Para consultar o processo número " & snpProcesso("cdProcesso").Value & " pressione [Sim]." & Chr(10) & vbCrLf & Chr(13) & "Para continuar no processo atual pressione [Não].", vbQuestion + vbYesNo, 0) <> vbYes Then
                         snpProcesso.Close()
                         mskNrDistribuicao.Text = ""
                         supVoltaCampo(mskNrDistribuicao)
@@ -123,7 +123,7 @@ Err_Leave:
                     locNovoRegistro = False
                     Exit Function
                 Else
-                    If supFMsgBox("Este número de distribuição pertence ao processo número " & snpDistribuicao("cdProcesso").Value & "." & Chr(10) & vbCrLf & Chr(13) & "Para consultar o processo número " & snpDistribuicao("cdProcesso").Value & " pressione [Sim]." & Chr(10) & vbCrLf & Chr(13) & "Para continuar no processo atual pressione [Não].", 36, 0) <> vbYes Then
+                    If supFMsgBox("Este número de distribuição pertence ao processo número " & snpDistribuicao("cdProcesso").Value & "." & Chr(10) & vbCrLf & Chr(13) & "Para consultar o processo número " & snpDistribuicao("cdProcesso").Value & " pressione [Sim]." & Chr(10) & vbCrLf & Chr(13) & "Para continuar no processo atual pressione [Não].", vbQuestion + vbYesNo, 0) <> vbYes Then
                         ' Restores the previous number, where "0" stands for no previous number.
                         mskNrDistribuicao.Text = If(glfNrDistribuicao = "0", "", glfNrDistribuicao)
                         FunVerificaAnoExercicio = False

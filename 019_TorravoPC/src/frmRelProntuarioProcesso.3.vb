@@ -244,7 +244,7 @@ TrataErro:
                 Next
 
                 If locList = "" Then
-                    Call supSMsgBox("Nenhum Tipo de Pessoa foi selecionado!", 16 + 32)
+                    Call supSMsgBox("Nenhum Tipo de Pessoa foi selecionado!", vbCritical + vbQuestion)
                     Call supVoltaCampo(lstTipoPessoa)
                     Return False
                 End If

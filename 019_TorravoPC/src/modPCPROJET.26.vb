@@ -505,7 +505,7 @@ FunImprimeRelatorio_Err:
 
             ' Confirmation is asked only at startup. A manual call goes straight to the list. 36
             ' is Yes/No plus the question icon.
-            If pInicializacao AndAlso LannoLia.modTALMERIA.supFMsgBox("Existem certidões de dívida ativa pendentes de atualização. Deseja atualizar as mesmas?", 36, 0) = vbNo Then
+            If pInicializacao AndAlso LannoLia.modTALMERIA.supFMsgBox("Existem certidões de dívida ativa pendentes de atualização. Deseja atualizar as mesmas?", vbQuestion + vbYesNo, 0) = vbNo Then
 
                 Return
 

@@ -146,7 +146,7 @@ Public Partial Class frmImpressaoFormatacaoDocumento
 
             ' An existing file is deleted only after the user agrees to recreate it.
             If supArquivoExiste(Me.msknmArquivoSaida.Text) = True Then
-                If supFMsgBox("Arquivo " & Me.msknmArquivoSaida.Text & " já existe. Deseja recriá-lo?", 36, 0) = vbNo Then
+                If supFMsgBox("Arquivo " & Me.msknmArquivoSaida.Text & " já existe. Deseja recriá-lo?", vbQuestion + vbYesNo, 0) = vbNo Then
                     Exit Sub
                 End If
                 Call supExcluiArquivo(Me.msknmArquivoSaida.Text)

@@ -394,7 +394,7 @@ zzzLeLinha:
 
             If locExibeMensagem Then
                 If StrComp(locFrmLocal.NomeImpressora, parImpressora, CompareMethod.Text) <> 0 Then
-                    If supFMsgBox("A impressora selecionada não é igual à impressora especificada no arquivo. A impressão poderá resultar diferente do que é esperado. Deseja continuar?", 36, 6) = vbNo Then GoTo zzzSair
+                    If supFMsgBox("A impressora selecionada não é igual à impressora especificada no arquivo. A impressão poderá resultar diferente do que é esperado. Deseja continuar?", vbQuestion + vbYesNo, vbYes) = vbNo Then GoTo zzzSair
                 End If
             End If
 

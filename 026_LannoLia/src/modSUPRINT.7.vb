@@ -192,7 +192,7 @@ parametros_inicializados:
         ' and cancelling.
         If glfImprimePanoFundo Then
             If glbImprimeRelatorioPCL Then
-                If supFMsgBox("Não é possível imprimir figuras como pano de fundo de relatórios enviados para impressoras no formato PCL. Deseja continuar a impressão do relatório sem a figura?", 52, 6) = vbNo Then
+                If supFMsgBox("Não é possível imprimir figuras como pano de fundo de relatórios enviados para impressoras no formato PCL. Deseja continuar a impressão do relatório sem a figura?", vbExclamation + vbYesNo, vbYes) = vbNo Then
                     supInicializaAmbiente = False
                     Exit Function
                 End If

@@ -537,7 +537,7 @@ ErrorHandler:
             End If
 
             If glfParametrosRelatorio.inIntegradoGD Then
-                If supFMsgBox("Envia para assinatura eletrônica ?", 32, 0) = vbYes Then
+                If supFMsgBox("Envia para assinatura eletrônica ?", vbQuestion, 0) = vbYes Then
                     ' Signers come from the database only when the list is empty, so a list filled
                     ' in beforehand is kept.
                     Dim isAssinantesPopulated As Boolean = glfAssinantes.Count > 0
