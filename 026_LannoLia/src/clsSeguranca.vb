@@ -537,7 +537,7 @@ errUnexpected:
 
         rstX.Close()
 
-        If inPermissao And Not (2 ^ parTipoPermissao = 2 ^ parTipoPermissao) Then
+        If Not ((inPermissao And 2 ^ parTipoPermissao) = 2 ^ parTipoPermissao) Then
             Call glbGenericas.EmiteMensagem("A senha informada não possui permissão para esta funcionalidade.", MsgBoxStyle.Exclamation)
             Exit Function
         End If
