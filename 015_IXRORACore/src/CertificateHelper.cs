@@ -173,6 +173,10 @@ namespace IXRORA.Core
         public static void AssinarPdf(byte[] inputFile, string outputPath, string signReason, string signContact, string signLocation, Dominio.TipoDocumento tipoDocumento, bool visible = false)
         {
             var cert = ObterCertificadoPorTipoDocumento(tipoDocumento);
+            if (cert == null)
+            {
+                throw new Exception("Nenhum certificado digital foi selecionado para assinar o documento.");
+            }
             var certParser = new X509CertificateParser();
 
             // The chain holds only the signer certificate; no intermediate certificates are

@@ -1,11 +1,15 @@
 using System;
 using System.Collections.Generic;
+using System.Diagnostics;
 using System.IO;
 using System.Linq;
 using System.Security.Cryptography.X509Certificates;
 using System.Security.Cryptography.Xml;
 using System.Text;
+using System.Windows.Forms;
 using System.Xml;
+using Foundation.Core.Execution;
+using Foundation.Services;
 using IXRORA.Core;
 using IXRORA.Dominio;
 using IXRORA.Dominio.SAJ.Webservice;
@@ -119,6 +123,43 @@ namespace Tests.CS
             Assert.Null(semDados.Titular.Cpf);
         }
 
+        [Fact]
+        public void PdfSigningStopsWithAMessageWhenTheUserClosesTheCertificateChoiceWithoutOne()
+        {
+            var parametros = new ParametrosSAJDeTeste('S');
+            parametros.Parametros.SelecionarCertificadoPeticao = 'S';
+            parametros.Parametros.NomeArmazenamentoCertPeticao = "My";
+            parametros.Parametros.LocalArmazenamentoCertPeticao = "CurrentUser";
+            OperationContext.Current.Set<ServiceFactory>(new ServicosDeTeste(parametros));
+
+            // The user clicks Cancelar in the certificate choice and answers Yes (Enter) to the question that follows.
+            var respondidas = new HashSet<Form>();
+            var relogio = new Timer { Interval = 200 };
+            relogio.Tick += (sender, e) =>
+            {
+                var janela = Application.OpenForms.Cast<Form>().FirstOrDefault(f => f.Modal && f.Visible && !respondidas.Contains(f));
+                if (janela == null) return;
+                respondidas.Add(janela);
+                var cancelar = janela.Controls.OfType<Button>().FirstOrDefault(b => b.Text == "Cancelar");
+                var acao = cancelar != null ? "mousemove --window " + cancelar.Handle.ToInt64() + " 10 10 click 1" : "key Return";
+                Process.Start(new ProcessStartInfo("xdotool", "sleep 0.5 windowfocus --sync " + janela.Handle.ToInt64() + " " + acao) { UseShellExecute = false }).Dispose();
+            };
+            var saida = Path.Combine(Path.GetTempPath(), "assinado-" + Guid.NewGuid().ToString("N") + ".pdf");
+            relogio.Start();
+            try
+            {
+                var erro = Assert.Throws<Exception>(() => CertificateHelper.AssinarPdf(new byte[0], saida, "Peticionamento eletrônico", "Procuradoria", "Município", TipoDocumento.PeticaoInicial));
+                Assert.Equal("Nenhum certificado digital foi selecionado para assinar o documento.", erro.Message);
+                Assert.Equal(2, respondidas.Count);
+                Assert.False(File.Exists(saida));
+            }
+            finally
+            {
+                relogio.Dispose();
+                OperationContext.Reset();
+            }
+        }
+
         private static bool Verifica(XmlDocument documento, X509Certificate2 certificado)
         {
             var verificador = new SignedXml(documento);
@@ -184,6 +225,21 @@ namespace Tests.CS
             public Municipio ObterMunicipio()
             {
                 return new Municipio { Nome = "Município", UnidadeFederacao = new UnidadeFederacao { Sigla = _uf } };
+            }
+        }
+
+        private class ServicosDeTeste : ServiceFactory
+        {
+            private readonly object _servico;
+
+            public ServicosDeTeste(object servico)
+            {
+                _servico = servico;
+            }
+
+            public override TService GetService<TService>()
+            {
+                return (TService)_servico;
             }
         }
 
