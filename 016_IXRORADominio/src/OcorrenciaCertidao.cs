@@ -20,8 +20,7 @@ namespace IXRORA.Dominio
                 .KeyProperty(x => x.AnoCertidao, "dtAnoCertidao")
                 .KeyProperty(x => x.NumeroCertidao, "nrCertidao");
 
-            // These columns allow null, but the Int32 and DateTime properties that map them cannot
-            // hold null.
+            // These columns allow null, as their nullable Int32 and DateTime properties do.
             Map(x => x.AnoDistribuicao).Column("anDistribuicao");
             Map(x => x.CodigoProcesso).Column("cdProcesso");
             Map(x => x.DataOcorrencia).Column("dtOcorrencia");
@@ -42,9 +41,9 @@ namespace IXRORA.Dominio
         public virtual DateTime DataInclusao { get; set; }
         public virtual Int32 AnoCertidao { get; set; }
         public virtual Int32 NumeroCertidao { get; set; }
-        public virtual Int32 AnoDistribuicao { get; set; }
-        public virtual Int32 CodigoProcesso { get; set; }
-        public virtual DateTime DataOcorrencia { get; set; }
+        public virtual Int32? AnoDistribuicao { get; set; }
+        public virtual Int32? CodigoProcesso { get; set; }
+        public virtual DateTime? DataOcorrencia { get; set; }
         public virtual String NumeroDistribuicao { get; set; }
         public virtual String NumeroOAB { get; set; }
 

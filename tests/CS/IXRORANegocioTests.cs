@@ -1,5 +1,9 @@
 using System;
+using System.IO;
 using System.Linq;
+using Foundation.Persistence;
+using Foundation.Persistence.NHibernate;
+using Foundation.Persistence.NHibernate.DatabaseConfiguration;
 using IXRORA.Dominio;
 using IXRORA.Negocio;
 using Xunit;
@@ -29,6 +33,49 @@ namespace Tests.CS
             // The occurrences are told apart by inclusion moment and certificate, their key.
             Assert.NotEqual(ocorrencias[0], ocorrencias[1]);
             Assert.Empty(new OcorrenciaCertidaoServico().GeraOcorrenciasProcessoAjuizado(processo, new Certidao[0]));
+        }
+
+        [Fact]
+        public void OccurrenceWithoutDistributionProcessOrDateIsReadAndKeepsItsNulls()
+        {
+            // funGravaOcorrenciaCertidao writes Null for a zero distribution year and process and for an empty date.
+            var arquivo = Path.Combine(Path.GetTempPath(), "ocorrencia-" + Guid.NewGuid().ToString("N") + ".db");
+            var esquema = new NHibernatePersistenceSchema(DatabaseType.SqlLite, arquivo)
+            {
+                EnableSchemaUpdate = true,
+                Mappings = new[] { new OcorrenciaCertidaoMapeamento().MappingProvider }
+            };
+            try
+            {
+                using (var sessao = (ITransactionalSession)esquema.CreateSession())
+                {
+                    using (var transacao = sessao.BeginTransaction())
+                    {
+                        sessao.Save(new OcorrenciaCertidao { Codigo = 1, Descricao = "Certidão enviada", Movimento = "M", DataInclusao = new DateTime(2024, 3, 5, 10, 0, 0), AnoCertidao = 2023, NumeroCertidao = 10, AnoDistribuicao = 2024, CodigoProcesso = 7, DataOcorrencia = new DateTime(2024, 3, 5) });
+                        transacao.Commit();
+                    }
+                    var nativa = (NHibernate.ISession)sessao.GetType().GetProperty("NativeSession").GetValue(sessao);
+                    nativa.CreateSQLQuery("UPDATE OcorrenciaCertidao SET anDistribuicao = NULL, cdProcesso = NULL, dtOcorrencia = NULL").ExecuteUpdate();
+                    nativa.Clear();
+
+                    using (var transacao = sessao.BeginTransaction())
+                    {
+                        var ocorrencia = sessao.CreateQuery<OcorrenciaCertidao>().Single();
+                        Assert.Equal(10, ocorrencia.NumeroCertidao);
+                        Assert.Equal("Certidão enviada", ocorrencia.Descricao);
+                        Assert.Null(ocorrencia.AnoDistribuicao);
+                        Assert.Null(ocorrencia.CodigoProcesso);
+                        Assert.Null(ocorrencia.DataOcorrencia);
+                        transacao.Commit();
+                    }
+                    // Read and left as it was, the row keeps its nulls.
+                    Assert.Equal(1L, Convert.ToInt64(nativa.CreateSQLQuery("SELECT COUNT(*) FROM OcorrenciaCertidao WHERE anDistribuicao IS NULL AND cdProcesso IS NULL AND dtOcorrencia IS NULL").UniqueResult()));
+                }
+            }
+            finally
+            {
+                File.Delete(arquivo);
+            }
         }
     }
 }
