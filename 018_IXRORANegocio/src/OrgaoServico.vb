@@ -25,7 +25,7 @@ Namespace IXRORA.Negocio
                         .Codigo = codigoOrgao,
                         .Descricao = CStr(rsOrgao("dsOrgao").Value),
                         .Instancia = CShort(rsOrgao("nrInstancia").Value),
-                        .Email = If(supIsNull(rsOrgao("nrInstancia")), Nothing, rsOrgao("nrInstancia").Value),
+                        .Email = If(supIsNull(rsOrgao("dsEmail")), Nothing, rsOrgao("dsEmail").Value),
                         .HomePage = If(supIsNull(rsOrgao("dsHomePage")), Nothing, rsOrgao("dsHomePage").Value),
                         .ForoSAJ = If(Not supIsNull(rsOrgao("cdForoSAJ")), New SAJForo With {.Codigo = rsOrgao("cdForoSAJ").Value}, Nothing)
                     }

@@ -12,7 +12,7 @@ Imports Xunit
 ''' 014's controllers as 019's screens call them (ProcessoControlador, CertidaoDividaAtivaControlador), through 018's
 ''' services, on the program's database in the SQL Server replacement (stubs/SqlServer, port in SQLSERVER_STUB_PORT),
 ''' opened as LannoLia's session holds it (glbDataBaseODBC, glbDatabase). The seed holds processo 1; the CDAs of year
-''' 2031 are the test's own and are removed before and after, as are person and municipality 9931.
+''' 2031 are the test's own and are removed before and after, as are person, municipality and órgão 9931.
 ''' </summary>
 Public Class IXRORAControladorTests
     Implements IDisposable
@@ -172,6 +172,23 @@ Public Class IXRORAControladorTests
             Assert.Equal(2, CInt(Valor("SELECT cdProximoProcesso FROM ParametroSistema")))
         Finally
             modSUSQL.glbDataBaseODBC.Execute("UPDATE ParametroSistema SET cdProximoProcesso = " & If(proximo Is Nothing, "NULL", CStr(proximo)))
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub OrgaoEhLidoComOSeuEmail()
+        ' As the SAJ filing's check loads the lawsuit's órgão: its e-mail is the dsEmail column, not the instance.
+        modSUSQL.glbDataBaseODBC.Execute("DELETE FROM Orgao WHERE cdOrgao = 9931")
+        modSUSQL.glbDataBaseODBC.Execute("INSERT INTO Orgao (cdOrgao, dsOrgao, nrInstancia, dsEmail, cdForoSAJ) VALUES (9931, 'Foro Regional', 2, 'foro@tj.example', 100)")
+        Try
+            Dim orgao = IXRORA.Negocio.OrgaoServico.Carregar(9931)
+            Assert.Equal("Foro Regional", orgao.Descricao)
+            Assert.Equal(2S, orgao.Instancia)
+            Assert.Equal("foro@tj.example", orgao.Email)
+            Assert.Null(orgao.HomePage)
+            Assert.Equal(100, orgao.ForoSAJ.Codigo)
+        Finally
+            modSUSQL.glbDataBaseODBC.Execute("DELETE FROM Orgao WHERE cdOrgao = 9931")
         End Try
     End Sub
 
