@@ -41,11 +41,11 @@ Friend Class RepresentanteProcessoBLL
 
 #Region " Properties "
 
-    Public Property idRepresentanteProcesso() As Short
+    Public Property idRepresentanteProcesso() As Integer
         Get
             idRepresentanteProcesso = glfidRepresentanteProcesso
         End Get
-        Set(ByVal Value As Short)
+        Set(ByVal Value As Integer)
             glfidRepresentanteProcesso = Value
         End Set
     End Property

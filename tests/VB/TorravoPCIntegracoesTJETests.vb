@@ -70,6 +70,7 @@ Public Class TorravoPCIntegracoesTJETests
                              "DELETE FROM SAJ_PetIntermediaria WHERE cdProcesso BETWEEN 9650 AND 9699",
                              "DELETE FROM DocumentoProcesso WHERE cdProcesso BETWEEN 9650 AND 9699",
                              "DELETE FROM Andamento WHERE cdProcesso BETWEEN 9650 AND 9699",
+                             "DELETE FROM RepresentanteProcesso WHERE cdProcesso BETWEEN 9650 AND 9699",
                              "DELETE FROM PessoaProcesso WHERE cdProcesso BETWEEN 9650 AND 9699",
                              "DELETE FROM Processo WHERE cdProcesso BETWEEN 9650 AND 9699",
                              "DELETE FROM Envio WHERE cdEnvio BETWEEN 9650 AND 9699",
@@ -228,6 +229,24 @@ Public Class TorravoPCIntegracoesTJETests
         Assert.StartsWith($"9650 Recibo de entrega da manifestação processual sob número {protocolo} em ", CStr(Sql("SELECT TOP 1 CONCAT(cdFase, ' ', dsTextoFase) FROM Andamento WHERE cdProcesso = 9651 ORDER BY nrSequencia DESC")))
         Dim recibo = DirectCast(Sql("SELECT sbDocumento FROM DocumentoProcesso WHERE cdProcesso = 9651 AND dsDocumento = 'Recibo de entrega da manifestação processual'"), Byte())
         Assert.Contains("Protocolo: " & protocolo, Encoding.GetEncoding(28591).GetString(recibo))
+    End Sub
+
+    ''' <summary>
+    ''' Processo 9651 in Processos, with its lawyer (9653), whose representation is kept as to be summoned under a number
+    ''' past 32767: the TJE's representatives show him with it.
+    ''' </summary>
+    <Fact>
+    Public Sub ProcessoCarregaRepresentanteTJE()
+        Sql("INSERT INTO Pessoa (cdPessoa, nmPessoa, naPessoa, inNaturezaJuridica, nrCnpjCpf) VALUES (9653, 'Paulo Procurador 96', 'Paulo Procurador 96', 'F', 55566677796)")
+        Sql("INSERT INTO PessoaProcesso (cdProcesso, cdPessoa, inPrincipalPessoa, inTipoPessoa) VALUES (9651, 9653, 'S', 3)")
+        Sql("SET IDENTITY_INSERT RepresentanteProcesso ON; INSERT INTO RepresentanteProcesso (idRepresentanteProcesso, cdProcesso, cdPessoa, inIntimacao) VALUES (40000, 9651, 9653, 1)")
+        Dim tela As Object = AbreTela("mnuManProcessos", "frmProcesso")
+        Digita(tela, tela.mskcdProcesso, "9651", tela.mskCdArea)
+        Dim representantes As Object = Membro(tela, "glfTJETabRepresentanteProcesso")
+        Assert.True(UBound(representantes) = 1, Msgs())
+        Assert.Equal(40000, CInt(representantes(1).idRepresentanteProcesso))
+        Assert.True(CBool(representantes(1).inIntimacao))
+        FechaTela(tela)
     End Sub
 
     ''' <summary>
