@@ -530,8 +530,16 @@ funVerificaRetorno_Err:
         'Marca como processo problemático:
         glbSQL = glbSQL & "inRejeitadoTJ = """ & "S" & """"
 
-        glbSQL = glbSQL _
-                 & " WHERE cdProcesso = " & locCdProcesso
+        ' For SP the file's code is not the local key: the process is the one of the certificate,
+        ' as funAtualizaRetornoDoTJ finds it.
+        If locSGUFMunicipio <> "SP" Then
+            glbSQL = glbSQL _
+                     & " WHERE cdProcesso = " & locCdProcesso
+        Else
+            glbSQL = glbSQL _
+                     & " WHERE cdProcesso = (select cdProcesso from certidao where nrCertidao = " & locNrCertidao _
+                     & " and dtAnoCertidao = " & locAnoCertidao & ")"
+        End If
         If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             Exit Sub
         End If

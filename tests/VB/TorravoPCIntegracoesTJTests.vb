@@ -263,6 +263,25 @@ Public Class TorravoPCIntegracoesTJTests
         Assert.Equal("000123 Processo enviado para ajuizamento", Sql("SELECT CONCAT(nrDistribuicao, ' ', dsOcorrencia) FROM OcorrenciaCertidao WHERE dtAnoCertidao = 1994 AND nrCertidao = 9401 AND cdProcesso = 9401"))
     End Sub
 
+    ''' <summary>
+    ''' The SP return of processo 9401 (its certidão 1994/9401, its SP number 55501) with a vara the program lacks: the
+    ''' line is logged and processo 9401 is flagged rejected by the TJ.
+    ''' </summary>
+    <Fact>
+    Public Sub AtualizaEntradaTJSPRecusaVaraDesconhecida()
+        Sql("UPDATE ParametroSistema SET cdMunicipioPadrao = 9402")
+        Dim retorno = Path.Combine(Pasta, "exprod.txt")
+        File.WriteAllLines(retorno, {"[19949401][55501][1994][0][000123/1994][Vara Outra 94][06/05/1994][0]"}, Text.Encoding.Default)
+        Dim tela As Object = AbreTela("mnuIntegAtualizaProcessos", "frmAtualizaEntradaTJ")
+        tela.mskCaminhoArqImportacao.Text = retorno
+        _host.Resposta = vbNo
+        tela.sbbButtonBar.Buttons("Importa").Execute()
+        TorravoPCSessao.Espera(Function() False, 0)
+        Assert.Equal("Problemas na Atualização!", CStr(tela.lblSituacao.Caption))
+        FechaTela(tela)
+        Assert.Equal("S", Sql("SELECT inRejeitadoTJ FROM Processo WHERE cdProcesso = 9401"))
+    End Sub
+
     ''' <summary>Types the shipment's number and leaves the field as Tab does (its Leave).</summary>
     Private Shared Sub SaiDoEnvio(tela As Object, envio As String)
         ' The main window gets the X input focus (no window manager runs under Xvfb), so that the screen is the active form.
