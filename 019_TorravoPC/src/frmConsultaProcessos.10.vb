@@ -215,7 +215,7 @@ Partial Friend Class frmConsultaProcessos
         If Not (rsRecordsetExcel.EOF) Then
             totalCustas = 0
             While Not (rsRecordsetExcel.EOF)
-                totalCustas = totalCustas + rsRecordsetExcel("vldasCustas").Value
+                If Not IsNull(rsRecordsetExcel("vldasCustas").Value) Then totalCustas = totalCustas + rsRecordsetExcel("vldasCustas").Value
                 rsRecordsetExcel.MoveNext()
             End While
         End If

@@ -129,8 +129,8 @@ TrataErro:
                     Call supXLSAgrupaCelulas(locLinha, 1, locLinha, 3)
                     Call supXLSImprimeCelula(If(IsNull(snpLocal("vldasCustas").Value) = False, FormatCurrency(snpLocal("vldasCustas").Value), ""), locLinha, 5, "D", 10)
                     Call supXLSAgrupaCelulas(locLinha, 5, locLinha, 7)
-                    ' The total adds up the same vldasCustas field that is printed in the row.
-                    sglTotal = sglTotal + snpLocal("vldasCustas").Value
+                    ' The total adds up the same vldasCustas field that is printed in the row, when it has a value.
+                    If IsNull(snpLocal("vldasCustas").Value) = False Then sglTotal = sglTotal + snpLocal("vldasCustas").Value
 
                     snpLocal.MoveNext()
 

@@ -370,13 +370,16 @@ Public Class TorravoPCConsultasTests
         Assert.Equal(CStr(Sql("SELECT COUNT(*) FROM ProcessosFavoritos WHERE cdUsuario = 1")), CStr(tela.lblTotalProcessos.Caption))
         Assert.Equal(1, CInt(tela.chkProcessosFavoritos.Value))
 
-        ' The print writes the shown processo's record to a spreadsheet.
+        ' The print writes the shown processo's record to a spreadsheet; a cost of no value (a second one of 9302) is
+        ' left out of the totals.
+        Sql("INSERT INTO Custas (cdProcesso, nrSequencia, vlDasCustas, cdTipoCustas, dtTipoCustas) VALUES (9302, 2, NULL, 9301, @p0)", New Date(1993, 3, 27))
         ImprimePlanilha(tela, 2, True)
         Assert.True(Msgs(antes) = "", Msgs(antes))
         Dim linhas = Planilha(modSUEXCEL.glbNomeDoArquivo)
         Assert.Equal("Prontuário do Processo", linhas(0)(0))
         Assert.Contains(linhas, Function(l) l.Contains("9302"))
         Assert.Contains(linhas, Function(l) l.Any(Function(t) t.Contains("Bruno Réu 93")))
+        Assert.Contains(linhas, Function(l) l(0).StartsWith("Total das Custas:") AndAlso l(4).Contains("12,00"))
 
         ' Processos 9305 to 9306: none; the program says so and goes back to the arguments.
         Botao(tela, "Limpa")
