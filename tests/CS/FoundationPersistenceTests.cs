@@ -15,6 +15,7 @@ using Foundation.Persistence.Specification;
 using Foundation.Services;
 using Foundation.Specification;
 using Foundation.Specification.Extensions;
+using Foundation.Specification.Metadata;
 using Xunit;
 
 namespace Tests.CS
@@ -92,6 +93,7 @@ namespace Tests.CS
                 {
                     Define<FoundationContribuinte>().Mapping(x => x.UseCustomMapping<FoundationContribuinteMapeamento>());
                     Define<FoundationMetadadosDoBanco>();
+                    Define<FoundationAudiencia>();
                 }
             }
 
@@ -100,6 +102,7 @@ namespace Tests.CS
                 public override void LoadSpecifications()
                 {
                     Over<FoundationContribuinte>().Apply<FoundationContribuinteEspecificacao>().AtAdd();
+                    Over<FoundationAudiencia>().Apply<FoundationAudienciaEspecificacao>().AtAdd();
                 }
             }
 
@@ -133,6 +136,11 @@ namespace Tests.CS
         public virtual string Version { get; set; }
     }
 
+    public class FoundationAudiencia : EntityBase
+    {
+        public virtual DateTime Data { get; set; }
+    }
+
     public class FoundationContribuinteMapeamento : CustomMap<FoundationContribuinte>
     {
         public FoundationContribuinteMapeamento()
@@ -150,6 +158,14 @@ namespace Tests.CS
         protected override void SetupSpecification()
         {
             Setup(x => x.Nome).NotNullOrWhiteSpace().WithMessage("Nome do contribuinte deve ser informado");
+        }
+    }
+
+    public class FoundationAudienciaEspecificacao : EntitySpecification<FoundationAudiencia>
+    {
+        protected override void SetupSpecification()
+        {
+            Setup(x => x.Data).Precision(DateTimePrecision.Days);
         }
     }
 
@@ -224,6 +240,24 @@ namespace Tests.CS
                 Assert.Equal(inscricao, lido.Inscricao);
                 Assert.False(unitOfWork.CreateRepository().Query<FoundationContribuinte>().Any(x => x.Nome == "Desfeito"));
                 Assert.Equal("1.0.3", unitOfWork.CreateRepository().Query<FoundationMetadadosDoBanco>().Single().Version);
+            }
+        }
+
+        [Fact]
+        public void DateWhoseSpecificationKeepsDaysIsStoredWithoutItsTime()
+        {
+            long id;
+            using (IUnitOfWork unitOfWork = UnitOfWorkContext.CreateNew())
+            {
+                var audiencia = new FoundationAudiencia { Data = new DateTime(2019, 3, 14, 15, 9, 26) };
+                unitOfWork.CreateRepository().Save(audiencia);
+                unitOfWork.Commit();
+                id = audiencia.ID;
+            }
+
+            using (IUnitOfWork unitOfWork = UnitOfWorkContext.CreateNew())
+            {
+                Assert.Equal(new DateTime(2019, 3, 14), unitOfWork.CreateRepository().Query<FoundationAudiencia>().Single(x => x.ID == id).Data);
             }
         }
 

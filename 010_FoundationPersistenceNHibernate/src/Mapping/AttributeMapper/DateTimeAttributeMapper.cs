@@ -1,5 +1,6 @@
 using System;
 using FluentNHibernate.Mapping;
+using NHibernate.Type;
 using Foundation.Metadata.Entities.Specification;
 using Foundation.Persistence.NHibernate.CustomDataTypes;
 
@@ -20,12 +21,12 @@ namespace Foundation.Persistence.NHibernate.Mapping.AttributeMapper
             if (keyName.Equals("DateTimePrecision", StringComparison.OrdinalIgnoreCase))
             {
                 var specification = GetDatePrecisionMetadata(value, keyName);
-                // Both known precisions map to DateTimeUserType. Any other enum value stops the
-                // mapping with an exception instead of being ignored.
+                // Days maps to NHibernate's date-only type and Miliseconds to DateTimeUserType. Any
+                // other enum value stops the mapping with an exception instead of being ignored.
                 switch (specification.Precision)
                 {
                     case (DateTimePrecision.Days):
-                        propertyPart.CustomType<DateTimeUserType>();
+                        propertyPart.CustomType<DateType>();
                         break;
                     case (DateTimePrecision.Miliseconds):
                         propertyPart.CustomType<DateTimeUserType>();
