@@ -23,7 +23,7 @@ using Foundation.Persistence.Metadata;
 
 using System.Linq;
 
-using System.Data.SqlClient;
+using System.Data.Common;
 
 namespace Foundation.Persistence.NHibernate
 {
@@ -312,22 +312,30 @@ namespace Foundation.Persistence.NHibernate
                  where mappingTypes.Contains(entitiyDefinition.EntityType)
                  select entitiyDefinition.DatabaseSchema.ToLower()).Distinct();
 
-            using (SqlConnection connection = new SqlConnection(_connectionString))
+            // NHibernate's PostgreSQL driver gives the connection from the same client that the
+            // configuration uses.
+            using (DbConnection connection = new global::NHibernate.Driver.NpgsqlDriver().CreateConnection())
             {
+                connection.ConnectionString = _connectionString;
                 connection.Open();
-                using (SqlTransaction transaction = connection.BeginTransaction())
+                using (DbTransaction transaction = connection.BeginTransaction())
                 {
                     try
                     {
-                        SqlCommand command;
+                        DbCommand command;
                         foreach (string schema in schemasToCreate)
                         {
                             command = connection.CreateCommand();
                             command.Transaction = transaction;
-                            // The schema name is passed as a parameter and quoted with quotename,
+                            // The schema name is passed as a parameter and quoted with format's %I,
                             // and the schema is created only if it does not exist yet.
-                            command.CommandText = "if not exists (select c.name from sys.schemas c where c.name = @schema) begin declare @sql nvarchar(max) = N'create schema ' + quotename(@schema) + N' authorization dbo'; exec (@sql) end";
-                            command.Parameters.AddWithValue("@schema", schema);
+                            command.CommandText = "select format('create schema if not exists %I', @schema)";
+                            DbParameter parameter = command.CreateParameter();
+                            parameter.ParameterName = "@schema";
+                            parameter.Value = schema;
+                            command.Parameters.Add(parameter);
+                            command.CommandText = (string)command.ExecuteScalar();
+                            command.Parameters.Clear();
                             command.ExecuteNonQuery();
                         }
                         // All schemas are created in one transaction, so a failure rolls back

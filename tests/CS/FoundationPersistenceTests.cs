@@ -262,6 +262,31 @@ namespace Tests.CS
         }
 
         [Fact]
+        public void SchemaOnPostgreSqlCreatesTheEntitiesDatabaseSchemaAndSavesInIt()
+        {
+            // The application's mappings on the PostgreSQL server that CI starts (port in POSTGRESQL_PORT).
+            var postgre = new NHibernatePersistenceSchema(DatabaseType.PostgreSql,
+                "Host=127.0.0.1;Port=" + (Environment.GetEnvironmentVariable("POSTGRESQL_PORT") ?? "15432") + ";Username=postgres;Database=postgres")
+            {
+                EnableSchemaUpdate = true,
+                Mappings = RepositoryContext.GetPersistenceSchemas().OfType<NHibernatePersistenceSchema>().Single().Mappings
+            };
+            long id;
+            using (IUnitOfWork unitOfWork = new UnitOfWork(postgre))
+            {
+                var audiencia = new FoundationAudiencia { Data = new DateTime(2020, 1, 2) };
+                unitOfWork.CreateRepository().Save(audiencia);
+                unitOfWork.Commit();
+                id = audiencia.ID;
+            }
+
+            using (IUnitOfWork unitOfWork = new UnitOfWork(postgre))
+            {
+                Assert.Equal(new DateTime(2020, 1, 2), unitOfWork.CreateRepository().Query<FoundationAudiencia>().Single(x => x.ID == id).Data);
+            }
+        }
+
+        [Fact]
         public void RepositoryRefusesToSaveAnEntityThatBreaksItsSpecification()
         {
             using (IUnitOfWork unitOfWork = UnitOfWorkContext.CreateNew())

@@ -18,10 +18,10 @@ namespace Foundation.Persistence.NHibernate.Conventions
             var schema = entityDefinition.DatabaseSchema;
             
             var tableName = NameConventionApplier.ApplyOnTable(instance.EntityType.Name);
-            // Schema and table are bracketed: schema "sales" and table "ORDER" give "[sales].[ORDER]".
-            var mappedTable = string.Format("[{0}].[{1}]", schema, tableName);
-
-            instance.Table(mappedTable);
+            // Schema and table are given apart: schema "sales" and table "ORDER" give sales.ORDER,
+            // which PostgreSQL reads, where brackets are SQL Server's.
+            instance.Schema(schema);
+            instance.Table(tableName);
         }
     }
 }
