@@ -515,7 +515,7 @@ TrataErro:
 
         If Not snpArea.EOF Then
             mskdsArea.Text = snpArea("dsArea").Value
-            mskcdCompetenciaSAJ.Text = snpArea("cdCompetenciaSAJ").Value
+            mskcdCompetenciaSAJ.Text = If(IsNull(snpArea("cdCompetenciaSAJ")), "", snpArea("cdCompetenciaSAJ").Value)
             mskcdCompetenciaSAJ.Description = If(IsNull(snpArea("nmCompetenciaSAJ")), "", snpArea("nmCompetenciaSAJ").Value)
             ' Exclui is enabled only when the area exists.
             sbbButtonBar.ButtonEnabled("Exclui") = True

@@ -277,6 +277,35 @@ Public Class TorravoPCTabelasTests
         Assert.Equal("", CStr(tela.mskdsArea.Text))
     End Sub
 
+    ''' <summary>
+    ''' An area saved while the integration was off has no competence; with the TJE integration on it loads with the
+    ''' competence empty, which Grava then asks for.
+    ''' </summary>
+    <Fact>
+    Public Sub AreaWithoutCompetenceLoadsWhenTheIntegrationIsOn()
+        Dim parametros As DataTable = Tabela("ParametroSAJ")
+        Sql("DELETE FROM Area WHERE cdArea BETWEEN 910 AND 919")
+        Sql("DELETE FROM Municipio WHERE cdMunicipio = 9115")
+        Sql("INSERT INTO Area (cdArea, dsArea, cdCompetenciaSAJ) VALUES (912, @p0, NULL)", "Area sem competencia")
+        Sql("INSERT INTO Municipio (cdMunicipio, nmMunicipio, sgUf) VALUES (9115, @p0, 'RJ')", "Cidade de teste")
+        Sql("DELETE FROM ParametroSAJ")
+        Sql("INSERT INTO ParametroSAJ (inIntegracaoSAJ) VALUES ('S')")
+        Try
+            UsaNosParametros("cdMunicipioPadrao", 9115,
+                Sub()
+                    Abre("mnuArqTabArea", "frmArea")
+                    Digita(tela.mskCdArea, "912")
+                    Assert.Equal("Area sem competencia|", CStr(tela.mskdsArea.Text) & "|" & CStr(tela.mskcdCompetenciaSAJ.Text))
+                    Botao("Grava")
+                    Assert.True(Obrigatorio(tela.mskcdCompetenciaSAJ))
+                    Assert.Null(Sql("SELECT cdCompetenciaSAJ FROM Area WHERE cdArea = 912"))
+                End Sub)
+        Finally
+            Repoe("ParametroSAJ", parametros)
+            Sql("DELETE FROM Municipio WHERE cdMunicipio = 9115")
+        End Try
+    End Sub
+
     <Fact>
     Public Sub TipoAcaoKeepsTheTypesOfAnAreaAndRefusesDeletingTheTypeOfTheParameters()
         Sql("DELETE FROM TipoAcao WHERE cdArea BETWEEN 910 AND 919")
