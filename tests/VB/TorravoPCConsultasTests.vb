@@ -390,6 +390,21 @@ Public Class TorravoPCConsultasTests
         Assert.True(tela.picArgumentos.Visible)
     End Sub
 
+    ''' <summary>A CPF typed for the pessoa (more than 7 digits) brings the one pessoa that has it.</summary>
+    <Fact>
+    Public Sub ConsultaDeProcessosPorCPF()
+        Dim tela As Object = AbreTela("mnuConProcesso", "frmConsultaProcessos")
+        TorravoPCSessao.XDoTool("windowfocus --sync " & DirectCast(TorravoPCSessao.Principal, Form).Handle.ToInt64())
+        Dim antes As Integer = TorravoPCSessao.Mensagens.Count
+        DirectCast(tela.mskCdPessoa, Control).Select()
+        TorravoPCSessao.Espera(Function() CBool(tela.mskCdPessoa.ContainsFocus), 1)
+        tela.mskCdPessoa.Text = "11122242602"
+        DirectCast(tela.mskNrDistribuicao, Control).Select()
+        TorravoPCSessao.Espera(Function() False, 1)
+        Assert.True(Msgs(antes) = "", Msgs(antes))
+        Assert.Equal("9302|Bruno Réu 93", CStr(tela.mskCdPessoa.Text) & "|" & CStr(tela.lblNmPessoa.Caption))
+    End Sub
+
     <Fact>
     Public Sub ConsultaDeCompromissos()
         ' The user ADMIN (1) is the pessoa 9301 for the time of the test, its diary shows five days.

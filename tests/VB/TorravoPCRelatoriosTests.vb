@@ -100,6 +100,12 @@ Public Class TorravoPCRelatoriosTests
         Assert.Equal({"9302", "009302-93.1993.8.26.0100", "10/03/1993", "10/03/1993", "P9302", "", "Bruno Réu 93"}, Linha(linhas, "9302"))
         Linha(linhas, "Assunto........: 9302  -  ISS 93")
         Assert.Equal("2", Linha(linhas, "TOTAL:")(1))
+
+        ' A CPF typed for the pessoa (more than 7 digits) brings the one pessoa that has it.
+        Dim antes As Integer = _host.Mensagens.Count
+        Digita(tela, tela.mskCdPessoa, "11122242602", tela.mskCdProcInicial)
+        Assert.True(Msgs(antes) = "", Msgs(antes))
+        Assert.Equal("9302|Bruno Réu 93", CStr(tela.mskCdPessoa.Text) & "|" & CStr(tela.lblNmPessoa.Caption))
     End Sub
 
     ''' <summary>A user clicks into Relação de Processos' first code, types it and presses Tab: the second code takes the next

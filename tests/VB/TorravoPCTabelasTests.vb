@@ -847,6 +847,30 @@ Public Class TorravoPCTabelasTests
         End Try
     End Sub
 
+    ''' <summary>A CPF typed for the Autor Padrão (more than 7 digits) brings the one pessoa that has it.</summary>
+    <Fact>
+    Public Sub CustomizacaoTakesTheAutorPadraoByCPF()
+        Sql("DELETE FROM Pessoa WHERE cdPessoa = 9205")
+        Sql("DELETE FROM Assunto WHERE cdArea BETWEEN 910 AND 919")
+        Sql("DELETE FROM TipoAcao WHERE cdArea BETWEEN 910 AND 919")
+        Sql("DELETE FROM Area WHERE cdArea BETWEEN 910 AND 919")
+        Sql("INSERT INTO Area (cdArea, dsArea) VALUES (910, @p0)", "Area de teste")
+        Sql("INSERT INTO TipoAcao (cdArea, cdTipoAcao, dsTipoAcao) VALUES (910, 910, @p0)", "Acao de teste")
+        Sql("INSERT INTO Assunto (cdArea, cdTipoAcao, cdAssunto, dsAssunto) VALUES (910, 910, 910, @p0)", "Assunto de teste")
+        Sql("INSERT INTO Pessoa (cdPessoa, nmPessoa, naPessoa, inNaturezaJuridica, nrCnpjCpf) VALUES (9205, @p0, @p0, 'F', 52998224725)", "Autor de teste")
+        Abre("mnuArqParCustomizacao", "frmCustomizacao")
+        ' The tab shown puts the focus on its first field.
+        tela.tabCustomizacao.Tab = 1
+        Assert.True(TorravoPCSessao.Espera(Function() CBool(tela.mskcdArea.ContainsFocus), 5))
+        tela.mskcdArea.Text = "910"
+        tela.mskcdTipoacao.Text = "910"
+        tela.mskcdAssunto.Text = "910"
+        Dim mensagens = TorravoPCSessao.Mensagens.Count
+        Digita(tela.mskcdPessoa, "52998224725")
+        Assert.Equal("", NovaMensagem(mensagens))
+        Assert.Equal("9205|Autor de teste", CStr(tela.mskcdPessoa.Text) & "|" & CStr(tela.mskcdPessoa.Description))
+    End Sub
+
     <Fact>
     Public Sub CustomizacaoSavesTheTJEIntegrationWithoutAMotivoGRERJ()
         Dim guardadas = {"ParametroSistema", "ParametroFormulario", "PARAMETRO_SISTEMA", "ParametroSAJ"}.ToDictionary(Function(t) t, Function(t) Tabela(t))
