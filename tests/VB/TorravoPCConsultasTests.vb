@@ -400,7 +400,7 @@ Public Class TorravoPCConsultasTests
         TorravoPCSessao.Espera(Function() CBool(tela.mskCdPessoa.ContainsFocus), 1)
         tela.mskCdPessoa.Text = "11122242602"
         DirectCast(tela.mskNrDistribuicao, Control).Select()
-        TorravoPCSessao.Espera(Function() False, 1)
+        TorravoPCSessao.Espera(Function() CStr(tela.lblNmPessoa.Caption) <> "" OrElse Msgs(antes) <> "", 5)
         Assert.True(Msgs(antes) = "", Msgs(antes))
         Assert.Equal("9302|Bruno Réu 93", CStr(tela.mskCdPessoa.Text) & "|" & CStr(tela.lblNmPessoa.Caption))
     End Sub
