@@ -666,6 +666,7 @@ Trata_Erro:
             For locContador = trgDisponibilizaAgenda.RowIndex + 1 To trgDisponibilizaAgenda.Rows
                 locDisponibilizaAgenda(locContador - 1).cdPessoa = locDisponibilizaAgenda(locContador).cdPessoa
                 locDisponibilizaAgenda(locContador - 1).nmPessoa = locDisponibilizaAgenda(locContador).nmPessoa
+                locDisponibilizaAgenda(locContador - 1).inManutencao = locDisponibilizaAgenda(locContador).inManutencao
             Next
 
             ReDim Preserve locDisponibilizaAgenda(UBound6(locDisponibilizaAgenda, 1) - 1)

@@ -1087,6 +1087,12 @@ Public Class TorravoPCTabelasTests
             Assert.Equal("5", tela.mskqtdAgendaVer.Text)
             tela.trgDisponibilizaAgenda.RowIndex = 2
             Assert.Equal("9212", Trim(CStr(tela.trgDisponibilizaAgenda.ColumnText(1))))
+            ' Shift+Delete on the first row drops 9211; 9212 moves up with its own flag.
+            tela.trgDisponibilizaAgenda.RowIndex = 1
+            DirectCast(tela.trgDisponibilizaAgenda, Control).Focus()
+            XDoTool("key shift+Delete")
+            Botao("Grava")
+            Assert.Equal("9212 N", Sql("SELECT CONCAT(cdPessoaAutorizada, ' ', inManutencao) FROM AgendaAutorizacao WHERE cdPessoaAgenda = 9210"))
             Botao("Exclui")
             Assert.Null(Sql("SELECT qtDiasVerAgenda FROM AgendaCustomizacao WHERE cdPessoa = 9210"))
             Assert.Equal(0, CInt(Sql("SELECT COUNT(*) FROM AgendaAutorizacao WHERE cdPessoaAgenda = 9210")))
