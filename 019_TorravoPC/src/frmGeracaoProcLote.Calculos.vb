@@ -118,6 +118,7 @@ Partial Friend Class frmGeracaoProcLote
                             If Not funBloqueiaQualquerBanco(Nothing, "Processo") Then
                                 supRollback()
                                 gravaContinua()
+                                Exit Sub
                             End If
                             ' The total of the group just closed is written here, inside the
                             ' transaction begun for the next group.
@@ -126,6 +127,7 @@ Partial Friend Class frmGeracaoProcLote
                                 If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_DYNAMIC, glbPlataforma) > 0 Then
                                     supRollback()
                                     gravaContinua()
+                                    Exit Sub
                                 End If
                             End If
                             locCdProcesso = proxSequenciaProcesso()
@@ -139,12 +141,14 @@ Partial Friend Class frmGeracaoProcLote
                             If Not funBloqueiaQualquerBanco(Nothing, "Processo") Then
                                 supRollback()
                                 gravaContinua()
+                                Exit Sub
                             End If
                             If locCdProcesso <> 0 Then
                                 subAtualizaValorTotalCausa()
                                 If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_DYNAMIC, glbPlataforma) > 0 Then
                                     supRollback()
                                     gravaContinua()
+                                    Exit Sub
                                 End If
                             End If
                             locCdProcesso = proxSequenciaProcesso()
@@ -184,6 +188,7 @@ Partial Friend Class frmGeracaoProcLote
                         If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_DYNAMIC, glbPlataforma) > 0 Then
                             supRollback()
                             gravaContinua()
+                            Exit Sub
                         End If
 
                         ' For SP municipalities the SP process counter advances inside the same
@@ -194,6 +199,7 @@ Partial Friend Class frmGeracaoProcLote
                             If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) > 0 Then
                                 supRollback()
                                 gravaContinua()
+                                Exit Sub
                             End If
                         End If
 
@@ -206,6 +212,7 @@ Partial Friend Class frmGeracaoProcLote
                         If locExistePessoaOutra = 2 Then
                             supRollback()
                             gravaContinua()
+                            Exit Sub
                         End If
 
                         'mudança de vigência das tabelas para PROCESSO/CERTIDÃO
@@ -215,6 +222,7 @@ Partial Friend Class frmGeracaoProcLote
                             If locExisteOutraPessoaErrada = 2 Then
                                 supRollback()
                                 gravaContinua()
+                                Exit Sub
                             End If
                         End If
 
@@ -237,6 +245,7 @@ Partial Friend Class frmGeracaoProcLote
                         If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) > 0 Then
                             supRollback()
                             gravaContinua()
+                            Exit Sub
                         End If
 
                         prgBarra.Value = locQtdGerados + 1
@@ -273,6 +282,7 @@ Partial Friend Class frmGeracaoProcLote
                     If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, LannoLia.TipoRecordset.RECORDSET_DYNAMIC, glbPlataforma) > 0 Then
                         supRollback()
                         gravaContinua()
+                        Exit Sub
                     End If
                     If (locExistePessoaOutra <> 1) And (locExisteOutraPessoaErrada <> 1) Then supCommitTrans()
                 End If
@@ -398,8 +408,8 @@ Partial Friend Class frmGeracaoProcLote
     End Sub
 
     ''' <summary>
-    ''' This clears the form and closes the log, then returns to the caller, which goes on with its
-    ''' next statement.
+    ''' This clears the form and closes the log after a rollback; the caller then leaves the
+    ''' generation.
     ''' </summary>
     Public Sub gravaContinua()
         supLimpaForm(Me)
