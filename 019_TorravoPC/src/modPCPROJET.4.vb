@@ -271,7 +271,7 @@ funAlteraBase5110201_Err:
     If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
       Exit Function
     End If
-    glbSQL = "alter table TributoDebito add nrCadastro float;"
+    glbSQL = "alter table TributoDebito add nrCadastro float not null default 0;"
     If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
       Exit Function
     End If
@@ -320,6 +320,7 @@ funAlteraBase5110201_Err:
     glbSQL = glbSQL & "alter table Estabelecimento add constraint I_Estabelecimento_PK primary key nonclustered ( cdTipoCadastro asc , nrCadastro asc );"
     glbSQL = glbSQL & "alter table Imobiliario add constraint I_Imobiliario_PK primary key nonclustered ( cdTipoCadastro asc , nrCadastro asc );"
     glbSQL = glbSQL & "alter table Cadastro add constraint I_Cadastro_PK primary key nonclustered ( cdTipoCadastro asc , nrCadastro asc );"
+    glbSQL = glbSQL & "alter table TributoDebito add constraint I_TributoDebito_PK primary key nonclustered ( dtAnoCertidao asc , nrCertidao asc , cdTipoCadastro asc , nrCadastro asc , dtAnoDebito asc , cdDivida asc , cdSubDivida asc , nrParcela asc , cdTributo asc );"
     If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
       Exit Function
     End If
@@ -331,6 +332,7 @@ funAlteraBase5110201_Err:
     glbSQL = glbSQL & "alter table DebitoCertidao add constraint FK_Divida_DebitoCertidao foreign key ( cdTipoCadastro , cdDivida ) references Divida ( cdTipoCadastro , cdDivida );"
     glbSQL = glbSQL & "alter table Estabelecimento add constraint FK_Cadastro_Estabelecimento foreign key ( cdTipoCadastro , nrCadastro ) references Cadastro ( cdTipoCadastro , nrCadastro );"
     glbSQL = glbSQL & "alter table Imobiliario add constraint FK_Cadastro_Imobiliario foreign key ( cdTipoCadastro , nrCadastro ) references Cadastro ( cdTipoCadastro , nrCadastro );"
+    glbSQL = glbSQL & "alter table TributoDebito add constraint FK_DebitoCertidao_TributoDebit foreign key ( dtAnoCertidao , nrCertidao , cdTipoCadastro , nrCadastro , dtAnoDebito , cdDivida , cdSubDivida , nrParcela ) references DebitoCertidao ( dtAnoCertidao , nrCertidao , cdTipoCadastro , nrCadastro , dtAnoDebito , cdDivida , cdSubDivida , nrParcela );"
     If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
       Exit Function
     End If
