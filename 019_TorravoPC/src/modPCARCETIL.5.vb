@@ -321,7 +321,7 @@ Partial Module modPCARCETIL
                             glbSQL = glbSQL & ", nrQuadra = " & If(Trim(locRegCadastro.nrQuadra.Value) = "", "Null", Chr(34) & supDuplicaAspas(Trim(locRegCadastro.nrQuadra.Value)) & Chr(34))
                             glbSQL = glbSQL & ", nrLote = " & If(Trim(locRegCadastro.nrLote.Value) = "", "Null", Chr(34) & supDuplicaAspas(Trim(locRegCadastro.nrLote.Value)) & Chr(34))
                             glbSQL = glbSQL & " WHERE cdTipoCadastro = " & CType(Val(Trim(locRegCadastro.cdTipoCadastro.Value)), String)
-                            glbSQL = glbSQL & "AND nrCadastro = " & CType(Val(Trim(locRegCadastro.nrCadastro.Value)), String)
+                            glbSQL = glbSQL & " AND nrCadastro = " & CType(Val(Trim(locRegCadastro.nrCadastro.Value)), String)
 
                             If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC_xxJALBENIA, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
                                 locDescOcorrencia = locLOGCertidao & "Erro ao atualizar o Imobiliário do Cadastro " & CType(Val(locRegCadastro.cdTipoCadastro.Value), String) & "/" & CType(Val(locRegCadastro.nrCadastro.Value), String) & Space(60 - VB6Methods.Len6("Erro ao atualizar o Imobiliário do Cadastro " & CType(Val(locRegCadastro.cdTipoCadastro.Value), String) & "/" & CType(Val(locRegCadastro.nrCadastro.Value), String))) & "Certidão não importada!"
