@@ -314,13 +314,13 @@ TrataErro:
                 glbSQL = glbSQL & ", inRejeitadoTJ = Null"
                 glbSQL = glbSQL & " WHERE cdProcesso=" & locProcesso(locContador).cdProcesso
 
-            End If
+                ' With dbExecute, a result above zero is treated as failure; the whole batch of
+                ' updates is rolled back and the form cleared.
+                If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) > 0 Then
+                    supRollback()
+                    GoTo SaidaRotina
+                End If
 
-            ' With dbExecute, a result above zero is treated as failure; the whole batch of
-            ' updates is rolled back and the form cleared.
-            If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) > 0 Then
-                supRollback()
-                GoTo SaidaRotina
             End If
 
         Next
