@@ -487,9 +487,9 @@ Trata_Erro:
             ' No row means a new type: Exclui stays off and Grava inserts.
             If Not glbSnapShot.EOF Then
                 mskdsTipoAcao.Text = glbSnapShot!dsTipoAcao.Value
-                mskdssucumbencia.Text = glbSnapShot!pcSucumbencia.Value
-                mskcdClasseSAJ.Text = glbSnapShot!cdClasseSAJ.Value
-                ' The LEFT JOIN returns a Null name when the type has no court class.
+                mskdssucumbencia.Text = If(IsNull(glbSnapShot!pcSucumbencia), "", glbSnapShot!pcSucumbencia.Value)
+                ' The LEFT JOIN returns a Null code and name when the type has no court class.
+                mskcdClasseSAJ.Text = If(IsNull(glbSnapShot!cdClasseSAJ), "", glbSnapShot!cdClasseSAJ.Value)
                 mskcdClasseSAJ.Description = If(IsNull(glbSnapShot!nmClasseSAJ), "", glbSnapShot!nmClasseSAJ.Value)
                 sbbButtonBar.ButtonEnabled("Exclui") = True
             Else

@@ -330,10 +330,10 @@ Public Class TorravoPCTabelasTests
         Botao("Grava")
         Assert.Equal("Cobrança de teste", Sql("SELECT dsTipoAcao FROM TipoAcao WHERE cdArea = 912 AND cdTipoAcao = 2"))
 
-        ' A type typed and left loads its row; Exclui deletes it.
+        ' A type typed and left loads its row, its empty percentage and TJ class empty; Exclui deletes it.
         Digita(tela.mskCdArea, "912")
         Digita(tela.mskCdTipo, "2")
-        Assert.Equal("Cobrança de teste", tela.mskdsTipoAcao.Text)
+        Assert.Equal("Cobrança de teste||", tela.mskdsTipoAcao.Text & "|" & tela.mskdssucumbencia.Text & "|" & tela.mskcdClasseSAJ.Text)
         Botao("Exclui")
         Assert.Null(Sql("SELECT dsTipoAcao FROM TipoAcao WHERE cdArea = 912 AND cdTipoAcao = 2"))
 
