@@ -42,7 +42,7 @@ Partial Friend Class frmRelacaoProcessos
 		glbSQL += " Processo.cdProcesso, Processo.nrDistribuicao, Processo.dtInclusao,"
 		glbSQL += " Processo.dtDistribuicao, Processo.cdArea, Processo.cdTipoAcao, "
 		glbSQL += " Processo.cdAssunto, Processo.cdOrgao, Processo.cdVara, "
-		glbSQL += " Processo.inNatureza, Processo.inTipoProcedimento, CONVERT(VARCHAR(MAX),Processo.dsObservacao), "
+		glbSQL += " Processo.inNatureza, Processo.inTipoProcedimento, CONVERT(VARCHAR(MAX),Processo.dsObservacao) AS dsObservacao, "
 		glbSQL += " Processo.inSituacaoProcesso, PessoaProcesso.incliente, "
 		glbSQL += " Pessoa.naPessoa, PessoaProcesso.inPrincipalPessoa, Processo.nrPasta "
 		glbSQL += " FROM (PessoaProcesso "

@@ -94,11 +94,14 @@ Public Class TorravoPCRelatoriosTests
         tela.optIntervaloDtProc(1).Value = True
         tela.mskCdProcInicial.Text = "9301"
         tela.mskCdProcFinal.Text = "9302"
+        tela.chkObservacao.Value = 1
         Dim linhas = Imprime(tela)
-        ' By default the principal defendant of each processo is listed, under its area, kind of action and subject.
+        ' By default the principal defendant of each processo is listed, under its area, kind of action and subject;
+        ' asked for, its observation under it.
         Assert.Equal({"9301", "009301-93.1993.8.26.0100", "05/03/1993", "05/03/1993", "P9301", "", "Bruno Réu 93"}, Linha(linhas, "9301"))
         Assert.Equal({"9302", "009302-93.1993.8.26.0100", "10/03/1993", "10/03/1993", "P9302", "", "Bruno Réu 93"}, Linha(linhas, "9302"))
         Linha(linhas, "Assunto........: 9302  -  ISS 93")
+        Assert.Contains(linhas, Function(l) l.Any(Function(t) t.EndsWith("Observação do processo 9302")))
         Assert.Equal("2", Linha(linhas, "TOTAL:")(1))
 
         ' A CPF typed for the pessoa (more than 7 digits) brings the one pessoa that has it.
