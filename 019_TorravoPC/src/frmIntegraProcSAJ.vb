@@ -628,7 +628,7 @@ Err_tabDados_Click:
             ' The date filter is applied only when both dates are set. The CAST drops the time of
             ' day, so both bounds are inclusive whole days; a single date entered in both fields
             ' matches one day.
-            glbSQL = glbSQL & $" And CAST(PRC.dtInclusao AS DATE) BETWEEN '{Format(locdtInclusaoInicial, "YYYY-MM-DD")}' AND '{Format(locdtInclusaoFinal, "YYYY-MM-DD")}'"
+            glbSQL = glbSQL & $" And CAST(PRC.dtInclusao AS DATE) BETWEEN '{Format6(locdtInclusaoInicial, "YYYY-MM-DD")}' AND '{Format6(locdtInclusaoFinal, "YYYY-MM-DD")}'"
         End If
 
         glbSQL = glbSQL & " ORDER BY PRC.cdProcesso"
@@ -699,7 +699,7 @@ Err_tabDados_Click:
         End If
 
         If locdtInclusaoInicial <> "" And locdtInclusaoFinal <> "" Then
-            glbSQL = glbSQL & $" And CAST(PRC.dtInclusao AS DATE) BETWEEN '{Format(locdtInclusaoInicial, "YYYY-MM-DD")}' AND '{Format(locdtInclusaoFinal, "YYYY-MM-DD")}'"
+            glbSQL = glbSQL & $" And CAST(PRC.dtInclusao AS DATE) BETWEEN '{Format6(locdtInclusaoInicial, "YYYY-MM-DD")}' AND '{Format6(locdtInclusaoFinal, "YYYY-MM-DD")}'"
         End If
 
         glbSQL = glbSQL & " ORDER BY PRC.cdProcesso"

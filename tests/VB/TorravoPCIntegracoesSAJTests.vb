@@ -196,14 +196,16 @@ Public Class TorravoPCIntegracoesSAJTests
     End Function
 
     ''' <summary>
-    ''' Integra Processos SAJ: lists the processos of the operation (Processos tab), ticks them all and integrates them;
-    ''' the messages given.
+    ''' Integra Processos SAJ: lists the processos of the operation included in April 1996 (Processos tab), ticks them
+    ''' all and integrates them; the messages given.
     ''' </summary>
     Private Function Integra(intermediaria As Boolean) As String
         Dim tela As Object = AbreTela("mnuIntegraProcessosSAJ", "frmIntegraProcSAJ")
         If intermediaria Then tela.optPetIntermediaria.Value = True
         tela.mskcdProcessoInicial.Text = "9600"
         tela.mskcdProcessoFinal.Text = "9649"
+        tela.mskdtInclusaoInicial.Text = "01/04/1996"
+        tela.mskdtInclusaoFinal.Text = "30/04/1996"
         tela.tabDados.Tab = 1
         TorravoPCSessao.Espera(Function() False, 0)
         Assert.True(CInt(tela.trgProcessos.Rows) = 1, Msgs())
