@@ -598,7 +598,7 @@ Trata_Erro:
         End If
 
         On Error Resume Next
-        On Error GoTo 0
+        On Error GoTo Trata_Erro
 
         ' The switch stops if supUsuarioDisponivel returns False, even though the forms are
         ' already closed.
