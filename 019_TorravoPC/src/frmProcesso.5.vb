@@ -454,6 +454,8 @@ End Sub
 
 		Catch ex As Exception
 			supRollback()
+			Me.Enabled = True
+			Screen6.MousePointer = MousePointerConstants.vbDefault
 			supFMsgBox(ex.Message, vbOKOnly + vbCritical, 0)
 		End Try
 
