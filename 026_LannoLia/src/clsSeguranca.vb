@@ -435,7 +435,9 @@ errUnexpected:
 
         End Using
 
-        If Left$(strConteudoArquivo, 3) <> vbTab Then
+        ' InsereAssinaturaMD5Arquivo appends a tab and the 16 characters of the MD5, so the tab is the third of the
+        ' last 19 bytes.
+        If Mid$(strConteudoArquivo, 3, 1) <> vbTab Then
 
             RetornaAssinaturaMD5Arquivo = ""
 
@@ -1742,8 +1744,8 @@ errUnexpected:
 
             parConteudoArquivo = System.Text.Encoding.Default.GetString(System.IO.File.ReadAllBytes(parNomeArquivo))
 
-            If Left$(Right$(parConteudoArquivo, 19), 3) = vbTab Then
-                parConteudoArquivo = Left$(parConteudoArquivo, Len(parConteudoArquivo) - 19)
+            If Left$(Right$(parConteudoArquivo, 17), 1) = vbTab Then
+                parConteudoArquivo = Left$(parConteudoArquivo, Len(parConteudoArquivo) - 17)
             End If
 
             Return True
