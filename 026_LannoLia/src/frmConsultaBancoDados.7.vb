@@ -126,7 +126,7 @@ TrataErro:
     End Function
 
     Private Function zzzExportaParaXML() As Boolean
-        Dim intColuna As Short
+        Dim intArquivo, intColuna As Short
         Dim lngLinha As Integer
         Dim strLinha As String = ""
         On Error GoTo TrataErro
@@ -143,6 +143,11 @@ TrataErro:
         If Err.Number <> 0 Then
             Exit Function
         End If
+        intArquivo = CShort(VBLibrary.VB6FileMethods.FreeFile6(0))
+        VBLibrary.VB6FileMethods.FileOpen6(intArquivo, dlgPesquisa.FileName, OpenMode.Output, OpenAccess.Default, OpenShare.Default, -1)
+        If Not zzzTestaAberturaArquivo(Err.Number) Then
+            Exit Function
+        End If
         On Error GoTo TrataErro
         modGenericas.supMouseHourglass()
         Me.Refresh()
@@ -152,7 +157,9 @@ TrataErro:
             For intColuna = 1 To trgConsulta.Columns
                 strLinha = strLinha & trgConsulta.ColumnText(intColuna) & " "
             Next
+            VBLibrary.VB6FileMethods.FilePrintLine6(intArquivo, strLinha)
         Next
+        VBLibrary.VB6FileMethods.FileClose6(intArquivo)
         modTALMERIA.glbGenericas.EmiteMensagem("Exportação concluída com sucesso.", MsgBoxStyle.Information)
         zzzExportaParaXML = True
         Exit Function
