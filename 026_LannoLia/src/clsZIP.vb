@@ -379,6 +379,9 @@ Public Class clsZIP
             If Not zzzCaminhoDentroDe(Pasta, Destino) Then
                 Exit Sub
             End If
+            ' The folders of the stored name ("sub/x.txt", or a folder entry "sub/") are created first, so CreateFile
+            ' finds the folder it writes into.
+            IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(Destino))
         End If
 
         unzOpenCurrentFile(Me.glfArquivoZip)
