@@ -418,10 +418,10 @@ Friend Class clsFormatadorOpen
         Dim lfSelecao As Object
         Dim lfImagem As Object
 
-        ' The image is placed at the start of the target object's text, with a new cursor from
-        ' that text.
+        ' The image is placed where the passed cursor stands (the field's place), with a new cursor
+        ' from the target object's text.
         lfCorpo = parObjeto.getText
-        lfSelecao = lfCorpo.createTextCursor
+        lfSelecao = lfCorpo.createTextCursorByRange(parSelecao)
 
         lfImagem = zzzImagemOpenOffice(parConteudo)
         lfCorpo.insertTextContent(lfSelecao, lfImagem, True)
