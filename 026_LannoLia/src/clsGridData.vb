@@ -917,7 +917,8 @@ Try
     End If
     ' valida
     If Not zzColuna.subValidateCell Is Nothing Then
-        ' The container position is saved so the after-validation step can run on the same record.
+        ' zzLinhaDados keeps the container position from before the edit. Both validation steps run
+        ' on the edited row.
         zzLinhaDados = glfDados.Index
         ' posiciona o grid sob a linha em questão para possibilitar validações
         glfDados.Index = Row
@@ -937,7 +938,7 @@ Try
     ' valida pós processo
     If Not zzColuna.subAfterValidateCell Is Nothing Then
         ' posiciona o grid sob a linha em questão para possibilitar validações
-        glfDados.Index = If(zzLinhaDados > 0, zzLinhaDados, Row)
+        glfDados.Index = Row
         zzRetorno = zzzChamaAfterValidateCell(zzColuna, Value)
         ' No column name is passed here, so the after-validation step never writes to the
         ' container.
