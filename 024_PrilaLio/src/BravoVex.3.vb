@@ -58,9 +58,9 @@ Partial Public Class BravoVex
                 Microsoft.VisualBasic.Left(zzzCompleteDateMask, 2) = "00" AndAlso Microsoft.VisualBasic.Left(zzzCompleteDateMask, 2) = "00" Then
             locCompletedDate = zzzCompleteDateMask
 
-            ' A two-digit year is read as 19YY, so the current month is filled in only when 1900
-            ' plus the year equals the current year. Every other case gets 01.
-            If CShort(Microsoft.VisualBasic.Right(zzzCompleteDateMask, 2)) + 1900 = Year(locToday) Then
+            ' The current month is filled in only when the two-digit year is the last two digits of
+            ' the current year. Every other case gets 01.
+            If CShort(Microsoft.VisualBasic.Right(zzzCompleteDateMask, 2)) = Year(locToday) Mod 100 Then
                 Mid(locCompletedDate, 1, 2) = Format6(Month(locToday), "00")
             Else
                 Mid(locCompletedDate, 1, 2) = "01"

@@ -20,6 +20,7 @@ Public Class PrilaLioControlsTests
         Public WithEvents mskDtNascimento As BravoVex
         Public WithEvents mskcdPessoa As BravoVex
         Public WithEvents mskNrDDD As BravoVex
+        Public WithEvents mskMesAno As BravoVex
         Public WithEvents trgPessoas As SUGrid
         Public WithEvents xpbMenu As SoldeMex
         Public ReadOnly Log As New List(Of String)
@@ -29,10 +30,11 @@ Public Class PrilaLioControlsTests
             mskDtNascimento = New BravoVex()
             mskcdPessoa = New BravoVex()
             mskNrDDD = New BravoVex()
+            mskMesAno = New BravoVex()
             trgPessoas = New SUGrid()
             xpbMenu = New SoldeMex()
             Dim layout As New SUGridLayout()
-            For Each c As ISupportInitialize In New Object() {sbbButtonBar, mskDtNascimento, mskcdPessoa, mskNrDDD, trgPessoas}
+            For Each c As ISupportInitialize In New Object() {sbbButtonBar, mskDtNascimento, mskcdPessoa, mskNrDDD, mskMesAno, trgPessoas}
                 c.BeginInit()
             Next
             SuspendLayout()
@@ -63,6 +65,12 @@ Public Class PrilaLioControlsTests
             mskNrDDD.Location = New System.Drawing.Point(220, 80)
             mskNrDDD.Name = "mskNrDDD"
             mskNrDDD.Size = New System.Drawing.Size(60, 20)
+            mskMesAno.Caption = "Mês"
+            mskMesAno.DataType = BravoVexDataType.Date
+            mskMesAno.Mask = "MM/YY"
+            mskMesAno.Location = New System.Drawing.Point(220, 50)
+            mskMesAno.Name = "mskMesAno"
+            mskMesAno.Size = New System.Drawing.Size(100, 20)
             layout.Columns.Add(New SUGridColumn With {.ColumnType = SUGridColumnType.Bound, .DataType = SUGridColumnDataType.Numeric, .Field = "cdPessoa", .Header = "Código", .Mask = "###0", .Width = 8})
             layout.Columns.Add(New SUGridColumn With {.ColumnType = SUGridColumnType.Bound, .DataType = SUGridColumnDataType.Alphanumeric, .Field = "naPessoa", .Header = "Nome", .Width = 30})
             trgPessoas.Layouts.Add(layout)
@@ -75,11 +83,12 @@ Public Class PrilaLioControlsTests
             xpbMenu.Size = New System.Drawing.Size(95, 120)
             Controls.Add(xpbMenu)
             Controls.Add(trgPessoas)
+            Controls.Add(mskMesAno)
             Controls.Add(mskNrDDD)
             Controls.Add(mskcdPessoa)
             Controls.Add(mskDtNascimento)
             Controls.Add(sbbButtonBar)
-            For Each c As ISupportInitialize In New Object() {sbbButtonBar, mskDtNascimento, mskcdPessoa, mskNrDDD, trgPessoas}
+            For Each c As ISupportInitialize In New Object() {sbbButtonBar, mskDtNascimento, mskcdPessoa, mskNrDDD, mskMesAno, trgPessoas}
                 c.EndInit()
             Next
             ResumeLayout(False)
@@ -191,6 +200,12 @@ Public Class PrilaLioControlsTests
             XDoTool("key Left")
             XDoTool("type 3")
             Assert.Equal("12", f.mskNrDDD.Text)
+
+            ' A month left as zeros in MM/YY becomes the current month when the year is the current year.
+            f.mskMesAno.Focus()
+            Application.DoEvents()
+            XDoTool("type --delay 20 00" & Format(Today, "yy"))
+            Assert.Equal(Format(Today, "MM/yy"), f.mskMesAno.FormattedText)
             Assert.Empty(falhas)
         Finally
             RemoveHandler Application.ThreadException, anota
