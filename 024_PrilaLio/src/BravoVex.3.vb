@@ -95,9 +95,9 @@ Partial Public Class BravoVex
             If Microsoft.VisualBasic.Left(zzzCompleteDateMask, 2) = "00" OrElse Mid(zzzCompleteDateMask, 4, 2) = "00" Then
                 If Microsoft.VisualBasic.Left(zzzCompleteDateMask, 5) = "00/00" Then 'giorno e mese non inseriti, l'anno sì alcuni fix
                     locCompletedDate = zzzCompleteDateMask
-                    ' The two-digit year is checked as 19YY, so today's day and month are used
-                    ' only within the current year. Otherwise the result is 01/01.
-                    If IsDate6(Format6(locToday, "DD/MM") & "/19" & Microsoft.VisualBasic.Right(zzzCompleteDateMask, 2)) AndAlso CShort(Microsoft.VisualBasic.Right(zzzCompleteDateMask, 2)) + 1900 = Year(locToday) Then
+                    ' Today's day and month are used only when the two-digit year is the last two
+                    ' digits of the current year. Otherwise the result is 01/01.
+                    If IsDate6(Format6(locToday, "DD/MM") & "/19" & Microsoft.VisualBasic.Right(zzzCompleteDateMask, 2)) AndAlso CShort(Microsoft.VisualBasic.Right(zzzCompleteDateMask, 2)) = Year(locToday) Mod 100 Then
                         Mid(locCompletedDate, 1, 5) = Format6(locToday, "DD/MM")
                     Else
                         Mid(locCompletedDate, 1, 5) = "01/01"
@@ -117,7 +117,7 @@ Partial Public Class BravoVex
                 If Mid(zzzCompleteDateMask, 4, 2) = "00" Then
                     locCompletedDate = zzzCompleteDateMask
 
-                    If IsDate6(Microsoft.VisualBasic.Left(zzzCompleteDateMask, 3) & Format6(Month(locToday), "00") & "/19" & Microsoft.VisualBasic.Right(zzzCompleteDateMask, 2)) AndAlso CShort(Microsoft.VisualBasic.Left(zzzCompleteDateMask, 2)) = VB.Day(locToday) AndAlso CShort(Microsoft.VisualBasic.Right(zzzCompleteDateMask, 2)) + 1900 = Year(locToday) Then
+                    If IsDate6(Microsoft.VisualBasic.Left(zzzCompleteDateMask, 3) & Format6(Month(locToday), "00") & "/19" & Microsoft.VisualBasic.Right(zzzCompleteDateMask, 2)) AndAlso CShort(Microsoft.VisualBasic.Left(zzzCompleteDateMask, 2)) = VB.Day(locToday) AndAlso CShort(Microsoft.VisualBasic.Right(zzzCompleteDateMask, 2)) = Year(locToday) Mod 100 Then
                         Mid(locCompletedDate, 4, 2) = Format6(Month(locToday), "00")
                     Else
                         Mid(locCompletedDate, 4, 2) = "01"

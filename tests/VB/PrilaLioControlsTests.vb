@@ -21,6 +21,7 @@ Public Class PrilaLioControlsTests
         Public WithEvents mskcdPessoa As BravoVex
         Public WithEvents mskNrDDD As BravoVex
         Public WithEvents mskMesAno As BravoVex
+        Public WithEvents mskDtCurta As BravoVex
         Public WithEvents trgPessoas As SUGrid
         Public WithEvents xpbMenu As SoldeMex
         Public ReadOnly Log As New List(Of String)
@@ -31,10 +32,11 @@ Public Class PrilaLioControlsTests
             mskcdPessoa = New BravoVex()
             mskNrDDD = New BravoVex()
             mskMesAno = New BravoVex()
+            mskDtCurta = New BravoVex()
             trgPessoas = New SUGrid()
             xpbMenu = New SoldeMex()
             Dim layout As New SUGridLayout()
-            For Each c As ISupportInitialize In New Object() {sbbButtonBar, mskDtNascimento, mskcdPessoa, mskNrDDD, mskMesAno, trgPessoas}
+            For Each c As ISupportInitialize In New Object() {sbbButtonBar, mskDtNascimento, mskcdPessoa, mskNrDDD, mskMesAno, mskDtCurta, trgPessoas}
                 c.BeginInit()
             Next
             SuspendLayout()
@@ -71,6 +73,12 @@ Public Class PrilaLioControlsTests
             mskMesAno.Location = New System.Drawing.Point(220, 50)
             mskMesAno.Name = "mskMesAno"
             mskMesAno.Size = New System.Drawing.Size(100, 20)
+            mskDtCurta.Caption = "Data"
+            mskDtCurta.DataType = BravoVexDataType.Date
+            mskDtCurta.Mask = "DD/MM/YY"
+            mskDtCurta.Location = New System.Drawing.Point(320, 50)
+            mskDtCurta.Name = "mskDtCurta"
+            mskDtCurta.Size = New System.Drawing.Size(100, 20)
             layout.Columns.Add(New SUGridColumn With {.ColumnType = SUGridColumnType.Bound, .DataType = SUGridColumnDataType.Numeric, .Field = "cdPessoa", .Header = "Código", .Mask = "###0", .Width = 8})
             layout.Columns.Add(New SUGridColumn With {.ColumnType = SUGridColumnType.Bound, .DataType = SUGridColumnDataType.Alphanumeric, .Field = "naPessoa", .Header = "Nome", .Width = 30})
             trgPessoas.Layouts.Add(layout)
@@ -83,12 +91,13 @@ Public Class PrilaLioControlsTests
             xpbMenu.Size = New System.Drawing.Size(95, 120)
             Controls.Add(xpbMenu)
             Controls.Add(trgPessoas)
+            Controls.Add(mskDtCurta)
             Controls.Add(mskMesAno)
             Controls.Add(mskNrDDD)
             Controls.Add(mskcdPessoa)
             Controls.Add(mskDtNascimento)
             Controls.Add(sbbButtonBar)
-            For Each c As ISupportInitialize In New Object() {sbbButtonBar, mskDtNascimento, mskcdPessoa, mskNrDDD, mskMesAno, trgPessoas}
+            For Each c As ISupportInitialize In New Object() {sbbButtonBar, mskDtNascimento, mskcdPessoa, mskNrDDD, mskMesAno, mskDtCurta, trgPessoas}
                 c.EndInit()
             Next
             ResumeLayout(False)
@@ -201,11 +210,15 @@ Public Class PrilaLioControlsTests
             XDoTool("type 3")
             Assert.Equal("12", f.mskNrDDD.Text)
 
-            ' A month left as zeros in MM/YY becomes the current month when the year is the current year.
+            ' A month (or day and month) left as zeros becomes today's when the two-digit year is the current year.
             f.mskMesAno.Focus()
             Application.DoEvents()
             XDoTool("type --delay 20 00" & Format(Today, "yy"))
             Assert.Equal(Format(Today, "MM/yy"), f.mskMesAno.FormattedText)
+            f.mskDtCurta.Focus()
+            Application.DoEvents()
+            XDoTool("type --delay 20 0000" & Format(Today, "yy"))
+            Assert.Equal(Format(Today, "dd/MM/yy"), f.mskDtCurta.FormattedText)
             Assert.Empty(falhas)
         Finally
             RemoveHandler Application.ThreadException, anota
