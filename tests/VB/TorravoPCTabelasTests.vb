@@ -1091,6 +1091,7 @@ Public Class TorravoPCTabelasTests
             tela.trgDisponibilizaAgenda.RowIndex = 1
             DirectCast(tela.trgDisponibilizaAgenda, Control).Focus()
             XDoTool("key shift+Delete")
+            Assert.True(TorravoPCSessao.Espera(Function() Trim(CStr(tela.trgDisponibilizaAgenda.ColumnText(1))) = "9212", 5))
             Botao("Grava")
             Assert.Equal("9212 N", Sql("SELECT CONCAT(cdPessoaAutorizada, ' ', inManutencao) FROM AgendaAutorizacao WHERE cdPessoaAgenda = 9210"))
             Botao("Exclui")
