@@ -252,9 +252,21 @@ Try
     If glfDados.FieldIndex(parNome) = 0 Then
         ' adiciona campo associado à coluna
         zzTipoCampo = parTipo
-        ' Image and Combo are mapped explicitly; other column types convert by value, so both
-        ' enums must share values for them.
+        ' Each column type is mapped by name: the two enums' values differ (enuColString is 0,
+        ' enuString 1), and the field's type decides how the container sorts and filters it.
         Select Case parTipo
+            Case enuGridColumnType.enuColString
+                zzTipoCampo = enuContainerDataType.enuString
+            Case enuGridColumnType.enuColLong
+                zzTipoCampo = enuContainerDataType.enuLong
+            Case enuGridColumnType.enuColCurrency
+                zzTipoCampo = enuContainerDataType.enuCurrency
+            Case enuGridColumnType.enucolDate
+                zzTipoCampo = enuContainerDataType.enuDate
+            Case enuGridColumnType.enuColTime
+                zzTipoCampo = enuContainerDataType.enuTime
+            Case enuGridColumnType.enuColBoolean
+                zzTipoCampo = enuContainerDataType.enuBoolean
             Case enuGridColumnType.enuColImage
                 zzTipoCampo = enuContainerDataType.enuUnknown
             Case enuGridColumnType.enuColCombo

@@ -331,11 +331,11 @@ Public Class TorravoPCIntegracoesTests
         Return lista
     End Function
 
-    ''' <summary>The rows of the tests' codes (9400-9599), from earlier runs or this one.</summary>
+    ''' <summary>The rows of the tests' codes (9400-9599, 940-959), from earlier runs or this one.</summary>
     Private Shared Sub LimpaLinhas()
-        Executa("DELETE FROM CERTIDAO_DIVIDA_ATIVA_PROCESSO WHERE ID_PROCESSO_CDPROCESSO BETWEEN 9400 AND 9599 OR ID_CERTIDAO_DIVIDA_ATIVA IN (SELECT ID FROM CERTIDAO_DIVIDA_ATIVA WHERE NUMERO BETWEEN 9400 AND 9599)")
-        Executa("DELETE FROM CERTIDAO_DIVIDA_ATIVA_PESSOA WHERE ID_CERTIDAO_DIVIDA_ATIVA IN (SELECT ID FROM CERTIDAO_DIVIDA_ATIVA WHERE NUMERO BETWEEN 9400 AND 9599)")
-        Executa("DELETE FROM CERTIDAO_DIVIDA_ATIVA WHERE NUMERO BETWEEN 9400 AND 9599")
+        Executa("DELETE FROM CERTIDAO_DIVIDA_ATIVA_PROCESSO WHERE ID_PROCESSO_CDPROCESSO BETWEEN 9400 AND 9599 OR ID_CERTIDAO_DIVIDA_ATIVA IN (SELECT ID FROM CERTIDAO_DIVIDA_ATIVA WHERE NUMERO BETWEEN 9400 AND 9599 OR NUMERO BETWEEN 940 AND 959)")
+        Executa("DELETE FROM CERTIDAO_DIVIDA_ATIVA_PESSOA WHERE ID_CERTIDAO_DIVIDA_ATIVA IN (SELECT ID FROM CERTIDAO_DIVIDA_ATIVA WHERE NUMERO BETWEEN 9400 AND 9599 OR NUMERO BETWEEN 940 AND 959)")
+        Executa("DELETE FROM CERTIDAO_DIVIDA_ATIVA WHERE NUMERO BETWEEN 9400 AND 9599 OR NUMERO BETWEEN 940 AND 959")
         For Each tabela In {"PessoaProcesso", "Andamento", "DocumentoProcesso", "SAJ_PetIntermediaria", "SAJ_Integracao", "InconsistenciaIntegracaoSAJ", "Certidao", "Processo"}
             Executa($"DELETE FROM {tabela} WHERE cdProcesso BETWEEN 9400 AND 9599")
         Next
@@ -577,7 +577,7 @@ Public Class TorravoPCIntegracoesTests
 
     <Fact>
     Public Sub LoteDeCDAsImportaTodasDepoisDeUmaPausa()
-        EscreveAR({CDA(2024, 9531, "Ana Souza", "11122233344", 1), CDA(2024, 9532, "Ana Souza", "11122233344", 1), CDA(2024, 9533, "Ana Souza", "11122233344", 1)})
+        EscreveAR({CDA(2023, 9531, "Ana Souza", "11122233344", 1), CDA(2024, 9532, "Ana Souza", "11122233344", 1), CDA(2024, 954, "Ana Souza", "11122233344", 1)})
 
         ' Importa, Solicita, three CDAs marked (the user takes a while over it), Grava: each of them is imported, none of
         ' the calls to the AR waits for its time-out (no lote de processos asked for).
@@ -589,11 +589,24 @@ Public Class TorravoPCIntegracoesTests
         TorravoPCSessao.Espera(Function() False, 16)
         TorravoPCSessao.Sessao.Resposta = vbNo
         Dim resultado As List(Of Dictionary(Of String, Object)) = Nothing
-        AoAbrir("frmImportacaoResultado", Sub(f) resultado = LinhasGrade(Membro(f, "GridResultado"), "NUMERO", "EXCECAO"))
+        Dim ordenadas As IEnumerable(Of Integer) = Nothing
+        AoAbrir("frmImportacaoResultado", Sub(f)
+                                              resultado = LinhasGrade(Membro(f, "GridResultado"), "NUMERO", "EXCECAO")
+                                              ' The rows come by year, then number; a click on the header of Nr. Certidão (the grid's second column) sorts them by number.
+                                              Dim grade = DirectCast(Membro(f, "tgrCDAsImportadas"), PrilaLio.SUGrid)
+                                              Dim ponto = grade.PointToScreen(New Drawing.Point(CInt((grade.ColumnRectLeft(2) + grade.ColumnRectWidth(2) / 2) / 15), 5))
+                                              Foca(f)
+                                              TorravoPCSessao.XDoTool($"mousemove {ponto.X} {ponto.Y} click 1")
+                                              TorravoPCSessao.Espera(Function()
+                                                                         ordenadas = LinhasGrade(Membro(f, "GridResultado"), "NUMERO").Select(Function(l) CInt(l("NUMERO"))).ToList()
+                                                                         Return Not ordenadas.SequenceEqual({9531, 954, 9532})
+                                                                     End Function, 5)
+                                          End Sub)
         Clica(importacao, "Grava")
         SemFalhas()
-        Assert.Equal({"9531: ", "9532: ", "9533: "}, resultado.Select(Function(l) $"{l("NUMERO")}: {l("EXCECAO")}"))
-        Assert.Equal(3, CInt(Valor("SELECT COUNT(*) FROM CERTIDAO_DIVIDA_ATIVA WHERE ANO = 2024 AND NUMERO IN (9531, 9532, 9533)")))
+        Assert.Equal({"9531: ", "954: ", "9532: "}, resultado.Select(Function(l) $"{l("NUMERO")}: {l("EXCECAO")}"))
+        Assert.Equal({954, 9531, 9532}, ordenadas)
+        Assert.Equal(3, CInt(Valor("SELECT COUNT(*) FROM CERTIDAO_DIVIDA_ATIVA WHERE ANO IN (2023, 2024) AND NUMERO IN (9531, 9532, 954)")))
     End Sub
 
     <Fact>
