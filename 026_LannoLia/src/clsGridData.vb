@@ -919,7 +919,6 @@ End Sub
 Private Sub glfGrid_CellValidate(ByRef Row As Integer, ByRef Col As Short, ByRef Value As String, ByRef Cancel As Boolean) Handles glfGrid.CellValidate
 Dim zzRetorno As Boolean
 Dim zzColuna As clsGridColumn
-Dim zzLinhaDados As Short
 
 Try
     zzColuna = glfColunas(Col)
@@ -929,9 +928,6 @@ Try
     End If
     ' valida
     If Not zzColuna.subValidateCell Is Nothing Then
-        ' zzLinhaDados keeps the container position from before the edit. Both validation steps run
-        ' on the edited row.
-        zzLinhaDados = glfDados.Index
         ' posiciona o grid sob a linha em questão para possibilitar validações
         glfDados.Index = Row
         zzRetorno = zzzChamaValidateCell(zzColuna, Value)
