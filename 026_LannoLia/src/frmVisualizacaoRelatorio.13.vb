@@ -1244,9 +1244,9 @@ Partial Friend Class frmVisualizacaoRelatorio
         Else
             glfTamanhoFonteGeralZoom050 = TamanhoFonteAtual / 2
             glfTamanhoFonteGeralZoom100 = TamanhoFonteAtual
-            glfTamanhoFonteGeralZoom200 = TamanhoFonteAtual
-            glfTamanhoFonteGeralZoom300 = TamanhoFonteAtual
-            glfTamanhoFonteGeralZoom400 = TamanhoFonteAtual
+            glfTamanhoFonteGeralZoom200 = TamanhoFonteAtual * 2
+            glfTamanhoFonteGeralZoom300 = TamanhoFonteAtual * 3
+            glfTamanhoFonteGeralZoom400 = TamanhoFonteAtual * 4
         End If
 
         '--------------------------------------------------------------------------------------------------------
