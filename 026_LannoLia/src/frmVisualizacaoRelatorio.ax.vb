@@ -216,10 +216,6 @@ Partial Friend Class frmVisualizacaoRelatorio
 
 	Private Sub zzzBotaoLarguraPagina()
 		On Error Resume Next
-		Dim valor As Integer
-		If valor = 0 Then
-			Exit Sub
-		End If
 		picPai.Visible = False
 		If glfTamanhoLinha = 0 Then
 			glfNrLinhasTela = 0
