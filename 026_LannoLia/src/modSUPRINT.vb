@@ -274,6 +274,7 @@ Partial Public Module modSUPRINT
                                vbExclamation)
                     ' An empty path makes the remaining checks in this block skip the image.
                     glfParametrosRelatorio.dsCaminhoFigura = ""
+                    visCaminhoPanoFundo = ""
                 End If
 
                 If glfParametrosRelatorio.dsCaminhoFigura <> "" Then
@@ -281,6 +282,7 @@ Partial Public Module modSUPRINT
                         supSMsgBox("O pano de fundo do relatório não será impresso porque transcende os limites da página. Faça as devidas correções na definição do relatório.",
                                    vbExclamation)
                         glfParametrosRelatorio.dsCaminhoFigura = ""
+                        visCaminhoPanoFundo = ""
                     End If
                 End If
 
@@ -310,8 +312,8 @@ Partial Public Module modSUPRINT
             glfParametrosRelatorio.inSaidaRelatorio = vinNrSaida
             glfParametrosRelatorio.dsNomeArquivo = vinNmArquivo
             glfParametrosRelatorio.inSaidaCriptografada = vinCriptografa
-            ' This puts back the path saved before the reload, so it replaces whatever the fitting
-            ' checks above left in dsCaminhoFigura, including an empty path.
+            ' This puts back the path saved before the reload, or none when the fitting checks
+            ' above dropped the image.
             glfParametrosRelatorio.dsCaminhoFigura = visCaminhoPanoFundo
 
             ' This runs after the write-back, so the layout string is handled against the restored
