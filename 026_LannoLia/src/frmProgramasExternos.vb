@@ -41,10 +41,12 @@ Friend Class frmProgramasExternos
             If TipoJanela = enuTipoJanela.suMais Then
                 sbbButtonBar.Visible = False
                 zzzAtualizaDados()
-                ' In this layout there is no add node. At least ten nodes must exist here, or the
-                ' error handler takes over.
-                tvwProgramas.SelectedItem = tvwProgramas.Nodes(10)
-                tvwProgramas.DropHighlight = tvwProgramas.Nodes(10)
+                ' In this layout there is no add node. Node 10 is the first program past the menu's
+                ' nine; with fewer programs nothing is selected.
+                If tvwProgramas.Nodes.Count >= 10 Then
+                    tvwProgramas.SelectedItem = tvwProgramas.Nodes(10)
+                    tvwProgramas.DropHighlight = tvwProgramas.Nodes(10)
+                End If
                 Me.Height = 4365
                 tvwProgramas.Top = 45
             Else
