@@ -303,6 +303,17 @@ namespace Tests.CS
         }
 
         [Fact]
+        public void XmlValueChangedInPlaceNoLongerEqualsTheSnapshotTakenAtLoad()
+        {
+            // NHibernate keeps DeepCopy's result as the loaded state and compares it with the value at flush.
+            var tipo = new Foundation.Persistence.NHibernate.CustomDataTypes.XmlContentUserType();
+            var valor = new Foundation.Core.DataType.XmlContent { Content = "<Certidao><Numero>1</Numero></Certidao>" };
+            var carregado = tipo.DeepCopy(valor);
+            valor.Content = "<Certidao><Numero>2</Numero></Certidao>";
+            Assert.False(tipo.Equals(carregado, valor));
+        }
+
+        [Fact]
         public void ServiceContextBuildsServicesWithTheirDependenciesFromAnyModule()
         {
             var servico = ServiceContext.GetService<IFoundationContribuinteServico>();

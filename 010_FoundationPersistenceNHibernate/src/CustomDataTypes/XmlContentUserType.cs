@@ -17,14 +17,15 @@ namespace Foundation.Persistence.NHibernate.CustomDataTypes
 	{
         public object Assemble(object cached, object owner)
         {
-            // Assemble, DeepCopy and Disassemble only check the type and return the same instance,
-            // so cache entries and snapshots point at the live object.
+            // Assemble and Disassemble only check the type and return the same instance, so cache
+            // entries point at the live object.
             return this.GetObjectType(cached);
         }
 
         public object DeepCopy(object value)
         {
-            return this.GetObjectType(value);
+            var contentObj = this.GetObjectType(value);
+            return contentObj != null ? new XmlContent { Content = contentObj.Content } : null;
         }
 
         public object Disassemble(object value)
