@@ -162,8 +162,7 @@ Public Class ProcessoControlador
     Public Function ObterPeloCodigo(pCodigoProcesso As Integer) As DTOProcesso Implements IProcessoControlador.ObterPeloCodigo
         Try
             Dim processoDominio As IXRORA.Dominio.Processo = Servico.CarregarProcesso(pCodigoProcesso)
-            ' Nothing means no process has this code, or that RetornaDTOProcesso failed with an
-            ' error other than format or overflow.
+            ' Nothing means no process has this code.
             If IsNothing(processoDominio) Then
                 Return Nothing
             Else
@@ -440,8 +439,7 @@ Public Class ProcessoControlador
     Public Function VerificaSeProcessoUsaNovoConceito(pCodigoProcesso As Integer) As Boolean Implements IProcessoControlador.VerificaSeProcessoUsaNovoConceito
         Dim processoCarregado As DTOProcesso = Me.ObterPeloCodigo(pCodigoProcesso)
         ' A missing process gets Date.MinValue, which is never later than the conversion date, so
-        ' the result is False. The same happens when the mapping fails, because ObterPeloCodigo
-        ' then also returns Nothing.
+        ' the result is False.
         Dim dataInclusao As Date = If(processoCarregado Is Nothing, Date.MinValue, processoCarregado.DataInclusao)
         Dim dataConversao As Object = Me.ParametroSistemaServico.Carregar(ParametroSistemaGrupo.TarefaAgendada).GetValorParametro("DataConversao")
         ' The comparison is strict, so a process included exactly at DataConversao counts as the
@@ -551,7 +549,7 @@ Public Class ProcessoControlador
     Public Function ObterListaProcessosAtivosDoProcurador(codigoPessoa As Integer) As IEnumerable(Of DTOProcesso) Implements IProcessoControlador.ObterListaProcessosAtivosDoProcurador
         ' The Select is deferred. Processes are loaded, one ObterPeloCodigo call each, only when
         ' the result is enumerated, and again on every enumeration. Errors surface at enumeration
-        ' time, and items are Nothing for processes that are not found or cannot be mapped.
+        ' time, and items are Nothing for processes that are not found.
         Return Servico.ObterListaProcessosAtivosDoProcurador(codigoPessoa).Select(Function(proc) ObterPeloCodigo(proc.Codigo))
     End Function
 
@@ -560,8 +558,7 @@ Public Class ProcessoControlador
     ''' </summary>
     ''' <returns>Retorna uma lista de processos.</returns>
     Public Function ObterListaProcessosAtivos() As IEnumerable(Of DTOProcesso) Implements IProcessoControlador.ObterListaProcessosAtivos
-        ' This Select is also deferred. An item is Nothing when RetornaDTOProcesso fails with
-        ' anything other than a format or overflow error.
+        ' This Select is also deferred.
         Return Servico.ObterListaProcessosAtivosCompleto.Select(Function(proc) RetornaDTOProcesso(proc))
     End Function
 
@@ -583,7 +580,6 @@ Public Class ProcessoControlador
     ''' </summary>
     ''' <param name="locProcesso">Instância do Domínio Processo.</param>
     ''' <returns>Instância de DTOProcesso.</returns>
-    ''' <remarks>Retornará null caso exista alguma exceção no mapeamento.</remarks>
     Private Shared Function RetornaDTOProcesso(locProcesso As IXRORA.Dominio.Processo) As DTOProcesso
         Try
             ' Optional values map through If(x, 0) and the Informado flags. A blank
@@ -683,10 +679,9 @@ Public Class ProcessoControlador
             ' values.
             Throw New FormatException("Os valores informados na Certidão de Dívida Ativa são inválidos." + Environment.NewLine + If(ex_overflowException.InnerException, ex_overflowException).ToString())
         Catch
-            ' Every exception other than a format or overflow error is swallowed and Nothing is
-            ' returned. Callers therefore cannot tell a failed mapping from a process that does
-            ' not exist.
-            Return Nothing
+            ' Every exception other than a format or overflow error goes to the caller as it is,
+            ' so a failed mapping is not taken for a process that does not exist.
+            Throw
         End Try
     End Function
 

@@ -126,6 +126,15 @@ Public Class IXRORAControladorTests
         Assert.Empty(_host.Mensagens)
     End Sub
 
+    <Fact>
+    Public Sub ProcessoComCdaVinculadaSemJurosDaErroENaoPareceInexistente()
+        ' A linked CDA whose entry lacks its interest cannot be mapped: the lookup fails instead of returning Nothing.
+        modSUSQL.glbDataBaseODBC.Execute("INSERT INTO CERTIDAO_DIVIDA_ATIVA (ANO, NUMERO, XML_CDA, VALOR_TOTAL, DATA_GERACAO, DATA_ATUALIZACAO, SITUACAO, TIPO_CADASTRO, NUMERO_CADASTRO) VALUES (2031, 78, '" &
+                                         CDAe.Replace("<Juros><Valor>0</Valor></Juros>", "") & "', 1, '2031-02-01', '2031-02-01', 0, 1, 1)")
+        modSUSQL.glbDataBaseODBC.Execute("INSERT INTO CERTIDAO_DIVIDA_ATIVA_PROCESSO (ID_CERTIDAO_DIVIDA_ATIVA, ID_PROCESSO_CDPROCESSO) SELECT ID, 1 FROM CERTIDAO_DIVIDA_ATIVA WHERE ANO = 2031")
+        Assert.ThrowsAny(Of Exception)(Function() New ProcessoControlador().ObterPeloCodigo(1))
+    End Sub
+
     ''' <summary>The first column of the query's first row, Nothing when NULL.</summary>
     Private Shared Function Valor(comando As String) As Object
         Dim registro = modSUSQL.glbDataBaseODBC.OpenRecordset(comando)
