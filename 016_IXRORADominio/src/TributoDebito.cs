@@ -20,12 +20,12 @@ namespace IXRORA.Dominio
         /// Registration number is held as a nullable float, so large values can lose precision.
         /// </summary>
         public virtual float? NumeroCadastro { get; set; }
-        public virtual decimal ValorTributo { get; set; }
-        public virtual decimal ValorTributoOriginal { get; set; }
-        public virtual decimal ValorJuro { get; set; }
-        public virtual decimal ValorCorrecao { get; set; }
-        public virtual decimal ValorMulta { get; set; }
-        public virtual decimal ValorUFIR { get; set; }
+        public virtual decimal? ValorTributo { get; set; }
+        public virtual decimal? ValorTributoOriginal { get; set; }
+        public virtual decimal? ValorJuro { get; set; }
+        public virtual decimal? ValorCorrecao { get; set; }
+        public virtual decimal? ValorMulta { get; set; }
+        public virtual decimal? ValorUFIR { get; set; }
 
         /// <summary>
         /// Requires the exact same runtime type, so a subclass instance never equals a base

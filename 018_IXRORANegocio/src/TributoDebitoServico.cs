@@ -22,9 +22,9 @@ namespace IXRORA.Negocio
                                         {
                                             AnoCertidao = certidao.Ano,
                                             NumeroCertidao = certidao.NumeroCertidao,
-                                            ValorOriginal = g.Sum(x => x.ValorTributoOriginal),
-                                            ValorAtualizado = g.Sum(x => x.ValorTributo),
-                                            ValorUFIR = g.Sum(x => x.ValorUFIR)
+                                            ValorOriginal = g.Sum(x => x.ValorTributoOriginal) ?? 0,
+                                            ValorAtualizado = g.Sum(x => x.ValorTributo) ?? 0,
+                                            ValorUFIR = g.Sum(x => x.ValorUFIR) ?? 0
                                         }).First();
             }
         }

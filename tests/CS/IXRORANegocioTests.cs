@@ -77,5 +77,39 @@ namespace Tests.CS
                 File.Delete(arquivo);
             }
         }
+
+        [Fact]
+        public void TaxRowWithoutSomeAmountsIsReadWithTheirNulls()
+        {
+            var arquivo = Path.Combine(Path.GetTempPath(), "tributo-" + Guid.NewGuid().ToString("N") + ".db");
+            var esquema = new NHibernatePersistenceSchema(DatabaseType.SqlLite, arquivo)
+            {
+                EnableSchemaUpdate = true,
+                Mappings = new[] { new TributoDebitoMapeamento().MappingProvider }
+            };
+            try
+            {
+                using (var sessao = (ITransactionalSession)esquema.CreateSession())
+                {
+                    var nativa = (NHibernate.ISession)sessao.GetType().GetProperty("NativeSession").GetValue(sessao);
+                    nativa.CreateSQLQuery("INSERT INTO TributoDebito (nrCertidao, dtAnoCertidao, cdTributo, cdTipoCadastro, dtAnoDebito, cdDivida, cdSubDivida, nrParcela, vlTributo) VALUES (10, 2023, 1, 1, 2022, 1, 0, 1, 150.5)").ExecuteUpdate();
+
+                    using (var transacao = sessao.BeginTransaction())
+                    {
+                        var tributo = sessao.CreateQuery<TributoDebito>().Single();
+                        Assert.Equal(150.5m, tributo.ValorTributo);
+                        Assert.Null(tributo.ValorJuro);
+                        Assert.Null(tributo.ValorUFIR);
+                        transacao.Commit();
+                    }
+                    // Read and left as it was, the row keeps its nulls.
+                    Assert.Equal(1L, Convert.ToInt64(nativa.CreateSQLQuery("SELECT COUNT(*) FROM TributoDebito WHERE vlJuro IS NULL AND vlUFIR IS NULL").UniqueResult()));
+                }
+            }
+            finally
+            {
+                File.Delete(arquivo);
+            }
+        }
     }
 }
