@@ -232,10 +232,15 @@ Friend NotInheritable Class ADO_DAOField
     Get
       _rs.LoadSchema()
       Dim column As System.Data.DataColumn = Me.DataColumn
-      ' MaxLength is -1 when no length is set. In that case the unmanaged size of the type is
-      ' used, for example 4 for Int32.
+      ' MaxLength is -1 when no length is set. In that case a date is 8, as in DAO, text and
+      ' binary with no length are 0, as DAO's Memo and Long Binary, and any other type gives
+      ' its unmanaged size, for example 4 for Int32.
       If column.MaxLength <> -1 Then
         Return column.MaxLength
+      ElseIf column.DataType Is GetType(DateTime) Then
+        Return 8
+      ElseIf Not column.DataType.IsValueType Then
+        Return 0
       Else
         Return Marshal.SizeOf(column.DataType)
       End If

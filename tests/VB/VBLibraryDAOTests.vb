@@ -66,6 +66,9 @@ Public Class VBLibraryDAOTests
             Assert.Equal(3, rs.RecordCount)
             Assert.Equal(1, CInt(rs!cdPessoa.Value))
             Assert.Equal("Ana Souza", rs("naPessoa").Value)
+            ' Size: a text's declared length; a date's 8, as in DAO.
+            Assert.Equal(60, rs!naPessoa.Size)
+            Assert.Equal(8, rs!dtNascimento.Size)
             rs.MoveNext()
             ' A null field reads as DAONull: never equal to anything, "" as a text.
             Assert.IsType(Of DAONull)(rs!dtNascimento.Value)
