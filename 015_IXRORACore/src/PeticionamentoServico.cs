@@ -121,11 +121,11 @@ namespace IXRORA.Core
         {            
             if (this.IntegracaoTipoSistema.Equals(IntegracaoTipoSistema.TJE))
             {
-                IntegracaoTJEClientHelper.ObterClient();
+                IntegracaoTJEClientHelper.ObterClient().Close();
             }
             else
             {
-                IntegracaoClientHelper.ObterClient();
+                IntegracaoClientHelper.ObterClient().Close();
             }
         }
 
@@ -148,7 +148,7 @@ namespace IXRORA.Core
                 }
             }
 
-            IntegracaoClientHelper.ObterClient();
+            IntegracaoClientHelper.ObterClient().Close();
 
             return contadorSucesso;
         }

@@ -160,6 +160,24 @@ namespace Tests.CS
             }
         }
 
+        [Fact]
+        public void BatchOfInitialPetitionsClosesTheCourtClientWhenItEnds()
+        {
+            var parametros = new ParametrosSAJDeTeste('S');
+            parametros.Parametros.UrlSAJ = "http://127.0.0.1:9/saj";
+            OperationContext.Current.Set<ServiceFactory>(new ServicosDeTeste(parametros));
+            try
+            {
+                var cliente = IntegracaoClientHelper.ObterClient();
+                Assert.Equal(0, new PeticionamentoServico(null, new ParametroSistemaDeTeste("SP"), parametros).PeticionamentoInicial(new string[0]));
+                Assert.Equal(System.ServiceModel.CommunicationState.Closed, cliente.State);
+            }
+            finally
+            {
+                OperationContext.Reset();
+            }
+        }
+
         private static bool Verifica(XmlDocument documento, X509Certificate2 certificado)
         {
             var verificador = new SignedXml(documento);
