@@ -320,6 +320,8 @@ Public Class ProcessoControlador
     ''' <returns>Retorna um DTO com os dados da pessoa.</returns>
     Public Function ObterDadosPessoaPeloCPFCNPJ(pCPFCNPJ As String) As DTOPessoaProcesso Implements IProcessoControlador.ObterDadosPessoaPeloCPFCNPJ
         Dim pessoaDominio = PessoaServico.ObterPeloCPFCNPJ(pCPFCNPJ, "")
+        ' Nothing when no person has this CPF/CNPJ.
+        If pessoaDominio Is Nothing Then Return Nothing
         ' Nome is the abbreviated name, as in ObterDadosPessoaPeloCodigo.
         Return New DTOPessoaProcesso With {
             .Codigo = pessoaDominio.Codigo,

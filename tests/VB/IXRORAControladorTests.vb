@@ -86,6 +86,8 @@ Public Class IXRORAControladorTests
         Assert.Equal(1, controlador.ObterPeloNumeroDeDistribuicao("0000001-23.2024.8.26.0100").Codigo)
         ' No process has the code: Nothing, not an error.
         Assert.Null(controlador.ObterPeloCodigo(999999))
+        ' Nor has any person the CPF: Nothing, which the batch generation's grid reports as not registered.
+        Assert.Null(controlador.ObterDadosPessoaPeloCPFCNPJ("99988877766"))
         Assert.Empty(_host.Mensagens)
     End Sub
 
