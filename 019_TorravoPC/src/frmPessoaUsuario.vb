@@ -6,7 +6,7 @@ Friend Class frmPessoaUsuario
     Inherits PrilaLio.SUForm
     ''' <summary>
     ''' True only when the exact person/user pair already exists, so Grava updates instead of
-    ''' inserting. Limpa_Form resets it.
+    ''' inserting. Grava sets it afresh from its scan on each save; Limpa_Form resets it.
     ''' </summary>
     Dim locAlterou As Boolean
 
@@ -74,6 +74,7 @@ PegaErro:
         If Not supCreateRecordset(glbSQL, 0UI, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_SNAPSHOT, glbPlataforma, Rst) Then
             Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault : Exit Sub
         End If
+        locAlterou = False
         If Rst.EOF = False Then
             While Rst.EOF = False
                 ' Each stored code is compared as a number with the field text. With an existing

@@ -1042,6 +1042,20 @@ Public Class TorravoPCTabelasTests
         Assert.Equal("921", tela.mskcdUsuario.Text)
         Botao("Exclui")
         Assert.Null(Sql("SELECT cdUsuario FROM PessoaUsuario WHERE cdPessoa = 9201"))
+
+        ' A save of the existing pair cancelled at its authorisation leaves the next new pair to be inserted.
+        Sql("INSERT INTO PermissaoGravacaoExclusao (CdUsuario, ChOpcao, InGravacaoNegada, InExclusaoNegada, tpPermissao, inAutorizacaoGravacao) VALUES (@p0, '100071000', 'N', 'N', 1, -1)", modTALMERIA.glbCdUsuario)
+        Try
+            Digita(tela.mskcdPessoa, "9200")
+            TorravoPCMenuTests.QuandoAbrir("frmAutorizacao", Sub(f) TorravoPCApoioConsultas.ClicaX(CObj(f).cmdCancela))
+            Botao("Grava")
+        Finally
+            Sql("DELETE FROM PermissaoGravacaoExclusao WHERE CdUsuario = @p0 AND ChOpcao = '100071000'", modTALMERIA.glbCdUsuario)
+        End Try
+        Digita(tela.mskcdPessoa, "9201")
+        Digita(tela.mskcdUsuario, "921")
+        Botao("Grava")
+        Assert.Equal(921, CInt(Sql("SELECT cdUsuario FROM PessoaUsuario WHERE cdPessoa = 9201")))
     End Sub
 
     <Fact>
