@@ -54,14 +54,15 @@ Public Class SUGridLayout
 			Return m_columns.Count()
 		End Get
 		Set(value As Integer)
-			' See if change is required
+			' See if change is required. DeleteColumn keeps the last column, so a count below one
+			' leaves one column, or none where the layout has none.
 			Do
 				If (value > m_columns.Count()) Then
 					AddColumn(New SUGridColumn)
 				ElseIf (value < m_columns.Count()) Then
 					DeleteColumn(m_columns.Count())
 				End If
-			Loop While value <> m_columns.Count()
+			Loop While value <> m_columns.Count() AndAlso (value > 0 OrElse m_columns.Count() > 1)
 		End Set
 	End Property
 

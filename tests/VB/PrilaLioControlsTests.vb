@@ -310,4 +310,12 @@ Public Class PrilaLioControlsTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub GridLayoutSetToNoColumnsKeepsItsLastColumn()
+        Dim layout As New SUGridLayout()
+        layout.ColumnCount = 3
+        Assert.True(Task.Run(Sub() layout.ColumnCount = 0).Wait(5000))
+        Assert.Equal(1, layout.ColumnCount)
+    End Sub
+
 End Class
