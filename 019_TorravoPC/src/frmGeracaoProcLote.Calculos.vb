@@ -261,13 +261,15 @@ Partial Friend Class frmGeracaoProcLote
 
                     ElseIf locExistePessoaOutra = 1 Or locExisteOutraPessoaErrada = 1 Then
                         supRollback()
-                        ' Resetting this makes the next certificate of the same group write the
-                        ' process header again, since locCdProcesso is unchanged.
+                        ' Resetting this makes the next certificate write the process header
+                        ' again, since the rolled-back code is handed out once more.
                         tmpSeqProcessoAtual = 0
                         If optAgrupaCertidoes(1).Value = True Or optAgrupaCertidoes(2).Value = True Then
                             ' In grouped modes the rollback discards every certificate of the
-                            ' current group, not just this one.
+                            ' current group, not just this one, so the generation ends here.
                             terminaGeracao()
+                            gravaContinua()
+                            Exit Sub
                         End If
                     End If
                 End If
