@@ -233,9 +233,6 @@ SaidaErr:
         Dim varContador As Short
         Dim varCdPessoaAdvogado As Integer
         Dim varDistribuicao As Boolean
-        ' 99999 works as a ceiling, so the first nonzero quantidade found in locSimulacao replaces
-        ' it as the smallest count.
-        varMenor = 99999
 
         cmdDistribuir.Enabled = True
 
@@ -267,6 +264,10 @@ SaidaErr:
             If Not snpPessoaProcesso.EOF Then
 
                 snpPessoaProcesso.Close()
+
+                ' 99999 works as a ceiling, so the first nonzero quantidade found in locSimulacao
+                ' replaces it as the smallest count.
+                varMenor = 99999
 
                 'Procura Advogado que está com menos processos
                 For varContador = 1 To UBound6(locSimulacao, 1)
@@ -300,6 +301,11 @@ SaidaErr:
                 ' attorney.
                 If snpPessoaProcesso.EOF = True Then
 
+                    ' The counts follow the case, so the next reassignment sees the new load.
+                    For varContador = 1 To UBound6(locSimulacao, 1)
+                        If locSimulacao(varContador).cdPessoaAdvogado = locDistribuicao(locContador).cdPessoaAdvogado Then locSimulacao(varContador).quantidade -= 1
+                        If locSimulacao(varContador).cdPessoaAdvogado = varCdPessoaAdvogado Then locSimulacao(varContador).quantidade += 1
+                    Next
                     locDistribuicao(locContador).cdPessoaAdvogado = varCdPessoaAdvogado
 
                 Else

@@ -603,6 +603,47 @@ Public Class TorravoPCManutencoesTests
     End Sub
 
     <Fact>
+    Public Sub DistribuicaoReatribuiPelaCargaAtual()
+        ' Three procuradores, dealt by code from the highest (the order the last simulation left): 9205, 9204, 9203.
+        For Each codigo In {9204, 9205}
+            Sql($"INSERT INTO Pessoa (cdPessoa, nmPessoa, naPessoa, inNaturezaJuridica) VALUES ({codigo}, 'Procurador {codigo}', 'Procurador {codigo}', 'F')")
+            Sql($"INSERT INTO Advogado (cdPessoa, nrOAB, sgUF, inProcurador) VALUES ({codigo}, '{codigo}', 'XZ', 'S')")
+        Next
+        Dim ordem As Object = Sql("SELECT inUltimoOrder FROM ParametroSistema")
+        Sql("UPDATE ParametroSistema SET inUltimoOrder = 2")
+        Try
+            ' Six processos against 9201, by value from 9211 down, dealt 9205, 9204, 9203 twice; 9203 already takes part
+            ' in 9213 and 9204 in 9215, so both go to the least loaded procurador at that moment.
+            For codigo As Integer = 9211 To 9216
+                Sql($"INSERT INTO Processo (cdProcesso, cdArea, cdTipoAcao, cdAssunto, inNatureza, inSituacaoProcesso, inTipoProcedimento, dtInclusao, vlCausa, vlSucumbenciaCalculado, vlSucumbenciaRecebido) VALUES ({codigo}, 920, 920, 920, 'J', 'A', 0, '2024-03-01', {(9217 - codigo) * 100}, 0, 0)")
+                Sql($"INSERT INTO PessoaProcesso (cdProcesso, cdPessoa, inPrincipalPessoa, inCliente, inTipoPessoa) VALUES ({codigo}, 9201, 'S', NULL, 2)")
+            Next
+            Sql("INSERT INTO PessoaProcesso (cdProcesso, cdPessoa, inPrincipalPessoa, inCliente, inTipoPessoa) VALUES (9213, 9203, 'N', NULL, 4)")
+            Sql("INSERT INTO PessoaProcesso (cdProcesso, cdPessoa, inPrincipalPessoa, inCliente, inTipoPessoa) VALUES (9215, 9204, 'N', NULL, 4)")
+            Dim tela As Object = Abre("mnuDistribProcessos", "frmDistribuicaoProcessos")
+            Sai(tela.mskcdProcessoInicial, "9211")
+            Sai(tela.mskcdProcessoFinal, "9216")
+            tela.sstDistProcessos.Tab = 1
+            TorravoPCSessao.Espera(Function() False, 0)
+            tela.cmdMarcador.PerformClick()
+            tela.sstDistProcessos.Tab = 2
+            TorravoPCSessao.Espera(Function() False, 0)
+            tela.cmdSimulacao.PerformClick()
+            TorravoPCSessao.Espera(Function() False, 0)
+            tela.sstDistProcessos.Tab = 3
+            TorravoPCSessao.Espera(Function() False, 0)
+            tela.cmdDistribuir.PerformClick()
+            TorravoPCSessao.Espera(Function() False, 0)
+            Assert.Equal("A distribuição ocorreu com Sucesso!", Msgs())
+            ' 9213 goes to 9205 (all hold two), which then holds three: 9215 goes to 9203, left with one.
+            Assert.Equal("9211-9205|9212-9204|9213-9205|9214-9205|9215-9203|9216-9203", Linhas("SELECT cdProcesso, cdPessoa FROM PessoaProcesso WHERE inTipoPessoa = 3 AND cdProcesso BETWEEN 9211 AND 9216 ORDER BY cdProcesso"))
+            Fecha(tela)
+        Finally
+            Sql("UPDATE ParametroSistema SET inUltimoOrder = " & If(IsDBNull(ordem), "NULL", CStr(ordem)))
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub JuntadaEJulgamento()
         Dim tela As Object = Abre("mnuJuntadaProcessos", "frmJuntadaProcessos")
         ' Tab leaves the processo for the grid: the kind of joining picked in its list, the date and the processo typed.
