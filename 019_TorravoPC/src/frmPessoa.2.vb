@@ -308,7 +308,7 @@ trataErro:
 			If mskcdMunicipio(locIndex).Text <> "" Then
 				'salvando endereço
 				glbSQL = "UPDATE Endereco SET "
-				glbSQL = glbSQL & "inTipoendereco = " & 1
+				glbSQL = glbSQL & "inTipoendereco = " & 1 + locIndex
 				glbSQL = glbSQL & ", cdMunicipio = " & If(mskcdMunicipio(locIndex).Text <> "", mskcdMunicipio(locIndex).Text, VB6VariantMethods.Null6)
 				If mskcdLogradouro(locIndex).Text <> "" Then
 					glbSQL = glbSQL & ", inLocalExtra = " & Chr(34) & "N" & Chr(34)
