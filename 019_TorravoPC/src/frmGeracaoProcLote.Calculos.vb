@@ -290,6 +290,9 @@ Partial Friend Class frmGeracaoProcLote
                 End If
             End If
 
+            ' The batch's log is closed, and offered when it holds an occurrence.
+            terminaGeracao()
+
             ' Each ParametroFormulario row is a document printed for the generated range, nrVias
             ' copies each.
             glbSQL = "SELECT * FROM ParametroFormulario"
