@@ -235,7 +235,7 @@ error_Renamed:
         'Limpa Todas as custas Existentes da Chave Primária
         glbSQL = "Delete from Custas WHERE cdprocesso = " & Val(mskProcesso.Text)
 
-        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) > 0 Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
             supRollback()
             GoTo ErrorUpdate
         End If
@@ -269,7 +269,7 @@ error_Renamed:
             glbSQL = glbSQL & ", " & locCustasProcesso(locContador).cdTipoCustas
             glbSQL = glbSQL & ")"
 
-            If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) > 0 Then
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
                 supRollback()
                 GoTo ErrorUpdate
             End If
