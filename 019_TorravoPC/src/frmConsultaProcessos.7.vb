@@ -225,13 +225,13 @@ TrataErro:
                     If cdCliente <> snpLocal("cdTipoCadastro").Value Or nrCliente <> snpLocal("nrCadastro").Value Then
                         Call supXLSImprimeCelula("Cadastro:", locLinha, 1, "D", 10, XL_ESTILO.XL_NEGRITO)
                         Call supXLSAgrupaCelulas(locLinha, 1, locLinha, 2)
-                        Call supXLSImprimeCelula(snpLocal("nrCadastro").Value & " - " & snpLocal("naTipoCadastro").Value, locLinha, 4, "E", 10)
+                        Call supXLSImprimeCelula(snpLocal("nrCadastro").Value & " - " & snpLocal("naTipoCadastro").Value, locLinha, 3, "E", 10)
                         Call supXLSAgrupaCelulas(locLinha, 3, locLinha, 11)
                         Call supXLSPulaLinha(1, locLinha)
 
                         Call supXLSImprimeCelula("Proprietário:", locLinha, 1, "D", 10, XL_ESTILO.XL_NEGRITO)
                         Call supXLSAgrupaCelulas(locLinha, 1, locLinha, 2)
-                        Call supXLSImprimeCelula(snpLocal("nmProprietRazao"), locLinha, 4, "E", 10)
+                        Call supXLSImprimeCelula(snpLocal("nmProprietRazao"), locLinha, 3, "E", 10)
                         Call supXLSAgrupaCelulas(locLinha, 3, locLinha, 11)
                         Call supXLSPulaLinha(1, locLinha)
 
