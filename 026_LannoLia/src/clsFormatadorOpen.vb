@@ -464,10 +464,10 @@ Friend Class clsFormatadorOpen
             lfObjeto.GraphicURL = lfImagem.getByName(lsNomeGraphic)
 
             Using lfImagemPreviewImage As Image = VBLibrary.VB6Methods.LoadPicture6(parCaminho, Nothing, Nothing, Nothing, Nothing)
-                ' Each pixel dimension is multiplied by 15. Example: a 200×100 image gives Width
-                ' 3000 and Height 1500.
-                lfObjeto.Height = lfImagemPreviewImage.Height * 15
-                lfObjeto.Width = lfImagemPreviewImage.Width * 15
+                ' Each pixel is 15 twips, given in the 1/100 mm that the document model takes (2540
+                ' per 1440 twips). Example: a 200×100 image gives Width 5291 and Height 2645.
+                lfObjeto.Height = lfImagemPreviewImage.Height * 15 * 2540 \ 1440
+                lfObjeto.Width = lfImagemPreviewImage.Width * 15 * 2540 \ 1440
                 ' Anchor type 1 is AS_CHARACTER, so the image flows with the text like a
                 ' character.
                 lfObjeto.AnchorType = 1
