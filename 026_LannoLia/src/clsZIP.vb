@@ -252,11 +252,17 @@ Public Class clsZIP
         FileInfo.tmz_date.tm_mon = Month(DataHora) - 1
         FileInfo.tmz_date.tm_year = Year(DataHora)
 
-        zipOpenNewFileInZip(Me.glfArquivoZip, NomeNoZip, FileInfo, 0, 0, 0, 0, Nothing, _
-            If(Compressao = 0, 0, Z_DEFLATED), Compressao)
+        ' The file is opened before its entry, so a file that cannot be read (locked for writing by another
+        ' process) or an entry that cannot be opened stores no empty entry and raises an error.
+        Arq = CreateFile(Arquivo, GENERIC_READ, FILE_SHARE_READ, 0, OPEN_EXISTING, 0, 0)
+        If Arq = -1 Then Err.Raise(vbObjectError, "clsZIP", "Não foi possível ler o arquivo " & Arquivo & ".")
+        If zipOpenNewFileInZip(Me.glfArquivoZip, NomeNoZip, FileInfo, 0, 0, 0, 0, Nothing, _
+            If(Compressao = 0, 0, Z_DEFLATED), Compressao) <> 0 Then
+            CloseHandle(Arq)
+            Err.Raise(vbObjectError, "clsZIP", "Não foi possível adicionar o arquivo " & NomeNoZip & " ao ZIP.")
+        End If
         ' Calcula o tamanho do arquivo a ser compactado para calcular o progresso dos eventos.
         Total = FileLen(Arquivo)
-        Arq = CreateFile(Arquivo, GENERIC_READ, FILE_SHARE_READ, 0, OPEN_EXISTING, 0, 0)
         ReDim ByteArray(BUF_SIZE - 1)
         ' The loop stops on the first short read. For a 32768-byte file the reads return 16384,
         ' 16384 and 0, raising Progresso with 16384, 32768 and 32768.
