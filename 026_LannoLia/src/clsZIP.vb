@@ -390,11 +390,18 @@ Public Class clsZIP
             IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(Destino))
         End If
 
-        unzOpenCurrentFile(Me.glfArquivoZip)
+        If unzOpenCurrentFile(Me.glfArquivoZip) <> UNZ_OK Then
+            Err.Raise(vbObjectError, "clsZIP", "Não foi possível extrair o arquivo " & Destino & ".")
+        End If
 
         ' Prepara um arquivo para gravar os dados retirados do ZIP.
         lOut = CreateFile(Destino, GENERIC_WRITE, 0, 0, CREATE_ALWAYS, _
             FILE_ATTRIBUTE_NORMAL, 0)
+        ' A folder entry ("sub/") has no file of its own to create: its folder was made above.
+        If lOut = -1 And Microsoft.VisualBasic.Right$(Destino, 1) <> "/" Then
+            unzCloseCurrentFile(Me.glfArquivoZip)
+            Err.Raise(vbObjectError, "clsZIP", "Não foi possível criar o arquivo " & Destino & ".")
+        End If
 
         ReDim bData(BUF_SIZE - 1)
 
@@ -413,7 +420,12 @@ Public Class clsZIP
 
         CloseHandle(lOut)
 
-        unzCloseCurrentFile(Me.glfArquivoZip)
+        ' A negative code from the read (a corrupt or encrypted entry) or a CRC that does not match at the close
+        ' leaves no partial file and raises an error.
+        If unzCloseCurrentFile(Me.glfArquivoZip) <> UNZ_OK Or lRet < 0 Then
+            IO.File.Delete(Destino)
+            Err.Raise(vbObjectError, "clsZIP", "Não foi possível extrair o arquivo " & Destino & ".")
+        End If
 
         VB6ArrayMethods.Erase6(bData)
 
