@@ -314,6 +314,14 @@ namespace Tests.CS
         }
 
         [Fact]
+        public void XmlValueLeftNullEqualsTheNullSnapshotTakenAtLoad()
+        {
+            // An entity whose XML property stays null is not dirty at flush, so it is not updated for nothing.
+            var tipo = new Foundation.Persistence.NHibernate.CustomDataTypes.XmlContentUserType();
+            Assert.True(tipo.Equals(tipo.DeepCopy(null), null));
+        }
+
+        [Fact]
         public void ServiceContextBuildsServicesWithTheirDependenciesFromAnyModule()
         {
             var servico = ServiceContext.GetService<IFoundationContribuinteServico>();

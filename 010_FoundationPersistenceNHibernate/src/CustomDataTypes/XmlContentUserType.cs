@@ -38,10 +38,10 @@ namespace Foundation.Persistence.NHibernate.CustomDataTypes
             var contentObjX = this.GetObjectType(x);
             var contentObjY = this.GetObjectType(y);
 
-            // Two nulls compare unequal here, so a null value never counts as unchanged.
+            // Two nulls are equal, so a value left null counts as unchanged; null and a value are not.
             if (contentObjX == null || contentObjY == null)
             {
-                return false;
+                return contentObjX == null && contentObjY == null;
             }
 
             if (ReferenceEquals(contentObjX, contentObjY))
