@@ -406,6 +406,9 @@ Partial Friend Class frmGeracaoProcLote
 
         Catch ex As Exception
             Me.Enabled = True
+            ' The batch's log is closed, so that the next batch can open it again; 0 (none opened
+            ' yet) would close every open file.
+            If locNumArqLog <> 0 Then VB6FileMethods.FileClose6(locNumArqLog)
             Select Case supVerificaErro(Err)
                 Case 2 : supLimpaForm(Me)
             End Select
