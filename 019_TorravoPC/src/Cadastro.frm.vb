@@ -106,9 +106,18 @@ Trata_Erro:
                 ' and applies to every row in ParametroSAJ.
                 If glbSnapShot.EOF Then
 
-                    ' The INSERT names no columns, so the values below must follow the table's
-                    ' column order exactly.
-                    glbSQL = "INSERT INTO ParametroSAJ VALUES ("
+                    ' The INSERT names its columns, those of the phase, procurador and compromisso
+                    ' codes only while integration is checked, so the values below follow this list.
+                    glbSQL = "INSERT INTO ParametroSAJ (inIntegracaoSAJ, dsUrlSAJ, cdFasePeticaoInicial, "
+                    glbSQL = glbSQL & "dsLocalArmazenamentoCertAutenticacao, dsNomeArmazenamentoCertAutenticacao, dsNomeAmigavelCertAutenticacao, "
+                    glbSQL = glbSQL & "dsLocalArmazenamentoCertPeticao, dsNomeArmazenamentoCertPeticao, dsNomeAmigavelCertPeticao, "
+                    glbSQL = glbSQL & "dsLocalArmazenamentoCertCDA, dsNomeArmazenamentoCertCDA, dsNomeAmigavelCertCDA, inIntegracaoAutomatica, "
+                    glbSQL = glbSQL & "cdTipoDocPeticaoInicial, nrDocumentoPeticaoInicial, nrSequenciaPeticaoInicial"
+                    If Me.chkSAJIntegra.Checked Then
+                        glbSQL = glbSQL & ", cdFasePeticaoIntermediaria, cdFaseIntimacao, cdProcuradorPadrao, cdCompromisso, "
+                        glbSQL = glbSQL & "inSelecionarCertificadoPeticao, inSelecionarCertificadoCDA"
+                    End If
+                    glbSQL = glbSQL & ") VALUES ("
                     If Me.chkSAJIntegra.Checked Then
                         glbSQL = glbSQL & """S"""
                     Else
@@ -118,7 +127,7 @@ Trata_Erro:
                     ' An empty URL is stored as NULL, not as an empty string.
                     glbSQL = glbSQL & ", " & If(Me.mskSAJURLWebservice.Text = "", "NULL", """" & Replace(Me.mskSAJURLWebservice.Text, """", """""") & """")
 
-                    glbSQL = glbSQL & ", cdFasePeticaoInicial = " & locSAJcdFasePeticionamentoInicial
+                    glbSQL = glbSQL & ", " & locSAJcdFasePeticionamentoInicial
 
                     ' Embedded double quotes are doubled so the text stays inside its quoted
                     ' literal. Unlike the mask fields, an empty combo is stored as an empty string
@@ -156,14 +165,14 @@ Trata_Erro:
                     ' Phase, procurador and compromisso codes are written only while integration
                     ' is checked.
                     If Me.chkSAJIntegra.Checked Then
-                        glbSQL = glbSQL & ", cdFasePeticaoIntermediaria = " & locSAJcdFasePeticionamentoIntermediario
-                        glbSQL = glbSQL & ", cdFaseIntimacao = " & locSAJcdFaseIntimacao
-                        glbSQL = glbSQL & ", cdProcuradorPadrao = " & locSAJcdProcuradorPadrao
-                        glbSQL = glbSQL & ", cdCompromisso = " & locSAJcdCompromisso
+                        glbSQL = glbSQL & ", " & locSAJcdFasePeticionamentoIntermediario
+                        glbSQL = glbSQL & ", " & locSAJcdFaseIntimacao
+                        glbSQL = glbSQL & ", " & locSAJcdProcuradorPadrao
+                        glbSQL = glbSQL & ", " & locSAJcdCompromisso
 
                         ' Any checkbox state other than unchecked is stored as "S".
-                        glbSQL = glbSQL & ", inSelecionarCertificadoPeticao = """ & If(Me.chkCertificadoPeticao.Value = vbUnchecked, "N", "S") & """"
-                        glbSQL = glbSQL & ", inSelecionarCertificadoCDA = """ & If(Me.chkCertificadoCDA.Value = vbUnchecked, "N", "S") & """"
+                        glbSQL = glbSQL & ", """ & If(Me.chkCertificadoPeticao.Value = vbUnchecked, "N", "S") & """"
+                        glbSQL = glbSQL & ", """ & If(Me.chkCertificadoCDA.Value = vbUnchecked, "N", "S") & """"
                     End If
                     glbSQL = glbSQL & ")"
 

@@ -894,6 +894,34 @@ Public Class TorravoPCTabelasTests
         End Try
     End Sub
 
+    ''' <summary>With no ParametroSAJ row yet, the SAJ tab's first save inserts it, with the integration off and on.</summary>
+    <Fact>
+    Public Sub CustomizacaoSavesTheFirstSAJParameters()
+        Dim guardadas = {"ParametroSistema", "ParametroFormulario", "PARAMETRO_SISTEMA", "ParametroSAJ"}.ToDictionary(Function(t) t, Function(t) Tabela(t))
+        Sql("DELETE FROM Municipio WHERE cdMunicipio = 9115")
+        Sql("INSERT INTO Municipio (cdMunicipio, nmMunicipio, sgUf) VALUES (9115, @p0, 'SP')", "Cidade de teste")
+        Try
+            UsaNosParametros("cdMunicipioPadrao", 9115,
+                Sub()
+                    Sql("DELETE FROM ParametroSAJ")
+                    Abre("mnuArqParCustomizacao", "frmCustomizacao")
+                    Digita(tela.mskcdProxProcesso, "9172")
+                    Botao("Grava")
+                    Assert.Equal(9172, CInt(Sql("SELECT cdProximoProcesso FROM ParametroSistema")))
+                    Assert.Equal("N", Sql("SELECT inIntegracaoSAJ FROM ParametroSAJ"))
+                    Sql("DELETE FROM ParametroSAJ")
+                    tela.chkSAJIntegra.Value = 1
+                    Botao("Grava")
+                    Assert.Equal("S", Sql("SELECT inIntegracaoSAJ FROM ParametroSAJ"))
+                End Sub)
+        Finally
+            For Each guardada In guardadas
+                Repoe(guardada.Key, guardada.Value)
+            Next
+            Sql("DELETE FROM Municipio WHERE cdMunicipio = 9115")
+        End Try
+    End Sub
+
     <Fact>
     Public Sub LogradouroKeepsTheStreetsOfAMunicipalityWithTheirSegments()
         Sql("DELETE FROM PosicaoLogradouro WHERE cdMunicipio = 9200")
