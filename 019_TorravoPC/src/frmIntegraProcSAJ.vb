@@ -456,12 +456,12 @@ Err_sbbButtonBar_Limpa:
                mskdtInclusaoInicial.Text = "" And _
                mskdtInclusaoFinal.Text = "" Then
 
-                ' The cached filter is set to "no filter" here, but the operation type is not
-                ' cached on this path.
+                ' The cached filter is set to "no filter" here, with the operation type.
                 loccdProcessoInicial = 0
                 loccdProcessoFinal = 0
                 locdtInclusaoInicial = ""
                 locdtInclusaoFinal = ""
+                locinTipoOperacao = locTipoOperacao
 
                 If supFMsgBox("ATENÇÃO! A consulta de Processos sem nenhum Filtro implicará na busca de todos os processos não integrados, podendo ocasionar lentidão no sistema. Confirma?", _
                               vbYesNo + vbQuestion, 0) = vbYes Then

@@ -296,6 +296,31 @@ Public Class TorravoPCIntegracoesSAJTests
         Assert.Equal(0, CInt(Sql("SELECT COUNT(*) FROM InconsistenciaIntegracaoSAJ WHERE cdProcesso = 9602")))
     End Sub
 
+    ''' <summary>
+    ''' The list follows the type of petition: initial petitions of processos 9600-9649, then all intermediate ones
+    ''' without a filter, then all initial ones again without a filter lists processo 9601, not the petition of 9602.
+    ''' </summary>
+    <Fact>
+    Public Sub ListaSegueOTipoDePeticao()
+        Dim tela As Object = AbreTela("mnuIntegraProcessosSAJ", "frmIntegraProcSAJ")
+        tela.mskcdProcessoInicial.Text = "9600"
+        tela.mskcdProcessoFinal.Text = "9649"
+        tela.tabDados.Tab = 1
+        tela.tabDados.Tab = 0
+        tela.optPetIntermediaria.Value = True
+        tela.mskcdProcessoInicial.Text = ""
+        tela.mskcdProcessoFinal.Text = ""
+        tela.tabDados.Tab = 1
+        tela.tabDados.Tab = 0
+        tela.optPetInicial.Value = True
+        tela.tabDados.Tab = 1
+        TorravoPCSessao.Espera(Function() False, 0)
+        Dim listados = DirectCast(Membro(tela, "loctabProcessos"), Array).Cast(Of Object)().Skip(1).Select(Function(p) CInt(p.cdProcesso)).ToList()
+        FechaTela(tela)
+        Assert.Contains(9601, listados)
+        Assert.DoesNotContain(9602, listados)
+    End Sub
+
 End Class
 
 ''' <summary>The certificates the SAJ and TJE tests make and put in the user's store for the program's signing.</summary>
