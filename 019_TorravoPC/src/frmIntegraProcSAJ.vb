@@ -167,10 +167,11 @@ Partial Friend Class frmIntegraProcSAJ
             supLimpaForm(Me)
 
         Catch ex As Exception
+            Me.Enabled = True
             Screen6.MousePointer = vbDefault
 
-            ' A result of 2 clears the form. The cursor is restored here because the normal path
-            ' that restores it was skipped.
+            ' A result of 2 clears the form. The form and the cursor are restored here because the
+            ' normal path that restores them was skipped.
             If supVerificaErro(Err) = 2 Then
                 supLimpaForm(Me)
             End If
