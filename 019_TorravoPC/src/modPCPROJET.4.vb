@@ -159,7 +159,8 @@ funAlteraBase5110201_Err:
 
     funAlteraBase5120101 = False
 
-    ' The error handler rolls this transaction back. supCommitTrans is reached only after the last
+    ' The error handler rolls this transaction back, and a step that fails goes to
+    ' funAlteraBase5120101_Falha, which does the same. supCommitTrans is reached only after the last
     ' foreign key has been added.
     Call supBeginTrans
 
@@ -172,7 +173,7 @@ funAlteraBase5110201_Err:
     glbSQL = glbSQL & "ALTER TABLE Imobiliario DROP CONSTRAINT FK_Cadastro_Imobiliario;"
     glbSQL = glbSQL & "ALTER TABLE TributoDebito DROP CONSTRAINT FK_DebitoCertidao_TributoDebit;"
     If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
-      Exit Function
+      GoTo funAlteraBase5120101_Falha
     End If
 
     glbSQL = "ALTER TABLE DebitoCertidao DROP CONSTRAINT I_DebitoCertidao_PK;"
@@ -181,18 +182,18 @@ funAlteraBase5110201_Err:
     glbSQL = glbSQL & "ALTER TABLE Cadastro DROP CONSTRAINT I_Cadastro_PK;"
     glbSQL = glbSQL & "ALTER TABLE TributoDebito DROP CONSTRAINT I_TributoDebito_PK;"
     If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
-      Exit Function
+      GoTo funAlteraBase5120101_Falha
     End If
 
     ' This index includes nrCadastro, so it has to go before that column can be dropped.
     glbSQL = "drop index I_DebitoCertidao_Cadastro on DebitoCertidao"
     If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
-      Exit Function
+      GoTo funAlteraBase5120101_Falha
     End If
 
     glbSQL = "drop index I_TributoDebito_DebitoCertidao on TributoDebito"
     If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
-      Exit Function
+      GoTo funAlteraBase5120101_Falha
     End If
 
     ' The temporary column is added in its own call because SQL Server compiles a whole batch
@@ -200,117 +201,117 @@ funAlteraBase5110201_Err:
     ' does not exist yet.
     glbSQL = "alter table DebitoCertidao add nrCadastro_tmp float;"
     If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
-      Exit Function
+      GoTo funAlteraBase5120101_Falha
     End If
     ' The old values are saved in nrCadastro_tmp before nrCadastro is dropped. Reversing these two
     ' statements would lose every registration number.
     glbSQL = "update DebitoCertidao set nrCadastro_tmp = nrCadastro;"
     glbSQL = glbSQL & "alter table DebitoCertidao drop column nrCadastro;"
     If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
-      Exit Function
+      GoTo funAlteraBase5120101_Falha
     End If
     ' NOT NULL DEFAULT 0 lets the column be added to a table that already has rows. Primary key
     ' columns must be non-null. Every row holds 0 until the next call copies the saved values
     ' back.
     glbSQL = "alter table DebitoCertidao add nrCadastro float not null default 0;"
     If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
-      Exit Function
+      GoTo funAlteraBase5120101_Falha
     End If
     ' The round trip through nrCadastro_tmp keeps the column name nrCadastro, so the keys and
     ' indexes rebuilt below can name it unchanged.
     glbSQL = "update DebitoCertidao set nrCadastro = nrCadastro_tmp;"
     glbSQL = glbSQL & "alter table DebitoCertidao drop column nrCadastro_tmp;"
     If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
-      Exit Function
+      GoTo funAlteraBase5120101_Falha
     End If
 
     glbSQL = "alter table Estabelecimento add nrCadastro_tmp float;"
     If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
-      Exit Function
+      GoTo funAlteraBase5120101_Falha
     End If
     glbSQL = "update Estabelecimento set nrCadastro_tmp = nrCadastro;"
     glbSQL = glbSQL & "alter table Estabelecimento drop column nrCadastro;"
     If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
-      Exit Function
+      GoTo funAlteraBase5120101_Falha
     End If
     glbSQL = "alter table Estabelecimento add nrCadastro float not null default 0;"
     If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
-      Exit Function
+      GoTo funAlteraBase5120101_Falha
     End If
     glbSQL = "update Estabelecimento set nrCadastro = nrCadastro_tmp;"
     glbSQL = glbSQL & "alter table Estabelecimento drop column nrCadastro_tmp;"
     If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
-      Exit Function
+      GoTo funAlteraBase5120101_Falha
     End If
 
     glbSQL = "alter table Imobiliario add nrCadastro_tmp float;"
     If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
-      Exit Function
+      GoTo funAlteraBase5120101_Falha
     End If
     glbSQL = "update Imobiliario set nrCadastro_tmp = nrCadastro;"
     glbSQL = glbSQL & "alter table Imobiliario drop column nrCadastro;"
     If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
-      Exit Function
+      GoTo funAlteraBase5120101_Falha
     End If
     glbSQL = "alter table Imobiliario add nrCadastro float not null default 0;"
     If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
-      Exit Function
+      GoTo funAlteraBase5120101_Falha
     End If
     glbSQL = "update Imobiliario set nrCadastro = nrCadastro_tmp;"
     glbSQL = glbSQL & "alter table Imobiliario drop column nrCadastro_tmp;"
     If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
-      Exit Function
+      GoTo funAlteraBase5120101_Falha
     End If
 
     glbSQL = "alter table TributoDebito add nrCadastro_tmp float;"
     If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
-      Exit Function
+      GoTo funAlteraBase5120101_Falha
     End If
     glbSQL = "update TributoDebito set nrCadastro_tmp = nrCadastro;"
     glbSQL = glbSQL & "alter table TributoDebito drop column nrCadastro;"
     If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
-      Exit Function
+      GoTo funAlteraBase5120101_Falha
     End If
     glbSQL = "alter table TributoDebito add nrCadastro float not null default 0;"
     If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
-      Exit Function
+      GoTo funAlteraBase5120101_Falha
     End If
     glbSQL = "update TributoDebito set nrCadastro = nrCadastro_tmp;"
     glbSQL = glbSQL & "alter table TributoDebito drop column nrCadastro_tmp;"
     If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
-      Exit Function
+      GoTo funAlteraBase5120101_Falha
     End If
 
     ' Cadastro is converted last, after the constraints on the other tables that referenced its
     ' key were dropped.
     glbSQL = "alter table Cadastro add nrCadastro_tmp float;"
     If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
-      Exit Function
+      GoTo funAlteraBase5120101_Falha
     End If
     glbSQL = "update Cadastro set nrCadastro_tmp = nrCadastro;"
     glbSQL = glbSQL & "alter table Cadastro drop column nrCadastro;"
     If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
-      Exit Function
+      GoTo funAlteraBase5120101_Falha
     End If
     glbSQL = "alter table Cadastro add nrCadastro float not null default 0;"
     If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
-      Exit Function
+      GoTo funAlteraBase5120101_Falha
     End If
     glbSQL = "update Cadastro set nrCadastro = nrCadastro_tmp;"
     glbSQL = glbSQL & "alter table Cadastro drop column nrCadastro_tmp;"
     If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
-      Exit Function
+      GoTo funAlteraBase5120101_Falha
     End If
 
     ' Indexes are rebuilt only after every table's nrCadastro has its new type.
     glbSQL = "create nonclustered index I_DebitoCertidao_Cadastro ON DebitoCertidao ( cdTipoCadastro ASC, nrCadastro ASC)"
     If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
-      Exit Function
+      GoTo funAlteraBase5120101_Falha
     End If
 
     glbSQL = "create nonclustered index I_TributoDebito_DebitoCertidao ON dbo.TributoDebito ( dtAnoCertidao ASC, nrCertidao ASC, cdTipoCadastro ASC, nrCadastro ASC, dtAnoDebito ASC, cdDivida ASC, cdSubDivida ASC, nrParcela ASC)"
     If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
-      Exit Function
+      GoTo funAlteraBase5120101_Falha
     End If
 
     ' Primary keys are created before the foreign keys. A foreign key needs a primary key or
@@ -322,7 +323,7 @@ funAlteraBase5110201_Err:
     glbSQL = glbSQL & "alter table Cadastro add constraint I_Cadastro_PK primary key nonclustered ( cdTipoCadastro asc , nrCadastro asc );"
     glbSQL = glbSQL & "alter table TributoDebito add constraint I_TributoDebito_PK primary key nonclustered ( dtAnoCertidao asc , nrCertidao asc , cdTipoCadastro asc , nrCadastro asc , dtAnoDebito asc , cdDivida asc , cdSubDivida asc , nrParcela asc , cdTributo asc );"
     If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
-      Exit Function
+      GoTo funAlteraBase5120101_Falha
     End If
 
     ' Both sides of each reference to Cadastro are now float, as a foreign key requires matching
@@ -334,13 +335,17 @@ funAlteraBase5110201_Err:
     glbSQL = glbSQL & "alter table Imobiliario add constraint FK_Cadastro_Imobiliario foreign key ( cdTipoCadastro , nrCadastro ) references Cadastro ( cdTipoCadastro , nrCadastro );"
     glbSQL = glbSQL & "alter table TributoDebito add constraint FK_DebitoCertidao_TributoDebit foreign key ( dtAnoCertidao , nrCertidao , cdTipoCadastro , nrCadastro , dtAnoDebito , cdDivida , cdSubDivida , nrParcela ) references DebitoCertidao ( dtAnoCertidao , nrCertidao , cdTipoCadastro , nrCadastro , dtAnoDebito , cdDivida , cdSubDivida , nrParcela );"
     If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) Then
-      Exit Function
+      GoTo funAlteraBase5120101_Falha
     End If
 
     Call supCommitTrans
 
     funAlteraBase5120101 = True
 
+    Exit Function
+
+funAlteraBase5120101_Falha:
+    Call supRollback
     Exit Function
 
 funAlteraBase5120101_Err:
