@@ -487,6 +487,10 @@ EdmERRADO:
             glbSQL = "ALTER TABLE AcordoValores MODIFY nrNossoNumero VARCHAR(17) NOT NULL"
             If supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) <> -1 Then GoTo EdmERRADO
         Else
+            ' float goes to text with at most six digits (1.23457e+016), so the numbers pass through
+            ' bigint first and keep all their digits.
+            glbSQL = "ALTER TABLE AcordoValores ALTER COLUMN nrNossoNumero bigint NOT NULL"
+            If supCreateRecordset(glbSQL, 640, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) <> -1 Then GoTo EdmERRADO
             glbSQL = "ALTER TABLE AcordoValores ALTER COLUMN nrNossoNumero VARCHAR(17) NOT NULL"
             If supCreateRecordset(glbSQL, 128, glbDatabase, glbDataBaseODBC, TipoRecordset.RECORDSET_EXECUTE, glbPlataforma) <> -1 Then GoTo EdmERRADO
         End If
