@@ -425,15 +425,14 @@ Trata_Erro:
 
     Sub MontaSnapshotProcessos(ParProcessos As String, ParNrEnvio As String, parcdOrgao As String, ParCdVara As String, ParSituacaoProcesso As String, Optional ParinNrDistribuicao As Boolean = False)
 
-        ' Passing "" for both bounds makes Val return 0 for each. The else branch at 313 then
-        ' writes the fixed BETWEEN 0 AND 0 text that the next line looks for.
-        MontaSnapshotProcesso("", "", ParNrEnvio, parcdOrgao, ParCdVara, ParSituacaoProcesso, ParinNrDistribuicao)
+        ' Passing "-1" for both bounds writes the fixed BETWEEN -1 AND -1 text that the next line
+        ' looks for, with a filing batch or without one (nonzero bounds are written in both cases).
+        MontaSnapshotProcesso("-1", "-1", ParNrEnvio, parcdOrgao, ParCdVara, ParSituacaoProcesso, ParinNrDistribuicao)
 
-        ' This Replace depends on the exact text written at 313 with both bounds at 0,
-        ' "Processo.cdProcesso BETWEEN 0 AND 0", so any change to that spacing or wording
-        ' stops the swap. When ParNrEnvio is above 0, no BETWEEN is written, nothing is
-        ' replaced, and ParProcessos has no effect. A Nothing or empty list gives "IN (  )".
-        glbProcesso = glbProcesso.Replace("Processo.cdProcesso BETWEEN 0 AND 0", "Processo.cdProcesso IN ( " & ListaCodigosProcesso(ParProcessos) & " ) ")
+        ' This Replace depends on the exact text written with both bounds at -1,
+        ' "Processo.cdProcesso BETWEEN -1 AND -1", so any change to that spacing or wording
+        ' stops the swap. A Nothing or empty list gives "IN (  )".
+        glbProcesso = glbProcesso.Replace("Processo.cdProcesso BETWEEN -1 AND -1", "Processo.cdProcesso IN ( " & ListaCodigosProcesso(ParProcessos) & " ) ")
 
 
     End Sub
