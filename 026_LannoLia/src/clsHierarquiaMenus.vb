@@ -82,7 +82,7 @@ Public Class clsHierarquiaMenus
                 If parIncluiModulos And Left(CType(w, System.Windows.Forms.ToolStripItem).Tag, 1) = "@" Then
                     '+++ Se parâmetro solicitar o menu de módulos é incluido o mesmo na lista.
                     '+++ Adiciona Menus do Módulo da Hierarquia, caso necessário.
-                    Call zzzBuscaMenusModulos(parTabela)
+                    Call zzzBuscaMenusModulos(parTabela, CType(w, System.Windows.Forms.ToolStripItem).Tag)
                 End If
 
                 '+++ Se não houver um tag definido exibe uma mensagem de aviso.
@@ -304,7 +304,7 @@ L4:
         Next
     End Sub
 
-    Private Sub zzzBuscaMenusModulos(ByRef parTabela() As typMenu)
+    Private Sub zzzBuscaMenusModulos(ByRef parTabela() As typMenu, ByVal parTag As String)
         '+++ Monta Tela de cadastro de menus.
         Dim wk As Object = Nothing
         Dim i, j As Short, k As Short
@@ -320,11 +320,11 @@ L4:
         With frmMontaMenus
             For Each wk In glbMDI.Controls6
                 If supTypeOfMenu(wk) Then
-                    If Left(wk.Tag, 1) = "@" Then
+                    If wk.Tag = parTag Then
                         vlConteudo = Right(wk.Tag, VB6Methods.Len6(wk.Tag) - 1)
                         Exit For
                     Else
-                        wkTag = wk.Tag
+                        wkTag = Replace(wk.Tag, "@", "")
                     End If
                 End If
             Next wk
