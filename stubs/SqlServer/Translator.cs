@@ -271,12 +271,20 @@ sealed class Translator
         var ids = c.MultiPartIdentifier.Identifiers;
         string col = ids[^1].Value, qual = ids.Count >= 2 ? ids[^2].Value : null;
         for (var s = sc; s != null; s = s.Parent)
+        {
+            (Source, OutCol)? hit = null;
             foreach (var src in s.Sources)
             {
                 if (qual != null && !src.Matches(qual)) continue;
                 var oc = src.Col(col);
-                if (oc != null) return (src, oc);
+                if (oc == null) continue;
+                if (qual != null) return (src, oc);
+                // An unqualified name that two sources of one FROM hold is SQL Server's error 209.
+                if (hit != null) throw new SqlError(209, "Ambiguous column name '" + col + "'.");
+                hit = (src, oc);
             }
+            if (hit != null) return hit;
+        }
         return null;
     }
 
