@@ -467,7 +467,7 @@ L1:
 
                 glbSQL = " SELECT Processo.cdProcesso, Processo.nrDistribuicao, Processo.dtInclusao, "
                 glbSQL = glbSQL & " Processo.dtDistribuicao, Pessoa.naPessoa, vlCausa, cdArea,  " '@periódica
-                glbSQL = glbSQL & " vlSucumbenciaCalculado, cdTipoAcao, cdEnvio, vlSucumbenciaRecebido,  " '@periódica
+                glbSQL = glbSQL & " vlSucumbenciaCalculado, cdTipoAcao, Processo.cdEnvio, vlSucumbenciaRecebido,  " '@periódica
                 glbSQL = glbSQL & " cdAssunto, inSituacaoProcesso, inNatureza, nrPasta, inTipoProcedimento, "
                 glbSQL = glbSQL & " cdOrgao, cdVara, cdFase "
                 glbSQL = glbSQL & " FROM (PessoaProcesso "

@@ -286,6 +286,18 @@ Public Class TorravoPCRelatoriosTests
         tela.sbbButtonBar.Buttons("Imprime").Execute()
         TorravoPCSessao.Espera(Function() False, 0)
         Assert.Equal("Não há processos com os filtros selecionados!", Msgs(antes))
+        ' Processos sent in March 1993 (by the date of their Envio): 9301 alone.
+        Sql("INSERT INTO Envio (cdEnvio, cdInicialProcesso, cdFinalProcesso, dtEnvio, qtDividaAvulsa, qtCertidoes, qtProcessos, qtExecutados, inDocumentosEmitidos) VALUES (9301, 9301, 9301, @p0, 0, 0, 1, 1, 'N')", New Date(1993, 3, 20))
+        Sql("UPDATE Processo SET cdEnvio = 9301 WHERE cdProcesso = 9301")
+        TorravoPCSessao.Clica(tela.optIntervaloDtProc(0), New Drawing.Point(6, 8))
+        Assert.True(TorravoPCSessao.Espera(Function() CBool(tela.fraData.Visible), 5))
+        TorravoPCSessao.Clica(tela.optIntervalo(2), New Drawing.Point(6, 8))
+        Assert.True(TorravoPCSessao.Espera(Function() CBool(tela.optIntervalo(2).Value), 5))
+        tela.mskDtInclusaoInicial.Text = PERIODO_INICIO
+        tela.mskDtInclusaoFinal.Text = PERIODO_FIM
+        linhas = Imprime(tela)
+        Linha(linhas, "9301")
+        Assert.DoesNotContain(linhas, Function(l) l.Any(Function(t) t.Trim() = "9302"))
     End Sub
 
     <Fact>
